@@ -1,0 +1,54 @@
+Partial NotInheritable Class ActivityDetailControl
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents toolStripMain As System.Windows.Forms.ToolStrip
+    Friend WithEvents panelTop As System.Windows.Forms.Panel
+    Friend WithEvents panelMiddle As System.Windows.Forms.Panel
+    Friend WithEvents panelBottom As System.Windows.Forms.Panel
+    Friend WithEvents panelSide As System.Windows.Forms.Panel
+    Friend WithEvents textBoxFirst As System.Windows.Forms.TextBox
+    Friend WithEvents labelFirst2 As System.Windows.Forms.Label
+    Friend WithEvents panelLeft2 As System.Windows.Forms.Panel
+    Friend WithEvents textBoxSecond As System.Windows.Forms.TextBox
+    Friend WithEvents buttonPrimary As System.Windows.Forms.Button
+    Friend WithEvents labelSecond As System.Windows.Forms.Label
+    Friend WithEvents buttonSecondary As System.Windows.Forms.Button
+    Friend WithEvents buttonTertiary As System.Windows.Forms.Button
+    Friend WithEvents textBoxThird As System.Windows.Forms.TextBox
+    Friend WithEvents labelThird As System.Windows.Forms.Label
+    Friend WithEvents buttonQuaternary As System.Windows.Forms.Button
+    Friend WithEvents labelFourth2 As System.Windows.Forms.Label
+    Friend WithEvents labelFifth As System.Windows.Forms.Label
+    Friend WithEvents labelSixth As System.Windows.Forms.Label
+    Friend WithEvents panelRight2 As System.Windows.Forms.Panel
+    Friend WithEvents textBoxFourth As System.Windows.Forms.TextBox
+    Friend WithEvents panelInner As System.Windows.Forms.Panel
+    Friend WithEvents panelOuter As System.Windows.Forms.Panel
+    Friend WithEvents labelSeventh As System.Windows.Forms.Label
+    Friend WithEvents labelEighth As System.Windows.Forms.Label
+    Friend WithEvents panelFooter2 As System.Windows.Forms.Panel
+    Friend WithEvents labelNinth As System.Windows.Forms.Label
+    Friend WithEvents labelTenth As System.Windows.Forms.Label
+    Friend WithEvents labelEleventh As System.Windows.Forms.Label
+    Friend WithEvents refreshTimer As System.Windows.Forms.Timer
+    Friend WithEvents panelDetail As System.Windows.Forms.Panel
+    Friend WithEvents panelSummary2 As System.Windows.Forms.Panel
+    Friend WithEvents panelNotes2 As System.Windows.Forms.Panel
+    Friend WithEvents panelFocus As System.Windows.Forms.Panel
+    Friend WithEvents textBoxFifth As System.Windows.Forms.TextBox
+    Friend WithEvents labelTwelfth As System.Windows.Forms.Label
+    Friend WithEvents panelExtra2 As System.Windows.Forms.Panel
+    Friend WithEvents session As ItemEditorControl
+    Friend WithEvents panelWide As System.Windows.Forms.Panel
+    Friend WithEvents buttonAccept As System.Windows.Forms.Button
+    Friend WithEvents panelGroup As System.Windows.Forms.Panel
+    Friend WithEvents labelThirteenth As System.Windows.Forms.Label
+    Friend WithEvents labelFourteenth As System.Windows.Forms.Label
+    Friend WithEvents labelFifteenth As System.Windows.Forms.Label
+    Friend WithEvents panelCompact As System.Windows.Forms.Panel
+    Friend WithEvents labelSixteenth As System.Windows.Forms.Label
+    Friend WithEvents optionOne As System.Windows.Forms.RadioButton
+    Friend WithEvents optionTwo As System.Windows.Forms.RadioButton
+    Friend WithEvents optionThree As System.Windows.Forms.RadioButton
+    Friend WithEvents optionFour As System.Windows.Forms.RadioButton
+End Class

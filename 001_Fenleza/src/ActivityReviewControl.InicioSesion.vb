@@ -1,0 +1,472 @@
+#Region "Imports..."
+
+Imports DrataLor
+Imports DrataLor.clsFunciones
+Imports DrataLor.Estructuras
+
+Imports System
+Imports System.Data
+Imports System.Drawing
+Imports System.Runtime.InteropServices
+Imports System.Windows.Forms
+
+#End Region
+
+Partial Public NotInheritable Class ActivityReviewControl
+    Inherits System.Windows.Forms.UserControl
+
+#Region "Declaraciones..."
+
+#End Region
+
+#Region "Funciones y Sub..."
+
+    Public Function ValidarActividad(ByVal a As acRevisionActividad) As Boolean
+
+        Dim vcp As ValidacionCampo
+
+        ' Only the Servicio review validates fields. Every other activity returns True.
+        Select Case a
+            Case acRevisionActividad.Servicio
+                vcp = Connection.ValidarCamposVentana(Me, _cellFields, StringDecoder.GetString(-943621153), False)
+                If Not vcp.Valido Then
+                    MsgBox(Variables.MostrarSistema(StringDecoder.GetString(-943667312), vcp.MensajeError), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
+                    Functions.DarFoco(vcp.Objeto, True)
+                    Return False
+                End If
+                ' The second table is checked only after the first passes, so focus goes to the
+                ' first invalid field found.
+                vcp = Connection.ValidarCamposVentana(Me, _cellFields, StringDecoder.GetString(-943457073), False)
+                If Not vcp.Valido Then
+                    MsgBox(Variables.MostrarSistema(StringDecoder.GetString(-943667312), vcp.MensajeError), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
+                    Functions.DarFoco(vcp.Objeto, True)
+                    Return False
+                End If
+        End Select
+
+        Return True
+
+    End Function
+
+    Private Sub DeclinarPaso()
+
+        Dim dr As DataRow = Nothing
+
+        Using dt As DataTable = Connection.Consultar(StringDecoder.GetString(-943457064) & _workflowLine.IndiceCliente, True)
+            dr = dt.Rows(0)
+
+            ' When this column equals 1, the step cannot be declined, and the user is told so
+            ' before any confirmation is asked.
+            If CByte(dr.Item(StringDecoder.GetString(-943714819))) = 1 Then
+
+                MsgBox(Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 5, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
+                Exit Sub
+            End If
+
+            dr = Nothing
+        End Using
+
+        ' DefaultButton2 makes No the default, so pressing Enter does not decline.
+        LastMsgBoxResult = MsgBox(Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 4, String.Empty), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, StringDecoder.GetString(-943712925))
+        If LastMsgBoxResult = MsgBoxResult.No Then Exit Sub
+
+        Select Case _objectType
+
+            Case dcTipoObjeto.Servicio_Reportado
+                ' Declining a reported service needs the current step to be Revisado. Otherwise
+                ' nothing is applied or saved.
+                If ComputeStepState(ReviewState) <> flEstadoPaso.Revisado Then Exit Sub
+
+                AplicarCambios()
+                ' These two statements bracket the save, the state change and the flow handler.
+                Connection.Ejecutar(StringDecoder.GetString(-943703920), False)
+
+                Select Case ReviewState
+                    Case acRevisionActividad.Servicio
+                        SaveReviewData()
+                End Select
+
+                ' The state is computed again after saving, so the stored state reflects the saved
+                ' data.
+                CambiarEstadoPaso(ReviewState, ComputeStepState(ReviewState))
+                ResetRevision(True)
+                If Not _flowHandler Is Nothing Then _flowHandler()
+
+                Connection.Ejecutar(StringDecoder.GetString(-943708796), False)
+
+            Case dcTipoObjeto.Servicio
+
+                ' Changes are applied before the tag checks, so they stay applied even when a
+                ' required step is not yet reviewed.
+                AplicarCambios()
+
+                ' Each tag on TaskList makes its step mandatory. A missing tag skips that step's
+                ' check.
+                If TaskList.Tags.Contains(StringDecoder.GetString(-943457242)) AndAlso _
+                    ComputeStepState(acRevisionActividad.Servicio) <> flEstadoPaso.Revisado Then Exit Sub
+                If TaskList.Tags.Contains(StringDecoder.GetString(-943668181)) AndAlso _
+                    ComputeStepState(acRevisionActividad.Refaccion) <> flEstadoPaso.Revisado Then Exit Sub
+
+                If Not _flowHandler Is Nothing Then _flowHandler()
+
+            Case dcTipoObjeto.Traslado
+
+                AplicarCambios()
+
+                If ComputeStepState(acRevisionActividad.Refacturacion) <> flEstadoPaso.Revisado Then Exit Sub
+
+                If Not _flowHandler Is Nothing Then _flowHandler()
+
+        End Select
+
+    End Sub
+
+    Private Sub DeclinarFlujo()
+
+        Dim bx As String = String.Empty
+        Dim bz As DrataLor.clsLineaFlujoTrabajo
+        Dim ca As ActivityChangedHandler
+
+        Select Case ReviewState
+
+            Case acRevisionActividad.Servicio
+                bx = Functions.FormatoValor(TitleTextBox, tvTipoCampo.Memo, 0)
+
+            Case acRevisionActividad.Refaccion
+                bx = Functions.FormatoValor(DescriptionTextBox, tvTipoCampo.Memo, 0)
+
+            Case acRevisionActividad.Refacturacion
+                ' The observations of every DataEntryControl are joined with a separator. Empty
+                ' boxes still add a separator after the first text.
+                For Each m As DataEntryControl In ToolPanel.Controls
+                    If bx.Length > 0 Then bx &= StringDecoder.GetString(-943712826)
+                    bx &= m.ObservationsBox.Text
+                Next
+
+            Case acRevisionActividad.FacturacionTrabajo
+                bx = Functions.FormatoValor(NoteTextBox, tvTipoCampo.Memo, 0)
+
+            ' Traslado leaves the reason empty, so declining from it always stops at the
+            ' empty-reason message.
+            Case acRevisionActividad.Traslado
+
+        End Select
+
+        ' A decline reason is required. An empty text shows a message and changes nothing.
+        If bx.Length = 0 Then
+            MsgBox(Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 2, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
+            Exit Sub
+        End If
+
+        LastMsgBoxResult = MsgBox(Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 1, String.Empty), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, StringDecoder.GetString(-943712925))
+        If LastMsgBoxResult = MsgBoxResult.No Then Exit Sub
+
+        AplicarCambios()
+
+        bz = New clsLineaFlujoTrabajo(_workflowLine.IndiceProcesoLineaFlujoTrabajo, Connection)
+        bz.DeclinarFlujoTrabajo(StringDecoder.GetString(-943457039) & bx)
+        bz.Dispose()
+        bz = Nothing
+
+        ResetMainSession()
+
+        ' The handler is copied to a local first, so it is tested and invoked on the same
+        ' reference.
+        ca = _activityChanged
+        If Not ca Is Nothing Then ca(False)
+        ' The form closes last, after the line is declined and the session is reset.
+        FindForm.Close()
+
+    End Sub
+
+    ''' <summary>Barra de botones asociada al control visual.</summary>
+    Public ReadOnly Property BarraBotones() As ToolStrip
+        Get
+            Select Case ReviewState
+                Case acRevisionActividad.Servicio
+                    Return MainToolbar
+                Case acRevisionActividad.Refaccion
+                    Return DocumentationControl.BarraBotones
+                Case acRevisionActividad.Traslado
+                    Return StepEditor.Toolbar
+                Case acRevisionActividad.Refacturacion
+                    ' For Refacturacion the toolbar depends on the phase. Phase 0 uses
+                    ' FooterToolbar, phase 1 uses StepEditor, and any other phase has none.
+                    Select Case _phaseCode
+                        Case 0
+                            Return FooterToolbar
+                        Case 1
+                            Return StepEditor.Toolbar
+                        Case Else
+                            Return Nothing
+                    End Select
+                Case acRevisionActividad.FacturacionTrabajo
+                    Return ActionToolbar
+                Case Else
+                    Return Nothing
+            End Select
+        End Get
+    End Property
+
+    Private Sub InicializarCamposControladoresVisuales()
+
+        Dim bx As Integer
+        Dim by As String = String.Empty
+
+        Dim bm As ActivityOption
+
+        _activityItems = New Collection
+        _cellFields = New Collection
+
+        Dim cb As celMensaje
+
+        Using bz As DataTable = Connection.Consultar(StringDecoder.GetString(-943456496) & _workflowLine.IndiceProcesoLineaFlujoTrabajo & StringDecoder.GetString(-943669785) & CByte(1), True)
+
+            ' A _linkedDocumentId of 0 selects fields by the current workflow step (code 11). Any
+            ' other value selects them by the linked document (code 21).
+            Select Case _linkedDocumentId
+
+                Case 0
+                    by = StringDecoder.GetString(-943456407) & 11 & _
+                        StringDecoder.GetString(-943682064) & _workflowLine.Empresa & _
+                        StringDecoder.GetString(-943664463) & _workflowLine.IndicePasoFlujoTrabajo & _
+                        StringDecoder.GetString(-943660373)
+
+                Case Else
+                    by = StringDecoder.GetString(-943456407) & 21 & _
+                        StringDecoder.GetString(-943682064) & _workflowLine.Empresa & _
+                        StringDecoder.GetString(-943664463) & _linkedDocumentId & _
+                        StringDecoder.GetString(-943660373)
+
+            End Select
+
+            Using dtCampos As DataTable = Connection.Consultar(by, True)
+
+                ' Collection is 1-based, so this walks from Count down to 1. The loop index is
+                ' passed to ActivityOption as bx.
+                For bx = (Languages.ColeccionMensajes().Count) To 1 Step -1
+
+                    cb = Languages.ColeccionMensajes()(bx)
+
+                    Select Case cb.TipoCampo
+                        ' Only memo, multi-value, text and numeric fields become review items.
+                        Case tvTipoCampo.Memo, tvTipoCampo.Multiples_Valores, tvTipoCampo.Textbox, tvTipoCampo.Numerico
+                            If (cb.Tabla = StringDecoder.GetString(-943621153) And _
+                                cb.Campo <> StringDecoder.GetString(-943456361) And _
+                                cb.Campo <> StringDecoder.GetString(-943456351)) Or _
+                               (cb.Tabla = StringDecoder.GetString(-943457073) And _
+                                cb.Campo <> StringDecoder.GetString(-943717029)) Then
+
+
+                                Dim bf As Boolean = dtCampos.Select(StringDecoder.GetString(-943605089) & cb.Tabla & StringDecoder.GetString(-943716936) & cb.Campo & StringDecoder.GetString(-943716401)).Length > 0
+
+                                ' If bz has no row for the field, dp keeps the enum default. It is
+                                ' applied only when the field is configured (bf).
+                                Dim dp As flEstadoPaso = Nothing
+                                If bz.Select(StringDecoder.GetString(-943456325) & cb.Tabla & cb.Campo & StringDecoder.GetString(-943716401)).Length > 0 Then
+                                    With bz.Select(StringDecoder.GetString(-943456325) & cb.Tabla & cb.Campo & StringDecoder.GetString(-943716401))(0)
+                                        dp = .Item(StringDecoder.GetString(-943717850))
+                                    End With
+                                End If
+
+
+                                Dim cd As New DrataLor.Estructuras.celCampo
+                                With cd
+                                    .Valor = Nothing
+                                    .Mensaje = cb
+                                End With
+                                ' Collection keys must be unique, so a repeated Tabla/Campo pair
+                                ' raises an error on Add.
+                                _cellFields.Add(cd, StringDecoder.GetString(-943681951) & cb.Tabla & cb.Campo)
+                                cd = Nothing
+
+                                bm = New ActivityOption(Me, Nothing, cb, bx, bf, 1, String.Empty, Nothing, 0L)
+
+                                If bf Then
+                                    bm.MostrarEstado = dp
+                                End If
+
+                                _activityItems.Add(bm, cb.Tabla & cb.Campo)
+                                bm = Nothing
+
+                            End If
+
+                            cb = Nothing
+
+                    End Select
+
+                Next
+
+            End Using
+
+        End Using
+
+        LoadClientData()
+
+    End Sub
+
+    ''' <Summary>Controla las validaciones a realizar para el control de estados</Summary>
+    Private Sub HabilitarControlEstados(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        ' State changes are ignored until the control is configured and while it is being
+        ' formatted. This keeps programmatic checkbox updates from recomputing the flow.
+        If Not _isConfigured Then Exit Sub
+
+        Dim bj As ActivityOption = Nothing
+
+        If _formatting Then
+            Exit Sub
+        End If
+
+        Select Case ReviewState
+            Case acRevisionActividad.Servicio
+                ' The CheckBox Name must equal the Tabla & Campo key used when the item was added
+                ' to _activityItems, or this lookup fails. Only the Servicio review assigns bj
+                ' here.
+                bj = _activityItems(CType(sender, System.Windows.Forms.CheckBox).Name)
+        End Select
+
+        Dim estadoold As flEstadoPaso = bj.MostrarEstado
+
+        ' Checked means Revisado and unchecked means Con_Defecto. The flow is recomputed only when
+        ' the state actually changes.
+        If CType(sender, System.Windows.Forms.CheckBox).Checked Then
+            bj.MostrarEstado = flEstadoPaso.Revisado
+        Else
+            bj.MostrarEstado = flEstadoPaso.Con_Defecto
+        End If
+
+        If bj.MostrarEstado <> estadoold Then CalcularEstadoFlujo()
+
+    End Sub
+
+    Public Sub CambiarEstadoPaso(ByVal a As acRevisionActividad, ByVal e As flEstadoPaso)
+
+        Dim dr As DataRow = Nothing
+
+        ' The server time is read once, so every timestamp column in the row holds the same
+        ' instant.
+        Dim On_s As DateTime = Connection.HoraServidor
+
+        Dim segemp As String = StringDecoder.GetString(-943456311) & _workflowLine.IndiceProcesoLineaFlujoTrabajo & _
+                               StringDecoder.GetString(-943669785) & 9 & _
+                               StringDecoder.GetString(-943664463) & CByte(a)
+
+        Using dt As DataTable = Connection.Consultar(segemp, StringDecoder.GetString(-943456894), False, True)
+            ' With no row yet for this line and activity, a new one is added, given defaults, then
+            ' given its keys. Defaults come first so they do not overwrite the keys.
+            If dt.Rows.Count = 0 Then
+                dr = dt.NewRow
+
+                dt.Rows.Add(dr)
+                Connection.ValoresPredeterminados(dt, dr)
+                dr.Item(StringDecoder.GetString(-943717296)) = _workflowLine.IndiceProcesoLineaFlujoTrabajo
+                dr.Item(StringDecoder.GetString(-943717029)) = dcTipoObjeto.Servicio_Reportado
+                dr.Item(StringDecoder.GetString(-943652484)) = a
+            Else
+                dr = dt.Rows(0)
+            End If
+
+            ' Only these three activities write the text column. Other activities keep the value
+            ' already stored.
+            Select Case a
+                Case acRevisionActividad.Servicio
+                    With dr
+                        .Item(StringDecoder.GetString(-943716409)) = Functions.FormatoValor(TitleTextBox, tvTipoCampo.Textbox, 0)
+                    End With
+                Case acRevisionActividad.Refaccion
+                    With dr
+                        .Item(StringDecoder.GetString(-943716409)) = Functions.FormatoValor(DescriptionTextBox, tvTipoCampo.Textbox, 0)
+                    End With
+                Case acRevisionActividad.FacturacionTrabajo
+                    With dr
+                        .Item(StringDecoder.GetString(-943716409)) = Functions.FormatoValor(NoteTextBox, tvTipoCampo.Textbox, 0)
+                    End With
+            End Select
+
+            dr(StringDecoder.GetString(-943717850)) = e
+            dr(StringDecoder.GetString(-943717558)) = LicenseManager.CurrentUser.ID
+            dr(StringDecoder.GetString(-943703060)) = LicenseManager.CurrentUser.ID
+            dr(StringDecoder.GetString(-943717442)) = On_s
+            ' One column stores only the date part of the server time, another its formatted text.
+            dr(StringDecoder.GetString(-943714819)) = On_s.Date
+            dr(StringDecoder.GetString(-943714825)) = FormatDateText(On_s)
+            dr(StringDecoder.GetString(-943715327)) = LicenseManager.CurrentUser.Nombre
+            dr(StringDecoder.GetString(-943715301)) = LicenseManager.CurrentUser.Nombre
+
+            Connection.Guardar(StringDecoder.GetString(-943456894), True)
+
+            dr = Nothing
+        End Using
+
+    End Sub
+
+    Private Sub CalcularEstadoFlujo()
+
+        Dim bo As Boolean = False
+
+        ' When the flag for this review state is set, bo stays False and the decline buttons are
+        ' hidden.
+        If Not _unused(ReviewState) Then
+            Select Case _objectType
+                Case dcTipoObjeto.Servicio_Reportado
+                    If ComputeStepState(ReviewState) = flEstadoPaso.Revisado Then
+                        ' Refacturacion never shows the decline button for a reported service,
+                        ' even when reviewed.
+                        If ReviewState <> acRevisionActividad.Refacturacion Then
+                            bo = True
+                        End If
+                    End If
+
+                Case dcTipoObjeto.Servicio
+                    ' With both tags present, both steps must be Revisado. With only one tag, only
+                    ' that step counts. With neither tag, the buttons stay hidden.
+                    If TaskList.Tags.Contains(StringDecoder.GetString(-943457242)) And _
+                        TaskList.Tags.Contains(StringDecoder.GetString(-943668181)) Then
+                        If ComputeStepState(acRevisionActividad.Servicio) = flEstadoPaso.Revisado And _
+                            ComputeStepState(acRevisionActividad.Refaccion) = flEstadoPaso.Revisado Then
+                            bo = True
+                        End If
+                    ElseIf TaskList.Tags.Contains(StringDecoder.GetString(-943457242)) Then
+                        If ComputeStepState(acRevisionActividad.Servicio) = flEstadoPaso.Revisado Then
+                            bo = True
+                        End If
+                    ElseIf TaskList.Tags.Contains(StringDecoder.GetString(-943668181)) Then
+                        If ComputeStepState(acRevisionActividad.Refaccion) = flEstadoPaso.Revisado Then
+                            bo = True
+                        End If
+                    End If
+
+                Case dcTipoObjeto.Traslado
+                    If ComputeStepState(acRevisionActividad.Refacturacion) = flEstadoPaso.Revisado Then
+                        bo = True
+                    End If
+            End Select
+        End If
+
+        ' The button's toolbar depends on the object type. Servicio shows or hides it on both
+        ' toolbars together.
+        Select Case _objectType
+            Case dcTipoObjeto.Servicio_Reportado
+                Select Case ReviewState
+                    Case acRevisionActividad.Servicio
+                        Functions.BotonVisible(MainToolbar, StringDecoder.GetString(-943457009), bo, False)
+                    Case acRevisionActividad.Refaccion
+                        Functions.BotonVisible(DocumentationControl.BarraBotones, StringDecoder.GetString(-943457009), bo, False)
+                End Select
+
+            Case dcTipoObjeto.Servicio
+                Functions.BotonVisible(MainToolbar, StringDecoder.GetString(-943457009), bo, False)
+                Functions.BotonVisible(DocumentationControl.BarraBotones, StringDecoder.GetString(-943457009), bo, False)
+
+            Case dcTipoObjeto.Traslado
+                Functions.BotonVisible(FooterToolbar, StringDecoder.GetString(-943457009), bo, False)
+
+        End Select
+
+    End Sub
+
+#End Region
+
+
+End Class

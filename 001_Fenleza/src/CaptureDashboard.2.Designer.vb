@@ -1,0 +1,49 @@
+Partial Class CaptureDashboard
+   Inherits System.Windows.Forms.UserControl
+
+   Friend WithEvents headerPanel As System.Windows.Forms.Panel
+    Friend WithEvents titleLabel As System.Windows.Forms.Label
+    Friend WithEvents subtitleLabel As System.Windows.Forms.Label
+    Friend WithEvents nameTextBox As System.Windows.Forms.TextBox
+   Friend WithEvents codeTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents searchPanel As System.Windows.Forms.Panel
+   Friend WithEvents searchButton As System.Windows.Forms.Button
+    Friend WithEvents searchLabel As System.Windows.Forms.Label
+    Friend WithEvents resultLabel As System.Windows.Forms.Label
+   Friend WithEvents clearButton As System.Windows.Forms.Button
+   Friend WithEvents filterTextBox As System.Windows.Forms.TextBox
+   Friend WithEvents filterLabel As System.Windows.Forms.Label
+    Friend WithEvents statusLabel As System.Windows.Forms.Label
+    Friend WithEvents footerPanel As System.Windows.Forms.Panel
+    Friend WithEvents saveButton As System.Windows.Forms.Button
+    Friend WithEvents dateLabel As System.Windows.Forms.Label
+   Friend WithEvents amountLabel As System.Windows.Forms.Label
+   Friend WithEvents amountTextBox As System.Windows.Forms.TextBox
+		  Friend WithEvents detailPanel As System.Windows.Forms.Panel
+		  Friend WithEvents detailLabel As System.Windows.Forms.Label
+		  Private WithEvents detailButton As System.Windows.Forms.Button
+		  Friend WithEvents leftPanel As System.Windows.Forms.Panel
+    Friend WithEvents rightPanel As System.Windows.Forms.Panel
+		  Friend WithEvents topPanel As System.Windows.Forms.Panel
+		  Friend WithEvents bottomPanel As System.Windows.Forms.Panel
+		  Friend WithEvents middlePanel As System.Windows.Forms.Panel
+		  Friend WithEvents contentPanel As System.Windows.Forms.Panel
+    Friend WithEvents sidePanel As System.Windows.Forms.Panel
+    Friend WithEvents gridPanel As System.Windows.Forms.Panel
+    Friend WithEvents captureView As objCaptura.Captura
+    Friend WithEvents noteLabel As System.Windows.Forms.Label
+   Friend WithEvents thumbnailPanel As System.Windows.Forms.Panel
+    Friend WithEvents countLabel As System.Windows.Forms.Label
+    Friend WithEvents pageLabel As System.Windows.Forms.Label
+    Friend WithEvents totalLabel As System.Windows.Forms.Label
+   Public WithEvents capContadores As objCaptura.Captura
+   Public WithEvents capSeries As objCaptura.Captura
+   Friend WithEvents previewPanel As System.Windows.Forms.Panel
+		  Friend WithEvents previewLabel As System.Windows.Forms.Label
+   Friend WithEvents lastLabel As System.Windows.Forms.Label
+   Friend WithEvents searchControl As DrataLor.ocxBuscar
+   Friend WithEvents toolStrip As System.Windows.Forms.ToolStrip
+   Friend WithEvents infoLabel As System.Windows.Forms.Label
+   Friend WithEvents hintLabel As System.Windows.Forms.Label
+   Friend WithEvents refreshTimer As System.Windows.Forms.Timer
+End Class

@@ -1,0 +1,46 @@
+Partial Friend NotInheritable Class DocumentEntryForm
+    Inherits Fenleza.frmDatos
+
+    Friend WithEvents _panelMain As System.Windows.Forms.Panel
+    Friend WithEvents _buttonFirst As System.Windows.Forms.Button
+    Friend WithEvents _buttonSecond As System.Windows.Forms.Button
+    Friend WithEvents _buttonThird As System.Windows.Forms.Button
+    Friend WithEvents _textBoxCode As System.Windows.Forms.TextBox
+    Friend WithEvents _labelCode As System.Windows.Forms.Label
+    Friend WithEvents _panelCapture As System.Windows.Forms.Panel
+    Friend WithEvents _capture As objCaptura.Captura
+    Friend WithEvents _panelLeft As System.Windows.Forms.Panel
+    Friend WithEvents _panelRight As System.Windows.Forms.Panel
+    Friend WithEvents _panelMiddle As System.Windows.Forms.Panel
+    Friend WithEvents _panelFooter As System.Windows.Forms.Panel
+    Friend WithEvents _labelPayment As System.Windows.Forms.Label
+    Friend WithEvents _paymentForm As DrataLor.ocxFormaPago
+    Friend WithEvents _currencyDisplay As DrataLor.ocxMostrarMoneda
+    Friend WithEvents _labelCurrency As System.Windows.Forms.Label
+    Friend WithEvents _labelCustomer As System.Windows.Forms.Label
+    Friend WithEvents _customerCode As DrataLor.ocxCodigoCliente
+    Friend WithEvents _documentFolio As DrataLor.ocxFolioDocumento
+    Friend WithEvents _panelDocument As System.Windows.Forms.Panel
+    Friend WithEvents _documentConcept As DrataLor.ocxConceptoDocumento
+    Friend WithEvents _labelConcept As System.Windows.Forms.Label
+    Friend WithEvents _panelSeller As System.Windows.Forms.Panel
+    Friend WithEvents _labelSeller As System.Windows.Forms.Label
+    Friend WithEvents _panelAgent As System.Windows.Forms.Panel
+    Friend WithEvents _personnelOne As DrataLor.ocxPersonal
+    Friend WithEvents _panelSecond As System.Windows.Forms.Panel
+    Friend WithEvents _personnelTwo As DrataLor.ocxPersonal
+    Friend WithEvents _labelThird As System.Windows.Forms.Label
+    Friend WithEvents _panelFourth As System.Windows.Forms.Panel
+    Friend WithEvents _panelFifth As System.Windows.Forms.Panel
+    Friend WithEvents _panelSixth As System.Windows.Forms.Panel
+    Friend WithEvents _buttonSeventh As System.Windows.Forms.Button
+    Friend WithEvents _labelEighth As System.Windows.Forms.Label
+    Friend WithEvents _toolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents _panelToolbar As System.Windows.Forms.Panel
+    Friend WithEvents _captureSecond As objCaptura.Captura
+    Friend WithEvents _buttonFirstAction As System.Windows.Forms.Button
+    Friend WithEvents _buttonSecondAction As System.Windows.Forms.Button
+    Friend WithEvents _buttonThirdAction As System.Windows.Forms.Button
+    Friend WithEvents _buttonFourthAction As System.Windows.Forms.Button
+    Friend WithEvents _buttonFifthAction As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,57 @@
+Partial NotInheritable Class ItemEditorControl
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents _resultsList As System.Windows.Forms.ListView
+    Friend WithEvents _resultsColumn As System.Windows.Forms.ColumnHeader
+    Friend WithEvents _titleLabel As System.Windows.Forms.Label
+    Friend WithEvents _subtitleLabel As System.Windows.Forms.Label
+    Friend WithEvents _headerPanel As System.Windows.Forms.Panel
+    Friend WithEvents _resultsPanel As System.Windows.Forms.Panel
+    Friend WithEvents _codeLabel As System.Windows.Forms.Label
+    Friend WithEvents _descriptionLabel As System.Windows.Forms.Label
+    Friend WithEvents _statusLabel As System.Windows.Forms.Label
+    Friend WithEvents _filterPanel As System.Windows.Forms.Panel
+    Friend WithEvents _filterLabel As System.Windows.Forms.Label
+    Friend WithEvents _filterTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _searchLabel As System.Windows.Forms.Label
+    Friend WithEvents _searchTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _searchButtonLabel As System.Windows.Forms.Label
+    Friend WithEvents _searchButton As System.Windows.Forms.Button
+    Friend WithEvents _dateLabel As System.Windows.Forms.Label
+    Friend WithEvents _dateValueLabel As System.Windows.Forms.Label
+    Friend WithEvents _datePanel As System.Windows.Forms.Panel
+    Friend WithEvents _dateCaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents _detailPanel As System.Windows.Forms.Panel
+    Friend WithEvents _detailHeaderPanel As System.Windows.Forms.Panel
+    Friend WithEvents _detailBodyPanel As System.Windows.Forms.Panel
+    Friend WithEvents _detailFooterPanel As System.Windows.Forms.Panel
+    Friend WithEvents _actionPanel As System.Windows.Forms.Panel
+    Friend WithEvents _refreshTimer As System.Windows.Forms.Timer
+    Friend WithEvents _statePanel As System.Windows.Forms.Panel
+    Friend WithEvents _summaryPanel As System.Windows.Forms.Panel
+    Friend WithEvents _totalsPanel As System.Windows.Forms.Panel
+    Friend WithEvents _quantityTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _quantityLabel As System.Windows.Forms.Label
+    Friend WithEvents _referenceTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _referenceLabel As System.Windows.Forms.Label
+    Friend WithEvents _referencePanel As System.Windows.Forms.Panel
+    Friend WithEvents _clearButton As System.Windows.Forms.Button
+    Friend WithEvents _commandPanel As System.Windows.Forms.Panel
+    Friend WithEvents _printButton As System.Windows.Forms.Button
+    Friend WithEvents _footerPanel As System.Windows.Forms.Panel
+    Friend WithEvents _originLabel As System.Windows.Forms.Label
+    Friend WithEvents _destinationLabel As System.Windows.Forms.Label
+    Friend WithEvents _carrierLabel As System.Windows.Forms.Label
+    Friend WithEvents _weightLabel As System.Windows.Forms.Label
+    Friend WithEvents _notesLabel As System.Windows.Forms.Label
+    Friend WithEvents _originPanel As System.Windows.Forms.Panel
+    Friend WithEvents _destinationPanel As System.Windows.Forms.Panel
+    Friend WithEvents _carrierPanel As System.Windows.Forms.Panel
+    Friend WithEvents _weightCaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents _weightValueLabel As System.Windows.Forms.Label
+    Friend WithEvents _notesPanel As System.Windows.Forms.Panel
+    Friend WithEvents _notesCaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents _notesValueLabel As System.Windows.Forms.Label
+    Friend WithEvents _historyPanel As System.Windows.Forms.Panel
+    Friend WithEvents _historyHeaderPanel As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,50 @@
+Partial Class frm_alProducto
+    Inherits Fenleza.frm_bsProductoServicio
+
+    Friend WithEvents gridPanel As System.Windows.Forms.Panel
+    Friend WithEvents lowerPanel As System.Windows.Forms.Panel
+    Friend WithEvents lowerLabel As System.Windows.Forms.Label
+    Friend WithEvents taxableCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents inventoriedCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents discountCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents reorderCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents reorderBox As System.Windows.Forms.TextBox
+    Friend WithEvents reorderLabel As System.Windows.Forms.Label
+    Friend WithEvents minimumLabel As System.Windows.Forms.Label
+    Friend WithEvents maximumLabel As System.Windows.Forms.Label
+    Friend WithEvents maximumBox As System.Windows.Forms.TextBox
+    Friend WithEvents locationLabel As System.Windows.Forms.Label
+    Friend WithEvents locationBox As System.Windows.Forms.TextBox
+    Friend WithEvents weightLabel As System.Windows.Forms.Label
+    Friend WithEvents volumeLabel As System.Windows.Forms.Label
+    Friend WithEvents dimensionLabel As System.Windows.Forms.Label
+    Friend WithEvents imagePanel As System.Windows.Forms.Panel
+    Friend WithEvents imageCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents imagePathBox As System.Windows.Forms.TextBox
+    Friend WithEvents imageCapture As objCaptura.Captura
+    Friend WithEvents imageNameBox As System.Windows.Forms.TextBox
+    Friend WithEvents imageLabel As System.Windows.Forms.Label
+    Friend WithEvents colorBox As System.Windows.Forms.TextBox
+    Friend WithEvents sizeBox As System.Windows.Forms.TextBox
+    Friend WithEvents colorLabel As System.Windows.Forms.Label
+    Friend WithEvents sizeLabel As System.Windows.Forms.Label
+    Friend WithEvents modelLabel As System.Windows.Forms.Label
+    Friend WithEvents modelBox As System.Windows.Forms.TextBox
+    Friend WithEvents mainToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents documentPanel As System.Windows.Forms.Panel
+    Friend WithEvents documentation As DrataLor.ocxDocumentacion
+    Friend WithEvents documentRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents documentBox As System.Windows.Forms.TextBox
+    Friend WithEvents documentCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents documentNumberBox As System.Windows.Forms.TextBox
+    Friend WithEvents documentNumberLabel As System.Windows.Forms.Label
+    Friend WithEvents bottomPanel As System.Windows.Forms.Panel
+    Friend WithEvents leftPanel As System.Windows.Forms.Panel
+    Friend WithEvents rightPanel As System.Windows.Forms.Panel
+    Friend WithEvents centerPanel As System.Windows.Forms.Panel
+    Friend WithEvents buttonPanel As System.Windows.Forms.Panel
+    Friend WithEvents printButton As System.Windows.Forms.Button
+    Friend WithEvents reportLabel As System.Windows.Forms.Label
+    Friend WithEvents reportBox As System.Windows.Forms.TextBox
+    Friend WithEvents exportLabel As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,49 @@
+Partial Class frm_atTicketAtencion
+    Inherits frmDatos
+
+    Friend WithEvents pnlTop As System.Windows.Forms.Panel
+    Friend WithEvents pnlLeft As System.Windows.Forms.Panel
+    Friend WithEvents pnlRight As System.Windows.Forms.Panel
+    Friend WithEvents pnlBottom As System.Windows.Forms.Panel
+    Friend WithEvents pnlCustomer As System.Windows.Forms.Panel
+    Friend WithEvents txtCustomerCode As System.Windows.Forms.TextBox
+    Friend WithEvents lblCustomerCode As System.Windows.Forms.Label
+    Friend WithEvents pnlFolio As System.Windows.Forms.Panel
+    Friend WithEvents pnlDetail As System.Windows.Forms.Panel
+    Friend WithEvents txtFolio As System.Windows.Forms.TextBox
+    Friend WithEvents txtDescription As System.Windows.Forms.TextBox
+    Friend WithEvents lblFolio As System.Windows.Forms.Label
+    Friend WithEvents lblDescription As System.Windows.Forms.Label
+    Friend WithEvents btnAccept As System.Windows.Forms.Button
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
+    Friend WithEvents pnlStatus As System.Windows.Forms.Panel
+    Friend WithEvents lblTitle As System.Windows.Forms.Label
+    Friend WithEvents customerCodeControl As DrataLor.ocxCodigoCliente
+    Friend WithEvents folioDocumentControl As DrataLor.ocxFolioDocumento
+    Friend WithEvents pnlGrid As System.Windows.Forms.Panel
+    Friend WithEvents gridItems As System.Windows.Forms.DataGridView
+    Friend WithEvents colItemText As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents pnlCapture As System.Windows.Forms.Panel
+    Friend WithEvents captureControl As objCaptura.Captura
+    Friend WithEvents pnlCommands As System.Windows.Forms.Panel
+    Friend WithEvents btnNew As System.Windows.Forms.Button
+    Friend WithEvents btnEdit As System.Windows.Forms.Button
+    Friend WithEvents btnDelete As System.Windows.Forms.Button
+    Friend WithEvents txtSearch As System.Windows.Forms.TextBox
+    Friend WithEvents lblSearch As System.Windows.Forms.Label
+    Friend WithEvents toolStripMain As System.Windows.Forms.ToolStrip
+    Friend WithEvents pnlInfo As System.Windows.Forms.Panel
+    Friend WithEvents pnlDetails As System.Windows.Forms.Panel
+    Friend WithEvents lblCustomer As System.Windows.Forms.Label
+    Friend WithEvents lblDate As System.Windows.Forms.Label
+    Friend WithEvents txtNotes As System.Windows.Forms.TextBox
+    Friend WithEvents lblNotes As System.Windows.Forms.Label
+    Friend WithEvents pnlFooter As System.Windows.Forms.Panel
+    Friend WithEvents pnlActions As System.Windows.Forms.Panel
+    Friend WithEvents pnlTotals As System.Windows.Forms.Panel
+    Friend WithEvents toolStripActions As System.Windows.Forms.ToolStrip
+    Friend WithEvents pnlSummary As System.Windows.Forms.Panel
+    Friend WithEvents lblTotal As System.Windows.Forms.Label
+    Friend WithEvents lblTax As System.Windows.Forms.Label
+    Friend WithEvents headerLabel As System.Windows.Forms.Label
+End Class

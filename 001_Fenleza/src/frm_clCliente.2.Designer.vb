@@ -1,0 +1,49 @@
+Partial Class frm_clCliente
+    Inherits Fenleza.frmDatos
+
+    Friend WithEvents captureSide02 As objCaptura.Captura
+    Friend WithEvents labelCaption16 As System.Windows.Forms.Label
+    Friend WithEvents panelSection06 As System.Windows.Forms.Panel
+    Friend WithEvents panelSection07 As System.Windows.Forms.Panel
+    Friend WithEvents checkOption03 As System.Windows.Forms.CheckBox
+    Friend WithEvents checkOption04 As System.Windows.Forms.CheckBox
+    Friend WithEvents checkOption05 As System.Windows.Forms.CheckBox
+    Friend WithEvents panelSection08 As System.Windows.Forms.Panel
+    Friend WithEvents labelCaption17 As System.Windows.Forms.Label
+    Friend WithEvents panelSection09 As System.Windows.Forms.Panel
+    Friend WithEvents panelSection10 As System.Windows.Forms.Panel
+    Friend WithEvents textBoxInput09 As System.Windows.Forms.TextBox
+    Friend WithEvents labelCaption18 As System.Windows.Forms.Label
+    Friend WithEvents textBoxInput10 As System.Windows.Forms.TextBox
+    Friend WithEvents labelCaption19 As System.Windows.Forms.Label
+    Friend WithEvents textBoxInput11 As System.Windows.Forms.TextBox
+    Friend WithEvents labelCaption20 As System.Windows.Forms.Label
+    Friend WithEvents panelSection11 As System.Windows.Forms.Panel
+    Friend WithEvents panelSection12 As System.Windows.Forms.Panel
+    Friend WithEvents panelSection13 As System.Windows.Forms.Panel
+    Friend WithEvents textBoxInput12 As System.Windows.Forms.TextBox
+    Friend WithEvents textBoxInput13 As System.Windows.Forms.TextBox
+    Friend WithEvents labelCaption21 As System.Windows.Forms.Label
+    Friend WithEvents labelCaption22 As System.Windows.Forms.Label
+    Friend WithEvents panelSection14 As System.Windows.Forms.Panel
+    Friend WithEvents panelSection15 As System.Windows.Forms.Panel
+    Friend WithEvents toolStripActions As System.Windows.Forms.ToolStrip
+    Friend WithEvents panelSection16 As System.Windows.Forms.Panel
+    Friend WithEvents panelSection17 As System.Windows.Forms.Panel
+    Friend WithEvents panelSection18 As System.Windows.Forms.Panel
+    Friend WithEvents panelSection19 As System.Windows.Forms.Panel
+    Friend WithEvents checkOption06 As System.Windows.Forms.CheckBox
+    Friend WithEvents checkOption07 As System.Windows.Forms.CheckBox
+    Friend WithEvents checkOption08 As System.Windows.Forms.CheckBox
+    Friend WithEvents labelCaption23 As System.Windows.Forms.Label
+    Friend WithEvents pictureBox01 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictureBox02 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictureBox03 As System.Windows.Forms.PictureBox
+    Friend WithEvents refreshTimer As System.Windows.Forms.Timer
+    Friend WithEvents helpToolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents labelCaption24 As System.Windows.Forms.Label
+    Friend WithEvents labelCaption25 As System.Windows.Forms.Label
+    Friend WithEvents textBoxInput14 As System.Windows.Forms.TextBox
+    Friend WithEvents checkOption09 As System.Windows.Forms.CheckBox
+    Friend WithEvents labelCaption26 As System.Windows.Forms.Label
+End Class

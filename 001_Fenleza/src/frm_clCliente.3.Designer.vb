@@ -1,0 +1,49 @@
+Partial Public Class frm_clCliente
+    Inherits frmDatos
+
+    Friend WithEvents itemSelectorQuinary As ButtonListPanel
+    Friend WithEvents panelSection46 As System.Windows.Forms.Panel
+    Friend WithEvents itemSelectorSenary As ButtonListPanel
+    Friend WithEvents panelSection47 As System.Windows.Forms.Panel
+    Friend WithEvents panelSection48 As System.Windows.Forms.Panel
+    Friend WithEvents panelSection49 As System.Windows.Forms.Panel
+    Friend WithEvents itemSelectorSeptenary As ButtonListPanel
+    Friend WithEvents labelCaption33 As System.Windows.Forms.Label
+    Friend WithEvents textBoxInput16 As System.Windows.Forms.TextBox
+    Friend WithEvents panelSection50 As System.Windows.Forms.Panel
+    Friend WithEvents captureSide04 As objCaptura.Captura
+    Friend WithEvents labelCaption34 As System.Windows.Forms.Label
+    Friend WithEvents labelCaption35 As System.Windows.Forms.Label
+    Friend WithEvents gridRecords01 As System.Windows.Forms.DataGridView
+    Friend WithEvents panelSection51 As System.Windows.Forms.Panel
+    Friend WithEvents buttonAction03 As System.Windows.Forms.Button
+    Friend WithEvents panelSection52 As System.Windows.Forms.Panel
+    Friend WithEvents panelSection53 As System.Windows.Forms.Panel
+    Friend WithEvents gridRecords02 As System.Windows.Forms.DataGridView
+    Friend WithEvents panelSection54 As System.Windows.Forms.Panel
+    Friend WithEvents buttonAction04 As System.Windows.Forms.Button
+    Friend WithEvents panelSection55 As System.Windows.Forms.Panel
+    Friend WithEvents panelSection56 As System.Windows.Forms.Panel
+    Friend WithEvents captureSide05 As objCaptura.Captura
+    Friend WithEvents checkOption12 As System.Windows.Forms.CheckBox
+    Friend WithEvents panelSection57 As System.Windows.Forms.Panel
+    Friend WithEvents labelCaption36 As System.Windows.Forms.Label
+    Friend WithEvents panelSection58 As System.Windows.Forms.Panel
+    Friend WithEvents labelCaption37 As System.Windows.Forms.Label
+    Friend WithEvents panelSection59 As System.Windows.Forms.Panel
+    Friend WithEvents labelCaption38 As System.Windows.Forms.Label
+    Friend WithEvents checkOption13 As System.Windows.Forms.CheckBox
+    Friend WithEvents panelSection60 As System.Windows.Forms.Panel
+    Friend WithEvents labelCaption39 As System.Windows.Forms.Label
+    Friend WithEvents checkOption14 As System.Windows.Forms.CheckBox
+    Friend WithEvents textBoxInput17 As System.Windows.Forms.TextBox
+    Friend WithEvents labelCaption40 As System.Windows.Forms.Label
+    Friend WithEvents textBoxInput18 As System.Windows.Forms.TextBox
+    Friend WithEvents textBoxInput19 As System.Windows.Forms.TextBox
+    Friend WithEvents labelCaption41 As System.Windows.Forms.Label
+    Friend WithEvents labelCaption42 As System.Windows.Forms.Label
+    Friend WithEvents textBoxInput20 As System.Windows.Forms.TextBox
+    Friend WithEvents labelCaption43 As System.Windows.Forms.Label
+    Friend WithEvents textBoxInput21 As System.Windows.Forms.TextBox
+    Friend WithEvents labelCaption44 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,52 @@
+Partial Class frm_clHerramientas
+    Inherits frmDatos
+
+    Friend WithEvents _timeStart As DrataLor.ocxSeleccionarHora
+    Friend WithEvents _timeEnd As DrataLor.ocxSeleccionarHora
+    Friend WithEvents _textBoxSeventh As System.Windows.Forms.TextBox
+    Friend WithEvents _labelSeventh As System.Windows.Forms.Label
+    Friend WithEvents _labelEighth As System.Windows.Forms.Label
+    Friend WithEvents _labelNinth As System.Windows.Forms.Label
+    Friend WithEvents _panelTenth As System.Windows.Forms.Panel
+    Friend WithEvents _textBoxEleventh As System.Windows.Forms.TextBox
+    Friend WithEvents _labelTwelfth As System.Windows.Forms.Label
+    Friend WithEvents _listViewThirteenth As System.Windows.Forms.ListView
+    Friend WithEvents _columnHeaderThirteenth As System.Windows.Forms.ColumnHeader
+    Friend WithEvents _panelFourteenth As System.Windows.Forms.Panel
+    Friend WithEvents _gridFourteenth As System.Windows.Forms.DataGridView
+    Friend WithEvents _datePickerA As System.Windows.Forms.DateTimePicker
+    Friend WithEvents _labelFifteenth As System.Windows.Forms.Label
+    Friend WithEvents _datePickerB As System.Windows.Forms.DateTimePicker
+    Friend WithEvents _labelSixteenth As System.Windows.Forms.Label
+    Friend WithEvents _panelSeventeenth As System.Windows.Forms.Panel
+    Friend WithEvents _labelSeventeenth As System.Windows.Forms.Label
+    Friend WithEvents _radioA As System.Windows.Forms.RadioButton
+    Friend WithEvents _radioB As System.Windows.Forms.RadioButton
+    Friend WithEvents _radioC As System.Windows.Forms.RadioButton
+    Friend WithEvents _radioD As System.Windows.Forms.RadioButton
+    Friend WithEvents _radioE As System.Windows.Forms.RadioButton
+    Friend WithEvents _radioF As System.Windows.Forms.RadioButton
+    Friend WithEvents _buttonEighteenth As System.Windows.Forms.Button
+    Friend WithEvents _panelNineteenth As System.Windows.Forms.Panel
+    Friend WithEvents _panelTwentieth As System.Windows.Forms.Panel
+    Friend WithEvents _labelTwentyA As System.Windows.Forms.Label
+    Friend WithEvents _labelTwentyB As System.Windows.Forms.Label
+    Friend WithEvents _listBoxItems As System.Windows.Forms.ListBox
+    Friend WithEvents _toolStripBottom As System.Windows.Forms.ToolStrip
+    Friend WithEvents _radioG As System.Windows.Forms.RadioButton
+    Friend WithEvents _datePickerC As System.Windows.Forms.DateTimePicker
+    Friend WithEvents _datePickerD As System.Windows.Forms.DateTimePicker
+    Friend WithEvents _labelTwentyOne As System.Windows.Forms.Label
+    Friend WithEvents _radioH As System.Windows.Forms.RadioButton
+    Friend WithEvents _datePickerE As System.Windows.Forms.DateTimePicker
+    Friend WithEvents _datePickerF As System.Windows.Forms.DateTimePicker
+    Friend WithEvents _labelTwentyTwo As System.Windows.Forms.Label
+    Friend WithEvents _panelTwentyThree As System.Windows.Forms.Panel
+    Friend WithEvents _datePickerG As System.Windows.Forms.DateTimePicker
+    Friend WithEvents _radioI As System.Windows.Forms.RadioButton
+    Friend WithEvents _radioJ As System.Windows.Forms.RadioButton
+    Friend WithEvents _labelTwentyFourA As System.Windows.Forms.Label
+    Friend WithEvents _labelTwentyFourB As System.Windows.Forms.Label
+    Friend WithEvents _buttonTwentyFive As System.Windows.Forms.Button
+    Friend WithEvents _panelTwentySix As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,50 @@
+Partial Class frm_rOrdenesTrabajo
+    Inherits frmDatos
+
+    Friend WithEvents _topPanel As System.Windows.Forms.Panel
+    Friend WithEvents _dateRangeSelector As DrataLor.ocxSeleccionFecha
+    Friend WithEvents _buttonPanel As System.Windows.Forms.Panel
+    Friend WithEvents _commandBar As DrataLor.ocxComandos
+    Friend WithEvents _toolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents _filterPanel As System.Windows.Forms.Panel
+    Friend WithEvents _statusPanel As System.Windows.Forms.Panel
+    Friend WithEvents _sortPanel As System.Windows.Forms.Panel
+    Friend WithEvents _sortByDateRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents _sortByNumberRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents _sortByClientRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents _sortLabel As System.Windows.Forms.Label
+    Friend WithEvents _footerCommandBar As DrataLor.ocxComandos
+    Friend WithEvents _statePanel As System.Windows.Forms.Panel
+    Friend WithEvents _stateOpenRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents _stateClosedRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents _stateAllRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents _stateInProgressRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents _stateCancelledRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents _stateBilledRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents _stateRadio7 As System.Windows.Forms.RadioButton
+    Friend WithEvents _stateRadio8 As System.Windows.Forms.RadioButton
+    Friend WithEvents _stateRadio9 As System.Windows.Forms.RadioButton
+    Friend WithEvents _stateRadio10 As System.Windows.Forms.RadioButton
+    Friend WithEvents _stateLabel As System.Windows.Forms.Label
+    Friend WithEvents _periodRadio1 As System.Windows.Forms.RadioButton
+    Friend WithEvents _periodRadio2 As System.Windows.Forms.RadioButton
+    Friend WithEvents _reportTabs As System.Windows.Forms.TabControl
+    Friend WithEvents _resultsTab As System.Windows.Forms.TabPage
+    Friend WithEvents _ordersGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents _groupByDateRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents _groupByClientRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents _clientPanel As System.Windows.Forms.Panel
+    Friend WithEvents _rangePanel As System.Windows.Forms.Panel
+    Friend WithEvents _clientCodeSelector As DrataLor.ocxCodigoCliente
+    Friend WithEvents _optionsPanel As System.Windows.Forms.Panel
+    Friend WithEvents _printRadio1 As System.Windows.Forms.RadioButton
+    Friend WithEvents _printRadio2 As System.Windows.Forms.RadioButton
+    Friend WithEvents _printRadio3 As System.Windows.Forms.RadioButton
+    Friend WithEvents _searchBox As DrataLor.ocxBuscar
+    Friend WithEvents _printRadio4 As System.Windows.Forms.RadioButton
+    Friend WithEvents _summaryPanel As System.Windows.Forms.Panel
+    Friend WithEvents _includeDetailCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents _totalLabel As System.Windows.Forms.Label
+    Friend WithEvents _exportRadio1 As System.Windows.Forms.RadioButton
+    Friend WithEvents _chkGeneral As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,49 @@
+Partial Class frm_srServicioNumeroSerie
+    Inherits frmDatos
+
+    Friend WithEvents _topPanel As System.Windows.Forms.Panel
+    Friend WithEvents _headerPanel As System.Windows.Forms.Panel
+    Friend WithEvents _serialTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _serialLabel As System.Windows.Forms.Label
+    Friend WithEvents _codeTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _codeLabel As System.Windows.Forms.Label
+    Friend WithEvents _nameTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _nameLabel As System.Windows.Forms.Label
+    Friend WithEvents _phoneLabel As System.Windows.Forms.Label
+    Friend WithEvents _phoneTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _emailLabel As System.Windows.Forms.Label
+    Friend WithEvents _emailTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _addressLabel As System.Windows.Forms.Label
+    Friend WithEvents _clientLabel As System.Windows.Forms.Label
+    Friend WithEvents _clientCodeControl As DrataLor.ocxCodigoCliente
+    Friend WithEvents _customerLabel As System.Windows.Forms.Label
+    Friend WithEvents _capture As objCaptura.Captura
+    Friend WithEvents _capturePanel As System.Windows.Forms.Panel
+    Friend WithEvents _clientLookup As RecordBrowserControl
+    Friend WithEvents _gridLabel As System.Windows.Forms.Label
+    Friend WithEvents _mainGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents _schedulePanel As System.Windows.Forms.Panel
+    Friend WithEvents _businessHoursControl As DrataLor.ocxHorarioHabil
+    Friend WithEvents _activeCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents _mainToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents _personnelPanel As System.Windows.Forms.Panel
+    Friend WithEvents _personnelControl As DrataLor.ocxPersonal
+    Friend WithEvents _invoicePanel As System.Windows.Forms.Panel
+    Friend WithEvents _invoiceItem As DocumentItemsPanel
+    Friend WithEvents _detailPanel As System.Windows.Forms.Panel
+    Friend WithEvents _detailGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents _footerPanel As System.Windows.Forms.Panel
+    Friend WithEvents _summaryPanel As System.Windows.Forms.Panel
+    Friend WithEvents _priceList As LinkedObjectPanel
+    Friend WithEvents _referenceTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _referenceLabel As System.Windows.Forms.Label
+    Friend WithEvents _quantityLabel As System.Windows.Forms.Label
+    Friend WithEvents _quantityTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _amountTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _amountLabel As System.Windows.Forms.Label
+    Friend WithEvents _customerOrder As DocumentLinesPanel
+    Friend WithEvents _responsiblePersonnelControl As DrataLor.ocxPersonal
+    Friend WithEvents _responsibleLabel As System.Windows.Forms.Label
+    Friend WithEvents _notesPanel As System.Windows.Forms.Panel
+    Friend WithEvents _documentPrinter As CounterView
+End Class

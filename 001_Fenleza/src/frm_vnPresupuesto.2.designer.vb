@@ -1,0 +1,50 @@
+Partial Class frm_vnPresupuesto
+    Inherits Fenleza.frmDatos
+
+    Friend WithEvents _topPanel As System.Windows.Forms.Panel
+    Friend WithEvents _leftPanel As System.Windows.Forms.Panel
+    Friend WithEvents _middlePanel As System.Windows.Forms.Panel
+    Friend WithEvents _rightPanel As System.Windows.Forms.Panel
+    Friend WithEvents _personalControl As DrataLor.ocxPersonal
+    Friend WithEvents _titleLabel As System.Windows.Forms.Label
+    Friend WithEvents _titlePanel As System.Windows.Forms.Panel
+    Friend WithEvents _clientLabel As System.Windows.Forms.Label
+    Friend WithEvents _clientPanel As System.Windows.Forms.Panel
+    Friend WithEvents _clientCodeLabel As System.Windows.Forms.Label
+    Friend WithEvents _clientCodeControl As DrataLor.ocxCodigoCliente
+    Friend WithEvents _documentFolioControl As DrataLor.ocxFolioDocumento
+    Friend WithEvents _folioPanel As System.Windows.Forms.Panel
+    Friend WithEvents _datePanel As System.Windows.Forms.Panel
+    Friend WithEvents _taxIncludedCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents _notesTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _currencyDisplayControl As DrataLor.ocxMostrarMoneda
+    Friend WithEvents _currencyLabel As System.Windows.Forms.Label
+    Friend WithEvents _exchangeRateLabel As System.Windows.Forms.Label
+    Friend WithEvents _exchangeRateTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _validityLabel As System.Windows.Forms.Label
+    Friend WithEvents _subtotalLabel As System.Windows.Forms.Label
+    Friend WithEvents _totalLabel As System.Windows.Forms.Label
+    Friend WithEvents _totalsPanel As System.Windows.Forms.Panel
+    Friend WithEvents _captureControl As objCaptura.Captura
+    Friend WithEvents _detailPanel As System.Windows.Forms.Panel
+    Friend WithEvents _summaryPanel As System.Windows.Forms.Panel
+    Friend WithEvents _paymentPanel As System.Windows.Forms.Panel
+    Friend WithEvents _conditionsPanel As System.Windows.Forms.Panel
+    Friend WithEvents _paymentMethodControl As DrataLor.ocxFormaPago
+    Friend WithEvents _paymentMethodLabel As System.Windows.Forms.Label
+    Friend WithEvents _discountTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _taxTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _shippingTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _discountLabel As System.Windows.Forms.Label
+    Friend WithEvents _taxLabel As System.Windows.Forms.Label
+    Friend WithEvents _shippingLabel As System.Windows.Forms.Label
+    Friend WithEvents _actionsPanel As System.Windows.Forms.Panel
+    Friend WithEvents _toolbar As System.Windows.Forms.ToolStrip
+    Friend WithEvents _buttonsPanel As System.Windows.Forms.Panel
+    Friend WithEvents _bodyPanel As System.Windows.Forms.Panel
+    Friend WithEvents _salesmanLabel As System.Windows.Forms.Label
+    Friend WithEvents _salesmanTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _salesmanPanel As System.Windows.Forms.Panel
+    Friend WithEvents _searchPanel As System.Windows.Forms.Panel
+    Friend WithEvents _itemsHost As ActivityTracker
+End Class

@@ -1,0 +1,49 @@
+Partial Class CaptureForm
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents _capturePromptPanel As System.Windows.Forms.Panel
+    Friend WithEvents _capturePromptBox As System.Windows.Forms.TextBox
+    Friend WithEvents _capturePromptLabel As System.Windows.Forms.Label
+    Friend WithEvents _captureHintLabel As System.Windows.Forms.Label
+    Friend WithEvents _captureMainPanel As System.Windows.Forms.Panel
+    Friend WithEvents _captureFooterPanel As System.Windows.Forms.Panel
+    Friend WithEvents _captureEnabledCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents _captureLeftPanel As System.Windows.Forms.Panel
+    Friend WithEvents _captureRightPanel As System.Windows.Forms.Panel
+    Friend WithEvents _captureBottomPanel As System.Windows.Forms.Panel
+    Friend WithEvents _captureGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents _captureGridLabel As System.Windows.Forms.Label
+    Friend WithEvents _gridAddButton As System.Windows.Forms.Button
+    Friend WithEvents _gridEditButton As System.Windows.Forms.Button
+    Friend WithEvents _gridDeleteButton As System.Windows.Forms.Button
+    Friend WithEvents _gridRefreshButton As System.Windows.Forms.Button
+    Friend WithEvents _gridFilterPanel As System.Windows.Forms.Panel
+    Friend WithEvents _primaryCapture As objCaptura.Captura
+    Friend WithEvents _secondaryCapture As objCaptura.Captura
+    Friend WithEvents _primaryCaptureLabel As System.Windows.Forms.Label
+    Friend WithEvents _secondaryPanel As System.Windows.Forms.Panel
+    Friend WithEvents _tertiaryCapture As objCaptura.Captura
+    Friend WithEvents _tertiaryAddButton As System.Windows.Forms.Button
+    Friend WithEvents _tertiaryRemoveButton As System.Windows.Forms.Button
+    Friend WithEvents _tertiaryLabel As System.Windows.Forms.Label
+    Friend WithEvents _tertiaryEnabledCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents _tertiaryPanel As System.Windows.Forms.Panel
+    Friend WithEvents _tertiaryList As System.Windows.Forms.ListView
+    Friend WithEvents _tertiaryIdColumn As System.Windows.Forms.ColumnHeader
+    Friend WithEvents _tertiaryNameColumn As System.Windows.Forms.ColumnHeader
+    Friend WithEvents _tertiaryOpenButton As System.Windows.Forms.Button
+    Friend WithEvents _tertiaryCloseButton As System.Windows.Forms.Button
+    Friend WithEvents _tertiaryStatusLabel As System.Windows.Forms.Label
+    Friend WithEvents _tertiaryVisibleCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents _extraPanelA As System.Windows.Forms.Panel
+    Friend WithEvents _extraPanelB As System.Windows.Forms.Panel
+    Friend WithEvents _extraCapture As objCaptura.Captura
+    Friend WithEvents _extraAddButton As System.Windows.Forms.Button
+    Friend WithEvents _extraRemoveButton As System.Windows.Forms.Button
+    Friend WithEvents _extraLabel As System.Windows.Forms.Label
+    Friend WithEvents _extraEnabledCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents _extraLeftPanel As System.Windows.Forms.Panel
+    Friend WithEvents _extraRightPanel As System.Windows.Forms.Panel
+    Friend WithEvents _extraOptionCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents _extraPanel As System.Windows.Forms.Panel
+End Class

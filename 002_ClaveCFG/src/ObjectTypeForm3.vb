@@ -1,0 +1,134 @@
+Public NotInheritable Class ObjectTypeForm3
+
+    Private ctlTipoObjeto As DrataLor.Estructuras.dcTipoObjeto
+
+    Public Overrides Sub Initialize(reload As Boolean, objectId As Long, typeCode As Long, parentId As Long, objectType As DrataLor.Estructuras.dcTipoObjeto)
+        MyBase.Initialize(reload, objectId, typeCode, parentId, objectType)
+
+        ctlTipoObjeto = typeCode
+
+        ' The block runs on the first call and on every reload; qq is set at the end, so a repeat
+        ' call without reload leaves the list as it is.
+        If reload Or Not qq Then
+            qv()
+            LoadObjects()
+            rb()
+            qq = True
+        End If
+    End Sub
+
+    Protected Overrides Sub ExecuteCommand(command As String)
+        ' Commands that arrive after the form is closed are dropped.
+        If IsDisposed Then Exit Sub
+
+        Select Case command
+            Case StringResolver.Decode(-2072617155)
+                EditSelected()
+            Case StringResolver.Decode(-2072583286)
+                LoadObjects()
+        End Select
+    End Sub
+
+    Private Sub LoadObjects()
+        Dim filtro As String
+        Dim tipo As DrataLor.Estructuras.dcTipoObjeto
+        ' Starts empty, so a kind not matched below puts an empty filter into the query.
+        filtro = String.Empty
+        Select Case ctlTipoObjeto
+            Case DrataLor.Estructuras.dcTipoObjeto.Agrupador
+                filtro = StringResolver.Decode(-2072595982) & ctlTipoObjeto & StringResolver.Decode(-2072596000)
+            Case DrataLor.Estructuras.dcTipoObjeto.Tabla
+                filtro = StringResolver.Decode(-2072595982) & ctlTipoObjeto & StringResolver.Decode(-2072596008) & DrataLor.Estructuras.dcTipoObjeto.Registro & StringResolver.Decode(-2072596000)
+            Case DrataLor.Estructuras.dcTipoObjeto.RegionTablero
+                filtro = StringResolver.Decode(-2072596428)
+            Case DrataLor.Estructuras.dcTipoObjeto.Pagina
+                filtro = StringResolver.Decode(-2072595982) & ctlTipoObjeto & StringResolver.Decode(-2072596000)
+            Case DrataLor.Estructuras.dcTipoObjeto.Archivador
+                filtro = StringResolver.Decode(-2072596460)
+            Case DrataLor.Estructuras.dcTipoObjeto.Vista
+                filtro = StringResolver.Decode(-2072596364)
+        End Select
+        rd(True)
+
+        Dim drDeo As DataRow
+        ' The table is disposed when the loop ends, so rows must not be kept past it.
+        Using dtDeo As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072596396) & qr & StringResolver.Decode(-2072596339) & filtro & StringResolver.Decode(-2072596231), True)
+            For Each drDeo In dtDeo.Rows
+                ' Starts at 1 and is cleared only by Case Else, so rows are listed only when their
+                ' type code is one of the cases below.
+                Dim resultado As Byte = 1
+                tipo = drDeo.Item(StringResolver.Decode(-2072616119))
+                Select Case tipo
+                    Case DrataLor.Estructuras.dcTipoObjeto.Agrupador
+                    Case DrataLor.Estructuras.dcTipoObjeto.Tabla
+                    Case DrataLor.Estructuras.dcTipoObjeto.Pagina
+                    Case 201
+                    Case 202
+                    Case DrataLor.Estructuras.dcTipoObjeto.RegionTablero
+                    Case 205
+                    Case 206
+                    Case 208
+                    Case 209
+                    Case 210
+                    Case 211
+                    Case 212
+                    Case 214
+                    Case 217
+                    Case 218
+                    Case 219
+                    Case 220
+                    Case 301
+                    Case DrataLor.Estructuras.dcTipoObjeto.Archivador
+                    Case 304
+                    Case 305
+                    Case 306
+                    Case 307
+                    Case 401
+                    Case 402
+                    Case 403
+                    Case 601
+                    Case 602
+                    Case 604
+                    Case 603
+                    Case DrataLor.Estructuras.dcTipoObjeto.Registro
+                    Case 216
+                    Case 310
+                    Case 215
+                    Case 309
+                    Case Else
+                        resultado = 0
+                End Select
+                ' Rows with any other type code are skipped and never reach the list.
+                If resultado = 1 Then
+                    re(drDeo.Item(StringResolver.Decode(-2072638336)), FormManager.Variables.MostrarTipoObjeto(drDeo.Item(StringResolver.Decode(-2072616119))), drDeo.Item(StringResolver.Decode(-2072614497)), drDeo.Item(StringResolver.Decode(-2072616119)), False, String.Empty, String.Empty, String.Empty)
+                End If
+            Next
+        End Using
+
+        rg(False)
+    End Sub
+
+    Protected Overrides Sub __n9e069e98dfbadef91e0e3dd5()
+        EditSelected()
+    End Sub
+
+    Private Sub EditSelected()
+        Dim ls As Long = FormManager.Functions.ItemID(__n1f593609153f9ba2f6943b93())
+        ' A zero ID ends here without opening an editor.
+        If ls = 0 Then Exit Sub
+        ' CInt needs the third column's text to be a whole number. Region codes open one editor
+        ' and every other code opens the other.
+        Select Case CInt(__n1f593609153f9ba2f6943b93().FocusedItem.SubItems(2).Text)
+            Case DrataLor.Estructuras.dcTipoObjeto.RegionTablero, 205, 206, 218, 220
+                FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587353), qr, ls, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf re), 0, 0, qs, Nothing)
+            Case Else
+                FormManager.OpenOrFocusForm(StringResolver.Decode(-2072588146), qr, ls, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf re), 0, 0, qs, Nothing)
+        End Select
+    End Sub
+
+    Public Overrides ReadOnly Property FormKey() As String
+        Get
+            Return StringResolver.Decode(-2072596243)
+        End Get
+    End Property
+End Class

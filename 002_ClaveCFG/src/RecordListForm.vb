@@ -1,0 +1,96 @@
+Option Explicit On
+Option Strict On
+
+Partial Public NotInheritable Class RecordListForm
+
+
+    Public Overrides Sub InitializeData( _
+          ByVal Inicializado As Boolean,
+          ByVal MiID As Long, _
+          ByVal Actual As Long, _
+          ByVal Clave As Long, _
+          ByVal tipo As DrataLor.Estructuras.dcTipoObjeto
+        )
+
+        MyBase.InitializeData(Inicializado, MiID, Actual, Clave, tipo)
+
+        ' Loads only on an explicit re-initialisation or the first call; InicDatos is set
+        ' afterwards so later calls skip the reload.
+        If Inicializado Or Not InicDatos Then
+            ' Debe de redefinirse en el fomulario de contenidos
+            Call AddOperaciones()
+            Call ListaDatos()
+            InicDatos = True
+        End If
+
+    End Sub
+
+    Protected Overrides Sub HandleCommand(ByVal sender As String)
+
+        ' A command can arrive after the form has closed, so it is ignored rather than touching
+        ' disposed controls.
+        If Me.IsDisposed Then
+            Exit Sub
+        End If
+
+        Dim v As Long = 0
+        Select Case sender
+            Case OP.Duplicar
+                NuevoVinculo(True)
+            Case OP.Nuevo
+                NuevoVinculo(False)
+            Case OP.Eliminar
+                v = ItemSeleccionado(False, False)
+                ' Only a positive id is deleted; any other value leaves the table untouched.
+                If v > 0 Then
+                    FormManager.Connection.Ejecutar("DELETE FROM " & CFG_OBJ_V5 & " WHERE ID = " & v & TC_And_DELETE_OK, False)
+                End If
+            Case OP.Actualizar
+                ListaDatos()
+        End Select
+
+    End Sub
+
+
+    Private Sub ListaDatos()
+
+        MarcarVacio(True)
+
+        Using dtDatos = FormManager.Connection.Consultar("SELECT * FROM " & CFG_OBJ_V5 & " WHERE TIPO = " & MiTipo & " ORDER BY NUMERO", True)
+            For Each dr As DataRow In dtDatos.Rows
+                AddItemToList(CLng(dr("ID")), CStr(dr("NUMERO")), "", "", False, "", "", "")
+            Next
+
+        End Using
+
+        Call ActualizarEstado(False)
+
+    End Sub
+
+    Protected Overrides Sub ListaDblClick()
+        NuevoVinculo(False)
+    End Sub
+
+    Private Sub NuevoVinculo(ByVal duplicar As Boolean)
+
+        ' nueva propiedad
+        Dim c As Long = 0
+        If Not duplicar Then
+            c = FormManager.Functions.ItemID(GetIdentifier())
+            ' An id of 0 opens no editor.
+            If c = 0 Then
+                Exit Sub
+            End If
+        End If
+
+        ' AddItemToList is the callback the editor uses to report back to this list.
+        FormManager.OpenOrFocusForm("v", MiTipo, c, AddressOf AddItemToList, 0, 0, MiTipoObjeto, Nothing)
+
+    End Sub
+
+
+    Public Overrides Function GetIdentifier() As String
+        Return "saludo"
+    End Function
+
+End Class

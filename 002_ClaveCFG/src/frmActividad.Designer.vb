@@ -1,0 +1,50 @@
+Partial Class frmActividad
+    Inherits frmDatos
+
+    Friend WithEvents _listViewGroups As System.Windows.Forms.ListView
+    Friend WithEvents _columnGroupName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents _lblGroups As System.Windows.Forms.Label
+    Friend WithEvents _panelGroups As System.Windows.Forms.Panel
+    Friend WithEvents _buttonGroup As System.Windows.Forms.Button
+    Friend WithEvents _listViewMembers As System.Windows.Forms.ListView
+    Friend WithEvents _columnMemberName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents _lblMembers As System.Windows.Forms.Label
+    Friend WithEvents _panelRoles As System.Windows.Forms.Panel
+    Friend WithEvents _roleFirst As System.Windows.Forms.RadioButton
+    Friend WithEvents _roleSecond As System.Windows.Forms.RadioButton
+    Friend WithEvents _lblRoles As System.Windows.Forms.Label
+    Friend WithEvents _panelTabs As System.Windows.Forms.Panel
+    Friend WithEvents _panelTabContent As System.Windows.Forms.Panel
+    Friend WithEvents _tabFirst As System.Windows.Forms.RadioButton
+    Friend WithEvents _tabSecond As System.Windows.Forms.RadioButton
+    Friend WithEvents _lblTabs As System.Windows.Forms.Label
+    Friend WithEvents _panelExtra As System.Windows.Forms.Panel
+    Friend WithEvents _checkExtra As System.Windows.Forms.CheckBox
+    Friend WithEvents _buttonExtra As System.Windows.Forms.Button
+    Friend WithEvents _txtExtra As System.Windows.Forms.TextBox
+    Friend WithEvents _lblExtra As System.Windows.Forms.Label
+    Friend WithEvents _panelInfo As System.Windows.Forms.Panel
+    Friend WithEvents _lblInfo As System.Windows.Forms.Label
+    Friend WithEvents _txtInfo As System.Windows.Forms.TextBox
+    Friend WithEvents _lblInfoTitle As System.Windows.Forms.Label
+    Friend WithEvents _toolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents _checkToolbar As System.Windows.Forms.CheckBox
+    Friend WithEvents _listViewDocs As System.Windows.Forms.ListView
+    Friend WithEvents _columnDocName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents _htmlViewer As DrataLor.ocxHTML
+    Friend WithEvents _panelHtml As System.Windows.Forms.Panel
+    Friend WithEvents _panelHtmlHost As System.Windows.Forms.Panel
+    Friend WithEvents _panelPreview As System.Windows.Forms.Panel
+    Friend WithEvents _previewFirst As System.Windows.Forms.RadioButton
+    Friend WithEvents _previewSecond As System.Windows.Forms.RadioButton
+    Friend WithEvents _lblPreview As System.Windows.Forms.Label
+    Friend WithEvents _buttonPreviewOne As System.Windows.Forms.Button
+    Friend WithEvents _buttonPreviewTwo As System.Windows.Forms.Button
+    Friend WithEvents _buttonPreviewThree As System.Windows.Forms.Button
+    Friend WithEvents _checkPreview As System.Windows.Forms.CheckBox
+    Friend WithEvents _txtPreview As System.Windows.Forms.TextBox
+    Friend WithEvents _lblPreviewTitle As System.Windows.Forms.Label
+    Friend WithEvents _panelFooter As System.Windows.Forms.Panel
+    Friend WithEvents _panelActions As System.Windows.Forms.Panel
+    Friend WithEvents _searchText As System.Windows.Forms.TextBox
+End Class

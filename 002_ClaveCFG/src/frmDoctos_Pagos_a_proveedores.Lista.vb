@@ -1,0 +1,98 @@
+Imports DrataLor.Estructuras
+
+Partial Public NotInheritable Class ReportFormController
+
+    Public Overrides Sub Configure(
+          ByVal NuevoElemento As Boolean, _
+          ByVal IdElemento As Long, _
+          ByVal TipoObjeto As Long, _
+          ByVal EstadoObjeto As Long, _
+          ByVal InfoTablaConexion As DrataLor.Estructuras.dcTipoObjeto)
+        MyBase.Configure(NuevoElemento, IdElemento, TipoObjeto, EstadoObjeto, InfoTablaConexion)
+
+        If NuevoElemento Or Not Inicializado Then
+            LimpiarControles()
+            PrepararInterfaz()
+            Inicializado = True
+        End If
+    End Sub
+
+    Protected Overrides Sub OnCommand(ByVal Accion As String)
+        If Me.IsDisposed Then Exit Sub
+
+        If Accion = DrataLor.clsConstantes.AccionNuevoItem Then
+            '.:: Nuevo
+            GuardarReporte(True)
+
+        ElseIf Accion = DrataLor.clsConstantes.AccionEditarItem Then
+            '.:: Editar
+            GuardarReporte(False)
+
+        ElseIf Accion = DrataLor.clsConstantes.AccionEliminarItem Then
+            '.:: Eliminar
+            Dim NumEliminados As Long = EliminarListaActual(False, True)
+            ' With nothing removed, neither the second pass nor the lookup runs. The second pass
+            ' swaps the two flags of the first.
+            If NumEliminados > 0 Then
+                EliminarListaActual(True, False)
+                FormManager.Connection.Ejecutar("dlookup(""toma_pantalla"",""dcTiposObjeto"",""idtipoobjeto=" & NumEliminados & """)", False)
+            End If
+
+        ElseIf Accion = StringResolver.Decode(-2072583286) Then
+            PrepararInterfaz()
+        End If
+    End Sub
+
+
+#Region "Elementos de Lista"
+    Private Sub PrepararInterfaz()
+
+        MostrarBarraProgreso(True)
+
+        Dim objRow As DataRow
+
+        Using dtLista As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072594464) & mIdElemento & StringResolver.Decode(-2072594916), True)
+
+            For Each objRow In dtLista.Rows
+                ' CDate throws on a null date, so both dates must be present. MMM is rendered with
+                ' the current culture's month abbreviations.
+                AgregarItemElemento(
+                    CLng(objRow.Item("iddoctopago")), _
+                    CStr(objRow.Item("folio")), _
+                    Format(CDate(objRow.Item("fechaelaboracion")), "dd-MMM-yyyy"), _
+                    Format(CDate(objRow.Item("fechavencimiento")), "dd-MMM-yyyy"), _
+                    False, _
+                    String.Empty, _
+                    String.Empty, _
+                    String.Empty)
+
+            Next
+        End Using
+
+        MostrarCursorEspera(False)
+
+    End Sub
+
+#End Region
+
+    Protected Overrides Sub AbrirElemento()
+        GuardarReporte(False)
+    End Sub
+
+    Private Sub GuardarReporte(ByVal NuevoRegistro As Boolean)
+        Dim IdOrigen As Long
+        If Not NuevoRegistro Then
+            IdOrigen = FormManager.Functions.ItemID(Obtenerformeditando())
+            If IdOrigen = 0 Then Exit Sub
+        Else
+            IdOrigen = 0
+        End If
+        ' A 0 id opens the editor for a new record; a 0 from ItemID in edit mode opens nothing.
+        FormManager.OpenOrFocusForm("Pagos recibidos de proveedores", mIdElemento, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AgregarItemElemento), 0, 0, mInfoTablaConexion, Nothing)
+    End Sub
+
+    Public Overrides Function GetCaption() As String
+        Return StringResolver.Decode(-2072614063)
+    End Function
+
+End Class

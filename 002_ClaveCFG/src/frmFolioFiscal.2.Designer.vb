@@ -1,0 +1,49 @@
+Partial Class frmFolioFiscal
+    Inherits ClaveCFG.frmDatos
+
+    Friend WithEvents _panelSearch As System.Windows.Forms.Panel
+    Friend WithEvents _panelDetail As System.Windows.Forms.Panel
+    Friend WithEvents _textSearchTerm As System.Windows.Forms.TextBox
+    Friend WithEvents _labelSearchTerm As System.Windows.Forms.Label
+    Friend WithEvents _panelOptions As System.Windows.Forms.Panel
+    Friend WithEvents _radioOptionOne As System.Windows.Forms.RadioButton
+    Friend WithEvents _radioOptionTwo As System.Windows.Forms.RadioButton
+    Friend WithEvents _labelFieldOne As System.Windows.Forms.Label
+    Friend WithEvents _textFieldOne As System.Windows.Forms.TextBox
+    Friend WithEvents _textFieldTwo As System.Windows.Forms.TextBox
+    Friend WithEvents _labelFieldTwo As System.Windows.Forms.Label
+    Friend WithEvents _labelFieldThree As System.Windows.Forms.Label
+    Friend WithEvents _textFieldThree As System.Windows.Forms.TextBox
+    Friend WithEvents _labelFieldFour As System.Windows.Forms.Label
+    Friend WithEvents _radioChoiceOne As System.Windows.Forms.RadioButton
+    Friend WithEvents _radioChoiceTwo As System.Windows.Forms.RadioButton
+    Friend WithEvents _panelChoices As System.Windows.Forms.Panel
+    Friend WithEvents _checkBoxOne As System.Windows.Forms.CheckBox
+    Friend WithEvents _checkBoxTwo As System.Windows.Forms.CheckBox
+    Friend WithEvents _checkBoxThree As System.Windows.Forms.CheckBox
+    Friend WithEvents _checkBoxFour As System.Windows.Forms.CheckBox
+    Friend WithEvents _comboSelection As System.Windows.Forms.ComboBox
+    Friend WithEvents _labelCombo As System.Windows.Forms.Label
+    Friend WithEvents _textComboNote As System.Windows.Forms.TextBox
+    Friend WithEvents _labelNoteOne As System.Windows.Forms.Label
+    Friend WithEvents _labelNoteTwo As System.Windows.Forms.Label
+    Friend WithEvents _textNoteTwo As System.Windows.Forms.TextBox
+    Friend WithEvents _labelNoteThree As System.Windows.Forms.Label
+    Friend WithEvents _datePicker As System.Windows.Forms.DateTimePicker
+    Friend WithEvents _labelDate As System.Windows.Forms.Label
+    Friend WithEvents _buttonFirst As System.Windows.Forms.Button
+    Friend WithEvents _textButtonOne As System.Windows.Forms.TextBox
+    Friend WithEvents _buttonSecond As System.Windows.Forms.Button
+    Friend WithEvents _labelSecond As System.Windows.Forms.Label
+    Friend WithEvents _textSecond As System.Windows.Forms.TextBox
+    Friend WithEvents _panelOne As System.Windows.Forms.Panel
+    Friend WithEvents _panelTwo As System.Windows.Forms.Panel
+    Friend WithEvents _panelThree As System.Windows.Forms.Panel
+    Friend WithEvents _panelFour As System.Windows.Forms.Panel
+    Friend WithEvents _listViewItems As System.Windows.Forms.ListView
+    Friend WithEvents _columnHeaderItems As System.Windows.Forms.ColumnHeader
+    Friend WithEvents _buttonAdd As System.Windows.Forms.Button
+    Friend WithEvents _buttonRemove As System.Windows.Forms.Button
+    Friend WithEvents _textBoxSecondary As System.Windows.Forms.TextBox
+    Friend WithEvents _labelSecondary As System.Windows.Forms.Label
+End Class

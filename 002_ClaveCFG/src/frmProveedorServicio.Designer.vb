@@ -1,0 +1,52 @@
+Partial Class frmProveedorServicio
+    Inherits ClaveCFG.frmDatos
+
+    Friend WithEvents _toolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents _headerPanel As System.Windows.Forms.Panel
+    Friend WithEvents _footerPanel As System.Windows.Forms.Panel
+    Friend WithEvents _filterPanel As System.Windows.Forms.Panel
+    Friend WithEvents _searchPanel As System.Windows.Forms.Panel
+    Friend WithEvents _codeSelector As DrataLor.ocxCodigoCliente
+    Friend WithEvents _titleLabel As System.Windows.Forms.Label
+    Friend WithEvents _codeLabel As System.Windows.Forms.Label
+    Friend WithEvents _serviceList As System.Windows.Forms.ListView
+    Friend WithEvents _serviceColumn As System.Windows.Forms.ColumnHeader
+    Friend WithEvents _addButton As System.Windows.Forms.Button
+    Friend WithEvents _deleteButton As System.Windows.Forms.Button
+    Friend WithEvents _nameTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _nameLabel As System.Windows.Forms.Label
+    Friend WithEvents _descriptionTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _descriptionLabel As System.Windows.Forms.Label
+    Friend WithEvents _saveButton As System.Windows.Forms.Button
+    Friend WithEvents _phoneLabel As System.Windows.Forms.Label
+    Friend WithEvents _addressLabel As System.Windows.Forms.Label
+    Friend WithEvents _addressTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _emailLabel As System.Windows.Forms.Label
+    Friend WithEvents _detailPanel As System.Windows.Forms.Panel
+    Friend WithEvents _contactPanel As System.Windows.Forms.Panel
+    Friend WithEvents _contactTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _contactLabel As System.Windows.Forms.Label
+    Friend WithEvents _taxIdLabel As System.Windows.Forms.Label
+    Friend WithEvents _taxPanel As System.Windows.Forms.Panel
+    Friend WithEvents _taxIdTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _phoneTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _faxLabel As System.Windows.Forms.Label
+    Friend WithEvents _faxTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _websiteLabel As System.Windows.Forms.Label
+    Friend WithEvents _browseButton As System.Windows.Forms.Button
+    Friend WithEvents _statusLabel As System.Windows.Forms.Label
+    Friend WithEvents _typeLabel As System.Windows.Forms.Label
+    Friend WithEvents _typeCodeSelector As DrataLor.ocxCodigoCliente
+    Friend WithEvents _typePanel As System.Windows.Forms.Panel
+    Friend WithEvents _categoryCodeSelector As DrataLor.ocxCodigoCliente
+    Friend WithEvents _categoryLabel As System.Windows.Forms.Label
+    Friend WithEvents _lookupButton As System.Windows.Forms.Button
+    Friend WithEvents _priceLabel As System.Windows.Forms.Label
+    Friend WithEvents _priceTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _costTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _costLabel As System.Windows.Forms.Label
+    Friend WithEvents _discountTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _discountLabel As System.Windows.Forms.Label
+    Friend WithEvents _currencyLabel As System.Windows.Forms.Label
+    Friend WithEvents _signatureCapture As objCaptura.Captura
+End Class

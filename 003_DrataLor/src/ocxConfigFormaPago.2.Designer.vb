@@ -1,0 +1,52 @@
+Partial Class ocxConfigFormaPago
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents _termTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _termLabel As System.Windows.Forms.Label
+    Friend WithEvents _termPanel As System.Windows.Forms.Panel
+    Friend WithEvents _termPanelHeader As System.Windows.Forms.Panel
+    Friend WithEvents _termLabelHeader As System.Windows.Forms.Label
+    Friend WithEvents _termPanelBody As System.Windows.Forms.Panel
+    Friend WithEvents _optionYes As System.Windows.Forms.RadioButton
+    Friend WithEvents _optionNo As System.Windows.Forms.RadioButton
+    Friend WithEvents _rowPanelA As System.Windows.Forms.Panel
+    Friend WithEvents _rowPanelB As System.Windows.Forms.Panel
+    Friend WithEvents _rowLabelA As System.Windows.Forms.Label
+    Friend WithEvents _rowPanelC As System.Windows.Forms.Panel
+    Friend WithEvents _rowLabelB As System.Windows.Forms.Label
+    Friend WithEvents _itemsListView As System.Windows.Forms.ListView
+    Friend WithEvents _itemsColumnName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents _itemsLabel As System.Windows.Forms.Label
+    Friend WithEvents _footerPanelA As System.Windows.Forms.Panel
+    Friend WithEvents _footerPanelB As System.Windows.Forms.Panel
+    Friend WithEvents _footerPanelC As System.Windows.Forms.Panel
+    Friend WithEvents _conceptDocumentControl As Global.DrataLor.ocxConceptoDocumento
+    Friend WithEvents _conceptLabelA As System.Windows.Forms.Label
+    Friend WithEvents _conceptTextBoxA As System.Windows.Forms.TextBox
+    Friend WithEvents _conceptPanelA As System.Windows.Forms.Panel
+    Friend WithEvents _conceptDocumentControlB As Global.DrataLor.ocxConceptoDocumento
+    Friend WithEvents _conceptLabelB As System.Windows.Forms.Label
+    Friend WithEvents _conceptTextBoxB As System.Windows.Forms.TextBox
+    Friend WithEvents _conceptLabelC As System.Windows.Forms.Label
+    Friend WithEvents _conceptPanelB As System.Windows.Forms.Panel
+    Friend WithEvents _conceptPanelC As System.Windows.Forms.Panel
+    Friend WithEvents _conceptPanelD As System.Windows.Forms.Panel
+    Friend WithEvents _conceptPanelE As System.Windows.Forms.Panel
+    Friend WithEvents _conceptTextBoxC As System.Windows.Forms.TextBox
+    Friend WithEvents _conceptLabelD As System.Windows.Forms.Label
+    Friend WithEvents _conceptDocumentControlC As Global.DrataLor.ocxConceptoDocumento
+    Friend WithEvents _conceptLabelE As System.Windows.Forms.Label
+    Friend WithEvents _conceptPanelF As System.Windows.Forms.Panel
+    Friend WithEvents _conceptDocumentControlD As Global.DrataLor.ocxConceptoDocumento
+    Friend WithEvents _conceptLabelF As System.Windows.Forms.Label
+    Friend WithEvents _conceptTextBoxD As System.Windows.Forms.TextBox
+    Friend WithEvents _conceptPanelG As System.Windows.Forms.Panel
+    Friend WithEvents _conceptDocumentControlE As Global.DrataLor.ocxConceptoDocumento
+    Friend WithEvents _conceptLabelG As System.Windows.Forms.Label
+    Friend WithEvents _conceptTextBoxE As System.Windows.Forms.TextBox
+    Friend WithEvents _conceptLabelH As System.Windows.Forms.Label
+    Friend WithEvents _conceptPanelH As System.Windows.Forms.Panel
+    Friend WithEvents _conceptPanelI As System.Windows.Forms.Panel
+    Friend WithEvents _conceptLabelI As System.Windows.Forms.Label
+    Friend WithEvents _conceptPanelJ As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,49 @@
+Partial Class ocxConfigFormaPago
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents _conceptPanelK As System.Windows.Forms.Panel
+    Friend WithEvents _conceptLabelJ As System.Windows.Forms.Label
+    Friend WithEvents _conceptTextBoxF As System.Windows.Forms.TextBox
+    Friend WithEvents _rateOptionA As System.Windows.Forms.RadioButton
+    Friend WithEvents _rateOptionB As System.Windows.Forms.RadioButton
+    Friend WithEvents _rateOptionC As System.Windows.Forms.RadioButton
+    Friend WithEvents _rateOptionD As System.Windows.Forms.RadioButton
+    Friend WithEvents _rateTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _rateLabelA As System.Windows.Forms.Label
+    Friend WithEvents _rateLabelB As System.Windows.Forms.Label
+    Friend WithEvents _rateLabelC As System.Windows.Forms.Label
+    Friend WithEvents _ratePanel As System.Windows.Forms.Panel
+    Friend WithEvents _rateButton As System.Windows.Forms.Button
+    Friend WithEvents _rateLabelD As System.Windows.Forms.Label
+    Friend WithEvents _ratePanelB As System.Windows.Forms.Panel
+    Friend WithEvents _ratePanelC As System.Windows.Forms.Panel
+    Friend WithEvents _rateLabelE As System.Windows.Forms.Label
+    Friend WithEvents _ratePanelD As System.Windows.Forms.Panel
+    Friend WithEvents _rateLabelF As System.Windows.Forms.Label
+    Friend WithEvents _rateCheckBoxA As System.Windows.Forms.CheckBox
+    Friend WithEvents _rateCheckBoxB As System.Windows.Forms.CheckBox
+    Friend WithEvents _ratePanelE As System.Windows.Forms.Panel
+    Friend WithEvents _ratePanelF As System.Windows.Forms.Panel
+    Friend WithEvents _rateTextBoxB As System.Windows.Forms.TextBox
+    Friend WithEvents _rateLabelG As System.Windows.Forms.Label
+    Friend WithEvents _rateOptionE As System.Windows.Forms.RadioButton
+    Friend WithEvents _rateOptionF As System.Windows.Forms.RadioButton
+    Friend WithEvents _rateOptionG As System.Windows.Forms.RadioButton
+    Friend WithEvents _rateOptionH As System.Windows.Forms.RadioButton
+    Friend WithEvents _rateLabelH As System.Windows.Forms.Label
+    Friend WithEvents _rateLabelI As System.Windows.Forms.Label
+    Friend WithEvents _rateLabelJ As System.Windows.Forms.Label
+    Friend WithEvents _rateLabelK As System.Windows.Forms.Label
+    Friend WithEvents _rateLabelL As System.Windows.Forms.Label
+    Public WithEvents InterestOptionThree As System.Windows.Forms.RadioButton
+    Public WithEvents InterestOptionTwo As System.Windows.Forms.RadioButton
+    Public WithEvents FieldText5 As System.Windows.Forms.TextBox
+    Public WithEvents FieldText6 As System.Windows.Forms.TextBox
+    Public WithEvents InterestOptionOne As System.Windows.Forms.RadioButton
+    Public WithEvents FieldText9 As System.Windows.Forms.TextBox
+    Public WithEvents FieldText8 As System.Windows.Forms.TextBox
+    Friend WithEvents _ratePanelG As System.Windows.Forms.Panel
+    Private WithEvents _rateButtonB As System.Windows.Forms.Button
+    Public WithEvents InterestOptionFour As System.Windows.Forms.RadioButton
+    Friend WithEvents _ratePanelH As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,52 @@
+Partial Class ocxConfigFormaPago
+    Inherits System.Windows.Forms.UserControl
+
+    Public WithEvents PaymentTextBox19 As System.Windows.Forms.TextBox
+    Friend WithEvents rateLabelM As System.Windows.Forms.Label
+    Friend WithEvents rateCheckBoxC As System.Windows.Forms.CheckBox
+    Friend WithEvents rateLabelN As System.Windows.Forms.Label
+    Public WithEvents CreditValueBox As System.Windows.Forms.TextBox
+    Friend WithEvents rateLabelO As System.Windows.Forms.Label
+    Public WithEvents CreditCodeBox As System.Windows.Forms.TextBox
+    Friend WithEvents rateLabelP As System.Windows.Forms.Label
+    Public WithEvents CreditTypeRadio2 As System.Windows.Forms.RadioButton
+    Public WithEvents CreditTypeRadio1 As System.Windows.Forms.RadioButton
+    Public WithEvents CreditTypeRadio3 As System.Windows.Forms.RadioButton
+    Friend WithEvents creditListView As System.Windows.Forms.ListView
+    Friend WithEvents creditColumnA As System.Windows.Forms.ColumnHeader
+    Friend WithEvents creditColumnB As System.Windows.Forms.ColumnHeader
+    Friend WithEvents creditButtonA As System.Windows.Forms.Button
+    Friend WithEvents creditButtonB As System.Windows.Forms.Button
+    Friend WithEvents creditLabelA As System.Windows.Forms.Label
+    Public WithEvents PaymentTextBox22 As System.Windows.Forms.TextBox
+    Friend WithEvents creditLabelB As System.Windows.Forms.Label
+    Friend WithEvents creditPanelA As System.Windows.Forms.Panel
+    Friend WithEvents creditPanelB As System.Windows.Forms.Panel
+    Friend WithEvents creditTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents creditLabelC As System.Windows.Forms.Label
+    Friend WithEvents creditPanelC As System.Windows.Forms.Panel
+    Public WithEvents CreditNoteBox As System.Windows.Forms.TextBox
+    Friend WithEvents creditLabelD As System.Windows.Forms.Label
+    Friend WithEvents creditLabelE As System.Windows.Forms.Label
+    Friend WithEvents creditLabelF As System.Windows.Forms.Label
+    Friend WithEvents creditLabelG As System.Windows.Forms.Label
+    Friend WithEvents creditButtonC As System.Windows.Forms.Button
+    Friend WithEvents creditLabelH As System.Windows.Forms.Label
+    Friend WithEvents creditLabelI As System.Windows.Forms.Label
+    Friend WithEvents creditListViewB As System.Windows.Forms.ListView
+    Friend WithEvents creditColumnC As System.Windows.Forms.ColumnHeader
+    Friend WithEvents creditColumnD As System.Windows.Forms.ColumnHeader
+    Friend WithEvents creditButtonD As System.Windows.Forms.Button
+    Friend WithEvents creditButtonE As System.Windows.Forms.Button
+    Friend WithEvents creditLabelJ As System.Windows.Forms.Label
+    Friend WithEvents creditLabelK As System.Windows.Forms.Label
+    Friend WithEvents creditLabelL As System.Windows.Forms.Label
+    Friend WithEvents creditLabelM As System.Windows.Forms.Label
+    Public WithEvents CreditDaysBox As System.Windows.Forms.TextBox
+    Friend WithEvents creditLabelN As System.Windows.Forms.Label
+    Friend WithEvents creditLabelO As System.Windows.Forms.Label
+    Friend WithEvents interestListView As System.Windows.Forms.ListView
+    Friend WithEvents interestColumnA As System.Windows.Forms.ColumnHeader
+    Friend WithEvents interestListViewB As System.Windows.Forms.ListView
+    Friend WithEvents headerColumn As System.Windows.Forms.ColumnHeader
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Has no code of its own; only the designer image lists are members.
+''' </summary>
+Public Class frmIconos
+
+End Class
