@@ -24,6 +24,14 @@ Partial Friend NotInheritable Class DataSession
             komando.ConflictOption = ConflictOption.OverwriteChanges
         End Sub
 #Region "IDisposable Support"
+        Private Sub Dispose(ByVal disposing As Boolean)
+            If Not c_iv AndAlso disposing Then
+                komando.Dispose()
+                _dataAdapter.Dispose()
+                If _dataSet IsNot Nothing Then _dataSet.Dispose()
+            End If
+            c_iv = True
+        End Sub
         Friend Sub Dispose() Implements IDisposable.Dispose
             Dispose(True)
             GC.SuppressFinalize(Me)
@@ -37,7 +45,77 @@ Partial Friend NotInheritable Class DataSession
     Friend Sub New()
     End Sub
 
+    ''' <summary>
+    ''' Fills a DataTable from consulta.
+    ''' </summary>
+    Friend Function QueryTable(ByVal consulta As String) As DataTable
+        Dim tabla As New DataTable
+        Using lectura As New MySqlDataAdapter(consulta, conexion)
+            lectura.SelectCommand.CommandTimeout = 3600
+            lectura.Fill(tabla)
+        End Using
+        Return tabla
+    End Function
+
+    ''' <summary>
+    ''' Fills a DataTable from consulta. With guardar, the table is kept with an adapter over
+    ''' seleccion (one table with a primary key), whose command builder writes the table's changes
+    ''' back when QueryTable(seleccion, True) is called.
+    ''' </summary>
+    Friend Function QueryTable(ByVal consulta As String, ByVal seleccion As String, ByVal guardar As Boolean) As DataTable
+        Dim tabla As DataTable = QueryTable(consulta)
+        If guardar Then
+            If colecciones.Contains(seleccion) Then
+                CType(colecciones(seleccion), TableAdapter).Dispose()
+                colecciones.Remove(seleccion)
+            End If
+            Dim adaptador As New TableAdapter(seleccion, conexion, Me)
+            adaptador._dataSet = New DataSet
+            adaptador._dataSet.Tables.Add(tabla)
+            colecciones.Add(adaptador, seleccion)
+        End If
+        Return tabla
+    End Function
+
+    ''' <summary>
+    ''' Writes back the added, changed and deleted rows of the table kept under seleccion;
+    ''' terminar releases its adapter afterwards.
+    ''' </summary>
+    Friend Function QueryTable(ByVal seleccion As String, ByVal terminar As Boolean) As DataTable
+        Dim adaptador As TableAdapter = CType(colecciones(seleccion), TableAdapter)
+        Dim tabla As DataTable = adaptador._dataSet.Tables(0)
+        adaptador._dataAdapter.Update(tabla)
+        If terminar Then
+            adaptador.Dispose()
+            colecciones.Remove(seleccion)
+        End If
+        Return tabla
+    End Function
+
+    ''' <summary>
+    ''' Runs comando; with insertar it returns the id the command inserted, otherwise 0.
+    ''' </summary>
+    Friend Function ExecuteCommand(ByVal comando As String, ByVal insertar As Boolean) As Long
+        Using orden As New MySqlCommand(comando, conexion)
+            orden.CommandTimeout = 3600
+            orden.ExecuteNonQuery()
+            If insertar Then Return orden.LastInsertedId
+        End Using
+        Return 0
+    End Function
+
 #Region "IDisposable Support"
+    Private Sub Dispose(ByVal disposing As Boolean)
+        If Not c_iv AndAlso disposing Then
+            For Each adaptador As TableAdapter In colecciones
+                adaptador.Dispose()
+            Next
+            colecciones.Clear()
+            If conexion IsNot Nothing Then conexion.Dispose()
+        End If
+        c_iv = True
+    End Sub
+
     Friend Sub Dispose() Implements IDisposable.Dispose
         Dispose(True)
         GC.SuppressFinalize(Me)

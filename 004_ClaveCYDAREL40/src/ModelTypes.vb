@@ -7,6 +7,14 @@ Partial Module ModelTypes
         Public Record As ActivityRecord
         Private disposedValue As Boolean = False
 
+        Private Sub ReleaseResources(ByVal disposing As Boolean)
+            If Not Me.disposedValue Then
+                Me.Tag = Nothing
+                Me.Record = Nothing
+            End If
+            Me.disposedValue = True
+        End Sub
+
         Public Sub Dispose() Implements IDisposable.Dispose
             Me.ReleaseResources(True)
             GC.SuppressFinalize(Me)
@@ -1022,5 +1030,44 @@ Partial Module ModelTypes
         Public Source As SourceKind
         Public IsBound As Boolean
     End Structure
+
+    ' ActivityRecord.Status: the same members as DrataLor's Estructuras.tvTipoCampo.
+    Public Enum ActivityStatus As Byte
+        CampoSistema = 0
+        NumeroDoble = 1
+        Texto = 2
+        NumeroEnteroLargo = 3
+        NumeroEnteroMedio = 4
+        NumeroEnteroPequeño = 5
+        Moneda = 6
+        Fecha = 7
+        Telefono = 8
+        RFC = 9
+        CuadroTexto = 10
+        CorreoElectronico = 11
+        Hora = 12
+        FechaHora = 13
+        BotonSistema = 14
+        FechaHoraLargo = 15
+        FechaLargo = 16
+        Checador = 17
+        FechaDia = 18
+        RFCCorto = 19
+        CURP = 20
+        Imagen = 21
+        Video = 22
+        AyudaPantalla = 23
+        Porcentaje = 24
+    End Enum
+
+    ' ControlBinding.Source: the same members as DrataLor's Estructuras.evErroresValidacion.
+    Public Enum SourceKind As Byte
+        FechaInvalida = 1
+        CampoRequerido = 2
+        ValorInvalido = 3
+        RFCInvalido = 4
+        SeleccionarOpcion = 5
+        CorreoElectronicoInvalido = 6
+    End Enum
 
 End Module

@@ -20,6 +20,19 @@ Public Class frmProgreso
     End Set
   End Property
 
+  ' PorPaso and Item set steps the way the default PorAvance does.
+  Public WriteOnly Property PorPaso(ByVal mPaso As Integer) As Integer
+    Set(ByVal value As Integer)
+      Me.PorAvance(mPaso) = value
+    End Set
+  End Property
+
+  Public WriteOnly Property Item(ByVal mPaso As Integer) As Integer
+    Set(ByVal value As Integer)
+      Me.PorAvance(mPaso) = value
+    End Set
+  End Property
+
   Public WriteOnly Property PorPorcentaje(ByVal mPaso As Double) As Int64
     Set(ByVal value As Int64)
       If value > 0 Then
@@ -47,6 +60,17 @@ Public Class frmProgreso
         Me.Progreso.Value = mValorPorcentual * n
       End If
     End If
+  End Sub
+
+  ' Sets the bar at Valor, counted as calls to Avanzar are.
+  Public Sub AvanceActual(ByVal Valor As Integer)
+    n = Valor
+    If mModoPasos Then
+      Me.Progreso.Value = n
+    Else
+      Me.Progreso.Value = mValorPorcentual * n
+    End If
+    Me.Refresh()
   End Sub
 
   Sub MostrarMensaje(ByVal Var As String)
