@@ -1,4 +1,4 @@
-Imports System.Net.Mail
+﻿Imports System.Net.Mail
 
 Friend Module AppUtilities
 
@@ -71,6 +71,11 @@ Friend Module AppUtilities
 
         ValueTable = Connection.Consultar(ResourceStringDecoder.GetString(1884987816) & CStr(SecurityProbe.CurrentUser.ID) & ResourceStringDecoder.GetString(1884953098) & CurrentCompany & ResourceStringDecoder.GetString(1884954306), ResourceStringDecoder.GetString(1884987748), True, True)
 
+    End Sub
+
+    ' Stores the rows of ValueTable back through the query LoadUserRecord named.
+    Friend Sub SaveUserRecord()
+        Connection.Guardar(ResourceStringDecoder.GetString(1884987748), True)
     End Sub
 
     Friend Function GetSettingValue(ByVal Parametro As String, ByVal ValorPredeterminado As Object) As Object

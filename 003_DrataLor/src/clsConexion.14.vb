@@ -273,7 +273,7 @@ Partial Public Class clsConexion
         End Set
     End Property
     Public Sub MostrarPortada()
-        _splashForm = New frmPortada
+        _splashForm = New SplashForm
         _splashForm.Show()
         ' The fingerprint replaces CurrentReportTitle, which Extension exposes and
         ' BuildConnectorList uses as the profile passphrase.

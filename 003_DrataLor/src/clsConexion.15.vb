@@ -164,7 +164,7 @@ Partial Public Class clsConexion
         ' Indice is padded to 6 digits and Caducidad to 10. Usuario and Servidor are not
         ' padded, so their width varies. For example, "R", 42, 7, 123, 3 gives "R000042" & "7"
         ' & "0000000123" & "3" = "R000042700000001233".
-        Return Raiz & Format(Indice, "000000") & Usuario & Format(Caducidad, "0000000000") & Servidor
+        Return Raiz & Strings.Format(Indice, "000000") & Usuario & Strings.Format(Caducidad, "0000000000") & Servidor
     End Function
 
 #Region "Operaciones envío y recepción de datos a servidor"

@@ -85,7 +85,7 @@ Partial Public Class clsConexion
 
     Private _disposed As Boolean = False
 
-    Private _splashForm As frmPortada = Nothing
+    Private _splashForm As SplashForm = Nothing
 
 #End Region
 

@@ -3,7 +3,8 @@ Imports DrataLor.Estructuras
 Partial Public Class ocxConfigFormaPago
     Inherits System.Windows.Forms.UserControl
 
-    Friend WithEvents _headerColumn As System.Windows.Forms.ColumnHeader
+    ' One copy: the column is declared as headerColumn in ocxConfigFormaPago.4.Designer.vb.
+    'Friend WithEvents _headerColumn As System.Windows.Forms.ColumnHeader
     Friend WithEvents _interestLabelA As System.Windows.Forms.Label
     Friend WithEvents _interestLabelB As System.Windows.Forms.Label
     ''' <summary>

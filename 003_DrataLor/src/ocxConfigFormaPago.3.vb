@@ -190,7 +190,7 @@ Partial Public Class ocxConfigFormaPago
         SaveListItems(GetListView03(), 2, Indice)
     End Sub
 
-    Private Sub OnValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles opcTipoInteres_3.CheckedChanged, opcTipoInteres_2.CheckedChanged, InterestOptionOne.CheckedChanged, opcTipoInteres_4.CheckedChanged, CreditTypeRadio2.CheckedChanged, CreditTypeRadio1.CheckedChanged, CreditTypeRadio3.CheckedChanged
+    Private Sub OnValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InterestOptionThree.CheckedChanged, InterestOptionTwo.CheckedChanged, InterestOptionOne.CheckedChanged, InterestOptionFour.CheckedChanged, CreditTypeRadio2.CheckedChanged, CreditTypeRadio1.CheckedChanged, CreditTypeRadio3.CheckedChanged
         If _dataLoaded = True And _isLoadedB = False Then
             MostrarOcultar()
             RaiseEvent Modificado(Me, True)

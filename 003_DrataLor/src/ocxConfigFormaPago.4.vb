@@ -174,7 +174,7 @@ Partial Public Class ocxConfigFormaPago
     End Sub
 
     Private Sub RaiseModified(ByVal sender As Object, ByVal Valor As Boolean)
-        CType(sender, ocxConceptoDocumento).BackColor = AppUtilities.AppColors.FondoVentana(False)
+        CType(sender, ocxConceptoDocumento).BackColor = AppUtilities.Colors.FondoVentana(False)
         ' Modificado always reports True here, whatever Valor was passed in.
         RaiseEvent Modificado(Me, True)
         SendKeys.Send(ResourceStringDecoder.GetString(1884988682))
@@ -265,8 +265,8 @@ Partial Public Class ocxConfigFormaPago
     End Property
 
     Private Sub ApplyFrameColors(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.GetButtonSlot14().BackColor = AppUtilities.AppColors.FondoMarco
-        Me.GetButtonSlot14().ForeColor = AppUtilities.AppColors.TextoMarco
+        Me.GetButtonSlot14().BackColor = AppUtilities.Colors.FondoMarco
+        Me.GetButtonSlot14().ForeColor = AppUtilities.Colors.TextoMarco
     End Sub
 
     Private Sub ResetFrameColors(ByVal sender As System.Object, ByVal e As System.EventArgs)

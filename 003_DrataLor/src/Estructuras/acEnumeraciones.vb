@@ -23,6 +23,11 @@ Namespace Estructuras
         CorreoResponsableDocumentoModelo = 20
         EmbarquesDocumento = 21
         ContactoServicioTecnico = 22
+        Administrador = 23
+        AdministradorCobranza = 24
+        ArmadoEmbalaje = 25
+        Operador = 26
+        PuedeAutorizar = 27
     End Enum
 
     ''' <summary>
@@ -72,6 +77,8 @@ Namespace Estructuras
         CambioRepresentante = 43
         SuspensionProceso = 44
         MensajeSMSAutomatico = 45
+        Ninguno = 46
+        SinEspecificar = 47
     End Enum
 
     ''' <summary>

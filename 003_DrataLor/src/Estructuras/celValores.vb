@@ -1,4 +1,4 @@
-Imports System
+﻿Imports System
 Namespace Estructuras
 ''' <summary>
 ''' Row of five text columns plus a group, an image and an index.
@@ -39,6 +39,55 @@ Public Class celValores
         Set(ByVal value As String)
             Col(Index - 1) = value
         End Set
+    End Property
+
+    ''' <summary>
+    ''' The same 1-based columns under the names the callers use: Item, Valor and Columna are the
+    ''' indexer; Codigo and Nombre are column 1, NombreCompleto column 2 and ID column 3.
+    ''' </summary>
+    Public Property Item(ByVal Index As Integer) As String
+        Get
+            Return ColN(Index)
+        End Get
+        Set(ByVal value As String)
+            ColN(Index) = value
+        End Set
+    End Property
+    Public Property Valor(ByVal Index As Integer) As String
+        Get
+            Return ColN(Index)
+        End Get
+        Set(ByVal value As String)
+            ColN(Index) = value
+        End Set
+    End Property
+    Public Property Columna(ByVal Index As Integer) As String
+        Get
+            Return ColN(Index)
+        End Get
+        Set(ByVal value As String)
+            ColN(Index) = value
+        End Set
+    End Property
+    Public ReadOnly Property Codigo As String
+        Get
+            Return Col(0)
+        End Get
+    End Property
+    Public ReadOnly Property Nombre As String
+        Get
+            Return Col(0)
+        End Get
+    End Property
+    Public ReadOnly Property NombreCompleto As String
+        Get
+            Return Col(1)
+        End Get
+    End Property
+    Public ReadOnly Property ID As String
+        Get
+            Return Col(2)
+        End Get
     End Property
 
     ''' <summary>

@@ -18,13 +18,13 @@ Namespace Estructuras
         Friend GeneralTaxRate1 As Decimal = 0
         Friend GeneralTaxRate2 As Decimal = 0
         Private mIsDisposed As Boolean = False
-        Private cCon As DrataLor.Datos.clsConexion
+        Private cCon As DrataLor.clsConexion
         Private intIndiceDocumento As Long = 0
         ''' <summary>
         ''' An index of 0 or less leaves both collections empty and queries nothing. Only the header
         ''' row with an empty Serie is read.
         ''' </summary>
-        Public Sub New(ByVal mConexion As DrataLor.Datos.clsConexion, ByVal mIndiceDocumento As Long)
+        Public Sub New(ByVal mConexion As DrataLor.clsConexion, ByVal mIndiceDocumento As Long)
             intIndiceDocumento = mIndiceDocumento
             cCon = mConexion
             Impuestos = New Collection

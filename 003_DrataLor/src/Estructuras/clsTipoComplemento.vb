@@ -52,7 +52,7 @@ Public Class clsTipoComplemento
     ''' </summary>
     Public Sub Agregar(ByVal mTipoComplemento As dcTipoComplemento)
         For i% = 0 To TipoComplemento.Count - 1
-            If TipoComplemento(i) Is mTipoComplemento Then
+            If TipoComplemento(i) = mTipoComplemento Then
                 Exit Sub
             End If
         Next
@@ -62,7 +62,7 @@ Public Class clsTipoComplemento
 
     Public Sub QuitarTipoComplemento(ByVal mTipoComplemento As dcTipoComplemento)
         For i% = 0 To TipoComplemento.Count - 1
-            If TipoComplemento(i) Is mTipoComplemento Then
+            If TipoComplemento(i) = mTipoComplemento Then
                 TipoComplemento.RemoveAt(i)
                 CadenaComplemento.RemoveAt(i)
                 ' Leaving right after RemoveAt is needed because the loop bound was fixed before
@@ -73,7 +73,7 @@ Public Class clsTipoComplemento
     End Sub
     Public Function ExisteTipoComplemento(ByVal mTipoComplemento As dcTipoComplemento) As Boolean
         For i% = 0 To TipoComplemento.Count - 1
-            If TipoComplemento(i) Is mTipoComplemento Then
+            If TipoComplemento(i) = mTipoComplemento Then
                 Return True
             End If
         Next
@@ -82,7 +82,7 @@ Public Class clsTipoComplemento
     Default Public Property ObtenerCadenaComplemento(ByVal mTipoComplemento As dcTipoComplemento) As String
         Get
             For i% = 0 To TipoComplemento.Count - 1
-                If TipoComplemento(i) Is mTipoComplemento Then
+                If TipoComplemento(i) = mTipoComplemento Then
                     Return CadenaComplemento(i)
                 End If
             Next
@@ -92,7 +92,7 @@ Public Class clsTipoComplemento
         Set(ByVal value As String)
             ' Setting text for a type that is not in the list does nothing and raises no error.
             For i% = 0 To TipoComplemento.Count - 1
-                If TipoComplemento(i) Is mTipoComplemento Then
+                If TipoComplemento(i) = mTipoComplemento Then
                     CadenaComplemento(i) = value
                     Exit For
                 End If

@@ -49,6 +49,12 @@ Namespace Estructuras
         DigitalCFDi32 = 4
         NominaCFDi = 5
         DigitalCFDi33 = 6
+        AnticipoCliente = 7
+        ComprobanteFiscalPago = 8
+        DevolucionCliente = 9
+        Factura = 10
+        NotaCargoCliente = 11
+        NotaCreditoCliente = 12
     End Enum
 
     Public Enum dcTipoConcepto As Byte
@@ -123,6 +129,10 @@ Namespace Estructuras
         TicketClienteServicio = 15
         TicketXPPS = 16
         TicketPortalWeb = 17
+        AsistenteVenta = 18
+        ProveedordeServicio = 19
+        SoporteNivel1 = 20
+        SoporteRedeslegado = 21
     End Enum
 
     ''' <summary>
@@ -343,6 +353,9 @@ Namespace Estructuras
         CierreSesion = 1002
         MovimientoAppMovil = 1003
 
+        Accesorio = 1004
+        Impresion = 1005
+        MovimientoAlmacen = 1006
     End Enum
 
     ''' <summary>
@@ -366,6 +379,7 @@ Namespace Estructuras
         Cancelado = 4
         Omitido = 5
         Suspendido = 6
+        Iniciado = 7
     End Enum
 
     ''' <summary>
@@ -384,6 +398,8 @@ Namespace Estructuras
         EsfuerzoVentas = 1
         Administracion = 2
         AtencionCliente = 3
+        Documento = 4
+        Ejecucion = 5
     End Enum
 
     ''' <summary>
@@ -407,12 +423,21 @@ Namespace Estructuras
         Eventual2 = 15
         ProductoIncluido = 16
         PedidoArrendamiento = 17
+        BPRO = 18
+        Complemento = 19
+        CuentasPorPagar = 20
+        Ventas = 21
     End Enum
 
     Public Enum flEtapa As Byte
         Inicio = 1
         Labor = 2
         Conclusion = 3
+        Elaboracion = 4
+        EntradaBienes = 5
+        Entregar = 6
+        Recepcion = 7
+        Venta = 8
     End Enum
 
     ''' <summary>
@@ -672,6 +697,14 @@ Namespace Estructuras
         FormaPagoCliente = 74
         RFCBancos = 75
 
+        Accesorio = 76
+        DefinicionXByte = 77
+        Direcciones_Adicionales = 78
+        DoctosVentas = 79
+        Documento = 80
+        VendedoresPermitidos = 81
+        tsgListadoDrataLor = 82
+        tsgListadoNumeroGeneral = 83
     End Enum
 
 End Namespace

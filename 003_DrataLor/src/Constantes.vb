@@ -1,0 +1,41 @@
+''' <summary>
+''' Names clsConexion uses for its lot and series work and for the folio queries. gc_db is the
+''' database of the session (AppUtilities.AppTitle) and gc_CadenaCierre closes the quoted series.
+''' The lot queries themselves are not in the project: each is its own name.
+''' </summary>
+Friend Module Constantes
+    Friend Const SerieLote As String = "SerieLote"
+    Friend Const DetalleDocumentosSinInventario As String = "DetalleDocumentosSinInventario"
+    Friend Const busqLoteSerie As String = "busqLoteSerie"
+    Friend Const gc_CadenaCierre As String = "'"
+
+    Friend ReadOnly Property gc_db As String
+        Get
+            Return AppUtilities.AppTitle
+        End Get
+    End Property
+End Module
+
+''' <summary>The flags of a product's lot and identifier handling (1 = yes).</summary>
+Friend Module Recursos
+    Friend Enum prGeneraIdentificadores As Byte
+        NoGeneraIdentificadores = 0
+        SiGeneraIdentificadores = 1
+    End Enum
+
+    Friend Enum prManejaNumeroSerie As Byte
+        NoManeja = 0
+        SiManeja = 1
+    End Enum
+End Module
+
+''' <summary>
+''' The revision of the database the library works with (DatabaseSync requires 202), shown after a
+''' window's title; and the two ends of the shipping-order filter of clsLineaFlujoTrabajo, which
+''' add no condition of their own.
+''' </summary>
+Friend Module Revision
+    Friend Const RevisionFuenteDatos As String = "202"
+    Friend Const FiltroSuperior As String = "1 = 1 "
+    Friend Const FiltroInferior As String = ""
+End Module

@@ -1,0 +1,52 @@
+Namespace Rutinas
+    ''' <summary>
+    ''' Column names of the activity, recipient, permission and series tables that clsConexion
+    ''' reads and writes; each constant is the column's own name. Q opens and closes the queries
+    ''' written with them and adds nothing.
+    ''' </summary>
+    Friend Module Rutinas
+        Friend Const Q As String = ""
+        Friend Const acComunicado As String = "acComunicado"
+        Friend Const acDetalle As String = "acDetalle"
+        Friend Const acEstadoActividad As String = "acEstadoActividad"
+        Friend Const acEstadoCorrespondencia As String = "acEstadoCorrespondencia"
+        Friend Const acIndice As String = "acIndice"
+        Friend Const acIndiceEmpresa As String = "acIndiceEmpresa"
+        Friend Const acIndiceObjeto As String = "acIndiceObjeto"
+        Friend Const acIndiceReceptor As String = "acIndiceReceptor"
+        Friend Const acIndiceResponsable As String = "acIndiceResponsable"
+        Friend Const acIndiceUltimoUsuario As String = "acIndiceUltimoUsuario"
+        Friend Const acOpcion1 As String = "acOpcion1"
+        Friend Const acOpcion2 As String = "acOpcion2"
+        Friend Const acOpcion4 As String = "acOpcion4"
+        Friend Const acSistema As String = "acSistema"
+        Friend Const acTipoActividadObjeto As String = "acTipoActividadObjeto"
+        Friend Const acTipoObjeto As String = "acTipoObjeto"
+        Friend Const acTipoObjetoRelacionado As String = "acTipoObjetoRelacionado"
+        Friend Const acUltimoGrupo As String = "acUltimoGrupo"
+        Friend Const asIndice As String = "asIndice"
+        Friend Const csFecha As String = "csFecha"
+        Friend Const csLote As String = "csLote"
+        Friend Const csPedimento As String = "csPedimento"
+        Friend Const csSerie As String = "csSerie"
+        Friend Const dcCantidad As String = "dcCantidad"
+        Friend Const dcGrupo As String = "dcGrupo"
+        Friend Const delFechaInicio As String = "delFechaInicio"
+        Friend Const delFechaVencimiento As String = "delFechaVencimiento"
+        Friend Const diIndiceNumeroSerie As String = "diIndiceNumeroSerie"
+        Friend Const diIndiceObjeto As String = "diIndiceObjeto"
+        Friend Const diSistema As String = "diSistema"
+        Friend Const diTipoActividad As String = "diTipoActividad"
+        Friend Const dnCantidad As String = "dnCantidad"
+        Friend Const dsCaducidad As String = "dsCaducidad"
+        Friend Const ieIndiceParte As String = "ieIndiceParte"
+        Friend Const ihCantidad As String = "ihCantidad"
+        Friend Const ihIndice As String = "ihIndice"
+        Friend Const ihIndiceSerieLote As String = "ihIndiceSerieLote"
+        Friend Const usIndiceAduana As String = "usIndiceAduana"
+        Friend Const usIndiceEmpresa As String = "usIndiceEmpresa"
+        Friend Const usIndiceObjeto As String = "usIndiceObjeto"
+        Friend Const usIndiceUbicacion As String = "usIndiceUbicacion"
+        Friend Const usTipoObjeto As String = "usTipoObjeto"
+    End Module
+End Namespace

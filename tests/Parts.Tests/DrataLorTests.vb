@@ -1,0 +1,108 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Threading
+Imports DrataLor
+Imports DrataLor.Estructuras
+Imports Xunit
+
+Public Class DrataLorTests
+
+    ''' <summary>
+    ''' clsFunciones.CalcularHorarioHabil adds what each weekday's schedule counts and gives whole
+    ''' seconds, rounding down: half a second before Monday's end plus one second after Tuesday's
+    ''' start is one second.
+    ''' </summary>
+    <Fact>
+    Public Sub CalcularHorarioHabil_AddsSchedulesInWholeSeconds()
+        Dim horarios As New Collection From {
+            New celHorarioHabil(DayOfWeek.Monday, New TimeSpan(9, 0, 0), New TimeSpan(17, 0, 0)),
+            New celHorarioHabil(DayOfWeek.Tuesday, New TimeSpan(9, 0, 0), New TimeSpan(17, 0, 0))}
+        Dim desde As Date = New Date(2026, 12, 14, 16, 59, 59).AddMilliseconds(500)
+        Dim hasta As New Date(2026, 12, 15, 9, 0, 1)
+
+        Assert.Equal(1L, New clsFunciones().CalcularHorarioHabil(horarios, desde, hasta))
+    End Sub
+
+    ''' <summary>
+    ''' The record scramble keyed by a seed is undone by the unscramble with the same seed, and a
+    ''' far different seed does not undo it (seeds close together share the Rnd state).
+    ''' </summary>
+    <Fact>
+    Public Sub ScrambleBytes_RoundTripsWithItsSeedOnly()
+        Dim original As Byte() = Text.Encoding.ASCII.GetBytes("servidor=localhost;puerto=3306")
+
+        Dim mezclado As Byte() = SecurityProbe.ScrambleBytes(CType(original.Clone(), Byte()), 12345678L)
+
+        Assert.NotEqual(original, mezclado)
+        Assert.Equal(original, SecurityProbe.UnscrambleBytes(CType(mezclado.Clone(), Byte()), 12345678L))
+        Assert.NotEqual(original, SecurityProbe.UnscrambleBytes(CType(mezclado.Clone(), Byte()), 1L))
+    End Sub
+
+    ''' <summary>
+    ''' Taxes are grouped by number and percentage: equal groups add up, another rate of the same
+    ''' tax is its own line, tax 2 at 0% is dropped, and number 0 totals every line.
+    ''' </summary>
+    <Fact>
+    Public Sub AgregarImpuesto_GroupsByNumberAndRate()
+        Using impuestos As New clsImpuestosDocumento(Nothing, 0)
+            impuestos.AgregarImpuesto(1, 16D, 100D)
+            impuestos.AgregarImpuesto(1, 16.0000001D, 60D)
+            impuestos.AgregarImpuesto(1, 8D, 10D)
+            impuestos.AgregarImpuesto(2, 0D, 5D)
+
+            Assert.Equal(170D, impuestos.TotalImpuesto(1))
+            Assert.Equal(0D, impuestos.TotalImpuesto(2))
+            Assert.False(impuestos.ImpuestoActivo(2))
+            Assert.Equal(170D, impuestos.TotalImpuesto(0))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' clsPop3 logs in, reads the mailbox statistics and retrieves a message from a small POP3
+    ''' server on the loopback interface, then says QUIT.
+    ''' </summary>
+    <Fact>
+    Public Sub Pop3_LogsInCountsAndRetrieves()
+        Dim servidor As New TcpListener(IPAddress.Loopback, 0)
+        servidor.Start()
+        Dim puerto As Integer = CType(servidor.LocalEndpoint, IPEndPoint).Port
+        Dim ordenes As New List(Of String)
+        Dim dialogo As New Thread(
+            Sub()
+                Using cliente As TcpClient = servidor.AcceptTcpClient(), flujo As NetworkStream = cliente.GetStream()
+                    Dim lector As New IO.StreamReader(flujo, Text.Encoding.ASCII)
+                    Dim escribir = Sub(texto As String)
+                                       Dim datos As Byte() = Text.Encoding.ASCII.GetBytes(texto)
+                                       flujo.Write(datos, 0, datos.Length)
+                                   End Sub
+                    escribir("+OK POP3 listo" & vbCrLf)
+                    Do
+                        Dim orden As String = lector.ReadLine()
+                        If orden Is Nothing Then Exit Do
+                        ordenes.Add(orden)
+                        Select Case orden.Split(" "c)(0)
+                            Case "STAT" : escribir("+OK 2 320" & vbCrLf)
+                            Case "RETR" : escribir("+OK 41 octets" & vbCrLf & "Subject: prueba" & vbCrLf & vbCrLf & "hola" & vbCrLf & "." & vbCrLf)
+                            Case "QUIT" : escribir("+OK adios" & vbCrLf) : Exit Do
+                            Case Else : escribir("+OK" & vbCrLf)
+                        End Select
+                    Loop
+                End Using
+            End Sub)
+        dialogo.Start()
+
+        Using pop As New clsPop3
+            pop.Connect("localhost", "usuario", "clave", puerto)
+            Assert.True(pop.Conectado)
+            Assert.Equal(New Integer() {2, 320}, pop.Statistics())
+            Dim mensaje As POP3Message = pop.Retrieve(New POP3Message With {.MailID = 1, .ByteCount = 41})
+            Assert.Contains("Subject: prueba", mensaje.Message)
+            Assert.EndsWith("hola" & vbCrLf & "." & vbCrLf, mensaje.Message)
+            pop.Disconnect()
+        End Using
+        dialogo.Join(10000)
+        servidor.Stop()
+
+        Assert.Equal(New String() {"USER usuario", "PASS clave", "STAT", "RETR 1", "QUIT"}, ordenes.ToArray())
+    End Sub
+End Class
