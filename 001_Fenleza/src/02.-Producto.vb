@@ -63,8 +63,8 @@ Partial Public Class frm_alProducto
 
         ' Layout is suspended so that the grid does not relayout after every added row. Clearing
         ' first makes a reload replace the rows instead of appending to them.
-        Me.dgwAlmacen.SuspendLayout()
-        Me.dgwAlmacen.Rows.Clear()
+        Me.LinesView.SuspendLayout()
+        Me.LinesView.Rows.Clear()
 
         Using dt As DataTable = AppGlobals.Connection.Consultar(Adjuntos, True)
             For Each dr In dt.Rows
@@ -122,7 +122,7 @@ Partial Public Class frm_alProducto
                     Existencias = dr.Item(StringTable.GetString(-943681066))
                 End If
 
-                With Me.dgwAlmacen
+                With Me.LinesView
                     Dim fila As DataGridViewRow
 
                     ' Growing RowCount appends one row, and the new row is always the last one.
@@ -174,7 +174,7 @@ Partial Public Class frm_alProducto
                 End With
             Next
         End Using
-        Me.dgwAlmacen.ResumeLayout()
+        Me.LinesView.ResumeLayout()
     End Sub
 
     Private Sub LoadRowsFromCapture(ByVal Captura As objCaptura.Captura, ByVal Fila As Integer)

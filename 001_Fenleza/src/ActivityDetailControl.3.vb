@@ -20,7 +20,7 @@ Partial Public NotInheritable Class ActivityDetailControl
         _dateChanged = True
         ' The handler is copied to a local first so it cannot become Nothing between the check and
         ' the call.
-        Dim notifier As BoolStateHandler = _changeNotifier
+        Dim notifier As BoolStateHandler = ChangeNotifierEvent
         If notifier IsNot Nothing Then
             notifier.Invoke(True)
         End If

@@ -130,7 +130,7 @@ Partial Public NotInheritable Class ActivityDetailControl
 
         'Asignación.-
         _dateChanged = True
-        If _changeNotifier IsNot Nothing Then _changeNotifier.Invoke(True)
+        If ChangeNotifierEvent IsNot Nothing Then ChangeNotifierEvent.Invoke(True)
     End Sub
 #End Region
 
@@ -158,7 +158,7 @@ Partial Public NotInheritable Class ActivityDetailControl
         If useTransaction Then AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943703920), False) : SetBusyStatus(True)
 
         'Validación del Cierre.-
-        If _dateRequester IsNot Nothing Then _dateRequester.Invoke(CDate(GetButtonSecondary().Tag))
+        If DateRequesterEvent IsNot Nothing Then DateRequesterEvent.Invoke(CDate(GetButtonSecondary().Tag))
 
         If Not SaveTracking() Then
             ' Roll back and clear the busy state before failing, so no partial tracking data
@@ -193,7 +193,7 @@ Partial Public NotInheritable Class ActivityDetailControl
 
         'Modificacion.-
         _dateChanged = False
-        If _changeNotifier IsNot Nothing Then _changeNotifier.Invoke(False)
+        If ChangeNotifierEvent IsNot Nothing Then ChangeNotifierEvent.Invoke(False)
         AppGlobals.Functions.QuitarValidacion(Me)
         GetSaveButton().Enabled = False
 
@@ -215,7 +215,7 @@ Partial Public NotInheritable Class ActivityDetailControl
         If Not vcr.Valido Then : MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), CInt(vcr.MensajeError)), MsgBoxStyle.Information, StringDecoder.GetString(-943712925)) : AppGlobals.Functions.DarFoco(vcr.Objeto, True) : Return False : End If
         Dim cancel As Boolean
         cancel = False
-        If _fifthEvent IsNot Nothing Then _fifthEvent.Invoke(cancel)
+        If FifthEventEvent IsNot Nothing Then FifthEventEvent.Invoke(cancel)
         ' Exit Function here returns False, because no value was assigned, so a cancelling handler
         ' stops the save without a message.
         If cancel Then Exit Function

@@ -21,7 +21,7 @@ Partial Public NotInheritable Class ActivityDetailControl
         ' option 1.
         dFechaEstado = GetButtonSecondary().Tag
         If Me._currentObjectType = dcTipoObjeto.Contacto And Me._objectId = 0 Then
-            idAsignado = Me._idCallback
+            idAsignado = Me.IdCallbackEvent
             If Not idAsignado Is Nothing Then idAsignado(Me._objectId, CLng(GetButtonTertiary().Tag))
         End If
 
@@ -149,7 +149,7 @@ Partial Public NotInheritable Class ActivityDetailControl
         End Select
 
         'Crear el evento en la agenda del usuario o acumular el tiempo
-        proveedor = Me._activityProvider
+        proveedor = Me.ActivityProviderEvent
         ' _clickCount 2 reports the step as done with value 1. Any other count reports it as in
         ' process with 0.
         If Not proveedor Is Nothing Then proveedor(IIf(Me._clickCount = 2, 1, 0), IIf(Me._clickCount = 2, flEstadoPaso.Realizado, flEstadoPaso.EnProceso), dFechaEstado, True)
@@ -180,7 +180,7 @@ Partial Public NotInheritable Class ActivityDetailControl
             AppGlobals.Functions.CentrarForma(Me.FindForm, frm)
 
             fHist.Show(Me.FindForm)
-            iEscuchar = Me._busyCallback
+            iEscuchar = Me.BusyCallbackEvent
 
             If Not iEscuchar Is Nothing Then iEscuchar(False)
 
@@ -193,7 +193,7 @@ Partial Public NotInheritable Class ActivityDetailControl
 
             ' The callback is read again because it may have been replaced while the window was
             ' open.
-            iEscuchar = Me._busyCallback
+            iEscuchar = Me.BusyCallbackEvent
             If Not iEscuchar Is Nothing Then iEscuchar(True)
             fHist = Nothing
         End Using
@@ -229,7 +229,7 @@ Partial Public NotInheritable Class ActivityDetailControl
                 .Cargar(Me._workflowLine, tipoObjeto, Me._activityId)
                 AppGlobals.Functions.CentrarForma(Me.FindForm, frm)
                 .Show(Me.FindForm)
-                Dim iEscuchar As BoolValueHandler = Me._busyCallback
+                Dim iEscuchar As BoolValueHandler = Me.BusyCallbackEvent
                 If Not iEscuchar Is Nothing Then iEscuchar(False)
 
                 Do While .Abierto
@@ -237,7 +237,7 @@ Partial Public NotInheritable Class ActivityDetailControl
                     System.Threading.Thread.Sleep(AppGlobals.PollIntervalMs)
                 Loop
 
-                iEscuchar = Me._busyCallback
+                iEscuchar = Me.BusyCallbackEvent
                 If Not iEscuchar Is Nothing Then iEscuchar(True)
                 ' The handler is removed before the form is disposed, so the closed window no
                 ' longer refers to this control.
@@ -282,7 +282,7 @@ Partial Public NotInheritable Class ActivityDetailControl
                 AppGlobals.Functions.CentrarForma(Me.FindForm, frm)
                 .Show(Me.FindForm)
 
-                Dim iEscuchar As BoolValueHandler = Me._busyCallback
+                Dim iEscuchar As BoolValueHandler = Me.BusyCallbackEvent
                 If Not iEscuchar Is Nothing Then iEscuchar(False)
 
                 Do While .Abierto
@@ -290,7 +290,7 @@ Partial Public NotInheritable Class ActivityDetailControl
                     System.Threading.Thread.Sleep(AppGlobals.PollIntervalMs)
                 Loop
 
-                iEscuchar = Me._busyCallback
+                iEscuchar = Me.BusyCallbackEvent
                 If Not iEscuchar Is Nothing Then iEscuchar(True)
 
                 RemoveHandler .Seleccionados, AddressOf OnDateSelected
@@ -329,7 +329,7 @@ Partial Public NotInheritable Class ActivityDetailControl
         End Select
         ' The flag and the change notification occur only for a date that was not cancelled.
         _dateChanged = True
-        Dim notificador As BoolStateHandler = Me._changeNotifier
+        Dim notificador As BoolStateHandler = Me.ChangeNotifierEvent
         If Not notificador Is Nothing Then notificador(True)
     End Sub
 
@@ -395,7 +395,7 @@ Partial Public NotInheritable Class ActivityDetailControl
                 .MostrarCotizar()
                 AppGlobals.Functions.CentrarForma(Me.FindForm, frm)
                 .Show(Me.FindForm)
-                Dim iEscuchar As BoolValueHandler = Me._busyCallback
+                Dim iEscuchar As BoolValueHandler = Me.BusyCallbackEvent
                 If Not iEscuchar Is Nothing Then iEscuchar(False)
 
                 Do While .Abierto
@@ -403,7 +403,7 @@ Partial Public NotInheritable Class ActivityDetailControl
                     System.Threading.Thread.Sleep(AppGlobals.PollIntervalMs)
                 Loop
 
-                iEscuchar = Me._busyCallback
+                iEscuchar = Me.BusyCallbackEvent
                 If Not iEscuchar Is Nothing Then iEscuchar(True)
 
                 RemoveHandler .CrearCotizacion, _quoteHandler
@@ -452,17 +452,17 @@ Partial Public NotInheritable Class ActivityDetailControl
     End Property
 
     Private Sub RaiseRefresh()
-        Dim opciones As OptionSource = Me._optionsProvider
+        Dim opciones As OptionSource = Me.OptionsProviderEvent
         If Not opciones Is Nothing Then opciones()
     End Sub
 
     Private Sub RaiseBusy(ByVal ocupado As Boolean)
-        Dim iEscuchar As BoolValueHandler = Me._busyCallback
+        Dim iEscuchar As BoolValueHandler = Me.BusyCallbackEvent
         If Not iEscuchar Is Nothing Then iEscuchar(ocupado)
     End Sub
 
     Private Sub NotifyBusy(ByVal ocupado As Boolean)
-        Dim iEscuchar As BoolValueHandler = Me._busyCallback
+        Dim iEscuchar As BoolValueHandler = Me.BusyCallbackEvent
         If Not iEscuchar Is Nothing Then iEscuchar(ocupado)
     End Sub
 

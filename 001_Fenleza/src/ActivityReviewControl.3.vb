@@ -16,7 +16,7 @@ Partial Public NotInheritable Class ActivityReviewControl
     Private Sub LoadDocumentLinks()
         ' The documentation control is always started in related-documents mode, whatever the
         ' capture type.
-        GetDocumentationControl().Iniciar(MyServices.Application.Info, _workflowLine.Empresa, Estructuras.dcTipoObjeto.DocsRelacionados)
+        GetDocumentationControl().Iniciar(My.Application.Info, _workflowLine.Empresa, Estructuras.dcTipoObjeto.DocsRelacionados)
 
         Dim drDatos As DataRow
 

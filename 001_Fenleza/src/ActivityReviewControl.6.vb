@@ -210,7 +210,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         Dim stepControl As DataEntryControl
         Dim index As Integer = 0
 
-        GetHistoryList().ClearItems()
+        GetHistoryList().ClearButtons()
 
         ' The index never moves past 0, so the first child is removed on every pass until the
         ' panel is empty. Every child must be a DataEntryControl or the cast throws.
@@ -231,7 +231,7 @@ Partial Public NotInheritable Class ActivityReviewControl
             ' Each history row adds a list item and a panel. Both get the same prefixed name built
             ' from the row id, which ShowNamedControl looks up later.
             For Each row As DataRow In table.Rows
-                GetHistoryList().AddItem(CLng(row(StringDecoder.GetString(-943463163))), StringDecoder.GetString(-943692385) & CLng(row(StringDecoder.GetString(-943463163))), CStr(row(StringDecoder.GetString(-943463124))), CLng(row(StringDecoder.GetString(-943463163))), String.Empty)
+                GetHistoryList().AddButton(CLng(row(StringDecoder.GetString(-943463163))), StringDecoder.GetString(-943692385) & CLng(row(StringDecoder.GetString(-943463163))), CStr(row(StringDecoder.GetString(-943463124))), CLng(row(StringDecoder.GetString(-943463163))), String.Empty)
 
                 stepControl = New DataEntryControl()
                 stepControl.OpenWorkflow(Me, CLng(row(StringDecoder.GetString(-943463163))), _objectType, _workflowLine)
@@ -303,9 +303,9 @@ Partial Public NotInheritable Class ActivityReviewControl
 
     Private Sub RegisterControlName(ByVal controlName As String, ByVal imageIndex As Integer)
         ' A name that is already listed is not registered again.
-        If GetTaskList().Items.Contains(controlName) Then Exit Sub
+        If GetTaskList()._buttons.Contains(controlName) Then Exit Sub
 
-        GetTaskList().RegisterItem(Nombre, controlName, imageIndex)
+        GetTaskList().AddButtonFromMessage(Nombre, controlName, imageIndex)
     End Sub
 
     Private Sub ShowNamedControl(ByVal controlName As String, ByVal code As Long, ByVal value As Long)

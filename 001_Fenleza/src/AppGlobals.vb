@@ -890,6 +890,30 @@ Friend Module AppGlobals
     End Sub
 
     ''' <summary>
+    ''' Closes every open record window, newest first; each may ask to save. False when one of them
+    ''' stays open.
+    ''' </summary>
+    Friend Function CanCloseApplication() As Boolean
+        For i As Integer = OpenFormsCollection.Count To 1 Step -1
+            If i > OpenFormsCollection.Count Then Continue For
+            Dim f As Fenleza.frmDatos = DirectCast(OpenFormsCollection(i), OpenFormEntry).Form
+            If f IsNot Nothing AndAlso Not f.IsDisposed Then
+                f.Close()
+                If Not f.IsDisposed AndAlso f.Visible Then Return False
+            End If
+        Next
+        Return True
+    End Function
+
+    ''' <summary>Shows a window opened for an object type in front, restoring it when minimized.</summary>
+    Friend Sub MostrarVentana(ByVal ventana As System.Windows.Forms.Form, ByVal tipoObjeto As DrataLor.Estructuras.dcTipoObjeto)
+        If ventana Is Nothing OrElse ventana.IsDisposed Then Return
+        If ventana.WindowState = FormWindowState.Minimized Then ventana.WindowState = FormWindowState.Normal
+        ventana.Show()
+        ventana.Activate()
+    End Sub
+
+    ''' <summary>
     ''' Starts one possibly nested process. The sync timer stays stopped until every StartProgress
     ''' has been matched by EndProgress.
     ''' </summary>
@@ -1902,7 +1926,7 @@ Friend Module AppGlobals
                 Return True
 
             ElseIf TypeOf TrackedControl Is DocumentListControl Then
-                DirectCast(TrackedControl, DocumentListControl).ReloadDocuments(False)
+                DirectCast(TrackedControl, DocumentListControl).Actualizar(False)
                 Return True
 
             ElseIf TypeOf TrackedControl Is DocumentItemsPanel Then
@@ -1926,7 +1950,7 @@ Friend Module AppGlobals
                 Return True
 
             ElseIf TypeOf TrackedControl Is RecordBrowserControl Then
-                DirectCast(TrackedControl, RecordBrowserControl).ReloadRecords(False)
+                DirectCast(TrackedControl, RecordBrowserControl).Actualizar(False)
                 Return True
 
             ElseIf TypeOf TrackedControl Is MessageListView Then

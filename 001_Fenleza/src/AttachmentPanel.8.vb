@@ -186,13 +186,13 @@ Partial Friend NotInheritable Class AttachmentPanel
 
         Try
 
-            With wbcFicha
+            With WebBrowser1
 
                 .Document.Title = txtFichaAsunto.Text
 
                 ' A Tag of 1 keeps the page already loaded in the browser. Any other value
                 ' rebuilds the page from ocxMCE1.Text.
-                If CByte(wbcFicha.Tag) <> 1 Then
+                If CByte(WebBrowser1.Tag) <> 1 Then
 
                     .DocumentText = "<html><head></head><body bgcolor='#FFFFFF'></body></html>"
 
@@ -204,7 +204,7 @@ Partial Friend NotInheritable Class AttachmentPanel
 
                 ' Any failure above is swallowed by the empty Catch, so the print dialog is not
                 ' shown.
-                Me.wbcFicha.ShowPrintDialog()
+                Me.WebBrowser1.ShowPrintDialog()
 
             End With
 

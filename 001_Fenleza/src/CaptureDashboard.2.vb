@@ -5,7 +5,6 @@ Partial Public NotInheritable Class CaptureDashboard
 
 #Region " Declaraciones "
 
-    Friend WithEvents _refreshTimer As System.Windows.Forms.Timer
 
     'Estado del documento
 
@@ -59,7 +58,7 @@ Partial Public NotInheritable Class CaptureDashboard
 
             ' Iniciar runs only once per grid. Later loads reuse the grid and its columns.
             If Not .Cargado Then
-                Call .Iniciar(My.Application.Info, LicenseManager.TipoCaptura, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                Call .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
             End If
 
             'Si no lo ha cargado... 
@@ -89,7 +88,7 @@ Partial Public NotInheritable Class CaptureDashboard
         'Cargamos el objeto de series
         With Me.capSeries
             If Not .Cargado Then
-                Call .Iniciar(My.Application.Info, LicenseManager.TipoCaptura, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                Call .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
             End If
 
             'Si no lo ha cargado... 
@@ -127,7 +126,7 @@ Partial Public NotInheritable Class CaptureDashboard
         'Cargamos la tercera captura
         With Me.GetCapture()
             If Not .Cargado Then
-                Call .Iniciar(My.Application.Info, LicenseManager.TipoCaptura, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
+                Call .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
             End If
 
             'Si no lo ha cargado... 

@@ -294,10 +294,10 @@ Partial Public NotInheritable Class CaptureDashboard
     Private Sub ValidateLineChange(ByVal sender As objCaptura.Captura, ByVal linea As Integer, ByRef cancelar As Boolean, ByRef quitar As Boolean, ByRef valor As Object) Handles capSeries.QuitarLinea
         Dim bReferenciado As Boolean = False
 
-        If _stateChanged IsNot Nothing Then
+        If StateChangedEvent IsNot Nothing Then
             ' The handler reports through its ByRef argument whether the serial is referenced
             ' elsewhere. If no handler is attached, the serial counts as unreferenced.
-            _stateChanged(CStr(sender.Valor(StringDecoder.GetString(-943692287), linea)), bReferenciado)
+            StateChangedEvent(CStr(sender.Valor(StringDecoder.GetString(-943692287), linea)), bReferenciado)
         End If
 
         If bReferenciado Then

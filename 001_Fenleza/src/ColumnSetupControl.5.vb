@@ -30,22 +30,22 @@ Partial Public NotInheritable Class ColumnSetupControl
 
 #Region "[Funciones]"
     Private Sub RefreshRowDetails(todos As Boolean)
-        If Not Me.dgvDatos.RowCount > 0 Then Exit Sub
+        If Not Me.ResultsGrid.RowCount > 0 Then Exit Sub
 
         Dim itm As DataRow, cll As DataGridViewCellCollection
         Dim tpo As DrataLor.Estructuras.dcTipoObjeto
         Dim idc As Integer, ids As String, ItNh As Integer
         ' The visible range counts partly shown rows as well. For example, first row 10 with 25
         ' rows displayed gives rows 10 to 34.
-        Dim vfs As Integer = Me.dgvDatos.FirstDisplayedScrollingRowIndex()
-        Dim vfc As Integer = Me.dgvDatos.FirstDisplayedScrollingRowIndex() + Me.dgvDatos.DisplayedRowCount(True) - 1
+        Dim vfs As Integer = Me.ResultsGrid.FirstDisplayedScrollingRowIndex()
+        Dim vfc As Integer = Me.ResultsGrid.FirstDisplayedScrollingRowIndex() + Me.ResultsGrid.DisplayedRowCount(True) - 1
         ' Day counts below are measured against the server clock, not the local one, so every
         ' workstation shows the same number.
         Dim dts As DataTable, dlt As Date = AppGlobals.Connection.HoraServidor()
         Dim cfs As Integer
 
         If todos = True Then
-            vfs = 0 : vfc = Me.dgvDatos.RowCount - 1
+            vfs = 0 : vfc = Me.ResultsGrid.RowCount - 1
         End If
 
         ' Cells(0).Tag holds the document index of a row that still needs its details, and 0 once
@@ -53,9 +53,9 @@ Partial Public NotInheritable Class ColumnSetupControl
         ' matched back to rows below.
         ids = "-1"
         For idc = vfs To vfc
-            If CLng(Me.dgvDatos.Rows(idc).Cells(0).Tag) > 0 Then
-                ids = ids & ", " & CLng(Me.dgvDatos.Rows(idc).Cells(0).Tag)
-                Me.dgvDatos.Rows(idc).Tag = CLng(Me.dgvDatos.Rows(idc).Cells(0).Tag)
+            If CLng(Me.ResultsGrid.Rows(idc).Cells(0).Tag) > 0 Then
+                ids = ids & ", " & CLng(Me.ResultsGrid.Rows(idc).Cells(0).Tag)
+                Me.ResultsGrid.Rows(idc).Tag = CLng(Me.ResultsGrid.Rows(idc).Cells(0).Tag)
             End If
         Next
         ' The "-1" seed keeps the joining simple. For example, tags 5 and 9 give "-1, 5, 9", which
@@ -70,7 +70,7 @@ Partial Public NotInheritable Class ColumnSetupControl
             Me.UseWaitCursor = True
             ' There is one progress step per 200 rows, which matches the advance every 200 results
             ' below. For example, 1000 rows gives 5 steps.
-            AppGlobals.Functions.IniciarProgreso(1, True, Int(Me.dgvDatos.Rows.Count / 200), Me.FindForm)
+            AppGlobals.Functions.IniciarProgreso(1, True, Int(Me.ResultsGrid.Rows.Count / 200), Me.FindForm)
             ' The form stays disabled while DoEvents runs below, so clicks and keys cannot act on
             ' a grid that is half filled.
             Me.FindForm.Enabled = False
@@ -91,8 +91,8 @@ Partial Public NotInheritable Class ColumnSetupControl
                 ' Each result is matched against every row in the range by Row.Tag, so the cost
                 ' grows with results times rows.
                 For ItNh = vfs To vfc
-                    If CLng(Me.dgvDatos.Rows(ItNh).Tag) = CLng(itm(clcDocumento.dcCampoIndice)) Then
-                        cll = Me.dgvDatos.Rows(ItNh).Cells
+                    If CLng(Me.ResultsGrid.Rows(ItNh).Tag) = CLng(itm(clcDocumento.dcCampoIndice)) Then
+                        cll = Me.ResultsGrid.Rows(ItNh).Cells
                         cll(clcDocumento.dcColumnaTipoObjeto).Value = AppGlobals.Variables.MostrarTipoObjeto(CLng(itm(clcDocumento.dcCampoTipoObjeto)))
                         cll(clcDocumento.dcColumnaSubTipoObjeto).Value = AppGlobals.Variables.MostrarSubTipoObjeto(CLng(itm(clcDocumento.dcCampoSubTipoObjeto)))
                         If Not itm.IsNull(clcDocumento.dcCampoCodigoCliente) Then
@@ -271,7 +271,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                         cll = Nothing
                         ' Clearing the tag marks the row as filled, so later scrolls do not query
                         ' it again.
-                        Me.dgvDatos.Rows(ItNh).Cells(0).Tag = 0
+                        Me.ResultsGrid.Rows(ItNh).Cells(0).Tag = 0
                     End If
                 Next
             Next
@@ -352,12 +352,12 @@ Partial Public NotInheritable Class ColumnSetupControl
         If agregar = True Then
             ' The sum row is appended as the last grid row, which is why RowCount - 1 addresses it
             ' below.
-            Call AppGlobals.Functions.AgregarLineaSuma(Me.dgvDatos, "Suma", 2)
+            Call AppGlobals.Functions.AgregarLineaSuma(Me.ResultsGrid, "Suma", 2)
             ncl = {"Cantidad", "0", clsConstantes.dcStringFormatoDecimales, "0"}
             cll = {"Total"}
-            Call AppGlobals.Functions.ProcesarColumnaSuma(Me.dgvDatos, ncl, Me.dgvDatos.RowCount - 1, "Subtipo_Objeto", 0, cll)
+            Call AppGlobals.Functions.ProcesarColumnaSuma(Me.ResultsGrid, ncl, Me.ResultsGrid.RowCount - 1, "Subtipo_Objeto", 0, cll)
         Else
-            With Me.dgvDatos
+            With Me.ResultsGrid
                 .RowCount = .RowCount - 1
             End With
         End If
@@ -373,7 +373,7 @@ Partial Public NotInheritable Class ColumnSetupControl
         Me.ctlBuscar.DarFoco(String.Empty, False)
     End Sub
     Private Sub SelectGrid(seleccionar As Boolean)
-        Me.dgvDatos.Select()
+        Me.ResultsGrid.Select()
     End Sub
     Private Sub ShowControlAt(nombre As String)
         ' Find searches only direct children of this control for a control named "pnl_" plus the
@@ -404,7 +404,7 @@ Partial Public NotInheritable Class ColumnSetupControl
         If limpiarUltimo = True Then Me.ctlComandos.UltimoMostrado = String.Empty
     End Sub
     Public Sub FocusGrid()
-        AppGlobals.Functions.DarFoco(Me.dgvDatos, False)
+        AppGlobals.Functions.DarFoco(Me.ResultsGrid, False)
     End Sub
 
 End Class

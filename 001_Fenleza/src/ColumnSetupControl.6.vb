@@ -38,7 +38,7 @@ Partial Public NotInheritable Class ColumnSetupControl
         Else
             ' Without a reload, each visible row whose cell Tag is 0 gets its ID back from the row
             ' Tag, and the row Tag is then cleared.
-            For Each vwFila As DataGridViewRow In dgvRecords.Rows
+            For Each vwFila As DataGridViewRow In ResultsGrid.Rows
                 'mostramos el elemento quitado
                 If CLng(vwFila.Cells(0).Tag) = 0 And vwFila.Visible = True Then
                     vwFila.Cells(0).Tag = CLng(vwFila.Tag)
@@ -56,21 +56,21 @@ Partial Public NotInheritable Class ColumnSetupControl
 
         If movementId = 0 Then Exit Sub
         ' Resulta obvio que si no hay alguna columna visible no se debe continuar.
-        If dgvRecords.ColumnCount < 2 Then Exit Sub
+        If ResultsGrid.ColumnCount < 2 Then Exit Sub
 
         ' añadimos la fila
-        Call dgvRecords.Rows.Insert(0, 1)
+        Call ResultsGrid.Rows.Insert(0, 1)
         ' colocamos su ID del movimiento en el Tag.
-        dgvRecords.Rows(0).Cells(0).Tag = movementId
+        ResultsGrid.Rows(0).Cells(0).Tag = movementId
 
         ' obtenemos el id de la columna visible actualmente para establecerla en la nueva
-        For Each vaColActiva In dgvRecords.Rows(0).Cells
+        For Each vaColActiva In ResultsGrid.Rows(0).Cells
             ' Only the first visible cell is used to scroll the new row into view. Errors from
             ' FirstDisplayedCell are ignored.
             If vaColActiva.Visible Then
                 ' nos posicionamos en la primera columna visible.
                 Try
-                    dgvRecords.FirstDisplayedCell = dgvRecords.Rows(0).Cells.Item(vaColActiva.ColumnIndex)
+                    ResultsGrid.FirstDisplayedCell = ResultsGrid.Rows(0).Cells.Item(vaColActiva.ColumnIndex)
                 Catch
                     ' no se lanza ningún error.
                 End Try
@@ -83,7 +83,7 @@ Partial Public NotInheritable Class ColumnSetupControl
     Private Sub SaveSelectedItem()
         Dim vgJaId As Long
 
-        vgJaId = AppGlobals.Functions.ItemID(dgvRecords)
+        vgJaId = AppGlobals.Functions.ItemID(ResultsGrid)
         ' no hay fila seleccionada o ninguna fila
         If vgJaId = 0 Then Exit Sub
 
@@ -159,7 +159,7 @@ Partial Public NotInheritable Class ColumnSetupControl
         ' el control ya ha sido destruido.
         If Me.IsDisposed Then Exit Sub
         tsMain.Enabled = enabled
-        dgvRecords.Enabled = enabled
+        ResultsGrid.Enabled = enabled
     End Sub
 #End Region
 

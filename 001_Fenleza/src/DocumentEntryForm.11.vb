@@ -258,8 +258,8 @@ Partial Friend NotInheritable Class DocumentEntryForm
             If LineaInteres IsNot Nothing Then ValorCampo -= CDec(LineaInteres.Valor(StringDecoder.GetString(-943706520)))
             If LineaComision IsNot Nothing Then ValorCampo -= CDec(LineaComision.Valor(StringDecoder.GetString(-943706520)))
 
-            MontoAnticipos = Decimal.Round(GetPaymentFormControl().ValorAnticipo(ValorCampo) + GetPaymentFormControl().ValorComision(ValorCampo), DecimalSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-            ValorParcialidad = Decimal.Round(GetPaymentFormControl().ValorParcialidad(ValorCampo, InterestRate), DecimalSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+            MontoAnticipos = Decimal.Round(GetPaymentFormControl().ValorAnticipo(ValorCampo) + GetPaymentFormControl().ValorComision(ValorCampo), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+            ValorParcialidad = Decimal.Round(GetPaymentFormControl().ValorParcialidad(ValorCampo, InterestRate), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
             MontoTotalDocumento = ValorParcialidad
 
             ' This is the sum of all rounded instalments plus the deposits. The deposits cancel
@@ -268,7 +268,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
             ' The first instalment absorbs the rounding remainder, which is the financed total
             ' less ValorParcialidad times the count. With 1000 over 3 at 2 decimals, each is
             ' 333.33, the remainder is 0.01 and the first is 333.34.
-            MontoTotalDocumento += Decimal.Round(GetPaymentFormControl().ValorFinanciadoConIntereses(ValorCampo, InterestRate) + MontoAnticipos - MontoDocumento, DecimalSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+            MontoTotalDocumento += Decimal.Round(GetPaymentFormControl().ValorFinanciadoConIntereses(ValorCampo, InterestRate) + MontoAnticipos - MontoDocumento, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
 
             IndiceConsecutivo = 0
 
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 IndiceConsecutivo += 1
                 IndiceAlmacen += 1
 
-                If Not CreateDocumentRecord(GetPaymentFormControl().TipoDocumento(dcDocumentoAplicadoFormaPago.AnticipoDeParcialidades), GetPaymentFormControl().SerieDocumento(dcDocumentoAplicadoFormaPago.AnticipoDeParcialidades), GetPaymentFormControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.AnticipoDeParcialidades), IndiceConsecutivo, FechaAplicacion, MontoAnticipos, ImpuestosVenta, DecimalSettings.DecimalImportesVenta, TotalDocumentos + IndiceAlmacen) Then
+                If Not CreateDocumentRecord(GetPaymentFormControl().TipoDocumento(dcDocumentoAplicadoFormaPago.AnticipoDeParcialidades), GetPaymentFormControl().SerieDocumento(dcDocumentoAplicadoFormaPago.AnticipoDeParcialidades), GetPaymentFormControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.AnticipoDeParcialidades), IndiceConsecutivo, FechaAplicacion, MontoAnticipos, ImpuestosVenta, _datosEmpresa.DecimalImportesVenta, TotalDocumentos + IndiceAlmacen) Then
                     Return False
                 End If
             End If

@@ -53,7 +53,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
             LaCelula.Visible = ConCNADE
 
             LineaParcialidad.Valor(StringDecoder.GetString(-943655350)) = ImportePagoAnticipo
-            LineaParcialidad.Valor(StringDecoder.GetString(-943661157)) = CStr(LineaParcialidad.Valor(StringDecoder.GetString(-943661157))) & StringDecoder.GetString(-943497525) & AppGlobals.Functions.Formato(GetDocumento().Anticipo, tvTipoCampo.clvImporte, DecimalSettings.DecimalImportesVenta, True, False) & StringDecoder.GetString(-943679823)
+            LineaParcialidad.Valor(StringDecoder.GetString(-943661157)) = CStr(LineaParcialidad.Valor(StringDecoder.GetString(-943661157))) & StringDecoder.GetString(-943497525) & AppGlobals.Functions.Formato(GetDocumento().Anticipo, tvTipoCampo.clvImporte, _datosEmpresa.DecimalImportesVenta, True, False) & StringDecoder.GetString(-943679823)
             ' Taxes are recalculated only after the price and amount are set, so they match the
             ' final figures. Every line below keeps this order.
             RecalculateLineTaxes(LineaParcialidad.Index)

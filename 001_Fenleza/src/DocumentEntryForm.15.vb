@@ -71,7 +71,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
         Using frm As New Fenleza.frm_alSerieLotePedimento
             With frm
-                .Cargar(Empresa, Me.GetSecondCapturaControl(), CDec(lin.Valor(StringDecoder.GetString(-943707827))), DecimalSettings.DecimalCantidades, spart, Me.GetCapturaControl(), Me.GetCapturaControl().LineaSeleccionada, Me._objectType)
+                .Cargar(Empresa, Me.GetSecondCapturaControl(), CDec(lin.Valor(StringDecoder.GetString(-943707827))), _datosEmpresa.DecimalCantidades, spart, Me.GetCapturaControl(), Me.GetCapturaControl().LineaSeleccionada, Me._objectType)
                 AppGlobals.Functions.CentrarForma(Me, frm)
                 .ShowInTaskbar = False
                 ' The dialog is shown modeless, so this form is disabled and the loop keeps

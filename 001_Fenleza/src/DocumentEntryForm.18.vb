@@ -79,7 +79,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     End Using
                 Next
                 capCadena = capCadena & StringDecoder.GetString(-943695351)
-                AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.Usuarios, Empresa, capFila, objPartida.IndiceAlmacen, AddressOf ApplyLineAction, True, 4, capCadena, Nothing, 0, capError, CStr(capValor), String.Empty, Me, Nothing, DecimalSettings.TecnicoAlmacen = dcSiNo.Si)
+                AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.Usuarios, Empresa, capFila, objPartida.IndiceAlmacen, AddressOf ApplyLineAction, True, 4, capCadena, Nothing, 0, capError, CStr(capValor), String.Empty, Me, Nothing, _datosEmpresa.TecnicoAlmacen = dcSiNo.Si)
             Case StringDecoder.GetString(-943692287)
                 capSeleccionGeneral = False
                 LoadSerialLines(capFila)
@@ -147,8 +147,8 @@ Partial Friend NotInheritable Class DocumentEntryForm
         ' Example: quantity 3, first unit value 2 and second unit value 12.5 give 6 here and 37.5
         ' - 6 = 31.5 below. Both are rounded to DecimalImportesVenta places, with halves going
         ' away from zero.
-        Dim decSubTotal As Decimal = Decimal.Round(CDec(lin.Valor(StringDecoder.GetString(-943706536))) * CDec(lin.Valor(StringDecoder.GetString(-943707827))), DecimalSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-        Dim decImporte As Decimal = Decimal.Round((CDec(lin.Valor(StringDecoder.GetString(-943655350))) * CDec(lin.Valor(StringDecoder.GetString(-943707827)))) - decSubTotal, DecimalSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+        Dim decSubTotal As Decimal = Decimal.Round(CDec(lin.Valor(StringDecoder.GetString(-943706536))) * CDec(lin.Valor(StringDecoder.GetString(-943707827))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+        Dim decImporte As Decimal = Decimal.Round((CDec(lin.Valor(StringDecoder.GetString(-943655350))) * CDec(lin.Valor(StringDecoder.GetString(-943707827)))) - decSubTotal, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
         ' The tax base is the same amount as the line above, kept at 6 decimals so that taxes come
         ' from the unrounded figure. Only the stored amount uses the sale rounding.
         Dim decImporte6 As Decimal = Decimal.Round((CDec(lin.Valor(StringDecoder.GetString(-943655350))) * CDec(lin.Valor(StringDecoder.GetString(-943707827)))) - decSubTotal, 6, MidpointRounding.AwayFromZero)

@@ -136,7 +136,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                 Me._principalAmount += CDec(l.Valor(StringDecoder.GetString(-943605289)))
                 ' Each line's discount is rounded before summing. For example, 0.125 × 3 = 0.375
                 ' becomes 0.38 with 2 decimals, away from zero.
-                Me._discount += Decimal.Round(CDec(l.Valor(StringDecoder.GetString(-943706536))) * CDec(l.Valor(StringDecoder.GetString(-943707827))), DecimalSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                Me._discount += Decimal.Round(CDec(l.Valor(StringDecoder.GetString(-943706536))) * CDec(l.Valor(StringDecoder.GetString(-943707827))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                 '============================================================================================================================
                 '   Diseñado para contrarrestar el problema de trabajar doble Impuesto, si se esperaba sólo uno.
                 '   Actualizado: Identifica el Prefijo y añade para usarlo cuando suman los totales
@@ -193,7 +193,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
 
             If bcs = 1 Then
                 Me._principalAmount += CDec(l.Valor(StringDecoder.GetString(-943605289)))
-                Me._discount += Decimal.Round(CDec(l.Valor(StringDecoder.GetString(-943706536))) * CDec(l.Valor(StringDecoder.GetString(-943707827))), DecimalSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                Me._discount += Decimal.Round(CDec(l.Valor(StringDecoder.GetString(-943706536))) * CDec(l.Valor(StringDecoder.GetString(-943707827))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                 For Each imp As Estructuras.celImpuesto In Me._impuestos
                     Me._taxAmounts(imp.Numero - 1) += CDec(l.Valor(StringDecoder.GetString(-943707745) & imp.Numero))
                 Next
@@ -212,21 +212,21 @@ Friend NotInheritable Partial Class DocumentEntryForm
         Dim imp As Estructuras.celImpuesto
 
         '...................................................................Inserta las variables....................
-        AppGlobals.SetFieldText(Me.GetFooterPanel(), StringDecoder.GetString(-943658899), Format(Decimal.Round(_discount, DecimalSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero), StringDecoder.GetString(-943679844) & DecimalSettings.DecimalImportesVenta))
+        AppGlobals.SetFieldText(Me.GetFooterPanel(), StringDecoder.GetString(-943658899), Format(Decimal.Round(_discount, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero), StringDecoder.GetString(-943679844) & _datosEmpresa.DecimalImportesVenta))
         ' Amounts are rounded to DecimalImportesVenta only for display; DocumentTotal itself keeps
         ' 6 decimals.
-        AppGlobals.SetFieldText(Me.GetFooterPanel(), StringDecoder.GetString(-943706549), Format(Decimal.Round(_principalAmount, DecimalSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero), StringDecoder.GetString(-943679844) & DecimalSettings.DecimalImportesVenta))
-        AppGlobals.SetFieldText(Me.GetFooterPanel(), StringDecoder.GetString(-943706520), Format(Decimal.Round(DocumentTotal, DecimalSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero), StringDecoder.GetString(-943679844) & DecimalSettings.DecimalImportesVenta))
+        AppGlobals.SetFieldText(Me.GetFooterPanel(), StringDecoder.GetString(-943706549), Format(Decimal.Round(_principalAmount, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero), StringDecoder.GetString(-943679844) & _datosEmpresa.DecimalImportesVenta))
+        AppGlobals.SetFieldText(Me.GetFooterPanel(), StringDecoder.GetString(-943706520), Format(Decimal.Round(DocumentTotal, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero), StringDecoder.GetString(-943679844) & _datosEmpresa.DecimalImportesVenta))
         For Each imp In _impuestos
             ' Tax amounts are formatted without the explicit rounding used for the other totals.
-            AppGlobals.SetFieldText(Me.GetFooterPanel(), StringDecoder.GetString(-943707745) & CStr(imp.Numero), Format(Me._taxAmounts(imp.Numero - 1), StringDecoder.GetString(-943679844) & DecimalSettings.DecimalImportesVenta))
+            AppGlobals.SetFieldText(Me.GetFooterPanel(), StringDecoder.GetString(-943707745) & CStr(imp.Numero), Format(Me._taxAmounts(imp.Numero - 1), StringDecoder.GetString(-943679844) & _datosEmpresa.DecimalImportesVenta))
         Next
         Select Case _objectType
             Case Estructuras.dcTipoObjeto.Nota, Estructuras.dcTipoObjeto.Salida
                 ' The extra amount is shown only for Nota and Salida and only when positive.
                 ' Otherwise the field keeps its previous text.
                 If Me._amount > 0 Then
-                    AppGlobals.SetFieldText(Me.GetFooterPanel(), StringDecoder.GetString(-943710164), Format(Decimal.Round(_amount, DecimalSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero), StringDecoder.GetString(-943679844) & DecimalSettings.DecimalImportesVenta))
+                    AppGlobals.SetFieldText(Me.GetFooterPanel(), StringDecoder.GetString(-943710164), Format(Decimal.Round(_amount, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero), StringDecoder.GetString(-943679844) & _datosEmpresa.DecimalImportesVenta))
                 End If
         End Select
         With Me.GetCurrencyDisplayControl()
@@ -267,7 +267,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                         Case Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.Nota, Estructuras.dcTipoObjeto.Devoluciones
                             If .TipoProducto = Estructuras.dcTipoObjeto.Producto Then
                                 If CDec(Valor) > CDec(Me.GetCapturaControl().Valor(StringDecoder.GetString(-943678879), Fila)) _
-                                     And DecimalSettings.ImpedirExistenciaNegativa = 1 Then
+                                     And _datosEmpresa.ImpedirExistenciaNegativa = 1 Then
                                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 3, String.Empty).Replace(StringDecoder.GetString(-943704606), CStr(Me.GetCapturaControl().Valor(StringDecoder.GetString(-943692747), Fila))), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                                     ' With negative stock prevented, the quantity falls back to
                                     ' the available stock shown on the row.

@@ -24,7 +24,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
             GetCapturaControl().Dibujar = False
             If _objectSubType <> DrataLor.Estructuras.dcSubTipoObjeto.Anticipo Then
                 ObtenerFichas().QuitarBoton(StringDecoder.GetString(-943715930))
-                ObtenerCampos().ept(StringDecoder.GetString(-943715930))
+                ObtenerCampos().RemoveButton(StringDecoder.GetString(-943715930))
             End If
             ObtenerFichas().Dibujar = True
             GetPanel04().Hide()

@@ -133,7 +133,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             End If
                         End If
                 End Select
-                GetRecordSource().LoadRecords(Empresa, Indice, _objectType, DecimalSettings.DecimalImportesVenta, dcTipoObjeto.Pedido, False, bytTipo)
+                GetRecordSource().Cargar(Empresa, Indice, _objectType, _datosEmpresa.DecimalImportesVenta, dcTipoObjeto.Pedido, False, bytTipo)
         End Select
         Cargando = False
         MyBase.FichaClick(mBoton, IndiceContenido, Cancelar)

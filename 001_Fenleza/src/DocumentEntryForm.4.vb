@@ -53,20 +53,20 @@ Partial Friend NotInheritable Class DocumentEntryForm
             ' what InitializeTaxCapture and later code have put there by then.
             _items = New Collection
             _impuestos = New Collection
-            GetCurrencyDisplayControl().Iniciar(AppGlobals.Connection, MyServices.Application.Info, Empresa, DecimalSettings.DecimalTipoCambio, False, True)
+            GetCurrencyDisplayControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, _datosEmpresa.DecimalTipoCambio, False, True)
             ' The last argument comes from a permission check, so the customer control's behaviour
             ' can vary by user and company.
-            GetCustomerCodeControl().Iniciar(AppGlobals.Connection, MyServices.Application.Info, Empresa, CType(2, Estructuras.dcTipoObjeto), True, LicenseManager.HasPermission(StringDecoder.GetString(-943642999), Empresa))
-            GetClientCode().Iniciar(AppGlobals.Connection, MyServices.Application.Info, Empresa, CType(3, Estructuras.dcTipoObjeto), False, False)
+            GetCustomerCodeControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(2, Estructuras.dcTipoObjeto), True, LicenseManager.HasPermission(StringDecoder.GetString(-943642999), Empresa))
+            GetClientCode().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(3, Estructuras.dcTipoObjeto), False, False)
             GetClientCode().MostrarRazonSocial = True
             GetClientCode().AplicarFiltroGeneral = StringDecoder.GetString(-943506157)
-            GetDocumentFolioControl().Iniciar(AppGlobals.Connection, MyServices.Application.Info, Empresa, _objectType)
+            GetDocumentFolioControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, _objectType)
             ' The work group control is limited to the current user's work group indices.
-            GetWorkGroupControl().Iniciar(AppGlobals.Connection, MyServices.Application.Info, Empresa, CType(2, Estructuras.dcTipoObjeto), LicenseManager.CurrentUser.IndicesGrupoTrabajo)
-            GetPersonalControl().Iniciar(AppGlobals.Connection, MyServices.Application.Info, Empresa, CType(25, Estructuras.dcTipoObjeto), True, False)
-            GetSecondPersonalControl().Iniciar(AppGlobals.Connection, MyServices.Application.Info, Empresa, CType(28, Estructuras.dcTipoObjeto), True, False)
-            GetPersonalControl2().Iniciar(AppGlobals.Connection, MyServices.Application.Info, Empresa, CType(26, Estructuras.dcTipoObjeto), True, False)
-            GetConceptDocument().Iniciar(AppGlobals.Connection, MyServices.Application.Info, Empresa, CType(209, Estructuras.dcTipoObjeto), 1, CType(1, Estructuras.dcTipoConcepto), CType(0, Estructuras.dcTipoObjeto))
+            GetWorkGroupControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(2, Estructuras.dcTipoObjeto), LicenseManager.CurrentUser.IndicesGrupoTrabajo)
+            GetPersonalControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(25, Estructuras.dcTipoObjeto), True, False)
+            GetSecondPersonalControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(28, Estructuras.dcTipoObjeto), True, False)
+            GetPersonalControl2().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(26, Estructuras.dcTipoObjeto), True, False)
+            GetConceptDocument().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(209, Estructuras.dcTipoObjeto), 1, CType(1, Estructuras.dcTipoConcepto), CType(0, Estructuras.dcTipoObjeto))
             GetFiscalCatalog().Iniciar(AppGlobals.Connection, StringDecoder.GetString(-943693350))
             GetCatalogControl().Iniciar(AppGlobals.Connection, StringDecoder.GetString(-943693368))
             ' The concept control is set up differently by document type. Types 205 and 219 use
@@ -74,13 +74,13 @@ Partial Friend NotInheritable Class DocumentEntryForm
             ' last argument. All other types use 208 with 0.
             Select Case _objectType
                 Case 205, 219
-                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, MyServices.Application.Info, Empresa, CType(209, Estructuras.dcTipoObjeto), 0, CType(3, Estructuras.dcTipoConcepto), CType(0, Estructuras.dcTipoObjeto))
+                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(209, Estructuras.dcTipoObjeto), 0, CType(3, Estructuras.dcTipoConcepto), CType(0, Estructuras.dcTipoObjeto))
                 Case 214
-                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, MyServices.Application.Info, Empresa, CType(214, Estructuras.dcTipoObjeto), 0, CType(1, Estructuras.dcTipoConcepto), CType(0, Estructuras.dcTipoObjeto))
+                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(214, Estructuras.dcTipoObjeto), 0, CType(1, Estructuras.dcTipoConcepto), CType(0, Estructuras.dcTipoObjeto))
                 Case 204
-                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, MyServices.Application.Info, Empresa, CType(208, Estructuras.dcTipoObjeto), 0, CType(1, Estructuras.dcTipoConcepto), CType(204, Estructuras.dcTipoObjeto))
+                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(208, Estructuras.dcTipoObjeto), 0, CType(1, Estructuras.dcTipoConcepto), CType(204, Estructuras.dcTipoObjeto))
                 Case Else
-                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, MyServices.Application.Info, Empresa, CType(208, Estructuras.dcTipoObjeto), 0, CType(1, Estructuras.dcTipoConcepto), CType(0, Estructuras.dcTipoObjeto))
+                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(208, Estructuras.dcTipoObjeto), 0, CType(1, Estructuras.dcTipoConcepto), CType(0, Estructuras.dcTipoObjeto))
             End Select
             'Gestion barra herramientas
             '---------------------------------
@@ -324,7 +324,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
             Select Case Boton
                 Case 1
                     With GetCapturaControl()
-                        If .Cargado = False Then .Iniciar(MyServices.Application.Info, LicenseManager.CurrentCompany, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26) 'Flujos Movimientos
+                        If .Cargado = False Then .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26) 'Flujos Movimientos
                         ' Columns are added only when the grid has none, even if Iniciar already
                         ' ran. Dibujar stays False while columns are added and goes back to True
                         ' at the end. A failure in between leaves it False.
@@ -348,13 +348,13 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                     End If
                             End Select
                             If Not _objectType = 201 Then
-                                .AgregarColumna(StringDecoder.GetString(-943678879), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 18, String.Empty), 80, CType(6, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), DecimalSettings.DecimalCantidades, HorizontalAlignment.Right, CType(1, objCaptura.Captura.celOpcional), 0) 'Cantidad Pendiente
+                                .AgregarColumna(StringDecoder.GetString(-943678879), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 18, String.Empty), 80, CType(6, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, CType(1, objCaptura.Captura.celOpcional), 0) 'Cantidad Pendiente
                             End If
                             ' Column positions are not fixed across document types. Type 201 has
                             ' no pending-quantity or unit column and adds Requiere Serie only with
                             ' permission. Types 201, 202 and 204 add Tallaje ahead of Producto
                             ' Nombre.
-                            .AgregarColumna(StringDecoder.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 3, String.Empty), 80, CType(6, objCaptura.Captura.celTipoCampo), CType(2, objCaptura.Captura.celEditable), DecimalSettings.DecimalCantidades, HorizontalAlignment.Right, CType(3, objCaptura.Captura.celOpcional), 0) 'Cantidad
+                            .AgregarColumna(StringDecoder.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 3, String.Empty), 80, CType(6, objCaptura.Captura.celTipoCampo), CType(2, objCaptura.Captura.celEditable), _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, CType(3, objCaptura.Captura.celOpcional), 0) 'Cantidad
                             If Not _objectType = 201 Then
                                 .AgregarColumna(StringDecoder.GetString(-943692287), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 17, String.Empty), 32, CType(2, objCaptura.Captura.celTipoCampo), CType(4, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Left, CType(0, objCaptura.Captura.celOpcional), 0) 'Un
                             End If
@@ -367,13 +367,13 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             End Select
                             .AgregarColumna(StringDecoder.GetString(-943603841), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 14, String.Empty), 80, CType(6, objCaptura.Captura.celTipoCampo), CType(2, objCaptura.Captura.celEditable), 6, HorizontalAlignment.Right, CType(6, objCaptura.Captura.celOpcional), 0) 'Total Base
                             .AgregarColumna(StringDecoder.GetString(-943706536), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 13, String.Empty), 100, CType(6, objCaptura.Captura.celTipoCampo), CType(2, objCaptura.Captura.celEditable), 6, HorizontalAlignment.Right, CType(6, objCaptura.Captura.celOpcional), 0) 'A precio
-                            .AgregarColumna(StringDecoder.GetString(-943706549), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 5, String.Empty), 100, CType(6, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), DecimalSettings.DecimalImportesVenta, HorizontalAlignment.Right, CType(1, objCaptura.Captura.celOpcional), 0) 'Precio-Venta
+                            .AgregarColumna(StringDecoder.GetString(-943706549), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 5, String.Empty), 100, CType(6, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), _datosEmpresa.DecimalImportesVenta, HorizontalAlignment.Right, CType(1, objCaptura.Captura.celOpcional), 0) 'Precio-Venta
                             'Impuestos
                             For Each Impuesto As Estructuras.celImpuesto In _impuestos
                                 .AgregarColumna(StringDecoder.GetString(-943707745) & CStr(Impuesto.Numero), Impuesto.Nombre, 100, CType(6, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), 4, HorizontalAlignment.Right, CType(1, objCaptura.Captura.celOpcional), 0)
                             Next
                             '-------
-                            .AgregarColumna(StringDecoder.GetString(-943706520), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 6, String.Empty), 100, CType(6, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), DecimalSettings.DecimalImportesVenta, HorizontalAlignment.Right, CType(1, objCaptura.Captura.celOpcional), 0) 'Total Precio-Venta
+                            .AgregarColumna(StringDecoder.GetString(-943706520), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 6, String.Empty), 100, CType(6, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), _datosEmpresa.DecimalImportesVenta, HorizontalAlignment.Right, CType(1, objCaptura.Captura.celOpcional), 0) 'Total Precio-Venta
                             Select Case _objectType
                                 Case 202, 204, 205, 210, 219
                                     GetCapturaControl().AgregarColumna(StringDecoder.GetString(-943512647), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 20, String.Empty), 200, CType(2, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Left, CType(1, objCaptura.Captura.celOpcional), 0) 'Serie Informacion
@@ -407,7 +407,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         ' The shipments grid follows the same guards as the lines grid: Iniciar
                         ' only when not loaded, and columns only when there are none. The first
                         ' column has an empty header, and every other column uses edit mode 5.
-                        If .Cargado = False Then .Iniciar(MyServices.Application.Info, LicenseManager.CurrentCompany, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26) 'Flujos movimientos
+                        If .Cargado = False Then .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26) 'Flujos movimientos
                         If .TotalColumnas() = 0 Then
                             .Dibujar = False
                             .AgregarColumna(StringDecoder.GetString(-943654005), String.Empty, 30, CType(2, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Left, CType(1, objCaptura.Captura.celOpcional), 0) 'Seleccionada
@@ -415,7 +415,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             ' 30, 18 and 60. Numeric columns take a DecimalSettings value or a
                             ' fixed count in that position.
                             .AgregarColumna(StringDecoder.GetString(-943692287), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943668798), 1, String.Empty), 250, CType(2, objCaptura.Captura.celTipoCampo), CType(5, objCaptura.Captura.celEditable), 50, HorizontalAlignment.Left, CType(1, objCaptura.Captura.celOpcional), 0) 'descripcion - material
-                            .AgregarColumna(StringDecoder.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943668798), 11, String.Empty), 80, CType(6, objCaptura.Captura.celTipoCampo), CType(5, objCaptura.Captura.celEditable), DecimalSettings.DecimalCantidades, HorizontalAlignment.Right, CType(1, objCaptura.Captura.celOpcional), 0) 'Cantidad
+                            .AgregarColumna(StringDecoder.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943668798), 11, String.Empty), 80, CType(6, objCaptura.Captura.celTipoCampo), CType(5, objCaptura.Captura.celEditable), _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, CType(1, objCaptura.Captura.celOpcional), 0) 'Cantidad
                             .AgregarColumna(StringDecoder.GetString(-943665291), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943668798), 2, String.Empty), 100, CType(2, objCaptura.Captura.celTipoCampo), CType(5, objCaptura.Captura.celEditable), 30, HorizontalAlignment.Left, CType(1, objCaptura.Captura.celOpcional), 0) 'Tipo cubicas - bultos
                             .AgregarColumna(StringDecoder.GetString(-943654010), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943668798), 3, String.Empty), 100, CType(7, objCaptura.Captura.celTipoCampo), CType(5, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Left, CType(1, objCaptura.Captura.celOpcional), 0) 'Fecha
                             .AgregarColumna(StringDecoder.GetString(-943653969), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943668798), 4, String.Empty), 100, CType(7, objCaptura.Captura.celTipoCampo), CType(5, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Left, CType(1, objCaptura.Captura.celOpcional), 0) 'Fecha entrega
@@ -430,7 +430,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 ' Boton 3 matches tab 3, which Boton 0 adds only for 201, 202 and 204. Here it
                 ' only sets decimals on the concept account.
                 Case 3
-                    GetConceptAccount().EstablecerDecimales(DecimalSettings.DecimalImportesVenta)
+                    GetConceptAccount().EstablecerDecimales(_datosEmpresa.DecimalImportesVenta)
             End Select
             'Fin de Preparando Botones
         End If

@@ -496,7 +496,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 						' example, a limit of 10000, a balance of 8000 and a total of 2500 give
 						' 10500, which is rejected. A sum equal to the limit passes. Customers
 						' allowed to exceed credit skip this check and the two that follow.
-						If GetPaymentFormControl().TipoFormaPago = 2 And _client.TipoCredito = 4 And _client.PermitirRebasarCredito = 0 AndAlso _client.LimiteCredito < (Variables.VerificarSaldoCliente(Connection, Empresa, GetCustomerCodeControl().IndiceCliente, DecimalSettings.DecimalImportesVenta) + DocumentTotal) Then
+						If GetPaymentFormControl().TipoFormaPago = 2 And _client.TipoCredito = 4 And _client.PermitirRebasarCredito = 0 AndAlso _client.LimiteCredito < (Variables.VerificarSaldoCliente(Connection, Empresa, GetCustomerCodeControl().IndiceCliente, _datosEmpresa.DecimalImportesVenta) + DocumentTotal) Then
 
 							mensaje = Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943681577), 20, "")
 							If Not DocumentoEnlace Then MsgBox(mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
@@ -507,7 +507,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
 						' The customer's current overdue amount must not exceed the customer's
 						' overdue limit.
-						If GetPaymentFormControl().TipoFormaPago = 2 And _client.TipoCredito = 4 And _client.PermitirRebasarCredito = 0 AndAlso _client.LimiteVencido < Variables.VerificarVencidoCliente(Connection, Empresa, GetCustomerCodeControl().IndiceCliente, DecimalSettings.DecimalImportesVenta) Then
+						If GetPaymentFormControl().TipoFormaPago = 2 And _client.TipoCredito = 4 And _client.PermitirRebasarCredito = 0 AndAlso _client.LimiteVencido < Variables.VerificarVencidoCliente(Connection, Empresa, GetCustomerCodeControl().IndiceCliente, _datosEmpresa.DecimalImportesVenta) Then
 
 							mensaje = Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943681577), 21, "")
 							If Not DocumentoEnlace Then MsgBox(mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
@@ -565,7 +565,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 					Dim mensajeInexistente As String = String.Empty
 					' Stock is checked against the server's time, not the local clock. Any result
 					' not listed below passes.
-					Select Case DocumentOperations.ValidateLineStock(GetCapturaControl(), DecimalSettings.ImpedirExistenciaNegativa, _objectType, ObjectSubType, Empresa, Connection.HoraServidor(), mensajeInexistente)
+					Select Case DocumentOperations.ValidateLineStock(GetCapturaControl(), _datosEmpresa.ImpedirExistenciaNegativa, _objectType, ObjectSubType, Empresa, Connection.HoraServidor(), mensajeInexistente)
 
 						Case 1
 

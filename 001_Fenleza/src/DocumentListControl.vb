@@ -101,13 +101,13 @@ Partial Public NotInheritable Class DocumentListControl
         End Select
 
         With comandos
-            .Iniciar(MyServices.Application.Info, idEmpresa, Nombre, Me, Nothing)
+            .Iniciar(My.Application.Info, idEmpresa, Nombre, Me, Nothing)
             .AgregarComando(StringDecoder.GetString(-943587173), 1, 120, String.Empty)
         End With
 
         pnlFecha.BackColor = AppGlobals.ColorPalette.FondoMarco
 
-        selFecha.Iniciar(MyServices.Application.Info, idEmpresa, Nothing, Nombre + StringDecoder.GetString(-943716936) + CStr(tipoObjeto), False)
+        selFecha.Iniciar(My.Application.Info, idEmpresa, Nothing, Nombre + StringDecoder.GetString(-943716936) + CStr(tipoObjeto), False)
         selFecha.Cargar(pnlFecha)
 
         buscador.Cargar(False)

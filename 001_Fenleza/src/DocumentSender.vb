@@ -105,7 +105,7 @@ Public NotInheritable Class DocumentSender
          Me.dcTipo = dcTipoObjeto
          Me.bDescargaManual = bDescargaManualArchivos
 
-         Me.objELDETOR = New DrataLor.clsConexion(MyServices.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
+         Me.objELDETOR = New DrataLor.clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
 
          Me.objELDETOR.Iniciar(StringDecoder.GetString(-943712852), "Generar archivos de correo")
 
@@ -115,7 +115,7 @@ Public NotInheritable Class DocumentSender
             ' When the connection raises Finalizar, the job disconnects and disposes itself, so a
             ' later SendDocument also ends with message 38.
             AddHandler Me.objELDETOR.Finalizar, AddressOf Me.OnConnectionFinished
-            Me.objELDETOR.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseKey)
+            Me.objELDETOR.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
 
          Else
             Me.Dispose()

@@ -733,9 +733,9 @@ Public NotInheritable Class DocumentStamper
             ' GetTempFileName creates each file empty. The tool writes the raw signature to the
             ' output file. Only the certificate and the payload are written to disk; the private
             ' key is not.
-            Dim outputFile As String = MyServices.Computer.FileSystem.GetTempFileName
-            Dim contentFile As String = MyServices.Computer.FileSystem.GetTempFileName
-            Dim certificateFile As String = MyServices.Computer.FileSystem.GetTempFileName
+            Dim outputFile As String = My.Computer.FileSystem.GetTempFileName
+            Dim contentFile As String = My.Computer.FileSystem.GetTempFileName
+            Dim certificateFile As String = My.Computer.FileSystem.GetTempFileName
             File.WriteAllBytes(contentFile, payload)
             File.WriteAllBytes(certificateFile, certificate)
             Dim signer As New Process

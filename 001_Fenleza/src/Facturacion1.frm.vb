@@ -189,16 +189,16 @@ Partial Public Class frm_rFacturacion
                 Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943563700), 14, 120, DataGridViewContentAlignment.NotSet, tvTipoCampo.Texto, 0, String.Empty)
                 Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943715930), 18, 120, DataGridViewContentAlignment.NotSet, tvTipoCampo.Texto, 0, String.Empty)
 
-                Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943702302), 6, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimales, DecimalSettings.DecimalImportesVenta, String.Empty)
-                Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943681066), 7, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimales, DecimalSettings.DecimalImportesVenta, String.Empty)
-                Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943706536), 8, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimales, DecimalSettings.DecimalImportesVenta, String.Empty)
+                Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943702302), 6, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimales, _datosEmpresa.DecimalImportesVenta, String.Empty)
+                Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943681066), 7, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimales, _datosEmpresa.DecimalImportesVenta, String.Empty)
+                Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943706536), 8, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimales, _datosEmpresa.DecimalImportesVenta, String.Empty)
                 ' One column per tax, named by the shared prefix plus the tax number and headed
                 ' with the tax name. AddTotalRows builds the same names to sum them.
                 For Each cic As celImpuesto In _taxList
-                    Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943707745) & cic.Numero, 0, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimales, DecimalSettings.DecimalImportesVenta, cic.Nombre)
+                    Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943707745) & cic.Numero, 0, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimales, _datosEmpresa.DecimalImportesVenta, cic.Nombre)
                 Next
-                Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943706520), 11, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimales, DecimalSettings.DecimalImportesVenta, String.Empty)
-                Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943710164), 19, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimales, DecimalSettings.DecimalImportesVenta, String.Empty)
+                Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943706520), 11, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimales, _datosEmpresa.DecimalImportesVenta, String.Empty)
+                Call AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943710164), 19, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimales, _datosEmpresa.DecimalImportesVenta, String.Empty)
                 ' A Tag of -1 marks a column that this document type never shows. The cases that
                 ' match no assignment keep all of these columns.
                 Select Case Tipoobjeto
@@ -286,7 +286,7 @@ Partial Public Class frm_rFacturacion
     Private Sub AddTotalRows()
         Dim Tot As celTotalFiltro
 
-        Call AppGlobals.Functions.AgregarLineaSuma(GetDataGrid(), StringDecoder.GetString(-943586371), DecimalSettings.DecimalImportesVenta)
+        Call AppGlobals.Functions.AgregarLineaSuma(GetDataGrid(), StringDecoder.GetString(-943586371), _datosEmpresa.DecimalImportesVenta)
         ' Five fixed amount columns, then one per tax. With 2 taxes, ReDim Preserve grows the
         ' array to 7.
         Dim Campos As String() = {
@@ -306,7 +306,7 @@ Partial Public Class frm_rFacturacion
         For Each Tot In _filterTabs
             ' The tab with this name gets no total row.
             If Tot.NombreFiltro = StringDecoder.GetString(-943586312) Then Continue For
-            Call AppGlobals.Functions.AgregarLineaSuma(Tot.Filtro, StringDecoder.GetString(-943686942), DecimalSettings.DecimalImportesVenta)
+            Call AppGlobals.Functions.AgregarLineaSuma(Tot.Filtro, StringDecoder.GetString(-943686942), _datosEmpresa.DecimalImportesVenta)
 
             Dim Campos2 As String() = {
      StringDecoder.GetString(-943702302), _

@@ -86,8 +86,8 @@ Partial Friend NotInheritable Class FollowUpForm
                 ItemPanelTwo.SetObjectFilters(Me.Empresa, dcTipoObjeto.Visitas, Me.LineaFlujoTrabajo.IndiceCliente, dcTipoObjeto.Clientes, 0, dcTipoObjeto.Sin_Clasificar)
                 ItemPanelTwo.FocusGrid()
             Case 4
-                TaskPanel.LoadRecords(Me.Empresa, Me.LineaFlujoTrabajo.IndiceCliente, 0, dcTipoObjeto.AgendaEstatusHist, dcTipoObjeto.Clientes)
-                TaskPanel.FocusList()
+                TaskPanel.Iniciar(Me.Empresa, Me.LineaFlujoTrabajo.IndiceCliente, 0, dcTipoObjeto.AgendaEstatusHist, dcTipoObjeto.Clientes)
+                TaskPanel.DarFocoLista()
         End Select
         Cargando = False
         MyBase.FichaClick(Ficha, Boton, Modificado)
@@ -328,22 +328,22 @@ Partial Friend NotInheritable Class FollowUpForm
         End If
     End Sub
 
-    Private Sub ActivarGuardar() Handles FollowUpControl.SeventhEvent
+    Private Sub ActivarGuardar() Handles FollowUpControl.OptionsProvider
         Me.MostrarGuardar(True)
     End Sub
 
-    Private Sub HabilitarVentana(ByVal Habilitado As Boolean) Handles FollowUpControl.FourthEvent
+    Private Sub HabilitarVentana(ByVal Habilitado As Boolean) Handles FollowUpControl.BusyCallback
         Me.GeneralHabilitado(Habilitado)
     End Sub
 
     ''' <summary>
     ''' Only the date and the return-client flag are passed on to ConcluirCiclo.
     ''' </summary>
-    Private Sub ConcluirPaso(ByVal Paso As Byte, ByRef Estado As flEstadoPaso, ByVal Fecha As Date, ByVal RegresarCliente As Boolean) Handles FollowUpControl.SecondEvent
+    Private Sub ConcluirPaso(ByVal Paso As Byte, ByRef Estado As flEstadoPaso, ByVal Fecha As Date, ByVal RegresarCliente As Boolean) Handles FollowUpControl.ActivityProvider
         Me.ConcluirCiclo(Fecha, RegresarCliente)
     End Sub
 
-    Private Sub MarcarModificado(ByVal Modificado As Boolean) Handles FollowUpControl.FirstEvent
+    Private Sub MarcarModificado(ByVal Modificado As Boolean) Handles FollowUpControl.ChangeNotifier
         ObtenerFichas().BotonModificando(1) = Modificado
     End Sub
 
@@ -584,7 +584,7 @@ Partial Friend NotInheritable Class FollowUpForm
             Case dcTipoObjeto.Relacion
                 Me.FollowUpControl.ApplyCompany(Me._datosEmpresa)
             Case dcTipoObjeto.AgendaEstatusHist
-                Me.TaskPanel.OpenRecord(True)
+                Me.TaskPanel.ModuloEditor(True)
             Case dcTipoObjeto.EnvioNotificacion
                 Me.MenuEnvioNotificacionPaso()
         End Select
@@ -601,7 +601,7 @@ Partial Friend NotInheritable Class FollowUpForm
         AppGlobals.Functions.GuardarImagenVentana(Me.FollowUpControl, Me.Nombre, Me.Empresa, Me.Indice, "Cliente", 0)
     End Sub
 
-    Private Sub frmLaborVenta_MostrarProgramarSeguimiento(ByVal Fecha As Date) Handles FollowUpControl.ThirdEvent
+    Private Sub frmLaborVenta_MostrarProgramarSeguimiento(ByVal Fecha As Date) Handles FollowUpControl.DateRequester
         ' Only a date on or after the last follow-up date ends the reassignment state. The
         ' scheduled user then goes back to UsuarioOriginal, both in the control and in this form.
         If Me.MostrarPasoCerradoPorReasignacion And Me.FechaUltimoSeguimiento.Date <= Fecha.Date Then

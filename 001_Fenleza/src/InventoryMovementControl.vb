@@ -149,7 +149,7 @@ Partial Public NotInheritable Class InventoryMovementControl
         Next
         SearchControl.Cargar(False)
         With CommandBar
-            .Iniciar(MyServices.Application.Info, _companyId, Nombre, Me, _help)
+            .Iniciar(My.Application.Info, _companyId, Nombre, Me, _help)
             ' RefreshRows calls FiltroSeleccionado on every _filter field, so it must not run
             ' before these are assigned.
             _filter1 = .AgregarComando(New ocxListaComando.GeneralHabilitadoEventHandler(AddressOf OnStatusChanged), "ejr", 2, Estructuras.tsgTipoSeleccion.tvMultipleActivado_MenorDeOctavo, "ejv", True, Nothing, 150, "Ventas", False)
@@ -160,7 +160,7 @@ Partial Public NotInheritable Class InventoryMovementControl
             .AgregarComando("cuk", 4, 120, String.Empty)
             .AgregarComando("idq", 1, 120, String.Empty)
         End With
-        CustomerCode.Iniciar(AppGlobals.Connection, MyServices.Application.Info, _companyId, Estructuras.dcTipoObjeto.tvClientes, False, False)
+        CustomerCode.Iniciar(AppGlobals.Connection, My.Application.Info, _companyId, Estructuras.dcTipoObjeto.tvClientes, False, False)
         CustomerCode.IndiceCliente = 0
         'Mostrar opcion seleccionada
         For Each optionControl As Control In OptionsPanel.Controls

@@ -1,7 +1,6 @@
 Partial NotInheritable Class LineCaptureControl
     Inherits System.Windows.Forms.UserControl
 
-    Friend WithEvents _headerPanel As System.Windows.Forms.Panel
     Friend WithEvents _summaryPanel As System.Windows.Forms.Panel
     Friend WithEvents _totalPanel As System.Windows.Forms.Panel
     Friend WithEvents _totalLabel As System.Windows.Forms.Label
@@ -26,23 +25,18 @@ Partial NotInheritable Class LineCaptureControl
     Friend WithEvents _itemsGrid As System.Windows.Forms.DataGridView
     Friend WithEvents _creditOptionButton As System.Windows.Forms.RadioButton
     Friend WithEvents _searchButton As System.Windows.Forms.Button
-    Friend WithEvents _searchTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _searchLabel As System.Windows.Forms.Label
     Friend WithEvents _searchPanel As System.Windows.Forms.Panel
-    Friend WithEvents _codeLabel As System.Windows.Forms.Label
     Friend WithEvents _taxIncludedCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents _quantityTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _quantityLabel As System.Windows.Forms.Label
     Friend WithEvents _priceLabel As System.Windows.Forms.Label
     Friend WithEvents _pricePanel As System.Windows.Forms.Panel
-    Friend WithEvents _currencyLabel As System.Windows.Forms.Label
     Friend WithEvents _currencyDisplay As DrataLor.ocxMostrarMoneda
     Friend WithEvents _roundCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents _amountTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _amountLabel As System.Windows.Forms.Label
     Friend WithEvents _totalCaptionLabel As System.Windows.Forms.Label
     Friend WithEvents _headerSeparatorPanel As System.Windows.Forms.Panel
-    Friend WithEvents _footerPanel As System.Windows.Forms.Panel
     Friend WithEvents _bodyPanel As System.Windows.Forms.Panel
     Friend WithEvents _clientPanel As System.Windows.Forms.Panel
     Friend WithEvents _clientLabel As System.Windows.Forms.Label

@@ -2,42 +2,24 @@ Partial Public NotInheritable Class LineCaptureControl
     Inherits System.Windows.Forms.UserControl
 
     Public WithEvents capPartidas As objCaptura.Captura
-    Friend WithEvents _paymentMethodControl As DrataLor.ocxFormaPago
     Friend WithEvents _paymentMethodLabel As System.Windows.Forms.Label
-    Friend WithEvents _actionButton As System.Windows.Forms.Button
-    Friend WithEvents _infoLabel As System.Windows.Forms.Label
-    Friend WithEvents _codeTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _rememberCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents _changeLabel As System.Windows.Forms.Label
     Friend WithEvents _changeTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _receivedTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _valueLabel As System.Windows.Forms.Label
-    Friend WithEvents _flagCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents _firstPanel As System.Windows.Forms.Panel
-    Friend WithEvents _detailPanel As System.Windows.Forms.Panel
     Friend WithEvents _detailTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _detailLabel As System.Windows.Forms.Label
-    Friend WithEvents _optionsPanel As System.Windows.Forms.Panel
     Friend WithEvents _pointOptionButton As System.Windows.Forms.RadioButton
     Friend WithEvents _otherOptionButton As System.Windows.Forms.RadioButton
     Friend WithEvents _detailPanel2 As System.Windows.Forms.Panel
     Friend WithEvents _currencyCombo As System.Windows.Forms.ComboBox
     Friend WithEvents _bankPanel As System.Windows.Forms.Panel
     Friend WithEvents _bankLabel As System.Windows.Forms.Label
-    Friend WithEvents _customerPanel As System.Windows.Forms.Panel
     Friend WithEvents _customerSelector As DrataLor.ocxPersonal
     Friend WithEvents _customerNameLabel As System.Windows.Forms.Label
     Friend WithEvents _currencyLabel2 As System.Windows.Forms.Label
-    Friend WithEvents _currencyControl As DrataLor.ocxMostrarMoneda
-    Friend WithEvents _currencyPanel As System.Windows.Forms.Panel
-    Friend WithEvents _contactControl As DrataLor.ocxPersonal
-    Friend WithEvents _contactLabel As System.Windows.Forms.Label
-    Friend WithEvents _contactPanel As System.Windows.Forms.Panel
     Friend WithEvents _footerPanel2 As System.Windows.Forms.Panel
-    Friend WithEvents _sidePanel As System.Windows.Forms.Panel
-    Friend WithEvents _bottomPanel As System.Windows.Forms.Panel
     Friend WithEvents _fiscalCatalog As DrataLor.ocxCatalogoFiscal
-    Friend WithEvents _fiscalLabel As System.Windows.Forms.Label
 
     Public Event RecordChanged As ChangedEventHandler
     Public Event StatusChanged As InvalidHandler

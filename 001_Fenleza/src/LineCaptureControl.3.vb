@@ -59,7 +59,7 @@ Partial Public NotInheritable Class LineCaptureControl
         With Me.capPartidas
             ' Iniciar runs only once per Captura instance. The columns below are added only while
             ' it has none.
-            If Not .Cargado Then .Iniciar(My.Application.Info, LicenseManager.DataSource, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+            If Not .Cargado Then .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
 
             If .TotalColumnas = 0 Then
                 ' Dibujar stays False while the columns are added and is set back to True after

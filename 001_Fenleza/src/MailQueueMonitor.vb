@@ -88,7 +88,7 @@ Partial Public NotInheritable Class MailQueueMonitor
             Disconnect()
 
             ' Configuramos la conexión
-            dbConnection = New DrataLor.clsConexion(MyServices.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
+            dbConnection = New DrataLor.clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
             dbConnection.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
 
             ' Only a return of 3 from Conectar counts as connected. Any other value returns False,
@@ -97,7 +97,7 @@ Partial Public NotInheritable Class MailQueueMonitor
                 AddHandler dbConnection.Finalizar, AddressOf CloseConnection
 
                 ' Especificamos el Usuario con el que se va a ejecutar
-                dbConnection.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseKey)
+                dbConnection.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
 
                 Return True
             End If
@@ -113,6 +113,15 @@ Partial Public NotInheritable Class MailQueueMonitor
     '''   Desconecta la Conexión indicada
     ''' </summary>
     ''' <remarks></remarks>
+    ''' <summary>Closes and releases the monitor's own connection, when it has one.</summary>
+    Private Sub Disconnect()
+        If dbConnection Is Nothing Then Return
+        RemoveHandler dbConnection.Finalizar, AddressOf CloseConnection
+        CloseConnection(dbConnection)
+        dbConnection.Dispose()
+        dbConnection = Nothing
+    End Sub
+
     Public Sub CloseConnection(ByVal connection As DrataLor.clsConexion)
         ' Errors are swallowed so this Finalizar handler never throws.
         Try

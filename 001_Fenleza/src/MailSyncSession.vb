@@ -61,15 +61,15 @@ Friend NotInheritable Class MailSyncSession
     Public Sub Start(ByVal mailForm As Fenleza.frmCorreo, ByVal nLadoMostrar As Byte, ByVal deleteControlOnFinish As Boolean)
 
         _deleteControlOnFinish = deleteControlOnFinish
-        _connection = New clsConexion(MyServices.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
+        _connection = New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
         _connection.Iniciar("CORREO_CONEXION_ENVIODIFERIDOS", "CORREO_SEGURIDAD_ENVIODIFERIDOS")
         _mailForm = mailForm
 
-        If _connection.Conectar(False, False) = eResultadoConexion.Completo Then
+        If _connection.Conectar(False, False) = 3 Then
 
             AddHandler _connection.Finalizar, AddressOf OnConnectionFinalized
 
-            _connection.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseKey)
+            _connection.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
 
             _queue = New Collection()
             LoadQueue(nLadoMostrar)
@@ -385,9 +385,9 @@ Friend NotInheritable Class MailSyncSession
 
         ' The purge opens its own connection and does not share _connection with the worker
         ' running at the same time.
-        Using pxy = New clsConexion(MyServices.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
+        Using pxy = New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
             pxy.Iniciar("CORREO_CONEXION_ENVIODIFERIDOS", "CORREO_SEGURIDAD_ENVIODIFERIDOS")
-            If pxy.Conectar(False, False) = eResultadoConexion.Completo Then
+            If pxy.Conectar(False, False) = 3 Then
 
                 Dim pdr As DataRow
                 Dim pdf As Date = Now
@@ -678,6 +678,38 @@ Friend NotInheritable Class MailSyncSession
 
         Public Sub NotifyError(ByVal hasError As Boolean, ByVal text As String)
             AppGlobals.MainForm.Invoke(New ErrorStateHandler(AddressOf AppGlobals.ReportEmailError), hasError, text)
+        End Sub
+
+        ' Progress of the queue goes to the main window's status label and progress bar, on its thread.
+        Public _lastMessageId As Long
+        Public _lastStage As Byte
+
+        Public Sub ShowAccount(ByVal text As String)
+            ShowStatus(text)
+        End Sub
+
+        Public Sub ShowStatus(ByVal text As String)
+            AppGlobals.MainForm.Invoke(New StatusTextHandler(Sub(t) AppGlobals.MainForm.StatusLabel.Text = t), text)
+        End Sub
+
+        Public Sub SetTotal(ByVal count As Integer)
+            AppGlobals.MainForm.Invoke(New CountHandler(Sub(n)
+                                                            AppGlobals.MainForm.LoadProgress.Maximum = n
+                                                            AppGlobals.MainForm.LoadProgress.Value = 0
+                                                        End Sub), count)
+        End Sub
+
+        Public Sub ShowProgress(ByVal count As Integer)
+            AppGlobals.MainForm.Invoke(New CountHandler(Sub(n) AppGlobals.MainForm.LoadProgress.Value = Math.Min(n, AppGlobals.MainForm.LoadProgress.Maximum)), count)
+        End Sub
+
+        Public Sub ReportMessageId(ByVal id As Long)
+            _lastMessageId = id
+        End Sub
+
+        Public Sub ReportItem(ByVal id As Long, ByVal stage As Byte)
+            _lastMessageId = id
+            _lastStage = stage
         End Sub
 
 

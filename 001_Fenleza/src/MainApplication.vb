@@ -5,6 +5,12 @@ Imports System.Security.Cryptography.X509Certificates
 Partial Friend Class MainApplication
     Inherits Microsoft.VisualBasic.ApplicationServices.WindowsFormsApplicationBase
 
+    <STAThread()>
+    Shared Sub Main(ByVal args As String())
+        Dim application As New MainApplication
+        application.Run(args)
+    End Sub
+
     <DebuggerStepThrough()>
     Public Sub New()
         MyBase.New(Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
@@ -83,6 +89,15 @@ Partial Friend Class MainApplication
 
         e.ExitApplication = True
         End
+    End Sub
+
+    ''' <summary>Closes the progress and wait windows so the error window is seen on its own.</summary>
+    Private Sub PrepareErrorReport()
+        Try
+            If Functions IsNot Nothing Then Functions.TerminarProgreso()
+            If Connection IsNot Nothing Then Connection.CerrarEspera()
+        Catch
+        End Try
     End Sub
 
     Public Sub OnConnectionFinalizing(ByVal Puntero As DrataLor.clsConexion)

@@ -189,7 +189,7 @@ Partial Public NotInheritable Class ObjectGridControl
         End If
 
         With CommandBar
-            .Iniciar(MyServices.Application.Info, consecutivoActual, Nombre, Me, Nothing)
+            .Iniciar(My.Application.Info, consecutivoActual, Nombre, Me, Nothing)
 
             comandoLista1 = .AgregarComando(AddressOf HabilitarControl, StringDecoder.GetString(-943622084), 1, 40, "Modificar.ico", True, Nothing, 120, Nombre & CInt(objetoPadre), False)
             comandoLista2 = .AgregarComando(AddressOf HabilitarControl, StringDecoder.GetString(-943667858), 2, 40, "Borrar.ico", True, Nothing, 100, Nombre & CInt(objetoPadre), False)

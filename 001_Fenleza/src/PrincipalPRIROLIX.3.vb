@@ -13,7 +13,6 @@ Partial Public Class PrincipalPRIROLIX
 #Region "Variables"
 
     Friend WithEvents _buttonToolTip As ToolTip
-    Friend WithEvents _bannerPanel As Panel
     Friend WithEvents _clipboardHelper As ResultsGridControl
     Friend WithEvents _statusLabel2 As Label
     Friend WithEvents _contentPanel2 As Panel
@@ -24,7 +23,6 @@ Partial Public Class PrincipalPRIROLIX
     Friend WithEvents _idleTimer As System.Windows.Forms.Timer
     Friend WithEvents _footerPanel2 As Panel
     Friend WithEvents _sessionMonitor As ObjectListControl3
-    Friend WithEvents _previewPanel As Panel
     Friend WithEvents _activityNotifier As ButtonListPanel
     Friend WithEvents _screenLayout As ObjectListControl2
     Friend WithEvents _closingTimer As System.Windows.Forms.Timer
@@ -142,7 +140,7 @@ Partial Public Class PrincipalPRIROLIX
 
         ' Reopens the entry form only after all cleanup and the exit log are done.
         If lOpcionReinicio = 2 Then
-            MyServices.Forms.frmEntrada.Show()
+            My.Forms.frmEntrada.Show()
         End If
     End Sub
 

@@ -219,8 +219,8 @@ Partial Public Class PrincipalPRIROLIX
                 End With
             ElseIf TypeOf xyObjeto Is RecordBrowserControl Then
                 With DirectCast(xyObjeto, RecordBrowserControl)
-                    .Open(idUsuario, 0, 0, CType(bmModulo, dcTipoObjeto), CType(0, dcTipoObjeto))
-                    .FocusGrid()
+                    .Iniciar(idUsuario, 0, 0, CType(bmModulo, dcTipoObjeto), CType(0, dcTipoObjeto))
+                    .DarFocoLista()
                 End With
             ElseIf TypeOf xyObjeto Is ObjectListControl2 Then
                 With DirectCast(xyObjeto, ObjectListControl2)
@@ -234,8 +234,8 @@ Partial Public Class PrincipalPRIROLIX
                 End With
             ElseIf TypeOf xyObjeto Is DocumentListControl Then
                 With DirectCast(xyObjeto, DocumentListControl)
-                    .Open(idUsuario, 0, CType(0, dcTipoObjeto))
-                    .FocusGrid()
+                    .Iniciar(idUsuario, 0, CType(0, dcTipoObjeto))
+                    .DarFocoLista()
                 End With
             ElseIf TypeOf xyObjeto Is WorkflowLinePanel Then
                 With DirectCast(xyObjeto, WorkflowLinePanel)
@@ -289,8 +289,8 @@ Partial Public Class PrincipalPRIROLIX
                 MenuPanel2 = DirectCast(xyObjeto, RecordGridControl)
             Else
                 With DirectCast(xyObjeto, ObjectListControl4)
-                    .Open(False, idUsuario, bmModulo, 0, CType(0, dcTipoObjeto))
-                    .FocusGrid()
+                    .inicializar(False, idUsuario, bmModulo, 0, CType(0, dcTipoObjeto))
+                    .EnfocarListado()
                 End With
             End If
 
@@ -350,7 +350,7 @@ Partial Public Class PrincipalPRIROLIX
             While PreviewPanel.Controls.Count > 0
                 Dim ctl As Control = PreviewPanel.Controls(PreviewPanel.Controls.Count - 1)
                 If TypeOf ctl Is ObjectListControl4 Then
-                    DirectCast(PreviewPanel.Controls(PreviewPanel.Controls.Count - 1), ObjectListControl4).Release()
+                    DirectCast(PreviewPanel.Controls(PreviewPanel.Controls.Count - 1), ObjectListControl4).LimpiarListado()
                 End If
                 If TypeOf ctl Is ObjectListControl3 Then
                     DirectCast(PreviewPanel.Controls(PreviewPanel.Controls.Count - 1), ObjectListControl3).Release()
@@ -364,7 +364,7 @@ Partial Public Class PrincipalPRIROLIX
                 PreviewPanel.Controls(PreviewPanel.Controls.Count - 1).Dispose()
             End While
 
-            Tracker.Reset()
+            Tracker.DisposeWorkItems()
             If AgendaForm IsNot Nothing Then
                 AgendaForm.Hide()
                 AgendaForm.BorrarTodo()

@@ -273,7 +273,7 @@ Partial Public Class PrincipalPRIROLIX
                         CType(Me._currentControl, ObjectListControl2).FocusSearch()
                     End If
                     If TypeOf Me._currentControl Is DocumentListControl Then
-                        CType(Me._currentControl, DocumentListControl).FocusSearch()
+                        CType(Me._currentControl, DocumentListControl).DarFocoBuscador()
                     End If
                     Return True
 
@@ -363,11 +363,11 @@ Partial Public Class PrincipalPRIROLIX
         Me.DataDeletionWindow.Show()
         Me.DataDeletionWindow.Activate()
     End Sub
-    Private Sub OnOpenAgendaClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnOpenAgendaClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResetButton.Click, NavButton.Click
         Me.OpenAgenda()
         Me.Tracker().Select()
     End Sub
-    Private Sub OnStartupTimerTick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnStartupTimerTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer.Tick
         If AppGlobals.Connection.GeneralAplicacionDetenida Then Exit Sub
         Me.RefreshTimer().Stop()
         'Generales
@@ -386,7 +386,7 @@ Partial Public Class PrincipalPRIROLIX
             Me._alternateLayout = True
 
             'Categorias
-            Me.Tracker().LoadCategories()
+            Me.Tracker().StartMonitoring()
 
             AppGlobals.Functions.DarFoco(Me.LeftPanel(), False)
 
@@ -420,12 +420,12 @@ Partial Public Class PrincipalPRIROLIX
         End If
 
     End Sub
-    Private Sub OnMailCheckTimerTick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnMailCheckTimerTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PollTimer.Tick
         If AppGlobals.Connection.GeneralAplicacionDetenida Then Exit Sub
         Me.PollTimer().Stop()
         EventoProcesarCorreoServidor(2, False, False)
     End Sub
-    Private Sub OnFileSyncTick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFileSyncTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles AnimationTimer.Tick
         If AppGlobals.Connection.GeneralAplicacionDetenida Then Exit Sub
         Me.AnimationTimer().Stop()
         Using filesTable As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943716530), True)
@@ -479,12 +479,12 @@ Partial Public Class PrincipalPRIROLIX
             End If
         End Using
     End Sub
-    Private Sub OnTrayDoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnTrayDoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrayIcon.DoubleClick
         Me.WindowState = Me._lastWindowState
         Me.Show()
         Me.Activate()
     End Sub
-    Private Sub OnTrayRestoreClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnTrayRestoreClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrayIcon.BalloonTipClicked
         Me.WindowState = Me._lastWindowState
         Me.Show()
         Me.Activate()

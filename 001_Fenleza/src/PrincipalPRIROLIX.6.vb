@@ -44,7 +44,7 @@ Partial Public Class PrincipalPRIROLIX
         Dim frmAF As Form
         If InvokeRequired Then Return Nothing
         Try
-            For Each frmAF In Application.OpenForms
+            For Each frmAF In System.Windows.Forms.Application.OpenForms
                 If frmAF.Name <> Me.Name Then
                     'ya exsite una ventana activa
                     If frmAF.InvokeRequired Then
@@ -84,7 +84,7 @@ Partial Public Class PrincipalPRIROLIX
     ''' <summary>
     ''' End stops execution at once, so the shared connection is disposed before it.
     ''' </summary>
-    Private Sub DisposeAndExit(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DisposeAndExit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _closingTimer.Tick
         AppGlobals.Connection.Dispose()
         End
     End Sub

@@ -50,7 +50,7 @@ Partial Public Class PrincipalPRIROLIX
     ''' Instancia de la ventana de Correo a Inventarios
     ''' </summary>
     Friend _mailForm As frmCorreo
-    Friend BackupForm As ServerConnection
+    Friend BackupForm As MailSyncSession
     ''' <summary>
     ''' Instancia de la ventana de Eliminación de usuarios y tiendas
     ''' </summary>

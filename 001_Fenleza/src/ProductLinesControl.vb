@@ -90,7 +90,7 @@ Partial Public NotInheritable Class ProductLinesControl
 
       ' Iniciar runs once per grid, and the columns are added only while the grid has none.
       If Not .Cargado Then
-        .Iniciar(My.Application.Info, LicenseManager.Version, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+        .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
       End If
 
       'Contenido

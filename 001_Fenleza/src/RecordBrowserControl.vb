@@ -195,7 +195,7 @@ Public NotInheritable Class RecordBrowserControl
         'porque le pasa la referencia a éste a la barra de comandos
 
         With ctpComandos
-            .Iniciar(MyServices.Application.Info, lngIdEsquema, Nombre, Me, Nothing)
+            .Iniciar(My.Application.Info, lngIdEsquema, Nombre, Me, Nothing)
 
             .AgregarComando(StringDecoder.GetString(-943587173), 1, 100, String.Empty)
 
@@ -240,7 +240,7 @@ Public NotInheritable Class RecordBrowserControl
         pnlNumElementosInf.BackColor = AppGlobals.ColorPalette.FondoMarco
 
         ' The key joins Nombre with the object type number. For type 5 it is "MaestroDetalles5".
-        ocxFecha.Iniciar(MyServices.Application.Info, lngIdEsquema, Nothing, Nombre & CStr(CInt(tzTipoObjetoDetalle)), False)
+        ocxFecha.Iniciar(My.Application.Info, lngIdEsquema, Nothing, Nombre & CStr(CInt(tzTipoObjetoDetalle)), False)
         ocxFecha.Cargar(pnlFechas)
 
         ocxBuscador.Cargar(False)

@@ -120,7 +120,7 @@ Module ServiceEventProcessor
                     ' carries the document's currency. Every price below is converted between the
                     ' two.
                     currencyControl = New ocxMostrarMoneda
-                    currencyControl.Iniciar(AppGlobals.Connection, MyServices.Application.Info, companyIndex, ._datosEmpresa.DecimalTipoCambio, False, True)
+                    currencyControl.Iniciar(AppGlobals.Connection, My.Application.Info, companyIndex, ._datosEmpresa.DecimalTipoCambio, False, True)
                     currencyControl.IndiceMoneda(0) = currencyIndex
                     .GetCurrencyDisplayControl().IndiceMoneda(0) = documentCurrencyIndex
                     .GetPaymentMethodControl().IndiceFormaPago = paymentMethodIndex

@@ -82,7 +82,7 @@ Partial Public NotInheritable Class WorkflowControl
                 ' The work only runs when Conectar returns 3. Any other result closes the
                 ' connection with nothing done.
                 If conexion.Conectar(False, False) = 3 Then
-                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.AccessKey)
+                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
                     LoadInitialRecords(conexion)
                 End If
             End Using
@@ -107,7 +107,7 @@ Partial Public NotInheritable Class WorkflowControl
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
                 If conexion.Conectar(False, False) = 3 Then
-                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.AccessKey)
+                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
                     SyncConnectionRecords(conexion)
                 End If
             End Using
@@ -135,7 +135,7 @@ Partial Public NotInheritable Class WorkflowControl
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
                 If conexion.Conectar(False, False) = 3 Then
-                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.AccessKey)
+                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
                     CheckConnectionOrExit(conexion)
                 End If
             End Using
@@ -163,7 +163,7 @@ Partial Public NotInheritable Class WorkflowControl
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
                 If conexion.Conectar(False, False) = 3 Then
-                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.AccessKey)
+                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
                     RefreshTrackedItems(conexion)
                     LoadNotifications(conexion)
                 End If
@@ -187,7 +187,7 @@ Partial Public NotInheritable Class WorkflowControl
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
                 If conexion.Conectar(False, False) = 3 Then
-                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.AccessKey)
+                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
                     UpdateSchedules(conexion)
                 End If
             End Using
@@ -210,7 +210,7 @@ Partial Public NotInheritable Class WorkflowControl
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
                 If conexion.Conectar(False, False) = 3 Then
-                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.AccessKey)
+                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
                     SyncWorkflowItems(conexion)
                 End If
             End Using
@@ -233,7 +233,7 @@ Partial Public NotInheritable Class WorkflowControl
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
                 If conexion.Conectar(False, False) = 3 Then
-                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.AccessKey)
+                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
                     SyncWorkflowPanels(conexion)
                 End If
             End Using
@@ -256,7 +256,7 @@ Partial Public NotInheritable Class WorkflowControl
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
                 If conexion.Conectar(False, False) = 3 Then
-                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.AccessKey)
+                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
                     ScheduleTimeAlerts(conexion)
                 End If
             End Using
@@ -274,7 +274,7 @@ Partial Public NotInheritable Class WorkflowControl
         ''' _baseTicks is reset to this same value before _cipherKey is derived from it.
         ''' </summary>
         Private _baseTicks As Long = 7895423545
-        Private _operations As Fenleza.operaciones.Operaciones
+        Private _operations As DrataLor.operaciones.Operaciones
         Private _cipherKey As String
         Private _companyCode As String
         Public _isDisposed As Boolean = False
@@ -290,7 +290,7 @@ Partial Public NotInheritable Class WorkflowControl
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
                 If conexion.Conectar(False, False) = 3 Then
-                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.AccessKey)
+                    conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
                     Try
                         Using tabla As DataTable = conexion.Consultar(StringDecoder.GetString(-943469608) & CStr(LicenseManager.CurrentUser.ID) & StringDecoder.GetString(-943670263) & CStr(112) & StringDecoder.GetString(-943708889) & CStr(12) & StringDecoder.GetString(-943660922) & CStr(CByte(50)) & StringDecoder.GetString(-943660867), True)
                             If tabla.Rows.Count = 0 Then

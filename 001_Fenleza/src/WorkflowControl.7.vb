@@ -30,7 +30,7 @@ Partial Public NotInheritable Class WorkflowControl
                 ' The proxy is created once and reused, so a repeated call only points it at a new
                 ' URL.
                 If _operations Is Nothing Then
-                    _operations = New Fenleza.operaciones.Operaciones()
+                    _operations = New DrataLor.operaciones.Operaciones()
                 End If
                 _operations.Url = url
 
@@ -290,7 +290,7 @@ Partial Public NotInheritable Class WorkflowControl
                 ' printing.
                 If connection.Conectar(False, False) = 3 Then
 
-                    connection.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseKey)
+                    connection.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
                     ' The line is reloaded through this connection from its process index,
                     ' replacing the object passed to the constructor.
                     Me._workflowLine = New DrataLor.clsLineaFlujoTrabajo(_workflowLine.IndiceProcesoLineaFlujoTrabajo, connection)
@@ -536,7 +536,7 @@ Partial Public NotInheritable Class WorkflowControl
                 connection.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
                 If connection.Conectar(False, False) = 3 Then
 
-                    connection.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseKey)
+                    connection.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
 
                     Try
                         Using records As DataTable = connection.Consultar(StringDecoder.GetString(-943452262) & CStr(LicenseManager.CurrentUser.ID) & StringDecoder.GetString(-943709721) & CStr(4) & StringDecoder.GetString(-943709555) & CStr(12) & StringDecoder.GetString(-943630674) & CStr(CByte(52)) & StringDecoder.GetString(-943630650), True)
@@ -593,6 +593,10 @@ Partial Public NotInheritable Class WorkflowControl
 
         Public Sub New(ByVal owner As WorkflowControl)
             _form = owner
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _cancelRequested = True
         End Sub
 
     End Class

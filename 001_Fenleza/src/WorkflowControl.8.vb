@@ -13,11 +13,11 @@ Partial Public NotInheritable Class WorkflowControl
         Public Function ProcessRotations() As Boolean
             Dim registries As Collection
             Dim registry As ItemRegistry = Nothing
-            Using cn As New clsConexion(MyServices.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
+            Using cn As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 cn.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
                 ' All work depends on Conectar returning 3. Any other result skips everything.
                 If cn.Conectar(False, False) = 3 Then
-                    cn.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseKey)
+                    cn.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
                     ' Any exception ends the remaining processing here, and the method still
                     ' returns True.
                     Try

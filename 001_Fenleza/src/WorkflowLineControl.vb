@@ -1039,7 +1039,7 @@ Public NotInheritable Class WorkflowLineControl
 
             Me._connection.Iniciar("203.0.113.11\SQLINSTANCE01", "dratalor")
             If Me._connection.Conectar(False, False) = 3 Then
-                Me._connection.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseKey)
+                Me._connection.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
             End If
 
         End Sub

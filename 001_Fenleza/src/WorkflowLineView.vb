@@ -418,7 +418,7 @@ Partial Public NotInheritable Class WorkflowLineView
             vConexion.Iniciar("<CONNECTION_ID>", "<CONNECTION_KEY>")
             ' Seguridad is applied only when Conectar returns 3.
             If vConexion.Conectar(False, False) = 3 Then
-                vConexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseKey)
+                vConexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
             End If
         End Sub
 

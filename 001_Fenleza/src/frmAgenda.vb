@@ -595,7 +595,7 @@ Public Class frmAgenda
             pr_InicializarVariablesGeneral()
             vgbCargandoAgendaAnual = True
         End If
-        AppGlobals.pr_scMostrarVentana(Me, Estructuras.dcTipoObjeto.Agenda)
+        AppGlobals.MostrarVentana(Me, Estructuras.dcTipoObjeto.Agenda)
         ' The first query runs on the RefreshTimer tick 300 ms later, not inside Cargar.
         Me.RefreshTimer.Start()
     End Sub

@@ -431,7 +431,7 @@ Partial Public Class frmDatos
         ' BarraPrincipal must not be Nothing here.
         If BarraPrincipal.Items.Count = 0 Then
             If AppGlobals.FindOpenEntry(IndiceOrigen, Me.Name, Empresa, Indice) Is Nothing OrElse
-                AppGlobals.FindOpenEntry(IndiceOrigen, Me.Name, Empresa, Indice).SubFunciones Is Nothing Then
+                AppGlobals.FindOpenEntry(IndiceOrigen, Me.Name, Empresa, Indice).NavigateHandler Is Nothing Then
                 Contador = 0
             Else
                 Contador = 1

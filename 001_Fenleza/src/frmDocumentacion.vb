@@ -11,17 +11,17 @@ Public Class frmDocumentacion
                       ByVal mLineaFlujoTrabajo As DrataLor.clsLineaFlujoTrabajo)
         Call AppGlobals.Languages.CargarOpcionesVentana(Me, 1, Me.Nombre, False, True)
         Me.mFlujoTrabajo = mLineaFlujoTrabajo
-        Call Me.ocxDocumentacion.Iniciar(AppContext.Application.Info, Empresa, mTipoObjeto)
+        Call Me.ocxDocumentacion.Iniciar(My.Application.Info, Empresa, mTipoObjeto)
 
         ' Stays False for every general module type except 132, 133, 134 and 136; it is passed as
         ' the last argument of AgregarDocumentos.
         Dim CQ As Boolean = False
 
         Select Case AppGlobals.Variables.TipoModuloGeneral(mTipoObjeto)
-            Case 132 : CQ = PermissionChecker.HasPermission("fjiCQCapturadoInsumos", Empresa)
-            Case 133 : CQ = PermissionChecker.HasPermission("fjiCQCapturadoPresentaciones", Empresa)
-            Case 136 : CQ = PermissionChecker.HasPermission("fjiCQCapturadoHologramas", Empresa)
-            Case 134 : CQ = PermissionChecker.HasPermission("fjiBitacoraOrdenProd", Empresa)
+            Case 132 : CQ = LicenseManager.HasPermission("fjiCQCapturadoInsumos", Empresa)
+            Case 133 : CQ = LicenseManager.HasPermission("fjiCQCapturadoPresentaciones", Empresa)
+            Case 136 : CQ = LicenseManager.HasPermission("fjiCQCapturadoHologramas", Empresa)
+            Case 134 : CQ = LicenseManager.HasPermission("fjiBitacoraOrdenProd", Empresa)
         End Select
 
         Call Me.ocxDocumentacion.AgregarDocumentos(mTipoObjeto, mIndiceObjeto, 0, 0, 0, CQ)
@@ -31,20 +31,20 @@ Public Class frmDocumentacion
         Select Case Modulo
 
             Case 204
-                Me.ocxDocumentacion.BotonAgregar = PermissionChecker.HasPermission("fjsDocumentosAltas", Empresa)
-                Me.ocxDocumentacion.BotonEliminar = PermissionChecker.HasPermission("fjsDocumentosBajas", Empresa)
+                Me.ocxDocumentacion.BotonAgregar = LicenseManager.HasPermission("fjsDocumentosAltas", Empresa)
+                Me.ocxDocumentacion.BotonEliminar = LicenseManager.HasPermission("fjsDocumentosBajas", Empresa)
 
             Case 303
-                Me.ocxDocumentacion.BotonAgregar = PermissionChecker.HasPermission("fjziDocumentacionAlta", Empresa)
-                Me.ocxDocumentacion.BotonEliminar = PermissionChecker.HasPermission("fjziDocumentacionBaja", Empresa)
+                Me.ocxDocumentacion.BotonAgregar = LicenseManager.HasPermission("fjziDocumentacionAlta", Empresa)
+                Me.ocxDocumentacion.BotonEliminar = LicenseManager.HasPermission("fjziDocumentacionBaja", Empresa)
 
             Case 601
-                Me.ocxDocumentacion.BotonAgregar = PermissionChecker.HasPermission("fjmpDocumentosAltas", Empresa)
-                Me.ocxDocumentacion.BotonEliminar = PermissionChecker.HasPermission("fjmpDocumentosBajas", Empresa)
+                Me.ocxDocumentacion.BotonAgregar = LicenseManager.HasPermission("fjmpDocumentosAltas", Empresa)
+                Me.ocxDocumentacion.BotonEliminar = LicenseManager.HasPermission("fjmpDocumentosBajas", Empresa)
 
             Case 401
-                Me.ocxDocumentacion.BotonAgregar = PermissionChecker.HasPermission("fjbxbDocumentosAltas", Empresa)
-                Me.ocxDocumentacion.BotonEliminar = PermissionChecker.HasPermission("fjbxbDocumentosBajas", Empresa)
+                Me.ocxDocumentacion.BotonAgregar = LicenseManager.HasPermission("fjbxbDocumentosAltas", Empresa)
+                Me.ocxDocumentacion.BotonEliminar = LicenseManager.HasPermission("fjbxbDocumentosBajas", Empresa)
 
             Case Else
                 Me.ocxDocumentacion.BotonAgregar = False

@@ -91,16 +91,16 @@ Public Class frmEliminacionDatos
                 ' dcCLAVE_OBJ_80, it gets 5, 37, 7, 116 and 6. The quote added afterwards closes
                 ' the list before it goes into the IN clause.
                 strCamposCriterio = "columnasistemas"
-                If PermissionChecker.HasPermission("dcCODIGO", CLng(drFila("dcCLAVE_OBJETO"))) Then
+                If LicenseManager.HasPermission("dcCODIGO", CLng(drFila("dcCLAVE_OBJETO"))) Then
                     strCamposCriterio += StringTable.GetString(-943717017) & 2
                 End If
-                If PermissionChecker.HasPermission("dcCIUDAD", CLng(drFila("dcCLAVE_OBJETO"))) Then
+                If LicenseManager.HasPermission("dcCIUDAD", CLng(drFila("dcCLAVE_OBJETO"))) Then
                     strCamposCriterio += StringTable.GetString(-943717017) & 3
                 End If
-                If PermissionChecker.HasPermission("dcFECHA", CLng(drFila("dcCLAVE_OBJETO"))) Then
+                If LicenseManager.HasPermission("dcFECHA", CLng(drFila("dcCLAVE_OBJETO"))) Then
                     strCamposCriterio += StringTable.GetString(-943717017) & 60
                 End If
-                If PermissionChecker.HasPermission("dcCLAVE_OBJ_80", CLng(drFila("dcCLAVE_OBJETO"))) Then
+                If LicenseManager.HasPermission("dcCLAVE_OBJ_80", CLng(drFila("dcCLAVE_OBJETO"))) Then
                     strCamposCriterio += StringTable.GetString(-943717017) & 5
                     strCamposCriterio += StringTable.GetString(-943717017) & 37
                     strCamposCriterio += StringTable.GetString(-943717017) & 7
@@ -122,7 +122,7 @@ Public Class frmEliminacionDatos
                                 ' The Value of columnaitemtipo is overwritten several times and
                                 ' always ends as strTitulo. Later code reads only the Tag.
                                 .Item("columnaitemtipo").Value = _
-                                        PermissionChecker.DecodeCipherText(CStr(drFila("dcCLAVE_OBJETO")))
+                                        LicenseManager.DecodeCipherText(CStr(drFila("dcCLAVE_OBJETO")))
                                 ' EditarDato passes this owning-object key to the correction
                                 ' screen as lngMeta.
                                 .Item("columnaclaveitem").Tag = _
@@ -135,7 +135,7 @@ Public Class frmEliminacionDatos
                                 .Item("columnaitemtipo").Tag = _
                                         CLng(objTipoObjeto)
                                 .Item("columnaitemcreacion").Value = _
-                                        PermissionChecker.DecodeCipherText(CStr(odr("dcVALOR")))
+                                        LicenseManager.DecodeCipherText(CStr(odr("dcVALOR")))
                                 Select Case objTipoObjeto
 
                                     Case dcTipoObjeto.Ciudades, dcTipoObjeto.EstructuraGeografica
@@ -143,7 +143,7 @@ Public Class frmEliminacionDatos
                                             .Item("columnaitemnombrevinculado").Value = _
                                                     CStr(odr("dcTITULO"))
                                             .Item("columnaitemnombre").Value = _
-                                                    PermissionChecker.DecodeCipherText(CStr(odr("dcVALOR")))
+                                                    LicenseManager.DecodeCipherText(CStr(odr("dcVALOR")))
                                         End If
                                     ' For Temas, the linked type read from the row replaces the
                                     ' row's own type in the Tag. Deletion and edit therefore
@@ -261,7 +261,7 @@ Public Class frmEliminacionDatos
                     " in(select dcclave_1 from relacion(nolock) " & _
                     "where ccd_objeto=" & CStr(lngCodigo) & "and ccd_tipoobjeto=" & 116, False)
         End Select
-        AppGlobals.Connection.Ejecutar(StringTable.GetString(-943673143) & CStr(PermissionChecker.CurrentUser.ID) & " where dccLAVE_OBJETO=" & CStr(lnClaveValorMeta) & StringTable.GetString(-943703518), False)
+        AppGlobals.Connection.Ejecutar(StringTable.GetString(-943673143) & CStr(LicenseManager.CurrentUser.ID) & " where dccLAVE_OBJETO=" & CStr(lnClaveValorMeta) & StringTable.GetString(-943703518), False)
         AppGlobals.Connection.Ejecutar(StringTable.GetString(-943708796), False)
         ' The grid row is removed only after all statements have run. If an Ejecutar call throws,
         ' the row stays.
@@ -333,7 +333,7 @@ Public Class frmEliminacionDatos
                 AppGlobals.Connection.Ejecutar("delete from Claves_Val where dccLAVE_OBJETO=" & CStr(lngCodigo) & StringTable.GetString(-943703518), False)
 
         End Select
-        AppGlobals.Connection.Ejecutar(StringTable.GetString(-943669467) & CStr(PermissionChecker.CurrentUser.ID) & " where dccLAVE_OBJETO=" & CStr(lnClaveValorMeta) & StringTable.GetString(-943703518), False)
+        AppGlobals.Connection.Ejecutar(StringTable.GetString(-943669467) & CStr(LicenseManager.CurrentUser.ID) & " where dccLAVE_OBJETO=" & CStr(lnClaveValorMeta) & StringTable.GetString(-943703518), False)
         Me.dgvListadoDatos.Rows.Remove(Me.dgvListadoDatos.Rows(intFila))
     End Sub
     Private Sub EliminarTodos()

@@ -58,8 +58,8 @@ Public Class frmEntrada
         miTabla = AppGlobals.Connection.Consultar("ID,Nombre,Clave,Inicial", True)
         Try
             For Each miRow As DataRow In miTabla.Rows
-                If CStr(miRow.Item("Nombre")) = PermissionChecker.EncodeCipherText(txtUsuario.Text) Then
-                    uID = PermissionChecker.XorWithSeededStream(System.Text.ASCIIEncoding.ASCII.GetBytes(PermissionChecker.EncodeCipherText(txtClave.Text)), CLng(miRow.Item("ID")))
+                If CStr(miRow.Item("Nombre")) = LicenseManager.EncodeCipherText(txtUsuario.Text) Then
+                    uID = LicenseManager.XorWithSeededStream(System.Text.ASCIIEncoding.ASCII.GetBytes(LicenseManager.EncodeCipherText(txtClave.Text)), CLng(miRow.Item("ID")))
                     Dim b = CType(miRow.Item("Clave"), Byte())
                     If uID.Length = b.Length Then
                         For i = 0 To uID.Length - 1
@@ -102,12 +102,12 @@ EscaparFalsos:
         ElseIf Not AppGlobals.Connection.VerificarVersion(True) Then
             AppGlobals.Connection.Dispose()
             Return 2
-        ElseIf Not PermissionChecker.IsLicenseFileValid(AppGlobals.Connection) Then
+        ElseIf Not LicenseManager.IsLicenseFileValid(AppGlobals.Connection) Then
             Dim varTexto As String = AppGlobals.Variables.MostrarSistema("has introducido una combinación de versiones de DrataLor y Clave no recomendada por Ixrinor", 55)
             MsgBox(varTexto, MsgBoxStyle.Information, "Inicio de sesión")
             Return 2
         Else
-            If PermissionChecker.LoadUserSession(vID) Then
+            If LicenseManager.LoadUserSession(vID) Then
                 Dim varFecha As DateTime = AppGlobals.Connection.HoraServidor()
                 AppGlobals.CheckVersionRecord(varFecha, AppGlobals.Connection)
                 AppGlobals.SaveSystemHashRecord(varFecha, AppGlobals.Connection)
@@ -138,18 +138,18 @@ EscaparFalsos:
     End Sub
     Private Function IniciarConexion() As Boolean
         If comboConexiones.SelectedItem Is Nothing Then Return False
-        PermissionChecker.LicenseOwner = AppGlobals.Connection.AplicarConexion(CType(comboConexiones.SelectedItem, DrataLor.Estructuras.celValores), 0)
+        LicenseManager.LicenseOwner = AppGlobals.Connection.AplicarConexion(CType(comboConexiones.SelectedItem, DrataLor.Estructuras.celValores), 0)
         If AppGlobals.Connection.Conectar(True, False) <> 3 Then Return False
         AppGlobals.Languages.BorrarTodo(True)
         AppGlobals.Languages.CargarConfiguracionGeneral()
-        If Not PermissionChecker.ValidateLicense() Then Return False
-        AppGlobals.Connection.Seguridad(PermissionChecker.LicenseNumber, PermissionChecker.LicenseKey)
+        If Not LicenseManager.ValidateLicense() Then Return False
+        AppGlobals.Connection.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
         Return True
     End Function
     Private Sub AbrirAlIniciar()
         If Command.ToLower.Contains("abrirdoc") Or Command.ToLower.Contains("pingcorreo") Then Exit Sub
         If Command.Length > 0 And Not AppGlobals.IsAdminMode Then
-            Dim obj() As String = Split(System.Text.UTF8Encoding.UTF8.GetString(PermissionChecker.XorWithSeededStreamReversed(Convert.FromBase64String(Command), 12345678)), ",")
+            Dim obj() As String = Split(System.Text.UTF8Encoding.UTF8.GetString(LicenseManager.XorWithSeededStreamReversed(Convert.FromBase64String(Command), 12345678)), ",")
             If obj.Length < 2 Then Exit Sub
             txtUsuario.Text = obj(0)
             txtClave.Text = obj(1)

@@ -20,7 +20,7 @@ Partial Class frm_acAccionSeguimiento
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.DetailPanel = New System.Windows.Forms.Panel()
-        Me.RecordCard = New Fenleza.NotesPanel()
+        Me.RecordCard = New Fenleza.ActivityDetailControl()
         Me.DetailPanel.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -59,5 +59,5 @@ Partial Class frm_acAccionSeguimiento
 
     End Sub
     Friend WithEvents DetailPanel As System.Windows.Forms.Panel
-    Friend WithEvents RecordCard As Fenleza.NotesPanel
+    Friend WithEvents RecordCard As Fenleza.ActivityDetailControl
 End Class

@@ -93,9 +93,9 @@ Public Class frm_acAccionSeguimiento
 
         Select Case TipoObjetoPropietario
             Case dcTipoObjeto.tdFlujoTrabajo
-                Me.RecordCard.Initialize(False, Me.Empresa, Me.IndiceClienteSeguimiento, Me.Indice, dcTipoObjeto.tdFlujoTrabajo, 0, dcTipoObjeto.tdFlujoTrabajo, PermissionChecker.CurrentUser.ID, Nothing, 0, Me.TipoActividadSeguimiento)
+                Me.RecordCard.Initialize(False, Me.Empresa, Me.IndiceClienteSeguimiento, Me.Indice, dcTipoObjeto.tdFlujoTrabajo, 0, dcTipoObjeto.tdFlujoTrabajo, LicenseManager.CurrentUser.ID, Nothing, 0, Me.TipoActividadSeguimiento)
             Case dcTipoObjeto.tdAccion
-                Me.RecordCard.Initialize(False, Me.Empresa, Me.IndiceClienteSeguimiento, Me.Indice, dcTipoObjeto.tdAccion, 0, dcTipoObjeto.tdNinguno, PermissionChecker.CurrentUser.ID, Nothing, 0, Me.TipoActividadSeguimiento)
+                Me.RecordCard.Initialize(False, Me.Empresa, Me.IndiceClienteSeguimiento, Me.Indice, dcTipoObjeto.tdAccion, 0, dcTipoObjeto.tdNinguno, LicenseManager.CurrentUser.ID, Nothing, 0, Me.TipoActividadSeguimiento)
         End Select
 
 
@@ -215,7 +215,7 @@ Public Class frm_acAccionSeguimiento
     ''' index. The generated index goes back to the panel through the ByRef argument, and the form
     ''' then switches to that new line.
     ''' </summary>
-    Private Sub CrearActividadSeguimiento(ByRef mIndiceLineaFlujoTrabajo As Long, ByVal mIndicelineaFlujoTrabajoHito As Long) Handles RecordCard.SixthEvent
+    Private Sub CrearActividadSeguimiento(ByRef mIndiceLineaFlujoTrabajo As Long, ByVal mIndicelineaFlujoTrabajoHito As Long) Handles RecordCard.IdCallback
         Dim mLineaFlujoTrabajo As New DrataLor.clsLineaFlujoTrabajo(Me.LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo, AppGlobals.Connection)
         Dim mFechaRealizacion As Date
         ' The completion date uses server time, not the local clock.
@@ -225,10 +225,10 @@ Public Class frm_acAccionSeguimiento
         mLineaFlujoTrabajo = Nothing
         Me.LineaFlujoTrabajo = New DrataLor.clsLineaFlujoTrabajo(mIndiceLineaFlujoTrabajo, AppGlobals.Connection)
     End Sub
-    Private Sub HabilitarGeneral(ByVal mHabilitado As Boolean) Handles RecordCard.FourthEvent
+    Private Sub HabilitarGeneral(ByVal mHabilitado As Boolean) Handles RecordCard.BusyCallback
         Me.GeneralHabilitado(mHabilitado)
     End Sub
-    Private Sub PasoGuardado(ByVal mResultadoPaso As Byte, ByRef mEstadoFlujoTrabajo As flEstadoPaso, ByVal mFechaProgramada As Date, ByVal mFechaRealizacionCorrect As Boolean) Handles RecordCard.SecondEvent
+    Private Sub PasoGuardado(ByVal mResultadoPaso As Byte, ByRef mEstadoFlujoTrabajo As flEstadoPaso, ByVal mFechaProgramada As Date, ByVal mFechaRealizacionCorrect As Boolean) Handles RecordCard.ActivityProvider
         Dim mUsuarioProgramado As Long
         mUsuarioProgramado = Me.RecordCard.UsuarioProgramado
         Dim mRealizada As Boolean
@@ -239,12 +239,12 @@ Public Class frm_acAccionSeguimiento
         ' Only workflow owners save a step; action owners go straight to Guardado.
         Select Case TipoObjetoPropietario
             Case DrataLor.Estructuras.dcTipoObjeto.tdFlujoTrabajo
-                Me.LineaFlujoTrabajo.GuardarPaso(0, mFechaProgramada, PermissionChecker.CurrentUser.ID, mEstadoFlujoTrabajo, 1, String.Empty, mFechaRealizacionCorrect, mRealizada, mUsuarioProgramado, False, False, True)
+                Me.LineaFlujoTrabajo.GuardarPaso(0, mFechaProgramada, LicenseManager.CurrentUser.ID, mEstadoFlujoTrabajo, 1, String.Empty, mFechaRealizacionCorrect, mRealizada, mUsuarioProgramado, False, False, True)
         End Select
         Me.Guardado(Me.Indice, True)
 
     End Sub
-    Private Sub DatosModificados(ByVal mModificado As Boolean) Handles RecordCard.FirstEvent
+    Private Sub DatosModificados(ByVal mModificado As Boolean) Handles RecordCard.ChangeNotifier
         Me.ObtenerFichas().BotonModificando(1) = mModificado
     End Sub
     Protected Overrides Function Guardar() As Boolean

@@ -25,19 +25,19 @@ Partial Class frm_acActividad
         Me.PanelHeader = New System.Windows.Forms.Panel()
         Me.LabelTitle = New System.Windows.Forms.Label()
         Me.PanelObservations = New System.Windows.Forms.Panel()
-        Me.Notes = New Fenleza.NotesPanel()
+        Me.Notes = New Fenleza.ActivityDetailControl()
         Me.ReloadTimer = New System.Windows.Forms.Timer(Me.components)
         Me.PanelDocuments = New System.Windows.Forms.Panel()
         Me.Documents = New Fenleza.DocumentsPanel()
         Me.PanelAgenda = New System.Windows.Forms.Panel()
         Me.Agenda = New Fenleza.AgendaPanel()
         Me.PanelReport = New System.Windows.Forms.Panel()
-        Me.Report = New Fenleza.ReportPanel()
+        Me.Report = New Fenleza.ActivityReviewControl()
         Me.CloseTimer = New System.Windows.Forms.Timer(Me.components)
         Me.PanelItems = New System.Windows.Forms.Panel()
         Me.Items = New Fenleza.ItemsPanel()
         Me.PanelReview = New System.Windows.Forms.Panel()
-        Me.Review = New Fenleza.ReviewPanel()
+        Me.Review = New Fenleza.WorkflowLineView()
         Me.PanelTasks = New System.Windows.Forms.Panel()
         Me.Tasks = New Fenleza.DetailPanel()
         Me.PanelSubtasks = New System.Windows.Forms.Panel()
@@ -45,9 +45,9 @@ Partial Class frm_acActividad
         Me.PanelExtra = New System.Windows.Forms.Panel()
         Me.PanelSpare = New System.Windows.Forms.Panel()
         Me.PanelSecondNotes = New System.Windows.Forms.Panel()
-        Me.SecondNotes = New Fenleza.NotesPanel()
+        Me.SecondNotes = New Fenleza.ActivityDetailControl()
         Me.PanelResults = New System.Windows.Forms.Panel()
-        Me.Results = New Fenleza.ResultsPanel()
+        Me.Results = New Fenleza.WorkflowLineControl()
         Me.PanelDocumentacion.SuspendLayout()
         Me.PanelHeader.SuspendLayout()
         Me.PanelObservations.SuspendLayout()
@@ -374,16 +374,16 @@ Partial Class frm_acActividad
     Friend WithEvents PanelDocuments As System.Windows.Forms.Panel
     Friend WithEvents PanelAgenda As System.Windows.Forms.Panel
     Friend WithEvents Agenda As Fenleza.AgendaPanel
-    Friend WithEvents Notes As Fenleza.NotesPanel
+    Friend WithEvents Notes As Fenleza.ActivityDetailControl
     Friend WithEvents Documentacion As DrataLor.ocxDocumentacion
     Friend WithEvents Documents As Fenleza.DocumentsPanel
     Friend WithEvents PanelReport As System.Windows.Forms.Panel
-    Friend WithEvents Report As Fenleza.ReportPanel
+    Friend WithEvents Report As Fenleza.ActivityReviewControl
     Friend WithEvents CloseTimer As System.Windows.Forms.Timer
     Friend WithEvents PanelItems As System.Windows.Forms.Panel
     Friend WithEvents Items As Fenleza.ItemsPanel
     Friend WithEvents PanelReview As System.Windows.Forms.Panel
-    Friend WithEvents Review As Fenleza.ReviewPanel
+    Friend WithEvents Review As Fenleza.WorkflowLineView
     Friend WithEvents PanelTasks As System.Windows.Forms.Panel
     Friend WithEvents Tasks As Fenleza.DetailPanel
     Friend WithEvents PanelSubtasks As System.Windows.Forms.Panel
@@ -391,7 +391,7 @@ Partial Class frm_acActividad
     Friend WithEvents PanelExtra As System.Windows.Forms.Panel
     Friend WithEvents PanelSpare As System.Windows.Forms.Panel
     Friend WithEvents PanelSecondNotes As System.Windows.Forms.Panel
-    Friend WithEvents SecondNotes As Fenleza.NotesPanel
+    Friend WithEvents SecondNotes As Fenleza.ActivityDetailControl
     Friend WithEvents PanelResults As System.Windows.Forms.Panel
-    Friend WithEvents Results As Fenleza.ResultsPanel
+    Friend WithEvents Results As Fenleza.WorkflowLineControl
 End Class

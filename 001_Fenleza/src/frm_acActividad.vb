@@ -238,22 +238,22 @@ Public Class frm_acActividad
 
                                     With dtbFormularios.Rows(0)
                                         Me.Notes.MostrarObjetivo = CStr(.Item("Objetivo"))
-                                        Me.Notes.Initialize(True, Empresa, LineaFlujoTrabajo.IndiceCliente, LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo, dcTipoObjeto.Actividad, LineaFlujoTrabajo.IndiceActividad, dcTipoObjeto.ClienteGeneral, PermissionChecker.CurrentUser.ID, Nothing, 0, acTipoActividad.Documentación)
+                                        Me.Notes.Initialize(True, Empresa, LineaFlujoTrabajo.IndiceCliente, LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo, dcTipoObjeto.Actividad, LineaFlujoTrabajo.IndiceActividad, dcTipoObjeto.ClienteGeneral, LicenseManager.CurrentUser.ID, Nothing, 0, acTipoActividad.Documentación)
                                     End With
                                 End Using
 
                                 If Not ModoSoloLectura Then
                                     Me.Notes.SetEditMode(True)
                                 Else
-                                    If LineaFlujoTrabajo.UsuariosProgramados.Contains("[" & PermissionChecker.CurrentUser.ID & "]") And LineaFlujoTrabajo.Estado = flEstadoPaso.Comenzado_Programado Or LineaFlujoTrabajo.Estado = flEstadoPaso.Terminado Then
+                                    If LineaFlujoTrabajo.UsuariosProgramados.Contains("[" & LicenseManager.CurrentUser.ID & "]") And LineaFlujoTrabajo.Estado = flEstadoPaso.Comenzado_Programado Or LineaFlujoTrabajo.Estado = flEstadoPaso.Terminado Then
                                         Me.Notes.ResetSeguimiento()
                                     End If
                                     Me.Notes.SetEditMode(Not ModoSoloLectura)
                                 End If
                             Else
-                                Me.Notes.Initialize(True, Empresa, LineaFlujoTrabajo.IndiceCliente, LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo, dcTipoObjeto.Actividad, LineaFlujoTrabajo.IndiceActividad, dcTipoObjeto.Actividad, PermissionChecker.CurrentUser.ID, Nothing, 0, acTipoActividad.Documentación)
+                                Me.Notes.Initialize(True, Empresa, LineaFlujoTrabajo.IndiceCliente, LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo, dcTipoObjeto.Actividad, LineaFlujoTrabajo.IndiceActividad, dcTipoObjeto.Actividad, LicenseManager.CurrentUser.ID, Nothing, 0, acTipoActividad.Documentación)
 
-                                If LineaFlujoTrabajo.UsuariosProgramados.Contains("[" & PermissionChecker.CurrentUser.ID & "]") And LineaFlujoTrabajo.Estado = flEstadoPaso.Comenzado_Programado Or LineaFlujoTrabajo.Estado = flEstadoPaso.Terminado Then
+                                If LineaFlujoTrabajo.UsuariosProgramados.Contains("[" & LicenseManager.CurrentUser.ID & "]") And LineaFlujoTrabajo.Estado = flEstadoPaso.Comenzado_Programado Or LineaFlujoTrabajo.Estado = flEstadoPaso.Terminado Then
                                     Me.Notes.ResetSeguimiento()
                                 End If
                                 Me.Notes.SetEditMode(Not ModoSoloLectura)
@@ -275,9 +275,9 @@ Public Class frm_acActividad
                             Me.LogoTipoObjeto(dcTipoObjeto.alertaEstado, 2)
 
                         Case acTipoActividad.TareaFecha_Progreso
-                            Me.SecondNotes.Initialize(True, Empresa, LineaFlujoTrabajo.IndiceCliente, LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo, dcTipoObjeto.Actividad, LineaFlujoTrabajo.IndiceActividad, dcTipoObjeto.Actividad, PermissionChecker.CurrentUser.ID, Nothing, 0, acTipoActividad.TareaFecha_Progreso)
+                            Me.SecondNotes.Initialize(True, Empresa, LineaFlujoTrabajo.IndiceCliente, LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo, dcTipoObjeto.Actividad, LineaFlujoTrabajo.IndiceActividad, dcTipoObjeto.Actividad, LicenseManager.CurrentUser.ID, Nothing, 0, acTipoActividad.TareaFecha_Progreso)
 
-                            If LineaFlujoTrabajo.UsuariosProgramados.Contains("[" & PermissionChecker.CurrentUser.ID & "]") And LineaFlujoTrabajo.Estado = flEstadoPaso.Comenzado_Programado Or LineaFlujoTrabajo.Estado = flEstadoPaso.Terminado Then
+                            If LineaFlujoTrabajo.UsuariosProgramados.Contains("[" & LicenseManager.CurrentUser.ID & "]") And LineaFlujoTrabajo.Estado = flEstadoPaso.Comenzado_Programado Or LineaFlujoTrabajo.Estado = flEstadoPaso.Terminado Then
                                 Me.SecondNotes.ResetSeguimiento()
                             End If
                             Me.SecondNotes.SetEditMode(Not ModoSoloLectura)
@@ -304,13 +304,13 @@ Public Class frm_acActividad
                                                 ' Any other module leaves AgBLRelativos False.
                                                 Select Case AppGlobals.Variables.TipoModuloGeneral(LineaFlujoTrabajo.TipoDocumentoModelo)
                                                     Case dcTipoObjeto.Clientes_Bloque_Relativos
-                                                        AgBLRelativos = PermissionChecker.HasPermission("tabla_ClientesBloquesReferentes", Empresa)
+                                                        AgBLRelativos = LicenseManager.HasPermission("tabla_ClientesBloquesReferentes", Empresa)
                                                     Case dcTipoObjeto.Clientes_Bloque_Social
-                                                        AgBLRelativos = PermissionChecker.HasPermission("tabla_ClientesBloqueInstucionales", Empresa)
+                                                        AgBLRelativos = LicenseManager.HasPermission("tabla_ClientesBloqueInstucionales", Empresa)
                                                     Case dcTipoObjeto.Clientes_Bloque_Proveedores
-                                                        AgBLRelativos = PermissionChecker.HasPermission("tabla_ClientesBloqueProveedores", Empresa)
+                                                        AgBLRelativos = LicenseManager.HasPermission("tabla_ClientesBloqueProveedores", Empresa)
                                                     Case dcTipoObjeto.Clientes_Bloque_Fichajes
-                                                        AgBLRelativos = PermissionChecker.HasPermission("tabla_ClientesBloqueFichajes", Empresa)
+                                                        AgBLRelativos = LicenseManager.HasPermission("tabla_ClientesBloqueFichajes", Empresa)
                                                 End Select
 
                                                 ' TipoInicioActividad decides which index owns the
@@ -782,7 +782,7 @@ Public Class frm_acActividad
     ''' <summary>
     ''' One handler for every panel event that changes whether general editing is allowed.
     ''' </summary>
-    Private Sub CambiarHabilitarGeneral(ByVal CerrarObservaciones As Boolean) Handles Notes.FourthEvent, Documentacion.GeneralHabilitado, Report.DataLoaded, Tasks.EnabledChanged, Subtasks.EnabledChanged, SecondNotes.FourthEvent
+    Private Sub CambiarHabilitarGeneral(ByVal CerrarObservaciones As Boolean) Handles Notes.BusyCallback, Documentacion.GeneralHabilitado, Report.DataLoaded, Tasks.EnabledChanged, Subtasks.EnabledChanged, SecondNotes.BusyCallback
         Me.GeneralHabilitado(CerrarObservaciones)
     End Sub
 #End Region
@@ -793,11 +793,11 @@ Public Class frm_acActividad
         CargarObservaciones()
     End Sub
 
-    Private Sub Notes_SolicitarEdicion() Handles Notes.SeventhEvent
+    Private Sub Notes_SolicitarEdicion() Handles Notes.OptionsProvider
         Me.Notes.SetEditMode(True)
     End Sub
 
-    Private Sub SecondNotes_SolicitarEdicion() Handles SecondNotes.SeventhEvent
+    Private Sub SecondNotes_SolicitarEdicion() Handles SecondNotes.OptionsProvider
         Me.SecondNotes.SetEditMode(True)
     End Sub
 
@@ -807,7 +807,7 @@ Public Class frm_acActividad
     ''' mPasoEstado and saves nothing. The ModoAutomatico parameter hides the field of the same
     ''' name, so the value passed in by the panel is the one used here.
     ''' </summary>
-    Private Sub GuardarPaso(ByVal mEstado As Byte, ByRef mPasoEstado As flEstadoPaso, ByVal mFecha As Date, ByVal ModoAutomatico As Boolean) Handles Agenda.Saved, Notes.SecondEvent, Documentacion.Guardado, Documents.Saved, Report.ReviewChanged, Items.StateChanged, Review.StepChanged, SecondNotes.SecondEvent, Results.ProcessFinished
+    Private Sub GuardarPaso(ByVal mEstado As Byte, ByRef mPasoEstado As flEstadoPaso, ByVal mFecha As Date, ByVal ModoAutomatico As Boolean) Handles Agenda.Saved, Notes.ActivityProvider, Documentacion.Guardado, Documents.Saved, Report.ReviewChanged, Items.StateChanged, Review.StepChanged, SecondNotes.ActivityProvider, Results.ProcessFinished
         Dim UsuarioDestino As Long = 0
         Dim ProgramarDestino As Boolean = False
         ' Built fresh from the process line index so that a state written since this form loaded
@@ -839,7 +839,7 @@ Public Class frm_acActividad
                 End If
         End Select
 
-        LineaFlujoTrabajo.GuardarPaso(0, mFecha, PermissionChecker.CurrentUser.ID, mPasoEstado, mEstado, String.Empty, ModoAutomatico, ProgramarDestino, UsuarioDestino, False, False, True)
+        LineaFlujoTrabajo.GuardarPaso(0, mFecha, LicenseManager.CurrentUser.ID, mPasoEstado, mEstado, String.Empty, ModoAutomatico, ProgramarDestino, UsuarioDestino, False, False, True)
 
         ' A step with no activity record but a real activity type is not advanced through
         ' AvanzarProceso. The save is all that happens, and the window is re-keyed and closed.
@@ -903,7 +903,7 @@ Public Class frm_acActividad
     ''' Any panel edit marks tab button 1 as modified, and a panel that reports False clears the
     ''' mark.
     ''' </summary>
-    Private Sub Modificado(ByVal ObjetoModificado As Boolean) Handles Agenda.Modified, Notes.FirstEvent, Documentacion.Modificado, Documents.Modified, Report.ActivityChanged, Items.CloseRequest, Review.StateChanged, Tasks.Modified, Subtasks.Modified, SecondNotes.FirstEvent, Results.StatusChanged
+    Private Sub Modificado(ByVal ObjetoModificado As Boolean) Handles Agenda.Modified, Notes.ChangeNotifier, Documentacion.Modificado, Documents.Modified, Report.ActivityChanged, Items.CloseRequest, Review.StateChanged, Tasks.Modified, Subtasks.Modified, SecondNotes.ChangeNotifier, Results.StatusChanged
         ObtenerFichas().BotonModificando(1) = ObjetoModificado
     End Sub
 

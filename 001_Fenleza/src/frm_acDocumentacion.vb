@@ -76,7 +76,7 @@ Public Class frm_acDocumentacion
         End Select
         Me.Text = AppGlobals.Variables.MostrarTipoObjeto(dcTipoObjeto.Documentacion)
         ocxDocumentacion.Iniciar(My.Application.Info, Empresa, TipoObjetoPropietario)
-        ocxDocumentacion.AgregarDocumentos(TipoObjetoPadre, IndiceObjetoPadre, 0, PermissionChecker.CurrentUser.ID, 0, True)
+        ocxDocumentacion.AgregarDocumentos(TipoObjetoPadre, IndiceObjetoPadre, 0, LicenseManager.CurrentUser.ID, 0, True)
         ocxDocumentacion.DarFoco()
         ' With no documents there is nothing to review, so closing the window still hands the step
         ' over.
@@ -115,9 +115,9 @@ Public Class frm_acDocumentacion
             Using dtPaso As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM FasesPaso WHERE Indice = " & Me.Indice & StringTable.GetString(-943669785) & TipoObjetoOrigen & " AND Indice_Objeto_Origen = " & IndiceRevision, "FasesPaso", True, True)
                 With dtPaso.Rows(0)
                     .Item("Estado") = flEstadoPaso.Programado
-                    .Item("Usuario_Recibe_Indice_Flujo") = PermissionChecker.CurrentUser.ID
-                    .Item("Usuario_Recibe_Nombre_Flujo") = PermissionChecker.CurrentUser.Nombre
-                    .Item("Usuario_Recibe") = PermissionChecker.CurrentUser.Nombre
+                    .Item("Usuario_Recibe_Indice_Flujo") = LicenseManager.CurrentUser.ID
+                    .Item("Usuario_Recibe_Nombre_Flujo") = LicenseManager.CurrentUser.Nombre
+                    .Item("Usuario_Recibe") = LicenseManager.CurrentUser.Nombre
 
                     ' Usuario_Recibe_Indice is not changed above, so the agenda entry removed is
                     ' the one for the user who held the step before.

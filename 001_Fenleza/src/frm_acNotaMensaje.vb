@@ -361,7 +361,7 @@ Public Class frm_acNotaMensaje
     Protected Overrides Sub Modificar(ByVal IndiceContenido As Long)
         ' Only the note's creator may edit; anyone else gets no response. CLng turns an empty Tag
         ' into 0.
-        If CLng(Me.ctlMsg.ctlCreador.Tag) <> PermissionChecker.CurrentUser.ID Then Exit Sub
+        If CLng(Me.ctlMsg.ctlCreador.Tag) <> LicenseManager.CurrentUser.ID Then Exit Sub
         Me.ctlMsg.Modificar()
         MyBase.Modificar(IndiceContenido)
     End Sub

@@ -44,7 +44,7 @@ Public Class frm_acSeguimientoProducto
 
         'Partidas
         With Me.fraPartidas
-            If Not .Cargado Then .Iniciar(AppContext.Application.Info, PermissionChecker.fix,
+            If Not .Cargado Then .Iniciar(My.Application.Info, LicenseManager.LicenseEdition,
              AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
 
             ' Columns are built only on the first load, so whether the ID column exists is decided

@@ -156,7 +156,7 @@ Public Class frm_alCategoriaModelo
                     LabelSubtitle.Visible = True
             End Select
             With CaptureControl
-                If Not .Cargado Then .Iniciar(My.Application.Info, PermissionChecker.fix, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                If Not .Cargado Then .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
                 ' Columns are defined once; Dibujar stays off while they are added.
                 If .TotalColumnas() = 0 Then
                     .Dibujar = False
@@ -289,7 +289,7 @@ Public Class frm_alCategoriaModelo
                 Case 2
                     DocumentationControl.AgregarDocumentos(DrataLor.Estructuras.dcTipoObjeto.o56_Categoria, _
                                                            Indice, 0, 0, 0, _
-                                                           PermissionChecker.HasPermission(StringTable.GetString(-943682601), Empresa))
+                                                           LicenseManager.HasPermission(StringTable.GetString(-943682601), Empresa))
             End Select
             ObtenerFichas().BotonModificando(IndiceContenido) = False
             ObtenerFichas().BotonCargado(IndiceContenido) = True

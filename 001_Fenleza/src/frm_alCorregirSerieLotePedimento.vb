@@ -41,7 +41,7 @@ Public Class frm_alCorregirSerieLotePedimento
         With cap_Captura
             ' The grid is started only once, however many times the window is loaded.
             If Not .Cargado Then
-                Call .Iniciar(My.Application.Info, LicenseManager.LicenseKey, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                Call .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
             End If
 
             ' Columns are added only while the grid has none, so loading the window again does not

@@ -443,13 +443,13 @@ Public Class frm_alGrupoCompatible
     ''' <summary>
     ''' Any column change in the lines marks page 1 modified. This does not check Cargando.
     ''' </summary>
-    Private Sub detLinea(ByVal sender As ProductLinesControl, ByVal Columna As String) Handles fraPadre.ColumnaDelDetalleCambiada
+    Private Sub detLinea(ByVal sender As ProductLinesControl, ByVal Columna As String) Handles fraPadre.TextChanged
         Me.ObtenerFichas().BotonModificando(1) = True
     End Sub
     ''' <summary>
     ''' Adding a line selects tab 1.
     ''' </summary>
-    Private Sub detNuevaLinea(ByVal sender As ProductLinesControl) Handles fraPadre.DespuesPonerNuevaLinea
+    Private Sub detNuevaLinea(ByVal sender As ProductLinesControl) Handles fraPadre.ValidationFailed
         Me.ObtenerFichas().BotonSeleccionado(False, False) = 1
     End Sub
     ''' <summary>

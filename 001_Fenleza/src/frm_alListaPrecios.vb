@@ -221,7 +221,7 @@ Public Class frm_alListaPrecios
         Me.CurrencyDisplay.Iniciar(AppGlobals.Connection, _
                                    My.Application.Info, _
                                    Empresa, _
-                                   AmountSettings.DecimalTipoCambio, _
+                                   _datosEmpresa.DecimalTipoCambio, _
                                    False, True)
         ' Starts with currency index 0. Guardar_PrecioProducto reads whatever index is showing
         ' when the save runs.
@@ -682,7 +682,7 @@ Public Class frm_alListaPrecios
                                                0, False, String.Empty, String.Empty, _
                                                Me, _
                                                Nothing, _
-                                               AmountSettings.TecnicoAlmacen = 1)
+                                               _datosEmpresa.TecnicoAlmacen = 1)
             Case "txtClaveCosto"
                 Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, _
                                                       DrataLor.Estructuras.tsgTipoSeleccion.Monedas, _

@@ -93,9 +93,9 @@ Partial Class frm_alMovimiento
             AgregarMenuConfig(StringTable.GetString(-943674868), 1)
             Me.Text = AppGlobals.Languages.MensajePantallaReferencia(StringTable.GetString(-943672299), StringTable.GetString(-943672299), _objectType, String.Empty) & StringTable.GetString(-943711179)
             MostrarGuardar(False)
-            ' The exchange rate uses AmountSettings.DecimalTipoCambio, not the quantity or amount
+            ' The exchange rate uses _datosEmpresa.DecimalTipoCambio, not the quantity or amount
             ' decimals.
-            GetCurrencyDisplay().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, AmountSettings.DecimalTipoCambio, False, True)
+            GetCurrencyDisplay().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, _datosEmpresa.DecimalTipoCambio, False, True)
             GetClientCodeInput().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, DrataLor.Estructuras.dcTipoObjeto.Cliente, True, False)
             ' The second code input looks up suppliers and is narrowed by a general filter.
             GetSecondClientCodeInput().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, DrataLor.Estructuras.dcTipoObjeto.Proveedor, True, False)
@@ -108,7 +108,7 @@ Partial Class frm_alMovimiento
             ConfigurarControles()
             AppGlobals.BuildToolbar(GetMenuToolStrip(), True, True, False, False, True, True, False, True, New EventHandler(AddressOf BarraBotonClick), True, False)
             ' Evaluated once per form setup for the current company.
-            EmpresaValida = PermissionChecker.HasPermission(StringTable.GetString(-943654100), Empresa)
+            EmpresaValida = LicenseManager.HasPermission(StringTable.GetString(-943654100), Empresa)
             Return
         End If
         ' A tab that is already prepared is not rebuilt, so its columns and data are kept.
@@ -121,7 +121,7 @@ Partial Class frm_alMovimiento
             Case 1
                 With GetCaptureInput()
                     If Not .Cargado Then
-                        .Iniciar(My.Application.Info, PermissionChecker.Licencia, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                        .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
                     End If
                     ' Columns are added only to an empty grid; a grid that is already configured
                     ' keeps its layout.
@@ -143,9 +143,9 @@ Partial Class frm_alMovimiento
                                 .AgregarColumna(StringTable.GetString(-943669230), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 10, String.Empty), 80, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.Si, 0, HorizontalAlignment.Center, objCaptura.Captura.celOpcional.Si, 0)
                                 .AgregarColumna(StringTable.GetString(-943654059), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 23, String.Empty), 80, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.Si, 0, HorizontalAlignment.Center, objCaptura.Captura.celOpcional.Si, 0)
                         End Select
-                        .AgregarColumna(StringTable.GetString(-943678879), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 8, String.Empty), 100, objCaptura.Captura.celTipoCampo.Numerico, objCaptura.Captura.celEditable.Si, AmountSettings.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Si, 0)
+                        .AgregarColumna(StringTable.GetString(-943678879), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 8, String.Empty), 100, objCaptura.Captura.celTipoCampo.Numerico, objCaptura.Captura.celEditable.Si, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Si, 0)
                         ' SoloModificar, with NoCero, so this value cannot be left at zero.
-                        .AgregarColumna(StringTable.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 3, String.Empty), 100, objCaptura.Captura.celTipoCampo.Numerico, objCaptura.Captura.celEditable.SoloModificar, AmountSettings.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.NoCero, 0)
+                        .AgregarColumna(StringTable.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 3, String.Empty), 100, objCaptura.Captura.celTipoCampo.Numerico, objCaptura.Captura.celEditable.SoloModificar, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.NoCero, 0)
                         Select Case _objectType
                             Case DrataLor.Estructuras.dcTipoObjeto.TraspasoAlmacen
                                 .AgregarColumna(StringTable.GetString(-943654043), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 11, String.Empty), 80, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.SoloNuevo, 0, HorizontalAlignment.Center, objCaptura.Captura.celOpcional.Si, 0)
@@ -154,7 +154,7 @@ Partial Class frm_alMovimiento
                         ' Six decimals, and the value must be positive, independent of the
                         ' configured amount decimals.
                         .AgregarColumna(StringTable.GetString(-943681066), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 9, String.Empty), 100, objCaptura.Captura.celTipoCampo.Numerico, objCaptura.Captura.celEditable.SoloModificar, 6, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Positivo, 0)
-                        .AgregarColumna(StringTable.GetString(-943706520), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 6, String.Empty), 100, objCaptura.Captura.celTipoCampo.Numerico, objCaptura.Captura.celEditable.Si, AmountSettings.DecimalImportesCompra, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Si, 0)
+                        .AgregarColumna(StringTable.GetString(-943706520), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 6, String.Empty), 100, objCaptura.Captura.celTipoCampo.Numerico, objCaptura.Captura.celEditable.Si, _datosEmpresa.DecimalImportesCompra, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Si, 0)
                         ' For issues, the two value columns above become read-only. This has to
                         ' come after they are added, because they are addressed by key.
                         Select Case _objectType
@@ -168,13 +168,13 @@ Partial Class frm_alMovimiento
                 ' The second grid is display-only except its first, 30-wide column.
                 With GetSecondCaptureInput()
                     If Not .Cargado Then
-                        .Iniciar(My.Application.Info, PermissionChecker.Licencia, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                        .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
                     End If
                     If .TotalColumnas() = 0 Then
                         .Dibujar = False
                         .AgregarColumna(StringTable.GetString(-943654005), String.Empty, 30, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.Si, 0, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.Si, 0)
                         .AgregarColumna(StringTable.GetString(-943692287), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 1, String.Empty), 250, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.No, 50, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.Si, 0)
-                        .AgregarColumna(StringTable.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 11, String.Empty), 80, objCaptura.Captura.celTipoCampo.Numerico, objCaptura.Captura.celEditable.No, AmountSettings.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Si, 0)
+                        .AgregarColumna(StringTable.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 11, String.Empty), 80, objCaptura.Captura.celTipoCampo.Numerico, objCaptura.Captura.celEditable.No, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Si, 0)
                         .AgregarColumna(StringTable.GetString(-943665291), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 2, String.Empty), 100, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.No, 30, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.Si, 0)
                         .AgregarColumna(StringTable.GetString(-943654010), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 3, String.Empty), 100, objCaptura.Captura.celTipoCampo.Fecha, objCaptura.Captura.celEditable.No, 0, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.Si, 0)
                         .AgregarColumna(StringTable.GetString(-943653969), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 4, String.Empty), 100, objCaptura.Captura.celTipoCampo.Fecha, objCaptura.Captura.celEditable.No, 0, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.Si, 0)

@@ -326,7 +326,7 @@ Partial Public Class frm_alMovimiento
                     ' it returns.
                     GeneralHabilitado(False)
 
-                    DocumentHelper.ShowLocationDialog(Me.Empresa, Me.Indice, Me._objectType, Me, False)
+                    DocumentOperations.ShowLocationDialog(Me.Empresa, Me.Indice, Me._objectType, Me, False)
                     GeneralHabilitado(True)
 
             End Select

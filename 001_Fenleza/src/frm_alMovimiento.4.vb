@@ -118,7 +118,7 @@ Partial Public Class frm_alMovimiento
                 strMensajeError = String.Empty
                 ' Each nonzero result code has its own message, and the returned text fills the
                 ' "[]" placeholder. Any code not listed lets the save go ahead.
-                Select Case DocumentHelper.ValidateLineStock(GetCaptureInput(), AmountSettings.ImpedirExistenciaNegativa, _objectType, dcTipoObjeto.AlmacenGeneral, Empresa, AppGlobals.Connection.HoraServidor(), strMensajeError)
+                Select Case DocumentOperations.ValidateLineStock(GetCaptureInput(), _datosEmpresa.ImpedirExistenciaNegativa, _objectType, dcTipoObjeto.AlmacenGeneral, Empresa, AppGlobals.Connection.HoraServidor(), strMensajeError)
                     Case 1
                         MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, "Grabando", 17, String.Empty).Replace("[]", strMensajeError), MsgBoxStyle.Information, "Atencion!")
                         ObtenerFichas().BotonSeleccionado(False, False) = 1

@@ -94,8 +94,8 @@ Partial Public Class frm_alMovimiento
                         m_Data("FECHAULTIMAMODIF") = HoraServidor           'Fecha y Hora en que se Modifica por Ultima Ocasion al Documento
                         m_Data("INDICEPERSONAL") = GetPersonalInput().IndicePersonal   'Indice en el Catalogo Personal del Personal que hizo la Ultima Modificacion
                         m_Data("IDFOLIO") = GetDocumentFolioInput().IndiceFolio
-                        m_Data("IDSERIE") = PermissionChecker.CurrentUser.ID
-                        m_Data("NOMBRESERIE") = PermissionChecker.CurrentUser.Nombre
+                        m_Data("IDSERIE") = LicenseManager.CurrentUser.ID
+                        m_Data("NOMBRESERIE") = LicenseManager.CurrentUser.Nombre
                         m_Data("ESTADOSURTIDO") = dcEstadoSurtido.Pendiente
 
                     Else
@@ -288,7 +288,7 @@ Partial Public Class frm_alMovimiento
                                 Case dcTipoObjeto.AlmacenUbicacionTransferencia
                                     ' A warehouse transfer removes stock from the source, and the
                                     ' returned cost replaces the captured unit cost.
-                                    Dim ImporteQuitado As Decimal = AppGlobals.Connection.QuitarExistencia(Indice, GetDocumentConceptInput().IndiceConceptoDocumento, partida.IndiceProducto, partida.IndiceAlmacen, m_Importe, bl.ID, partida.MetodoCosteo, partida.CostoActual, AmountSettings.ManejoExistenciaNegativa, HoraServidor, _objectType, partida.ColeccionSerieLotePedimento, coleccionLoteOriginales, Nothing, Empresa, False, False, bl.Adicional("MOVIMIENTOSALDO"), False, 0, False, 0, False)
+                                    Dim ImporteQuitado As Decimal = AppGlobals.Connection.QuitarExistencia(Indice, GetDocumentConceptInput().IndiceConceptoDocumento, partida.IndiceProducto, partida.IndiceAlmacen, m_Importe, bl.ID, partida.MetodoCosteo, partida.CostoActual, _datosEmpresa.ManejoExistenciaNegativa, HoraServidor, _objectType, partida.ColeccionSerieLotePedimento, coleccionLoteOriginales, Nothing, Empresa, False, False, bl.Adicional("MOVIMIENTOSALDO"), False, 0, False, 0, False)
 
                                     m_Data("COSTOUNITARIO") = Decimal.Round(ImporteQuitado, 6)
                                     m_Data("COSTOUNITARIOORIGINAL") = Decimal.Round(ImporteQuitado, 6)
@@ -306,7 +306,7 @@ Partial Public Class frm_alMovimiento
                                     'Transferencias entre Ubicaciones
                                 Case dcTipoObjeto.AlmacenUbicacionOrigenDestinoTransferencia
 
-                                    AppGlobals.Connection.QuitarExistencia(Indice, GetDocumentConceptInput().IndiceConceptoDocumento, partida.IndiceProducto, partida.IndiceAlmacen, m_Importe, bl.ID, partida.MetodoCosteo, partida.CostoActual, AmountSettings.ManejoExistenciaNegativa, HoraServidor, _objectType, partida.ColeccionSerieLotePedimento, coleccionLoteOriginales, Nothing, Empresa, False, False, bl.Adicional("MOVIMIENTOSALDO"), False, 0, False, 0, False)
+                                    AppGlobals.Connection.QuitarExistencia(Indice, GetDocumentConceptInput().IndiceConceptoDocumento, partida.IndiceProducto, partida.IndiceAlmacen, m_Importe, bl.ID, partida.MetodoCosteo, partida.CostoActual, _datosEmpresa.ManejoExistenciaNegativa, HoraServidor, _objectType, partida.ColeccionSerieLotePedimento, coleccionLoteOriginales, Nothing, Empresa, False, False, bl.Adicional("MOVIMIENTOSALDO"), False, 0, False, 0, False)
                                     ' The same collection is reused, so it is emptied between the
                                     ' removal and the entry into the destination.
                                     coleccionLoteOriginales.Clear()
@@ -447,7 +447,7 @@ Partial Public Class frm_alMovimiento
 
     Protected Sub MostrarTotales()
         ' Formatted with the string-table prefix plus the purchase-amount decimal setting.
-        AppGlobals.SetFieldText(GetFooterPanel(), "SUBTOTAL", Format(DocumentTotal, StringTable.GetString(-943679844) & AmountSettings.DecimalImportesCompra))
+        AppGlobals.SetFieldText(GetFooterPanel(), "SUBTOTAL", Format(DocumentTotal, StringTable.GetString(-943679844) & _datosEmpresa.DecimalImportesCompra))
 
         Dim p_MonedaTotales As DrataLor.ocxMostrarMoneda = GetCurrencyDisplay()
 

@@ -80,7 +80,7 @@ Partial Public Class frm_alMovimiento
                 ' Runs after the costing method so that transfer policies 1 and 3 override any
                 ' cost found above with zero.
                 If Me._objectType = dcTipoObjeto.Producto_Salidas_Traspaso Then
-                    Select Case AmountSettings.CostoTraspasoAlmacen
+                    Select Case _datosEmpresa.CostoTraspasoAlmacen
                         Case 1, 3
                             .CostoActual = 0
                     End Select
@@ -102,7 +102,7 @@ Partial Public Class frm_alMovimiento
                 ' Builds the list from the user's work groups: opening text, each group with its
                 ' separator, then the closing text.
                 Dim Grupos As String = StringTable.GetString(-943672130)
-                For Each Gp As Long In PermissionChecker.CurrentUser.IndicesGrupoTrabajo
+                For Each Gp As Long In LicenseManager.CurrentUser.IndicesGrupoTrabajo
                     Grupos &= StringTable.GetString(-943717017) & Gp
                 Next
                 Grupos &= StringTable.GetString(-943695351)
@@ -206,7 +206,7 @@ Partial Public Class frm_alMovimiento
         Dim Obj As celPartida = Linea.Objeto
         ' Recosting runs only for products without locations, with serial numbers, or for transfer
         ' exits under policy 3.
-        If Obj.ManejaUbicacion = 0 Or Obj.ManejaNumeroSerie = 1 Or (Me._objectType = dcTipoObjeto.Producto_Salidas_Traspaso And AmountSettings.CostoTraspasoAlmacen = 3) Then
+        If Obj.ManejaUbicacion = 0 Or Obj.ManejaNumeroSerie = 1 Or (Me._objectType = dcTipoObjeto.Producto_Salidas_Traspaso And _datosEmpresa.CostoTraspasoAlmacen = 3) Then
             'Buscamos el Costo del almacen anterior, para en dado caso de sea Costo de traspaso anterior, nos quedamos con el costo anterior
             Dim CAN As Decimal = Obj.CostoActual
             Using RetVal As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943660185) & Obj.IndiceProducto & StringTable.GetString(-943660436) & mIndiceAlmacen & StringTable.GetString(-943695351), True)
@@ -233,7 +233,7 @@ Partial Public Class frm_alMovimiento
                     End Using
                 End If
             End Using
-            Select Case AmountSettings.CostoTraspasoAlmacen
+            Select Case _datosEmpresa.CostoTraspasoAlmacen
                 Case 1, 2
                     Obj.CostoActual = CAN
             End Select
@@ -310,7 +310,7 @@ Partial Public Class frm_alMovimiento
                 Me._currentWarehouseIndex = Obj.IndiceAlmacen
                 ' Recosting happens for purchase entries, exits of products without locations or
                 ' with serials, and transfer exits under policy 2.
-                If Me._objectType = dcTipoObjeto.Producto_Entradas_Compra Or (Me._objectType = dcTipoObjeto.Producto_Salidas_Almacen And (Obj.ManejaUbicacion = 0 Or Obj.ManejaNumeroSerie = 1)) Or (Me._objectType = dcTipoObjeto.Producto_Salidas_Traspaso And AmountSettings.CostoTraspasoAlmacen = 2) Then
+                If Me._objectType = dcTipoObjeto.Producto_Entradas_Compra Or (Me._objectType = dcTipoObjeto.Producto_Salidas_Almacen And (Obj.ManejaUbicacion = 0 Or Obj.ManejaNumeroSerie = 1)) Or (Me._objectType = dcTipoObjeto.Producto_Salidas_Traspaso And _datosEmpresa.CostoTraspasoAlmacen = 2) Then
                     Using rs As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943660185) & Obj.IndiceProducto & StringTable.GetString(-943660436) & Obj.IndiceAlmacen & StringTable.GetString(-943695351), True)
                         If rs.Rows.Count > 0 Then
                             With rs.Rows(0)
@@ -334,7 +334,7 @@ Partial Public Class frm_alMovimiento
                         End If
                     End Using
                     If Me._objectType = dcTipoObjeto.Producto_Salidas_Traspaso Then
-                        Select Case AmountSettings.CostoTraspasoAlmacen
+                        Select Case _datosEmpresa.CostoTraspasoAlmacen
                             Case 1, 3
                                 Obj.CostoActual = 0
                         End Select

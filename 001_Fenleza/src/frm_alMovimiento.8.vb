@@ -103,7 +103,7 @@ Partial Public Class frm_alMovimiento
             With f
                 ' Cargar receives the selected line's value from the main grid, the detail grid,
                 ' the item and the document type.
-                Call .Cargar(Empresa, GetSecondCaptureInput(), l.Valor(StringDecoder.GetString(-943707827)), DecimalSettings.DecimalCantidades, p, GetCaptureInput(), GetCaptureInput().LineaSeleccionada, _objectType)
+                Call .Cargar(Empresa, GetSecondCaptureInput(), l.Valor(StringDecoder.GetString(-943707827)), _datosEmpresa.DecimalCantidades, p, GetCaptureInput(), GetCaptureInput().LineaSeleccionada, _objectType)
                 AppGlobals.Functions.CentrarForma(Me, f)
 
                 .ShowInTaskbar = False

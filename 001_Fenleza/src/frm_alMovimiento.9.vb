@@ -150,7 +150,7 @@ Partial Public Class frm_alMovimiento
                 GeneralHabilitado(False)
                 ' The form stays disabled while the location dialog is open and is enabled again
                 ' after it returns.
-                DocumentHelper.ShowLocationDialog(Empresa, Indice, _objectType, Me, False)
+                DocumentOperations.ShowLocationDialog(Empresa, Indice, _objectType, Me, False)
                 GeneralHabilitado(True)
             Case StringTable.GetString(-943668181)
                 AbrirDocumentacion(Nothing, dcTipoObjeto.Encabezado, dcTipoObjeto.Firma)
@@ -163,7 +163,7 @@ Partial Public Class frm_alMovimiento
     Private Sub AdjuntarDocumentoForm(ByVal Adjuntar As Boolean)
         ' The message form opens in both cases. The document is attached only when Adjuntar is
         ' True.
-        Dim frmCorreo As frm_crMensaje = CType(AppGlobals.OpenFormInstance(0, StringTable.GetString(-943717132), Empresa, 0, -2, 0, 0, 0, Nothing, LineaFlujoTrabajo, Nothing, Nothing, Nothing, True, PermissionChecker.CurrentUser.ID, 0, 0), frm_crMensaje)
+        Dim frmCorreo As frm_crMensaje = CType(AppGlobals.OpenFormInstance(0, StringTable.GetString(-943717132), Empresa, 0, -2, 0, 0, 0, Nothing, LineaFlujoTrabajo, Nothing, Nothing, Nothing, True, LicenseManager.CurrentUser.ID, 0, 0), frm_crMensaje)
         If Adjuntar Then
             frmCorreo.AdjuntarDocumento(Indice, _objectType, GetDocumentFolioInput().SerieFolio, 0, Nothing)
         End If
@@ -171,7 +171,7 @@ Partial Public Class frm_alMovimiento
 
     Private Function EjecutarProceso(ByVal DesValidar As Boolean) As Boolean
         ' Using disposes the reader on every exit, including the early Return False.
-        Using ma As New ContentReader(Indice, _objectType, AppGlobals.Connection, True, DesValidar, String.Empty, 1, 0)
+        Using ma As New InvoiceRenderer(Indice, _objectType, AppGlobals.Connection, True, DesValidar, String.Empty, 1, 0)
             With ma
                 ' A reader already cancelled on creation skips the work and still returns True.
                 ' Only a cancel during Print returns False.

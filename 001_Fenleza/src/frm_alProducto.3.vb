@@ -80,12 +80,12 @@ Partial Public Class frm_alProducto
             MostrarGuardar(False)
             ' The money display uses the exchange-rate decimal setting, not the sales or cost
             ' decimals.
-            GetMoneyDisplay().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, AmountSettings.DecimalTipoCambio, False, True)
+            GetMoneyDisplay().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, _datosEmpresa.DecimalTipoCambio, False, True)
             accBoton.Tag = String.Empty
 
             ' This toolbar button is shown only if the user has that permission for the current
             ' Empresa.
-            AppGlobals.Functions.BotonVisible(GetToolStrip01(), StringTable.GetString(-943684645), PermissionChecker.HasPermission(StringTable.GetString(-943647814), Empresa), True)
+            AppGlobals.Functions.BotonVisible(GetToolStrip01(), StringTable.GetString(-943684645), LicenseManager.HasPermission(StringTable.GetString(-943647814), Empresa), True)
 
             GetLabel03().Text = AppGlobals.Variables.MostrarSistema(StringTable.GetString(-943655415), 1)
             GetLabel11().Text = AppGlobals.Variables.MostrarSistema(StringTable.GetString(-943655415), 2)
@@ -124,7 +124,7 @@ Partial Public Class frm_alProducto
                 Case 1, 2
                     ' Tabs 1 and 2 share one preparation. This length is set to the sales-amount
                     ' decimals before the capture sections are prepared.
-                    CType(Campos.Item(StringTable.GetString(-943647600)), celCampo).Mensaje.Longitud = AmountSettings.DecimalImportesVenta
+                    CType(Campos.Item(StringTable.GetString(-943647600)), celCampo).Mensaje.Longitud = _datosEmpresa.DecimalImportesVenta
                     PrepararCaptura(GetCaptura())
                     PrepararCaptura(GetSecondaryCaptureControl())
                 Case 3
@@ -134,7 +134,7 @@ Partial Public Class frm_alProducto
                 Case 5
                     PrepararCaptura(GetCaptureControl())
                     ' Columns are added in display order. The numeric columns take quantity or
-                    ' purchase-cost decimals from AmountSettings.
+                    ' purchase-cost decimals from _datosEmpresa.
                     Dim Rejilla As DataGridView = GetLinesView()
                     AppGlobals.AddGridColumn(Nombre, Rejilla, StringTable.GetString(-943707689), 7, 60, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.tvTexto, 0, String.Empty)
                     SetLinesView(Rejilla)
@@ -148,13 +148,13 @@ Partial Public Class frm_alProducto
                     AppGlobals.AddGridColumn(Nombre, Rejilla, StringTable.GetString(-943654059), 9, 150, DataGridViewContentAlignment.MiddleLeft, tvTipoCampo.tvTexto, 0, String.Empty)
                     SetLinesView(Rejilla)
                     Rejilla = GetLinesView()
-                    AppGlobals.AddGridColumn(Nombre, Rejilla, StringTable.GetString(-943678879), 3, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tvNumerico, AmountSettings.DecimalCantidades, String.Empty)
+                    AppGlobals.AddGridColumn(Nombre, Rejilla, StringTable.GetString(-943678879), 3, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tvNumerico, _datosEmpresa.DecimalCantidades, String.Empty)
                     SetLinesView(Rejilla)
                     Rejilla = GetLinesView()
-                    AppGlobals.AddGridColumn(Nombre, Rejilla, StringTable.GetString(-943681066), 8, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tvNumerico, AmountSettings.DecimalCostosCompra, String.Empty)
+                    AppGlobals.AddGridColumn(Nombre, Rejilla, StringTable.GetString(-943681066), 8, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tvNumerico, _datosEmpresa.DecimalCostosCompra, String.Empty)
                     SetLinesView(Rejilla)
                     Rejilla = GetLinesView()
-                    AppGlobals.AddGridColumn(Nombre, Rejilla, StringTable.GetString(-943648223), 4, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tvNumerico, AmountSettings.DecimalCantidades, String.Empty)
+                    AppGlobals.AddGridColumn(Nombre, Rejilla, StringTable.GetString(-943648223), 4, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tvNumerico, _datosEmpresa.DecimalCantidades, String.Empty)
                     SetLinesView(Rejilla)
                 Case 6
                     GetDocumentation01().Iniciar(My.Application.Info, Empresa, dcTipoObjeto.gObjetoFichas)
@@ -162,7 +162,7 @@ Partial Public Class frm_alProducto
                     ' This runs only while the grid has no buttons. Drawing is off while the
                     ' reference messages are added and is turned back on afterwards.
                     If GetLineGrid().TotalBotones = 0 Then
-                        GetLineGrid().SoloLectura(Empresa, Nothing)
+                        GetLineGrid().LoadUnnamedGroup(Empresa, Nothing)
                         GetLineGrid().Dibujar = False
 
                         ShowReferenceMessage(StringTable.GetString(-943658789), 1)

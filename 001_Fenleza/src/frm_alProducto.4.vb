@@ -41,7 +41,7 @@ Partial Public Class frm_alProducto
             GetCommercialCodeButton().Visible = False
             GetCodeCaptionLabel().Visible = False
             CargarInventario(GetCaptureControl(), 0)
-            GetLineGrid().Cargar(0, False, False)
+            GetLineGrid().SelectItem(0, False, False)
             'Permitir proceder con el siguiente botón.
             For LineaBoton As Long = 1 To 5
                 ' Tabs 2 to 5 are flagged as modified and tab 1 is not. This makes Guardar wait
@@ -117,7 +117,7 @@ Partial Public Class frm_alProducto
                     Using rs As DataTable = AppGlobals.Connection.Consultar(String.Concat(StringDecoder.GetString(-943648025), CStr(Indice), StringDecoder.GetString(-943645322)), True)
                         'Si se cuenta con un identificador de registro, deberán de mostrarse los datos relativos del último registro.
                         If rs.Rows.Count > 0 Then
-                            GetNoteLabel().Text = Format(rs.Rows(0).Item(StringDecoder.GetString(-943714849)), String.Concat(StringDecoder.GetString(-943679844), CStr(DecimalSettings.DecimalCostosCompra)))
+                            GetNoteLabel().Text = Format(rs.Rows(0).Item(StringDecoder.GetString(-943714849)), String.Concat(StringDecoder.GetString(-943679844), CStr(_datosEmpresa.DecimalCostosCompra)))
                         End If
                     End Using
                     ' Only one of these options is checked at a time. The first matching branch
@@ -125,7 +125,7 @@ Partial Public Class frm_alProducto
                     If GetFifthOptionRadio().Checked Then
                         Using rs As DataTable = AppGlobals.Connection.Consultar(String.Concat(StringDecoder.GetString(-943648025), CStr(Indice), StringDecoder.GetString(-943645322)), True)
                             If rs.Rows.Count > 0 Then
-                                GetCodeCaptionLabel().Text = Format(rs.Rows(0).Item(StringDecoder.GetString(-943714849)), String.Concat(StringDecoder.GetString(-943679844), CStr(DecimalSettings.DecimalCostosCompra)))
+                                GetCodeCaptionLabel().Text = Format(rs.Rows(0).Item(StringDecoder.GetString(-943714849)), String.Concat(StringDecoder.GetString(-943679844), CStr(_datosEmpresa.DecimalCostosCompra)))
                             End If
                         End Using
                     ElseIf GetFourthOptionRadio().Checked Or GetFirstOptionRadio().Checked Then
@@ -134,13 +134,13 @@ Partial Public Class frm_alProducto
                     ElseIf GetThirdOptionRadio().Checked Or GetSecondOptionRadio().Checked Then
                         Using rs As DataTable = AppGlobals.Connection.Consultar(String.Concat(StringDecoder.GetString(-943645282), CStr(Indice), StringDecoder.GetString(-943645322)), True)
                             If rs.Rows.Count > 0 Then
-                                GetCodeCaptionLabel().Text = Format(rs.Rows(0).Item(StringDecoder.GetString(-943718184)), String.Concat(StringDecoder.GetString(-943679844), CStr(DecimalSettings.DecimalCostosCompra)))
+                                GetCodeCaptionLabel().Text = Format(rs.Rows(0).Item(StringDecoder.GetString(-943718184)), String.Concat(StringDecoder.GetString(-943679844), CStr(_datosEmpresa.DecimalCostosCompra)))
                             End If
                         End Using
                     ElseIf GetSecondOptionRadio().Checked Then
                         Using rs As DataTable = AppGlobals.Connection.Consultar(String.Concat(StringDecoder.GetString(-943645663), CStr(Indice), StringDecoder.GetString(-943645322)), True)
                             If rs.Rows.Count > 0 Then
-                                GetCodeCaptionLabel().Text = Format(rs.Rows(0).Item(StringDecoder.GetString(-943715989)), String.Concat(StringDecoder.GetString(-943679844), CStr(DecimalSettings.DecimalCostosCompra)))
+                                GetCodeCaptionLabel().Text = Format(rs.Rows(0).Item(StringDecoder.GetString(-943715989)), String.Concat(StringDecoder.GetString(-943679844), CStr(_datosEmpresa.DecimalCostosCompra)))
                             End If
                         End Using
                     End If
@@ -166,7 +166,7 @@ Partial Public Class frm_alProducto
                     'Documentación
                     GetDocumentation01().AgregarDocumentos(dcTipoObjeto.DigitalizacionProducto, Indice, 0, 0, 0, LicenseManager.HasPermission(StringDecoder.GetString(-943683059), Empresa))
                 Case 7
-                    GetLineGrid().Cargar(0, False, False)
+                    GetLineGrid().SelectItem(0, False, False)
             End Select
             'Bitácora del Movimiento de Botón
             ObtenerFichas().BotonModificando(IndiceFicha) = False

@@ -182,7 +182,7 @@ Partial Public Class frm_alProducto
         GetProductCaptureControl().BorrarTodo(True)
         GetCaptureControl().BorrarTodo(True)
 
-        GetLineGrid().epd()
+        GetLineGrid().ClearButtons()
         ' The base reset runs last, after this form's own grids and panels are emptied.
         MyBase.BorrarPrincipal()
     End Sub
@@ -267,11 +267,11 @@ Partial Public Class frm_alProducto
                     ' Grid navigation applies only on one tab. If epp or epo returns False, the
                     ' key falls through to the base handler.
                     Case Keys.Control Or Keys.Shift Or Keys.Tab
-                        If GetLineGrid().epp(True) Then
+                        If GetLineGrid().SelectPrevious(True) Then
                             Return True
                         End If
                     Case Keys.Control Or Keys.Tab
-                        If GetLineGrid().epo(True) Then
+                        If GetLineGrid().SelectNext(True) Then
                             Return True
                         End If
                 End Select

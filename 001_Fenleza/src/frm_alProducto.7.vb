@@ -224,7 +224,7 @@ Partial Public Class frm_alProducto
                 Else
                     ogrid = GetPanel07().Controls.Item(mTomIdCtl)
                 End If
-                ogrid.LoadObjects(Empresa, Indice, 0, dcTipoObjeto.Personal, AmountSettings.TecnicoAlmacen)
+                ogrid.LoadObjects(Empresa, Indice, 0, dcTipoObjeto.Personal, _datosEmpresa.TecnicoAlmacen)
                 ogrid.FocusGrid() : ogrid = Nothing
             Case mImg
                 If Not GetWorkflowPanel().Controls.ContainsKey(mImg) Then

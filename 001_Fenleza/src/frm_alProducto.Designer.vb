@@ -98,7 +98,7 @@ Partial Class frm_alProducto
         Me.SetPrimaryCheckBox(New System.Windows.Forms.CheckBox())
         Me.SetPanel03(New System.Windows.Forms.Panel())
         Me.SetFilterPanel(New System.Windows.Forms.Panel())
-        Me.SetLineGrid(New LineItemGrid())
+        Me.SetLineGrid(New ButtonListPanel())
         Me.SetPanel05(New System.Windows.Forms.Panel())
         Me.SetPanel06(New System.Windows.Forms.Panel())
         Me.SetPanel07(New System.Windows.Forms.Panel())

@@ -58,7 +58,7 @@ Public Class frm_alSerieLotePedimento
       ' The grid is initialised only once, and its columns are only added while it has none, so
       ' loading the same form again does not duplicate them.
       If Not .Cargado Then
-        .Iniciar(My.Application.Info, LicenseManager.fix, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
+        .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
       End If
 
       If .TotalColumnas() = 0 Then

@@ -72,7 +72,7 @@ Partial Class frm_alServicio
         Me.DetailPanel = New System.Windows.Forms.Panel()
         Me.SummaryPanel = New System.Windows.Forms.Panel()
         Me.ButtonPanel = New System.Windows.Forms.Panel()
-        Me.Tracker = New ActivityTracker()
+        Me.Tracker = New ButtonListPanel()
         Me.Panel1.SuspendLayout()
         Me.Panel2.SuspendLayout()
         Me.Panel3.SuspendLayout()

@@ -65,7 +65,7 @@ Partial Public Class frm_alServicio
             ObtenerFichas().BotonCargado(4) = True
             ObtenerFichas().BotonCargado(9) = True
             Me.BloqueoPorUso = False
-            GetTracker().epn(0, False, False)
+            GetTracker().SelectItem(0, False, False)
             Me.MostrarGuardar(True)
         Else
             Select Case Indice
@@ -136,10 +136,10 @@ Partial Public Class frm_alServicio
                     Me.CargarImpuestos(GetCaptura2(), GetCheckBox2().Checked)
 
                 Case 6
-                    GetDocumentation().AgregarDocumentos(dcTipoObjeto.producto, Me.Indice, 0, 0, 0, PermissionChecker.HasPermission("MvtoClientes", Me.Empresa))
+                    GetDocumentation().AgregarDocumentos(dcTipoObjeto.producto, Me.Indice, 0, 0, 0, LicenseManager.HasPermission("MvtoClientes", Me.Empresa))
 
                 Case 7
-                    GetTracker().epn(0, False, False)
+                    GetTracker().SelectItem(0, False, False)
 
             End Select
 

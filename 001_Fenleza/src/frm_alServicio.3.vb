@@ -1,5 +1,4 @@
 Imports DrataLor.Estructuras
-Imports DrataLor.Constantes
 Imports objCaptura
 Imports objCaptura.Captura
 
@@ -268,7 +267,7 @@ Partial Public Class frm_alServicio
         GetCaptura1().BorrarTodo(True)
         GetCaptura3().BorrarTodo(True)
         GetCaptura2().BorrarTodo(True)
-        GetTracker().epd()
+        GetTracker().ClearButtons()
 
         ' The base class clears its own content only after the three grids and the tracker have
         ' been cleared.

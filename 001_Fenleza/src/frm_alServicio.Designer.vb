@@ -21,6 +21,6 @@ Partial Public Class frm_alServicio
     Private _labelImage As System.Windows.Forms.Label
     Private _panelStatus As System.Windows.Forms.Panel
     Private _checkVisible As System.Windows.Forms.CheckBox
-    Private _infoHelper As ActivityTracker
+    Private _infoHelper As ButtonListPanel
     Private _checkPrintLabel As System.Windows.Forms.CheckBox
 End Class

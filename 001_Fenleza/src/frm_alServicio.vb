@@ -122,7 +122,7 @@ Partial Public Class frm_alServicio
             Me.Text = AppGlobals.Languages.MensajePantallaReferencia(StringTable.GetString(-943672299), StringTable.GetString(-943672299), CInt(Me.TipoProducto), String.Empty) & StringTable.GetString(-943711179)
 
             Call MostrarGuardar(False)
-            CurrencyDisplay1.Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, AmountSettings.DecimalTipoCambio, False, True)
+            CurrencyDisplay1.Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, _datosEmpresa.DecimalTipoCambio, False, True)
             ' Stays empty until tab 2 places the button beside TextBox5.
             accBoton.Tag = String.Empty
             Label18.Text = AppGlobals.Variables.MostrarSistema(StringTable.GetString(-943655415), 1)
@@ -144,7 +144,7 @@ Partial Public Class frm_alServicio
                 ' Opening the other tab later runs both PrepararCaptura calls again.
                 Case 1, 2
                     ' The length follows the configured purchase-cost decimals.
-                    CType(Me.Campos(StringTable.GetString(-943647600)), DrataLor.Estructuras.celCampo).Mensaje.Longitud = AmountSettings.DecimalCostosCompra
+                    CType(Me.Campos(StringTable.GetString(-943647600)), DrataLor.Estructuras.celCampo).Mensaje.Longitud = _datosEmpresa.DecimalCostosCompra
                     Call Me.PrepararCaptura(Captura1)
                     Call Me.PrepararCaptura(Captura3)
                 Case 4
@@ -213,7 +213,7 @@ Partial Public Class frm_alServicio
     Friend WithEvents SummaryPanel As System.Windows.Forms.Panel
     Friend WithEvents SaveCheck As System.Windows.Forms.CheckBox
     Friend WithEvents ButtonPanel As System.Windows.Forms.Panel
-    Friend WithEvents Tracker As ActivityTracker
+    Friend WithEvents Tracker As ButtonListPanel
     Friend WithEvents LockCheck As System.Windows.Forms.CheckBox
 
 End Class

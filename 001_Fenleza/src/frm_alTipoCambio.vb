@@ -67,7 +67,7 @@ Public Class frm_alTipoCambio
                 EstablecerFichas(mFichas)
             End If
             MostrarGuardar(False)
-            CtlMostrarMoneda.Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, AmountSettings.DecimalTipoCambio, False, False)
+            CtlMostrarMoneda.Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, _datosEmpresa.DecimalTipoCambio, False, False)
             AppGlobals.Functions.BotonVisible(TlsTitulo, "llp_Historia_Moneda", False, True)
             accBoton.Tag = String.Empty
             OcultarConfig()
@@ -101,7 +101,7 @@ Public Class frm_alTipoCambio
         If Nuevo Then
             CtlMostrarMoneda.IndiceMoneda(0) = 0
             LblFecha.Text = AppGlobals.Functions.Formato(Now, Estructuras.tvTipoCampo.ctFechaHora, 0, True, False)
-            LblUsuario.Text = PermissionChecker.CurrentUser.Nombre
+            LblUsuario.Text = LicenseManager.CurrentUser.Nombre
             ' The flags are set on tab 1 whatever IndiceContenido is, because tab 1 holds all of
             ' this form's data.
             ObtenerFichas().BotonCargado(1) = True
@@ -239,7 +239,7 @@ Public Class frm_alTipoCambio
                         mDatos.Item(dbFechaHoraCreacion) = FechaHora
 
                         mDatos.Item(dbDiaCreacion) = FechaHora.Date
-                        mDatos.Item(dbResponsableCreacion) = PermissionChecker.CurrentUser.ID
+                        mDatos.Item(dbResponsableCreacion) = LicenseManager.CurrentUser.ID
                         mDatos.Item(dbEmpresa) = Empresa
                     Else
                         mDatos = Moneda.Rows(0)

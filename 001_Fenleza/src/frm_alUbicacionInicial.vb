@@ -33,7 +33,7 @@ Partial Public Class frm_alUbicacionInicial
 
         With Captura
             If .Cargado = False Then
-                Call .Iniciar(AppContext.Application.Info, PermissionChecker.Predeterminado, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                Call .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
             End If
 
             ' Drawing is off while columns are added and turned back on after the last one.
@@ -107,7 +107,7 @@ Partial Public Class frm_alUbicacionInicial
 
                 Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, DrataLor.Estructuras.tsgTipoSeleccion.sgcAlmacenUbicacionProducto, Empresa, IndiceColumna, 0, AddressOf Seleccionados, True, 1, 5, Nothing, 0, Cancelar, CStr(Valor), String.Empty, Me.FindForm(), Nothing, False)
             Case "Descripcion"
-                Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, DrataLor.Estructuras.tsgTipoSeleccion.sgdAlmacenProductoExistencia, Empresa, IndiceColumna, mcelValor.IndiceAlmacen, AddressOf Seleccionados, True, 2, String.Empty, Nothing, 0, Cancelar, CStr(Valor), String.Empty, Me, Nothing, AmountSettings.TecnicoAlmacen = 1)
+                Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, DrataLor.Estructuras.tsgTipoSeleccion.sgdAlmacenProductoExistencia, Empresa, IndiceColumna, mcelValor.IndiceAlmacen, AddressOf Seleccionados, True, 2, String.Empty, Nothing, 0, Cancelar, CStr(Valor), String.Empty, Me, Nothing, _datosEmpresa.TecnicoAlmacen = 1)
             Case "IndiceUbicacion"
                 ' The location lookup is limited to the warehouse held in the Tag of
                 ' txtUbicacionInicial.
@@ -724,7 +724,7 @@ Partial Public Class frm_alUbicacionInicial
     Private Sub AccionBoton(ByVal mSender As String)
         Select Case mSender
             Case "txtUbicacionInicial"
-                Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, DrataLor.Estructuras.tsgTipoSeleccion.sgdAlmacenProductoExistencia, Empresa, 0, CLng(txtUbicacionInicial.Tag), AddressOf Seleccionados, True, 2, String.Empty, Nothing, 0, False, String.Empty, String.Empty, Me, Nothing, AmountSettings.TecnicoAlmacen = 1)
+                Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, DrataLor.Estructuras.tsgTipoSeleccion.sgdAlmacenProductoExistencia, Empresa, 0, CLng(txtUbicacionInicial.Tag), AddressOf Seleccionados, True, 2, String.Empty, Nothing, 0, False, String.Empty, String.Empty, Me, Nothing, _datosEmpresa.TecnicoAlmacen = 1)
                 Captura.Select()
         End Select
     End Sub

@@ -6,13 +6,13 @@ Partial Public Class frm_atConclusionOrdenTrabajo
 
     Friend WithEvents MainPanel As System.Windows.Forms.Panel
     Friend WithEvents ConclusionTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents ConclusionEditor As LineGrid
+    Friend WithEvents ConclusionEditor As DateDisplay
     Friend WithEvents SecondaryPanel As System.Windows.Forms.Panel
-    Friend WithEvents PrimaryDetailGrid As LinkedObjectPanel
+    Friend WithEvents PrimaryDetailGrid As ColumnSetupControl
     Friend WithEvents DetailPanel As System.Windows.Forms.Panel
-    Friend WithEvents SecondaryDetailGrid As LinkedObjectPanel
+    Friend WithEvents SecondaryDetailGrid As ColumnSetupControl
     Friend WithEvents FooterPanel As System.Windows.Forms.Panel
-    Friend WithEvents TertiaryDetailGrid As LinkedObjectPanel
+    Friend WithEvents TertiaryDetailGrid As ColumnSetupControl
     Friend WithEvents TotalsPanel As System.Windows.Forms.Panel
     Friend WithEvents StatusCombo As System.Windows.Forms.ComboBox
     Friend WithEvents PriorityCombo As System.Windows.Forms.ComboBox
@@ -131,7 +131,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                 AppGlobals.AddToolStripSeparator(Me.ToolStrip, StringTable.GetString(-943671815), "")
                 AppGlobals.AddToolStripButton("", Me.ToolStrip, StringTable.GetString(-943663910), 14, StringTable.GetString(-943663214), "", 0, AddressOf BarraBotonClick, "", 1)
 
-                If PermissionChecker.HasPermission(StringTable.GetString(-943639487), Empresa) Then
+                If LicenseManager.HasPermission(StringTable.GetString(-943639487), Empresa) Then
                     borrar = True
                 End If
 
@@ -225,7 +225,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                         ' the grid has none. Drawing is turned off while the two columns are added
                         ' and turned back on afterwards.
                         If Not .Cargado Then
-                            .Iniciar(My.Application.Info, PermissionChecker.LetraGrid, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                            .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
                         End If
                         If .TotalColumnas = 0 Then
                             .Dibujar = False

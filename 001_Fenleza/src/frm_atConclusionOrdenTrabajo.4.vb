@@ -167,7 +167,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                             GetSeleccionarHora02().Hora = .Item(StringTable.GetString(-943715924))
                             GetSeleccionarHora03().Hora = .Item(StringTable.GetString(-943687687))
                             GetSeleccionarHora01().Hora = .Item(StringTable.GetString(-943687693))
-                            AppGlobals.Functions.BotonVisible(GetToolStrip(), StringTable.GetString(-943684645), PermissionChecker.HasPermission(StringTable.GetString(-943640061), Empresa), True)
+                            AppGlobals.Functions.BotonVisible(GetToolStrip(), StringTable.GetString(-943684645), LicenseManager.HasPermission(StringTable.GetString(-943640061), Empresa), True)
                             AppGlobals.Functions.BotonVisible(GetToolStrip(), StringTable.GetString(-943682002), False, True)
                             ' The previous workflow line is disposed before being replaced, so a
                             ' reload does not keep the old one alive.

@@ -95,8 +95,8 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                         dr.Item(StringTable.GetString(-943706937)) = ConclusionDate
                         dr.Item(StringTable.GetString(-943716328)) = ConclusionDate.Date
                         dr.Item(StringTable.GetString(-943704759)) = AppGlobals.FormatDateText(ConclusionDate)
-                        dr.Item(StringTable.GetString(-943665329)) = PermissionChecker.CurrentUser.ID
-                        dr.Item(StringTable.GetString(-943704649)) = PermissionChecker.CurrentUser.Nombre
+                        dr.Item(StringTable.GetString(-943665329)) = LicenseManager.CurrentUser.ID
+                        dr.Item(StringTable.GetString(-943704649)) = LicenseManager.CurrentUser.Nombre
                         dr.Item(StringTable.GetString(-943700673)) = GetPersonal().IndicePersonal
                         dr.Item(StringTable.GetString(-943693849)) = CLng(GetButton01().Tag)
                         dr.Item(StringTable.GetString(-943656568)) = IndiceAgente

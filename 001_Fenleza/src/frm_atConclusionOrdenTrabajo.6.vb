@@ -186,8 +186,8 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                 SetConclusionTextBox(txtCampo)
                 .Item(StringTable.GetString(-943714839)) = CStr(valor)
 
-                .Item(StringTable.GetString(-943665329)) = PermissionChecker.CurrentUser.ID
-                .Item(StringTable.GetString(-943704649)) = PermissionChecker.CurrentUser.Nombre
+                .Item(StringTable.GetString(-943665329)) = LicenseManager.CurrentUser.ID
+                .Item(StringTable.GetString(-943704649)) = LicenseManager.CurrentUser.Nombre
                 .Item(StringTable.GetString(-943700673)) = GetPersonal().IndicePersonal
 
                 .Item(StringTable.GetString(-943689321)) = IndiceResponsable
@@ -259,7 +259,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                         flt.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo = 0
                         ' The folio text passed to the step is the series followed by the folio
                         ' with no separator.
-                        flt.GuardarPaso(lmic, fecha, PermissionChecker.CurrentUser.ID, flEstadoPaso.peTerminado, 1, GetFolioDocumento().Serie & GetFolioDocumento().Folio, False, False, 0, False, False, True)
+                        flt.GuardarPaso(lmic, fecha, LicenseManager.CurrentUser.ID, flEstadoPaso.peTerminado, 1, GetFolioDocumento().Serie & GetFolioDocumento().Folio, False, False, 0, False, False, True)
                         AppGlobals.Connection.Ejecutar(StringTable.GetString(-943638069) & CStr(flt.IndiceLineaFlujoTrabajo) & StringTable.GetString(-943703865) & CStr(lmic) & StringTable.GetString(-943703518), False)
                         flt.CrearTareaImpresion()
                         flt.AvanzarProceso(True, fecha, False, 0, False, False)
@@ -383,7 +383,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
         Me.LineaFlujoTrabajo.IndiceDocumentoModelo = Me.Indice
         Me.LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo = 0
         ' The step time comes from the hour selector, while the process advances with server time.
-        Me.LineaFlujoTrabajo.GuardarPaso(Me.Indice, GetSeleccionarHora01().Hora, PermissionChecker.CurrentUser.ID, flEstadoPaso.peTerminado, 1, GetFolioDocumento().Serie & GetFolioDocumento().Folio, True, False, 0, False, False, True)
+        Me.LineaFlujoTrabajo.GuardarPaso(Me.Indice, GetSeleccionarHora01().Hora, LicenseManager.CurrentUser.ID, flEstadoPaso.peTerminado, 1, GetFolioDocumento().Serie & GetFolioDocumento().Folio, True, False, 0, False, False, True)
 
         AppGlobals.Connection.Ejecutar(StringTable.GetString(-943638069) & CStr(Me.LineaFlujoTrabajo.IndiceLineaFlujoTrabajo) & StringTable.GetString(-943703865) & CStr(Me.Indice) & StringTable.GetString(-943703518), False)
 

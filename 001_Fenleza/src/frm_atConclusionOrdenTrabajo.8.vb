@@ -112,7 +112,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
     ''' </summary>
     Private Function TryEnable(ByVal mSinMostrar As Boolean) As Boolean
 
-        Using ptForma As New ContentReader(Me.Indice, Estructuras.dcTipoObjeto.OrdenTrabajo, AppGlobals.Connection, True, mSinMostrar, "", 1, 0)
+        Using ptForma As New InvoiceRenderer(Me.Indice, Estructuras.dcTipoObjeto.OrdenTrabajo, AppGlobals.Connection, True, mSinMostrar, "", 1, 0)
             With ptForma
                 If Not ._cancelled Then
                     .AddItem(Me.Indice, Estructuras.dcTipoObjeto.OrdenTrabajo, Nothing)
@@ -132,7 +132,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
     End Function
 
     Private Sub AttachDocument(mMostrar As Boolean)
-        Dim tpForma As frm_crMensaje = CType(AppGlobals.OpenFormInstance(Me.ClientId, StringTable.GetString(-943717132), Me.Empresa, 0, -2, Me.ClientId, 0, 0, Estructuras.dcTipoObjeto.Conclusion, Me.LineaFlujoTrabajo, Nothing, Nothing, Nothing, True, PermissionChecker.CurrentUser.ID, 0, 0), frm_crMensaje)
+        Dim tpForma As frm_crMensaje = CType(AppGlobals.OpenFormInstance(Me.ClientId, StringTable.GetString(-943717132), Me.Empresa, 0, -2, Me.ClientId, 0, 0, Estructuras.dcTipoObjeto.Conclusion, Me.LineaFlujoTrabajo, Nothing, Nothing, Nothing, True, LicenseManager.CurrentUser.ID, 0, 0), frm_crMensaje)
 
         ' The message form opens either way, but the order is attached only when mMostrar is True.
         If mMostrar Then
@@ -265,7 +265,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
         'Diseño
         ptVerificar.AvanzarDocumento(Estructuras.dcTipoObjeto.ConclusionDiseño)
         ' Design is the only stage that also needs permission 604 for the company.
-        If Not ptVerificar.SinProceso And PermissionChecker.HasPermission("604", Me.Empresa) Then
+        If Not ptVerificar.SinProceso And LicenseManager.HasPermission("604", Me.Empresa) Then
             Me._appliesToFirstProcess = True
             Me.ObtenerSelector().Agregar("Diseño", Estructuras.dcTipoObjeto.ConclusionDiseño, "", True, "", 0, 0)
             Dim pdiseño As Fichas = Me.ObtenerFichas()

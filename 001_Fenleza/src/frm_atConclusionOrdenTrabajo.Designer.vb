@@ -3,7 +3,6 @@ Partial Class frm_atConclusionOrdenTrabajo
 
     Friend WithEvents _headerPanel As System.Windows.Forms.Panel
     Friend WithEvents _bodyPanel As System.Windows.Forms.Panel
-    Friend WithEvents _footerPanel As System.Windows.Forms.Panel
     Friend WithEvents _capture As objCaptura.Captura
     Friend WithEvents _notesPanel As System.Windows.Forms.Panel
     Friend WithEvents _notesLabel As System.Windows.Forms.Label
@@ -45,5 +44,4 @@ Partial Class frm_atConclusionOrdenTrabajo
     Friend WithEvents _searchLabel As System.Windows.Forms.Label
     Friend WithEvents _clientNameLabel As System.Windows.Forms.Label
     Friend WithEvents _clientNameTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _mainPanel As System.Windows.Forms.Panel
 End Class

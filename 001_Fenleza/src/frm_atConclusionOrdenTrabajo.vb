@@ -8,11 +8,11 @@ Partial Public Class frm_atConclusionOrdenTrabajo
     Private _components As System.ComponentModel.IContainer
 
     Private _recordPanel As System.Windows.Forms.Panel
-    Private _choiceOne As LinkedObjectPanel
+    Private _choiceOne As ColumnSetupControl
     Private _choicePanelOne As System.Windows.Forms.Panel
-    Private _choiceTwo As LinkedObjectPanel
+    Private _choiceTwo As ColumnSetupControl
     Private _choicePanelTwo As System.Windows.Forms.Panel
-    Private _choiceThree As LinkedObjectPanel
+    Private _choiceThree As ColumnSetupControl
     Private _choicePanelThree As System.Windows.Forms.Panel
     Private _comboOne As System.Windows.Forms.ComboBox
     Private _comboTwo As System.Windows.Forms.ComboBox

@@ -9,9 +9,9 @@ Partial Public Class frm_atOrdenTrabajo
   Friend WithEvents _descriptionBox As System.Windows.Forms.TextBox
   Friend WithEvents _descriptionLabel As System.Windows.Forms.Label
   Friend WithEvents _clientPanel As System.Windows.Forms.Panel
-  Friend WithEvents _codeLookup As LinkedObjectPanel
+  Friend WithEvents _codeLookup As ColumnSetupControl
   Friend WithEvents _footerPanel As System.Windows.Forms.Panel
-  Friend WithEvents _codeSecondLookup As LinkedObjectPanel
+  Friend WithEvents _codeSecondLookup As ColumnSetupControl
   Friend WithEvents _notesPanel As System.Windows.Forms.Panel
   Friend WithEvents _actionPanel As System.Windows.Forms.Panel
   Friend WithEvents _linesPanel As System.Windows.Forms.Panel
@@ -129,7 +129,7 @@ Partial Public Class frm_atOrdenTrabajo
         SetToolStrip01(barra)
         ' tienePermiso is later passed to AppGlobals.BuildToolbar and stays False unless this
         ' check passes.
-        If PermissionChecker.HasPermission(StringTable.GetString(-943642697), Me.Empresa) Then
+        If LicenseManager.HasPermission(StringTable.GetString(-943642697), Me.Empresa) Then
           tienePermiso = True
         End If
         barra = GetToolStrip01()
@@ -167,10 +167,10 @@ Partial Public Class frm_atOrdenTrabajo
       accBoton.Tag = String.Empty
       GetFolioDocumento().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, 602)
       ' This button is shown only when the user has the matching permission for this company.
-      AppGlobals.Functions.BotonVisible(GetToolStrip01(), StringTable.GetString(-943684645), PermissionChecker.HasPermission(StringTable.GetString(-943643032), Me.Empresa), True)
+      AppGlobals.Functions.BotonVisible(GetToolStrip01(), StringTable.GetString(-943684645), LicenseManager.HasPermission(StringTable.GetString(-943643032), Me.Empresa), True)
       LogoTipoObjeto(602, 2)
       GetPersonalControl().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, 26, True, False)
-      GetCodigoClienteControl().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, 2, True, PermissionChecker.HasPermission(StringTable.GetString(-943642999), Me.Empresa))
+      GetCodigoClienteControl().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, 2, True, LicenseManager.HasPermission(StringTable.GetString(-943642999), Me.Empresa))
       barra = GetToolStrip01()
       AppGlobals.AddToolStripButton(String.Empty, barra, StringTable.GetString(-943711057), 17, StringTable.GetString(-943711057), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
       SetToolStrip01(barra)

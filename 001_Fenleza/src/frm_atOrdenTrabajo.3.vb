@@ -180,7 +180,7 @@ Partial Public Class frm_atOrdenTrabajo
                             ' wrapped in pipes to match whole entries only; user 12 then does
                             ' not match inside |112|. Users with the cross-company permission
                             ' bypass this check.
-                            If Me._documentState = Estructuras.dcEstadoDocumento.Cancelado Or (Not _workflowLine.UsuariosProgramados.Contains("|" & PermissionChecker.CurrentUser.ID & "|") And Not PermissionChecker.HasPermission("verdocumentosdeotrasempresas", Me.Empresa)) Then
+                            If Me._documentState = Estructuras.dcEstadoDocumento.Cancelado Or (Not _workflowLine.UsuariosProgramados.Contains("|" & LicenseManager.CurrentUser.ID & "|") And Not LicenseManager.HasPermission("verdocumentosdeotrasempresas", Me.Empresa)) Then
                                 AppGlobals.Functions.BotonVisible(Me.GetToolStrip01(), "Terminar", False, True)
                             End If
 
@@ -203,7 +203,7 @@ Partial Public Class frm_atOrdenTrabajo
                             ' it again, so the order of these two blocks decides the final
                             ' toolbar. Both the receivable step and the order step must be
                             ' Programado, and the stored state must be Presentado.
-                            If (PermissionChecker.HasPermission("verdocumentosdeotrasempresas", Me.Empresa) Or Me._workflowLine.UsuariosProgramados.Contains("|" & PermissionChecker.CurrentUser.ID & "|")) And (Me.LineaFlujoTrabajo.Estado = Estructuras.flEstadoPaso.Programado And Me._workflowLine.Estado = Estructuras.flEstadoPaso.Programado) And Me._previousState = Estructuras.dcEstadoDocumento.Presentado Then
+                            If (LicenseManager.HasPermission("verdocumentosdeotrasempresas", Me.Empresa) Or Me._workflowLine.UsuariosProgramados.Contains("|" & LicenseManager.CurrentUser.ID & "|")) And (Me.LineaFlujoTrabajo.Estado = Estructuras.flEstadoPaso.Programado And Me._workflowLine.Estado = Estructuras.flEstadoPaso.Programado) And Me._previousState = Estructuras.dcEstadoDocumento.Presentado Then
                                 ' Terminar needs the step to be neither read-only nor
                                 ' completed. Imprimir needs it read-only but not completed, so
                                 ' the two are never shown together.
@@ -269,7 +269,7 @@ Partial Public Class frm_atOrdenTrabajo
                     If Not Me._documentState = Estructuras.dcEstadoDocumento.Presupuestado And Not Me._previousState = Estructuras.dcEstadoDocumento.Presupuestado Then
                         ' Cancelling needs the permission and is never offered for warranty
                         ' orders.
-                        If PermissionChecker.HasPermission("cancelardocumentos", Me.Empresa) And Me._subType <> Estructuras.dcSubTipoObjeto.OrdenTrabajo_Garantia Then Me.MostrarCancelar(Me.GetToolStrip01())
+                        If LicenseManager.HasPermission("cancelardocumentos", Me.Empresa) And Me._subType <> Estructuras.dcSubTipoObjeto.OrdenTrabajo_Garantia Then Me.MostrarCancelar(Me.GetToolStrip01())
                     Else
                         ' Budgeted orders lose Terminar and Programar here even if the earlier
                         ' checks showed Terminar, because this runs last.

@@ -112,8 +112,8 @@ Partial Public Class frm_atOrdenTrabajo
                         r(StringTable.GetString(-943715989)) = GetFolioDocumento().Serie
                         r(StringTable.GetString(-943715995)) = GetFolioDocumento().Folio
                         r(StringTable.GetString(-943714849)) = dcTipoObjeto.Empresas
-                        r(StringTable.GetString(-943665329)) = PermissionChecker.CurrentUser.ID
-                        r(StringTable.GetString(-943704649)) = PermissionChecker.CurrentUser.Nombre
+                        r(StringTable.GetString(-943665329)) = LicenseManager.CurrentUser.ID
+                        r(StringTable.GetString(-943704649)) = LicenseManager.CurrentUser.Nombre
                         r(StringTable.GetString(-943656568)) = FlowStepId
                         r(StringTable.GetString(-943656548)) = RelatedDocumentId
                         r(StringTable.GetString(-943640443)) = _contractIndex

@@ -159,7 +159,7 @@ Partial Public Class frm_atOrdenTrabajo
             ' The start link is reset to 0 before the step is saved.
             Me._workflowLine.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo = 0
 
-            Me._workflowLine.GuardarPaso(Me.Indice, xAhora, PermissionChecker.CurrentUser.ID, DrataLor.Estructuras.flEstadoPaso.ConPasosCondicionalesCumplidos, 1, Me.GetFolioDocumento().Serie & Me.GetFolioDocumento().Folio, False, False, 0, False, False, True)
+            Me._workflowLine.GuardarPaso(Me.Indice, xAhora, LicenseManager.CurrentUser.ID, DrataLor.Estructuras.flEstadoPaso.ConPasosCondicionalesCumplidos, 1, Me.GetFolioDocumento().Serie & Me.GetFolioDocumento().Folio, False, False, 0, False, False, True)
 
             AppGlobals.Connection.Ejecutar("Update flprocesoslineasflujotrabajo set sinproceso=1 where indicelineaflujotrabajo=" & CStr(Me._workflowLine.IndiceLineaFlujoTrabajo) & " and indiceprocesolineaflujotrabajoinicio=" & CStr(Me.Indice) & StringTable.GetString(-943703518), False)
 
@@ -338,7 +338,7 @@ Partial Public Class frm_atOrdenTrabajo
 
 
     Private Function ProcessDocument(ByVal pMensaje As Boolean) As Boolean
-        Dim xgrid As New ContentReader(Me.Indice, dcTipoObjeto.OfertaCapacitacionHorizontal, AppGlobals.Connection, True,
+        Dim xgrid As New InvoiceRenderer(Me.Indice, dcTipoObjeto.OfertaCapacitacionHorizontal, AppGlobals.Connection, True,
                              pMensaje, String.Empty, 1, 0)
         Try
             ' _cancelled is checked twice: once after construction, before adding the item, and
@@ -402,7 +402,7 @@ Partial Public Class frm_atOrdenTrabajo
 
             xlft.AvanzarDocumento(dcTipoObjeto.Hora)
             ' The hours tab also needs the Captura permission for this company.
-            If Not xlft.SinProceso And PermissionChecker.HasPermission("Captura", Empresa) Then
+            If Not xlft.SinProceso And LicenseManager.HasPermission("Captura", Empresa) Then
                 Me._hasLinePanel = True
 
                 If Not Me.StepCompleted Then
@@ -484,7 +484,7 @@ Partial Public Class frm_atOrdenTrabajo
 
         ' The form opened under the name "Oportunidad" must be a frm_crMensaje, or the cast
         ' throws.
-        xMensaje = CType(AppGlobals.OpenFormInstance(Me._clientIndex, "Oportunidad", Empresa, 0, -2, Me._clientIndex, 0, 0, dcTipoObjeto.Correspondencia, Me._workflowLine, Nothing, Nothing, Nothing, True, PermissionChecker.CurrentUser.ID, 0, 0), frm_crMensaje)
+        xMensaje = CType(AppGlobals.OpenFormInstance(Me._clientIndex, "Oportunidad", Empresa, 0, -2, Me._clientIndex, 0, 0, dcTipoObjeto.Correspondencia, Me._workflowLine, Nothing, Nothing, Nothing, True, LicenseManager.CurrentUser.ID, 0, 0), frm_crMensaje)
         If pAdjuntarDocumento Then
             xMensaje.AdjuntarDocumento(Me.Indice, dcTipoObjeto.OfertaCapacitacionHorizontal, Me.GetFolioDocumento().SerieFolio, 0, dcTipoObjeto.Correspondencia)
         End If

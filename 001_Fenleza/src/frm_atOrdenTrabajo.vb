@@ -61,14 +61,14 @@ Partial Public Class frm_atOrdenTrabajo
     ''' A Handles clause names a field, not a type, so each of the three LinkedObjectPanel fields
     ''' needs its own handler or its own entry in a shared clause.
     ''' </summary>
-    Friend WithEvents _balanceLookup As LinkedObjectPanel
+    Friend WithEvents _balanceLookup As ColumnSetupControl
     Friend WithEvents _panelLookup As System.Windows.Forms.Panel
-    Friend WithEvents _secondLookup As LinkedObjectPanel
+    Friend WithEvents _secondLookup As ColumnSetupControl
     Friend WithEvents _toolBar As System.Windows.Forms.ToolStrip
     Friend WithEvents _panelToolbar As System.Windows.Forms.Panel
-    Friend WithEvents _thirdLookup As LinkedObjectPanel
+    Friend WithEvents _thirdLookup As ColumnSetupControl
     Friend WithEvents _personalControl As DrataLor.ocxPersonal
-    Friend WithEvents _selectorControl As LineGrid
+    Friend WithEvents _selectorControl As DateDisplay
     Friend WithEvents _panelPersonal As System.Windows.Forms.Panel
     Friend WithEvents _labelPersonal As System.Windows.Forms.Label
     Friend WithEvents _customerCodeControl As DrataLor.ocxCodigoCliente

@@ -18,7 +18,7 @@ Partial Public Class frm_atTicketAtencion
                 Return
             End If
         End If
-        Dim formaMensaje As frm_crMensaje = CType(AppGlobals.OpenFormInstance(GetClientControl().IndiceCliente, StringTable.GetString(-943717132), Empresa, 0, -2, GetClientControl().IndiceCliente, 0, 0, dcTipoObjeto.Responsable, _workflowLine, Nothing, Nothing, Nothing, True, PermissionChecker.CurrentUser.ID, 0, 0), frm_crMensaje)
+        Dim formaMensaje As frm_crMensaje = CType(AppGlobals.OpenFormInstance(GetClientControl().IndiceCliente, StringTable.GetString(-943717132), Empresa, 0, -2, GetClientControl().IndiceCliente, 0, 0, dcTipoObjeto.Responsable, _workflowLine, Nothing, Nothing, Nothing, True, LicenseManager.CurrentUser.ID, 0, 0), frm_crMensaje)
         ' The document is attached to the form instance that was just opened. Without adjuntar the
         ' form opens with nothing attached.
         If (adjuntar) Then
@@ -138,8 +138,8 @@ Partial Public Class frm_atTicketAtencion
                         r.Item(StringTable.GetString(-943714825)) = ocFecha
                         r.Item(StringTable.GetString(-943715327)) = ocFecha.Date
                         r.Item(StringTable.GetString(-943715301)) = AppGlobals.FormatDateText(ocFecha)
-                        r.Item(StringTable.GetString(-943665329)) = PermissionChecker.CurrentUser.ID
-                        r.Item(StringTable.GetString(-943704649)) = PermissionChecker.CurrentUser.Nombre
+                        r.Item(StringTable.GetString(-943665329)) = LicenseManager.CurrentUser.ID
+                        r.Item(StringTable.GetString(-943704649)) = LicenseManager.CurrentUser.Nombre
                         r.Item(StringTable.GetString(-943700673)) = CLng(mFila.Item(StringTable.GetString(-943703060)))
                         r.Item(StringTable.GetString(-943716319)) = CStr(mFila.Item(StringTable.GetString(-943628837)))
                         r.Item(StringTable.GetString(-943715876)) = CStr(mFila.Item(StringTable.GetString(-943628824)))
@@ -203,7 +203,7 @@ Partial Public Class frm_atTicketAtencion
                                 ' This is cleared before GuardarPaso so the new ticket's step is
                                 ' not tied to the earlier start line.
                                 mLineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo = 0
-                                mLineaFlujoTrabajo.GuardarPaso(mIndiceTicket, mHora, PermissionChecker.CurrentUser.ID, flEstadoPaso.Capturado, 1, GetDocumentFolioControl().Serie & GetDocumentFolioControl().Folio, False, False, 0, False, False, True)
+                                mLineaFlujoTrabajo.GuardarPaso(mIndiceTicket, mHora, LicenseManager.CurrentUser.ID, flEstadoPaso.Capturado, 1, GetDocumentFolioControl().Serie & GetDocumentFolioControl().Folio, False, False, 0, False, False, True)
                                 AppGlobals.Connection.Ejecutar(StringTable.GetString(-943638069) & mLineaFlujoTrabajo.IndiceLineaFlujoTrabajo & StringTable.GetString(-943703865) & mIndiceTicket & StringTable.GetString(-943703518), False)
                                 mLineaFlujoTrabajo.CrearTareaImpresion()
                                 mLineaFlujoTrabajo.AvanzarProceso(True, mHora, False, 0, False, False)

@@ -5,16 +5,15 @@ Imports DrataLor
 Partial Public Class frm_atTicketAtencion
    Inherits Fenleza.frmDatos
 
-   Friend WithEvents _headerLabel As System.Windows.Forms.Label
    Friend WithEvents _lblBalance As System.Windows.Forms.Label
    Friend WithEvents _toolBar As System.Windows.Forms.ToolStrip
-   Friend WithEvents _lineGrid As Fenleza.LineGrid
+   Friend WithEvents _lineGrid As Fenleza.DateDisplay
    Friend WithEvents _pnlStatusBar As System.Windows.Forms.Panel
-   Friend WithEvents _lookupOne As Fenleza.LinkedObjectPanel
+   Friend WithEvents _lookupOne As Fenleza.ColumnSetupControl
    Friend WithEvents _middlePanel As System.Windows.Forms.Panel
-   Friend WithEvents _lookupTwo As Fenleza.LinkedObjectPanel
+   Friend WithEvents _lookupTwo As Fenleza.ColumnSetupControl
    Friend WithEvents _bottomPanel As System.Windows.Forms.Panel
-   Friend WithEvents _bottomObjectPanel As Fenleza.LinkedObjectPanel
+   Friend WithEvents _bottomObjectPanel As Fenleza.ColumnSetupControl
    Friend WithEvents _leftPanel As System.Windows.Forms.Panel
    Friend WithEvents _pnlHeaderInfo As System.Windows.Forms.Panel
    Friend WithEvents _lblHeaderInfo As System.Windows.Forms.Label
@@ -25,7 +24,7 @@ Partial Public Class frm_atTicketAtencion
    Friend WithEvents _noteTextBox As System.Windows.Forms.TextBox
    Friend WithEvents _refreshTimer As System.Windows.Forms.Timer
    Friend WithEvents _footerPanel As System.Windows.Forms.Panel
-   Friend WithEvents _clientSelector As Fenleza.ClientSelector
+   Friend WithEvents _clientSelector As Fenleza.RecordListPanel
 
    Public Overrides Sub Cargar(ByVal mIndice As Long, ByVal mEmpresa As Long, ByVal mIndiceCliente As Long, ByVal Opcion2 As Long, ByVal Opcion3 As Long, ByVal Opcion4 As Long, ByVal mTipoObjetoPropietario As DrataLor.Estructuras.dcTipoObjeto, ByVal mLineaFlujoTrabajo As DrataLor.clsLineaFlujoTrabajo)
       MyBase.Cargar(mIndice, mEmpresa, mIndiceCliente, Opcion2, Opcion3, Opcion4, mTipoObjetoPropietario, mLineaFlujoTrabajo)
@@ -55,7 +54,7 @@ Partial Public Class frm_atTicketAtencion
          AppGlobals.Variables.MostrarDatosCliente(AppGlobals.Connection, _clientRecord, ctlEncabezado.IndiceCliente, True, Me.Empresa, 0)
 
          ' The client selector is filled only for new tickets and when MaxTerminals is 5 or more.
-         If Me.Nuevo And PermissionChecker.MaxTerminals > 4 Then
+         If Me.Nuevo And LicenseManager.MaxTerminals > 4 Then
             _clientSelector.LoadItems(ctlEncabezado.IndiceCliente, Nothing, Me.Empresa)
          End If
       End If
@@ -92,13 +91,13 @@ Partial Public Class frm_atTicketAtencion
          Case 5
             'Infomación de Recepcion
             _lookupOne.SetObjectFilters(Me.Empresa, PosiblesEstados.Reportado, _workflowLine.IndiceCliente, dcTipoObjeto.Expediente, Me.Indice, dcTipoObjeto.Expediente)
-            AppGlobals.Functions.BotonVisible(_lookupOne.NombreMenu, StringTable.GetString(-943642693), False, True)
+            AppGlobals.Functions.BotonVisible(_lookupOne.GetToolBar(), StringTable.GetString(-943642693), False, True)
             _lookupOne.FocusGrid()
 
          Case 6
             'Infomación de Clasificacion
             _bottomObjectPanel.SetObjectFilters(Me.Empresa, PosiblesEstados.Clasificado, _workflowLine.IndiceCliente, dcTipoObjeto.Expediente, Me.Indice, dcTipoObjeto.Expediente)
-            AppGlobals.Functions.BotonVisible(_bottomObjectPanel.NombreMenu, StringTable.GetString(-943642693), False, True)
+            AppGlobals.Functions.BotonVisible(_bottomObjectPanel.GetToolBar(), StringTable.GetString(-943642693), False, True)
             _bottomObjectPanel.FocusGrid()
 
          ' Unlike tabs 5 and 6, this tab does not change the menu button's visibility.

@@ -26,7 +26,7 @@ Partial Public Class frm_atTicketAtencion
 
             ' blnRelacionadas is only set inside this first-build block. When the strip already
             ' has tbRelaciones it stays False, and False is what reaches BuildToolbar.
-            If PermissionChecker.HasPermission("P0158", Empresa) Then
+            If LicenseManager.HasPermission("P0158", Empresa) Then
                blnRelacionadas = True
             End If
 
@@ -44,13 +44,13 @@ Partial Public Class frm_atTicketAtencion
             AppGlobals.AddToolStripButton(Nombre, tsBarra, "[RS_PictureCuadroImagen]", 12, "Cuadroimagen.Cuadroimagen", String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
             SetToolStripSecond(tsBarra)
 
-            If PermissionChecker.HasPermission("P0324", Empresa) Then
+            If LicenseManager.HasPermission("P0324", Empresa) Then
                tsBarra = GetToolStripSecond()
                AppGlobals.AddToolStripButton(Nombre, tsBarra, "[DC_Tab]", 7, "", String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                SetToolStripSecond(tsBarra)
             End If
 
-            If PermissionChecker.HasPermission("P0328||P0336", Empresa) Then
+            If LicenseManager.HasPermission("P0328||P0336", Empresa) Then
                tsBarra = GetToolStripSecond()
                AppGlobals.AddToolStripButton(Nombre, tsBarra, "[DC_TabSerieLote]", 14, "", String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                SetToolStripSecond(tsBarra)
@@ -87,7 +87,7 @@ Partial Public Class frm_atTicketAtencion
             AppGlobals.AddToolStripSeparator(tsBarra, "[Item]", String.Empty)
             SetToolStripFirst(tsBarra)
 
-            If PermissionChecker.HasPermission("P0324||P0336", Empresa) Then
+            If LicenseManager.HasPermission("P0324||P0336", Empresa) Then
                tsBarra = GetToolStripFirst()
                AppGlobals.AddToolStripButton(String.Empty, tsBarra, "tbLibres", 8, "objHerramientasLibres.MostrarLibres", String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                SetToolStripFirst(tsBarra)
@@ -165,7 +165,7 @@ Partial Public Class frm_atTicketAtencion
                Dim ctlCaptura As objCaptura.Captura = GetCaptureControl()
 
                ' Iniciar runs only once per capture control. Later calls reuse the loaded control.
-               If ctlCaptura.Cargado = False Then ctlCaptura.Iniciar(My.Application.Info, PermissionChecker.Licencia, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+               If ctlCaptura.Cargado = False Then ctlCaptura.Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
 
                ' Columns are defined only when the capture grid has none, so calling this again
                ' keeps the existing layout.
@@ -185,14 +185,14 @@ Partial Public Class frm_atTicketAtencion
                   ' This permission test also guards [AT_Renglon] below, so both columns appear or
                   ' neither does. Every column after [HZ_Solucion] shifts position with the
                   ' company's permissions.
-                  If PermissionChecker.HasPermission("P0324||P0336", Empresa) Or PermissionChecker.HasPermission("P0328", Empresa) Then
+                  If LicenseManager.HasPermission("P0324||P0336", Empresa) Or LicenseManager.HasPermission("P0328", Empresa) Then
                      ctlCaptura.AgregarColumna("[HZ_Solucion]", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "zTipoRelacion Title", 7, String.Empty), 200, celTipoCampo.Letras, celEditable.SinEditar, 0, HorizontalAlignment.Left, celOpcional.Invisible, 0)
                   End If
 
                   'Numero de renglon
                   ctlCaptura.AgregarColumna("[idrenglon]", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "zTipoRelacion Title", 3, String.Empty), 0, celTipoCampo.Letras, celEditable.Invisible, 0, HorizontalAlignment.Left, celOpcional.Invisible, 0)
 
-                  If PermissionChecker.HasPermission("P0324||P0336", Empresa) Or PermissionChecker.HasPermission("P0328", Empresa) Then
+                  If LicenseManager.HasPermission("P0324||P0336", Empresa) Or LicenseManager.HasPermission("P0328", Empresa) Then
                      'Numero de renglon
                      ctlCaptura.AgregarColumna("[AT_Renglon]", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "zTipoRelacion Title", 9, String.Empty), 80, celTipoCampo.Letras, celEditable.SoloLectura, 30, HorizontalAlignment.Left, celOpcional.Automatico, 0)
                   End If

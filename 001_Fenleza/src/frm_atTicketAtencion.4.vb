@@ -14,7 +14,7 @@ Partial Class frm_atTicketAtencion
             ' ticket no other index does anything, and none is marked as loaded.
             Select Case 1
                 Case mIndiceBoton
-                    Me.GetCustomerControl().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, Estructuras.dcTipoObjeto.tsk_FlujoTrabajo, True, PermissionChecker.HasPermission(StringTable.GetString(-943642999), Me.Empresa))
+                    Me.GetCustomerControl().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, Estructuras.dcTipoObjeto.tsk_FlujoTrabajo, True, LicenseManager.HasPermission(StringTable.GetString(-943642999), Me.Empresa))
                     ' Drops the step object left by any ticket shown before, so a new ticket
                     ' starts with no workflow step.
                     If Me._workflowLine IsNot Nothing Then
@@ -43,7 +43,7 @@ Partial Class frm_atTicketAtencion
                     Me.GetCompletionPanel().Hide()
                     ' The client selector is offered only when more than four terminals are
                     ' allowed.
-                    Me.GetClientSelector().Visible = (PermissionChecker.MaxTerminals > 4)
+                    Me.GetClientSelector().Visible = (LicenseManager.MaxTerminals > 4)
                     Me.GetDocumentFolioControl().Visible = False
                     MostrarGuardar(True)
             End Select
@@ -52,7 +52,7 @@ Partial Class frm_atTicketAtencion
                 Case 1
                     Me.GetClientSelector().Visible = False
                     Me.GetDocumentFolioControl().Visible = True
-                    Me.GetCustomerControl().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, Estructuras.dcTipoObjeto.tsk_FlujoTrabajo, True, PermissionChecker.HasPermission(StringTable.GetString(-943642999), Me.Empresa))
+                    Me.GetCustomerControl().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, Estructuras.dcTipoObjeto.tsk_FlujoTrabajo, True, LicenseManager.HasPermission(StringTable.GetString(-943642999), Me.Empresa))
                     Dim mTbl As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943642584) & Me.Indice, True)
                     Dim lDr As DataRow
                     Dim lAgregar As ToolStrip
@@ -73,7 +73,7 @@ Partial Class frm_atTicketAtencion
                             Me.GetDocumentFolioControl().Serie = lDr.Item(StringTable.GetString(-943715989))
                             Me.GetDocumentFolioControl().Folio = lDr.Item(StringTable.GetString(-943715995))
                             Me.GetLineGrid().Show()
-                            Me.GetLineGrid().ModificarFecha(CDate(lDr.Item(StringTable.GetString(-943714845))), Estructuras.tvTipoCampo.fch_FechaHora, lDr.Item(StringTable.GetString(-943704649)))
+                            Me.GetLineGrid().SetValue(CDate(lDr.Item(StringTable.GetString(-943714845))), Estructuras.tvTipoCampo.fch_FechaHora, lDr.Item(StringTable.GetString(-943704649)))
                             Me.GetRightLabel().Tag = CDate(lDr.Item(StringTable.GetString(-943706937)))
                             Me.GetCustomerControl().IndiceCliente = lDr.Item(StringTable.GetString(-943716875))
                             Me.GetCustomerControl().IndiceDireccion = lDr.Item(StringTable.GetString(-943700982))
@@ -126,12 +126,12 @@ Partial Class frm_atTicketAtencion
                             ' hides if the step is not Pendiente, if the state is Terminado or
                             ' Elaborando, or in that case. Otherwise it shows only while the
                             ' ticket cannot yet be finished.
-                            If Me._workflowLine.Estado <> Estructuras.flEstadoPaso.Pendiente Or _documentState = Estructuras.dcEstadoDocumento.Terminado Or _documentState = Estructuras.dcEstadoDocumento.Elaborando Or Not Me._workflowLine.UsuariosProgramados.Contains(StringTable.GetString(-943689454) & PermissionChecker.CurrentUser.ID & StringTable.GetString(-943683999)) And Not PermissionChecker.HasPermission(StringTable.GetString(-943641749), Me.Empresa) Then
+                            If Me._workflowLine.Estado <> Estructuras.flEstadoPaso.Pendiente Or _documentState = Estructuras.dcEstadoDocumento.Terminado Or _documentState = Estructuras.dcEstadoDocumento.Elaborando Or Not Me._workflowLine.UsuariosProgramados.Contains(StringTable.GetString(-943689454) & LicenseManager.CurrentUser.ID & StringTable.GetString(-943683999)) And Not LicenseManager.HasPermission(StringTable.GetString(-943641749), Me.Empresa) Then
                                 AppGlobals.Functions.BotonVisible(GetToolStripSecond(), StringTable.GetString(-943642667), False, True)
                             Else
                                 AppGlobals.Functions.BotonVisible(GetToolStripSecond(), StringTable.GetString(-943642667), Not PuedeTerminar, True)
                             End If
-                            If Me._workflowLine.Estado <> Estructuras.flEstadoPaso.Pendiente Or _documentState = Estructuras.dcEstadoDocumento.Terminado Or _documentState = Estructuras.dcEstadoDocumento.Elaborando Or Not Me._workflowLine.UsuariosProgramados.Contains(StringTable.GetString(-943689454) & PermissionChecker.CurrentUser.ID & StringTable.GetString(-943683999)) And Not PermissionChecker.HasPermission(StringTable.GetString(-943640834), Me.Empresa) Then
+                            If Me._workflowLine.Estado <> Estructuras.flEstadoPaso.Pendiente Or _documentState = Estructuras.dcEstadoDocumento.Terminado Or _documentState = Estructuras.dcEstadoDocumento.Elaborando Or Not Me._workflowLine.UsuariosProgramados.Contains(StringTable.GetString(-943689454) & LicenseManager.CurrentUser.ID & StringTable.GetString(-943683999)) And Not LicenseManager.HasPermission(StringTable.GetString(-943640834), Me.Empresa) Then
                                 AppGlobals.Functions.BotonVisible(GetToolStripSecond(), StringTable.GetString(-943643135), False, True)
                             End If
                             _subType = lDr(StringTable.GetString(-943706931))
@@ -222,7 +222,7 @@ Partial Class frm_atTicketAtencion
                     ' Cancel is offered only outside Elaborando, never for the three cancelled
                     ' ticket subtypes, and only with the permission.
                     If _documentState <> Estructuras.dcEstadoDocumento.Elaborando And _subType <> Estructuras.dcSubTipoObjeto.um_TicketVentaCancelado And _subType <> Estructuras.dcSubTipoObjeto.um_TicketTraspasoCancelado And _subType <> Estructuras.dcSubTipoObjeto.um_TicketCompraCancelado Then
-                        If PermissionChecker.HasPermission(StringTable.GetString(-943642016), Me.Empresa) Then
+                        If LicenseManager.HasPermission(StringTable.GetString(-943642016), Me.Empresa) Then
                             Me.MostrarCancelar(GetToolStripSecond())
                         End If
                     End If

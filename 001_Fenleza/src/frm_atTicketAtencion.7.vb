@@ -156,7 +156,7 @@ Partial Public Class frm_atTicketAtencion
                 ' The client selector is reloaded only for new records and when MaxTerminals is
                 ' above 4.
                 If Me.Nuevo And LicenseManager.MaxTerminals > 4 Then
-                    GetClientSelector().CargarCliente(GetClientControl().IndiceCliente, Nothing, Empresa)
+                    GetClientSelector().LoadItems(GetClientControl().IndiceCliente, Nothing, Empresa)
                 End If
             Case Else
                 SendKeys.Send(StringDecoder.GetString(-943681823))

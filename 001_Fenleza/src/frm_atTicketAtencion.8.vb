@@ -240,7 +240,7 @@ Partial Public Class frm_atTicketAtencion
                     If dtEquipo.Rows.Count = 0I Then
                         ' An unknown serial can be created only with this permission, and then
                         ' only after a Yes/No prompt whose default button is No.
-                        If Not PermissionChecker.HasPermission(StringTable.GetString(-943631997), Empresa) Then
+                        If Not LicenseManager.HasPermission(StringTable.GetString(-943631997), Empresa) Then
                             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943717423), 9, String.Empty), MsgBoxStyle.Information, StringTable.GetString(-943712925))
                             Return False
                         End If
@@ -291,7 +291,7 @@ Partial Public Class frm_atTicketAtencion
                 miLineaLocal.Valor(StringTable.GetString(-943654078)) = String.Empty
                 NumeroSerie = drLinea(StringTable.GetString(-943716409))
                 miLineaLocal.Valor(StringTable.GetString(-943692287)) = drLinea(StringTable.GetString(-943716409))
-                miLineaLocal.Valor(StringTable.GetString(-943692643)) = PermissionChecker.DecodeCipherText(CStr(drLinea(StringTable.GetString(-943631203))))
+                miLineaLocal.Valor(StringTable.GetString(-943692643)) = LicenseManager.DecodeCipherText(CStr(drLinea(StringTable.GetString(-943631203))))
                 miLineaLocal.Valor(StringTable.GetString(-943692250)) = AppGlobals.Variables.MostrarModelo(AppGlobals.Connection, CType(drLinea(StringTable.GetString(-943662848)), Long))
                 miLineaLocal.Adicional(StringTable.GetString(-943692250)) = CType(drLinea(StringTable.GetString(-943662848)), Long)
                 miLineaLocal.Adicional(StringTable.GetString(-943692113)) = lngContrato

@@ -32,9 +32,9 @@ Partial Public Class frm_bsProductoServicio
             If .Cargado = False Then
                 Select Case DirectCast(Objeto, Control).Name
                     Case "Cantidades", "CodigosAlternos"
-                        .Iniciar(My.Application.Info, PermissionChecker.Titulo, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                        .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
                     Case Else
-                        .Iniciar(My.Application.Info, PermissionChecker.Titulo, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
+                        .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
                 End Select
             End If
             Select Case DirectCast(Objeto, Control).Name
@@ -55,7 +55,7 @@ Partial Public Class frm_bsProductoServicio
                     If .TotalColumnas = 0 Then
                         .Dibujar = False
                         .AgregarColumna("CodigoUnidadCaptura", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "Cantidades", 1, String.Empty), 80, objCaptura.Captura.celTipoCampo.captTexto, objCaptura.Captura.celEditable.captBoolean, 0, HorizontalAlignment.Center, objCaptura.Captura.celOpcional.captVisible, 0)
-                        .AgregarColumna("Razon_Conversion", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "Cantidades", 2, String.Empty), 100, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captSolo, AmountSettings.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.captObligatorio, 0)
+                        .AgregarColumna("Razon_Conversion", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "Cantidades", 2, String.Empty), 100, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captSolo, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.captObligatorio, 0)
                         .AgregarColumna("Codigo_Alterno", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "Cantidades", 3, String.Empty), 180, objCaptura.Captura.celTipoCampo.captTexto, objCaptura.Captura.celEditable.captSolo, 50, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.captInvisible, 0)
                         .Dibujar = True
                     End If
@@ -63,7 +63,7 @@ Partial Public Class frm_bsProductoServicio
                     If .TotalColumnas = 0 Then
                         .Dibujar = False
                         .AgregarColumna("Codigo", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "Costos", 1, String.Empty), 120, objCaptura.Captura.celTipoCampo.captTexto, objCaptura.Captura.celEditable.captNinguna, 0, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.captVisible, 0)
-                        .AgregarColumna("Costo", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "Costos", 2, String.Empty), 100, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captSolo, AmountSettings.DecimalPreciosVenta, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.captOpcional, 0)
+                        .AgregarColumna("Costo", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "Costos", 2, String.Empty), 100, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captSolo, _datosEmpresa.DecimalPreciosVenta, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.captOpcional, 0)
                         .Dibujar = True
                     End If
                 Case "PreciosPublicoVenta"
@@ -90,11 +90,11 @@ Partial Public Class frm_bsProductoServicio
                         .AgregarColumna("Almacen", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "CodigosAlternos", 1, String.Empty), 60, objCaptura.Captura.celTipoCampo.captTexto, objCaptura.Captura.celEditable.captNinguna, 0, HorizontalAlignment.Center, objCaptura.Captura.celOpcional.captVisible, 0)
                         .AgregarColumna("Codigo", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "CodigosAlternos", 2, String.Empty), 150, objCaptura.Captura.celTipoCampo.captTexto, objCaptura.Captura.celEditable.captNinguna, 0, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.captVisible, 0)
                         .AgregarColumna("Nuevo", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "CodigosAlternos", 14, String.Empty), 80, objCaptura.Captura.celTipoCampo.captTexto, objCaptura.Captura.celEditable.captMultiSel, 0, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.captVisible, 0)
-                        .AgregarColumna("Cantidad", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "CodigosAlternos", 4, String.Empty), 80, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captSolo, AmountSettings.DecimalCantidades, HorizontalAlignment.Center, objCaptura.Captura.celOpcional.captOpcional, 0)
-                        .AgregarColumna("Tipo Unidad", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "CodigosAlternos", 5, String.Empty), 80, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captNinguna, AmountSettings.DecimalCantidades, HorizontalAlignment.Center, objCaptura.Captura.celOpcional.captInvisible, 0)
-                        .AgregarColumna("Costo", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "CodigosAlternos", 9, String.Empty), 100, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captNinguna, AmountSettings.DecimalCostosCompra, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.captVisible, 0)
-                        .AgregarColumna("Costo Promedio", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "CodigosAlternos", 8, String.Empty), 100, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captNinguna, AmountSettings.DecimalCostosCompra, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.captVisible, 0)
-                        .AgregarColumna("Existencia", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "CodigosAlternos", 15, String.Empty), 100, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captNinguna, AmountSettings.DecimalCostosCompra, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.captVisible, 0)
+                        .AgregarColumna("Cantidad", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "CodigosAlternos", 4, String.Empty), 80, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captSolo, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Center, objCaptura.Captura.celOpcional.captOpcional, 0)
+                        .AgregarColumna("Tipo Unidad", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "CodigosAlternos", 5, String.Empty), 80, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captNinguna, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Center, objCaptura.Captura.celOpcional.captInvisible, 0)
+                        .AgregarColumna("Costo", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "CodigosAlternos", 9, String.Empty), 100, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captNinguna, _datosEmpresa.DecimalCostosCompra, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.captVisible, 0)
+                        .AgregarColumna("Costo Promedio", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "CodigosAlternos", 8, String.Empty), 100, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captNinguna, _datosEmpresa.DecimalCostosCompra, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.captVisible, 0)
+                        .AgregarColumna("Existencia", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "CodigosAlternos", 15, String.Empty), 100, objCaptura.Captura.celTipoCampo.captNumero, objCaptura.Captura.celEditable.captNinguna, _datosEmpresa.DecimalCostosCompra, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.captVisible, 0)
                         .Dibujar = True
                     End If
             End Select
@@ -342,7 +342,7 @@ Partial Public Class frm_bsProductoServicio
                     lLinea = .TotalLineas
                     .Valor("Codigo_Alterno", lLinea) = lRegistro("Codigo_Alterno")
                     .Valor("Bloqueado", lLinea) = lRegistro("Visible")
-                    .Valor("Codigo", lLinea) = PermissionChecker.DecodeCipherText(CStr(lRegistro("Cantidad")))
+                    .Valor("Codigo", lLinea) = LicenseManager.DecodeCipherText(CStr(lRegistro("Cantidad")))
                     .Adicional("Bloqueado", lLinea) = CLng(lRegistro("IndiceFactor"))
                 Next
                 .Dibujar = True
@@ -413,7 +413,7 @@ Partial Public Class frm_bsProductoServicio
         Dim lLinea As Integer
         Dim lCostoPromedio As String = String.Empty
         ' When TecnicoAlmacen is 0, rows without an average cost are excluded from the query.
-        If AmountSettings.TecnicoAlmacen = 0 Then lCostoPromedio = "AND Costo_Promedio IS NOT NULL"
+        If _datosEmpresa.TecnicoAlmacen = 0 Then lCostoPromedio = "AND Costo_Promedio IS NOT NULL"
         lSQL = {"SELECT * FROM vConsultaInventariosResumidos_Fisico WHERE IndiceProducto = ", Indice, " UNION ALL SELECT * FROM vConsultaInventariosResumidos_Servicio WHERE IndiceProducto = ", Indice, " UNION ALL SELECT *  FROM vConsultaInventariosResumidos_Kit WHERE IndiceProducto = ", Indice, " WHERE Empresa = ", Empresa, " ", lCostoPromedio, " ORDER BY Almacen"}
         Using lRegistros As DataTable = AppGlobals.Connection.Consultar(String.Concat(lSQL), True)
             With Objeto

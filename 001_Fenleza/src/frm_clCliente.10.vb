@@ -140,49 +140,49 @@ Partial Public Class frm_clCliente
             Case StringTable.GetString(-943674868)
                 Select Case keydata
                     Case Keys.Control Or Keys.Tab
-                        If GetSource().PresionarTecla(True) Then Return True
+                        If GetSource().SelectNext(True) Then Return True
                     Case Keys.Control Or Keys.Shift Or Keys.Tab
-                        If GetSource().PresionarTeclaMayus(True) Then Return True
+                        If GetSource().SelectPrevious(True) Then Return True
                 End Select
 
             Case StringTable.GetString(-943620745)
                 Select Case keydata
                     Case Keys.Control Or Keys.Tab
-                        If GetPhoneEditor().PresionarTecla(True) Then Return True
+                        If GetPhoneEditor().SelectNext(True) Then Return True
                     Case Keys.Control Or Keys.Shift Or Keys.Tab
-                        If GetPhoneEditor().PresionarTeclaMayus(True) Then Return True
+                        If GetPhoneEditor().SelectPrevious(True) Then Return True
                 End Select
 
             Case StringTable.GetString(-943647829)
                 Select Case keydata
                     Case Keys.Control Or Keys.Tab
-                        If GetAddressEditor().PresionarTecla(True) Then Return True
+                        If GetAddressEditor().SelectNext(True) Then Return True
                     Case Keys.Control Or Keys.Shift Or Keys.Tab
-                        If GetAddressEditor().PresionarTeclaMayus(True) Then Return True
+                        If GetAddressEditor().SelectPrevious(True) Then Return True
                 End Select
 
             Case StringTable.GetString(-943620731)
                 Select Case keydata
                     Case Keys.Control Or Keys.Tab
-                        If GetFaxEditor().PresionarTecla(True) Then Return True
+                        If GetFaxEditor().SelectNext(True) Then Return True
                     Case Keys.Control Or Keys.Shift Or Keys.Tab
-                        If GetFaxEditor().PresionarTeclaMayus(True) Then Return True
+                        If GetFaxEditor().SelectPrevious(True) Then Return True
                 End Select
 
             Case StringTable.GetString(-943620688)
                 Select Case keydata
                     Case Keys.Control Or Keys.Tab
-                        If GetNavigator().PresionarTecla(True) Then Return True
+                        If GetNavigator().SelectNext(True) Then Return True
                     Case Keys.Control Or Keys.Shift Or Keys.Tab
-                        If GetNavigator().PresionarTeclaMayus(True) Then Return True
+                        If GetNavigator().SelectPrevious(True) Then Return True
                 End Select
 
             Case StringTable.GetString(-943716559)
                 Select Case keydata
                     Case Keys.Control Or Keys.Tab
-                        If GetMobileEditor().PresionarTecla(True) Then Return True
+                        If GetMobileEditor().SelectNext(True) Then Return True
                     Case Keys.Control Or Keys.Shift Or Keys.Tab
-                        If GetMobileEditor().PresionarTeclaMayus(True) Then Return True
+                        If GetMobileEditor().SelectPrevious(True) Then Return True
                 End Select
         End Select
         Return MyBase.AplicacionTecla(mControl, keydata)
@@ -294,7 +294,7 @@ Partial Public Class frm_clCliente
         ' control that already exists, which the caller has to cast.
         If Not contenedor.Controls.ContainsKey(nombre) Then
             contenedor.SuspendLayout()
-            Dim oPanel As New LinkedObjectPanel
+            Dim oPanel As New ColumnSetupControl
             With oPanel
                 .Name = nombre
                 .Dock = DockStyle.Fill

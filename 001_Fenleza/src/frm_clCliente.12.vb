@@ -16,7 +16,7 @@ Partial Public Class frm_clCliente
                     ' once.
                     GetSection26().SuspendLayout()
 
-                    mControl = New LayoutManager With {
+                    mControl = New ObjectListControl2 With {
                         .Name = mNombre,
                         .Dock = DockStyle.Fill
                     }
@@ -24,10 +24,10 @@ Partial Public Class frm_clCliente
                     GetSection26().Controls.Add(mControl)
                     GetSection26().ResumeLayout()
                 Else
-                    mControl = CType(GetSection26().Controls(mNombre), LayoutManager)
+                    mControl = CType(GetSection26().Controls(mNombre), ObjectListControl2)
                 End If
-                CType(mControl, LayoutManager).LoadForObject(Empresa, Indice, dcTipoObjeto.Cliente)
-                CType(mControl, LayoutManager).FocusGrid()
+                CType(mControl, ObjectListControl2).LoadForObject(Empresa, Indice, dcTipoObjeto.Cliente)
+                CType(mControl, ObjectListControl2).FocusGrid()
                 GetSection26().Show()
                 GetToolbarPanel().Hide()
                 GetSidePanel().Hide()
@@ -66,8 +66,8 @@ Partial Public Class frm_clCliente
                 Else
                     mControl = CType(GetSidePanel().Controls(mNombre), DocumentListControl)
                 End If
-                CType(mControl, DocumentListControl).LoadForOwner(Empresa, Indice, dcTipoObjeto.Cliente)
-                CType(mControl, DocumentListControl).FocusGrid()
+                CType(mControl, DocumentListControl).Iniciar(Empresa, Indice, dcTipoObjeto.Cliente)
+                CType(mControl, DocumentListControl).DarFocoLista()
                 GetSection26().Hide()
                 GetToolbarPanel().Hide()
                 GetSidePanel().Show()
@@ -113,7 +113,7 @@ Partial Public Class frm_clCliente
                 ' object type. With the permission, the inputs are locked exactly when saving is
                 ' not available. Without it, they are always locked.
                 If _objectType = dcTipoObjeto.Cliente Then
-                    If PermissionChecker.HasPermission(GetString(-943620805), Empresa) Then
+                    If LicenseManager.HasPermission(GetString(-943620805), Empresa) Then
                         GetCaptureSource().Bloqueado = Not GuardarVisible
                         GetStreetInput().Bloqueado = Not GuardarVisible
                     Else
@@ -121,7 +121,7 @@ Partial Public Class frm_clCliente
                         GetStreetInput().Bloqueado = True
                     End If
                 Else
-                    If PermissionChecker.HasPermission(GetString(-943623234), Empresa) Then
+                    If LicenseManager.HasPermission(GetString(-943623234), Empresa) Then
                         GetCaptureSource().Bloqueado = Not GuardarVisible
                         GetStreetInput().Bloqueado = Not GuardarVisible
                     Else
@@ -137,7 +137,7 @@ Partial Public Class frm_clCliente
             Case GetString(-943620331)
                 ' Same rule as above: editable only with the permission and while saving is
                 ' available.
-                If PermissionChecker.HasPermission(GetString(-943620861), Empresa) Then
+                If LicenseManager.HasPermission(GetString(-943620861), Empresa) Then
                     GetCaptureControl().Bloqueado(True) = Not GuardarVisible
                 Else
                     GetCaptureControl().Bloqueado(True) = True
@@ -165,27 +165,27 @@ Partial Public Class frm_clCliente
         ' on it.
         Select Case mNombre
             Case GetString(-943620269)
-                CType(mControl, LinkedObjectPanel).SetObjectFilters(Empresa, dcTipoObjeto.Contacto, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
+                CType(mControl, ColumnSetupControl).SetObjectFilters(Empresa, dcTipoObjeto.Contacto, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
             Case GetString(-943661133)
-                CType(mControl, LinkedObjectPanel).SetObjectFilters(Empresa, dcTipoObjeto.Direccion, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
+                CType(mControl, ColumnSetupControl).SetObjectFilters(Empresa, dcTipoObjeto.Direccion, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
             Case GetString(-943711011)
-                CType(mControl, LinkedObjectPanel).SetObjectFilters(Empresa, dcTipoObjeto.Etiqueta, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
+                CType(mControl, ColumnSetupControl).SetObjectFilters(Empresa, dcTipoObjeto.Etiqueta, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
             Case GetString(-943624679)
-                CType(mControl, LinkedObjectPanel).SetObjectFilters(Empresa, dcTipoObjeto.Fiscal, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
+                CType(mControl, ColumnSetupControl).SetObjectFilters(Empresa, dcTipoObjeto.Fiscal, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
             Case GetString(-943620107)
-                CType(mControl, LinkedObjectPanel).SetObjectFilters(Empresa, dcTipoObjeto.Forma, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
+                CType(mControl, ColumnSetupControl).SetObjectFilters(Empresa, dcTipoObjeto.Forma, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
             Case GetString(-943620569)
-                CType(mControl, LinkedObjectPanel).SetObjectFilters(Empresa, dcTipoObjeto.Permiso, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
+                CType(mControl, ColumnSetupControl).SetObjectFilters(Empresa, dcTipoObjeto.Permiso, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
             Case GetString(-943620522)
-                CType(mControl, LinkedObjectPanel).SetObjectFilters(Empresa, dcTipoObjeto.Registro, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
+                CType(mControl, ColumnSetupControl).SetObjectFilters(Empresa, dcTipoObjeto.Registro, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
             Case GetString(-943620452)
-                CType(mControl, LinkedObjectPanel).SetObjectFilters(Empresa, dcTipoObjeto.Tarea, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
+                CType(mControl, ColumnSetupControl).SetObjectFilters(Empresa, dcTipoObjeto.Tarea, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
             Case GetString(-943620410)
-                CType(mControl, LinkedObjectPanel).SetObjectFilters(Empresa, dcTipoObjeto.Cuenta, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
+                CType(mControl, ColumnSetupControl).SetObjectFilters(Empresa, dcTipoObjeto.Cuenta, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
             Case GetString(-943620364)
-                CType(mControl, LinkedObjectPanel).SetObjectFilters(Empresa, dcTipoObjeto.TarjetaCredito, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
+                CType(mControl, ColumnSetupControl).SetObjectFilters(Empresa, dcTipoObjeto.TarjetaCredito, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
             Case GetString(-943621827)
-                CType(mControl, LinkedObjectPanel).SetObjectFilters(Empresa, dcTipoObjeto.Transaccion, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
+                CType(mControl, ColumnSetupControl).SetObjectFilters(Empresa, dcTipoObjeto.Transaccion, Indice, TipoObjetoPropietario, 0, dcTipoObjeto.Nada)
             Case GetString(-943620165)
                 CType(mControl, ObjectBrowser).LoadView(Empresa, dcTipoObjeto.Relacion, Indice, TipoObjetoPropietario)
         End Select
@@ -193,7 +193,7 @@ Partial Public Class frm_clCliente
             Case GetString(-943620165)
                 CType(mControl, ObjectBrowser).FocusGrid()
             Case Else
-                CType(mControl, LinkedObjectPanel).FocusGrid()
+                CType(mControl, ColumnSetupControl).FocusGrid()
         End Select
         ShowOnlyChild(GetNotesPanel(), mNombre)
         mControl = Nothing
@@ -276,12 +276,12 @@ Partial Public Class frm_clCliente
         ' loaded.
         Select Case mNombre
             Case GetString(-943622080)
-                CType(mControl, RecordBrowserControl).LoadRecords(Empresa, Indice, 0, dcTipoObjeto.Actividad, TipoObjetoPropietario)
+                CType(mControl, RecordBrowserControl).Iniciar(Empresa, Indice, 0, dcTipoObjeto.Actividad, TipoObjetoPropietario)
             Case GetString(-943622049)
-                CType(mControl, RecordBrowserControl).LoadRecords(Empresa, Indice, 0, dcTipoObjeto.Documento, TipoObjetoPropietario)
+                CType(mControl, RecordBrowserControl).Iniciar(Empresa, Indice, 0, dcTipoObjeto.Documento, TipoObjetoPropietario)
         End Select
 
-        CType(mControl, RecordBrowserControl).FocusGrid()
+        CType(mControl, RecordBrowserControl).DarFocoLista()
         ShowOnlyChild(GetContentPanel(), mNombre)
         mControl = Nothing
     End Sub

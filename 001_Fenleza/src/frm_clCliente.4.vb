@@ -55,14 +55,14 @@ Partial Public Class frm_clCliente
                         fichasBotones = ObtenerFichas()
                         AppGlobals.AddToolStripButtonFor(Nombre, fichasBotones, StringTable.GetString(-943620731), 6, StringTable.GetString(-943674868), "", 6, Nothing, Nothing, 1)
                         EstablecerFichas(fichasBotones)
-                        If PermissionChecker.HasPermission(StringTable.GetString(-943620716), Me.Empresa) Then
+                        If LicenseManager.HasPermission(StringTable.GetString(-943620716), Me.Empresa) Then
                             fichasBotones = ObtenerFichas()
                             AppGlobals.AddToolStripButtonFor(Nombre, fichasBotones, StringTable.GetString(-943620688), 7, StringTable.GetString(-943674868), "", 7, Nothing, Nothing, 1)
                             EstablecerFichas(fichasBotones)
                         End If
                         ' This needs any one of the three permissions plus AllowExports. Because
                         ' Or and And do not short-circuit, all three permission checks always run.
-                        If (PermissionChecker.HasPermission(StringTable.GetString(-943620666), Me.Empresa) Or PermissionChecker.HasPermission(StringTable.GetString(-943620610), Me.Empresa) Or PermissionChecker.HasPermission(StringTable.GetString(-943621091), Me.Empresa)) And PermissionChecker.AllowExports Then
+                        If (LicenseManager.HasPermission(StringTable.GetString(-943620666), Me.Empresa) Or LicenseManager.HasPermission(StringTable.GetString(-943620610), Me.Empresa) Or LicenseManager.HasPermission(StringTable.GetString(-943621091), Me.Empresa)) And LicenseManager.AllowExports Then
                             fichasBotones = ObtenerFichas()
                             AppGlobals.AddToolStripButtonFor(Nombre, fichasBotones, StringTable.GetString(-943716559), 8, StringTable.GetString(-943674868), "", 8, Nothing, Nothing, 1)
                             EstablecerFichas(fichasBotones)
@@ -99,13 +99,13 @@ Partial Public Class frm_clCliente
                 Case dcTipoObjeto.Acreedor
                     AppGlobals.Connection.CodigoEntidad(dcTipoObjeto.Acreedor, Me.Empresa, False, "", "", 0, Nothing, 0)
             End Select
-            GetNextCodeLabel().Enabled = PermissionChecker.HasPermission(StringTable.GetString(-943621027), Me.Empresa)
+            GetNextCodeLabel().Enabled = LicenseManager.HasPermission(StringTable.GetString(-943621027), Me.Empresa)
             ' Suppliers and creditors are checked against different permissions for the charges
             ' button. Any other record type keeps it visible.
-            If _objectType = dcTipoObjeto.Proveedor AndAlso Not PermissionChecker.HasPermission(StringTable.GetString(-943621002), Me.Empresa) Then
+            If _objectType = dcTipoObjeto.Proveedor AndAlso Not LicenseManager.HasPermission(StringTable.GetString(-943621002), Me.Empresa) Then
                 GetChargesButton().Visible = False
             End If
-            If _objectType = dcTipoObjeto.Acreedor AndAlso Not PermissionChecker.HasPermission(StringTable.GetString(-943620962), Me.Empresa) Then
+            If _objectType = dcTipoObjeto.Acreedor AndAlso Not LicenseManager.HasPermission(StringTable.GetString(-943620962), Me.Empresa) Then
                 GetChargesButton().Visible = False
             End If
             ' The toolbar is built first so that the two buttons added below go onto it. Both
@@ -140,7 +140,7 @@ Partial Public Class frm_clCliente
             ' if that file exists. Reports must also be allowed and the record must be a supplier.
             ' The outer And does not short-circuit, so the type test is evaluated even when the
             ' first part is False.
-            If (PermissionChecker.AllowReports AndAlso Dir(AppGlobals.UserMessageText & StringTable.GetString(-943679424), FileAttribute.Archive) <> "") And _objectType = dcTipoObjeto.Proveedor Then
+            If (LicenseManager.AllowReports AndAlso Dir(AppGlobals.UserMessageText & StringTable.GetString(-943679424), FileAttribute.Archive) <> "") And _objectType = dcTipoObjeto.Proveedor Then
                 barra = GetToolbar27()
                 AppGlobals.AddToolStripSeparator(barra, StringTable.GetString(-943620906), "")
                 SetToolbar27(barra)
@@ -171,13 +171,13 @@ Partial Public Class frm_clCliente
                         GetTopPanel().SendToBack()
                     End If
                     ' These two fields take their length from the number of sales-amount decimals.
-                    CType(Campos(StringTable.GetString(-943622944)), celCampo).Mensaje.Longitud = AmountSettings.DecimalImportesVenta
-                    CType(Campos(StringTable.GetString(-943622261)), celCampo).Mensaje.Longitud = AmountSettings.DecimalImportesVenta
+                    CType(Campos(StringTable.GetString(-943622944)), celCampo).Mensaje.Longitud = _datosEmpresa.DecimalImportesVenta
+                    CType(Campos(StringTable.GetString(-943622261)), celCampo).Mensaje.Longitud = _datosEmpresa.DecimalImportesVenta
                     With GetCaptureControl2()
                         ' Each capture grid is started only once, and its columns are added only
                         ' while it has none. A repeat call therefore adds nothing.
                         If .Cargado = False Then
-                            .Iniciar(My.Application.Info, PermissionChecker.CompanyId, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
+                            .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
                         End If
                         If .TotalColumnas() = 0 Then
                             .Dibujar = False
@@ -206,7 +206,7 @@ Partial Public Class frm_clCliente
 
                     Dim ipConfExpFech As Captura
                     ipConfExpFech = GetCaptureSource()
-                    If ipConfExpFech.Cargado = False Then ipConfExpFech.Iniciar(My.Application.Info, PermissionChecker.CompanyId, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
+                    If ipConfExpFech.Cargado = False Then ipConfExpFech.Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
                     If ipConfExpFech.TotalColumnas() = 0 Then
                         ipConfExpFech.Dibujar = False
                         ' The description column takes the width left after the 100-wide amount
@@ -221,7 +221,7 @@ Partial Public Class frm_clCliente
 
                     Dim ipFacParametros As Captura
                     ipFacParametros = GetAdvanceCapture()
-                    If ipFacParametros.Cargado = False Then ipFacParametros.Iniciar(My.Application.Info, PermissionChecker.CompanyId, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
+                    If ipFacParametros.Cargado = False Then ipFacParametros.Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
                     If ipFacParametros.TotalColumnas() = 0 Then
                         ipFacParametros.Dibujar = False
                         ipFacParametros.AgregarColumna(StringTable.GetString(-943706398), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943658721), 1, ""), ipFacParametros.Width - 130, celTipoCampo.tcCodigo, celEditable.NoEditable, 0, HorizontalAlignment.Left, celOpcional.NoVisibleExportar, 0)
@@ -234,7 +234,7 @@ Partial Public Class frm_clCliente
 
                     Dim imTarifasProveedor As Captura
                     imTarifasProveedor = GetCaptureControl()
-                    If Not imTarifasProveedor.Cargado Then imTarifasProveedor.Iniciar(My.Application.Info, PermissionChecker.CompanyId, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
+                    If Not imTarifasProveedor.Cargado Then imTarifasProveedor.Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
                     If imTarifasProveedor.TotalColumnas() = 0 Then
                         imTarifasProveedor.Dibujar = False
                         imTarifasProveedor.AgregarColumna(StringTable.GetString(-943692518), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943635990), 5, ""), 120, celTipoCampo.tcEntero, celEditable.EditableDespuesClicRaton, 15, HorizontalAlignment.Left, celOpcional.NoVisibleExportar, 0)
@@ -251,38 +251,38 @@ Partial Public Class frm_clCliente
                         GetAddressEditor().LoadUnnamedGroup(Me.Empresa, Me.tltAyuda)
                         Select Case _objectType
                             Case dcTipoObjeto.Proveedor
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943620304), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943620304), Me.Empresa) Then
                                     NotifyFirstPanel(StringTable.GetString(-943620269), 11)
                                 End If
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943620251), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943620251), Me.Empresa) Then
                                     NotifyFirstPanel(StringTable.GetString(-943661133), 1)
                                 End If
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943620220), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943620220), Me.Empresa) Then
                                     NotifyFirstPanel(StringTable.GetString(-943620165), 12)
                                 End If
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943620150), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943620150), Me.Empresa) Then
                                     NotifyFirstPanel(StringTable.GetString(-943711011), 2)
                                 End If
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943620138), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943620138), Me.Empresa) Then
                                     NotifyFirstPanel(StringTable.GetString(-943620107), 3)
                                 End If
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943620605), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943620605), Me.Empresa) Then
                                     NotifyFirstPanel(StringTable.GetString(-943620569), 8)
                                 End If
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943620533), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943620533), Me.Empresa) Then
                                     NotifyFirstPanel(StringTable.GetString(-943620522), 9)
                                 End If
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943620508), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943620508), Me.Empresa) Then
                                     NotifyFirstPanel(StringTable.GetString(-943620452), 4)
                                 End If
                             Case dcTipoObjeto.Acreedor
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943620444), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943620444), Me.Empresa) Then
                                     NotifyFirstPanel(StringTable.GetString(-943620410), 5)
                                 End If
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943620376), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943620376), Me.Empresa) Then
                                     NotifyFirstPanel(StringTable.GetString(-943620364), 6)
                                 End If
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943621885), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943621885), Me.Empresa) Then
                                     ' A creditor reuses panel id 4 with a different key from the
                                     ' supplier entry. Any record type other than supplier or
                                     ' creditor gets no entries in this panel.
@@ -306,7 +306,7 @@ Partial Public Class frm_clCliente
                             ' The caption can be changed only after NotifyFourthPanel has added
                             ' the button under this key; the lookup depends on it. This branch
                             ' runs only for an existing creditor.
-                            CType(GetCaptureSource2()._buttons(StringTable.GetString(-943621817)), ActivityTracker.ListButton).Caption.Text = AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943621751), 4, "")
+                            CType(GetCaptureSource2()._buttons(StringTable.GetString(-943621817)), ButtonListPanel.ListButton).Caption.Text = AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943621751), 4, "")
                         End If
                         GetCaptureSource2().Dibujar = True
                         GetListsPanel().SendToBack()
@@ -331,13 +331,13 @@ Partial Public Class frm_clCliente
                         GetTasksPanel().LoadUnnamedGroup(Me.Empresa, Me.tltAyuda)
                         If _objectType = dcTipoObjeto.Proveedor Then
                             If Nuevo = False Then
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943621741), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943621741), Me.Empresa) Then
                                     NotifySecondPanel(StringTable.GetString(-943621686), 5)
                                 End If
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943621679), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943621679), Me.Empresa) Then
                                     NotifySecondPanel(StringTable.GetString(-943621642), 1)
                                 End If
-                                If PermissionChecker.HasPermission(StringTable.GetString(-943620138), Me.Empresa) Then
+                                If LicenseManager.HasPermission(StringTable.GetString(-943620138), Me.Empresa) Then
                                     NotifySecondPanel(StringTable.GetString(-943622117), 2)
                                 End If
                             End If
@@ -345,7 +345,7 @@ Partial Public Class frm_clCliente
                         ElseIf Nuevo = False Then
                             NotifySecondPanel(StringTable.GetString(-943621686), 5)
                             NotifySecondPanel(StringTable.GetString(-943621642), 1)
-                            If PermissionChecker.HasPermission(StringTable.GetString(-943620376), Me.Empresa) Then
+                            If LicenseManager.HasPermission(StringTable.GetString(-943620376), Me.Empresa) Then
                                 NotifySecondPanel(StringTable.GetString(-943622117), 2)
                             End If
                         End If
@@ -358,27 +358,27 @@ Partial Public Class frm_clCliente
                         GetEmptyPanel().SendToBack()
                     End If
                     With GetTaskCapture1()
-                        If .Cargado = False Then .Iniciar(My.Application.Info, PermissionChecker.CompanyId, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
+                        If .Cargado = False Then .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
                         If .TotalColumnas() = 0 Then
                             .Dibujar = False
                             .AgregarColumna(StringTable.GetString(-943622109), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943633979), 1, ""), 65, celTipoCampo.tcVerdadero, celEditable.SinEditar, 0, HorizontalAlignment.Center, celOpcional.SiempreVisible, 0)
                             ' The amount column takes the width left after the 65-wide flag
                             ' column, with 10 to spare. For example, a width of 300 gives 225.
-                            .AgregarColumna(StringTable.GetString(-943628487), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943633979), 2, ""), .Width - 75, celTipoCampo.tcDecimales2, celEditable.SinEditar, AmountSettings.DecimalImportesVenta, HorizontalAlignment.Center, celOpcional.SiempreVisible, 0)
+                            .AgregarColumna(StringTable.GetString(-943628487), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943633979), 2, ""), .Width - 75, celTipoCampo.tcDecimales2, celEditable.SinEditar, _datosEmpresa.DecimalImportesVenta, HorizontalAlignment.Center, celOpcional.SiempreVisible, 0)
                             .Dibujar = True
                         End If
                     End With
                     With GetTaskCapture2()
-                        If .Cargado = False Then .Iniciar(My.Application.Info, PermissionChecker.CompanyId, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
+                        If .Cargado = False Then .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
                         If .TotalColumnas() = 0 Then
                             .Dibujar = False
                             .AgregarColumna(StringTable.GetString(-943622109), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943634388), 1, ""), 65, celTipoCampo.tcVerdadero, celEditable.SinEditar, 0, HorizontalAlignment.Center, celOpcional.SiempreVisible, 0)
-                            .AgregarColumna(StringTable.GetString(-943628487), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943634388), 2, ""), .Width - 75, celTipoCampo.tcDecimales2, celEditable.SinEditar, AmountSettings.DecimalImportesVenta, HorizontalAlignment.Center, celOpcional.SiempreVisible, 0)
+                            .AgregarColumna(StringTable.GetString(-943628487), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943634388), 2, ""), .Width - 75, celTipoCampo.tcDecimales2, celEditable.SinEditar, _datosEmpresa.DecimalImportesVenta, HorizontalAlignment.Center, celOpcional.SiempreVisible, 0)
                             .Dibujar = True
                         End If
                     End With
                     With GetSecondaryCapture()
-                        If Not .Cargado Then .Iniciar(My.Application.Info, PermissionChecker.CompanyId, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
+                        If Not .Cargado Then .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
                         If .TotalColumnas() = 0 Then
                             .Dibujar = False
                             .AgregarColumna(StringTable.GetString(-943622084), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943624037), 1, ""), 150, celTipoCampo.tcCodigo, celEditable.NoEditable, 0, HorizontalAlignment.Left, celOpcional.NoVisibleExportar, 0)
@@ -400,8 +400,8 @@ Partial Public Class frm_clCliente
                             .AddButton(2, "2", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 2), 0, "")
                             .AddButton(8, "8", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 8), 0, "")
 
-                            If PermissionChecker.AllowExports Then .AddButton(3, "3", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 3), 0, "")
-                            If PermissionChecker.AllowExports Then .AddButton(4, "4", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 4), 0, "")
+                            If LicenseManager.AllowExports Then .AddButton(3, "3", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 3), 0, "")
+                            If LicenseManager.AllowExports Then .AddButton(4, "4", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 4), 0, "")
 
                             .AddButton(6, "6", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 6), 0, "")
 
@@ -410,8 +410,8 @@ Partial Public Class frm_clCliente
                             .AddButton(10, "10", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 10), 0, "")
 
                             .AddButton(11, "11", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 11), 0, "")
-                            If PermissionChecker.AllowExports Then .AddButton(12, "12", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 12), 0, "")
-                            If PermissionChecker.AllowExports Then .AddButton(13, "13", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 13), 0, "")
+                            If LicenseManager.AllowExports Then .AddButton(12, "12", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 12), 0, "")
+                            If LicenseManager.AllowExports Then .AddButton(13, "13", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 13), 0, "")
 
                             .AddButton(15, "15", AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Me.Empresa, 15), 0, "")
 
@@ -427,7 +427,7 @@ Partial Public Class frm_clCliente
                         GetNavigator().LoadUnnamedGroup(Me.Empresa, Me.tltAyuda)
                         NotifyThirdPanel(StringTable.GetString(-943622080), 1)
                         ' The second entry appears only when exports are allowed.
-                        If PermissionChecker.AllowExports Then NotifyThirdPanel(StringTable.GetString(-943622049), 2)
+                        If LicenseManager.AllowExports Then NotifyThirdPanel(StringTable.GetString(-943622049), 2)
                         GetNavigator().Dibujar = True
                         GetToolbarPanel2().SendToBack()
                     End If
@@ -437,10 +437,10 @@ Partial Public Class frm_clCliente
                         GetMobileEditor().LoadUnnamedGroup(Me.Empresa, Nothing)
                         ' Each entry here depends on its own permission. Two of these permission
                         ' keys also take part in the export-button test on the main toolbar.
-                        If PermissionChecker.HasPermission(StringTable.GetString(-943620666), Me.Empresa) Then NotifyFifthPanel(StringTable.GetString(-943636345), 1)
-                        If PermissionChecker.HasPermission(StringTable.GetString(-943622048), Me.Empresa) Then NotifyFifthPanel(StringTable.GetString(-943622010), 2)
-                        If PermissionChecker.HasPermission(StringTable.GetString(-943620610), Me.Empresa) Then NotifyFifthPanel(StringTable.GetString(-943621975), 3)
-                        If PermissionChecker.HasPermission(StringTable.GetString(-943621959), Me.Empresa) Then NotifyFifthPanel(StringTable.GetString(-943621922), 4)
+                        If LicenseManager.HasPermission(StringTable.GetString(-943620666), Me.Empresa) Then NotifyFifthPanel(StringTable.GetString(-943636345), 1)
+                        If LicenseManager.HasPermission(StringTable.GetString(-943622048), Me.Empresa) Then NotifyFifthPanel(StringTable.GetString(-943622010), 2)
+                        If LicenseManager.HasPermission(StringTable.GetString(-943620610), Me.Empresa) Then NotifyFifthPanel(StringTable.GetString(-943621975), 3)
+                        If LicenseManager.HasPermission(StringTable.GetString(-943621959), Me.Empresa) Then NotifyFifthPanel(StringTable.GetString(-943621922), 4)
                         GetMobileEditor().Dibujar = True
                         GetBannerPanel().SendToBack()
                     End If

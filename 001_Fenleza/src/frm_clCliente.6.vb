@@ -60,7 +60,7 @@ Partial Public Class frm_clCliente
             Next
 
             ' Suppliers can always add; other types need the permission.
-            GetRecordNavigator().AgregarVisible = PermissionChecker.HasPermission(StringTable.GetString(-943623185), Empresa) Or _objectType = dcTipoObjeto.Proveedores
+            GetRecordNavigator().AgregarVisible = LicenseManager.HasPermission(StringTable.GetString(-943623185), Empresa) Or _objectType = dcTipoObjeto.Proveedores
 
             ' For a new record every document-type line gets ID 0 and an amount of 0.
             Using tblTiposDocumentos As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943621898) & Empresa & StringTable.GetString(-943709555) & 5 & StringTable.GetString(-943621266), True)
@@ -87,9 +87,9 @@ Partial Public Class frm_clCliente
             _currentIndex = 0
             RecordOwner = 0
 
-            GetSource().epn(0, False, False)
-            GetCaptureSource2().epn(0, False, False)
-            GetDetailEditor().epn(0, False, True)
+            GetSource().SelectItem(0, False, False)
+            GetCaptureSource2().SelectItem(0, False, False)
+            GetDetailEditor().SelectItem(0, False, True)
 
             MostrarGuardar(True)
         Else
@@ -175,7 +175,7 @@ Partial Public Class frm_clCliente
                         ' keeps adding contacts open; any other count hides the add button.
                         If CLng(tblPrimeraFila.Rows(0)(StringTable.GetString(-943711212))) = 0 Then
                             'Se puede anexar un contacto
-                            GetRecordNavigator().AgregarVisible = PermissionChecker.HasPermission(StringTable.GetString(-943623185), Empresa) Or _objectType = dcTipoObjeto.Proveedores
+                            GetRecordNavigator().AgregarVisible = LicenseManager.HasPermission(StringTable.GetString(-943623185), Empresa) Or _objectType = dcTipoObjeto.Proveedores
                         Else
                             GetRecordNavigator().AgregarVisible = False
 
@@ -291,11 +291,11 @@ Partial Public Class frm_clCliente
                         lin = Nothing
                     End Using
 
-                    GetSource().epn(0, False, False)
+                    GetSource().SelectItem(0, False, False)
                 Case 2
-                    GetAddressEditor().epn(11, False, False)
+                    GetAddressEditor().SelectItem(11, False, False)
                 Case 3
-                    GetCaptureSource2().epn(0, False, False)
+                    GetCaptureSource2().SelectItem(0, False, False)
                 Case 4
                     LoadGrid()
                 Case 5
@@ -358,13 +358,13 @@ Partial Public Class frm_clCliente
                         End If
                     End Using
 
-                    GetDetailEditor().epn(0, False, True)
+                    GetDetailEditor().SelectItem(0, False, True)
                 Case 6
-                    GetFaxEditor().epn(0, False, False)
+                    GetFaxEditor().SelectItem(0, False, False)
                 Case 7
-                    GetNavigator().epn(0, False, False)
+                    GetNavigator().SelectItem(0, False, False)
                 Case 8
-                    GetMobileEditor().epn(1, False, False)
+                    GetMobileEditor().SelectItem(1, False, False)
                 Case 9
                     LoadGridByType()
                 Case 10

@@ -24,7 +24,7 @@ Partial Public Class frm_clCliente
             For Each r As DataRow In dt.Rows
                 With GetRecordsGrid().Rows(Fila).Cells
                     ' CStr throws on a DBNull value, so a null in this column stops the load.
-                    .Item(StringTable.GetString(-943631203)).Value = PermissionChecker.DecodeCipherText(CStr(r.Item(StringTable.GetString(-943717029))))
+                    .Item(StringTable.GetString(-943631203)).Value = LicenseManager.DecodeCipherText(CStr(r.Item(StringTable.GetString(-943717029))))
                 End With
                 ' The Tag holds the row id. After the sort below, row positions no longer match
                 ' the query order, so selection goes by Tag, not index.
@@ -132,7 +132,7 @@ Partial Public Class frm_clCliente
                 Case dcTipoObjeto.PersonaMoral
                     ' The extra button needs a PersonaMoral, any one of the three permissions, and
                     ' AllowExports.
-                    If (PermissionChecker.HasPermission(StringTable.GetString(-943620666), Empresa) Or PermissionChecker.HasPermission(StringTable.GetString(-943620610), Empresa) Or PermissionChecker.HasPermission(StringTable.GetString(-943621091), Empresa)) And PermissionChecker.AllowExports Then
+                    If (LicenseManager.HasPermission(StringTable.GetString(-943620666), Empresa) Or LicenseManager.HasPermission(StringTable.GetString(-943620610), Empresa) Or LicenseManager.HasPermission(StringTable.GetString(-943621091), Empresa)) And LicenseManager.AllowExports Then
                         cfwComplemento = ObtenerFichas()
                         AppGlobals.AddToolStripButtonFor(Nombre, cfwComplemento, StringTable.GetString(-943716559), 8, StringTable.GetString(-943674868), String.Empty, 8, Nothing, Nothing, 1)
                         EstablecerFichas(cfwComplemento)
@@ -176,21 +176,21 @@ Partial Public Class frm_clCliente
 
         If _objectType = dcTipoObjeto.PersonaFisicaCte_PM Then Exit Sub
         ' Users with a staff index of 0 never get the workflow window.
-        If PermissionChecker.CurrentUser.IndicePersonal(Empresa) = 0 Then Exit Sub
+        If LicenseManager.CurrentUser.IndicePersonal(Empresa) = 0 Then Exit Sub
         ' The user needs at least one permission formed from the prefix plus a number: 2 to 6, 8,
         ' or 10 to 15. For example, the prefix followed by "8".
-        If Not PermissionChecker.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(2)), Empresa) And
-            Not PermissionChecker.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(8)), Empresa) And
-            Not PermissionChecker.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(3)), Empresa) And
-            Not PermissionChecker.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(4)), Empresa) And
-            Not PermissionChecker.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(5)), Empresa) And
-            Not PermissionChecker.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(6)), Empresa) And
-            Not PermissionChecker.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(10)), Empresa) And
-            Not PermissionChecker.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(11)), Empresa) And
-            Not PermissionChecker.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(12)), Empresa) And
-            Not PermissionChecker.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(13)), Empresa) And
-            Not PermissionChecker.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(14)), Empresa) And
-            Not PermissionChecker.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(15)), Empresa) Then Exit Sub
+        If Not LicenseManager.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(2)), Empresa) And
+            Not LicenseManager.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(8)), Empresa) And
+            Not LicenseManager.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(3)), Empresa) And
+            Not LicenseManager.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(4)), Empresa) And
+            Not LicenseManager.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(5)), Empresa) And
+            Not LicenseManager.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(6)), Empresa) And
+            Not LicenseManager.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(10)), Empresa) And
+            Not LicenseManager.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(11)), Empresa) And
+            Not LicenseManager.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(12)), Empresa) And
+            Not LicenseManager.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(13)), Empresa) And
+            Not LicenseManager.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(14)), Empresa) And
+            Not LicenseManager.HasPermission(StringTable.GetString(-943627833) & CStr(CByte(15)), Empresa) Then Exit Sub
 
         Using tabla As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943627808) & CStr(Empresa) & StringTable.GetString(-943703643) & CStr(Me.Indice), True)
             ' Rows(0) assumes the query returns a row. An empty result throws here. The window
@@ -262,13 +262,13 @@ Partial Public Class frm_clCliente
 
                 If Not ValidarCeldasCaptura(GetCaptureSource(), Tab, False) Then
                     ObtenerFichas().BotonSeleccionado(False, False) = 1
-                    GetSource().SelectTab(StringTable.GetString(-943702805), False)
+                    GetSource().SelectByName(StringTable.GetString(-943702805), False)
                     Return False
                 End If
 
                 If Not ValidarCeldasCaptura(GetReferenceCapture(), Tab, False) Then
                     ObtenerFichas().BotonSeleccionado(False, False) = 1
-                    GetSource().SelectTab(StringTable.GetString(-943702805), False)
+                    GetSource().SelectByName(StringTable.GetString(-943702805), False)
                     Return False
                 End If
 
@@ -276,7 +276,7 @@ Partial Public Class frm_clCliente
                 If _objectType = dcTipoObjeto.PersonaMoral Then
                     If Not ValidarCeldasCaptura(GetCaptureControl(), Tab, True) Then
                         ObtenerFichas().BotonSeleccionado(False, False) = 1
-                        GetSource().SelectTab(StringTable.GetString(-943620331), False)
+                        GetSource().SelectByName(StringTable.GetString(-943620331), False)
                         Return False
                     End If
 

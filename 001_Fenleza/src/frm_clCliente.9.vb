@@ -249,12 +249,12 @@ Partial Public Class frm_clCliente
         DisposeChildControls(GetReportPanel())
         ReleaseFiscalSections()
         ReleaseSummaryPanels()
-        GetSource().ReleaseResources()
+        GetSource().ClearButtons()
         GetGeneralSource().ReleaseResources()
-        GetNavigator().ReleaseResources()
-        GetAddressEditor().ReleaseResources()
-        GetFaxEditor().ReleaseResources()
-        GetMobileEditor().ReleaseResources()
+        GetNavigator().ClearButtons()
+        GetAddressEditor().ClearButtons()
+        GetFaxEditor().ClearButtons()
+        GetMobileEditor().ClearButtons()
 
         'Borramos todos los objetos de captura
         GetVisitsCapture().BorrarTodo(True)

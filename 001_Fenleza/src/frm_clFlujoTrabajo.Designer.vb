@@ -44,7 +44,7 @@ Partial Class frm_clFlujoTrabajo
         Me.NoteLabel = New System.Windows.Forms.Label()
         Me.NotePanel = New System.Windows.Forms.Panel()
         Me.CanvasPanel = New System.Windows.Forms.Panel()
-        Me.FlowCanvas = New Global.Fenleza.FlowCanvas()
+        Me.FlowCanvas = New Global.Fenleza.ObjectSelectorPanel()
         Me.HeaderLabel = New System.Windows.Forms.Label()
         Me.AlertPanel.SuspendLayout()
         Me.ContentPanel.SuspendLayout()
@@ -506,7 +506,7 @@ Partial Class frm_clFlujoTrabajo
 
     End Sub
     Friend WithEvents TitleToolStrip As System.Windows.Forms.ToolStrip
-    Friend WithEvents FlowCanvas As Global.Fenleza.FlowCanvas
+    Friend WithEvents FlowCanvas As Global.Fenleza.ObjectSelectorPanel
     Friend WithEvents AlertPanel As System.Windows.Forms.Panel
     Friend WithEvents SelectStepButton As System.Windows.Forms.Button
     Friend WithEvents ContentPanel As System.Windows.Forms.Panel

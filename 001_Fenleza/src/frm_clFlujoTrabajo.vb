@@ -104,7 +104,7 @@ Public Class frm_clFlujoTrabajo
     End Sub
 
     Private Sub CargarObjetos()
-        Dim mObjetos As Global.Fenleza.FlowCanvas = FlowCanvas
+        Dim mObjetos As Global.Fenleza.ObjectSelectorPanel = FlowCanvas
         mObjetos.ApplyColors(1, Color.Transparent, Color.Black, AppGlobals.ColorPalette.FondoMarco, AppGlobals.ColorPalette.TextoMarco)
 
         'Tipos de flujo de trabajo disponibles
@@ -150,16 +150,16 @@ Public Class frm_clFlujoTrabajo
                     Dim mIndice As Long = CLng(mFila(StringTable.GetString(-943717056)))
                     Dim mElaboro As Long = CLng(mFila(StringTable.GetString(-943700557)))
                     Dim mModifico As Long = CLng(mFila("Modifico"))
-                    Dim mEtiqueta As String = PermissionChecker.DecodeCipherText(CStr(mFila(StringTable.GetString(-943615849))))
+                    Dim mEtiqueta As String = LicenseManager.DecodeCipherText(CStr(mFila(StringTable.GetString(-943615849))))
 
                     AgregarObjeto(mNombre, AppGlobals.Variables.FlujoTrabajo_TipoObjeto(mFlujo), mEtiqueta, mElaboro, mModifico)
 
                     ' A type whose document another user created and modified stays visible
                     ' but disabled.
-                    If mElaboro <> PermissionChecker.CurrentUser.ID And mModifico <> PermissionChecker.CurrentUser.ID Then
+                    If mElaboro <> LicenseManager.CurrentUser.ID And mModifico <> LicenseManager.CurrentUser.ID Then
                         mObjetos.BotonActivo(mNombre) = False
                     End If
-                ElseIf PermissionChecker.HasPermission(StringTable.GetString(-943627833) & CStr(mFlujo), mEmpresaActual) And Not mSoloLectura Then
+                ElseIf LicenseManager.HasPermission(StringTable.GetString(-943627833) & CStr(mFlujo), mEmpresaActual) And Not mSoloLectura Then
                     'Si tiene Permiso
                     AgregarObjeto(mNombre, AppGlobals.Variables.FlujoTrabajo_TipoObjeto(mFlujo), String.Empty, 0, 0)
                 End If
@@ -187,7 +187,7 @@ Public Class frm_clFlujoTrabajo
                             ' skips BotonActivo and IndiceAdicional unless both items exist on
                             ' the canvas.
                             If (mObjetos.HasItem(mNombreOrigen) And mObjetos.HasItem(mNombreDestino)) AndAlso Not mObjetos.BotonActivo(mNombreOrigen) _
-                                AndAlso (mObjetos.IndiceAdicional(mNombreOrigen) <> PermissionChecker.CurrentUser.ID And mObjetos.IndiceAdicional2(mNombreOrigen) <> PermissionChecker.CurrentUser.ID) Then
+                                AndAlso (mObjetos.IndiceAdicional(mNombreOrigen) <> LicenseManager.CurrentUser.ID And mObjetos.IndiceAdicional2(mNombreOrigen) <> LicenseManager.CurrentUser.ID) Then
                                 ' A destination is locked when its origin is locked and the
                                 ' current user matches neither IndiceAdicional nor
                                 ' IndiceAdicional2 of the origin.
@@ -503,13 +503,13 @@ Public Class frm_clFlujoTrabajo
                 ' A document without a creator gets the current user as Modifico. mFila keeps
                 ' the old values, so the block check below treats it as unowned.
                 If CLng(mFila(StringTable.GetString(-943700557))) = 0 Then 'Tiene que modificar la ficha porque no tiene quien elaboro
-                    AppGlobals.Connection.Ejecutar("UPDATE DocumentoModelo SET Modifico ='" & CStr(PermissionChecker.CurrentUser.ID) & StringTable.GetString(-943703865) & CStr(CLng(mFila(StringTable.GetString(-943717056)))), False)
+                    AppGlobals.Connection.Ejecutar("UPDATE DocumentoModelo SET Modifico ='" & CStr(LicenseManager.CurrentUser.ID) & StringTable.GetString(-943703865) & CStr(CLng(mFila(StringTable.GetString(-943717056)))), False)
                 End If
 
                 ' This blocks a document whose creator is another user when the current user
                 ' is also not its modifier. Chr(35), '#', in the message is replaced by the
                 ' creator's name.
-                If CLng(mFila(StringTable.GetString(-943700557))) <> PermissionChecker.CurrentUser.ID And CLng(mFila("Modifico")) <> PermissionChecker.CurrentUser.ID And CLng(mFila(StringTable.GetString(-943700557))) > 0 Then
+                If CLng(mFila(StringTable.GetString(-943700557))) <> LicenseManager.CurrentUser.ID And CLng(mFila("Modifico")) <> LicenseManager.CurrentUser.ID And CLng(mFila(StringTable.GetString(-943700557))) > 0 Then
                     'El flujo de trabajo no lo ha elaborado y ya tiene quien lo elaboro. Mensaje de bloqueo.
                     mMensaje = "Alerta"
                     mDetalle = String.Empty
@@ -648,7 +648,7 @@ Public Class frm_clFlujoTrabajo
             mFila.Item("IndiceEmpresa") = mEmpresaActual
             mFila.Item(StringTable.GetString(-943716875)) = mClienteActual
             mFila.Item(StringTable.GetString(-943662848)) = CLng(SelectStepButton.Tag)
-            mFila.Item(StringTable.GetString(-943700557)) = PermissionChecker.CurrentUser.ID
+            mFila.Item(StringTable.GetString(-943700557)) = LicenseManager.CurrentUser.ID
 
             ' The full stamp, the date-only value and the time text all come from one
             ' server-time read, so they always agree.
@@ -728,9 +728,9 @@ Public Class frm_clFlujoTrabajo
     ''' </summary>
     Private Sub CancelarAlertas()
         'Cancelar Alertas
-        Using mTablaAlerta As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943615270) & CStr(mEmpresaActual) & StringTable.GetString(-943703643) & CStr(mClienteActual) & " And IndiceProcesoLineaFlujoTrabajo=" & CStr(mClienteActual) & StringTable.GetString(-943708889) & CStr(2) & " And EstadoBase = " & CStr(PermissionChecker.CurrentUser.ID), True)
+        Using mTablaAlerta As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943615270) & CStr(mEmpresaActual) & StringTable.GetString(-943703643) & CStr(mClienteActual) & " And IndiceProcesoLineaFlujoTrabajo=" & CStr(mClienteActual) & StringTable.GetString(-943708889) & CStr(2) & " And EstadoBase = " & CStr(LicenseManager.CurrentUser.ID), True)
             If CLng(mTablaAlerta.Rows(0)("TotalRegistro")) > 0 Then
-                Using mTablaDocumento As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943612616) & CStr(mEmpresaActual) & StringTable.GetString(-943703643) & CStr(mClienteActual) & " And IndiceProcesoLineaFlujoTrabajo=" & CStr(mClienteActual) & StringTable.GetString(-943708889) & CStr(2) & " And EstadoBase = " & CStr(PermissionChecker.CurrentUser.ID), "Cancelar", True, True)
+                Using mTablaDocumento As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943612616) & CStr(mEmpresaActual) & StringTable.GetString(-943703643) & CStr(mClienteActual) & " And IndiceProcesoLineaFlujoTrabajo=" & CStr(mClienteActual) & StringTable.GetString(-943708889) & CStr(2) & " And EstadoBase = " & CStr(LicenseManager.CurrentUser.ID), "Cancelar", True, True)
                     For Each mRowDocumento As DataRow In mTablaDocumento.Rows
                         AppGlobals.Connection.BorrarAgenda(CLng(mRowDocumento(StringTable.GetString(-943717056))), CType(8, DrataLor.Estructuras.dcTipoObjeto))
                         mRowDocumento(StringTable.GetString(-943715301)) = 1
@@ -754,7 +754,7 @@ Public Class frm_clFlujoTrabajo
             mLineaFlujo.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo = 0
             mLineaFlujo.IndiceCliente = mClienteActual
             mLineaFlujo.IndiceDocumentoModelo = mDocumentoModelo
-            mLineaFlujo.GuardarPaso(mDocumentoModelo, mFechaCaptura, PermissionChecker.CurrentUser.ID, CType(1, DrataLor.Estructuras.flEstadoPaso), 1, String.Empty, True, False, 0, False, False, True)
+            mLineaFlujo.GuardarPaso(mDocumentoModelo, mFechaCaptura, LicenseManager.CurrentUser.ID, CType(1, DrataLor.Estructuras.flEstadoPaso), 1, String.Empty, True, False, 0, False, False, True)
             AppGlobals.Connection.Ejecutar(StringTable.GetString(-943612550) & CStr(mLineaFlujo.IndiceLineaFlujoTrabajo) _
                             & StringTable.GetString(-943703865) & CStr(mDocumentoModelo) & StringTable.GetString(-943703518), False)
             mLineaFlujo.AvanzarProceso(True, mFechaCaptura, False, 0, False, False)
@@ -770,7 +770,7 @@ Public Class frm_clFlujoTrabajo
                 mFila.Item(StringTable.GetString(-943716875)) = mClienteActual
                 mFila.Item(StringTable.GetString(-943700982)) = mDocumentoModelo
                 mFila.Item("TipoObjeto") = CType(30, DrataLor.Estructuras.dcTipoObjeto)
-                mFila.Item(StringTable.GetString(-943714825)) = PermissionChecker.CurrentUser.ID
+                mFila.Item(StringTable.GetString(-943714825)) = LicenseManager.CurrentUser.ID
                 mFila.Item(StringTable.GetString(-943715301)) = 1
                 mFila.Item(StringTable.GetString(-943700953)) = CLng(SelectStepButton.Tag)
                 mFila.Item(StringTable.GetString(-943700943)) = CType(40, DrataLor.Estructuras.acTipoActividad)

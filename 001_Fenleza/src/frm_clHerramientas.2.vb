@@ -53,15 +53,15 @@ Partial Public Class frm_clHerramientas
         ' The first tab is always added. Tabs 2 to 4 share one permission check, while tabs 5 and
         ' 6 each have their own. All checks are made for the current Empresa.
         Call AppGlobals.AddToolStripButtonFor(Me.Nombre, Fichas, StringTable.GetString(-943618414), 4, String.Empty, String.Empty, 1, Nothing, Nothing, 1)
-        If PermissionChecker.HasPermission(StringTable.GetString(-943618395), Empresa) Then
+        If LicenseManager.HasPermission(StringTable.GetString(-943618395), Empresa) Then
             Call AppGlobals.AddToolStripButtonFor(Me.Nombre, Fichas, StringTable.GetString(-943618344), 1, String.Empty, String.Empty, 2, Nothing, Nothing, 1)
             Call AppGlobals.AddToolStripButtonFor(Me.Nombre, Fichas, StringTable.GetString(-943618328), 2, String.Empty, String.Empty, 3, Nothing, Nothing, 1)
             Call AppGlobals.AddToolStripButtonFor(Me.Nombre, Fichas, StringTable.GetString(-943643135), 3, String.Empty, String.Empty, 4, Nothing, Nothing, 1)
         End If
-        If PermissionChecker.HasPermission(StringTable.GetString(-943618330), Empresa) Then
+        If LicenseManager.HasPermission(StringTable.GetString(-943618330), Empresa) Then
             Call AppGlobals.AddToolStripButtonFor(Me.Nombre, Fichas, StringTable.GetString(-943619809), 5, String.Empty, String.Empty, 5, Nothing, Nothing, 1)
         End If
-        If PermissionChecker.HasPermission(StringTable.GetString(-943619808), Empresa) Then
+        If LicenseManager.HasPermission(StringTable.GetString(-943619808), Empresa) Then
             Call AppGlobals.AddToolStripButtonFor(Me.Nombre, Fichas, StringTable.GetString(-943619770), 6, String.Empty, String.Empty, 6, Nothing, Nothing, 1)
         End If
 
@@ -149,7 +149,7 @@ Partial Public Class frm_clHerramientas
         With CaptureControl
             ' Iniciar runs only once per control instance.
             If Not .Cargado Then
-                Call .Iniciar(My.Application.Info, PermissionChecker.FuenteNormal, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
+                Call .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
             End If
             ' Columns are added only when the capture control has none.
             If .TotalColumnas = 0 Then

@@ -117,7 +117,7 @@ Partial Public Class frm_clHerramientas
                             ' Round-robin pick of the next agent. The list must have at least one
                             ' item, or the indexer throws.
                             vlUsuarioAsignado = CLng(GetAssigneeListView().Items(iAsignado).Tag)
-                            MsgAtencion = PermissionChecker.DecodeCipherText(CStr(Renglon(StringTable.GetString(-943671558))))
+                            MsgAtencion = LicenseManager.DecodeCipherText(CStr(Renglon(StringTable.GetString(-943671558))))
                             Using dtDocumento As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943616141) & CStr(CLng(Renglon(StringTable.GetString(-943616251)))), StringTable.GetString(-943681577), True, True)
                                 ' Rows(0) requires the query to return the document row; an empty
                                 ' result throws here.
@@ -175,17 +175,17 @@ Partial Public Class frm_clHerramientas
                                 ' text.
                                 rPaso(StringTable.GetString(-943715989)) = StringTable.GetString(-943616494) & GetCommentTextBox().Text
                                 rPaso(StringTable.GetString(-943714845)) = vlFecha
-                                rPaso(StringTable.GetString(-943714825)) = PermissionChecker.CurrentUser.ID
+                                rPaso(StringTable.GetString(-943714825)) = LicenseManager.CurrentUser.ID
                                 rPaso(StringTable.GetString(-943715327)) = vlUsuarioAsignado
                                 rPaso(StringTable.GetString(-943700953)) = CLng(GetStepButton().Tag)
-                                rPaso(StringTable.GetString(-943717840)) = PermissionChecker.CurrentUser.Nombre
+                                rPaso(StringTable.GetString(-943717840)) = LicenseManager.CurrentUser.Nombre
                                 rPaso(StringTable.GetString(-943700943)) = CType(1, Estructuras.acTipoActividad)
                                 rPaso(StringTable.GetString(-943704795)) = 1
                                 AppGlobals.Connection.Guardar(StringTable.GetString(-943681577), True)
                             End Using
                             ' Saved after the document and step rows above, with the same date and
                             ' agent as the inserted step row.
-                            Documento.GuardarPaso(0, vlFecha, PermissionChecker.CurrentUser.ID, CType(2, Estructuras.flEstadoPaso), 1, String.Empty, True, True, vlUsuarioAsignado, False, False, False)
+                            Documento.GuardarPaso(0, vlFecha, LicenseManager.CurrentUser.ID, CType(2, Estructuras.flEstadoPaso), 1, String.Empty, True, True, vlUsuarioAsignado, False, False, False)
                             Documento.Dispose()
                             iAsignado += 1
                             ' On wrap-around every agent has received one document. Only then does
@@ -206,7 +206,7 @@ Partial Public Class frm_clHerramientas
                             End If
                             iEstado = 6
                         ElseIf Not Renglon.IsNull(StringTable.GetString(-943616251)) Then
-                            MsgAtencion = PermissionChecker.DecodeCipherText(CStr(Renglon(StringTable.GetString(-943671558))))
+                            MsgAtencion = LicenseManager.DecodeCipherText(CStr(Renglon(StringTable.GetString(-943671558))))
                             iEstado = 5
                         Else
                             ' Rows with no document get the system message and state 5.
@@ -215,7 +215,7 @@ Partial Public Class frm_clHerramientas
                         End If
                         ' Every row gets a grid line, including skipped ones, so the grid matches
                         ' the query row count.
-                        FillGridRow(iContador, CLng(Renglon(StringTable.GetString(-943616018))), PermissionChecker.DecodeCipherText(CStr(Renglon(StringTable.GetString(-943673070)))), MsgAtencion, iEstado)
+                        FillGridRow(iContador, CLng(Renglon(StringTable.GetString(-943616018))), LicenseManager.DecodeCipherText(CStr(Renglon(StringTable.GetString(-943673070)))), MsgAtencion, iEstado)
                         iContador += 1
                     Next Renglon
                     AppGlobals.Connection.Ejecutar(StringTable.GetString(-943708796), False)
@@ -266,7 +266,7 @@ Partial Public Class frm_clHerramientas
                             DocumentoNuevo.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo = 0
                             DocumentoNuevo.IndiceCliente = CLng(RenglonCliente(StringTable.GetString(-943616018)))
                             DocumentoNuevo.IndiceDocumentoModelo = vlIndiceDocumentoModelo
-                            DocumentoNuevo.GuardarPaso(vlIndiceDocumentoModelo, vlFecha, PermissionChecker.CurrentUser.ID, CType(1, Estructuras.flEstadoPaso), 1, String.Empty, True, False, vlAgenteAsignado, False, False, False)
+                            DocumentoNuevo.GuardarPaso(vlIndiceDocumentoModelo, vlFecha, LicenseManager.CurrentUser.ID, CType(1, Estructuras.flEstadoPaso), 1, String.Empty, True, False, vlAgenteAsignado, False, False, False)
                             ' Uses IndiceLineaFlujoTrabajo as it stands after GuardarPaso. It ties
                             ' that line to the new model document before the process is advanced.
                             AppGlobals.Connection.Ejecutar(StringTable.GetString(-943612550) & CStr(DocumentoNuevo.IndiceLineaFlujoTrabajo) & StringTable.GetString(-943703865) & CStr(vlIndiceDocumentoModelo) & StringTable.GetString(-943703518), False)
@@ -279,7 +279,7 @@ Partial Public Class frm_clHerramientas
                                 rActividad(StringTable.GetString(-943716875)) = CLng(RenglonCliente(StringTable.GetString(-943616018)))
                                 rActividad(StringTable.GetString(-943700982)) = vlIndiceDocumentoModelo
                                 rActividad(StringTable.GetString(-943717850)) = Estructuras.dcTipoObjeto.Documento_Modelo
-                                rActividad(StringTable.GetString(-943714825)) = PermissionChecker.CurrentUser.ID
+                                rActividad(StringTable.GetString(-943714825)) = LicenseManager.CurrentUser.ID
                                 rActividad(StringTable.GetString(-943715301)) = 1
                                 rActividad(StringTable.GetString(-943700953)) = CLng(GetSecondStepButton().Tag)
                                 ' Activity record of type 40, tied to the workflow's sub-line.
@@ -297,10 +297,10 @@ Partial Public Class frm_clHerramientas
                                 rPasoNuevo(StringTable.GetString(-943717850)) = Estructuras.dcTipoObjeto.Documento_Modelo
                                 rPasoNuevo(StringTable.GetString(-943715989)) = StringTable.GetString(-943617735) & GetCommentTextBox().Text
                                 rPasoNuevo(StringTable.GetString(-943714845)) = vlFecha
-                                rPasoNuevo(StringTable.GetString(-943714825)) = PermissionChecker.CurrentUser.ID
+                                rPasoNuevo(StringTable.GetString(-943714825)) = LicenseManager.CurrentUser.ID
                                 rPasoNuevo(StringTable.GetString(-943715327)) = vlAgenteAsignado
                                 rPasoNuevo(StringTable.GetString(-943700953)) = CLng(GetSecondButton().Tag)
-                                rPasoNuevo(StringTable.GetString(-943717840)) = PermissionChecker.CurrentUser.Nombre
+                                rPasoNuevo(StringTable.GetString(-943717840)) = LicenseManager.CurrentUser.Nombre
                                 rPasoNuevo(StringTable.GetString(-943700943)) = CType(1, Estructuras.acTipoActividad)
                                 rPasoNuevo(StringTable.GetString(-943704795)) = 1
                                 AppGlobals.Connection.Guardar(StringTable.GetString(-943681577), True)
@@ -320,10 +320,10 @@ Partial Public Class frm_clHerramientas
                             iEstadoNuevo = 4
                             DocumentoNuevo.Dispose()
                         Else
-                            sNombreAgente = PermissionChecker.DecodeCipherText(CStr(RenglonCliente(StringTable.GetString(-943671558))))
+                            sNombreAgente = LicenseManager.DecodeCipherText(CStr(RenglonCliente(StringTable.GetString(-943671558))))
                             iEstadoNuevo = 5
                         End If
-                        FillGridRow(iContador, CLng(RenglonCliente(StringTable.GetString(-943616018))), PermissionChecker.DecodeCipherText(CStr(RenglonCliente(StringTable.GetString(-943673070)))), sNombreAgente, iEstadoNuevo)
+                        FillGridRow(iContador, CLng(RenglonCliente(StringTable.GetString(-943616018))), LicenseManager.DecodeCipherText(CStr(RenglonCliente(StringTable.GetString(-943673070)))), sNombreAgente, iEstadoNuevo)
                         iContador += 1
                     Next RenglonCliente
                     AppGlobals.Connection.Ejecutar(StringTable.GetString(-943708796), False)
@@ -345,7 +345,7 @@ Partial Public Class frm_clHerramientas
                                 AppGlobals.Connection.Ejecutar(StringTable.GetString(-943708796), False)
                                 AppGlobals.Connection.Ejecutar(StringTable.GetString(-943703920), False)
                             End If
-                            sMensaje = PermissionChecker.DecodeCipherText(CStr(RenglonPendiente(StringTable.GetString(-943671558))))
+                            sMensaje = LicenseManager.DecodeCipherText(CStr(RenglonPendiente(StringTable.GetString(-943671558))))
                             ' The next folio is the current code plus 1. If saving it fails, the
                             ' following numbers are tried until one is accepted. Example: current
                             ' 120; 121 is taken, so 122 is stored. The loop ends only when
@@ -369,8 +369,8 @@ Partial Public Class frm_clHerramientas
                                 rFolio(StringTable.GetString(-943715995)) = vlFolio
                                 rFolio(StringTable.GetString(-943714849)) = Estructuras.dcTipoObjeto.Cliente
                                 rFolio(StringTable.GetString(-943714839)) = StringTable.GetString(-943617631) & GetCommentTextBox().Text
-                                rFolio(StringTable.GetString(-943656578)) = PermissionChecker.CurrentUser.ID
-                                rFolio(StringTable.GetString(-943715327)) = PermissionChecker.CurrentUser.Nombre
+                                rFolio(StringTable.GetString(-943656578)) = LicenseManager.CurrentUser.ID
+                                rFolio(StringTable.GetString(-943715327)) = LicenseManager.CurrentUser.Nombre
                                 rFolio(StringTable.GetString(-943685348)) = CLng(GetThirdStepButton().Tag)
                                 rFolio(StringTable.GetString(-943700953)) = DocumentoActual.IndiceLineaFlujoTrabajo
                                 rFolio(StringTable.GetString(-943716328)) = CType(3, Estructuras.dcEstadoDocumento)
@@ -408,7 +408,7 @@ Partial Public Class frm_clHerramientas
                             DocumentoActual.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo = 0
                             ' Saved as emulated, with the folio number as text and no assigned
                             ' agent.
-                            DocumentoActual.GuardarPaso(vlIndiceFolio, vlHoraServidor, PermissionChecker.CurrentUser.ID, Estructuras.flEstadoPaso.Emulado, 1, CStr(vlFolio), False, False, 0, True, False, True)
+                            DocumentoActual.GuardarPaso(vlIndiceFolio, vlHoraServidor, LicenseManager.CurrentUser.ID, Estructuras.flEstadoPaso.Emulado, 1, CStr(vlFolio), False, False, 0, True, False, True)
                             DocumentoActual.DesactivarProcesosAnteriores(Estructuras.flEstadoPaso.Emulado)
                             ' Built from the property as it stands after GuardarPaso; it was set
                             ' to 0 just before that call.
@@ -430,8 +430,8 @@ Partial Public Class frm_clHerramientas
                                         rAccion(StringTable.GetString(-943716875)) = ProcesoInicio.IndiceCliente
                                         rAccion(StringTable.GetString(-943700982)) = ProcesoInicio.IndiceDocumentoModelo
                                         rAccion(StringTable.GetString(-943717850)) = Estructuras.dcTipoObjeto.Documento_Modelo
-                                        rAccion(StringTable.GetString(-943714825)) = PermissionChecker.CurrentUser.ID
-                                        rAccion(StringTable.GetString(-943717840)) = PermissionChecker.CurrentUser.Nombre
+                                        rAccion(StringTable.GetString(-943714825)) = LicenseManager.CurrentUser.ID
+                                        rAccion(StringTable.GetString(-943717840)) = LicenseManager.CurrentUser.Nombre
                                         rAccion(StringTable.GetString(-943715301)) = 1
                                         rAccion(StringTable.GetString(-943700953)) = CLng(GetThirdStepButton().Tag)
                                         rAccion(StringTable.GetString(-943700943)) = CType(41, Estructuras.acTipoActividad)
@@ -443,13 +443,13 @@ Partial Public Class frm_clHerramientas
                             ProcesoInicio.Dispose()
                             iEstadoFolio = 7
                         ElseIf Not RenglonPendiente.IsNull(StringTable.GetString(-943616251)) Then
-                            sMensaje = PermissionChecker.DecodeCipherText(CStr(RenglonPendiente(StringTable.GetString(-943671558))))
+                            sMensaje = LicenseManager.DecodeCipherText(CStr(RenglonPendiente(StringTable.GetString(-943671558))))
                             iEstadoFolio = 5
                         Else
                             sMensaje = AppGlobals.Variables.MostrarSistema(StringTable.GetString(-943710376), 16)
                             iEstadoFolio = 5
                         End If
-                        FillGridRow(iContador, CLng(RenglonPendiente(StringTable.GetString(-943616018))), PermissionChecker.DecodeCipherText(CStr(RenglonPendiente(StringTable.GetString(-943673070)))), sMensaje, iEstadoFolio)
+                        FillGridRow(iContador, CLng(RenglonPendiente(StringTable.GetString(-943616018))), LicenseManager.DecodeCipherText(CStr(RenglonPendiente(StringTable.GetString(-943673070)))), sMensaje, iEstadoFolio)
                         iContador += 1
                     Next RenglonPendiente
                     AppGlobals.Connection.Ejecutar(StringTable.GetString(-943708796), False)
@@ -491,10 +491,10 @@ Partial Public Class frm_clHerramientas
                         End Using
                         ' The step goes to the id held in the action button's Tag rather than to
                         ' an agent from the list. The grid shows the button's text.
-                        DocumentoReasignado.GuardarPaso(0, vlFecha, PermissionChecker.CurrentUser.ID, CType(2, Estructuras.flEstadoPaso), 1, String.Empty, True, True, CLng(GetActionButton().Tag), False, False, False)
+                        DocumentoReasignado.GuardarPaso(0, vlFecha, LicenseManager.CurrentUser.ID, CType(2, Estructuras.flEstadoPaso), 1, String.Empty, True, True, CLng(GetActionButton().Tag), False, False, False)
                         DocumentoReasignado.Dispose()
                         sAccion = GetActionButton().Text
-                        FillGridRow(iContador, CLng(RenglonReasignado(StringTable.GetString(-943616018))), PermissionChecker.DecodeCipherText(CStr(RenglonReasignado(StringTable.GetString(-943673070)))), sAccion, 6)
+                        FillGridRow(iContador, CLng(RenglonReasignado(StringTable.GetString(-943616018))), LicenseManager.DecodeCipherText(CStr(RenglonReasignado(StringTable.GetString(-943673070)))), sAccion, 6)
                         iContador += 1
                     Next RenglonReasignado
                     AppGlobals.Connection.Ejecutar(StringTable.GetString(-943708796), False)
@@ -531,7 +531,7 @@ Partial Public Class frm_clHerramientas
                                 dtAgenda.Rows.Add(rAsignacion)
                                 AppGlobals.Connection.ValoresPredeterminados(dtAgenda, rAsignacion)
                                 rAsignacion(StringTable.GetString(-943717296)) = Me.Empresa
-                                rAsignacion(StringTable.GetString(-943716875)) = PermissionChecker.CurrentUser.ID
+                                rAsignacion(StringTable.GetString(-943716875)) = LicenseManager.CurrentUser.ID
                                 rAsignacion(StringTable.GetString(-943700982)) = rUsuario(StringTable.GetString(-943717056))
                                 rAsignacion(StringTable.GetString(-943662848)) = vlIndiceAsignacion
                                 iEstadoAgenda = 8
@@ -549,7 +549,7 @@ Partial Public Class frm_clHerramientas
                             If CByte(rAsignacion(StringTable.GetString(-943718184))) = 0 Then
                                 rAsignacion(StringTable.GetString(-943718184)) = 1
                             End If
-                            FillGridRow(iContador, CLng(rUsuario(StringTable.GetString(-943717056))), PermissionChecker.DecodeCipherText(CStr(rUsuario(StringTable.GetString(-943717029)))), PermissionChecker.CurrentUser.Nombre, iEstadoAgenda)
+                            FillGridRow(iContador, CLng(rUsuario(StringTable.GetString(-943717056))), LicenseManager.DecodeCipherText(CStr(rUsuario(StringTable.GetString(-943717029)))), LicenseManager.CurrentUser.Nombre, iEstadoAgenda)
                             iContador += 1
                         Next rUsuario
                     End Using

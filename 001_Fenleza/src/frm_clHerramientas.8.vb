@@ -152,13 +152,13 @@ Partial Public Class frm_clHerramientas
 
                 Dim CodigoClienteTmp As String = FindRowValueByTag(StringTable.GetString(-943619712), gRow).ToUpper
                 Dim IndiceCliente As Long = 0
-                Dim RfcClienteTmp As String = PermissionChecker.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943692518), gRow).ToUpper.Replace("_", String.Empty).Replace("-", String.Empty).Replace(".", String.Empty).Replace(" ", String.Empty), 1, 13))
+                Dim RfcClienteTmp As String = LicenseManager.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943692518), gRow).ToUpper.Replace("_", String.Empty).Replace("-", String.Empty).Replace(".", String.Empty).Replace(" ", String.Empty), 1, 13))
 
                 ' This length test, and the one before the person-type assignment, apply to the
                 ' encoded text. Anything under 12 is replaced by encoded "X", so it is later
                 ' stored with person type 1.
                 If RfcClienteTmp.Length < 12 Then
-                    RfcClienteTmp = PermissionChecker.EncodeCipherText("X")
+                    RfcClienteTmp = LicenseManager.EncodeCipherText("X")
                 End If
 
                 Using dtClienteConsulta As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943606356), StringTable.GetString(-943681577), True, True)
@@ -175,8 +175,8 @@ Partial Public Class frm_clHerramientas
                         ' so every value set below overrides them.
                         AppGlobals.Connection.ValoresPredeterminados(dtClienteConsulta, rwCliente)
 
-                        rwCliente(StringTable.GetString(-943717029)) = PermissionChecker.EncodeCipherText(NombreClienteTmp)
-                        rwCliente(StringTable.GetString(-943716409)) = PermissionChecker.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943686924), gRow))
+                        rwCliente(StringTable.GetString(-943717029)) = LicenseManager.EncodeCipherText(NombreClienteTmp)
+                        rwCliente(StringTable.GetString(-943716409)) = LicenseManager.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943686924), gRow))
                         rwCliente(StringTable.GetString(-943714849)) = RfcClienteTmp
                         rwCliente(StringTable.GetString(-943696601)) = 1
                         rwCliente(StringTable.GetString(-943717558)) = Empresa
@@ -199,20 +199,20 @@ Partial Public Class frm_clHerramientas
                     rwCliente(StringTable.GetString(-943636810)) = AppGlobals.Functions.ObtenerCodigoCliente(FindRowValueByTag(StringTable.GetString(-943619712), gRow))
                     ' Uppercased and cut to 20 characters.
                     rwCliente(StringTable.GetString(-943717850)) = Mid(FindRowValueByTag(StringTable.GetString(-943619712), gRow).ToUpper, 1, 20)
-                    rwCliente(StringTable.GetString(-943717442)) = PermissionChecker.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943619304), gRow))
+                    rwCliente(StringTable.GetString(-943717442)) = LicenseManager.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943619304), gRow))
                     rwCliente(StringTable.GetString(-943714819)) = TipoOperacion
                     rwCliente(StringTable.GetString(-943714825)) = 0
                     rwCliente(StringTable.GetString(-943715301)) = 0D
                     rwCliente(StringTable.GetString(-943706937)) = 0
                     rwCliente(StringTable.GetString(-943714582)) = 1
-                    rwCliente(StringTable.GetString(-943694227)) = PermissionChecker.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943619867), gRow))
+                    rwCliente(StringTable.GetString(-943694227)) = LicenseManager.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943619867), gRow))
                     ' Exactly 12 characters gives type 2. Any other length gives type 1.
                     If RfcClienteTmp.Length = 12 Then
                         rwCliente(StringTable.GetString(-943687687)) = 2 'Persona Moral
                     Else
                         rwCliente(StringTable.GetString(-943687687)) = 1 'Persona Fisica
                     End If
-                    rwCliente(StringTable.GetString(-943714845)) = PermissionChecker.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943619649), gRow))
+                    rwCliente(StringTable.GetString(-943714845)) = LicenseManager.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943619649), gRow))
 
                     rwCliente(StringTable.GetString(-943637230)) = 1
                     rwCliente(StringTable.GetString(-943686608)) = 1
@@ -268,26 +268,26 @@ Partial Public Class frm_clHerramientas
                         AppGlobals.Connection.ValoresPredeterminados(dtClientesContacto, rwClienteContacto)
 
                         rwClienteContacto(StringTable.GetString(-943717296)) = IndiceCliente
-                        rwClienteContacto(StringTable.GetString(-943717029)) = PermissionChecker.EncodeCipherText(StringTable.GetString(-943606701))
+                        rwClienteContacto(StringTable.GetString(-943717029)) = LicenseManager.EncodeCipherText(StringTable.GetString(-943606701))
                         rwClienteContacto(StringTable.GetString(-943716409)) = 1
 
                     Else
                         rwClienteContacto = dtClientesContacto.Rows(0)
                     End If
 
-                    rwClienteContacto(StringTable.GetString(-943717850)) = PermissionChecker.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943692524), gRow))
+                    rwClienteContacto(StringTable.GetString(-943717850)) = LicenseManager.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943692524), gRow))
                     ' Text is cut to 50, 60 or 5 characters before encoding, so the limits apply
                     ' to the plain text.
-                    rwClienteContacto(StringTable.GetString(-943715989)) = PermissionChecker.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943619605), gRow), 1, 50))
-                    rwClienteContacto(StringTable.GetString(-943718184)) = PermissionChecker.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943620092), gRow), 1, 50))
-                    rwClienteContacto(StringTable.GetString(-943714849)) = PermissionChecker.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943692469), gRow), 1, 60))
-                    rwClienteContacto(StringTable.GetString(-943714845)) = PermissionChecker.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943620018), gRow), 1, 50))
-                    rwClienteContacto(StringTable.GetString(-943717442)) = PermissionChecker.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943692423), gRow), 1, 50))
-                    rwClienteContacto(StringTable.GetString(-943714819)) = PermissionChecker.EncodeCipherText(Mid("Captura Independiete Archivo Inicial", 1, 50))
-                    rwClienteContacto(StringTable.GetString(-943714825)) = PermissionChecker.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943619999), gRow), 1, 5))
+                    rwClienteContacto(StringTable.GetString(-943715989)) = LicenseManager.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943619605), gRow), 1, 50))
+                    rwClienteContacto(StringTable.GetString(-943718184)) = LicenseManager.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943620092), gRow), 1, 50))
+                    rwClienteContacto(StringTable.GetString(-943714849)) = LicenseManager.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943692469), gRow), 1, 60))
+                    rwClienteContacto(StringTable.GetString(-943714845)) = LicenseManager.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943620018), gRow), 1, 50))
+                    rwClienteContacto(StringTable.GetString(-943717442)) = LicenseManager.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943692423), gRow), 1, 50))
+                    rwClienteContacto(StringTable.GetString(-943714819)) = LicenseManager.EncodeCipherText(Mid("Captura Independiete Archivo Inicial", 1, 50))
+                    rwClienteContacto(StringTable.GetString(-943714825)) = LicenseManager.EncodeCipherText(Mid(FindRowValueByTag(StringTable.GetString(-943619999), gRow), 1, 5))
                     ' On an existing contact this decodes the name already stored, because the
                     ' name is set only when the row is new.
-                    rwClienteContacto(StringTable.GetString(-943717840)) = PermissionChecker.DecodeCipherText(rwClienteContacto(StringTable.GetString(-943717029)))
+                    rwClienteContacto(StringTable.GetString(-943717840)) = LicenseManager.DecodeCipherText(rwClienteContacto(StringTable.GetString(-943717029)))
                     rwClienteContacto(StringTable.GetString(-943612742)) = "Ubicación Mixta"
                     ' The observation is stored under the contact type but keyed by IndiceCliente,
                     ' not by the contact row.
@@ -329,14 +329,14 @@ Partial Public Class frm_clHerramientas
 
                         If CType(rwUsuario.Item(StringTable.GetString(-943698700) & i), Byte) > 0 Then
 
-                            rwClienteReferencia(StringTable.GetString(-943698161) & i) = PermissionChecker.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943698161) & i, gRow))
+                            rwClienteReferencia(StringTable.GetString(-943698161) & i) = LicenseManager.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943698161) & i, gRow))
                             rwClienteReferencia(StringTable.GetString(-943698700) & i) = rwUsuario.Item(StringTable.GetString(-943698700) & i)
 
                         End If
 
                     Next
 
-                    rwClienteReferencia(StringTable.GetString(-943718184)) = PermissionChecker.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943692235), gRow))
+                    rwClienteReferencia(StringTable.GetString(-943718184)) = LicenseManager.EncodeCipherText(FindRowValueByTag(StringTable.GetString(-943692235), gRow))
                     rwClienteReferencia(StringTable.GetString(-943666836)) = 1
 
                     AppGlobals.Connection.Guardar(StringTable.GetString(-943681577), True)
@@ -396,7 +396,7 @@ Partial Public Class frm_clHerramientas
                     ' The step needs the document index, so the document must already be saved.
                     ' The statement after it and AvanzarProceso both depend on the line and
                     ' document from this step.
-                    flFlujoTrabajo.GuardarPaso(IndiceBilletesDocumento, FechaIni, PermissionChecker.CurrentUser.ID, Estructuras.flEstadoPaso.Activo, 1, String.Empty, True, False, CapturaInicio, False, False, False)
+                    flFlujoTrabajo.GuardarPaso(IndiceBilletesDocumento, FechaIni, LicenseManager.CurrentUser.ID, Estructuras.flEstadoPaso.Activo, 1, String.Empty, True, False, CapturaInicio, False, False, False)
                     AppGlobals.Connection.Ejecutar(StringTable.GetString(-943612550) & flFlujoTrabajo.IndiceLineaFlujoTrabajo & StringTable.GetString(-943703865) & IndiceBilletesDocumento & StringTable.GetString(-943703518), False)
 
                     flFlujoTrabajo.AvanzarProceso(True, FechaIni, False, CapturaInicio, False, False)
@@ -413,7 +413,7 @@ Partial Public Class frm_clHerramientas
                         rwSalida(StringTable.GetString(-943716875)) = IndiceCliente
                         rwSalida(StringTable.GetString(-943700982)) = IndiceBilletesDocumento
                         rwSalida(StringTable.GetString(-943717850)) = Estructuras.dcTipoObjeto.Actividades
-                        rwSalida(StringTable.GetString(-943714825)) = PermissionChecker.CurrentUser.ID
+                        rwSalida(StringTable.GetString(-943714825)) = LicenseManager.CurrentUser.ID
                         rwSalida(StringTable.GetString(-943715301)) = 1
                         rwSalida(StringTable.GetString(-943700953)) = CLng(GetPendingProcessCombo().Tag)
                         rwSalida(StringTable.GetString(-943700943)) = Estructuras.acTipoActividad.Actividad_Normal
@@ -438,10 +438,10 @@ Partial Public Class frm_clHerramientas
                         rwSalida(StringTable.GetString(-943717850)) = Estructuras.dcTipoObjeto.Actividades
                         rwSalida(StringTable.GetString(-943715989)) = "Ficha Cargada a Sistema " & GetDescriptionBox().Text
                         rwSalida(StringTable.GetString(-943714845)) = FechaIni
-                        rwSalida(StringTable.GetString(-943714825)) = PermissionChecker.CurrentUser.ID
+                        rwSalida(StringTable.GetString(-943714825)) = LicenseManager.CurrentUser.ID
                         rwSalida(StringTable.GetString(-943715327)) = CapturaInicio
                         rwSalida(StringTable.GetString(-943700953)) = CLng(GetSecondButton().Tag)
-                        rwSalida(StringTable.GetString(-943717840)) = PermissionChecker.CurrentUser.Nombre
+                        rwSalida(StringTable.GetString(-943717840)) = LicenseManager.CurrentUser.Nombre
                         rwSalida(StringTable.GetString(-943700943)) = Estructuras.acTipoActividad.Nota_Cliente
                         rwSalida(StringTable.GetString(-943704795)) = 1
 

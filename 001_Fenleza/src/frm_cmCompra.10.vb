@@ -135,7 +135,7 @@ Partial Public Class frm_cmCompra
                     ' This builds a comma-separated list of the user's work groups that closes
                     ' with ")", for the permission query below.
                     Dim Trigger1GruposTrabajo As String = StringTable.GetString(-943672130)
-                    For Each IndiceGrupoTrabajo As Long In PermissionChecker.CurrentUser.IndicesGrupoTrabajo
+                    For Each IndiceGrupoTrabajo As Long In LicenseManager.CurrentUser.IndicesGrupoTrabajo
                         Trigger1GruposTrabajo &= "," & CStr(IndiceGrupoTrabajo)
                     Next
                     Trigger1GruposTrabajo &= ")"

@@ -49,7 +49,7 @@ Partial Public Class frm_cmCompra
                     filtro = StringTable.GetString(-943657976)
                     ' The filter collects rows from one query per work group of the current user.
                     ' Each row appends one piece, and the closing piece is added after all groups.
-                    For Each grupo In PermissionChecker.CurrentUser.IndicesGrupoTrabajo
+                    For Each grupo In LicenseManager.CurrentUser.IndicesGrupoTrabajo
                         ReDim partes(8)
                         partes(0) = StringTable.GetString(-943657959)
                         partes(1) = grupo
@@ -68,7 +68,7 @@ Partial Public Class frm_cmCompra
                     Next
                     filtro = filtro & StringTable.GetString(-943695351)
                     ' The last argument is true only when TecnicoAlmacen is 1.
-                    AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.tsgPartidaAlmacen, Empresa, Linea, .IndiceAlmacen, AddressOf HandleLineAction, True, 4, filtro, Nothing, 0, Cancelar, Valor, String.Empty, Me, Nothing, AmountSettings.TecnicoAlmacen = 1)
+                    AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.tsgPartidaAlmacen, Empresa, Linea, .IndiceAlmacen, AddressOf HandleLineAction, True, 4, filtro, Nothing, 0, Cancelar, Valor, String.Empty, Me, Nothing, _datosEmpresa.TecnicoAlmacen = 1)
                 Case StringTable.GetString(-943692287)
                     Continuar = False
                     PopulateLotSerialLines(Linea)
@@ -218,7 +218,7 @@ Partial Public Class frm_cmCompra
             End If
             ' Each tax is rounded per line, so document tax totals are sums of already rounded
             ' amounts. For example, 270 at 16% gives 43.2, which becomes 43.20 with two decimals.
-            v = Decimal.Round(v, AmountSettings.DecimalImportesVenta)
+            v = Decimal.Round(v, _datosEmpresa.DecimalImportesVenta)
             vi += v
             ' The column name is built from the tax number. AccumulateTotals reads back the same
             ' names.
@@ -262,12 +262,12 @@ Partial Public Class frm_cmCompra
         Call WriteTotals()
     End Sub
     Private Sub WriteTotals()
-        AppGlobals.SetFieldText(GetFooterPanel2(), StringTable.GetString(-943658899), Format(Me._discountAmount, StringTable.GetString(-943679844) & AmountSettings.DecimalImportesVenta))
-        AppGlobals.SetFieldText(GetFooterPanel2(), StringTable.GetString(-943706549), Format(Me._subtotal, StringTable.GetString(-943679844) & AmountSettings.DecimalImportesVenta))
-        AppGlobals.SetFieldText(GetFooterPanel2(), StringTable.GetString(-943706520), Format(Me._total, StringTable.GetString(-943679844) & AmountSettings.DecimalImportesVenta))
+        AppGlobals.SetFieldText(GetFooterPanel2(), StringTable.GetString(-943658899), Format(Me._discountAmount, StringTable.GetString(-943679844) & _datosEmpresa.DecimalImportesVenta))
+        AppGlobals.SetFieldText(GetFooterPanel2(), StringTable.GetString(-943706549), Format(Me._subtotal, StringTable.GetString(-943679844) & _datosEmpresa.DecimalImportesVenta))
+        AppGlobals.SetFieldText(GetFooterPanel2(), StringTable.GetString(-943706520), Format(Me._total, StringTable.GetString(-943679844) & _datosEmpresa.DecimalImportesVenta))
 
         For Each impi As celImpuesto In Me._taxes
-            AppGlobals.SetFieldText(GetFooterPanel2(), StringTable.GetString(-943707745) & impi.Numero, Format(Me._taxAmounts(impi.Numero - 1), StringTable.GetString(-943679844) & AmountSettings.DecimalImportesVenta))
+            AppGlobals.SetFieldText(GetFooterPanel2(), StringTable.GetString(-943707745) & impi.Numero, Format(Me._taxAmounts(impi.Numero - 1), StringTable.GetString(-943679844) & _datosEmpresa.DecimalImportesVenta))
         Next impi
 
         Select Case _objectType
@@ -275,7 +275,7 @@ Partial Public Class frm_cmCompra
                 ' _extraCharge is shown only for these two document types and is not added to
                 ' _total.
                 If Me._extraCharge > 0 Then
-                    AppGlobals.SetFieldText(GetFooterPanel2(), StringTable.GetString(-943710164), Format(Me._extraCharge, StringTable.GetString(-943679844) & AmountSettings.DecimalImportesVenta))
+                    AppGlobals.SetFieldText(GetFooterPanel2(), StringTable.GetString(-943710164), Format(Me._extraCharge, StringTable.GetString(-943679844) & _datosEmpresa.DecimalImportesVenta))
                 End If
         End Select
         Dim cmn As DrataLor.ocxMostrarMoneda = GetCurrencyControl()

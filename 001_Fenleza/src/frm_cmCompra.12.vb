@@ -224,7 +224,7 @@ Partial Public Class frm_cmCompra
             Case "AgregarActividad" : AbrirActividadGeneral(_objectType, Indice, GetCustomerCodeControl().IndiceCliente)
             ' The form stays disabled while the location dialog is open and is re-enabled
             ' afterwards.
-            Case "Cambiar" : GeneralHabilitado(False) : DocumentHelper.ShowLocationDialog(Empresa, Indice, _objectType, Me, False) : GeneralHabilitado(True)
+            Case "Cambiar" : GeneralHabilitado(False) : DocumentOperations.ShowLocationDialog(Empresa, Indice, _objectType, Me, False) : GeneralHabilitado(True)
             Case StringTable.GetString(-943604524) : RecalculateDocument()
             Case "PosponerActividades" : PosponerActividad(LineaFlujoTrabajo)
             Case "SeguimientoActividades" : SeguimientoActividad(LineaFlujoTrabajo, dcTipoObjeto.Ninguno, 0)

@@ -338,7 +338,7 @@ Partial Public Class frm_cmCompra
     ''' on creation, nothing is processed and the function still returns True.
     ''' </summary>
     Private Function RunGeneralProcess(ByVal EsAlta As Boolean) As Boolean
-        Using Descontar As New ContentReader(Indice, _objectType, AppGlobals.Connection, True, EsAlta, String.Empty, 1, 0L)
+        Using Descontar As New InvoiceRenderer(Indice, _objectType, AppGlobals.Connection, True, EsAlta, String.Empty, 1, 0L)
             If Not Descontar._cancelled Then
                 Descontar.AddItem(Indice, _objectType, Nothing)
                 ' GeneralHabilitado is passed so the reader can enable and disable this form while

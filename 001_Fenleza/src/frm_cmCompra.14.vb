@@ -43,7 +43,7 @@ Partial Public Class frm_cmCompra
         Dim c As Decimal = GetPaymentMethodControl().ValorComision(importe)
         ' The price comes from the commission value and the document taxes, and C6 mirrors it
         ' before CalcularLinea so the line totals use it.
-        cp.Precio = DocumentHelper.ComputeNetAmount(c, _taxes)
+        cp.Precio = DocumentOperations.ComputeNetAmount(c, _taxes)
         ' This marker is what FindCommissionLine searches for. The interest line uses 2.
         cp.TipoComisionInteres = 1
         cl.Valor("C6") = cp.Precio
@@ -79,7 +79,7 @@ Partial Public Class frm_cmCompra
         AgregarPartida(km, 0, 1, cl, False)
         Dim cp As DrataLor.Estructuras.celPartida = DirectCast(cl.Objeto, DrataLor.Estructuras.celPartida)
         Dim c As Decimal = GetPaymentMethodControl().ValorIntereses(importe, 0)
-        cp.Precio = DocumentHelper.ComputeNetAmount(c, _taxes)
+        cp.Precio = DocumentOperations.ComputeNetAmount(c, _taxes)
         cp.TipoComisionInteres = 2
         cl.Valor("C6") = cp.Precio
         CalcularLinea(cl.Index)
@@ -111,7 +111,7 @@ Partial Public Class frm_cmCompra
 
     Private Sub OpenMessageForm(adjuntar As Boolean)
 
-        Dim fm As frm_crMensaje = DirectCast(AppGlobals.OpenFormInstance(GetCustomerCodeControl().IndiceCliente, StringTable.GetString(-943717132), Empresa, 0, -2, GetCustomerCodeControl().IndiceCliente, 0, 0, DrataLor.Estructuras.dcTipoObjeto.Cliente, LineaFlujoTrabajo, Nothing, Nothing, Nothing, True, PermissionChecker.CurrentUser.ID, 0, 0), frm_crMensaje)
+        Dim fm As frm_crMensaje = DirectCast(AppGlobals.OpenFormInstance(GetCustomerCodeControl().IndiceCliente, StringTable.GetString(-943717132), Empresa, 0, -2, GetCustomerCodeControl().IndiceCliente, 0, 0, DrataLor.Estructuras.dcTipoObjeto.Cliente, LineaFlujoTrabajo, Nothing, Nothing, Nothing, True, LicenseManager.CurrentUser.ID, 0, 0), frm_crMensaje)
         If adjuntar Then fm.AdjuntarDocumento(Indice, _objectType, GetDocumentFolioControl().SerieFolio, 0, DrataLor.Estructuras.dcTipoObjeto.Cliente)
 
     End Sub
@@ -204,7 +204,7 @@ Partial Public Class frm_cmCompra
     Private Sub RecalculateDocument()
 
         GeneralHabilitado(False)
-        DocumentHelper.ShowFiscalVouchers(Me, Empresa, Indice)
+        DocumentOperations.ShowFiscalVouchers(Me, Empresa, Indice)
         GeneralHabilitado(True)
 
     End Sub
@@ -230,9 +230,9 @@ Partial Public Class frm_cmCompra
         ' Quick purchases and other types differ only in the tenth argument to GuardarPaso.
         Select Case _objectType
             Case DrataLor.Estructuras.dcTipoObjeto.CompraRapida
-                LineaFlujoTrabajo.GuardarPaso(Indice, p, PermissionChecker.CurrentUser.ID, DrataLor.Estructuras.flEstadoPaso.Realizado, 1, GetDocumentFolioControl().Serie & GetDocumentFolioControl().Folio, False, False, 0, True, False, True)
+                LineaFlujoTrabajo.GuardarPaso(Indice, p, LicenseManager.CurrentUser.ID, DrataLor.Estructuras.flEstadoPaso.Realizado, 1, GetDocumentFolioControl().Serie & GetDocumentFolioControl().Folio, False, False, 0, True, False, True)
             Case Else
-                LineaFlujoTrabajo.GuardarPaso(Indice, p, PermissionChecker.CurrentUser.ID, DrataLor.Estructuras.flEstadoPaso.Realizado, 1, GetDocumentFolioControl().Serie & GetDocumentFolioControl().Folio, False, False, 0, False, False, True)
+                LineaFlujoTrabajo.GuardarPaso(Indice, p, LicenseManager.CurrentUser.ID, DrataLor.Estructuras.flEstadoPaso.Realizado, 1, GetDocumentFolioControl().Serie & GetDocumentFolioControl().Folio, False, False, 0, False, False, True)
         End Select
 
         ' Pending advance rows for this document line with no workflow index are removed before

@@ -37,7 +37,7 @@ Partial Class frm_cmCompra
     Friend WithEvents editButton As System.Windows.Forms.Button
     Friend WithEvents exitButton As System.Windows.Forms.Button
     Friend WithEvents gridPanel As System.Windows.Forms.Panel
-    Friend WithEvents dataLookup As DetailGrid
+    Friend WithEvents dataLookup As ContentHost
     Friend WithEvents filterPanel As System.Windows.Forms.Panel
     Friend WithEvents pricePanel As System.Windows.Forms.Panel
     Friend WithEvents codeBox As System.Windows.Forms.TextBox

@@ -10,13 +10,12 @@ Partial Public Class frm_cmCompra
 
 #Region "Campos"
 
-    Friend WithEvents _codeBox As System.Windows.Forms.TextBox
     Friend WithEvents _codeLabel As System.Windows.Forms.Label
     Friend WithEvents _codePanel As System.Windows.Forms.Panel
     Friend WithEvents _amountBox As System.Windows.Forms.TextBox
     Friend WithEvents _amountLabel2 As System.Windows.Forms.Label
     Friend WithEvents _dateLabel2 As System.Windows.Forms.Label
-    Friend WithEvents _lineState As LineGrid
+    Friend WithEvents _lineState As DateDisplay
     Friend WithEvents _paymentPanel As System.Windows.Forms.Panel
     Friend WithEvents _acceptButton As System.Windows.Forms.Button
     Friend WithEvents _totalLabel As System.Windows.Forms.Label
@@ -135,8 +134,8 @@ Partial Public Class frm_cmCompra
                         If TipoPago = 0 Then TipoPago = 2
                     End If
                 End If
-                GetDataLookup().AsignarReferencia(Empresa, Indice, _objectType, _
-                AmountSettings.DecimalImportesVenta, dcTipoObjeto.cmFactura, False, TipoPago)
+                GetDataLookup().Cargar(Empresa, Indice, _objectType, _
+                _datosEmpresa.DecimalImportesVenta, dcTipoObjeto.cmFactura, False, TipoPago)
         End Select
 
         Cargando = False

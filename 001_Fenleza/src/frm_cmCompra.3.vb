@@ -52,17 +52,17 @@ Partial Public Class frm_cmCompra
                 ' The tax collection starts empty here. Tab 1 later adds one grid column for each
                 ' entry it holds at that time.
                 _taxes = New Collection
-                GetCurrencyControl().Iniciar(AppGlobals.Connection, AppContext.Application.Info, Empresa, AmountSettings.DecimalTipoCambio, True, True)
-                GetCustomerCodeControl().Iniciar(AppGlobals.Connection, AppContext.Application.Info, Empresa, dcTipoObjeto.Impuesto, True, False)
+                GetCurrencyControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, _datosEmpresa.DecimalTipoCambio, True, True)
+                GetCustomerCodeControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, dcTipoObjeto.Impuesto, True, False)
                 GetCustomerCodeControl().AplicarFiltroGeneral = StringTable.GetString(-943654133)
-                GetDocumentFolioControl().Iniciar(AppGlobals.Connection, AppContext.Application.Info, Empresa, _objectType)
-                GetPaymentMethodControl().Iniciar(AppGlobals.Connection, AppContext.Application.Info, Empresa, dcTipoObjeto.Impuesto, PermissionChecker.CurrentUser.IndicesGrupoTrabajo)
+                GetDocumentFolioControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, _objectType)
+                GetPaymentMethodControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, dcTipoObjeto.Impuesto, LicenseManager.CurrentUser.IndicesGrupoTrabajo)
                 ' QTarjeta loads the concept control with a different object type and concept
                 ' filter than every other type.
                 If _objectType = dcTipoObjeto.QTarjeta Then
-                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, AppContext.Application.Info, Empresa, dcTipoObjeto.Observaciones, 0, dcTipoConcepto.Evento, dcTipoObjeto.Ninguno)
+                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, dcTipoObjeto.Observaciones, 0, dcTipoConcepto.Evento, dcTipoObjeto.Ninguno)
                 Else
-                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, AppContext.Application.Info, Empresa, dcTipoObjeto.Distancia, 0, dcTipoConcepto.Todos, dcTipoObjeto.Ninguno)
+                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, dcTipoObjeto.Distancia, 0, dcTipoConcepto.Todos, dcTipoObjeto.Ninguno)
                 End If
                 accBoton.Tag = String.Empty
                 InitializeControls()
@@ -78,22 +78,22 @@ Partial Public Class frm_cmCompra
                 Dim permitido As Boolean = False
                 Select Case _objectType
                     Case DrataLor.Estructuras.dcTipoObjeto.Cliente
-                        permitido = PermissionChecker.HasPermission(StringTable.GetString(-943604719), Empresa)
+                        permitido = LicenseManager.HasPermission(StringTable.GetString(-943604719), Empresa)
                     Case DrataLor.Estructuras.dcTipoObjeto.QCompra
-                        permitido = PermissionChecker.HasPermission(StringTable.GetString(-943604676), Empresa)
+                        permitido = LicenseManager.HasPermission(StringTable.GetString(-943604676), Empresa)
                     Case DrataLor.Estructuras.dcTipoObjeto.QOrdenCliente
                     Case DrataLor.Estructuras.dcTipoObjeto.QTarjeta
-                        If PermissionChecker.HasPermission(StringTable.GetString(-943604667), Empresa) Then permitido = True
+                        If LicenseManager.HasPermission(StringTable.GetString(-943604667), Empresa) Then permitido = True
                 End Select
                 barra = GetToolStrip()
                 AppGlobals.AddToolStripSeparator(barra, StringTable.GetString(-943639449), String.Empty)
                 SetToolStrip(barra)
-                If _objectType = DrataLor.Estructuras.dcTipoObjeto.Cliente AndAlso PermissionChecker.HasPermission(StringTable.GetString(-943604616), Empresa) Then
+                If _objectType = DrataLor.Estructuras.dcTipoObjeto.Cliente AndAlso LicenseManager.HasPermission(StringTable.GetString(-943604616), Empresa) Then
                     barra = GetToolStrip()
                     AppGlobals.AddToolStripButton(Nombre, barra, StringTable.GetString(-943620364), 2, StringTable.GetString(-943661118), String.Empty, 0, AddressOf BarraBotonClick)
                     SetToolStrip(barra)
                 End If
-                If _objectType = DrataLor.Estructuras.dcTipoObjeto.QTarjeta AndAlso PermissionChecker.HasPermission(StringTable.GetString(-943604596), Empresa) Then
+                If _objectType = DrataLor.Estructuras.dcTipoObjeto.QTarjeta AndAlso LicenseManager.HasPermission(StringTable.GetString(-943604596), Empresa) Then
                     barra = GetToolStrip()
                     AppGlobals.AddToolStripButton(Nombre, barra, StringTable.GetString(-943604592), 28, StringTable.GetString(-943604574), String.Empty, 0, AddressOf BarraBotonClick)
                     SetToolStrip(barra)
@@ -131,7 +131,7 @@ Partial Public Class frm_cmCompra
                 Select Case _objectType
                     ' This button is added after BuildToolbar, so it follows the standard buttons.
                     Case DrataLor.Estructuras.dcTipoObjeto.QCompra, DrataLor.Estructuras.dcTipoObjeto.QTarjeta
-                        If PermissionChecker.HasPermission(StringTable.GetString(-943604546), Empresa) Then
+                        If LicenseManager.HasPermission(StringTable.GetString(-943604546), Empresa) Then
                             barra = GetToolStrip()
                             AppGlobals.AddToolStripButton(String.Empty, barra, StringTable.GetString(-943604524), 47, String.Empty, String.Empty, 0, AddressOf BarraBotonClick, StringTable.GetString(-943681953), 3)
                             SetToolStrip(barra)
@@ -140,7 +140,7 @@ Partial Public Class frm_cmCompra
 
                 LogoTipoObjeto(_objectType, 1)
 
-                If _objectType = DrataLor.Estructuras.dcTipoObjeto.QCompra AndAlso PermissionChecker.HasPermission(StringTable.GetString(-943604484), Empresa) Then
+                If _objectType = DrataLor.Estructuras.dcTipoObjeto.QCompra AndAlso LicenseManager.HasPermission(StringTable.GetString(-943604484), Empresa) Then
                     barra = GetToolStrip()
                     AppGlobals.AddToolStripSeparator(barra, StringTable.GetString(-943603938), String.Empty)
                     SetToolStrip(barra)
@@ -153,9 +153,9 @@ Partial Public Class frm_cmCompra
                 ' keeps its previous value, which starts as False.
                 Select Case _objectType
                     Case DrataLor.Estructuras.dcTipoObjeto.QCompra
-                        _hasPermission = PermissionChecker.HasPermission(StringTable.GetString(-943603919), Empresa)
+                        _hasPermission = LicenseManager.HasPermission(StringTable.GetString(-943603919), Empresa)
                     Case DrataLor.Estructuras.dcTipoObjeto.QTarjeta
-                        _hasPermission = PermissionChecker.HasPermission(StringTable.GetString(-943603879), Empresa)
+                        _hasPermission = LicenseManager.HasPermission(StringTable.GetString(-943603879), Empresa)
                 End Select
             End With ' Me
             Exit Sub
@@ -171,7 +171,7 @@ Partial Public Class frm_cmCompra
                 With GetCaptureControl()
                     ' The grid is started only once. Columns are added only while it has none, so
                     ' a grid that already has columns keeps them.
-                    If Not .Cargado Then .Iniciar(AppContext.Application.Info, PermissionChecker.Icons, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                    If Not .Cargado Then .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
                     If .TotalColumnas = 0 Then
                         ' Drawing is turned off while the columns are added and turned back on
                         ' after the last one.
@@ -187,11 +187,11 @@ Partial Public Class frm_cmCompra
                         ' sit one position earlier.
                         Select Case _objectType
                             Case DrataLor.Estructuras.dcTipoObjeto.QTarjeta
-                                .AgregarColumna(StringTable.GetString(-943678879), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 18), 100, Captura.celTipoCampo.ctcNumero, Captura.celEditable.ceNoPide, AmountSettings.DecimalCantidades, HorizontalAlignment.Right)
+                                .AgregarColumna(StringTable.GetString(-943678879), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 18), 100, Captura.celTipoCampo.ctcNumero, Captura.celEditable.ceNoPide, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right)
                             Case DrataLor.Estructuras.dcTipoObjeto.Cliente, DrataLor.Estructuras.dcTipoObjeto.QCompra
-                                .AgregarColumna(StringTable.GetString(-943678879), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 8), 100, Captura.celTipoCampo.ctcNumero, Captura.celEditable.ceNoPide, AmountSettings.DecimalCantidades, HorizontalAlignment.Right)
+                                .AgregarColumna(StringTable.GetString(-943678879), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 8), 100, Captura.celTipoCampo.ctcNumero, Captura.celEditable.ceNoPide, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right)
                         End Select
-                        .AgregarColumna(StringTable.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 3), 100, Captura.celTipoCampo.ctcNumero, Captura.celEditable.cePidePlanta, AmountSettings.DecimalCantidades, HorizontalAlignment.Right, Captura.celOpcional.cosSoloLectura)
+                        .AgregarColumna(StringTable.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 3), 100, Captura.celTipoCampo.ctcNumero, Captura.celEditable.cePidePlanta, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, Captura.celOpcional.cosSoloLectura)
                         Select Case _objectType
                             ' This hidden column exists only for QCompra and QTarjeta.
                             Case DrataLor.Estructuras.dcTipoObjeto.QCompra, DrataLor.Estructuras.dcTipoObjeto.QTarjeta
@@ -203,30 +203,30 @@ Partial Public Class frm_cmCompra
                         .AgregarColumna(StringTable.GetString(-943603841), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 14), 80, Captura.celTipoCampo.ctcNumero, Captura.celEditable.cePidePlanta, 6, HorizontalAlignment.Right, Captura.celOpcional.cosPedir)
 
                         .AgregarColumna(StringTable.GetString(-943706536), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 13), 100, Captura.celTipoCampo.ctcNumero, Captura.celEditable.cePidePlanta, 6, HorizontalAlignment.Right, Captura.celOpcional.cosPedir)
-                        .AgregarColumna(StringTable.GetString(-943706549), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 5), 100, Captura.celTipoCampo.ctcNumero, Captura.celEditable.ceNoPide, AmountSettings.DecimalImportesVenta, HorizontalAlignment.Right)
+                        .AgregarColumna(StringTable.GetString(-943706549), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 5), 100, Captura.celTipoCampo.ctcNumero, Captura.celEditable.ceNoPide, _datosEmpresa.DecimalImportesVenta, HorizontalAlignment.Right)
                         ' Each tax column's key is a fixed prefix plus the tax's Numero, and its
                         ' header is the tax's Nombre. For example, taxes numbered 1 and 2 give the
                         ' keys prefix & "1" and prefix & "2". The order follows the collection.
                         For Each pue As celImpuesto In _taxes
-                            .AgregarColumna(StringTable.GetString(-943707745) & pue.Numero, pue.Nombre, 100, Captura.celTipoCampo.ctcNumero, Captura.celEditable.ceNoPide, AmountSettings.DecimalImportesVenta, HorizontalAlignment.Right)
+                            .AgregarColumna(StringTable.GetString(-943707745) & pue.Numero, pue.Nombre, 100, Captura.celTipoCampo.ctcNumero, Captura.celEditable.ceNoPide, _datosEmpresa.DecimalImportesVenta, HorizontalAlignment.Right)
                         Next pue
                         ' The last column comes after every tax column, however many taxes there
                         ' are.
-                        .AgregarColumna(StringTable.GetString(-943706520), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 6), 100, Captura.celTipoCampo.ctcNumero, Captura.celEditable.ceNoPide, AmountSettings.DecimalImportesVenta, HorizontalAlignment.Right)
+                        .AgregarColumna(StringTable.GetString(-943706520), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661261), 6), 100, Captura.celTipoCampo.ctcNumero, Captura.celEditable.ceNoPide, _datosEmpresa.DecimalImportesVenta, HorizontalAlignment.Right)
                         .Dibujar = True
                     End If
                 End With ' Captura
                 ' The breakdown grid is prepared together with the item grid, under the same
                 ' load-once and add-columns-only-when-empty rules.
                 With GetLineCaptureControl()
-                    If Not .Cargado Then .Iniciar(AppContext.Application.Info, PermissionChecker.Icons, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                    If Not .Cargado Then .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
                     If .TotalColumnas = 0 Then
                         .Dibujar = False
                         ' The first column has no header and is never asked for. Every other
                         ' column in this grid is captured as breakdown data.
                         .AgregarColumna(StringTable.GetString(-943654005), String.Empty, 30, Captura.celTipoCampo.ctcTexto, Captura.celEditable.ceNoPide, 0, HorizontalAlignment.Left, Captura.celOpcional.cosNulo)
                         .AgregarColumna(StringTable.GetString(-943692287), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 1), 250, Captura.celTipoCampo.ctcTexto, Captura.celEditable.cePideDesglose, 50)
-                        .AgregarColumna(StringTable.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 11), 80, Captura.celTipoCampo.ctcNumero, Captura.celEditable.cePideDesglose, AmountSettings.DecimalCantidades, HorizontalAlignment.Right)
+                        .AgregarColumna(StringTable.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 11), 80, Captura.celTipoCampo.ctcNumero, Captura.celEditable.cePideDesglose, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right)
                         .AgregarColumna(StringTable.GetString(-943665291), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 2), 100, Captura.celTipoCampo.ctcTexto, Captura.celEditable.cePideDesglose, 30)
                         .AgregarColumna(StringTable.GetString(-943654010), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 3), 100, Captura.celTipoCampo.ctcFecha, Captura.celEditable.cePideDesglose, 0, HorizontalAlignment.Left, Captura.celOpcional.cosNulo)
                         .AgregarColumna(StringTable.GetString(-943653969), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 4), 100, Captura.celTipoCampo.ctcFecha, Captura.celEditable.cePideDesglose, 0, HorizontalAlignment.Left, Captura.celOpcional.cosNulo)

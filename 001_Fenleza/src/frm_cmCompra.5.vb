@@ -223,7 +223,7 @@ Partial Public Class frm_cmCompra
                                 ' For types other than purchase and production, the two buttons
                                 ' hidden just above come back only while the document is still
                                 ' started and the user holds the permission.
-                                If _documentStatus = dcEstadoDocumento.Iniciado AndAlso PermissionChecker.HasPermission(StringTable.GetString(-943605490), Empresa) Then
+                                If _documentStatus = dcEstadoDocumento.Iniciado AndAlso LicenseManager.HasPermission(StringTable.GetString(-943605490), Empresa) Then
                                     AppGlobals.Functions.BotonVisible(GetToolStrip(), StringTable.GetString(-943684645), True, True)
                                     AppGlobals.Functions.BotonVisible(GetToolStrip(), StringTable.GetString(-943682002), True, True)
                                 End If
@@ -234,11 +234,11 @@ Partial Public Class frm_cmCompra
                         Dim cancelarDocumento As Boolean = False
                         Select Case _objectType
                             Case dcTipoObjeto.ReciboVenta
-                                cancelarDocumento = PermissionChecker.HasPermission(StringTable.GetString(-943605460), Empresa)
+                                cancelarDocumento = LicenseManager.HasPermission(StringTable.GetString(-943605460), Empresa)
                             Case dcTipoObjeto.ReciboCompra
-                                cancelarDocumento = PermissionChecker.HasPermission(StringTable.GetString(-943605429), Empresa)
+                                cancelarDocumento = LicenseManager.HasPermission(StringTable.GetString(-943605429), Empresa)
                             Case dcTipoObjeto.ReciboProduccion
-                                cancelarDocumento = PermissionChecker.HasPermission(StringTable.GetString(-943605424), Empresa)
+                                cancelarDocumento = LicenseManager.HasPermission(StringTable.GetString(-943605424), Empresa)
                         End Select
                         Using dtOt As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943605385) & Indice & StringTable.GetString(-943605310), True)
                             ' Cancelling is withdrawn when the count query returns zero or the

@@ -129,7 +129,7 @@ Partial Public Class frm_cmCompra
             Select Case _objectType
                 Case dcTipoObjeto.RecepcionProductos, dcTipoObjeto.OrdenCompra
                     GeneralHabilitado(False)
-                    DocumentHelper.ShowLocationDialog(Empresa, Indice, _objectType, Me, False)
+                    DocumentOperations.ShowLocationDialog(Empresa, Indice, _objectType, Me, False)
                     GeneralHabilitado(True)
             End Select
         End If
@@ -243,7 +243,7 @@ Partial Public Class frm_cmCompra
                     ' Stock is checked only on new documents. Results 1 to 6 each reject with
                     ' their own message, with xCadena placed into the text. Any other result lets
                     ' the save continue.
-                    Select Case DocumentHelper.ValidateLineStock(GetCaptureControl(), _datosEmpresa.ImpedirExistenciaNegativa, _objectType, _documentType, Empresa, AppGlobals.Connection.HoraServidor(), xCadena)
+                    Select Case DocumentOperations.ValidateLineStock(GetCaptureControl(), _datosEmpresa.ImpedirExistenciaNegativa, _objectType, _documentType, Empresa, AppGlobals.Connection.HoraServidor(), xCadena)
                         Case 1
                             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943681577), 17, String.Empty).Replace(StringTable.GetString(-943704606), xCadena), MsgBoxStyle.Information, StringTable.GetString(-943712925))
                             ObtenerFichas().BotonSeleccionado(False, False) = 1

@@ -82,8 +82,8 @@ Partial Public Class frm_cmCompra
                         dr("IncluirEnCorte") = _documentIndex
                         dr("Almacen_Manual") = _documentType
                         dr("ID_Folio") = GetDocumentFolioControl().IndiceFolio
-                        dr("IDClienteFolio") = PermissionChecker.CurrentUser.ID
-                        dr("Descripci_Folio") = PermissionChecker.CurrentUser.Nombre
+                        dr("IDClienteFolio") = LicenseManager.CurrentUser.ID
+                        dr("Descripci_Folio") = LicenseManager.CurrentUser.Nombre
                         For Each impuesto As Estructuras.celImpuesto In _taxes
                             ' Tax 1 is always flagged. A higher tax is flagged only if its
                             ' amount is above zero. _taxAmounts is zero-based while Numero
@@ -308,9 +308,9 @@ Partial Public Class frm_cmCompra
                                                         ' unit price to QuitarExistencia. Otherwise both are
                                                         ' passed as zero.
                                                         If oPartida.IndiceMovimientoOrigen > 0 Then
-                                                            AppGlobals.Connection.QuitarExistencia(Indice, GetDocumentConceptControl().IndiceConceptoDocumento, oPartida.IndiceProducto, oPartida.IndiceAlmacen, dcmCostoNuevo, cActualizar.ID, Estructuras.prMetodoCosteo.kPEPS, CDec(cActualizar.Valor("NetoLinea")), AmountSettings.ManejoExistenciaNegativa, lvarHora, _objectType, oPartida.ColeccionSerieLotePedimento, ccError, Nothing, Empresa, True, False, 0, False, oPartida.IndiceMovimientoOrigen, False, CDec(drMovimiento("PrecioOriginal_Pesos")), True)
+                                                            AppGlobals.Connection.QuitarExistencia(Indice, GetDocumentConceptControl().IndiceConceptoDocumento, oPartida.IndiceProducto, oPartida.IndiceAlmacen, dcmCostoNuevo, cActualizar.ID, Estructuras.prMetodoCosteo.kPEPS, CDec(cActualizar.Valor("NetoLinea")), _datosEmpresa.ManejoExistenciaNegativa, lvarHora, _objectType, oPartida.ColeccionSerieLotePedimento, ccError, Nothing, Empresa, True, False, 0, False, oPartida.IndiceMovimientoOrigen, False, CDec(drMovimiento("PrecioOriginal_Pesos")), True)
                                                         Else
-                                                            AppGlobals.Connection.QuitarExistencia(Indice, GetDocumentConceptControl().IndiceConceptoDocumento, oPartida.IndiceProducto, oPartida.IndiceAlmacen, dcmCostoNuevo, cActualizar.ID, Estructuras.prMetodoCosteo.kPEPS, CDec(cActualizar.Valor("NetoLinea")), AmountSettings.ManejoExistenciaNegativa, lvarHora, _objectType, oPartida.ColeccionSerieLotePedimento, ccError, Nothing, Empresa, False, False, 0, False, 0, False, 0D, False)
+                                                            AppGlobals.Connection.QuitarExistencia(Indice, GetDocumentConceptControl().IndiceConceptoDocumento, oPartida.IndiceProducto, oPartida.IndiceAlmacen, dcmCostoNuevo, cActualizar.ID, Estructuras.prMetodoCosteo.kPEPS, CDec(cActualizar.Valor("NetoLinea")), _datosEmpresa.ManejoExistenciaNegativa, lvarHora, _objectType, oPartida.ColeccionSerieLotePedimento, ccError, Nothing, Empresa, False, False, 0, False, 0, False, 0D, False)
                                                         End If
                                                 End Select
                                                 oPartida.AlmacenProcesado = 1

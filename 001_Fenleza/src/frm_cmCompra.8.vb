@@ -87,8 +87,8 @@ Dim dueDate As DateTime
                row(StringTable.GetString(-943704769)) = _documentType
                row(StringTable.GetString(-943715924)) = referenceSeries
                row(StringTable.GetString(-943694072)) = folioReference
-               row(StringTable.GetString(-943694078)) = PermissionChecker.CurrentUser.ID
-               row(StringTable.GetString(-943686608)) = PermissionChecker.CurrentUser.Nombre
+               row(StringTable.GetString(-943694078)) = LicenseManager.CurrentUser.ID
+               row(StringTable.GetString(-943686608)) = LicenseManager.CurrentUser.Nombre
                ' The new key is read back only after the save, and the taxes below depend on it.
                Call AppGlobals.Connection.Guardar(StringTable.GetString(-943681577), True)
                invoiceIndex = CLng(row(StringTable.GetString(-943717056)))
@@ -167,15 +167,15 @@ Dim interestLine As capLinea
           If commissionLine IsNot Nothing Then baseAmount -= CDec(commissionLine.Valor(StringTable.GetString(-943706520)))
           If interestLine IsNot Nothing Then baseAmount -= CDec(interestLine.Valor(StringTable.GetString(-943706520)))
           ' The commission is charged together with the advance, not spread over the installments.
-          advanceAmount = Decimal.Round(GetPaymentMethodControl().ValorAnticipo(baseAmount) + GetPaymentMethodControl().ValorComision(baseAmount), AmountSettings.DecimalImportesVenta)
-          installmentAmount = Decimal.Round(GetPaymentMethodControl().ValorParcialidad(baseAmount, 0), AmountSettings.DecimalImportesVenta)
+          advanceAmount = Decimal.Round(GetPaymentMethodControl().ValorAnticipo(baseAmount) + GetPaymentMethodControl().ValorComision(baseAmount), _datosEmpresa.DecimalImportesVenta)
+          installmentAmount = Decimal.Round(GetPaymentMethodControl().ValorParcialidad(baseAmount, 0), _datosEmpresa.DecimalImportesVenta)
           firstInstallmentAmount = installmentAmount
           scheduledTotal = (installmentAmount * installmentCount) + advanceAmount
           ' Whatever rounding leaves over goes to the first installment, so the installments plus
           ' the advance add up to the financed amount with interest. With 1000 financed, no
           ' advance and 3 installments: 333.33 × 3 = 999.99, the 0.01 left over makes the first
           ' installment 333.34.
-          firstInstallmentAmount = firstInstallmentAmount + Decimal.Round((GetPaymentMethodControl().ValorFinanciadoConIntereses(baseAmount, 0) + advanceAmount) - scheduledTotal, AmountSettings.DecimalImportesVenta)
+          firstInstallmentAmount = firstInstallmentAmount + Decimal.Round((GetPaymentMethodControl().ValorFinanciadoConIntereses(baseAmount, 0) + advanceAmount) - scheduledTotal, _datosEmpresa.DecimalImportesVenta)
           ' The status numbers documents in order. When there is an advance, it takes number 1 and
           ' the installments follow it.
           status = 0
@@ -185,7 +185,7 @@ Dim interestLine As capLinea
                extraDocuments += 1
                ' Every document receives the same total count, which is installmentCount +
                ' extraDocuments, because the counter is bumped before any document is created.
-               If CreateInstallmentDocument(GetPaymentMethodControl().TipoDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentMethodControl().SerieDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentMethodControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.Anticipo), status, startDate, advanceAmount, documentTaxes, AmountSettings.DecimalImportesVenta, installmentCount + extraDocuments) = False Then Return False
+               If CreateInstallmentDocument(GetPaymentMethodControl().TipoDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentMethodControl().SerieDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentMethodControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.Anticipo), status, startDate, advanceAmount, documentTaxes, _datosEmpresa.DecimalImportesVenta, installmentCount + extraDocuments) = False Then Return False
           End If
           ' Incluyendo Parcialidades
           Call AppGlobals.Functions.IniciarProgreso(1, True, installmentCount, Me)
@@ -318,7 +318,7 @@ Private Sub HandleToolbarAction(ByVal sender As Object, ByVal value As Boolean)
                          Call MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943717423), 26, ""), MsgBoxStyle.Information, StringTable.GetString(-943712925))
                     End If
                End If
-               If GetPaymentMethodControl().VerificarAcceso(PermissionChecker.CurrentUser.IndicesGrupoTrabajo) = False And state = 1 Then
+               If GetPaymentMethodControl().VerificarAcceso(LicenseManager.CurrentUser.IndicesGrupoTrabajo) = False And state = 1 Then
                     state = 0
                     Call MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943717423), 14, ""), MsgBoxStyle.Information, StringTable.GetString(-943712925))
                End If
@@ -356,7 +356,7 @@ Dim applyTaxes As Byte
      ' Taxes are reloaded only for new documents of purchase invoices, purchase orders and
      ' remissions. Returns keep their taxes. Tax lines and totals are rewritten in every case.
      If Nuevo And applyTaxes = 1 Then
-          Call AppGlobals.Connection.CargarImpuestos(_taxes, Empresa, imImpuestos.Cliente, GetCustomerCodeControl().IndiceCliente, dcTipoObjeto.Cliente, _customer.RFC, AmountSettings.RFC, False)
+          Call AppGlobals.Connection.CargarImpuestos(_taxes, Empresa, imImpuestos.Cliente, GetCustomerCodeControl().IndiceCliente, dcTipoObjeto.Cliente, _customer.RFC, _datosEmpresa.RFC, False)
      End If
      Call FillTaxLines()
      Call WriteTotals()

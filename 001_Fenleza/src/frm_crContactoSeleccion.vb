@@ -71,7 +71,7 @@ Public Class frm_crContactoSeleccion
     ''' <summary>
     ''' The view's selection is passed to subscribers unchanged.
     ''' </summary>
-    Private Sub GetContactView_Seleccionados(ByVal p0 As Collection) Handles GetContactView.Seleccionados
+    Private Sub GetContactView_Seleccionados(ByVal p0 As Collection) Handles GetContactView.TratarReferenciasELDETOR
         RaiseEvent Seleccionados(p0)
     End Sub
 

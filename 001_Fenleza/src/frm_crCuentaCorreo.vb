@@ -69,7 +69,7 @@ Public Class frm_crCuentaCorreo
             TextoRequerido5.Text = StringTable.GetString(-943609836)
             RadioConfigContacto.Checked = True
 
-            Dim Tabla1 As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943609809) & Empresa & StringTable.GetString(-943609733) & DrataLor.Estructuras.dcTipoObjeto.frmFichaGeneralContacto & StringTable.GetString(-943717957) & PermissionChecker.CurrentUser.ID, True)
+            Dim Tabla1 As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943609809) & Empresa & StringTable.GetString(-943609733) & DrataLor.Estructuras.dcTipoObjeto.frmFichaGeneralContacto & StringTable.GetString(-943717957) & LicenseManager.CurrentUser.ID, True)
             Using (Tabla1)
                 ' CheckBox1 starts checked only when the lookup finds no row, or a zero count, for
                 ' this company, object type and user.
@@ -175,7 +175,7 @@ Public Class frm_crCuentaCorreo
 
                 ValidacionCampos = AppGlobals.Connection.ValidarCamposVentana(Me, Campos, StringTable.GetString(-943609679), False)
                 If Not ValidacionCampos.Valido Then
-                    ObtenerCampos().epm(ValidacionCampos.IndiceContenido, False)
+                    ObtenerCampos().SelectById(ValidacionCampos.IndiceContenido, False)
                     MsgBox(AppGlobals.Variables.MostrarSistema(StringTable.GetString(-943667312), ValidacionCampos.MensajeError), MsgBoxStyle.Information, StringTable.GetString(-943712925))
                     AppGlobals.Functions.DarFoco(ValidacionCampos.Objeto, True)
                     Return False
@@ -199,7 +199,7 @@ Public Class frm_crCuentaCorreo
                 ' contact object type and user as the lookup that sets this checkbox's default on
                 ' a new account.
                 If CheckBox1.Checked Then
-                    AppGlobals.Connection.Ejecutar(StringTable.GetString(-943609633) & Empresa & StringTable.GetString(-943609733) & DrataLor.Estructuras.dcTipoObjeto.frmFichaGeneralContacto & StringTable.GetString(-943717957) & PermissionChecker.CurrentUser.ID, False)
+                    AppGlobals.Connection.Ejecutar(StringTable.GetString(-943609633) & Empresa & StringTable.GetString(-943609733) & DrataLor.Estructuras.dcTipoObjeto.frmFichaGeneralContacto & StringTable.GetString(-943717957) & LicenseManager.CurrentUser.ID, False)
                 End If
 
                 Using TablaGeneral As System.Data.DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943609702) & Indice, StringTable.GetString(-943681577), True, True)
@@ -214,7 +214,7 @@ Public Class frm_crCuentaCorreo
                         AppGlobals.Connection.ValoresPredeterminados(TablaGeneral, DatosCampos)
                         DatosCampos.Item(StringTable.GetString(-943717296)) = Empresa
                         DatosCampos.Item(StringTable.GetString(-943714839)) = DrataLor.Estructuras.dcTipoObjeto.frmFichaGeneralContacto
-                        DatosCampos.Item(StringTable.GetString(-943698694)) = PermissionChecker.CurrentUser.ID
+                        DatosCampos.Item(StringTable.GetString(-943698694)) = LicenseManager.CurrentUser.ID
                         DatosCampos.Item(StringTable.GetString(-943715327)) = 1
                     End If
 
@@ -366,7 +366,7 @@ Public Class frm_crCuentaCorreo
 
         ' The order is positional. The values are joined with a fixed separator and passed as one
         ' string to EnviarCorreoUnico, and the Byte is converted to text.
-        Dim ValoresPrueba() As String = {TextoRequerido2.Text, TextoRequerido10.Text, TextoRequerido3.Text, TextoRequerido5.Text, TextoRequerido1.Text, TipoConfiguracion, PermissionChecker.CurrentUser.Nombre}
+        Dim ValoresPrueba() As String = {TextoRequerido2.Text, TextoRequerido10.Text, TextoRequerido3.Text, TextoRequerido5.Text, TextoRequerido1.Text, TipoConfiguracion, LicenseManager.CurrentUser.Nombre}
 
         ' The confirmation appears only when the returned string matches. Any other result only
         ' ends the progress.

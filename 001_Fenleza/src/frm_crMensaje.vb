@@ -91,7 +91,7 @@ Public Class frm_crMensaje
             LogoTipoObjeto(20, 2)
 
             'Ver si puede ver los botones para avanzar iluminación
-            If (Not AppGlobals.FindOpenEntry(IndiceOrigen, Me.Name, Empresa, Indice) Is Nothing AndAlso Not AppGlobals.FindOpenEntry(IndiceOrigen, Me.Name, Empresa, Indice).mLineas Is Nothing) And Not Nuevo Then
+            If (Not AppGlobals.FindOpenEntry(IndiceOrigen, Me.Name, Empresa, Indice) Is Nothing AndAlso Not AppGlobals.FindOpenEntry(IndiceOrigen, Me.Name, Empresa, Indice).NavigateHandler Is Nothing) And Not Nuevo Then
                 With Me.ucFrmCorreo
                     AppGlobals.AddToolStripSeparator(.BarraPrincipal, "gcsi_tlb", String.Empty)
                     AppGlobals.AddToolStripButton("", .BarraPrincipal, StringTable.GetString(-943679612), 21, StringTable.GetString(-943679612), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
@@ -100,7 +100,7 @@ Public Class frm_crMensaje
             End If
 
             ' Anyone other than the user who loaded the message loses save and mailbox commands.
-            If PermissionChecker.CurrentUser.ID <> Me.mIndiceUsuarioCarga Then
+            If LicenseManager.CurrentUser.ID <> Me.mIndiceUsuarioCarga Then
                 AppGlobals.Functions.BotonVisible(Me.ucFrmCorreo.BarraPrincipal, "ctr_guardar", False, True)
                 AppGlobals.Functions.BotonVisible(Me.ucFrmCorreo.BarraPrincipal, "ctr_mail_recibidos", False, True)
                 AppGlobals.Functions.BotonVisible(Me.ucFrmCorreo.BarraPrincipal, "ctr_mail_redactado", False, True)

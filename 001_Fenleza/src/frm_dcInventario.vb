@@ -50,7 +50,7 @@ Public Class frm_dcInventario
 
                             Dim bEncontrado1 As Byte = 0
 
-                            If PermissionChecker.HasPermission("grpVentasTodasSucursales", Me.mEmpresa) = False Then
+                            If LicenseManager.HasPermission("grpVentasTodasSucursales", Me.mEmpresa) = False Then
                                 Using mPartidas As DataTable = AppGlobals.Connection.Consultar("SELECT U.* FROM usuarios_almacenes U WHERE noalmacen <> 0 AND nocliente = " & mCelPartida.IndiceClasificacion & " AND nousuario = " & mIndiceVendedor, True)
                                     If mPartidas.Rows.Count > 0 Then
                                         Dim mCeldas As DataRow = mPartidas.Rows(0)
@@ -97,7 +97,7 @@ Public Class frm_dcInventario
                                 ' does not change the IN result.
                                 Dim mGrupos As String = "grpVentasTodasSucursales"
 
-                                For Each mGrupoTrabajo As Long In PermissionChecker.CurrentUser.IndicesGrupoTrabajo
+                                For Each mGrupoTrabajo As Long In LicenseManager.CurrentUser.IndicesGrupoTrabajo
                                     Using mUsuarios As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM usuarios_grupos where nogrupo = " & mGrupoTrabajo & " AND nosucursal = " & 4 & " AND nodepartamento = " & 13 & " AND noestatus = " & CByte(49) & "", True)
                                         For Each mCeldas As DataRow In mUsuarios.Rows
                                             mGrupos += "," & CStr(mCeldas("nousuario"))
@@ -274,7 +274,7 @@ Public Class frm_dcInventario
                 Case Estructuras.dcTipoObjeto.VentasPendientes
                     ' The apply button, and so the stock transfer, exists only for pending sales
                     ' and only with this permission.
-                    If PermissionChecker.HasPermission("ModificarPreciosCotizacion", mEmpresa) Then
+                    If LicenseManager.HasPermission("ModificarPreciosCotizacion", mEmpresa) Then
                         AppGlobals.AddToolStripSeparator(ToolStrip, "tsArrows", String.Empty)
                         AppGlobals.AddToolStripButton(Nombre, ToolStrip, "tsAplicar", 1, "Aplicar", String.Empty, 0, New EventHandler(AddressOf Cmd_Click), String.Empty, 1)
                     End If

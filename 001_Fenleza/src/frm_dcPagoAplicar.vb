@@ -79,9 +79,9 @@ Partial Public Class frm_dcPagoAplicar
 		Select Case mIndice
 			Case 0
 				If TipoObjetoPropietario = dcTipoObjeto.Cliente Then
-					ItDecimalMoneda = AmountSettings.DecimalImportesVenta
+					ItDecimalMoneda = _datosEmpresa.DecimalImportesVenta
 				Else
-					ItDecimalMoneda = AmountSettings.DecimalImportesCompra
+					ItDecimalMoneda = _datosEmpresa.DecimalImportesCompra
 				End If
 
 				BotonGeneral()
@@ -116,11 +116,11 @@ Partial Public Class frm_dcPagoAplicar
 					pnDatosProveedor.Hide()
 				End If
 
-				ocxMonedaCliente.Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, AmountSettings.DecimalTipoCambio, True, True)
+				ocxMonedaCliente.Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, _datosEmpresa.DecimalTipoCambio, True, True)
 				ocxMonedaCliente.MostrarGuardar(False)
 				ocxMonedaCliente.PermitirCambiarTipoCambio(True)
 
-				blComplementoPagoActivado = PermissionChecker.HasPermission("ComplementoPago", Empresa)
+				blComplementoPagoActivado = LicenseManager.HasPermission("ComplementoPago", Empresa)
 
 			Case Else
 
@@ -184,7 +184,7 @@ Partial Public Class frm_dcPagoAplicar
 						End If
 
 						Dim blAplicaPeso As Boolean = False
-						Dim CobraPesosPagoDoble As Long = DocumentHelper.GetEntityIndex(Empresa)
+						Dim CobraPesosPagoDoble As Long = DocumentOperations.GetEntityIndex(Empresa)
 
 						' Only current movements of this party dated on or before the paying
 						' document, with a balance of at least 0.1, are listed. For clients and
@@ -446,7 +446,7 @@ Partial Public Class frm_dcPagoAplicar
 			Case 1
 
 				Dim dfAplicar As Date = CDate(btFecha.Tag).Date
-				Dim miEmpresa As Long = DocumentHelper.GetEntityIndex(Empresa)
+				Dim miEmpresa As Long = DocumentOperations.GetEntityIndex(Empresa)
 
 				' The complement's paid total is reset before the loop accumulates it again for
 				' each qualifying row.
@@ -535,7 +535,7 @@ Partial Public Class frm_dcPagoAplicar
 								End If
 
 								ImporteDiferencia = Decimal.Round(dcImporteAplicar - miImporteAplicaM1, 6, MidpointRounding.AwayFromZero)
-								DocumentHelper.InsertPaymentDocument(tpdocTipoObjeto, Empresa, mfImpuestos, ImporteDiferencia, ltObjetoFKPagos, tpTipoObjetoPagos, miEmpresa, ltIndiceCntAfectar, CLng(dgvRow.Tag), CType(dgvRow.Cells("colTipo").Tag, dcTipoObjeto))
+								DocumentOperations.InsertPaymentDocument(tpdocTipoObjeto, Empresa, mfImpuestos, ImporteDiferencia, ltObjetoFKPagos, tpTipoObjetoPagos, miEmpresa, ltIndiceCntAfectar, CLng(dgvRow.Tag), CType(dgvRow.Cells("colTipo").Tag, dcTipoObjeto))
 
 							ElseIf dcImporteAplicar < miImporteAplicaM1 Then
 
@@ -549,7 +549,7 @@ Partial Public Class frm_dcPagoAplicar
 								End If
 
 								ImporteDiferencia = Decimal.Round(miImporteAplicaM1 - dcImporteAplicar, 6, MidpointRounding.AwayFromZero)
-								DocumentHelper.InsertPaymentDocument(tpdocTipoObjeto, Empresa, mfImpuestos, ImporteDiferencia, ltObjetoFKPagos, tpTipoObjetoPagos, miEmpresa, ltIndiceCntAfectar, CLng(dgvRow.Tag), CType(dgvRow.Cells("colTipo").Tag, dcTipoObjeto))
+								DocumentOperations.InsertPaymentDocument(tpdocTipoObjeto, Empresa, mfImpuestos, ImporteDiferencia, ltObjetoFKPagos, tpTipoObjetoPagos, miEmpresa, ltIndiceCntAfectar, CLng(dgvRow.Tag), CType(dgvRow.Cells("colTipo").Tag, dcTipoObjeto))
 							End If
 						End Using
 
@@ -637,7 +637,7 @@ Partial Public Class frm_dcPagoAplicar
 										miCFDIPAGO.ImpSaldoInsoluto = Decimal.Round(miCFDIPAGO.ImpSaldoAnt - miCFDIPAGO.ImpPagado, ItDecimalMoneda, MidpointRounding.AwayFromZero)
 
 
-										If DocumentHelper.GetEntityIndex(Empresa) = miIndiceMoneda And Not dcTipoCambio = 1 Then
+										If DocumentOperations.GetEntityIndex(Empresa) = miIndiceMoneda And Not dcTipoCambio = 1 Then
 
 											miCFDIPAGO.TipoCambioDR = dcTipoCambio
 
@@ -753,7 +753,7 @@ Partial Public Class frm_dcPagoAplicar
 					Using mfImpuestos As New clsImpuestosDocumento(AppGlobals.Connection, ltIndiceDocumentoAnterior)
 						Dim miImporteRound As Decimal = Decimal.Round(celComplemento.ImportePagado, ItDecimalMoneda, MidpointRounding.AwayFromZero)
 
-						Dim LongId As Long = DocumentHelper.InsertFiscalDocument(Empresa, ltObjetoFKPagos, ltIndiceDocumentoAnterior, tpTipoObjetoDocumento, btTipoCambio.Text, ltIndiceMoneda, dcTipoCambio, miImporteRound, mfImpuestos, ltIndiceFormaPago, ltIndiceBanco, ltIndiceCntAfectar, 0, ltIndiceDocumentoAnterior, ltIndiceDocumentoAnterior, 2, 0, txRFCPagador, celComplemento)
+						Dim LongId As Long = DocumentOperations.InsertFiscalDocument(Empresa, ltObjetoFKPagos, ltIndiceDocumentoAnterior, tpTipoObjetoDocumento, btTipoCambio.Text, ltIndiceMoneda, dcTipoCambio, miImporteRound, mfImpuestos, ltIndiceFormaPago, ltIndiceBanco, ltIndiceCntAfectar, 0, ltIndiceDocumentoAnterior, ltIndiceDocumentoAnterior, 2, 0, txRFCPagador, celComplemento)
 						CargarListadosCXXC(LongId)
 					End Using
 				End If
@@ -1024,7 +1024,7 @@ Partial Public Class frm_dcPagoAplicar
 						If Not ValidarFecha(IndiceMovimientoCXXC, CLng(.Item("IndiceObjeto"))) Then Return False
 				End Select
 
-				Dim rdlistaprecios As New PaymentApplier
+				Dim rdlistaprecios As New DocumentSender
 				rdlistaprecios.QueueSend(IndiceMovimientoCXXC, CType(.Item("TipoObjeto"), dcTipoObjeto), Not blEstadoCredito, Not blEstadoCredito, 0, Nothing)
 			End With
 		End Using
@@ -1062,14 +1062,14 @@ Partial Public Class frm_dcPagoAplicar
 				' Invoices dated from FechaReforma2012 on are checked with the CFDI 4.0 reader,
 				' and older ones with the legacy reader.
 				If dfFechaDocumento >= AppGlobals.Variables.FechaReforma2012 Then
-					Using cf As New CfdV40Reader(AppGlobals.Connection)
+					Using cf As New QueryRepository(AppGlobals.Connection)
 						If Not cf.CheckStatus(IndiceMovimiento, False) Then
 							MsgBox(AppGlobals.Variables.MostrarSistema("FechaAfectacionAvalias0", 20), MsgBoxStyle.Information, "Fenleza")
 							Return False
 						End If
 					End Using
 				Else
-					Using cf As New LegacyCfdReader(AppGlobals.Connection)
+					Using cf As New BlobStore(AppGlobals.Connection)
 						If Not cf.HasFlaggedRecord(IndiceMovimiento, False) Then
 							MsgBox(AppGlobals.Variables.MostrarSistema("FechaAfectacionAvalias0", 20), MsgBoxStyle.Information, "Fenleza")
 							Return False
@@ -1078,14 +1078,14 @@ Partial Public Class frm_dcPagoAplicar
 
 				End If
 			Case dcTipoFolio.Nota
-				Using cn As New FolioValidator(AppGlobals.Connection)
+				Using cn As New DocumentStamper(AppGlobals.Connection)
 					If Not cn.TryStamp(IndiceMovimiento, False, txDocumentoFolio, tpEstadoDocumento, Me) Then
 						MsgBox(AppGlobals.Variables.MostrarSistema("FechaAfectacionAvalias0", 20) & vbCrLf & cn.MensajeError, MsgBoxStyle.Information, "Fenleza")
 						Return False
 					End If
 				End Using
 			Case dcTipoFolio.ComplementoPago
-				Using cp As New CfdiValidator(AppGlobals.Connection)
+				Using cp As New EmisorComprobante(AppGlobals.Connection)
 					If Not cp.EmitirComprobante(IndiceMovimiento, False, txDocumentoFolio, tpEstadoDocumento, Me, False, False) Then
 						MsgBox(AppGlobals.Variables.MostrarSistema("FechaAfectacionAvalias0", 20) & vbCrLf & cp.MensajeError, MsgBoxStyle.Information, "Fenleza")
 						Return False
@@ -1113,7 +1113,7 @@ Partial Public Class frm_dcPagoAplicar
 		If Not blComplementoPagoActivado Then Return
 
 		Dim blModifico As Boolean = False
-		Dim miPeso As Long = DocumentHelper.GetEntityIndex(Empresa)
+		Dim miPeso As Long = DocumentOperations.GetEntityIndex(Empresa)
 
 		For Each dgvRow As DataGridViewRow In dgvPagos.Rows
 			If Not CLng(dgvRow.Cells("Moneda").Tag) = miPeso Then

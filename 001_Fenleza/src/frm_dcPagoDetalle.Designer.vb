@@ -17,7 +17,7 @@ Partial Class frm_dcPagoDetalle
     'InitializeComponent() es necesario para el Diseñador de Windows Forms
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.Pnl_Automatico = New Fenleza.DetailGrid()
+        Me.Pnl_Automatico = New Fenleza.ContentHost()
         Me.Pnl_AutomaticoContenedor = New System.Windows.Forms.Panel()
         Me.Pnl_AutomaticoContenedor.SuspendLayout()
         Me.SuspendLayout()
@@ -56,6 +56,6 @@ Partial Class frm_dcPagoDetalle
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents Pnl_Automatico As DetailGrid
+    Friend WithEvents Pnl_Automatico As ContentHost
     Friend WithEvents Pnl_AutomaticoContenedor As System.Windows.Forms.Panel
 End Class

@@ -1,5 +1,4 @@
 Imports DrataLor.Estructuras
-Imports DrataLor.Constantes
 
 Public Class frm_dcPagoDetalle
     Inherits frmDatos
@@ -108,7 +107,7 @@ Public Class frm_dcPagoDetalle
                 Call CrearFichas(1)
                 ObtenerFichas().BotonCargado(1) = True
 
-                Pnl_Automatico.CargarLineas(Empresa, Indice, mTipoObjeto, mMascaraImportes, mTipoObjeto, False, 0)
+                Pnl_Automatico.Cargar(Empresa, Indice, mTipoObjeto, mMascaraImportes, mTipoObjeto, False, 0)
         End Select
 
         ObtenerFichas().BotonCargado(indice) = True
@@ -120,7 +119,7 @@ Public Class frm_dcPagoDetalle
     End Sub
 
     Protected Overrides Sub BorrarPrincipal()
-        Pnl_Automatico.LimpiarDatos()
+        Pnl_Automatico.Borrar()
 
         MyBase.BorrarPrincipal()
     End Sub

@@ -15,7 +15,7 @@ Partial Public Class frm_dcPagoPagar
                 ' The loop body runs exactly once; a result of -1 from SelectRecordIndex means the
                 ' selection was cancelled, and nothing is exported.
                 Do
-                    id = DocumentHelper.SelectRecordIndex(AddressOf GeneralHabilitado, Empresa, Indice, GetLch().IndiceFolio, Me)
+                    id = DocumentOperations.SelectRecordIndex(AddressOf GeneralHabilitado, Empresa, Indice, GetLch().IndiceFolio, Me)
                     If id = -1 Then Exit Sub
                 Loop While False
 
@@ -54,30 +54,30 @@ Partial Public Class frm_dcPagoPagar
                             ' Documents dated on or after FechaReforma2012 are read with
                             ' CfdV40Reader, and earlier ones with LegacyCfdReader.
                             If CType(objDatos.Rows(0)(StringTable.GetString(-943717819)), Date) >= AppGlobals.Variables.FechaReforma2012 Then
-                                Using M As New CfdV40Reader(AppGlobals.Connection)
+                                Using M As New QueryRepository(AppGlobals.Connection)
                                     IO.File.WriteAllBytes(sCadenaArchivo & StringTable.GetString(-943694325), M.GetEncodedBytes(Indice))
                                 End Using
                             Else
-                                Using M As New LegacyCfdReader(AppGlobals.Connection)
+                                Using M As New BlobStore(AppGlobals.Connection)
                                     IO.File.WriteAllBytes(sCadenaArchivo & StringTable.GetString(-943694325), M.GetContent(Indice))
                                 End Using
 
                             End If
 
                         Case 4
-                            Using M As New FolioValidator(AppGlobals.Connection)
+                            Using M As New DocumentStamper(AppGlobals.Connection)
                                 IO.File.WriteAllBytes(sCadenaArchivo & StringTable.GetString(-943694325), M.GetStampedXml(Indice))
                             End Using
 
                         Case 6
-                            Using M As New CfdiValidator(AppGlobals.Connection)
+                            Using M As New EmisorComprobante(AppGlobals.Connection)
                                 IO.File.WriteAllBytes(sCadenaArchivo & StringTable.GetString(-943694325), M.ObtenerXmlDocumento(Indice))
 
                             End Using
 
                     End Select
                     If lec Or led Then
-                        Using objAnexos As New ContentReader(AppGlobals.Connection, id)
+                        Using objAnexos As New InvoiceRenderer(AppGlobals.Connection, id)
                             objAnexos.AddItem(Indice, _objectType, Nothing)
 
                             If lec Then
@@ -160,7 +160,7 @@ Partial Public Class frm_dcPagoPagar
         End Select
         ' And does not short-circuit, so RequierePagoCliente is always called, even when an
         ' earlier condition is already false.
-        Me.GetHeaderPanel().Visible = Me.GetLcd().TipoConcepto = dcTipoConcepto.Pago And Me._objectType = dcTipoObjeto.dcPagoPagar And PermissionChecker.MaxWorkGroups > 16 And CfdiStatus = 2 And clsComplementoFiscal.RequierePagoCliente(Me.GetLct().Codigo)
+        Me.GetHeaderPanel().Visible = Me.GetLcd().TipoConcepto = dcTipoConcepto.Pago And Me._objectType = dcTipoObjeto.dcPagoPagar And LicenseManager.MaxWorkGroups > 16 And CfdiStatus = 2 And clsComplementoFiscal.RequierePagoCliente(Me.GetLct().Codigo)
     End Sub
 
 End Class

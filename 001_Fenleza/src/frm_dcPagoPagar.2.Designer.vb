@@ -31,7 +31,7 @@ Partial Class frm_dcPagoPagar
     Friend WithEvents _panelTotals As System.Windows.Forms.Panel
     Friend WithEvents _panelNotes As System.Windows.Forms.Panel
     Friend WithEvents _panelBalance As System.Windows.Forms.Panel
-    Friend WithEvents _docSettings As DetailGrid
+    Friend WithEvents _docSettings As ContentHost
     Friend WithEvents _toolStrip As System.Windows.Forms.ToolStrip
     Friend WithEvents _buttonSave As System.Windows.Forms.Button
     Friend WithEvents _panelCommands As System.Windows.Forms.Panel
@@ -42,7 +42,7 @@ Partial Class frm_dcPagoPagar
     Friend WithEvents _labelDueDate As System.Windows.Forms.Label
     Friend WithEvents _panelCurrencyRow As System.Windows.Forms.Panel
     Friend WithEvents _labelCurrencyRow As System.Windows.Forms.Label
-    Friend WithEvents _paymentInfo As LineGrid
+    Friend WithEvents _paymentInfo As DateDisplay
     Friend WithEvents _panelDetail As System.Windows.Forms.Panel
     Friend WithEvents _panelCharges As System.Windows.Forms.Panel
 End Class

@@ -1,7 +1,7 @@
 Partial Public Class frm_dcPagoPagar
     Inherits Fenleza.frmDatos
 
-    Friend WithEvents _customerBalance As LinkedObjectPanel
+    Friend WithEvents _customerBalance As ColumnSetupControl
     Friend WithEvents _contentPanel As System.Windows.Forms.Panel
     Friend WithEvents _labelInterest As System.Windows.Forms.Label
     Friend WithEvents _buttonCancel As System.Windows.Forms.Button
@@ -36,7 +36,7 @@ Partial Public Class frm_dcPagoPagar
 #End Region
 
 #Region " Métodos Públicos "
-    Public Overrides Sub Cargar(Optional ByVal mIndice As Long = 0, Optional ByVal mEmpresa As Long = 0, Optional ByVal mTipoDocumento As Long = 0, Optional ByVal mIndiceDocumentoAnterior As Long = 0, Optional ByVal mIndiceCliente As Long = 0, Optional ByVal Opcion4 As Long = 0, Optional ByVal mTipoObjetoPropietario As DrataLor.Estructuras.dcTipoObjeto = 0, Optional ByVal mLineaFlujoTrabajo As DrataLor.clsLineaFlujoTrabajo = Nothing)
+    Public Overrides Sub Cargar(ByVal mIndice As Long, ByVal mEmpresa As Long, ByVal mTipoDocumento As Long, ByVal mIndiceDocumentoAnterior As Long, ByVal mIndiceCliente As Long, ByVal Opcion4 As Long, ByVal mTipoObjetoPropietario As DrataLor.Estructuras.dcTipoObjeto, ByVal mLineaFlujoTrabajo As DrataLor.clsLineaFlujoTrabajo)
         MyBase.Cargar(mIndice, mEmpresa, mTipoDocumento, mIndiceDocumentoAnterior, mIndiceCliente, Opcion4, mTipoObjetoPropietario, mLineaFlujoTrabajo)
         Me._objectType = mTipoDocumento
         Me.CustomerIndex = mIndiceDocumentoAnterior

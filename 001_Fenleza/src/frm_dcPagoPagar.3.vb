@@ -41,9 +41,9 @@ Partial Public Class frm_dcPagoPagar
             End If
             Me.Text = AppGlobals.Languages.MensajePantallaReferencia(StringTable.GetString(-943672299), StringTable.GetString(-943672299), CInt(Me._objectType), String.Empty) & StringTable.GetString(-943711179)
             Call Me.MostrarGuardar(False)
-            Me.GetLcf().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, AmountSettings.DecimalTipoCambio, True, True)
+            Me.GetLcf().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, _datosEmpresa.DecimalTipoCambio, True, True)
             Me.GetLch().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, Me._objectType)
-            Me.GetPaymentMethodControl().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, Me.TipoObjetoPropietario, PermissionChecker.CurrentUser.IndicesGrupoTrabajo)
+            Me.GetPaymentMethodControl().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, Me.TipoObjetoPropietario, LicenseManager.CurrentUser.IndicesGrupoTrabajo)
             Me.GetExchangeRateControl().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, dcTipoObjeto.TipoCambio, True, False)
             Me.GetFirstTaxCatalogControl().Iniciar(AppGlobals.Connection, StringTable.GetString(-943693350))
             Me.GetSecondTaxCatalogControl().Iniciar(AppGlobals.Connection, StringTable.GetString(-943693368))
@@ -107,12 +107,12 @@ Partial Public Class frm_dcPagoPagar
                     ' The invoice control further down is also left uninitialised for it.
                     Select Case Me.ParentKind
                         Case dcTipoObjeto.Cliente
-                            If PermissionChecker.HasPermission(StringTable.GetString(-943596946), Me.Empresa) = True Then
+                            If LicenseManager.HasPermission(StringTable.GetString(-943596946), Me.Empresa) = True Then
                                 mrgHerramientas = Me.GetLda()
                                 Call AppGlobals.AddToolStripButton(Me.Nombre, mrgHerramientas, StringTable.GetString(-943604574), 22, StringTable.GetString(-943604574), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                                 Me.SetLda(mrgHerramientas)
                             End If
-                            If PermissionChecker.HasPermission(StringTable.GetString(-943596939), Me.Empresa) = True Then
+                            If LicenseManager.HasPermission(StringTable.GetString(-943596939), Me.Empresa) = True Then
                                 mrgHerramientas = Me.GetLda()
                                 Call AppGlobals.AddToolStripButton(Me.Nombre, mrgHerramientas, StringTable.GetString(-943597125), 24, String.Empty, String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                                 Me.SetLda(mrgHerramientas)
@@ -120,7 +120,7 @@ Partial Public Class frm_dcPagoPagar
                         ' For a supplier, one permission adds both buttons. For a client, each
                         ' button has its own permission check.
                         Case dcTipoObjeto.Proveedor
-                            If PermissionChecker.HasPermission(StringTable.GetString(-943604596), Me.Empresa) = True Then
+                            If LicenseManager.HasPermission(StringTable.GetString(-943604596), Me.Empresa) = True Then
                                 mrgHerramientas = Me.GetLda()
                                 Call AppGlobals.AddToolStripButton(Me.Nombre, mrgHerramientas, StringTable.GetString(-943604574), 22, StringTable.GetString(-943604574), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                                 Me.SetLda(mrgHerramientas)
@@ -138,13 +138,13 @@ Partial Public Class frm_dcPagoPagar
                     Me.SetLda(mrgHerramientas)
                     Select Case Me.ParentKind
                         Case dcTipoObjeto.Cliente
-                            If PermissionChecker.HasPermission(StringTable.GetString(-943596946), Me.Empresa) = True Then
+                            If LicenseManager.HasPermission(StringTable.GetString(-943596946), Me.Empresa) = True Then
                                 mrgHerramientas = Me.GetLda()
                                 Call AppGlobals.AddToolStripButton(Me.Nombre, mrgHerramientas, StringTable.GetString(-943604592), 28, StringTable.GetString(-943604574), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                                 Me.SetLda(mrgHerramientas)
                             End If
                         Case dcTipoObjeto.Proveedor
-                            If PermissionChecker.HasPermission(StringTable.GetString(-943604596), Me.Empresa) = True Then
+                            If LicenseManager.HasPermission(StringTable.GetString(-943604596), Me.Empresa) = True Then
                                 mrgHerramientas = Me.GetLda()
                                 Call AppGlobals.AddToolStripButton(Me.Nombre, mrgHerramientas, StringTable.GetString(-943604592), 28, StringTable.GetString(-943604574), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                                 Me.SetLda(mrgHerramientas)
@@ -155,7 +155,7 @@ Partial Public Class frm_dcPagoPagar
             ' This reads _client.RFC, so _client must be set before InitializeForm is called
             ' with index 0. _clientIndex and ParentKind feed the same lookup. The results fill
             ' the Collection created at the top of this branch.
-            Call AppGlobals.Connection.CargarImpuestos(Me._taxes, Me.Empresa, imImpuestos.Tasa, Me._clientIndex, Me.ParentKind, Me._client.RFC, AmountSettings.RFC, False)
+            Call AppGlobals.Connection.CargarImpuestos(Me._taxes, Me.Empresa, imImpuestos.Tasa, Me._clientIndex, Me.ParentKind, Me._client.RFC, _datosEmpresa.RFC, False)
             Dim impuesto As celImpuesto
 
             ' Each tax expects a container in Ldc named by a prefix plus its Numero, holding a
@@ -186,9 +186,9 @@ Partial Public Class frm_dcPagoPagar
                 ' both the permission passed fourth and one more.
                 Case dcTipoObjeto.GastoPagar, dcTipoObjeto.PagoAnticipoPagar, dcTipoObjeto.PagoGlobalRetencion, dcTipoObjeto.PagoGlobalISR
                     manejador = AddressOf Me.BarraBotonClick
-                    Call AppGlobals.BuildToolbar(Me.GetLda(), False, PermissionChecker.HasPermission(StringTable.GetString(-943590390), Me.Empresa), False, PermissionChecker.HasPermission(StringTable.GetString(-943590378), Me.Empresa), False, True, False, True, manejador, True, habilitarOpcion)
-                    If PermissionChecker.HasPermission(StringTable.GetString(-943590378), Me.Empresa) Then
-                        If PermissionChecker.HasPermission(StringTable.GetString(-943590351), Me.Empresa) Then
+                    Call AppGlobals.BuildToolbar(Me.GetLda(), False, LicenseManager.HasPermission(StringTable.GetString(-943590390), Me.Empresa), False, LicenseManager.HasPermission(StringTable.GetString(-943590378), Me.Empresa), False, True, False, True, manejador, True, habilitarOpcion)
+                    If LicenseManager.HasPermission(StringTable.GetString(-943590378), Me.Empresa) Then
+                        If LicenseManager.HasPermission(StringTable.GetString(-943590351), Me.Empresa) Then
                             mrgHerramientas = Me.GetLda()
                             Call AppGlobals.AddToolStripButton(String.Empty, mrgHerramientas, StringTable.GetString(-943590309), 46, StringTable.GetString(-943681577), String.Empty, 0, AddressOf BarraBotonClick, StringTable.GetString(-943681953), 3)
                             Me.SetLda(mrgHerramientas)
@@ -196,9 +196,9 @@ Partial Public Class frm_dcPagoPagar
                     End If
                 Case dcTipoObjeto.PagoRegistroGastosPagar
                     manejador = AddressOf Me.BarraBotonClick
-                    Call AppGlobals.BuildToolbar(Me.GetLda(), False, PermissionChecker.HasPermission(StringTable.GetString(-943590294), Me.Empresa), False, PermissionChecker.HasPermission(StringTable.GetString(-943590378), Me.Empresa), False, True, False, True, manejador, True, habilitarOpcion)
-                    If PermissionChecker.HasPermission(StringTable.GetString(-943590378), Me.Empresa) Then
-                        If PermissionChecker.HasPermission(StringTable.GetString(-943590351), Me.Empresa) Then
+                    Call AppGlobals.BuildToolbar(Me.GetLda(), False, LicenseManager.HasPermission(StringTable.GetString(-943590294), Me.Empresa), False, LicenseManager.HasPermission(StringTable.GetString(-943590378), Me.Empresa), False, True, False, True, manejador, True, habilitarOpcion)
+                    If LicenseManager.HasPermission(StringTable.GetString(-943590378), Me.Empresa) Then
+                        If LicenseManager.HasPermission(StringTable.GetString(-943590351), Me.Empresa) Then
                             mrgHerramientas = Me.GetLda()
                             Call AppGlobals.AddToolStripButton(String.Empty, mrgHerramientas, StringTable.GetString(-943590309), 46, StringTable.GetString(-943681577), String.Empty, 0, AddressOf BarraBotonClick, StringTable.GetString(-943681953), 3)
                             Me.SetLda(mrgHerramientas)
@@ -249,7 +249,7 @@ Partial Public Class frm_dcPagoPagar
             ' passes False.
             Select Case Me.ParentKind
                 Case dcTipoObjeto.Cliente
-                    Me.GetInvoiceControl().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, Me.ParentKind, False, PermissionChecker.HasPermission(StringTable.GetString(-943642999), Me.Empresa))
+                    Me.GetInvoiceControl().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, Me.ParentKind, False, LicenseManager.HasPermission(StringTable.GetString(-943642999), Me.Empresa))
                 Case dcTipoObjeto.Proveedor
                     Me.GetInvoiceControl().Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, Me.ParentKind, False, False)
             End Select

@@ -47,22 +47,22 @@ Partial Public Class frm_dcPagoPagar
                         ' get the process right here.
                         Select Case _objectType
                             Case dcTipoObjeto.offPagoCliente
-                                If PermissionChecker.HasPermission("PagosModificar", Empresa) Then blnHaySigEtp = True
-                                If PermissionChecker.HasPermission("PagosAutorizar", Empresa) Then blnHaySigEtpProc = True
+                                If LicenseManager.HasPermission("PagosModificar", Empresa) Then blnHaySigEtp = True
+                                If LicenseManager.HasPermission("PagosAutorizar", Empresa) Then blnHaySigEtpProc = True
                             Case dcTipoObjeto.offCobrarNota, dcTipoObjeto.offPagoImpuestos
-                                If PermissionChecker.HasPermission("NotasModificar", Empresa) Then blnHaySigEtp = True
-                                If PermissionChecker.HasPermission("NotasAutorizar", Empresa) Then blnHaySigEtpProc = True
+                                If LicenseManager.HasPermission("NotasModificar", Empresa) Then blnHaySigEtp = True
+                                If LicenseManager.HasPermission("NotasAutorizar", Empresa) Then blnHaySigEtpProc = True
                             Case dcTipoObjeto.offPagoPrestamo
-                                If PermissionChecker.HasPermission("PrestamosModificar", Empresa) Then
+                                If LicenseManager.HasPermission("PrestamosModificar", Empresa) Then
                                     blnHaySigEtp = True
                                 End If
                             Case dcTipoObjeto.offPagoReembolso, dcTipoObjeto.offPagoNomina, dcTipoObjeto.offPagoCajaChica, dcTipoObjeto.offPagoProveedor
-                                If PermissionChecker.HasPermission("PagosModificar", Empresa) Then
+                                If LicenseManager.HasPermission("PagosModificar", Empresa) Then
                                     blnHaySigEtp = True
                                 End If
 
                             Case dcTipoObjeto.offPagoComisionista
-                                If PermissionChecker.HasPermission("ComisionistasModificar", Empresa) Then blnHaySigEtp = True
+                                If LicenseManager.HasPermission("ComisionistasModificar", Empresa) Then blnHaySigEtp = True
                         End Select
                         ' Assumes the document exists. With no row, Rows(0) raises an exception
                         ' before any control is filled.
@@ -291,7 +291,7 @@ Partial Public Class frm_dcPagoPagar
                     AppGlobals.ShowNotesForType(Me, _objectType, Indice)
                 ' Tab 2 shows the audit history and needs no document row.
                 Case 2
-                    GetLcz().blMostrarAuditoria(Empresa, Indice, _objectType, _decimalPlaces, _objectType, False, 0)
+                    GetLcz().Cargar(Empresa, Indice, _objectType, _decimalPlaces, _objectType, False, 0)
 
             End Select
             ' An existing document opens read-only: the tab is marked loaded and not modifying,

@@ -48,9 +48,9 @@ Partial Public Class frm_dcPagoPagar
                 Else
                     ' When neither condition holds, _creditAmount keeps whatever value it had
                     ' from an earlier load.
-                    If GetLcf().IndiceMoneda(0) <> DocumentHelper.GetEntityIndex(Empresa) Then
+                    If GetLcf().IndiceMoneda(0) <> DocumentOperations.GetEntityIndex(Empresa) Then
                         _creditAmount = GetLcf().TipoCambio
-                    ElseIf CompanyCurrencyIndex = DocumentHelper.GetEntityIndex(Empresa) Then
+                    ElseIf CompanyCurrencyIndex = DocumentOperations.GetEntityIndex(Empresa) Then
                         _creditAmount = 1
                     End If
 
@@ -66,7 +66,7 @@ Partial Public Class frm_dcPagoPagar
                     ' is used.
                     If GetLcf().IndiceMoneda(0) = CompanyCurrencyIndex Then
                         nMoneda = CurrencyFactor
-                    ElseIf CompanyCurrencyIndex = DocumentHelper.GetEntityIndex(Empresa) Then
+                    ElseIf CompanyCurrencyIndex = DocumentOperations.GetEntityIndex(Empresa) Then
                         nMoneda = GetLcf().TipoCambio
                     Else
                         nMoneda = Me.ExchangeRate

@@ -135,7 +135,7 @@ Partial Public Class frm_dcPagoPagar
                     ' Taxes are computed after the cap above, so they follow the capped amount.
                     ' With no customer, the summary is cleared and the total comes from this
                     ' form's own tax collection.
-                    TaxTotal = DocumentHelper.ComputeNetAmount(AmountToPay, _taxes)
+                    TaxTotal = DocumentOperations.ComputeNetAmount(AmountToPay, _taxes)
 
                 Else
                     TaxDocument.CalcularImpuestosSubDocumento(TaxSummary, AmountToPay, TaxTotal, False)
@@ -211,7 +211,7 @@ Partial Public Class frm_dcPagoPagar
         ' is saved, because GuardarPaso runs with these values.
         LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo = 0
         LineaFlujoTrabajo.IndiceDocumentoModelo = Indice
-        LineaFlujoTrabajo.GuardarPaso(Indice, stepTime, PermissionChecker.CurrentUser.ID, flEstadoPaso.flepCerrado, 1, GetLch().Serie & GetLch().Folio, True, False, 0, False, False, True)
+        LineaFlujoTrabajo.GuardarPaso(Indice, stepTime, LicenseManager.CurrentUser.ID, flEstadoPaso.flepCerrado, 1, GetLch().Serie & GetLch().Folio, True, False, 0, False, False, True)
 
         ' This statement runs between saving the step and advancing the process, and its values
         ' are numeric indexes joined into the text.
@@ -261,7 +261,7 @@ Partial Public Class frm_dcPagoPagar
                 ' Captures dated on or after FechaReforma2012 go through CfdV40Reader, and earlier
                 ' ones go through LegacyCfdReader.
                 If captureDate >= AppGlobals.Variables.FechaReforma2012 Then
-                    Using reader As New CfdV40Reader(AppGlobals.Connection)
+                    Using reader As New QueryRepository(AppGlobals.Connection)
                         inPeriod = False
                         ' A document is in period when its date falls in the server's current
                         ' month and year, or no more than 5 days before the server date. For
@@ -278,7 +278,7 @@ Partial Public Class frm_dcPagoPagar
                         End If
                     End Using
                 Else
-                    Using reader As New LegacyCfdReader(AppGlobals.Connection)
+                    Using reader As New BlobStore(AppGlobals.Connection)
                         inPeriod = False
                         If CDate(GetDocumentDateControl().Tag).Date.Month = serverTime.Month And CDate(GetDocumentDateControl().Tag).Date.Year = serverTime.Year Then inPeriod = True
                         If DateDiff(DateInterval.Day, CDate(GetDocumentDateControl().Tag).Date, serverTime.Date) <= 5 Then inPeriod = True
@@ -291,7 +291,7 @@ Partial Public Class frm_dcPagoPagar
                 End If
 
             Case dcTipoFolio.cmTCP
-                Using validator As New FolioValidator(AppGlobals.Connection)
+                Using validator As New DocumentStamper(AppGlobals.Connection)
                     inPeriod = False
                     If CDate(GetDocumentDateControl().Tag).Date.Month = serverTime.Month And CDate(GetDocumentDateControl().Tag).Date.Year = serverTime.Year Then inPeriod = True
                     If DateDiff(DateInterval.Day, CDate(GetDocumentDateControl().Tag).Date, serverTime.Date) <= 5 Then inPeriod = True
@@ -304,7 +304,7 @@ Partial Public Class frm_dcPagoPagar
                 End Using
 
             Case dcTipoFolio.rpTCPDL
-                Using validator As New CfdiValidator(AppGlobals.Connection)
+                Using validator As New EmisorComprobante(AppGlobals.Connection)
                     inPeriod = False
                     If CDate(GetDocumentDateControl().Tag).Date.Month = serverTime.Month And CDate(GetDocumentDateControl().Tag).Date.Year = serverTime.Year Then inPeriod = True
                     If DateDiff(DateInterval.Day, CDate(GetDocumentDateControl().Tag).Date, serverTime.Date) <= 5 Then inPeriod = True
@@ -347,7 +347,7 @@ Partial Public Class frm_dcPagoPagar
             If Not skipValidation Then
                 ' A result of -1 from the selection stops the whole operation before any status
                 ' check.
-                recordIndex = DocumentHelper.SelectRecordIndex(AddressOf Me.GeneralHabilitado, Me.Empresa, Indice, GetLch().IndiceFolio, Me)
+                recordIndex = DocumentOperations.SelectRecordIndex(AddressOf Me.GeneralHabilitado, Me.Empresa, Indice, GetLch().IndiceFolio, Me)
                 If recordIndex = -1 Then Return False
             End If
 
@@ -362,7 +362,7 @@ Partial Public Class frm_dcPagoPagar
 
 
             ' Proceso de eliminar el documento
-            Dim applier As New PaymentApplier
+            Dim applier As New DocumentSender
             ' When validation is not skipped, both flags are True.
             applier.QueueSend(contentIndex, CType(row.Item(StringTable.GetString(-943717850)), dcTipoObjeto), Not skipValidation, Not skipValidation, 0, Nothing)
             row = Nothing

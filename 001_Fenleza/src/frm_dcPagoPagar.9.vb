@@ -333,7 +333,7 @@ Partial Public Class frm_dcPagoPagar
     Private Sub CreateMessageDocument(ByVal Adjuntar As Boolean)
         Dim frMensaje As frm_crMensaje = DirectCast(AppGlobals.OpenFormInstance(Me._clientIndex, StringTable.GetString(-943717132), Me.Empresa, 0, -2, _
                                                     Me._clientIndex, 0, 0, Me.ParentKind, Me.LineaFlujoTrabajo, Nothing, Nothing, Nothing, True, _
-                                                    PermissionChecker.CurrentUser.ID, 0, 0), frm_crMensaje)
+                                                    LicenseManager.CurrentUser.ID, 0, 0), frm_crMensaje)
 
         ' The current document is attached only when Adjuntar is True. Otherwise the message form
         ' opens empty.
@@ -418,7 +418,7 @@ Partial Public Class frm_dcPagoPagar
                 If Not Me.ValidateFolioPeriod(Me.Indice, Me.GetLch().IndiceFolio) Then Return False
         End Select
 
-        Using rpDocumento As New ContentReader(Me.Indice, Me._objectType, AppGlobals.Connection, True, blImprimir, String.Empty, 1, 0)
+        Using rpDocumento As New InvoiceRenderer(Me.Indice, Me._objectType, AppGlobals.Connection, True, blImprimir, String.Empty, 1, 0)
             If Not rpDocumento._cancelled Then
                 rpDocumento.AddItem(Me.Indice, Me._objectType, Nothing)
                 rpDocumento.Print(AddressOf GeneralHabilitado, Me)

@@ -40,7 +40,7 @@ Public Class frm_dcUbicacion
         With Me.Captura1
             'Carga Columnas
             If Not .Cargado Then
-                .Iniciar(AppContext.Application.Info, PermissionChecker.fix, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
+                .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
             End If
 
             ' Columns, the line type and the toolbar are each built only once. On a later call

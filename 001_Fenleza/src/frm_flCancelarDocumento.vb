@@ -810,7 +810,7 @@ Public Class frm_flCancelarDocumento
                         Dim TipoCancelacion As Byte = 2
                         Using oDatosDoc As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943591891) & _indiceDocumento, True)
                             With oDatosDoc.Rows(0)
-                                _formaPago.Iniciar(AppGlobals.Connection, My.Application.Info, _indiceEmpresa, CType(.Item(StringTable.GetString(-943716869)), Estructuras.dcTipoObjeto), PermissionChecker.CurrentUser.IndicesGrupoTrabajo)
+                                _formaPago.Iniciar(AppGlobals.Connection, My.Application.Info, _indiceEmpresa, CType(.Item(StringTable.GetString(-943716869)), Estructuras.dcTipoObjeto), LicenseManager.CurrentUser.IndicesGrupoTrabajo)
                                 _formaPago.IndiceFormaPago = CLng(.Item(StringTable.GetString(-943685348)))
                                 IndiceLinea = CLng(.Item(StringTable.GetString(-943717844)))
                                 TipoCancelacion = CByte(.Item(StringTable.GetString(-943714639)))
@@ -1236,8 +1236,8 @@ Public Class frm_flCancelarDocumento
                     oDataRowCXC.Item(StringTable.GetString(-943677366)) = _fechaCancelacion.Date
                     oDataRowCXC.Item(StringTable.GetString(-943676471)) = Documento.Item(StringTable.GetString(-943717056))
                     oDataRowCXC.Item(StringTable.GetString(-943704769)) = Documento.Item(StringTable.GetString(-943717850))
-                    oDataRowCXC.Item(StringTable.GetString(-943694078)) = PermissionChecker.CurrentUser.ID
-                    oDataRowCXC.Item(StringTable.GetString(-943686608)) = PermissionChecker.CurrentUser.Nombre
+                    oDataRowCXC.Item(StringTable.GetString(-943694078)) = LicenseManager.CurrentUser.ID
+                    oDataRowCXC.Item(StringTable.GetString(-943686608)) = LicenseManager.CurrentUser.Nombre
                     oDataRowCXC.Item(StringTable.GetString(-943676874)) = 1
 
                     ' A partial cancellation marks the new document with 2 instead of 1,
@@ -1327,8 +1327,8 @@ Public Class frm_flCancelarDocumento
                     oDataRow.Item(StringTable.GetString(-943677366)) = _fechaCancelacion.Date
                     oDataRow.Item(StringTable.GetString(-943676471)) = Documento.Item(StringTable.GetString(-943717056))
                     oDataRow.Item(StringTable.GetString(-943704769)) = Documento.Item(StringTable.GetString(-943717850))
-                    oDataRow.Item(StringTable.GetString(-943694078)) = PermissionChecker.CurrentUser.ID
-                    oDataRow.Item(StringTable.GetString(-943686608)) = PermissionChecker.CurrentUser.Nombre
+                    oDataRow.Item(StringTable.GetString(-943694078)) = LicenseManager.CurrentUser.ID
+                    oDataRow.Item(StringTable.GetString(-943686608)) = LicenseManager.CurrentUser.Nombre
                     oDataRow.Item(StringTable.GetString(-943676874)) = 1
 
                     If _sinCancelarDocumento = False Then
@@ -1599,7 +1599,7 @@ Public Class frm_flCancelarDocumento
                                             ' The stored bytes pass through XorWithSeededStream
                                             ' seeded with the folio, so reading them needs the
                                             ' same folio.
-                                            oDFER.Rows(0).Item(StringTable.GetString(-943706937)) = PermissionChecker.XorWithSeededStream(oCAN._receiptBytes, Folio)
+                                            oDFER.Rows(0).Item(StringTable.GetString(-943706937)) = LicenseManager.XorWithSeededStream(oCAN._receiptBytes, Folio)
                                             AppGlobals.Connection.Guardar(StringTable.GetString(-943714868), True)
                                         End Using
                                     End If
@@ -1608,7 +1608,7 @@ Public Class frm_flCancelarDocumento
                                     ' The current user is also notified only if not already
                                     ' among the scheduled users, checked with the id wrapped
                                     ' in the same markers, so no one gets the notice twice.
-                                    If _lineaFlujo.UsuariosProgramados.Contains(StringTable.GetString(-943689454) & CStr(PermissionChecker.CurrentUser.ID) & StringTable.GetString(-943683999)) = False Then
+                                    If _lineaFlujo.UsuariosProgramados.Contains(StringTable.GetString(-943689454) & CStr(LicenseManager.CurrentUser.ID) & StringTable.GetString(-943683999)) = False Then
                                         _lineaFlujo.GenerarAvisoUsuarioActual(oCAN._resultMessage & StringTable.GetString(-943712826) & ReasonBox.Text)
                                     End If
                                     MsgBox(oCAN._resultMessage, MsgBoxStyle.Information, StringTable.GetString(-943712925))
@@ -1621,7 +1621,7 @@ Public Class frm_flCancelarDocumento
                                 ' Local cancellation stores a fixed text through the same
                                 ' transform, then runs one statement with the product, folio
                                 ' and type.
-                                oDFER.Rows(0).Item(StringTable.GetString(-943706937)) = PermissionChecker.XorWithSeededStream(System.Text.Encoding.UTF8.GetBytes(StringTable.GetString(-943582849)), Folio)
+                                oDFER.Rows(0).Item(StringTable.GetString(-943706937)) = LicenseManager.XorWithSeededStream(System.Text.Encoding.UTF8.GetBytes(StringTable.GetString(-943582849)), Folio)
                                 AppGlobals.Connection.Guardar(StringTable.GetString(-943714868), True)
                             End Using
 

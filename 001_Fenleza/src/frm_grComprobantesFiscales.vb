@@ -33,14 +33,14 @@ Public Class frm_grComprobantesFiscales
     Private Sub CargarHerramientas()
         AppGlobals.AddToolStripSeparator(tsOpciones, StringTable.GetString(-943682002), String.Empty)
 
-        If PermissionChecker.HasPermission(StringTable.GetString(-943580460), mEmpresa) Then
+        If LicenseManager.HasPermission(StringTable.GetString(-943580460), mEmpresa) Then
             AppGlobals.AddToolStripButton(String.Empty, tsOpciones, StringTable.GetString(-943642693), 8, StringTable.GetString(-943642693), String.Empty, 0, AddressOf btn_Click, String.Empty, 1)
         End If
 
         AppGlobals.AddToolStripButton(String.Empty, tsOpciones, StringTable.GetString(-943682526), 2, StringTable.GetString(-943682526), String.Empty, 0, AddressOf btn_Click, String.Empty, 1)
         AppGlobals.AddToolStripButton(String.Empty, tsOpciones, StringTable.GetString(-943681577), 48, StringTable.GetString(-943681577), String.Empty, 0, AddressOf btn_Click, String.Empty, 1)
         AppGlobals.AddToolStripSeparator(tsOpciones, StringTable.GetString(-943671815), String.Empty)
-        If PermissionChecker.HasPermission(StringTable.GetString(-943586040), mEmpresa) Then
+        If LicenseManager.HasPermission(StringTable.GetString(-943586040), mEmpresa) Then
             AppGlobals.AddToolStripButton(String.Empty, tsOpciones, StringTable.GetString(-943684690), 3, StringTable.GetString(-943684690), String.Empty, 0, AddressOf btn_Click, String.Empty, 1)
         End If
 
@@ -112,7 +112,7 @@ Public Class frm_grComprobantesFiscales
                 dr.Item(StringTable.GetString(-943716409)) = fiItem.Name
                 ' Server time keeps attachment dates consistent across workstations.
                 dr.Item(StringTable.GetString(-943717850)) = AppGlobals.Connection.HoraServidor
-                dr.Item(StringTable.GetString(-943717558)) = PermissionChecker.CurrentUser.ID
+                dr.Item(StringTable.GetString(-943717558)) = LicenseManager.CurrentUser.ID
                 ' The uncompressed length is stored because Descomprimir is given it together with
                 ' the data.
                 dr.Item(StringTable.GetString(-943718184)) = fiItem.Length

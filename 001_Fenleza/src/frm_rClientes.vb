@@ -108,7 +108,7 @@ Public Class frm_rClientes
                             AppGlobals.AddToolStripButton(String.Empty, Me.tsCatalogo, StringTable.GetString(-943682526), 42, StringTable.GetString(-943645498), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                     End Select
 
-                    If TipoObjeto = dcTipoObjeto.Documento AndAlso (PermissionChecker.HasPermission(StringTable.GetString(-943618395), Empresa) Or PermissionChecker.HasPermission(StringTable.GetString(-943618330), Empresa)) Then
+                    If TipoObjeto = dcTipoObjeto.Documento AndAlso (LicenseManager.HasPermission(StringTable.GetString(-943618395), Empresa) Or LicenseManager.HasPermission(StringTable.GetString(-943618330), Empresa)) Then
                         AppGlobals.AddToolStripSeparator(Me.tsCatalogo, StringTable.GetString(-943639449), String.Empty)
                         AppGlobals.AddToolStripButton(String.Empty, Me.tsCatalogo, StringTable.GetString(-943605816), 23, StringTable.GetString(-943605816), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                     End If
@@ -542,7 +542,7 @@ Public Class frm_rClientes
                                     ' A value that fails to decode leaves an empty cell instead of
                                     ' dropping the row.
                                     Try
-                                        objCelda(StringTable.GetString(-943692235) & CStr(CLng(drDef(StringTable.GetString(-943717558))))).Value = PermissionChecker.DecodeCipherText(CStr(drDef(StringTable.GetString(-943718184))))
+                                        objCelda(StringTable.GetString(-943692235) & CStr(CLng(drDef(StringTable.GetString(-943717558))))).Value = LicenseManager.DecodeCipherText(CStr(drDef(StringTable.GetString(-943718184))))
                                     Catch exCelda As Exception
                                         objCelda(StringTable.GetString(-943692235) & CStr(CLng(drDef(StringTable.GetString(-943717558))))).Value = String.Empty
                                     End Try
@@ -565,7 +565,7 @@ Public Class frm_rClientes
                                         intDato = CInt(tcNuevo.Filtro.Columns(x).Name.Substring(tcNuevo.Filtro.Columns(x).Name.IndexOf(StringTable.GetString(-943716936)) + 1))
 
                                         Try
-                                            objCelda(x).Value = PermissionChecker.DecodeCipherText(CStr(drDef(StringTable.GetString(-943698161) & CStr(intDato))))
+                                            objCelda(x).Value = LicenseManager.DecodeCipherText(CStr(drDef(StringTable.GetString(-943698161) & CStr(intDato))))
                                         Catch exDato As Exception
                                             objCelda(x).Value = String.Empty
                                         End Try

@@ -134,22 +134,22 @@ Public Class frm_rDescargarCFD
                         ' Records captured on or after FechaReforma2012 use CfdV40Reader; earlier
                         ' ones use LegacyCfdReader.
                         If CDate(mRegistro("FechaCaptura")) >= AppGlobals.Variables.FechaReforma2012 Then '2012
-                            Using mCFDv3 As CfdV40Reader = New CfdV40Reader(AppGlobals.Connection)
+                            Using mCFDv3 As QueryRepository = New QueryRepository(AppGlobals.Connection)
                                 miCFD = mCFDv3.GetEncodedBytes(CLng(mRegistro("Objeto")))
                             End Using
                         Else '2011
-                            Using mCFDv2 As LegacyCfdReader = New LegacyCfdReader(AppGlobals.Connection)
+                            Using mCFDv2 As BlobStore = New BlobStore(AppGlobals.Connection)
                                 miCFD = mCFDv2.GetContent(CLng(mRegistro("Objeto")))
                             End Using
                         End If
 
                     Case 4
-                        Using mNC As FolioValidator = New FolioValidator(AppGlobals.Connection)
+                        Using mNC As DocumentStamper = New DocumentStamper(AppGlobals.Connection)
                             miCFD = mNC.GetStampedXml(CLng(mRegistro("Objeto")))
                         End Using
 
                     Case 6
-                        Using mNC As CfdiValidator = New CfdiValidator(AppGlobals.Connection)
+                        Using mNC As EmisorComprobante = New EmisorComprobante(AppGlobals.Connection)
                             miCFD = mNC.ObtenerXmlDocumento(CLng(mRegistro("Objeto")))
                         End Using
 
@@ -174,7 +174,7 @@ Public Class frm_rDescargarCFD
 
                     If mTodoBien Then
                         If mIncluirPDF Or mIncluirXML Then
-                            Using mCFD As ContentReader = New ContentReader(AppGlobals.Connection, 0)
+                            Using mCFD As InvoiceRenderer = New InvoiceRenderer(AppGlobals.Connection, 0)
 
                                 mCFD.AddItem(CLng(mRegistro("Objeto")), CType(CInt(mRegistro("TipoObjeto")), Estructuras.dcTipoObjeto), Nothing)
 

@@ -191,14 +191,14 @@ Public Class frm_rDetalleCotizaciones
 
                 'Columnas de la rejilla del reporte
                 AppGlobals.AddGridColumn(Nombre, GridDetalle, "CONCEPTO", 0, 200, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Texto, 0, String.Empty)
-                AppGlobals.AddGridColumn(Nombre, GridDetalle, "PORCENTAJE_COMISION", 5, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, AmountSettings.DecimalImportesVenta, String.Empty)
-                AppGlobals.AddGridColumn(Nombre, GridDetalle, "COMISION", 6, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, AmountSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, GridDetalle, "PORCENTAJE_COMISION", 5, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, _datosEmpresa.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, GridDetalle, "COMISION", 6, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, _datosEmpresa.DecimalImportesVenta, String.Empty)
 
                 For Each mImpuesto As Estructuras.celImpuesto In mcolOpciones
-                    AppGlobals.AddGridColumn(Nombre, GridDetalle, "IMP_" & mImpuesto.Numero, 0, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, AmountSettings.DecimalImportesVenta, mImpuesto.Nombre)
+                    AppGlobals.AddGridColumn(Nombre, GridDetalle, "IMP_" & mImpuesto.Numero, 0, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, _datosEmpresa.DecimalImportesVenta, mImpuesto.Nombre)
                 Next
 
-                AppGlobals.AddGridColumn(Nombre, GridDetalle, "TOTAL", 7, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, AmountSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, GridDetalle, "TOTAL", 7, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, _datosEmpresa.DecimalImportesVenta, String.Empty)
 
                 CtlCodigoCliente.Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.CLIENTE, False, False)
                 CtlCodigoCliente.MostrarRazonSocial = True
@@ -250,13 +250,13 @@ Public Class frm_rDetalleCotizaciones
                     ComandosSecundario.BotonMostrado("Cliente", False)
 
                     obuRepositorio.IniciarCargaManual()
-                    obuRepositorio.AgregarElementoManual(PermissionChecker.CurrentUser.IndicePersonal(Empresa), PermissionChecker.CurrentUser.Nombre, 0)
+                    obuRepositorio.AgregarElementoManual(LicenseManager.CurrentUser.IndicePersonal(Empresa), LicenseManager.CurrentUser.Nombre, 0)
                     obuRepositorio.TerminarCargaManual()
 
                     ComandosSecundario.BotonMostrado("Representante de Ventas", False)
 
                     obuEjecutivo.IniciarCargaManual()
-                    obuEjecutivo.AgregarElementoManual(PermissionChecker.CurrentUser.IndicePersonal(Empresa), PermissionChecker.CurrentUser.Nombre, 0)
+                    obuEjecutivo.AgregarElementoManual(LicenseManager.CurrentUser.IndicePersonal(Empresa), LicenseManager.CurrentUser.Nombre, 0)
                     obuEjecutivo.TerminarCargaManual()
                 End If
 
@@ -601,7 +601,7 @@ Public Class frm_rDetalleCotizaciones
                     Dim arrPorAgrupar(-1) As String
                     For Each dtRW As DataRow In dtConsulta.Rows
                         ReDim Preserve arrPorAgrupar(arrPorAgrupar.Length)
-                        arrPorAgrupar(arrPorAgrupar.Length - 1) = PermissionChecker.DecodeCipherText(CStr(dtRW("cliente")))
+                        arrPorAgrupar(arrPorAgrupar.Length - 1) = LicenseManager.DecodeCipherText(CStr(dtRW("cliente")))
                     Next
                     ' Tabs are created before any data row arrives, so the collection, and
                     ' therefore the tab order, is alphabetical by decoded client and not by row
@@ -677,7 +677,7 @@ Public Class frm_rDetalleCotizaciones
             If obuRepositorio IsNot Nothing Then mSeleccionComunes = obuRepositorio.FiltroSeleccionado("")
             If obuEjecutivo IsNot Nothing Then mSeleccionComunes &= obuEjecutivo.FiltroSeleccionado("")
         Else
-            mSeleccionComunes = " and cli.indice = " & PermissionChecker.CurrentUser.IndicePersonal(Empresa) & " and ven.Indice = " & PermissionChecker.CurrentUser.IndicePersonal(Empresa) & ""
+            mSeleccionComunes = " and cli.indice = " & LicenseManager.CurrentUser.IndicePersonal(Empresa) & " and ven.Indice = " & LicenseManager.CurrentUser.IndicePersonal(Empresa) & ""
         End If
 
         Dim m As String = AppGlobals.Languages.MensajePantallaReferencia(Nombre, "dgdCaptura", 23, String.Empty)
@@ -719,7 +719,7 @@ Public Class frm_rDetalleCotizaciones
                 If intTotales Mod 200 = 0 Then AppGlobals.Functions.Avanzar()
 
                 objCelTotFil = Nothing
-                Dim razon As String = PermissionChecker.DecodeCipherText(CStr(objDataRow("solicitud")))
+                Dim razon As String = LicenseManager.DecodeCipherText(CStr(objDataRow("solicitud")))
                 Dim elaborador As String = ""
                 Dim factura As String = ""
                 Dim pedido As String = ""
@@ -737,8 +737,8 @@ Public Class frm_rDetalleCotizaciones
                 Dim impreso As Long = 0
                 Dim estadoSurtido As String = AppGlobals.Variables.MostrarEstadoSurtido(CInt(objDataRow("estadosurtido")))
 
-                If Not objDataRow.IsNull(", 'ORDEN de COMPRA'") Then elaborador = PermissionChecker.DecodeCipherText(CStr(objDataRow(", 'ORDEN de COMPRA'")))
-                If Not objDataRow.IsNull(", 'PEDIDO de VENTA'") Then factura = PermissionChecker.DecodeCipherText(CStr(objDataRow(", 'PEDIDO de VENTA'")))
+                If Not objDataRow.IsNull(", 'ORDEN de COMPRA'") Then elaborador = LicenseManager.DecodeCipherText(CStr(objDataRow(", 'ORDEN de COMPRA'")))
+                If Not objDataRow.IsNull(", 'PEDIDO de VENTA'") Then factura = LicenseManager.DecodeCipherText(CStr(objDataRow(", 'PEDIDO de VENTA'")))
                 If Not objDataRow.IsNull(", 'REQUISICION'") Then
                     pedido = objDataRow(", 'REQUISICION'")
                     flujorel = objDataRow("indicerepresentante")
@@ -1011,14 +1011,14 @@ Public Class frm_rDetalleCotizaciones
                 AppGlobals.AddGridColumn(Nombre, .Filtro, "Representante de Ventas", 10, 120, DataGridViewContentAlignment.BottomLeft, Estructuras.tvTipoCampo.Texto, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, "", 11, 120, DataGridViewContentAlignment.BottomLeft, Estructuras.tvTipoCampo.Texto, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, "", 12, 150, DataGridViewContentAlignment.BottomLeft, Estructuras.tvTipoCampo.Texto, 0, String.Empty)
-                AppGlobals.AddGridColumn(Nombre, .Filtro, "", 14, 80, DataGridViewContentAlignment.BottomRight, Estructuras.tvTipoCampo.Cantidad, AmountSettings.DecimalCantidades, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, .Filtro, "", 14, 80, DataGridViewContentAlignment.BottomRight, Estructuras.tvTipoCampo.Cantidad, _datosEmpresa.DecimalCantidades, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, "Aplicación de Anticipo Cliente", 8, 90, DataGridViewContentAlignment.MiddleCenter, Estructuras.tvTipoCampo.Fecha, 0, String.Empty)
-                AppGlobals.AddGridColumn(Nombre, .Filtro, "PORCENTAJE_COMISION", 5, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, AmountSettings.DecimalImportesVenta, String.Empty)
-                AppGlobals.AddGridColumn(Nombre, .Filtro, "COMISION", 6, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, AmountSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, .Filtro, "PORCENTAJE_COMISION", 5, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, _datosEmpresa.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, .Filtro, "COMISION", 6, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, _datosEmpresa.DecimalImportesVenta, String.Empty)
                 For Each mImpuesto As Estructuras.celImpuesto In mcolOpciones
-                    AppGlobals.AddGridColumn(Nombre, .Filtro, "IMP_" & mImpuesto.Numero, 0, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, AmountSettings.DecimalImportesVenta, mImpuesto.Nombre)
+                    AppGlobals.AddGridColumn(Nombre, .Filtro, "IMP_" & mImpuesto.Numero, 0, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, _datosEmpresa.DecimalImportesVenta, mImpuesto.Nombre)
                 Next
-                AppGlobals.AddGridColumn(Nombre, .Filtro, "TOTAL", 7, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, AmountSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, .Filtro, "TOTAL", 7, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cantidad, _datosEmpresa.DecimalImportesVenta, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, "Nota de Crédito", 19, 100, DataGridViewContentAlignment.NotSet, Estructuras.tvTipoCampo.Texto, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, "idtransaccion", 20, 120, DataGridViewContentAlignment.NotSet, Estructuras.tvTipoCampo.Texto, 0, String.Empty)
                 .Filtro.Name = mClave
@@ -1090,7 +1090,7 @@ Public Class frm_rDetalleCotizaciones
     Private Sub PiePagina()
         Dim objCelTotFil As Estructuras.celTotalFiltro
 
-        AppGlobals.Functions.AgregarLineaSuma(GridDetalle, "CONCEPTO", AmountSettings.DecimalImportesVenta)
+        AppGlobals.Functions.AgregarLineaSuma(GridDetalle, "CONCEPTO", _datosEmpresa.DecimalImportesVenta)
         Dim arrColumnas() As String = {"PORCENTAJE_COMISION", "COMISION", "TOTAL", ""}
         For Each mImpuesto As Estructuras.celImpuesto In mcolOpciones
             ReDim Preserve arrColumnas(arrColumnas.Length)
@@ -1100,7 +1100,7 @@ Public Class frm_rDetalleCotizaciones
 
         For Each objCelTotFil In mcolCelTotales
             If Not objCelTotFil.NombreFiltro = "Referencias" Then
-                AppGlobals.Functions.AgregarLineaSuma(objCelTotFil.Filtro, "C.H.", AmountSettings.DecimalImportesVenta)
+                AppGlobals.Functions.AgregarLineaSuma(objCelTotFil.Filtro, "C.H.", _datosEmpresa.DecimalImportesVenta)
                 Dim arrColumnasFiltro() As String = {"PORCENTAJE_COMISION", "COMISION", "TOTAL", ""}
                 For Each mImpuesto As Estructuras.celImpuesto In mcolOpciones
                     ReDim Preserve arrColumnasFiltro(arrColumnasFiltro.Length)
@@ -1299,7 +1299,7 @@ Public Class frm_rDetalleCotizaciones
             End If
         Next
 
-        AppGlobals.Functions.AgregarLineaSuma(objReferencias.Filtro, "C.H.", AmountSettings.DecimalImportesVenta, objEstiloTotal)
+        AppGlobals.Functions.AgregarLineaSuma(objReferencias.Filtro, "C.H.", _datosEmpresa.DecimalImportesVenta, objEstiloTotal)
         arrColumnas = {"PORCENTAJE_COMISION", "COMISION", "TOTAL", ""}
         For Each mImpuesto As Estructuras.celImpuesto In mcolOpciones
             ReDim Preserve arrColumnas(arrColumnas.Length)

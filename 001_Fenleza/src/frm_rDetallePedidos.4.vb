@@ -321,7 +321,7 @@ Partial Public Class frm_rDetallePedidos
                     If Me.ClientFilter IsNot Nothing Then
                         With Me.ClientFilter
                             .IniciarCargaManual()
-                            .AgregarElementoManual(PermissionChecker.CurrentUser.IndicePersonal(Empresa), PermissionChecker.CurrentUser.Nombre, 0)
+                            .AgregarElementoManual(LicenseManager.CurrentUser.IndicePersonal(Empresa), LicenseManager.CurrentUser.Nombre, 0)
                             .TerminarCargaManual()
                         End With
                     End If
@@ -329,7 +329,7 @@ Partial Public Class frm_rDetallePedidos
                     If Me.SalesFilter IsNot Nothing Then
                         With Me.SalesFilter
                             .IniciarCargaManual()
-                            .AgregarElementoManual(PermissionChecker.CurrentUser.IndicePersonal(Empresa), PermissionChecker.CurrentUser.Nombre, 0)
+                            .AgregarElementoManual(LicenseManager.CurrentUser.IndicePersonal(Empresa), LicenseManager.CurrentUser.Nombre, 0)
                             .TerminarCargaManual()
                         End With
                     End If

@@ -187,7 +187,7 @@ Partial Public Class frm_rDetallePedidos
                         ' each row. It starts at (-1), an empty array, so an empty table creates
                         ' no tabs.
                         ReDim Preserve mIs(mIs.Length)
-                        mIs(mIs.Length - 1) = PermissionChecker.DecodeCipherText(CStr(mDrCad(StringTable.GetString(-943717035))))
+                        mIs(mIs.Length - 1) = LicenseManager.DecodeCipherText(CStr(mDrCad(StringTable.GetString(-943717035))))
                     Next
                     Array.Sort(mIs)
 
@@ -299,8 +299,8 @@ Partial Public Class frm_rDetallePedidos
 
         Else
             'Es vendedor
-            mCadVen = StringTable.GetString(-943578616) & PermissionChecker.CurrentUser.IndicePersonal(Empresa) &
-                      StringTable.GetString(-943578593) & PermissionChecker.CurrentUser.IndicePersonal(Empresa) &
+            mCadVen = StringTable.GetString(-943578616) & LicenseManager.CurrentUser.IndicePersonal(Empresa) &
+                      StringTable.GetString(-943578593) & LicenseManager.CurrentUser.IndicePersonal(Empresa) &
                       StringTable.GetString(-943584243)
         End If
 
@@ -363,7 +363,7 @@ Partial Public Class frm_rDetallePedidos
 
                 mcelFiltro = Nothing
 
-                mCla = PermissionChecker.DecodeCipherText(CStr(mDR(StringTable.GetString(-943673070))))
+                mCla = LicenseManager.DecodeCipherText(CStr(mDR(StringTable.GetString(-943673070))))
                 Dim mclave As String = String.Empty
                 Dim mReferencia As String = String.Empty
                 Dim mReferi As String = String.Empty
@@ -384,8 +384,8 @@ Partial Public Class frm_rDetallePedidos
                 ' those rows.
                 If CByte(mDR(StringTable.GetString(-943677323))) = 0 Then miEstado = 1
 
-                If mDR.IsNull(StringTable.GetString(-943578974)) = False Then mclave = PermissionChecker.DecodeCipherText(CStr(mDR(StringTable.GetString(-943578974))))
-                If mDR.IsNull(StringTable.GetString(-943578935)) = False Then mReferencia = PermissionChecker.DecodeCipherText(CStr(mDR(StringTable.GetString(-943578935))))
+                If mDR.IsNull(StringTable.GetString(-943578974)) = False Then mclave = LicenseManager.DecodeCipherText(CStr(mDR(StringTable.GetString(-943578974))))
+                If mDR.IsNull(StringTable.GetString(-943578935)) = False Then mReferencia = LicenseManager.DecodeCipherText(CStr(mDR(StringTable.GetString(-943578935))))
                 ' The identification number is read only when this column is non-null; otherwise
                 ' it stays 0.
                 If mDR.IsNull(StringTable.GetString(-943621228)) = False Then

@@ -262,17 +262,17 @@ Partial Public Class frm_rDetallePedidos
             AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Forma Pago", 16, 80, DataGridViewContentAlignment.BottomCenter, tvTipoCampo.Texto40Cadena, 0, String.Empty)
             '------------------------------------------------------
 
-            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Fecha Documento", 14, 80, DataGridViewContentAlignment.BottomRight, tvTipoCampo.Numero, AmountSettings.DecimalCantidades, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Unidades", 13, 80, DataGridViewContentAlignment.BottomRight, tvTipoCampo.Numero, AmountSettings.DecimalCantidades, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Fecha Documento", 14, 80, DataGridViewContentAlignment.BottomRight, tvTipoCampo.Numero, _datosEmpresa.DecimalCantidades, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Unidades", 13, 80, DataGridViewContentAlignment.BottomRight, tvTipoCampo.Numero, _datosEmpresa.DecimalCantidades, String.Empty)
             '--------------------------------------------------------------
             '   Unidades recibidas
             '--------------------------------------------------------------
-            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Unidades Hechas", 17, 80, DataGridViewContentAlignment.BottomRight, tvTipoCampo.Numero, AmountSettings.DecimalCantidades, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Unidades Hechas", 17, 80, DataGridViewContentAlignment.BottomRight, tvTipoCampo.Numero, _datosEmpresa.DecimalCantidades, String.Empty)
             AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Tipo IVA", 8, 90, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.Clasificador40, 0, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "% Descuento", 5, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Numero, AmountSettings.DecimalImportesVenta, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "% Gasto", 15, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Numero, AmountSettings.DecimalImportesVenta, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "% Descuento", 5, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Numero, _datosEmpresa.DecimalImportesVenta, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "% Gasto", 15, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Numero, _datosEmpresa.DecimalImportesVenta, String.Empty)
 
-            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Importe Bruto", 6, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Numero, AmountSettings.DecimalImportesVenta, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Importe Bruto", 6, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Numero, _datosEmpresa.DecimalImportesVenta, String.Empty)
 
             '----------------------------------------------------------------------------
             '   añadimos las columnas de los recargos
@@ -281,10 +281,10 @@ Partial Public Class frm_rDetallePedidos
                 ' The header is "Importe Recargo " plus the tax number, for example "Importe
                 ' Recargo 2". AddSummaryRows builds the same names to total these columns, so the
                 ' two places must stay in step.
-                AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Importe Recargo " & CStr(impuesto.Numero), 0, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Numero, AmountSettings.DecimalImportesVenta, impuesto.Nombre)
+                AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Importe Recargo " & CStr(impuesto.Numero), 0, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Numero, _datosEmpresa.DecimalImportesVenta, impuesto.Nombre)
             Next
             '-----------------------------------------------------------------------------
-            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Importe Descuentos", 7, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Numero, AmountSettings.DecimalImportesVenta, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Importe Descuentos", 7, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Numero, _datosEmpresa.DecimalImportesVenta, String.Empty)
 
             AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Fecha Estado", 21, 100, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.Clasificador40, 0, String.Empty)
             AppGlobals.AddGridColumn(Nombre, totalFiltro.Filtro, "Estado", 19, 100, DataGridViewContentAlignment.NotSet, tvTipoCampo.Texto40Cadena, 0, String.Empty)
@@ -428,7 +428,7 @@ Partial Public Class frm_rDetallePedidos
         '------------------------------------------------------------------------------------------
         '   cambio Totales
         '------------------------------------------------------------------------------------------        
-        AppGlobals.Functions.AgregarLineaSuma(GetGridOrders(), "Serie Documento", AmountSettings.DecimalImportesVenta)
+        AppGlobals.Functions.AgregarLineaSuma(GetGridOrders(), "Serie Documento", _datosEmpresa.DecimalImportesVenta)
         '------------------------------------------------------------------------------------------
         '   Agrupar
         '------------------------------------------------------------------------------------------
@@ -461,7 +461,7 @@ Partial Public Class frm_rDetallePedidos
                 Continue For
             End If
 
-            AppGlobals.Functions.AgregarLineaSuma(totalFiltro.Filtro, "ID Producto", AmountSettings.DecimalImportesVenta)
+            AppGlobals.Functions.AgregarLineaSuma(totalFiltro.Filtro, "ID Producto", _datosEmpresa.DecimalImportesVenta)
             '------------------------------------------------------------------------------------------
             '   Agrupar
             '------------------------------------------------------------------------------------------

@@ -86,7 +86,7 @@ Partial Public Class frm_rDetallePedidos
         Next
 
 
-        AppGlobals.Functions.AgregarLineaSuma(lTotalFiltro.Filtro, "1", AmountSettings.DecimalImportesVenta, rTotal)
+        AppGlobals.Functions.AgregarLineaSuma(lTotalFiltro.Filtro, "1", _datosEmpresa.DecimalImportesVenta, rTotal)
         Dim campos() As String = {KT.IIM_Campo_Cantidad_Venta, KT.IIM_Campo_Precio_Detalle_Neto, KT.IIM_Campo_Precio_Costo, KT.IIM_Campo_Precio_Detalle_Real}
         For Each imp As DrataLor.Estructuras.celImpuesto In TaxItems
             ' The array grows by one slot per tax, so four base fields and two taxes give six

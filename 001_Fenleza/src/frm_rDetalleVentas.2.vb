@@ -53,12 +53,12 @@ Partial Public Class frm_rDetalleVentas : Inherits frmDatos
                 SetBarraHerramientas(barra)
                 If _objectType = dcTipoObjeto.Ventas Then
                     ' Both buttons below are gated by the same permission.
-                    If PermissionChecker.HasPermission(StringTable.GetString(-943563305), Empresa) Then
+                    If LicenseManager.HasPermission(StringTable.GetString(-943563305), Empresa) Then
                         barra = GetBarraHerramientas()
                         AppGlobals.AddToolStripButton(Nombre, barra, StringTable.GetString(-943563763), 2, "", "", 0, AddressOf BarraBotonClick, "", 1)
                         SetBarraHerramientas(barra)
                     End If
-                    If PermissionChecker.HasPermission(StringTable.GetString(-943563305), Empresa) Then
+                    If LicenseManager.HasPermission(StringTable.GetString(-943563305), Empresa) Then
                         barra = GetBarraHerramientas()
                         AppGlobals.AddToolStripButton(Nombre, barra, StringTable.GetString(-943563755), 4, "", "", 0, AddressOf BarraBotonClick, "", 1)
                         SetBarraHerramientas(barra)
@@ -271,7 +271,7 @@ Partial Public Class frm_rDetalleVentas : Inherits frmDatos
             If NivelOpcion = 1 Then
                 GetComandosPrincipales().BotonMostrado(StringTable.GetString(-943579069), False)
                 _printCommandList.IniciarCargaManual()
-                _printCommandList.AgregarElementoManual(PermissionChecker.CurrentUser.IndicePersonal(Empresa), PermissionChecker.CurrentUser.Nombre, 0)
+                _printCommandList.AgregarElementoManual(LicenseManager.CurrentUser.IndicePersonal(Empresa), LicenseManager.CurrentUser.Nombre, 0)
                 _printCommandList.TerminarCargaManual()
                 AppGlobals.Functions.BotonVisible(GetBarraHerramientas(), StringTable.GetString(-943563763), False, True)
                 AppGlobals.Functions.BotonVisible(GetBarraHerramientas(), StringTable.GetString(-943563755), False, True)

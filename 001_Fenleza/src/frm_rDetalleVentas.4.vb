@@ -67,7 +67,7 @@ Partial Public Class frm_rDetalleVentas
                         ' The array grows by one element per row. An empty catalog leaves it empty
                         ' and creates no blocks.
                         ReDim Preserve adtTabla(adtTabla.Length)
-                        adtTabla(adtTabla.Length - 1) = PermissionChecker.DecodeCipherText(dr(StringTable.GetString(-943717035)))
+                        adtTabla(adtTabla.Length - 1) = LicenseManager.DecodeCipherText(dr(StringTable.GetString(-943717035)))
                     Next
                     System.Array.Sort(adtTabla)
                     For Each strEnlace As String In adtTabla
@@ -195,7 +195,7 @@ Partial Public Class frm_rDetalleVentas
                 ' report type that reaches it before rows are added to ocl.Filtro.
                 ocl = Nothing
 
-                Dim strPais As String = PermissionChecker.DecodeCipherText(dr(StringTable.GetString(-943673070)))
+                Dim strPais As String = LicenseManager.DecodeCipherText(dr(StringTable.GetString(-943673070)))
                 Dim strNombreEmpleado As String = String.Empty
                 Dim strClaveEmpleado As String = String.Empty
                 Dim strNombreCliente As String = String.Empty
@@ -220,7 +220,7 @@ Partial Public Class frm_rDetalleVentas
 
 
                 If Not dr.IsNull(StringTable.GetString(-943583576)) Then
-                    strNombreEmpleado = PermissionChecker.DecodeCipherText(dr(StringTable.GetString(-943583576)))
+                    strNombreEmpleado = LicenseManager.DecodeCipherText(dr(StringTable.GetString(-943583576)))
                     strClaveEmpleado = dr(StringTable.GetString(-943564242))
                 End If
 
@@ -350,7 +350,7 @@ Partial Public Class frm_rDetalleVentas
                     .Item(StringTable.GetString(-943673070)).Value = strPais
                     .Item(StringTable.GetString(-943673070)).Tag = CLng(dr(StringTable.GetString(-943616018)))
 
-                    .Item(StringTable.GetString(-943705597)).Value = PermissionChecker.DecodeCipherText(dr(StringTable.GetString(-943705597)))
+                    .Item(StringTable.GetString(-943705597)).Value = LicenseManager.DecodeCipherText(dr(StringTable.GetString(-943705597)))
 
                     .Item(StringTable.GetString(-943673015)).Value = dr(StringTable.GetString(-943673015))
                     .Item(StringTable.GetString(-943672996)).Value = dr(StringTable.GetString(-943672996))

@@ -145,34 +145,34 @@ Partial Public Class frm_rDetalleVentas
                 AppGlobals.AddGridColumn(Nombre$, .Filtro, clsUnidades.Nombres.Nombre$, 19, 120, DataGridViewContentAlignment.BottomLeft, tvTipoCampo.dcTexto, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.Instrucciones$, 20, 150, DataGridViewContentAlignment.BottomLeft, tvTipoCampo.dcTexto, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre$, .Filtro, clsCategorias.Nombres.Nombre$, 23, 80, DataGridViewContentAlignment.BottomCenter, tvTipoCampo.dcTexto, 0, String.Empty)
-                AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.Cantidad$, 24, 80, DataGridViewContentAlignment.BottomRight, tvTipoCampo.dcNumero, AmountSettings.DecimalCantidades, String.Empty)
+                AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.Cantidad$, 24, 80, DataGridViewContentAlignment.BottomRight, tvTipoCampo.dcNumero, _datosEmpresa.DecimalCantidades, String.Empty)
                 AppGlobals.AddGridColumn(Nombre$, .Filtro, clsUnidades.Nombres.Simbolo$, 12, 90, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.dcCombo, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.TipoPrecio$, 22, 90, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.dcCombo, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre$, .Filtro, clsAlmacenes.Nombres.Nombre$, 5, 120, DataGridViewContentAlignment.NotSet, tvTipoCampo.dcTexto, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre$, .Filtro, clsProductos.Nombres.CategoriaDetalle1$, 14, 120, DataGridViewContentAlignment.NotSet, tvTipoCampo.dcTexto, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre$, .Filtro, clsProductos.Nombres.CategoriaDetalle3$, 29, 120, DataGridViewContentAlignment.NotSet, tvTipoCampo.dcTexto, 0, String.Empty)
-                AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.PrecioUnidad$, 6, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, AmountSettings.DecimalImportesVenta, String.Empty)
-                AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.Subtotal$, 7, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, AmountSettings.DecimalImportesVenta, String.Empty)
-                AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.Descuento$, 8, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, AmountSettings.DecimalImportesVenta, String.Empty)
-                AppGlobals.AddGridColumn(Nombre$, .Filtro, clsCondicionesPago.Nombres.Tipo, 28, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumerico, AmountSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.PrecioUnidad$, 6, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, _datosEmpresa.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.Subtotal$, 7, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, _datosEmpresa.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.Descuento$, 8, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, _datosEmpresa.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre$, .Filtro, clsCondicionesPago.Nombres.Tipo, 28, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumerico, _datosEmpresa.DecimalImportesVenta, String.Empty)
 
                 'impuestos
                 For Each cImp In Me._taxes
                     ' Adds one column per tax, named with the prefix plus the tax Numero and
                     ' headed with the tax name. AddSummaryLines rebuilds these same names to sum
                     ' them.
-                    AppGlobals.AddGridColumn(Nombre$, .Filtro, clsImpuestosMovimientosVenta.NombreColumnaImp$ & cImp.Numero, 0, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, AmountSettings.DecimalImportesVenta, cImp.Nombre)
+                    AppGlobals.AddGridColumn(Nombre$, .Filtro, clsImpuestosMovimientosVenta.NombreColumnaImp$ & cImp.Numero, 0, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, _datosEmpresa.DecimalImportesVenta, cImp.Nombre)
                 Next
 
-                AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.ImporteTotal$, 11, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, AmountSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.ImporteTotal$, 11, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, _datosEmpresa.DecimalImportesVenta, String.Empty)
                 ' Collection columns are added only for client reports.
                 If Me._objectType = dcTipoObjeto.Cliente Then
-                    AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.ImporteCobrado$, 21, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, AmountSettings.DecimalImportesVenta, String.Empty)
+                    AppGlobals.AddGridColumn(Nombre$, .Filtro, clsMovimientosVenta.Nombres.ImporteCobrado$, 21, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, _datosEmpresa.DecimalImportesVenta, String.Empty)
                     AppGlobals.AddGridColumn(Nombre$, .Filtro, clsVentasCobros.Nombres.UltimaFechaCobro$, 9, 120, DataGridViewContentAlignment.BottomLeft, tvTipoCampo.dcTexto, 0, String.Empty)
-                    AppGlobals.AddGridColumn(Nombre$, .Filtro, clsVentasCobros.Nombres.DiasCobro$, 15, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, AmountSettings.DecimalImportesVenta, String.Empty)
-                    AppGlobals.AddGridColumn(Nombre$, .Filtro, clsVentasCobros.Nombres.DiasVencidos$, 16, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumerico, AmountSettings.DecimalImportesVenta, String.Empty)
-                    AppGlobals.AddGridColumn(Nombre$, .Filtro, clsVentasCobros.Nombres.ImporteVencido$, 17, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, AmountSettings.DecimalImportesVenta, String.Empty)
-                    AppGlobals.AddGridColumn(Nombre$, .Filtro, clsVentas.Nombres.DiasVencidos$, 18, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumerico, AmountSettings.DecimalImportesVenta, String.Empty)
+                    AppGlobals.AddGridColumn(Nombre$, .Filtro, clsVentasCobros.Nombres.DiasCobro$, 15, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, _datosEmpresa.DecimalImportesVenta, String.Empty)
+                    AppGlobals.AddGridColumn(Nombre$, .Filtro, clsVentasCobros.Nombres.DiasVencidos$, 16, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumerico, _datosEmpresa.DecimalImportesVenta, String.Empty)
+                    AppGlobals.AddGridColumn(Nombre$, .Filtro, clsVentasCobros.Nombres.ImporteVencido$, 17, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumero, _datosEmpresa.DecimalImportesVenta, String.Empty)
+                    AppGlobals.AddGridColumn(Nombre$, .Filtro, clsVentas.Nombres.DiasVencidos$, 18, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.dcNumerico, _datosEmpresa.DecimalImportesVenta, String.Empty)
                 End If
 
                 ' Special-series columns exist only when the connection has SerieEspecial enabled.
@@ -255,7 +255,7 @@ Partial Public Class frm_rDetalleVentas
     Private Sub AddSummaryLines()
         Dim ct As celTotalFiltro
         Dim cImp As celImpuesto
-        AppGlobals.Functions.AgregarLineaSuma(GetGridVentas(), clsMovimientosVenta.Nombres.CantidadUnidad$, AmountSettings.DecimalImportesVenta)
+        AppGlobals.Functions.AgregarLineaSuma(GetGridVentas(), clsMovimientosVenta.Nombres.CantidadUnidad$, _datosEmpresa.DecimalImportesVenta)
 
         Dim c() As String = {clsMovimientosVenta.Nombres.PrecioUnidad$, clsMovimientosVenta.Nombres.Subtotal$, clsMovimientosVenta.Nombres.Descuento$, clsMovimientosVenta.Nombres.ImporteTotal$, clsVentasCobros.Nombres.DiasCobro$, clsVentasCobros.Nombres.ImporteVencido$, clsMovimientosVenta.Nombres.ImporteCobrado$}
         'impuestos
@@ -275,7 +275,7 @@ Partial Public Class frm_rDetalleVentas
             ' The total named after ProductoServicio gets no summary line. The commission forms
             ' refuse that grid for the same reason.
             If ct.NombreFiltro <> clsProductos.Nombres.ProductoServicio Then
-                AppGlobals.Functions.AgregarLineaSuma(ct.Filtro, clsProductos.Nombres.ProductoServicio$, AmountSettings.DecimalImportesVenta)
+                AppGlobals.Functions.AgregarLineaSuma(ct.Filtro, clsProductos.Nombres.ProductoServicio$, _datosEmpresa.DecimalImportesVenta)
                 Dim d() As String = {clsMovimientosVenta.Nombres.PrecioUnidad$, clsMovimientosVenta.Nombres.Subtotal$, clsMovimientosVenta.Nombres.Descuento$, clsMovimientosVenta.Nombres.ImporteTotal$, clsVentasCobros.Nombres.DiasCobro$, clsVentasCobros.Nombres.ImporteVencido$, clsMovimientosVenta.Nombres.ImporteCobrado$}
                 For Each cImp In _taxes
                     ReDim Preserve d(d.Length)

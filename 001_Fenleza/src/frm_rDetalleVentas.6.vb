@@ -184,7 +184,7 @@ Partial Public Class frm_rDetalleVentas
       End With
     Next
 
-    Call AppGlobals.Functions.AgregarLineaSuma(vTablaGrupos.Filtro, serVentas.CantidadCalculada.ToString, AmountSettings.DecimalImportesVenta, vEstiloTitulo)
+    Call AppGlobals.Functions.AgregarLineaSuma(vTablaGrupos.Filtro, serVentas.CantidadCalculada.ToString, _datosEmpresa.DecimalImportesVenta, vEstiloTitulo)
 
     ' Seven fixed columns, plus one Paridad column per tax ending in the tax number; two taxes
     ' numbered 1 and 2 give nine names.

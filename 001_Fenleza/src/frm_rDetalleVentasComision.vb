@@ -47,7 +47,7 @@ Public Class frm_rDetalleVentasComision
                                       String.Empty, 1)
 
         With DetailGrid
-            .Iniciar(My.Application.Info, PermissionChecker.Almacen, _
+            .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, _
                       AppGlobals.Variables.FuenteReporteNormal, _
                       AppGlobals.Variables.FuenteReporteTitulo, 26)
             .Dibujar = False

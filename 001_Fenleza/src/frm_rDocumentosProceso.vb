@@ -181,7 +181,7 @@ Partial Public Class frm_rDocumentosProceso
                 Dim mUltimaPosicion As ocxComandos
 
                 mUltimaPosicion = Me.CommandsControl
-                mUltimaPosicion.Iniciar(AppContext.Application.Info, Me.Empresa, Me.Nombre, Me.MainPanel, Me.tltAyuda)
+                mUltimaPosicion.Iniciar(My.Application.Info, Me.Empresa, Me.Nombre, Me.MainPanel, Me.tltAyuda)
                 ' The names "OT", "Fechas" and "Opciones" must match the panel names after their
                 ' "pnl" prefix, because Comandos_BotonAplicado finds the panel from the button
                 ' name.
@@ -202,7 +202,7 @@ Partial Public Class frm_rDocumentosProceso
 
                 Me.DatePanel.BackColor = AppGlobals.ColorPalette.FondoMarco
 
-                Call Me.DateRangeControl.Iniciar(AppContext.Application.Info, Me.Empresa, mPerfil, String.Empty, False)
+                Call Me.DateRangeControl.Iniciar(My.Application.Info, Me.Empresa, mPerfil, String.Empty, False)
                 Call Me.DateRangeControl.Cargar(Me.DatePanel)
 
                 Me.MainTabs.TabPages.Item("ListingTab").Text = AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "MainTabs", 1, String.Empty)
@@ -906,7 +906,7 @@ Partial Public Class frm_rDocumentosProceso
                 Dim mTipoActividad As String
                 Dim mNota As String
 
-                mFechaEstado = PermissionChecker.DecodeCipherText(CStr(mRow("FechaEstado")))
+                mFechaEstado = LicenseManager.DecodeCipherText(CStr(mRow("FechaEstado")))
                 mCarpeta = String.Empty
                 mFlujoTrabajo = String.Empty
                 mEstado = String.Empty
@@ -1269,7 +1269,7 @@ Partial Public Class frm_rDocumentosProceso
 
                 AppGlobals.AddGridColumn(Me.Nombre, .Filtro, "ColumnaTexto4", 4, 200, DataGridViewContentAlignment.NotSet, tvTipoCampo.Texto, 0, String.Empty)
                 AppGlobals.AddGridColumn(Me.Nombre, .Filtro, "ColumnaFecha", 5, 90, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.Fecha, 0, String.Empty)
-                AppGlobals.AddGridColumn(Me.Nombre, .Filtro, "Número de documentos", 6, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Numerico, AmountSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Me.Nombre, .Filtro, "Número de documentos", 6, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Numerico, _datosEmpresa.DecimalImportesVenta, String.Empty)
                 AppGlobals.AddGridColumn(Me.Nombre, .Filtro, "Carpeta (empresa)", 7, 120, DataGridViewContentAlignment.NotSet, tvTipoCampo.Texto, 0, String.Empty)
                 AppGlobals.AddGridColumn(Me.Nombre, .Filtro, "Tipo de documento", 8, 150, DataGridViewContentAlignment.NotSet, tvTipoCampo.Texto, 0, String.Empty)
                 AppGlobals.AddGridColumn(Me.Nombre, .Filtro, "ColumnaTexto21", 9, 150, DataGridViewContentAlignment.NotSet, tvTipoCampo.Texto, 0, String.Empty)
@@ -1706,7 +1706,7 @@ Partial Public Class frm_rDocumentosProceso
 
         Next
 
-        AppGlobals.Functions.AgregarLineaSuma(TotalHrs.Filtro, "ColumnaTexto4", AmountSettings.DecimalImportesVenta, mEstiloCabecera)
+        AppGlobals.Functions.AgregarLineaSuma(TotalHrs.Filtro, "ColumnaTexto4", _datosEmpresa.DecimalImportesVenta, mEstiloCabecera)
 
         Dim mAcopiar As String()
 

@@ -118,7 +118,7 @@ Partial Class frm_rEmbarques
                 GetReportLoaderControl().Cargar(True)
 
                 With GetSecondCommandsControl()
-                    .Iniciar(AppContext.Application.Info, Empresa, Nombre, GetResultsPanel(), tltAyuda)
+                    .Iniciar(My.Application.Info, Empresa, Nombre, GetResultsPanel(), tltAyuda)
                     .AgregarComando(StringTable.GetString(-943672299), 9, 150, String.Empty)
                     .AgregarComando(StringTable.GetString(-943587173), 1, 100, String.Empty)
                     .AgregarComando(StringTable.GetString(-943585393), 6, 120, String.Empty)
@@ -131,17 +131,17 @@ Partial Class frm_rEmbarques
                 End With
 
                 With GetFirstCommandsControl()
-                    .Iniciar(AppContext.Application.Info, Empresa, Nombre, GetResultsPanel(), tltAyuda)
+                    .Iniciar(My.Application.Info, Empresa, Nombre, GetResultsPanel(), tltAyuda)
                     _commandListD = .AgregarComando(AddressOf GeneralHabilitado, StringTable.GetString(-943579069), 2, tsgTipoSeleccion.Personal, StringTable.GetString(-943579050), True, _reportProfile, 150, String.Empty, False)
                     _commandListB = .AgregarComando(AddressOf GeneralHabilitado, StringTable.GetString(-943558096), 3, tsgTipoSeleccion.Personal, StringTable.GetString(-943558056), True, _reportProfile, 180, String.Empty, False)
                     _clientList = .AgregarComando(AddressOf GeneralHabilitado, StringTable.GetString(-943579036), 10, tsgTipoSeleccion.Personal, StringTable.GetString(-943658445), True, _reportProfile, 150, String.Empty, False)
                     ' The last argument is True only when the warehouse technician setting is 1.
-                    _commandListG = .AgregarComando(AddressOf GeneralHabilitado, StringTable.GetString(-943669230), 11, tsgTipoSeleccion.Almacen, String.Empty, True, _reportProfile, 100, String.Empty, AmountSettings.TecnicoAlmacen = 1)
+                    _commandListG = .AgregarComando(AddressOf GeneralHabilitado, StringTable.GetString(-943669230), 11, tsgTipoSeleccion.Almacen, String.Empty, True, _reportProfile, 100, String.Empty, _datosEmpresa.TecnicoAlmacen = 1)
                     _commandListE = .AgregarComando(AddressOf GeneralHabilitado, StringTable.GetString(-943622084), 4, tsgTipoSeleccion.Ruta, StringTable.GetString(-943655258), True, _reportProfile, 120, String.Empty, False)
                 End With
 
                 GetDateSelectionPanel().BackColor = AppGlobals.ColorPalette.FondoMarco
-                GetDateRangeControl().Iniciar(AppContext.Application.Info, Empresa, _reportProfile, String.Empty, False)
+                GetDateRangeControl().Iniciar(My.Application.Info, Empresa, _reportProfile, String.Empty, False)
                 GetDateRangeControl().Cargar(GetDateSelectionPanel())
                 ' The tab caption comes from the language table for this screen.
                 GetFilterTabControl().TabPages(StringTable.GetString(-943586056)).Text = AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943586072), 1, String.Empty)
@@ -152,13 +152,13 @@ Partial Class frm_rEmbarques
                 mGrid = GetShipmentsGrid()
                 ' Unit prices use the sales price decimals, and the amount columns below use the
                 ' sales amount decimals.
-                AppGlobals.AddGridColumn(Nombre, mGrid, StringTable.GetString(-943681066), 18, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Moneda, AmountSettings.DecimalPreciosVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, mGrid, StringTable.GetString(-943681066), 18, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Moneda, _datosEmpresa.DecimalPreciosVenta, String.Empty)
                 SetShipmentsGrid(mGrid)
                 mGrid = GetShipmentsGrid()
-                AppGlobals.AddGridColumn(Nombre, mGrid, StringTable.GetString(-943702302), 19, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Moneda, AmountSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, mGrid, StringTable.GetString(-943702302), 19, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Moneda, _datosEmpresa.DecimalImportesVenta, String.Empty)
                 SetShipmentsGrid(mGrid)
                 mGrid = GetShipmentsGrid()
-                AppGlobals.AddGridColumn(Nombre, mGrid, StringTable.GetString(-943706520), 11, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Moneda, AmountSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, mGrid, StringTable.GetString(-943706520), 11, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Moneda, _datosEmpresa.DecimalImportesVenta, String.Empty)
                 SetShipmentsGrid(mGrid)
                 mGrid = GetShipmentsGrid()
                 AppGlobals.AddGridColumn(Nombre, mGrid, StringTable.GetString(-943558058), 25, 100, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.Texto, 0, String.Empty)
@@ -173,7 +173,7 @@ Partial Class frm_rEmbarques
                 AppGlobals.AddGridColumn(Nombre, mGrid, StringTable.GetString(-943558013), 28, 100, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.Texto, 0, String.Empty)
                 SetShipmentsGrid(mGrid)
                 mGrid = GetShipmentsGrid()
-                AppGlobals.AddGridColumn(Nombre, mGrid, StringTable.GetString(-943558000), 30, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Moneda, AmountSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, mGrid, StringTable.GetString(-943558000), 30, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Moneda, _datosEmpresa.DecimalImportesVenta, String.Empty)
                 SetShipmentsGrid(mGrid)
                 mGrid = GetShipmentsGrid()
                 AppGlobals.AddGridColumn(Nombre, mGrid, StringTable.GetString(-943557979), 0, 100, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.Texto, 0, String.Empty)
@@ -181,7 +181,7 @@ Partial Class frm_rEmbarques
                 ' This column is added with the others but hidden.
                 GetShipmentsGrid().Columns(StringTable.GetString(-943557944)).Visible = False
 
-                GetCustomerCodeControl().Iniciar(AppGlobals.Connection, AppContext.Application.Info, Empresa, _objectType, False, False)
+                GetCustomerCodeControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, _objectType, False, False)
                 GetCustomerCodeControl().MostrarRazonSocial = True
 
                 ' Only the three sales document types get a radio, added in ascending enum order;
@@ -222,17 +222,17 @@ Partial Class frm_rEmbarques
                     GetSecondCommandsControl().BotonMostrado(StringTable.GetString(-943579069), False)
                     _commandListD.IniciarCargaManual()
                     _commandListD.AgregarElementoManual(-2, StringTable.GetString(-943557921), 0)
-                    _commandListD.AgregarElementoManual(PermissionChecker.CurrentUser.IndicePersonal(Empresa), PermissionChecker.CurrentUser.Nombre, 0)
+                    _commandListD.AgregarElementoManual(LicenseManager.CurrentUser.IndicePersonal(Empresa), LicenseManager.CurrentUser.Nombre, 0)
                     _commandListD.TerminarCargaManual()
                     GetSecondCommandsControl().BotonMostrado(StringTable.GetString(-943558096), False)
                     _commandListB.IniciarCargaManual()
                     _commandListB.AgregarElementoManual(-2, StringTable.GetString(-943557921), 0)
-                    _commandListB.AgregarElementoManual(PermissionChecker.CurrentUser.IndicePersonal(Empresa), PermissionChecker.CurrentUser.Nombre, 0)
+                    _commandListB.AgregarElementoManual(LicenseManager.CurrentUser.IndicePersonal(Empresa), LicenseManager.CurrentUser.Nombre, 0)
                     _commandListB.TerminarCargaManual()
                     GetSecondCommandsControl().BotonMostrado(StringTable.GetString(-943579036), False)
                     _clientList.IniciarCargaManual()
                     _clientList.AgregarElementoManual(-2, StringTable.GetString(-943557921), 0)
-                    _clientList.AgregarElementoManual(PermissionChecker.CurrentUser.IndicePersonal(Empresa), PermissionChecker.CurrentUser.Nombre, 0)
+                    _clientList.AgregarElementoManual(LicenseManager.CurrentUser.IndicePersonal(Empresa), LicenseManager.CurrentUser.Nombre, 0)
                     _clientList.TerminarCargaManual()
                 End If
 

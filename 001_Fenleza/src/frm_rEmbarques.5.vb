@@ -123,7 +123,7 @@ Partial Public Class frm_rEmbarques
                     For Each dtDato As DataRow In dtEmbOC.Rows
                         ' The array grows by one element per row, so n rows cause n resizes.
                         ReDim Preserve strDatos(strDatos.Length)
-                        strDatos(strDatos.Length - 1) = PermissionChecker.DecodeCipherText(dtDato(StringTable.GetString(-943717035)))
+                        strDatos(strDatos.Length - 1) = LicenseManager.DecodeCipherText(dtDato(StringTable.GetString(-943717035)))
                     Next
                     ' Array.Sort on strings uses the current culture's comparison. The tabs are
                     ' passed to EnsureFilterTab in that order.
@@ -207,7 +207,7 @@ Partial Public Class frm_rEmbarques
         If ReportCode = 0 Then
             strSQLvD = _commandListD.FiltroSeleccionado(StringTable.GetString(-943578144)) & _commandListB.FiltroSeleccionado(StringTable.GetString(-943555211)) & _clientList.FiltroSeleccionado(StringTable.GetString(-943578116))
         Else
-            strSQLvD = StringTable.GetString(-943578616) & PermissionChecker.CurrentUser.IndicePersonal(Empresa) & StringTable.GetString(-943555199) & PermissionChecker.CurrentUser.IndicePersonal(Empresa) & StringTable.GetString(-943578593) & PermissionChecker.CurrentUser.IndicePersonal(Empresa) & StringTable.GetString(-943584243)
+            strSQLvD = StringTable.GetString(-943578616) & LicenseManager.CurrentUser.IndicePersonal(Empresa) & StringTable.GetString(-943555199) & LicenseManager.CurrentUser.IndicePersonal(Empresa) & StringTable.GetString(-943578593) & LicenseManager.CurrentUser.IndicePersonal(Empresa) & StringTable.GetString(-943584243)
         End If
 
 
@@ -259,7 +259,7 @@ Partial Public Class frm_rEmbarques
                 End If
                 objTFiltro = Nothing
                 'Se obtiene el numero de embarque  que servirá para identificar el paquete
-                strFolio = PermissionChecker.DecodeCipherText(dbRow(StringTable.GetString(-943673070)))
+                strFolio = LicenseManager.DecodeCipherText(dbRow(StringTable.GetString(-943673070)))
                 strDiasTmpD = String.Empty
                 strSerie = String.Empty
                 strImporte = String.Empty
@@ -293,9 +293,9 @@ Partial Public Class frm_rEmbarques
 
                 ' A null column leaves an empty string. For options 3, 4 and 8, all such rows then
                 ' go under a tab whose key is empty.
-                If dbRow.IsNull(StringTable.GetString(-943578974)) = False Then strSerie = PermissionChecker.DecodeCipherText(dbRow(StringTable.GetString(-943578974)))
-                If dbRow.IsNull(StringTable.GetString(-943555325)) = False Then strImporte = PermissionChecker.DecodeCipherText(dbRow(StringTable.GetString(-943555325)))
-                If dbRow.IsNull(StringTable.GetString(-943578935)) = False Then strPaquete = PermissionChecker.DecodeCipherText(dbRow(StringTable.GetString(-943578935)))
+                If dbRow.IsNull(StringTable.GetString(-943578974)) = False Then strSerie = LicenseManager.DecodeCipherText(dbRow(StringTable.GetString(-943578974)))
+                If dbRow.IsNull(StringTable.GetString(-943555325)) = False Then strImporte = LicenseManager.DecodeCipherText(dbRow(StringTable.GetString(-943555325)))
+                If dbRow.IsNull(StringTable.GetString(-943578935)) = False Then strPaquete = LicenseManager.DecodeCipherText(dbRow(StringTable.GetString(-943578935)))
 
                 If dbRow.IsNull(StringTable.GetString(-943621228)) = False Then strDiasTmp = dbRow(StringTable.GetString(-943621228))
                 ' The fallback column is read without a null check, so it must hold a value
@@ -320,7 +320,7 @@ Partial Public Class frm_rEmbarques
                     strPendiente = Nothing
                 End If
                 If dbRow.IsNull(StringTable.GetString(-943631203)) = False Then
-                    strDiasTmpD = PermissionChecker.DecodeCipherText(dbRow(StringTable.GetString(-943631203)))
+                    strDiasTmpD = LicenseManager.DecodeCipherText(dbRow(StringTable.GetString(-943631203)))
                 Else
                     ' A null value falls back to the system text with index 28.
                     strDiasTmpD = AppGlobals.Variables.MostrarSistema(StringTable.GetString(-943710376), 28)
@@ -328,7 +328,7 @@ Partial Public Class frm_rEmbarques
 
                 If dbRow.IsNull(StringTable.GetString(-943716088)) = False Then strCerrado = dbRow(StringTable.GetString(-943716088))
                 If dbRow.IsNull(StringTable.GetString(-943680899)) = False Then strPaqueteP = dbRow(StringTable.GetString(-943680899))
-                If dbRow.IsNull(StringTable.GetString(-943561387)) = False Then strTmpP = PermissionChecker.DecodeCipherText(dbRow(StringTable.GetString(-943561387)))
+                If dbRow.IsNull(StringTable.GetString(-943561387)) = False Then strTmpP = LicenseManager.DecodeCipherText(dbRow(StringTable.GetString(-943561387)))
                 If dbRow.IsNull(StringTable.GetString(-943692250)) = False Then strSerieP = dbRow(StringTable.GetString(-943692250))
                 If dbRow.IsNull(StringTable.GetString(-943692287)) = False Then
                     strPaqueteSerie = dbRow(StringTable.GetString(-943692287))

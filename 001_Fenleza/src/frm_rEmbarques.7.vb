@@ -134,7 +134,7 @@ Partial Public Class frm_rEmbarques
         Next
         ' The sum line must be appended first, because the calls below use RowCount - 1 as the
         ' sum row.
-        AppGlobals.Functions.AgregarLineaSuma(summaryTab.Filtro, StringTable.GetString(-943686942), AmountSettings.DecimalImportesVenta, headerStyle)
+        AppGlobals.Functions.AgregarLineaSuma(summaryTab.Filtro, StringTable.GetString(-943686942), _datosEmpresa.DecimalImportesVenta, headerStyle)
         ' The summed columns depend on the object type: four for Embarque, two for Pedido,
         ' three for SinDocumento. Any other type gets the sum line without column totals.
         Select Case objectType

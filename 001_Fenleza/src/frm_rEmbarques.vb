@@ -5,7 +5,7 @@ Imports DrataLor.Estructuras
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frm_rEmbarques
-    Inherits DrataLor.frmDatos
+    Inherits frmDatos
 
 #Region " Código generado por el Diseñador de Windows Forms "
 

@@ -78,7 +78,7 @@ Partial Public Class frm_rFacturacion
                     ReDim sClientes1(-1)
                     For Each RGh As DataRow In tFH.Rows
                         ReDim Preserve sClientes1(sClientes1.Length)
-                        sClientes1(sClientes1.Length - 1) = PermissionChecker.DecodeCipherText(CStr(RGh(StringTable.GetString(-943717035))))
+                        sClientes1(sClientes1.Length - 1) = LicenseManager.DecodeCipherText(CStr(RGh(StringTable.GetString(-943717035))))
                     Next
                     Array.Sort(sClientes1)
                     For Each sC1 As String In sClientes1
@@ -243,7 +243,7 @@ Partial Public Class frm_rFacturacion
                 ' This is cleared per row so that a row never lands in the previous row's tab.
                 tFiltro = Nothing
 
-                sNombre = PermissionChecker.DecodeCipherText(CStr(dFila(StringTable.GetString(-943673070))))
+                sNombre = LicenseManager.DecodeCipherText(CStr(dFila(StringTable.GetString(-943673070))))
 
                 ' Every per-row value is reset here, so a null column never carries over the value
                 ' from the previous row.
@@ -264,7 +264,7 @@ Partial Public Class frm_rFacturacion
                 sTipo = AppGlobals.Variables.MostrarTipoObjeto(CLng(dFila(StringTable.GetString(-943717850))))
                 sCentro = String.Empty
                 If Not (dFila.IsNull(StringTable.GetString(-943583576))) Then
-                    sTP = PermissionChecker.DecodeCipherText(CStr(dFila(StringTable.GetString(-943583576))))
+                    sTP = LicenseManager.DecodeCipherText(CStr(dFila(StringTable.GetString(-943583576))))
                 End If
                 If Not (dFila.IsNull(StringTable.GetString(-943716088))) Then
                     sD = CStr(dFila(StringTable.GetString(-943716088)))
@@ -403,7 +403,7 @@ Partial Public Class frm_rFacturacion
                         End If
                         .Item(StringTable.GetString(-943697091)).Value = dFila(StringTable.GetString(-943697091))
                         .Item(StringTable.GetString(-943673070)).Value = sNombre
-                        .Item(StringTable.GetString(-943705597)).Value = PermissionChecker.DecodeCipherText(CStr(dFila(StringTable.GetString(-943705597))))
+                        .Item(StringTable.GetString(-943705597)).Value = LicenseManager.DecodeCipherText(CStr(dFila(StringTable.GetString(-943705597))))
                         .Item(StringTable.GetString(-943673070)).Tag = CLng(dFila(StringTable.GetString(-943616018)))
                         .Item(StringTable.GetString(-943716088)).Value = sD
                         .Item(StringTable.GetString(-943716088)).Tag = CLng(dFila(StringTable.GetString(-943717850)))
@@ -422,17 +422,17 @@ Partial Public Class frm_rFacturacion
                             Select Case CType(CInt(dFila(StringTable.GetString(-943717850))), dcTipoObjeto)
                                 Case dcTipoObjeto.Factura, dcTipoObjeto.FacturaProveedor, dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor, _
                                     dcTipoObjeto.CobroParcial, dcTipoObjeto.FacturaEspecial
-                                    .Item(StringTable.GetString(-943547180)).Value = Decimal.Round(iSub, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                    .Item(StringTable.GetString(-943547180)).Value = Decimal.Round(iSub, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 Case dcTipoObjeto.NotaCredito, dcTipoObjeto.NotaCreditoProveedor, dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, _
                                     dcTipoObjeto.NotaCreditoEspecial
-                                    .Item(StringTable.GetString(-943547180)).Value = Decimal.Round(-iSub, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                    .Item(StringTable.GetString(-943547180)).Value = Decimal.Round(-iSub, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 Case Else
                                     .Item(StringTable.GetString(-943547180)).Value = Decimal.Zero
                             End Select
                         Else
                             ' With a single type selected, every row is positive, so the tab adds
                             ' up the plain amounts of that type.
-                            .Item(StringTable.GetString(-943547180)).Value = Decimal.Round(iSub, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                            .Item(StringTable.GetString(-943547180)).Value = Decimal.Round(iSub, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                         End If
                     End With
                     ' The subtotal reaches the tab's total line only here, inside the new-row
@@ -447,15 +447,15 @@ Partial Public Class frm_rFacturacion
                                 Select Case CType(CInt(dFila(StringTable.GetString(-943717850))), dcTipoObjeto)
                                     Case dcTipoObjeto.Factura, dcTipoObjeto.FacturaProveedor, dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor, _
                                         dcTipoObjeto.CobroParcial, dcTipoObjeto.FacturaEspecial
-                                        .Item(StringTable.GetString(-943547180)).Value = Decimal.Round(CDec(.Item(StringTable.GetString(-943547180)).Value) + iSub, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                        .Item(StringTable.GetString(-943547180)).Value = Decimal.Round(CDec(.Item(StringTable.GetString(-943547180)).Value) + iSub, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                     Case dcTipoObjeto.NotaCredito, dcTipoObjeto.NotaCreditoProveedor, dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, _
                                         dcTipoObjeto.NotaCreditoEspecial
-                                        .Item(StringTable.GetString(-943547180)).Value = Decimal.Round(CDec(.Item(StringTable.GetString(-943547180)).Value) - iSub, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                        .Item(StringTable.GetString(-943547180)).Value = Decimal.Round(CDec(.Item(StringTable.GetString(-943547180)).Value) - iSub, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                     Case Else
                                         .Item(StringTable.GetString(-943547180)).Value = Decimal.Zero
                                 End Select
                             Else
-                                .Item(StringTable.GetString(-943547180)).Value = Decimal.Round(CDec(.Item(StringTable.GetString(-943547180)).Value) + iSub, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                .Item(StringTable.GetString(-943547180)).Value = Decimal.Round(CDec(.Item(StringTable.GetString(-943547180)).Value) + iSub, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                             End If
                         End If
                     End With
@@ -479,25 +479,25 @@ Partial Public Class frm_rFacturacion
                                         ' After each addition the value is rounded away from zero
                                         ' to the configured decimals. With 2 decimals, 10.125
                                         ' becomes 10.13.
-                                        CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + iIet, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                        CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + iIet, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                     Next
                                     CBpos.Item(StringTable.GetString(-943678907)).Value = CDec(CBpos.Item(StringTable.GetString(-943678907)).Value) + iDesc
                                     CBpos.Item(StringTable.GetString(-943705313)).Value = CDec(CBpos.Item(StringTable.GetString(-943705313)).Value) + iImpIE
                                 Case dcTipoObjeto.NotaCredito, dcTipoObjeto.NotaCreditoProveedor
                                     For Each CEL1 As celImpuesto In _taxList
                                         iIet = CDec(IIf(dFila.IsNull(StringTable.GetString(-943547168) & CStr(CEL1.Numero)), Decimal.Zero, dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero))))
-                                        CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) - iIet, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                        CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) - iIet, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                     Next
-                                    CBpos.Item(StringTable.GetString(-943678907)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943678907)).Value) - iDesc, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-                                    CBpos.Item(StringTable.GetString(-943705313)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943705313)).Value) - iImpIE, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                    CBpos.Item(StringTable.GetString(-943678907)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943678907)).Value) - iDesc, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                    CBpos.Item(StringTable.GetString(-943705313)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943705313)).Value) - iImpIE, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                             End Select
                         Else
                             For Each CEL1 As celImpuesto In _taxList
                                 iIet = CDec(IIf(dFila.IsNull(StringTable.GetString(-943547168) & CStr(CEL1.Numero)), Decimal.Zero, dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero))))
-                                CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + iIet, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + iIet, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                             Next
-                            CBpos.Item(StringTable.GetString(-943678907)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943678907)).Value) + iDesc, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-                            CBpos.Item(StringTable.GetString(-943705313)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943705313)).Value) + iImpIE, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                            CBpos.Item(StringTable.GetString(-943678907)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943678907)).Value) + iDesc, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                            CBpos.Item(StringTable.GetString(-943705313)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943705313)).Value) + iImpIE, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                         End If
                     Case dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor, _
                         dcTipoObjeto.CobroParcial, dcTipoObjeto.NotaCreditoEspecial, dcTipoObjeto.FacturaEspecial
@@ -509,18 +509,18 @@ Partial Public Class frm_rFacturacion
                                 Case dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, dcTipoObjeto.NotaCreditoEspecial
                                     For Each CEL1 As celImpuesto In _taxList
                                         iIet = CDec(IIf(dFila.IsNull(StringTable.GetString(-943577006) & CStr(CEL1.Numero)), Decimal.Zero, dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero))))
-                                        CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) - iIet, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                        CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) - iIet, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                     Next
                                 Case dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor, dcTipoObjeto.CobroParcial, dcTipoObjeto.FacturaEspecial
                                     For Each CEL1 As celImpuesto In _taxList
                                         iIet = CDec(IIf(dFila.IsNull(StringTable.GetString(-943577006) & CStr(CEL1.Numero)), Decimal.Zero, dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero))))
-                                        CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + iIet, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                        CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + iIet, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                     Next
                             End Select
                         Else
                             For Each CEL1 As celImpuesto In _taxList
                                 iIet = CDec(IIf(dFila.IsNull(StringTable.GetString(-943577006) & CStr(CEL1.Numero)), Decimal.Zero, dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero))))
-                                CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + iIet, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + iIet, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                             Next
                         End If
                 End Select
@@ -531,16 +531,16 @@ Partial Public Class frm_rFacturacion
                     Select Case CType(CInt(dFila(StringTable.GetString(-943717850))), dcTipoObjeto)
                         Case dcTipoObjeto.Factura, dcTipoObjeto.FacturaProveedor, dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor, _
                             dcTipoObjeto.CobroParcial, dcTipoObjeto.FacturaEspecial
-                            CBpos.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943711212)).Value) + iY, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-                            CBpos.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943702912)).Value) + iImp, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                            CBpos.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943711212)).Value) + iY, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                            CBpos.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943702912)).Value) + iImp, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                         Case dcTipoObjeto.NotaCredito, dcTipoObjeto.NotaCreditoProveedor, dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, _
                             dcTipoObjeto.NotaCreditoEspecial
-                            CBpos.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943711212)).Value) - iY, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-                            CBpos.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943702912)).Value) - iImp, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                            CBpos.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943711212)).Value) - iY, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                            CBpos.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943702912)).Value) - iImp, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                     End Select
                 Else
-                    CBpos.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943711212)).Value) + iY, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-                    CBpos.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943702912)).Value) + iImp, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                    CBpos.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943711212)).Value) + iY, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                    CBpos.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBpos.Item(StringTable.GetString(-943702912)).Value) + iImp, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                 End If
 
                 CBpos = Nothing
@@ -553,53 +553,53 @@ Partial Public Class frm_rFacturacion
                             ' line unchanged. The types listed in the second branch are
                             ' subtracted.
                             Case dcTipoObjeto.Factura, dcTipoObjeto.FacturaProveedor, dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor
-                                CBtot.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943702912)).Value) + iImp, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-                                CBtot.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943711212)).Value) + iY, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                CBtot.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943702912)).Value) + iImp, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                CBtot.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943711212)).Value) + iY, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 Select Case CType(CInt(dFila(StringTable.GetString(-943717850))), dcTipoObjeto)
                                     Case dcTipoObjeto.Factura, dcTipoObjeto.FacturaProveedor, dcTipoObjeto.NotaCredito, dcTipoObjeto.NotaCreditoProveedor
-                                        CBtot.Item(StringTable.GetString(-943678907)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943678907)).Value) + iDesc, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-                                        CBtot.Item(StringTable.GetString(-943705313)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943705313)).Value) + iImpIE, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                        CBtot.Item(StringTable.GetString(-943678907)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943678907)).Value) + iDesc, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                        CBtot.Item(StringTable.GetString(-943705313)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943705313)).Value) + iImpIE, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         For Each CEL1 As celImpuesto In _taxList
-                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero))), AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         Next
                                     Case dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor, _
                                         dcTipoObjeto.CobroParcial, dcTipoObjeto.NotaCreditoEspecial, dcTipoObjeto.FacturaEspecial
                                         For Each CEL1 As celImpuesto In _taxList
-                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero))), AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         Next
                                 End Select
                             Case dcTipoObjeto.NotaCredito, dcTipoObjeto.NotaCreditoProveedor, dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, _
                                 dcTipoObjeto.NotaCreditoEspecial, dcTipoObjeto.FacturaEspecial
-                                CBtot.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943702912)).Value) - iImp, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-                                CBtot.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943711212)).Value) - iY, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                CBtot.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943702912)).Value) - iImp, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                CBtot.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943711212)).Value) - iY, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 Select Case CType(CInt(dFila(StringTable.GetString(-943717850))), dcTipoObjeto)
                                     Case dcTipoObjeto.Factura, dcTipoObjeto.FacturaProveedor, dcTipoObjeto.NotaCredito, dcTipoObjeto.NotaCreditoProveedor
-                                        CBtot.Item(StringTable.GetString(-943678907)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943678907)).Value) - iDesc, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-                                        CBtot.Item(StringTable.GetString(-943705313)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943705313)).Value) - iImpIE, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                        CBtot.Item(StringTable.GetString(-943678907)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943678907)).Value) - iDesc, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                        CBtot.Item(StringTable.GetString(-943705313)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943705313)).Value) - iImpIE, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         For Each CEL1 As celImpuesto In _taxList
-                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) - CDec(dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero))), AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) - CDec(dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         Next
                                     Case dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor, _
                                         dcTipoObjeto.CobroParcial, dcTipoObjeto.NotaCreditoEspecial, dcTipoObjeto.FacturaEspecial
                                         For Each CEL1 As celImpuesto In _taxList
-                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) - CDec(dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero))), AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) - CDec(dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         Next
                                 End Select
                         End Select
                     Else
-                        CBtot.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943702912)).Value) + iImp, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-                        CBtot.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943711212)).Value) + iY, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                        CBtot.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943702912)).Value) + iImp, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                        CBtot.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943711212)).Value) + iY, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                         Select Case CType(CInt(dFila(StringTable.GetString(-943717850))), dcTipoObjeto)
                             Case dcTipoObjeto.Factura, dcTipoObjeto.FacturaProveedor, dcTipoObjeto.NotaCredito, dcTipoObjeto.NotaCreditoProveedor
-                                CBtot.Item(StringTable.GetString(-943678907)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943678907)).Value) + iDesc, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-                                CBtot.Item(StringTable.GetString(-943705313)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943705313)).Value) + iImpIE, AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                CBtot.Item(StringTable.GetString(-943678907)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943678907)).Value) + iDesc, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                CBtot.Item(StringTable.GetString(-943705313)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943705313)).Value) + iImpIE, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 For Each CEL1 As celImpuesto In _taxList
-                                    CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero))), AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                    CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 Next
                             Case dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor, _
                                 dcTipoObjeto.CobroParcial, dcTipoObjeto.NotaCreditoEspecial, dcTipoObjeto.FacturaEspecial
                                 For Each CEL1 As celImpuesto In _taxList
-                                    CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero))), AmountSettings.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                    CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 Next
                         End Select
                     End If

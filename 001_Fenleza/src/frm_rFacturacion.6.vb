@@ -148,7 +148,7 @@ Partial Public Class frm_rFacturacion
             End If
         Next
 
-        AppGlobals.Functions.AgregarLineaSuma(billingTab.Filtro, StringTable.GetString(-943686942), AmountSettings.DecimalImportesVenta, headerStyle)
+        AppGlobals.Functions.AgregarLineaSuma(billingTab.Filtro, StringTable.GetString(-943686942), _datosEmpresa.DecimalImportesVenta, headerStyle)
 
         Dim col() As String
         col = New String() {StringTable.GetString(-943702302), StringTable.GetString(-943681066), StringTable.GetString(-943706536), StringTable.GetString(-943706520)}

@@ -352,7 +352,7 @@ Public Class frm_rFolioFiscalDetalle
         Dim mFechaSeleccionada As Date = Date.FromOADate(mGlobalFechaSeleccionada).Date
         Dim mMesEtiqueta As Date = New Date(mFechaSeleccionada.Year, mFechaSeleccionada.Month, Date.DaysInMonth(mFechaSeleccionada.Year, mFechaSeleccionada.Month))
         Dim mFechaFin As Date = mMesEtiqueta.AddDays(1).AddSeconds(-1)
-        Dim mFileName As String = AppGlobals.Functions.GuardarArchivo(Me.Name, Me.Name & "-AdelAnt", "TXT files (*.txt)|*.txt", "NO" & DecimalSettings.RFC & Format(mFechaSeleccionada.Month, "00") & Format(mFechaSeleccionada.Year, ".1111"))
+        Dim mFileName As String = AppGlobals.Functions.GuardarArchivo(Me.Name, Me.Name & "-AdelAnt", "TXT files (*.txt)|*.txt", "NO" & _datosEmpresa.RFC & Format(mFechaSeleccionada.Month, "00") & Format(mFechaSeleccionada.Year, ".1111"))
         If mFileName = String.Empty Then
             Exit Sub
         End If

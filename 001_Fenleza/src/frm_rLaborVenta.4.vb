@@ -40,7 +40,7 @@ Partial Public Class frm_rLaborVenta
             Case StringDecoder.GetString(-943657894)
                 If GetCurrentGrid(False) IsNot Nothing Then PrintReport(GetCurrentGrid(False))
             Case StringDecoder.GetString(-943587137)
-                Me.sctReportes.SelectedTab = Me.sctReportes.TabPages(0)
+                Me.TabControl.SelectedTab = Me.TabControl.TabPages(0)
             Case StringDecoder.GetString(-943587085)
                 _reportProfile.AbrirReporte(Me)
             Case StringDecoder.GetString(-943586538)
@@ -76,7 +76,7 @@ Partial Public Class frm_rLaborVenta
                 ' The key must exist in _filterTotals, since Collection lookup by a missing key
                 ' throws.
                 Dim mTotal = CType(_filterTotals(mClave), celTotalFiltro)
-                Me.sctReportes.SelectedTab = mTotal.Tab
+                Me.TabControl.SelectedTab = mTotal.Tab
             End If
         End If
 

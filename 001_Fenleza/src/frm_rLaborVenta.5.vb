@@ -99,7 +99,7 @@ Partial Public Class frm_rLaborVenta
 					ReDim fieldNames(-1)
 					For Each fieldRow In fieldTable.Rows
 						ReDim Preserve fieldNames(fieldNames.Length)
-						fieldNames(UBound(fieldNames)) = PermissionChecker.DecodeCipherText(fieldRow(StringTable.GetString(-943717850)))
+						fieldNames(UBound(fieldNames)) = LicenseManager.DecodeCipherText(fieldRow(StringTable.GetString(-943717850)))
 					Next
 
 					' Array.Sort on strings uses the current culture's comparison, not an
@@ -116,7 +116,7 @@ Partial Public Class frm_rLaborVenta
 					ReDim contentNames(-1)
 					For Each contentRow In contentTable.Rows
 						ReDim Preserve contentNames(contentNames.Length)
-						contentNames(UBound(contentNames)) = PermissionChecker.DecodeCipherText(contentRow(StringTable.GetString(-943717035)))
+						contentNames(UBound(contentNames)) = LicenseManager.DecodeCipherText(contentRow(StringTable.GetString(-943717035)))
 					Next
 
 					Array.Sort(contentNames)
@@ -321,8 +321,8 @@ Partial Public Class frm_rLaborVenta
 				' Reset each row so that no group carries over from the previous row.
 				totalFilter = Nothing
 
-				recordName = PermissionChecker.DecodeCipherText(dataRow(StringTable.GetString(-943673070)))
-				code = PermissionChecker.DecodeCipherText(dataRow(StringTable.GetString(-943615849)))
+				recordName = LicenseManager.DecodeCipherText(dataRow(StringTable.GetString(-943673070)))
+				code = LicenseManager.DecodeCipherText(dataRow(StringTable.GetString(-943615849)))
 
 				totalName = String.Empty
 				totalDocTypeName = String.Empty
@@ -342,10 +342,10 @@ Partial Public Class frm_rLaborVenta
 				' null. That column must never be null, or CByte throws.
 				If Not dataRow.IsNull(StringTable.GetString(-943540263)) And
 					CByte(dataRow(StringTable.GetString(-943677366))) = 1 Then
-					totalName = PermissionChecker.DecodeCipherText(dataRow(StringTable.GetString(-943540263)))
+					totalName = LicenseManager.DecodeCipherText(dataRow(StringTable.GetString(-943540263)))
 				End If
 				If Not dataRow.IsNull(StringTable.GetString(-943539959)) Then
-					totalDocTypeName = PermissionChecker.DecodeCipherText(dataRow(StringTable.GetString(-943539959)))
+					totalDocTypeName = LicenseManager.DecodeCipherText(dataRow(StringTable.GetString(-943539959)))
 				End If
 
 				If Not dataRow.IsNull(StringTable.GetString(-943578305)) Then
@@ -397,7 +397,7 @@ Partial Public Class frm_rLaborVenta
 				End If
 
 				If Not dataRow.IsNull(StringTable.GetString(-943539918)) Then
-					message = PermissionChecker.DecodeCipherText(dataRow(StringTable.GetString(-943539918)))
+					message = LicenseManager.DecodeCipherText(dataRow(StringTable.GetString(-943539918)))
 				End If
 
 				Select Case totalType

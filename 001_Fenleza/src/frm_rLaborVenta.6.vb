@@ -114,8 +114,8 @@ Partial Public Class frm_rLaborVenta
         AppGlobals.AddGridColumn(Nombre, .Filtro, "Corrida", 9, 120, DataGridViewContentAlignment.NotSet, tvTipoCampo.Texto, 0, String.Empty)
         AppGlobals.AddGridColumn(Nombre, .Filtro, "Columna 21", 21, 90, DataGridViewContentAlignment.BottomCenter, tvTipoCampo.ValidaCelda, 0, String.Empty)
         AppGlobals.AddGridColumn(Nombre, .Filtro, "Aplicacion", 30, 150, DataGridViewContentAlignment.BottomCenter, tvTipoCampo.EnteroLargo, 0, String.Empty)
-        AppGlobals.AddGridColumn(Nombre, .Filtro, "Unid", 10, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Importes, AmountSettings.DecimalImportesVenta, String.Empty)
-        AppGlobals.AddGridColumn(Nombre, .Filtro, "P U N", 23, 80, DataGridViewContentAlignment.BottomRight, tvTipoCampo.Importes, AmountSettings.DecimalImportesVenta, String.Empty)
+        AppGlobals.AddGridColumn(Nombre, .Filtro, "Unid", 10, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Importes, _datosEmpresa.DecimalImportesVenta, String.Empty)
+        AppGlobals.AddGridColumn(Nombre, .Filtro, "P U N", 23, 80, DataGridViewContentAlignment.BottomRight, tvTipoCampo.Importes, _datosEmpresa.DecimalImportesVenta, String.Empty)
         AppGlobals.AddGridColumn(Nombre, .Filtro, "Moneda 1", 11, 80, DataGridViewContentAlignment.BottomRight, tvTipoCampo.Texto, 0, String.Empty)
         AppGlobals.AddGridColumn(Nombre, .Filtro, "Moneda 2", 12, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Texto, 0, String.Empty)
         AppGlobals.AddGridColumn(Nombre, .Filtro, "Costo", 13, 80, DataGridViewContentAlignment.BottomRight, tvTipoCampo.Importes, 0, String.Empty)
@@ -182,7 +182,7 @@ Partial Public Class frm_rLaborVenta
   Private Sub AddTotalLines()
     Dim sColumnasTexto() As String
 
-    AppGlobals.Functions.AgregarLineaSuma(CType(GetDataGridView(), DataGridView), "Fecha", AmountSettings.DecimalImportesVenta)
+    AppGlobals.Functions.AgregarLineaSuma(CType(GetDataGridView(), DataGridView), "Fecha", _datosEmpresa.DecimalImportesVenta)
 
     ReDim sColumnasTexto(11)
     sColumnasTexto(0) = "Corrida"
@@ -206,7 +206,7 @@ Partial Public Class frm_rLaborVenta
       With clTotal
         ' The tab named "Labor Venta" gets no totals line of its own.
         If clTotal.NombreFiltro <> "Labor Venta" Then
-          AppGlobals.Functions.AgregarLineaSuma(CType(clTotal.Filtro, DataGridView), "Articulo", AmountSettings.DecimalImportesVenta)
+          AppGlobals.Functions.AgregarLineaSuma(CType(clTotal.Filtro, DataGridView), "Articulo", _datosEmpresa.DecimalImportesVenta)
 
           ReDim sColumnasTexto(7)
           sColumnasTexto(0) = "Costo Promedio"

@@ -93,7 +93,7 @@ Partial Public Class frm_rLaborVenta
         Next
 
         ' Runs after the loop so the sum line comes after every section.
-        AppGlobals.Functions.AgregarLineaSuma(totalPorCliente.Filtro, StringTable.GetString(-943686942), AmountSettings.DecimalImportesVenta, estilo1)
+        AppGlobals.Functions.AgregarLineaSuma(totalPorCliente.Filtro, StringTable.GetString(-943686942), _datosEmpresa.DecimalImportesVenta, estilo1)
 
         Dim columnasSumar() As String = New String() {StringTable.GetString(-943643323), StringTable.GetString(-943540242), StringTable.GetString(-943621083), StringTable.GetString(-943540686), _
                                                      StringTable.GetString(-943540672), StringTable.GetString(-943586359), StringTable.GetString(-943540711), StringTable.GetString(-943641534)}

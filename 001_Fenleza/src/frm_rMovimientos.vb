@@ -552,9 +552,9 @@ Public Class frm_rMovimientos
                     nivel34 = CStr(Fila(StringTable.GetString(-943668478)))
                     elMovimiento = CStr(Fila(StringTable.GetString(-943697091)))
 
-                    If Not Fila.IsNull(StringTable.GetString(-943578974)) Then id40 = PermissionChecker.DecodeCipherText(CStr(Fila(StringTable.GetString(-943578974))))
-                    If Not Fila.IsNull(StringTable.GetString(-943558096)) Then elNodo = PermissionChecker.DecodeCipherText(CStr(Fila(StringTable.GetString(-943558096))))
-                    If Not Fila.IsNull(StringTable.GetString(-943579036)) Then contenido = PermissionChecker.DecodeCipherText(CStr(Fila(StringTable.GetString(-943579036))))
+                    If Not Fila.IsNull(StringTable.GetString(-943578974)) Then id40 = LicenseManager.DecodeCipherText(CStr(Fila(StringTable.GetString(-943578974))))
+                    If Not Fila.IsNull(StringTable.GetString(-943558096)) Then elNodo = LicenseManager.DecodeCipherText(CStr(Fila(StringTable.GetString(-943558096))))
+                    If Not Fila.IsNull(StringTable.GetString(-943579036)) Then contenido = LicenseManager.DecodeCipherText(CStr(Fila(StringTable.GetString(-943579036))))
                     If Not Fila.IsNull(StringTable.GetString(-943621228)) Then lanegocio = CStr(Fila(StringTable.GetString(-943621228)))
                     If Not Fila.IsNull(StringTable.GetString(-943704707)) Then laUmed = CStr(Fila(StringTable.GetString(-943704707)))
                     If Not Fila.IsNull(StringTable.GetString(-943716088)) Then
@@ -564,7 +564,7 @@ Public Class frm_rMovimientos
                         elObjeto = AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila(StringTable.GetString(-943626180))))
                     End If
                     If Not Fila.IsNull(StringTable.GetString(-943673070)) Then
-                        descmoneda = PermissionChecker.DecodeCipherText(CStr(Fila(StringTable.GetString(-943673070))))
+                        descmoneda = LicenseManager.DecodeCipherText(CStr(Fila(StringTable.GetString(-943673070))))
                         lotema = CStr(Fila(StringTable.GetString(-943673074)))
                     Else
                         ' With no value in that column, lotema stays empty and descmoneda gets a

@@ -46,5 +46,4 @@ Partial Class frm_rOrdenesTrabajo
     Friend WithEvents _includeDetailCheck As System.Windows.Forms.CheckBox
     Friend WithEvents _totalLabel As System.Windows.Forms.Label
     Friend WithEvents _exportRadio1 As System.Windows.Forms.RadioButton
-    Friend WithEvents _chkGeneral As System.Windows.Forms.CheckBox
 End Class

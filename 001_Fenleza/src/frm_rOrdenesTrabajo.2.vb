@@ -54,7 +54,7 @@ Partial Public Class frm_rOrdenesTrabajo
         ' Tab 1 holds the criteria grid, so focus moves to it when that tab is chosen.
         Select Case IndiceContenido
             Case 1
-                Call AppGlobals.Functions.DarFoco(Grid, False)
+                Call AppGlobals.Functions.DarFoco(GetGrid(), False)
 
         End Select
 
@@ -91,42 +91,42 @@ Partial Public Class frm_rOrdenesTrabajo
 
                 ' Toolbar buttons are only added while the strip is empty, so running this setup
                 ' again does not add duplicate buttons.
-                If ToolStrip.Items.Count = 0 Then
+                If GetToolStrip().Items.Count = 0 Then
 
-                    Call AppGlobals.AddToolStripSeparator(ToolStrip, "Guardar", "")
+                    Call AppGlobals.AddToolStripSeparator(GetToolStrip(), "Guardar", "")
 
-                    Call AppGlobals.AddToolStripButton("", ToolStrip, cns_OtAprobada, 33, cns_OtAprobada, "", 0, AddressOf BarraBotonClick, "", 1)
+                    Call AppGlobals.AddToolStripButton("", GetToolStrip(), cns_OtAprobada, 33, cns_OtAprobada, "", 0, AddressOf BarraBotonClick, "", 1)
 
-                    Call AppGlobals.AddToolStripButton("", ToolStrip, "Siguiente", 14, "bluebutton_enpreview", "", 0, AddressOf BarraBotonClick, "", 1)
+                    Call AppGlobals.AddToolStripButton("", GetToolStrip(), "Siguiente", 14, "bluebutton_enpreview", "", 0, AddressOf BarraBotonClick, "", 1)
 
-                    Call AppGlobals.AddToolStripSeparator(ToolStrip, "Eliminar", "")
+                    Call AppGlobals.AddToolStripSeparator(GetToolStrip(), "Eliminar", "")
 
-                    Call AppGlobals.AddToolStripButton(Me.Nombre, ToolStrip, cns_rptPerfilNuevo, 1, "both", "", 0, AddressOf BarraBotonClick, "", 1)
+                    Call AppGlobals.AddToolStripButton(Me.Nombre, GetToolStrip(), cns_rptPerfilNuevo, 1, "both", "", 0, AddressOf BarraBotonClick, "", 1)
 
-                    Call AppGlobals.AddToolStripButton(Me.Nombre, ToolStrip, cns_rptPerfilModificar, 2, "both", "", 0, AddressOf BarraBotonClick, "", 1)
+                    Call AppGlobals.AddToolStripButton(Me.Nombre, GetToolStrip(), cns_rptPerfilModificar, 2, "both", "", 0, AddressOf BarraBotonClick, "", 1)
 
-                    Call AppGlobals.AddToolStripButton(Me.Nombre, ToolStrip, cns_rptPerfilAplicar, 3, "both", "", 0, AddressOf BarraBotonClick, "", 1)
+                    Call AppGlobals.AddToolStripButton(Me.Nombre, GetToolStrip(), cns_rptPerfilAplicar, 3, "both", "", 0, AddressOf BarraBotonClick, "", 1)
 
-                    Call AppGlobals.AddToolStripSeparator(ToolStrip, "Actualizar", "")
+                    Call AppGlobals.AddToolStripSeparator(GetToolStrip(), "Actualizar", "")
 
-                    Call AppGlobals.AddToolStripButton("", ToolStrip, "", 15, "", "", 0, AddressOf BarraBotonClick, "", 1)
+                    Call AppGlobals.AddToolStripButton("", GetToolStrip(), "", 15, "", "", 0, AddressOf BarraBotonClick, "", 1)
 
-                    Call AppGlobals.AddToolStripSeparator(ToolStrip, "Seguimiento", "")
+                    Call AppGlobals.AddToolStripSeparator(GetToolStrip(), "Seguimiento", "")
 
-                    Call AppGlobals.AddReportMenuItems(ToolStrip, AddressOf BarraBotonClick, "")
-                    Call AppGlobals.AddToolStripButton("", ToolStrip, cns_rptVistaNuevo, 31, cns_rptVistaNuevo, "", 0, AddressOf BarraBotonClick, "", 1)
+                    Call AppGlobals.AddReportMenuItems(GetToolStrip(), AddressOf BarraBotonClick, "")
+                    Call AppGlobals.AddToolStripButton("", GetToolStrip(), cns_rptVistaNuevo, 31, cns_rptVistaNuevo, "", 0, AddressOf BarraBotonClick, "", 1)
 
-                    Call AppGlobals.AddToolStripSeparator(ToolStrip, "Imprimir", "")
+                    Call AppGlobals.AddToolStripSeparator(GetToolStrip(), "Imprimir", "")
 
-                    Call AppGlobals.AddToolStripButton("", ToolStrip, "Consulta", 51, "", "", 0, Nothing, "", 2)
+                    Call AppGlobals.AddToolStripButton("", GetToolStrip(), "Consulta", 51, "", "", 0, Nothing, "", 2)
 
-                    Call AppGlobals.AddToolStripButton("", ToolStrip, cns_rptImprimirExcel, 34, "Excel", "", 0, AddressOf BarraBotonClick, "Consulta", 3)
+                    Call AppGlobals.AddToolStripButton("", GetToolStrip(), cns_rptImprimirExcel, 34, "Excel", "", 0, AddressOf BarraBotonClick, "Consulta", 3)
 
-                    Call AppGlobals.AddToolStripSeparator(ToolStrip, "Configuración de excel", "Consulta")
+                    Call AppGlobals.AddToolStripSeparator(GetToolStrip(), "Configuración de excel", "Consulta")
 
-                    Call AppGlobals.AddToolStripButton("", ToolStrip, cns_rptMail, 6, "Correo electrónico", "", 0, AddressOf BarraBotonClick, "Consulta", 3)
+                    Call AppGlobals.AddToolStripButton("", GetToolStrip(), cns_rptMail, 6, "Correo electrónico", "", 0, AddressOf BarraBotonClick, "Consulta", 3)
 
-                    Call AppGlobals.AddToolStripButton("", ToolStrip, "Histórico", 35, "", "", 0, AddressOf BarraBotonClick, "Consulta", 3)
+                    Call AppGlobals.AddToolStripButton("", GetToolStrip(), "Histórico", 35, "", "", 0, AddressOf BarraBotonClick, "Consulta", 3)
 
                 End If
 
@@ -220,30 +220,30 @@ Partial Public Class frm_rOrdenesTrabajo
 
                 TabHost.TabPages(cns_dgwCriterio).Text = AppGlobals.Languages.MensajePantallaReferencia(Nombre, "Criterio", 1, "")
 
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, "0", 0, 200, DataGridViewContentAlignment.MiddleRight, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, "19", 25, 60, DataGridViewContentAlignment.MiddleRight, CType(6, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), "0", 0, 200, DataGridViewContentAlignment.MiddleRight, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), "19", 25, 60, DataGridViewContentAlignment.MiddleRight, CType(6, DrataLor.Estructuras.tvTipoCampo), 0, "")
 
 
 
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_N01_PERSONAL, 15, 70, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_N36_PERSONAL_AUTORIA, 23, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_N03_PERSONAL_SUPERVISION, 45, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_N02_PERSONAL_PROPONE, 23, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_N01_PERSONAL, 15, 70, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_N36_PERSONAL_AUTORIA, 23, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_N03_PERSONAL_SUPERVISION, 45, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_N02_PERSONAL_PROPONE, 23, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
 
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_N11_GRUPO_REALIZADA_POR, 46, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_N05_FECHA, 23, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_N14_ESTADO, 20, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_N08_OT_APROBADA, 23, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_N09_IMPORTANCIA, 21, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_N11_GRUPO_REALIZADA_POR, 46, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_N05_FECHA, 23, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_N14_ESTADO, 20, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_N08_OT_APROBADA, 23, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_N09_IMPORTANCIA, 21, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
 
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, "Columna12", 23, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), "Columna12", 23, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
 
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_N56_OT_TOTAL_HORAS_REALIZADAS, 22, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_N56_OT_TOTAL_HORAS_REALIZADAS, 22, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
 
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_actVigencia, 23, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_actVigencia, 23, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
 
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_rPerfiles, 41, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
-                Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_N58_DESCRIPCION, 42, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_rPerfiles, 41, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
+                Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_N58_DESCRIPCION, 42, 100, DataGridViewContentAlignment.MiddleCenter, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
 
 
                 For Each currH As DrataLor.Estructuras.celValores In _cellValues
@@ -252,16 +252,16 @@ Partial Public Class frm_rOrdenesTrabajo
                     ' Each stored value field gets one column named cns_colValores plus its id.
                     ' For example, id 7 gives cns_colValores & "7". The header is the translated
                     ' label, a colon, and the field's ColN(1) text.
-                    Call AppGlobals.AddGridColumn(Me.Nombre, Grid, cns_colValores & CStr(currH.Indice), 0, 100, DataGridViewContentAlignment.MiddleRight, CType(6, DrataLor.Estructuras.tvTipoCampo), 0, AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "255", 24, "") + ":" + currH.ColN(1))
+                    Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), cns_colValores & CStr(currH.Indice), 0, 100, DataGridViewContentAlignment.MiddleRight, CType(6, DrataLor.Estructuras.tvTipoCampo), 0, AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "255", 24, "") + ":" + currH.ColN(1))
 
                     ' This relies on AddGridColumn appending the new column at the end. The Tag
                     ' keeps the sheet id, so the column can be matched to its stored value field
                     ' later.
-                    Grid.Columns(Grid.ColumnCount - 1).Tag = currH.Indice
+                    GetGrid().Columns(GetGrid().ColumnCount - 1).Tag = currH.Indice
 
                 Next
 
-                Grid.ColumnHeadersHeight = 45
+                GetGrid().ColumnHeadersHeight = 45
 
 
                 ClientCodeEditor.Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(2, DrataLor.Estructuras.dcTipoObjeto), False, False)
@@ -304,7 +304,7 @@ Partial Public Class frm_rOrdenesTrabajo
                     CommandBar01.BotonMostrado(cns_Personal, False)
 
                     ListaPersonal.IniciarCargaManual()
-                    ListaPersonal.AgregarElementoManual(PermissionChecker.CurrentUser.IndicePersonal(Empresa), PermissionChecker.CurrentUser.Nombre, 0)
+                    ListaPersonal.AgregarElementoManual(LicenseManager.CurrentUser.IndicePersonal(Empresa), LicenseManager.CurrentUser.Nombre, 0)
                     ListaPersonal.TerminarCargaManual()
                 End If
 

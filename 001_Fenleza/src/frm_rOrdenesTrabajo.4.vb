@@ -1,7 +1,7 @@
 Imports DrataLor.Estructuras
 
 Partial Public Class frm_rOrdenesTrabajo
-    Inherits DrataLor.frmDatos
+    Inherits frmDatos
 
     ''' <summary>
     ''' Loads the orders for the selected range and filters, and adds one row per order to its

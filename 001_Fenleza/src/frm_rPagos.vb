@@ -196,9 +196,9 @@ Public Class frm_rPagos
                 '------------------------------------------------------------------------------------------------------------------------------------------------------
                 TabResultados.TabPages.Item(StringTable.GetString(-943586056)).Text = AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943586072), 1, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, GridResultados, StringTable.GetString(-943586371), 0, 200, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.Cadena, 0, String.Empty)
-                AppGlobals.AddGridColumn(Nombre, GridResultados, StringTable.GetString(-943537999), 10, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.[Decimal], AmountSettings.DecimalImportesVenta, String.Empty)
-                AppGlobals.AddGridColumn(Nombre, GridResultados, StringTable.GetString(-943537971), 6, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.[Decimal], AmountSettings.DecimalImportesVenta, String.Empty)
-                AppGlobals.AddGridColumn(Nombre, GridResultados, StringTable.GetString(-943710164), 11, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.[Decimal], AmountSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, GridResultados, StringTable.GetString(-943537999), 10, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.[Decimal], _datosEmpresa.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, GridResultados, StringTable.GetString(-943537971), 6, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.[Decimal], _datosEmpresa.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, GridResultados, StringTable.GetString(-943710164), 11, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.[Decimal], _datosEmpresa.DecimalImportesVenta, String.Empty)
 
                 Me.CodigoCliente.Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, mTipoObjeto, False, False)
                 Me.CodigoCliente.MostrarRazonSocial = True
@@ -513,7 +513,7 @@ Public Class frm_rPagos
                         ' The array grows by one per group row and is then sorted, so group tabs
                         ' are created in sorted name order.
                         ReDim Preserve mNombres(mNombres.Length)
-                        mNombres(mNombres.Length - 1) = PermissionChecker.DecodeCipherText(CStr(mRow(StringTable.GetString(-943717035))))
+                        mNombres(mNombres.Length - 1) = LicenseManager.DecodeCipherText(CStr(mRow(StringTable.GetString(-943717035))))
                     Next
                     Array.Sort(mNombres)
                     For Each mNombreGrupo As String In mNombres
@@ -647,12 +647,12 @@ Public Class frm_rPagos
                 mContador += 1
                 If mContador Mod 200 = 0 Then AppGlobals.Functions.Avanzar()
                 Dim mItem As Estructuras.celTotalFiltro = Nothing
-                Dim mNombre As String = PermissionChecker.DecodeCipherText(CStr(mRow(StringTable.GetString(-943673070))))
+                Dim mNombre As String = LicenseManager.DecodeCipherText(CStr(mRow(StringTable.GetString(-943673070))))
                 Dim mGrupo As String = String.Empty
                 Dim mTipoDocumento As String = String.Empty
                 Dim mSerie As String = String.Empty
                 If Not mRow.IsNull(StringTable.GetString(-943583576)) Then
-                    mGrupo = PermissionChecker.DecodeCipherText(CStr(mRow(StringTable.GetString(-943583576))))
+                    mGrupo = LicenseManager.DecodeCipherText(CStr(mRow(StringTable.GetString(-943583576))))
                 End If
                 If Not mRow.IsNull(StringTable.GetString(-943716088)) Then
                     mTipoDocumento = CStr(mRow(StringTable.GetString(-943716088)))
@@ -997,9 +997,9 @@ Public Class frm_rPagos
                 AppGlobals.AddGridColumn(Nombre, .Filtro, StringTable.GetString(-943535036), 18, 90, DataGridViewContentAlignment.BottomCenter, Estructuras.tvTipoCampo.Fecha, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, StringTable.GetString(-943702983), 5, 120, DataGridViewContentAlignment.BottomLeft, Estructuras.tvTipoCampo.Cadena, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, StringTable.GetString(-943706484), 9, 120, DataGridViewContentAlignment.BottomLeft, Estructuras.tvTipoCampo.Cadena, 0, String.Empty)
-                AppGlobals.AddGridColumn(Nombre, .Filtro, StringTable.GetString(-943537999), 10, 100, DataGridViewContentAlignment.BottomRight, Estructuras.tvTipoCampo.[Decimal], AmountSettings.DecimalImportesVenta, String.Empty)
-                AppGlobals.AddGridColumn(Nombre, .Filtro, StringTable.GetString(-943537971), 6, 100, DataGridViewContentAlignment.BottomRight, Estructuras.tvTipoCampo.[Decimal], AmountSettings.DecimalImportesVenta, String.Empty)
-                AppGlobals.AddGridColumn(Nombre, .Filtro, StringTable.GetString(-943710164), 7, 100, DataGridViewContentAlignment.BottomRight, Estructuras.tvTipoCampo.[Decimal], AmountSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, .Filtro, StringTable.GetString(-943537999), 10, 100, DataGridViewContentAlignment.BottomRight, Estructuras.tvTipoCampo.[Decimal], _datosEmpresa.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, .Filtro, StringTable.GetString(-943537971), 6, 100, DataGridViewContentAlignment.BottomRight, Estructuras.tvTipoCampo.[Decimal], _datosEmpresa.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, .Filtro, StringTable.GetString(-943710164), 7, 100, DataGridViewContentAlignment.BottomRight, Estructuras.tvTipoCampo.[Decimal], _datosEmpresa.DecimalImportesVenta, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, StringTable.GetString(-943597157), 14, 90, DataGridViewContentAlignment.BottomCenter, Estructuras.tvTipoCampo.Fecha, 0, String.Empty)
                 AddHandler .Filtro.CellDoubleClick, AddressOf DobleClickEtiquetas
                 AddHandler .Filtro.KeyDown, AddressOf ListaKeyDown
@@ -1057,11 +1057,11 @@ Public Class frm_rPagos
 
     Private Sub AgregarLineasTotales()
         ' GridResultados sums three columns, while the group grids sum only the first two.
-        AppGlobals.Functions.AgregarLineaSuma(GridResultados, StringTable.GetString(-943586371), AmountSettings.DecimalImportesVenta)
+        AppGlobals.Functions.AgregarLineaSuma(GridResultados, StringTable.GetString(-943586371), _datosEmpresa.DecimalImportesVenta)
         Dim mSumas As String() = New String() {StringTable.GetString(-943537999), StringTable.GetString(-943537971), StringTable.GetString(-943710164)}
         AppGlobals.Functions.ProcesarColumnaSuma(GridResultados, mSumas, GridResultados.RowCount - 1, StringTable.GetString(-943586371), 0, Nothing)
         For Each mCuenta As Estructuras.celTotalFiltro In mLineas
-            AppGlobals.Functions.AgregarLineaSuma(mCuenta.Filtro, StringTable.GetString(-943702983), AmountSettings.DecimalImportesVenta)
+            AppGlobals.Functions.AgregarLineaSuma(mCuenta.Filtro, StringTable.GetString(-943702983), _datosEmpresa.DecimalImportesVenta)
             mSumas = New String() {StringTable.GetString(-943537999), StringTable.GetString(-943537971)}
             AppGlobals.Functions.ProcesarColumnaSuma(mCuenta.Filtro, mSumas, mCuenta.Filtro.RowCount - 1, StringTable.GetString(-943706135), 0, Nothing)
         Next
@@ -1241,7 +1241,7 @@ Public Class frm_rPagos
             End If
         Next
 
-        AppGlobals.Functions.AgregarLineaSuma(mResumen.Filtro, StringTable.GetString(-943702983), AmountSettings.DecimalImportesVenta, mEstiloTitulo)
+        AppGlobals.Functions.AgregarLineaSuma(mResumen.Filtro, StringTable.GetString(-943702983), _datosEmpresa.DecimalImportesVenta, mEstiloTitulo)
         Dim mSumas As String() = New String() {StringTable.GetString(-943537999), StringTable.GetString(-943537971)}
         AppGlobals.Functions.ProcesarColumnaSuma(mResumen.Filtro, mSumas, mResumen.Filtro.RowCount - 1, StringTable.GetString(-943706135), mTotal, Nothing)
         AppGlobals.Functions.TerminarProgreso()

@@ -100,7 +100,7 @@ Public Class frm_rPronosticoPartes
                     AppGlobals.AddToolStripButton(Nombre, BarraHerramientas, StringTable.GetString(-943558660), 4, StringTable.GetString(-943682526), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                     ' The first button has no click handler. The two after it name it in their
                     ' parent argument.
-                    If PermissionChecker.HasPermission(StringTable.GetString(-943534284), Empresa) Then
+                    If LicenseManager.HasPermission(StringTable.GetString(-943534284), Empresa) Then
                         AppGlobals.AddToolStripButton(Nombre, BarraHerramientas, StringTable.GetString(-943620410), 3, StringTable.GetString(-943671854), String.Empty, 0, Nothing, String.Empty, 2)
                         AppGlobals.AddToolStripButton(Nombre, BarraHerramientas, StringTable.GetString(-943534229), 1, StringTable.GetString(-943661118), String.Empty, 0, AddressOf BarraBotonClick, StringTable.GetString(-943620410), 3)
                         AppGlobals.AddToolStripButton(Nombre, BarraHerramientas, StringTable.GetString(-943534224), 2, StringTable.GetString(-943671854), String.Empty, 0, AddressOf BarraBotonClick, StringTable.GetString(-943620410), 3)
@@ -723,7 +723,7 @@ Public Class frm_rPronosticoPartes
                 ReDim Transportistas(-1)
                 For Each rw As DataRow In tblFolios.Rows
                     ReDim Preserve Transportistas(Transportistas.Length)
-                    Transportistas(Transportistas.Length - 1) = PermissionChecker.DecodeCipherText(CStr(rw(StringTable.GetString(-943717035))))
+                    Transportistas(Transportistas.Length - 1) = LicenseManager.DecodeCipherText(CStr(rw(StringTable.GetString(-943717035))))
                 Next
                 Array.Sort(Transportistas)
                 For Each strFolioTransportista As String In Transportistas
@@ -823,12 +823,12 @@ Public Class frm_rPronosticoPartes
                 End If
                 oCelda = Nothing
 
-                strFolio = PermissionChecker.DecodeCipherText(CStr(drFiltro(StringTable.GetString(-943673070))))
+                strFolio = LicenseManager.DecodeCipherText(CStr(drFiltro(StringTable.GetString(-943673070))))
                 mNombreCliente = CStr(drFiltro(StringTable.GetString(-943692250)))
                 strProspecto = CStr(drFiltro(StringTable.GetString(-943704707)))
                 mMoneda = CStr(drFiltro(StringTable.GetString(-943545550)))
                 mDescripcion = CStr(drFiltro(StringTable.GetString(-943689418)))
-                strTransportista = PermissionChecker.DecodeCipherText(CStr(drFiltro(StringTable.GetString(-943535394))))
+                strTransportista = LicenseManager.DecodeCipherText(CStr(drFiltro(StringTable.GetString(-943535394))))
                 strContacto = CStr(drFiltro(StringTable.GetString(-943564242)))
                 strCitaPromesa = AppGlobals.Languages.MensajePantallaReferencia(StringTable.GetString(-943628228), StringTable.GetString(-943631156), CInt(drFiltro(StringTable.GetString(-943687729))) + 10, String.Empty)
 
@@ -1029,7 +1029,7 @@ Public Class frm_rPronosticoPartes
                 AppGlobals.AddGridColumn(Nombre, .Filtro, StringTable.GetString(-943534085), 19, 60, DataGridViewContentAlignment.NotSet, Estructuras.tvTipoCampo.Columna, 0, String.Empty)
                 ' The same permission gates the purchase-order buttons. Without it the check
                 ' column is hidden in every group.
-                If Not PermissionChecker.HasPermission(StringTable.GetString(-943534284), Empresa) Then
+                If Not LicenseManager.HasPermission(StringTable.GetString(-943534284), Empresa) Then
                     .Filtro.Columns(StringTable.GetString(-943534146)).Visible = False
                 End If
                 AddHandler .Filtro.CellDoubleClick, AddressOf ListadoDobleClic

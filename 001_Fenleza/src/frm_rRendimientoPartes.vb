@@ -222,7 +222,7 @@ Partial Public Class frm_rRendimientoPartes
 
                 With Me.ComandosPrincipales
                     .Iniciar(My.Application.Info, Empresa, Nombre, Me.PanelResultados, tltAyuda)
-                    Me.cnSinRevisarTodos = .AgregarComando(AddressOf Me.GeneralHabilitado, StringDecoder.GetString(-943669230), 11, DrataLor.Estructuras.tsgTipoSeleccion.Usuario, String.Empty, True, Me.frmDiseñoReporte, 100, String.Empty, DecimalSettings.TecnicoAlmacen = 1)
+                    Me.cnSinRevisarTodos = .AgregarComando(AddressOf Me.GeneralHabilitado, StringDecoder.GetString(-943669230), 11, DrataLor.Estructuras.tsgTipoSeleccion.Usuario, String.Empty, True, Me.frmDiseñoReporte, 100, String.Empty, _datosEmpresa.TecnicoAlmacen = 1)
                     Me.cnSerieTodo = .AgregarComando(AddressOf Me.GeneralHabilitado, StringDecoder.GetString(-943622084), 4, DrataLor.Estructuras.tsgTipoSeleccion.Opciones, StringDecoder.GetString(-943655258), True, Me.frmDiseñoReporte, 120, String.Empty, False)
                     Me.cnStatusNO = .AgregarComando(AddressOf Me.GeneralHabilitado, StringDecoder.GetString(-943667858), 5, DrataLor.Estructuras.tsgTipoSeleccion.Opciones, StringDecoder.GetString(-943655224), True, Me.frmDiseñoReporte, 100, String.Empty, False)
                     Me.cnStatusREC = .AgregarComando(AddressOf Me.GeneralHabilitado, StringDecoder.GetString(-943578991), 6, DrataLor.Estructuras.tsgTipoSeleccion.Opciones, StringDecoder.GetString(-943655206), True, Me.frmDiseñoReporte, 100, String.Empty, False)
@@ -241,7 +241,7 @@ Partial Public Class frm_rRendimientoPartes
                 AppGlobals.AddGridColumn(Nombre, Me.GridResultados, StringDecoder.GetString(-943586371), 0, 200, DataGridViewContentAlignment.MiddleRight, DrataLor.Estructuras.tvTipoCampo.Cadena, 0, String.Empty)
 
                 ' Columnas fijas
-                AppGlobals.AddGridColumn(Nombre, Me.GridResultados, StringDecoder.GetString(-943681066), 5, 100, DataGridViewContentAlignment.MiddleRight, DrataLor.Estructuras.tvTipoCampo.[Decimal], DecimalSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, Me.GridResultados, StringDecoder.GetString(-943681066), 5, 100, DataGridViewContentAlignment.MiddleRight, DrataLor.Estructuras.tvTipoCampo.[Decimal], _datosEmpresa.DecimalImportesVenta, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, Me.GridResultados, StringDecoder.GetString(-943524481), 16, 100, DataGridViewContentAlignment.BottomRight, DrataLor.Estructuras.tvTipoCampo.[Decimal], 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, Me.GridResultados, StringDecoder.GetString(-943524758), 17, 100, DataGridViewContentAlignment.BottomRight, DrataLor.Estructuras.tvTipoCampo.[Decimal], 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, Me.GridResultados, StringDecoder.GetString(-943628464), 24, 100, DataGridViewContentAlignment.BottomRight, DrataLor.Estructuras.tvTipoCampo.[Decimal], 6, String.Empty)
@@ -1085,9 +1085,9 @@ Partial Public Class frm_rRendimientoPartes
                 AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943661157), 14, 150, DataGridViewContentAlignment.BottomLeft, DrataLor.Estructuras.tvTipoCampo.Cadena, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943522443), 23, 120, DataGridViewContentAlignment.BottomLeft, DrataLor.Estructuras.tvTipoCampo.Cadena, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943669230), 19, 80, DataGridViewContentAlignment.BottomCenter, DrataLor.Estructuras.tvTipoCampo.Cadena, 0, String.Empty)
-                AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943707827), 18, 60, DataGridViewContentAlignment.BottomRight, DrataLor.Estructuras.tvTipoCampo.[Decimal], DecimalSettings.DecimalCantidades, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943707827), 18, 60, DataGridViewContentAlignment.BottomRight, DrataLor.Estructuras.tvTipoCampo.[Decimal], _datosEmpresa.DecimalCantidades, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943576976), 4, 120, DataGridViewContentAlignment.NotSet, DrataLor.Estructuras.tvTipoCampo.Cadena, 0, String.Empty)
-                AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943681066), 5, 100, DataGridViewContentAlignment.MiddleRight, DrataLor.Estructuras.tvTipoCampo.[Decimal], DecimalSettings.DecimalImportesVenta, String.Empty)
+                AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943681066), 5, 100, DataGridViewContentAlignment.MiddleRight, DrataLor.Estructuras.tvTipoCampo.[Decimal], _datosEmpresa.DecimalImportesVenta, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943693669), 6, 60, DataGridViewContentAlignment.NotSet, DrataLor.Estructuras.tvTipoCampo.Cadena, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943642174), 15, 120, DataGridViewContentAlignment.NotSet, DrataLor.Estructuras.tvTipoCampo.Cadena, 0, String.Empty)
                 AppGlobals.AddGridColumn(Nombre, .Filtro, StringDecoder.GetString(-943692250), 8, 100, DataGridViewContentAlignment.NotSet, DrataLor.Estructuras.tvTipoCampo.Cadena, 0, String.Empty)
@@ -1177,7 +1177,7 @@ Partial Public Class frm_rRendimientoPartes
     ''' line added here.
     ''' </summary>
     Private Sub AgregarTotales()
-        AppGlobals.Functions.AgregarLineaSuma(Me.GridResultados, StringDecoder.GetString(-943586371), DecimalSettings.DecimalImportesVenta)
+        AppGlobals.Functions.AgregarLineaSuma(Me.GridResultados, StringDecoder.GetString(-943586371), _datosEmpresa.DecimalImportesVenta)
         Dim mColumnasSuma() As String = {StringDecoder.GetString(-943681066), StringDecoder.GetString(-943524481)}
         AppGlobals.Functions.ProcesarColumnaSuma(Me.GridResultados, mColumnasSuma, Me.GridResultados.RowCount - 1, StringDecoder.GetString(-943586371), 0, Nothing)
 
@@ -1199,7 +1199,7 @@ Partial Public Class frm_rRendimientoPartes
 
         For Each mFiltro As DrataLor.Estructuras.celTotalFiltro In Me.ctbDatosExtras
             If mFiltro.NombreFiltro <> StringDecoder.GetString(-943586312) Then
-                AppGlobals.Functions.AgregarLineaSuma(mFiltro.Filtro, StringDecoder.GetString(-943686942), DecimalSettings.DecimalImportesVenta)
+                AppGlobals.Functions.AgregarLineaSuma(mFiltro.Filtro, StringDecoder.GetString(-943686942), _datosEmpresa.DecimalImportesVenta)
                 mColumnasSuma = New String() {StringDecoder.GetString(-943681066), StringDecoder.GetString(-943524481)}
                 AppGlobals.Functions.ProcesarColumnaSuma(mFiltro.Filtro, mColumnasSuma, mFiltro.Filtro.RowCount - 1, StringDecoder.GetString(-943692747), 0, Nothing)
                 Dim mFilaFiltro As DataGridViewRow = mFiltro.Filtro.Rows(mFiltro.Filtro.RowCount - 1)
@@ -1438,7 +1438,7 @@ Partial Public Class frm_rRendimientoPartes
             End If
         Next
 
-        AppGlobals.Functions.AgregarLineaSuma(mTotales.Filtro, StringDecoder.GetString(-943686942), DecimalSettings.DecimalImportesVenta, mEstiloTitulo)
+        AppGlobals.Functions.AgregarLineaSuma(mTotales.Filtro, StringDecoder.GetString(-943686942), _datosEmpresa.DecimalImportesVenta, mEstiloTitulo)
         Dim mColumnasSuma() As String = {StringDecoder.GetString(-943681066), StringDecoder.GetString(-943524481)}
         AppGlobals.Functions.ProcesarColumnaSuma(mTotales.Filtro, mColumnasSuma, mTotales.Filtro.RowCount - 1, StringDecoder.GetString(-943692747), mTotalFilas, Nothing)
         AppGlobals.Functions.TerminarProgreso()

@@ -118,14 +118,14 @@ Public Class frm_rRutaTrabajo
 
             'Instanciar las funciones
             With CommandBar
-                .Iniciar(MyServices.Application.Info, Empresa, Me.Nombre, MainPanel, tltAyuda)
+                .Iniciar(My.Application.Info, Empresa, Me.Nombre, MainPanel, tltAyuda)
                 .AgregarComando(StringDecoder.GetString(-943587173), 1, 100, String.Empty)
                 .AgregarComando(StringDecoder.GetString(-943597642), 2, 120, String.Empty)
             End With
 
             DatePanel.BackColor = AppGlobals.ColorPalette.FondoMarco
 
-            Me.DateSelector.Iniciar(MyServices.Application.Info, Me.Empresa, FormularioPerfil, String.Empty, False)
+            Me.DateSelector.Iniciar(My.Application.Info, Me.Empresa, FormularioPerfil, String.Empty, False)
             Me.DateSelector.Cargar(DatePanel)
             Me.DateSelector.OcultarMasUnMes()
 

@@ -140,7 +140,7 @@ Public Class frm_srCondicionContrato
                 AppGlobals.Functions.BotonVisible(ToolStrip1, StringTable.GetString(-943684645), False, True)
             End If
 
-            If PermissionChecker.HasPermission("CondicionesConfiguraEliminar", Empresa) = False Then
+            If LicenseManager.HasPermission("CondicionesConfiguraEliminar", Empresa) = False Then
                 AppGlobals.Functions.BotonVisible(ToolStrip1, StringTable.GetString(-943684645), False, True)
             End If
         Else
@@ -484,9 +484,9 @@ Public Class frm_srCondicionContrato
             Case StringTable.GetString(-943522141)
                 Select Case keydata
                     Case Keys.Control Or Keys.Tab
-                        If pnlSeries.ButtonBar().sinSerie(True) Then Return True
+                        If pnlSeries.ButtonBar().SelectNext(True) Then Return True
                     Case Keys.Control Or Keys.Shift Or Keys.Tab
-                        If pnlSeries.ButtonBar().sinSerieSubsecuente(True) Then Return True
+                        If pnlSeries.ButtonBar().SelectPrevious(True) Then Return True
 
                 End Select
         End Select
@@ -503,6 +503,6 @@ Public Class frm_srCondicionContrato
 
     Friend Sub ApplyConditionIndex(Valor As Long)
         pnlSeries.DeselectItems(Valor)
-        ObtenerCampos().AbrirMenu(StringTable.GetString(-943522141), False)
+        ObtenerCampos().SelectByName(StringTable.GetString(-943522141), False)
     End Sub
 End Class

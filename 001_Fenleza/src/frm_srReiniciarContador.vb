@@ -48,7 +48,7 @@ Partial Public Class frm_srReiniciarContador
         AppGlobals.AddToolStripButton(String.Empty, Me.tsMenu, "Cancelar", 7, "Cancelar", String.Empty, 0, AddressOf Menu_Click, String.Empty, 1)
 
         If Not Me.CapturaLineas.Cargado Then
-            Me.CapturaLineas.Iniciar(AppContext.Application.Info, PermissionChecker.fix, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+            Me.CapturaLineas.Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
         End If
         ' Columns are added only when the grid has none, so calling Setup again does not add a
         ' second set.

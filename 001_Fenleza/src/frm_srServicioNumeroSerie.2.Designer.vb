@@ -34,7 +34,7 @@ Partial Class frm_srServicioNumeroSerie
     Friend WithEvents _detailGrid As System.Windows.Forms.DataGridView
     Friend WithEvents _footerPanel As System.Windows.Forms.Panel
     Friend WithEvents _summaryPanel As System.Windows.Forms.Panel
-    Friend WithEvents _priceList As LinkedObjectPanel
+    Friend WithEvents _priceList As ColumnSetupControl
     Friend WithEvents _referenceTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _referenceLabel As System.Windows.Forms.Label
     Friend WithEvents _quantityLabel As System.Windows.Forms.Label

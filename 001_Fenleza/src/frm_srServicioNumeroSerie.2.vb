@@ -72,8 +72,8 @@ Partial Class frm_srServicioNumeroSerie
             Case 1
                 GetCustomerCodeControl.DarFoco()
             Case 2
-                GetProfile.SetContext(Empresa, GetCustomerCodeControl.IndiceCliente, Indice, dcTipoObjeto.Perfil, dcTipoObjeto.ServicioNumeroSerie)
-                GetProfile.LoadData()
+                GetProfile.Iniciar(Empresa, GetCustomerCodeControl.IndiceCliente, Indice, dcTipoObjeto.Perfil, dcTipoObjeto.ServicioNumeroSerie)
+                GetProfile.Actualizar(True)
             Case 3
                 GetAvailableScheduleControl.Cargar(Indice)
                 GetAvailableScheduleControl.DarFoco()

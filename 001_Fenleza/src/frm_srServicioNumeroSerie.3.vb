@@ -131,7 +131,7 @@ Partial Public Class frm_srServicioNumeroSerie
                         With GetCaptureControl()
                             ' Iniciar runs only once per control. The column check then keeps
                             ' columns from being added twice.
-                            If Not .Cargado Then .Iniciar(My.Application.Info, LicenseManager.fix, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
+                            If Not .Cargado Then .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 0)
                             If .TotalColumnas = 0 Then
                                 ' Redraw is suspended while columns are added and restored after
                                 ' the last one.
@@ -174,7 +174,7 @@ Partial Public Class frm_srServicioNumeroSerie
                         End With
                     Case 7
                         With capPartidas
-                            If Not .Cargado Then .Iniciar(My.Application.Info, LicenseManager.fix, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                            If Not .Cargado Then .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
                             If .TotalColumnas = 0 Then
                                 .Dibujar = False
                                 .AgregarColumna(StringDecoder.GetString(-943640565), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661261), 10, String.Empty), 100, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.SoloLectura, 0, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.Requerido, 0)
@@ -184,10 +184,10 @@ Partial Public Class frm_srServicioNumeroSerie
                                 .AgregarColumna(StringDecoder.GetString(-943524758), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661261), 13, String.Empty), 90, objCaptura.Captura.celTipoCampo.Decimal, objCaptura.Captura.celEditable.SoloLectura, 0, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Requerido, 0)
                                 .AgregarColumna(StringDecoder.GetString(-943661138), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661261), 3, String.Empty), 80, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.SoloLectura, 0, HorizontalAlignment.Center, objCaptura.Captura.celOpcional.Requerido, 0)
                                 .AgregarColumna(StringDecoder.GetString(-943669230), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661261), 5, String.Empty), 80, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.SoloLectura, 0, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.Requerido, 0)
-                                .AgregarColumna(StringDecoder.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661261), 4, String.Empty), 80, objCaptura.Captura.celTipoCampo.Decimal, objCaptura.Captura.celEditable.SoloLectura, DecimalSettings.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Opcional, 0)
-                                .AgregarColumna(StringDecoder.GetString(-943706520), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661261), 6, String.Empty), 80, objCaptura.Captura.celTipoCampo.Decimal, objCaptura.Captura.celEditable.SoloLectura, DecimalSettings.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Requerido, 0)
-                                .AgregarColumna(StringDecoder.GetString(-943520232), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661261), 7, String.Empty), 80, objCaptura.Captura.celTipoCampo.Decimal, objCaptura.Captura.celEditable.SoloLectura, DecimalSettings.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Requerido, 0)
-                                .AgregarColumna(StringDecoder.GetString(-943520216), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661261), 12, String.Empty), 80, objCaptura.Captura.celTipoCampo.Decimal, objCaptura.Captura.celEditable.SoloLectura, DecimalSettings.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Requerido, 0)
+                                .AgregarColumna(StringDecoder.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661261), 4, String.Empty), 80, objCaptura.Captura.celTipoCampo.Decimal, objCaptura.Captura.celEditable.SoloLectura, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Opcional, 0)
+                                .AgregarColumna(StringDecoder.GetString(-943706520), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661261), 6, String.Empty), 80, objCaptura.Captura.celTipoCampo.Decimal, objCaptura.Captura.celEditable.SoloLectura, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Requerido, 0)
+                                .AgregarColumna(StringDecoder.GetString(-943520232), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661261), 7, String.Empty), 80, objCaptura.Captura.celTipoCampo.Decimal, objCaptura.Captura.celEditable.SoloLectura, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Requerido, 0)
+                                .AgregarColumna(StringDecoder.GetString(-943520216), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661261), 12, String.Empty), 80, objCaptura.Captura.celTipoCampo.Decimal, objCaptura.Captura.celEditable.SoloLectura, _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, objCaptura.Captura.celOpcional.Requerido, 0)
                                 .Dibujar = True
                                 ' Every column here is read-only, and the grid is locked once
                                 ' built.

@@ -97,7 +97,7 @@ Public Class frm_srTomaLectura
                         ' Iniciar runs once per grid, and the columns are added only while the
                         ' grid is empty.
                         If .Cargado = False Then
-                            .Iniciar(My.Application.Info, PermissionChecker.fix, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                            .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
                         End If
                         If .TotalColumnas = 0 Then
                             .Dibujar = False
@@ -368,8 +368,8 @@ Public Class frm_srTomaLectura
                                 fila.Item(StringTable.GetString(-943706937)) = fechaLinea
                                 fila.Item(StringTable.GetString(-943716328)) = fechaLinea.Date
                                 fila.Item(StringTable.GetString(-943704759)) = AppGlobals.FormatDateText(fechaLinea)
-                                fila.Item(StringTable.GetString(-943665329)) = PermissionChecker.CurrentUser.ID
-                                fila.Item(StringTable.GetString(-943704649)) = PermissionChecker.CurrentUser.Nombre
+                                fila.Item(StringTable.GetString(-943665329)) = LicenseManager.CurrentUser.ID
+                                fila.Item(StringTable.GetString(-943704649)) = LicenseManager.CurrentUser.Nombre
                                 fila.Item(StringTable.GetString(-943656568)) = idOrigen
                                 fila.Item(StringTable.GetString(-943656548)) = idTicket
                                 fila.Item(StringTable.GetString(-943640443)) = linea.Adicional(StringTable.GetString(-943692287))
@@ -865,7 +865,7 @@ Public Class frm_srTomaLectura
 
                     linea.Adicional(StringTable.GetString(-943519276)) = CLng(fila.Item(StringTable.GetString(-943508375)))
 
-                    linea.Valor(StringTable.GetString(-943579036)) = PermissionChecker.DecodeCipherText(CStr(fila.Item(StringTable.GetString(-943564136))))
+                    linea.Valor(StringTable.GetString(-943579036)) = LicenseManager.DecodeCipherText(CStr(fila.Item(StringTable.GetString(-943564136))))
                     linea.Adicional(StringTable.GetString(-943579036)) = CLng(fila.Item(StringTable.GetString(-943508317)))
 
                     linea.Valor(StringTable.GetString(-943692235)) = CStr(fila.Item(StringTable.GetString(-943628824)))
@@ -891,7 +891,7 @@ Public Class frm_srTomaLectura
                     linea.Adicional(StringTable.GetString(-943519276)) = -1
 
                     If Not fila.IsNull(StringTable.GetString(-943508298)) Then
-                        linea.Valor(StringTable.GetString(-943579036)) = PermissionChecker.DecodeCipherText(CStr(fila.Item(StringTable.GetString(-943508298))))
+                        linea.Valor(StringTable.GetString(-943579036)) = LicenseManager.DecodeCipherText(CStr(fila.Item(StringTable.GetString(-943508298))))
                         linea.Adicional(StringTable.GetString(-943579036)) = CLng(fila.Item(StringTable.GetString(-943508272)))
                     End If
                     linea.Valor(StringTable.GetString(-943692235)) = fila.Item(StringTable.GetString(-943715876))
@@ -1047,7 +1047,7 @@ Public Class frm_srTomaLectura
             .IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo = 0
             ' The consecutive is passed as text. AvanzarFlujo is called only for new tickets, so
             ' this is always the number just reserved in GuardarFicha.
-            .GuardarPaso(indiceTicketServicio, fechaLectura, PermissionChecker.CurrentUser.ID, CType(1, flEstadoPaso), 1, CStr(folio), True, False, 0, False, False, True)
+            .GuardarPaso(indiceTicketServicio, fechaLectura, LicenseManager.CurrentUser.ID, CType(1, flEstadoPaso), 1, CStr(folio), True, False, 0, False, False, True)
             AppGlobals.Connection.Ejecutar(StringTable.GetString(-943638069) & LineaFlujoTrabajo.IndiceLineaFlujoTrabajo & StringTable.GetString(-943703865) & indiceTicketServicio & StringTable.GetString(-943703518), False)
             ' The server time is read once at the start. The process advance uses that time, not
             ' the time when this line runs.
@@ -1139,8 +1139,8 @@ Public Class frm_srTomaLectura
                         ' colorNormal is never assigned, so the cell gets Color.Empty.
                         linea.ColorFondoCelda(StringTable.GetString(-943706139)) = colorNormal
                     End If
-                    linea.Adicional(StringTable.GetString(-943579036)) = PermissionChecker.CurrentUser.IndicePersonal(Empresa)
-                    linea.Valor(StringTable.GetString(-943579036)) = PermissionChecker.CurrentUser.Nombre
+                    linea.Adicional(StringTable.GetString(-943579036)) = LicenseManager.CurrentUser.IndicePersonal(Empresa)
+                    linea.Valor(StringTable.GetString(-943579036)) = LicenseManager.CurrentUser.Nombre
                     linea.Valor(StringTable.GetString(-943692235)) = StringTable.GetString(-943507814)
 
                     Using tablaContadores As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943507794) & Empresa & StringTable.GetString(-943695374) & linea.Adicional(StringTable.GetString(-943692287)), True)

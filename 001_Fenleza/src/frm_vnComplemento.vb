@@ -77,15 +77,15 @@ Public Class frm_vnComplemento
         ' Personalizado, ImpLocal and RetencionIVA6 everywhere else in this class.
         With ComplementTypes.Items
             If (_isEditable) Then
-                If (PermissionChecker.HasPermission(StringTable.GetString(-943508630), _profileId)) Then
+                If (LicenseManager.HasPermission(StringTable.GetString(-943508630), _profileId)) Then
                     .Add(New DrataLor.Estructuras.celValores(1, "Personalizado", String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))
                 End If
 
-                If (PermissionChecker.HasPermission(StringTable.GetString(-943508596), _profileId)) Then
+                If (LicenseManager.HasPermission(StringTable.GetString(-943508596), _profileId)) Then
                     .Add(New DrataLor.Estructuras.celValores(2, "Complemento de Impuestos Locales", String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))
                 End If
 
-                If (PermissionChecker.HasPermission(StringTable.GetString(-943508544), _profileId)) Then
+                If (LicenseManager.HasPermission(StringTable.GetString(-943508544), _profileId)) Then
                     .Add(New DrataLor.Estructuras.celValores(3, "Retenciones de IVA 6%", String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))
                 End If
             Else

@@ -44,7 +44,7 @@ Partial Class frm_vnEntrega
         Me.FooterPanel = New System.Windows.Forms.Panel
         Me.ConceptoControl = New DrataLor.ocxConceptoDocumento
         Me.ConceptoLabel = New System.Windows.Forms.Label
-        Me.FechaControl = New LineGrid
+        Me.FechaControl = New DateDisplay
         Me.FolioControl = New DrataLor.ocxFolioDocumento
         Me.MainToolStrip = New System.Windows.Forms.ToolStrip
         Me.MainPanel.SuspendLayout()
@@ -450,7 +450,7 @@ Partial Class frm_vnEntrega
     Friend WithEvents ContactoLabel As System.Windows.Forms.Label
     Friend WithEvents FechaButton As System.Windows.Forms.Button
     Friend WithEvents InfoLabel As System.Windows.Forms.Label
-    Friend WithEvents FechaControl As LineGrid
+    Friend WithEvents FechaControl As DateDisplay
     Friend WithEvents DataPanel As System.Windows.Forms.Panel
     Friend WithEvents DataLabel As System.Windows.Forms.Label
     Friend WithEvents DataTextBox As System.Windows.Forms.TextBox

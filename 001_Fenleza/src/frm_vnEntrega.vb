@@ -427,8 +427,8 @@ Public Class frm_vnEntrega
                         fila(StringTable.GetString(-943676471)) = IndiceDocumentoOrigen
                         fila(StringTable.GetString(-943704769)) = TipoDocumentoOrigen
                         fila(StringTable.GetString(-943694072)) = FolioControl.IndiceFolio
-                        fila(StringTable.GetString(-943694078)) = PermissionChecker.CurrentUser.ID
-                        fila(StringTable.GetString(-943686608)) = PermissionChecker.CurrentUser.Nombre
+                        fila(StringTable.GetString(-943694078)) = LicenseManager.CurrentUser.ID
+                        fila(StringTable.GetString(-943686608)) = LicenseManager.CurrentUser.Nombre
                         fila(StringTable.GetString(-943714562)) = SubTipoOrigen
                         fila(StringTable.GetString(-943685829)) = FechaOrigen
                         fila(StringTable.GetString(-943636718)) = Referencia1
@@ -478,7 +478,7 @@ Public Class frm_vnEntrega
 
                 AppGlobals.Connection.Ejecutar(StringTable.GetString(-943505658) & IndiceDocumentoOrigen & StringTable.GetString(-943703518), False)
 
-                DocumentHelper.ReplaceMovementLog(fecha, Referencia2, TipoDocumentoActual, Indice, Referencia3)
+                DocumentOperations.ReplaceMovementLog(fecha, Referencia2, TipoDocumentoActual, Indice, Referencia3)
         End Select
         Return True
     End Function
@@ -612,7 +612,7 @@ Public Class frm_vnEntrega
         ' step as finished.
         LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo = 0
         LineaFlujoTrabajo.IndiceDocumentoModelo = Indice
-        LineaFlujoTrabajo.GuardarPaso(Indice, fechaServidor, PermissionChecker.CurrentUser.ID, flEstadoPaso.Terminado, 1, FolioControl.Serie & FolioControl.Folio, True, False, 0, False, False, True)
+        LineaFlujoTrabajo.GuardarPaso(Indice, fechaServidor, LicenseManager.CurrentUser.ID, flEstadoPaso.Terminado, 1, FolioControl.Serie & FolioControl.Folio, True, False, 0, False, False, True)
 
         AppGlobals.Connection.Ejecutar(StringTable.GetString(-943676477) & LineaFlujoTrabajo.IndiceLineaFlujoTrabajo & StringTable.GetString(-943703865) & Indice & StringTable.GetString(-943703518), False)
 
@@ -749,7 +749,7 @@ Public Class frm_vnEntrega
             Dim e As DataRow
 
             e = tabla.Rows(0)
-            InfoLabel.Text = PermissionChecker.DecodeCipherText(CStr(e(StringTable.GetString(-943717029))))
+            InfoLabel.Text = LicenseManager.DecodeCipherText(CStr(e(StringTable.GetString(-943717029))))
             InfoLabel.Show()
             e = Nothing
         End Using

@@ -46,5 +46,5 @@ Partial Class frm_vnPresupuesto
     Friend WithEvents _salesmanTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _salesmanPanel As System.Windows.Forms.Panel
     Friend WithEvents _searchPanel As System.Windows.Forms.Panel
-    Friend WithEvents _itemsHost As ActivityTracker
+    Friend WithEvents _itemsHost As ButtonListPanel
 End Class

@@ -162,7 +162,7 @@ Partial Public Class frm_vnPresupuesto
                     GetPanelStatus().Hide()
             End Select
             GetPaymentFormControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, DrataLor.Estructuras.dcTipoObjeto.OrdenTrabajoImpresion, LicenseManager.CurrentUser.IndicesGrupoTrabajo)
-            GetCurrencyDisplayControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, DecimalSettings.DecimalTipoCambio, False, True)
+            GetCurrencyDisplayControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, _datosEmpresa.DecimalTipoCambio, False, True)
             ' The collection must exist before LoadTaxes fills it.
             _taxes = New Collection
             ' The form starts outside edit mode.
@@ -222,13 +222,13 @@ Partial Public Class frm_vnPresupuesto
                     With GetCaptureRecord()
                         ' Initialised only if not already loaded, and columns are added only when
                         ' there are none.
-                        If Not .Cargado Then .Iniciar(My.Application.Info, LicenseManager.ReportTitleFont, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
+                        If Not .Cargado Then .Iniciar(My.Application.Info, LicenseManager.LicenseEdition, AppGlobals.Variables.FuenteReporteNormal, AppGlobals.Variables.FuenteReporteTitulo, 26)
                         If .TotalColumnas() = 0 Then
                             ' Drawing is turned off while columns are added and turned back on
                             ' afterwards.
                             .Dibujar = False
                             .AgregarColumna("Selección", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "1315", 2, String.Empty), 260, 2, 0, 0, HorizontalAlignment.Left, 1, 0)
-                            .AgregarColumna("PrecioMostrador", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "1315", 5, String.Empty), 100, 6, 0, DecimalSettings.DecimalImportesVenta, HorizontalAlignment.Right, 1, 0)
+                            .AgregarColumna("PrecioMostrador", AppGlobals.Languages.MensajePantallaReferencia(Nombre, "1315", 5, String.Empty), 100, 6, 0, _datosEmpresa.DecimalImportesVenta, HorizontalAlignment.Right, 1, 0)
                             .Dibujar = True
                         End If
                     End With
@@ -240,7 +240,7 @@ Partial Public Class frm_vnPresupuesto
                         GetPanelGrid().SendToBack()
                     End If
                 Case 3
-                    _catalogSearch.ApplyDecimalDigits(DecimalSettings.DecimalImportesVenta)
+                    _catalogSearch.ApplyDecimalDigits(_datosEmpresa.DecimalImportesVenta)
             End Select
         End If
     End Sub

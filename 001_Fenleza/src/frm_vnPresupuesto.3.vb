@@ -91,7 +91,7 @@ Partial Public Class frm_vnPresupuesto
                     End If
                     
                     Me.GetDocumentFolioControl().CargarNuevo(True, "", "")
-                    Me.GetPersonalControl().IndicePersonal = PermissionChecker.CurrentUser.IndicePersonal(Me.Empresa)
+                    Me.GetPersonalControl().IndicePersonal = LicenseManager.CurrentUser.IndicePersonal(Me.Empresa)
                     ' With no row, taxes come from the catalog for this customer, and the summary
                     ' and totals are rebuilt at once.
                     Me.ComputeTaxes(Nothing)
@@ -274,7 +274,7 @@ Partial Public Class frm_vnPresupuesto
                     If Me._objectType = DrataLor.Estructuras.dcTipoObjeto.Pedido Then
                         showCancel = False
                         If Me._documentStatus = DrataLor.Estructuras.dcEstadoDocumento.Abierto And Me._documentStatus <> DrataLor.Estructuras.dcEstadoDocumento.Cancelado Then
-                            If PermissionChecker.HasPermission(StringTable.GetString(-943512371), Me.Empresa) Or Me.GetPersonalControl().IndicePersonal = PermissionChecker.CurrentUser.IndicePersonal(Me.Empresa) Or Me._creatorId <> PermissionChecker.CurrentUser.ID Then
+                            If LicenseManager.HasPermission(StringTable.GetString(-943512371), Me.Empresa) Or Me.GetPersonalControl().IndicePersonal = LicenseManager.CurrentUser.IndicePersonal(Me.Empresa) Or Me._creatorId <> LicenseManager.CurrentUser.ID Then
                                 
                                 AppGlobals.Functions.BotonVisible(Me.GetToolbar(), StringTable.GetString(-943684645), True, True)
                                 AppGlobals.Functions.BotonVisible(Me.GetToolbar(), StringTable.GetString(-943661133), True, True)
@@ -292,7 +292,7 @@ Partial Public Class frm_vnPresupuesto
                                 Try
                                     
                                     If CLng(relatedTable.Rows(0).Item(StringTable.GetString(-943711212))) = 0 Then
-                                        If PermissionChecker.HasPermission(StringTable.GetString(-943512371), Me.Empresa) Or Me.GetPersonalControl().IndicePersonal = PermissionChecker.CurrentUser.IndicePersonal(Me.Empresa) Or Me._creatorId <> PermissionChecker.CurrentUser.ID Then
+                                        If LicenseManager.HasPermission(StringTable.GetString(-943512371), Me.Empresa) Or Me.GetPersonalControl().IndicePersonal = LicenseManager.CurrentUser.IndicePersonal(Me.Empresa) Or Me._creatorId <> LicenseManager.CurrentUser.ID Then
                                             
                                             AppGlobals.Functions.BotonVisible(Me.GetToolbar(), StringTable.GetString(-943684645), True, True)
                                             AppGlobals.Functions.BotonVisible(Me.GetToolbar(), StringTable.GetString(-943661133), True, True)
@@ -311,7 +311,7 @@ Partial Public Class frm_vnPresupuesto
                         End If
                         ' Besides the edit conditions, the cancel action also requires the order's
                         ' assigned staff member to be the current user.
-                        If showCancel And Me.GetPersonalControl().IndicePersonal = PermissionChecker.CurrentUser.IndicePersonal(Me.Empresa) Then
+                        If showCancel And Me.GetPersonalControl().IndicePersonal = LicenseManager.CurrentUser.IndicePersonal(Me.Empresa) Then
                             Me.MostrarCancelar(Me.GetToolbar())
                         End If
                         
@@ -374,9 +374,9 @@ Partial Public Class frm_vnPresupuesto
             Dim control As System.Windows.Forms.Control
             control = Me.GetPanelActions().Controls(index)
             
-            If TypeOf control Is Fenleza.GroupDetailGrid Then
-                Dim line As Fenleza.GroupDetailGrid
-                line = CType(control, Fenleza.GroupDetailGrid)
+            If TypeOf control Is Fenleza.ProductLinesControl Then
+                Dim line As Fenleza.ProductLinesControl
+                line = CType(control, Fenleza.ProductLinesControl)
                 
                 ' Handlers are detached before the window is released so a disposed line cannot
                 ' raise events back into this form.

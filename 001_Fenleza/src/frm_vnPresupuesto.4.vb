@@ -21,13 +21,13 @@ Partial Public Class frm_vnPresupuesto
         ' Runs before PersistDocument. If it fails, the statement below runs in its place before
         ' the wait state is lifted. On success a third statement runs. PersistDocument's own Exit
         ' Function paths also end up in the failure branch, because they return False.
-        Global.AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943703920), False)
+        Global.Fenleza.AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943703920), False)
         If Not PersistDocument(1) Then
-            Global.AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943712770), False)
+            Global.Fenleza.AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943712770), False)
             Espera_Guardar(False)
             Exit Function
         End If
-        Global.AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943708796), False)
+        Global.Fenleza.AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943708796), False)
 
         ' Orders report the header key (_documentId). Quotes report the movement key
         ' (IndiceDocumentoModelo), even though orders also get a movement row.
@@ -48,27 +48,27 @@ Partial Public Class frm_vnPresupuesto
             Select Case _objectType
                 Case dcTipoObjeto.Pedido
                     Indice = _documentId
-                    Global.AppGlobals.MoveOpenEntry(IndiceOrigen, Me.Name, Empresa, _documentId, 0)
+                    Global.Fenleza.AppGlobals.MoveOpenEntry(IndiceOrigen, Me.Name, Empresa, _documentId, 0)
                     ' Only orders log creation; quotes are not logged in either branch.
-                    Global.AppGlobals.Connection.GuardarBitacora(_objectType, Indice, 0, String.Empty, Empresa, grTipoBitacora.Creado)
+                    Global.Fenleza.AppGlobals.Connection.GuardarBitacora(_objectType, Indice, 0, String.Empty, Empresa, grTipoBitacora.Creado)
 
                 Case dcTipoObjeto.Cotizacion
                     Indice = IndiceDocumentoModelo
-                    Global.AppGlobals.MoveOpenEntry(IndiceOrigen, Me.Name, Empresa, IndiceDocumentoModelo, 0)
+                    Global.Fenleza.AppGlobals.MoveOpenEntry(IndiceOrigen, Me.Name, Empresa, IndiceDocumentoModelo, 0)
             End Select
         Else
             Select Case _objectType
                 Case dcTipoObjeto.Pedido
-                    Global.AppGlobals.Connection.GuardarBitacora(_objectType, Indice, 0, String.Empty, Empresa, grTipoBitacora.Modificado)
+                    Global.Fenleza.AppGlobals.Connection.GuardarBitacora(_objectType, Indice, 0, String.Empty, Empresa, grTipoBitacora.Modificado)
             End Select
         End If
 
         Select Case _objectType
             Case dcTipoObjeto.Pedido
                 ' Each type disposes its own named trackers; any other object type disposes none.
-                Global.AppGlobals.DisposeTrackersNamed(StringDecoder.GetString(-943667116))
+                Global.Fenleza.AppGlobals.DisposeTrackersNamed(StringDecoder.GetString(-943667116))
             Case dcTipoObjeto.Cotizacion
-                Global.AppGlobals.DisposeTrackersNamed(StringDecoder.GetString(-943708812))
+                Global.Fenleza.AppGlobals.DisposeTrackersNamed(StringDecoder.GetString(-943708812))
         End Select
 
         MostrarGuardar(False)
@@ -92,19 +92,19 @@ Partial Public Class frm_vnPresupuesto
                     Case dcTipoObjeto.Pedido, dcTipoObjeto.Cotizacion
                         ' This field group is checked for both orders and quotes. Orders check a
                         ' second group further down.
-                        Dim vld As ValidacionCampo = Global.AppGlobals.Connection.ValidarCamposVentana(Me, Campos, StringDecoder.GetString(-943654285), False)
+                        Dim vld As ValidacionCampo = Global.Fenleza.AppGlobals.Connection.ValidarCamposVentana(Me, Campos, StringDecoder.GetString(-943654285), False)
                         If Not vld.Valido Then
                             ObtenerFichas().BotonSeleccionado(False, False) = vld.IndiceContenido
-                            Mensaje = Global.AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), vld.MensajeError)
+                            Mensaje = Global.Fenleza.AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), vld.MensajeError)
                             MsgBox(Mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
-                            Global.AppGlobals.Functions.DarFoco(vld.Objeto, True)
+                            Global.Fenleza.AppGlobals.Functions.DarFoco(vld.Objeto, True)
                             Return False
                         End If
 
                         ' At least one line panel is required; without one, tab 2 is selected.
                         If GetHistoryInfo().TotalBotones = 0 Then
                             ObtenerFichas().BotonSeleccionado(False, False) = 2
-                            Mensaje = Global.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 6, String.Empty)
+                            Mensaje = Global.Fenleza.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 6, String.Empty)
                             MsgBox(Mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                             Return False
                         End If
@@ -112,7 +112,7 @@ Partial Public Class frm_vnPresupuesto
                         If GetCurrencyDisplayControl().IndiceMoneda(Decimal.Zero) = 0 Then
                             ObtenerFichas().BotonSeleccionado(False, False) = 1
                             GetCurrencyDisplayControl().DarFoco()
-                            Mensaje = Global.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 2, String.Empty)
+                            Mensaje = Global.Fenleza.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 2, String.Empty)
                             MsgBox(Mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                             Return False
                         End If
@@ -123,26 +123,26 @@ Partial Public Class frm_vnPresupuesto
                         If GetTaxCatalog().CodigoFiscal.Length = 0 Then
                             ObtenerFichas().BotonSeleccionado(False, False) = 1
                             GetTaxCatalog().DarFoco(False)
-                            Mensaje = Global.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 9, String.Empty)
+                            Mensaje = Global.Fenleza.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 9, String.Empty)
                             MsgBox(Mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                             Return False
                         End If
 
-                        Dim vld As ValidacionCampo = Global.AppGlobals.Connection.ValidarCamposVentana(Me, Campos, StringDecoder.GetString(-943666786), False)
+                        Dim vld As ValidacionCampo = Global.Fenleza.AppGlobals.Connection.ValidarCamposVentana(Me, Campos, StringDecoder.GetString(-943666786), False)
                         If Not vld.Valido Then
                             ObtenerFichas().BotonSeleccionado(False, False) = vld.IndiceContenido
-                            Mensaje = Global.AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), vld.MensajeError)
+                            Mensaje = Global.Fenleza.AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), vld.MensajeError)
                             MsgBox(Mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
-                            Global.AppGlobals.Functions.DarFoco(vld.Objeto, True)
+                            Global.Fenleza.AppGlobals.Functions.DarFoco(vld.Objeto, True)
                             Return False
                         End If
 
                         ' Doubling single quotes keeps the typed document text inside one quoted
                         ' literal when it is joined into the query text.
-                        If Global.AppGlobals.Connection.Duplicado(StringDecoder.GetString(-943628653) & GetDocumentTextBox().Text.Replace("'", "''") & StringDecoder.GetString(-943656950) & Empresa, _documentId) Then
+                        If Global.Fenleza.AppGlobals.Connection.Duplicado(StringDecoder.GetString(-943628653) & GetDocumentTextBox().Text.Replace("'", "''") & StringDecoder.GetString(-943656950) & Empresa, _documentId) Then
                             ObtenerFichas().BotonSeleccionado(False, False) = 1
-                            Global.AppGlobals.Functions.DarFoco(GetDocumentTextBox(), False)
-                            Mensaje = Global.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 3, String.Empty)
+                            Global.Fenleza.AppGlobals.Functions.DarFoco(GetDocumentTextBox(), False)
+                            Mensaje = Global.Fenleza.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 3, String.Empty)
                             MsgBox(Mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                             Return False
                         End If
@@ -151,8 +151,8 @@ Partial Public Class frm_vnPresupuesto
                         ' that case fails here too.
                         If CLng(GetTextBoxDate().Tag) = 0 Then
                             ObtenerFichas().BotonSeleccionado(False, False) = 1
-                            Global.AppGlobals.Functions.DarFoco(GetTextBoxDate(), False)
-                            Mensaje = Global.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 7, String.Empty)
+                            Global.Fenleza.AppGlobals.Functions.DarFoco(GetTextBoxDate(), False)
+                            Mensaje = Global.Fenleza.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 7, String.Empty)
                             MsgBox(Mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                             Return False
                         End If
@@ -162,14 +162,14 @@ Partial Public Class frm_vnPresupuesto
                         If GetClientCodeControl().IndiceCliente = 0 Then
                             ObtenerFichas().BotonSeleccionado(False, False) = 1
                             GetClientCodeControl().DarFoco()
-                            Mensaje = Global.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 1, String.Empty)
+                            Mensaje = Global.Fenleza.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 1, String.Empty)
                             MsgBox(Mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                             Return False
                         End If
                         If GetTextBoxNotes().Text.Length = 0 Then
                             ObtenerFichas().BotonSeleccionado(False, False) = 1
-                            Global.AppGlobals.Functions.DarFoco(GetTextBoxNotes(), True)
-                            Mensaje = Global.AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), 2)
+                            Global.Fenleza.AppGlobals.Functions.DarFoco(GetTextBoxNotes(), True)
+                            Mensaje = Global.Fenleza.AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), 2)
                             MsgBox(Mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                             Return False
                         End If
@@ -179,7 +179,7 @@ Partial Public Class frm_vnPresupuesto
                 If GetPaymentTermsControl().IndiceFormaPago = 0 Then
                     ObtenerFichas().BotonSeleccionado(False, False) = 1
                     GetPaymentTermsControl().DarFoco()
-                    Mensaje = Global.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 4, String.Empty)
+                    Mensaje = Global.Fenleza.AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 4, String.Empty)
                     MsgBox(Mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                     Return False
                 End If
@@ -202,19 +202,19 @@ Partial Public Class frm_vnPresupuesto
                             ' Using block first, which disposes the form before the fields are
                             ' checked again. Closing without retry fails validation.
                             Do
-                                CamposFaltantes = Global.AppGlobals.Connection.ValidarCamposRequeridosProceso(Empresa, dcTipoObjeto.ENT_Cliente, LineaFlujoTrabajo.IndicePasoFlujoTrabajo, GetClientCodeControl().IndiceCliente, GetClientCodeControl().IndiceDireccion)
+                                CamposFaltantes = Global.Fenleza.AppGlobals.Connection.ValidarCamposRequeridosProceso(Empresa, dcTipoObjeto.ENT_Cliente, LineaFlujoTrabajo.IndicePasoFlujoTrabajo, GetClientCodeControl().IndiceCliente, GetClientCodeControl().IndiceDireccion)
                                 If CamposFaltantes.Length > 0 Then
                                     Using nCamposFaltantes As New frm_clCampoFaltante
                                         With nCamposFaltantes
                                             .Cargar(CamposFaltantes, GetClientCodeControl().IndiceCliente, Empresa, True)
-                                            Global.AppGlobals.Functions.CentrarForma(Me, nCamposFaltantes)
+                                            Global.Fenleza.AppGlobals.Functions.CentrarForma(Me, nCamposFaltantes)
                                             .ShowInTaskbar = False
                                             .Show(Me)
 
                                             GeneralHabilitado(False)
                                             While .Abierto
                                                 Application.DoEvents()
-                                                Threading.Thread.Sleep(Global.AppGlobals.PollIntervalMs)
+                                                Threading.Thread.Sleep(Global.Fenleza.AppGlobals.PollIntervalMs)
                                             End While
                                             GeneralHabilitado(True)
 
@@ -258,21 +258,21 @@ Partial Public Class frm_vnPresupuesto
         Select Case IndiceFicha
             Case 1
                 ' Server time is used for every date written below, not the local clock.
-                wFecha = Global.AppGlobals.Connection.HoraServidor()
+                wFecha = Global.Fenleza.AppGlobals.Connection.HoraServidor()
                 Select Case _objectType
                     Case dcTipoObjeto.Pedido
                         ' The chosen date, series and order tags are stored under keys built from
                         ' the object type and the company.
-                        Global.AppGlobals.WriteKeyValue(_objectType & StringDecoder.GetString(-943658181) & Empresa, CLng(GetTextBoxDate().Tag))
-                        Global.AppGlobals.WriteKeyValue(_objectType & StringDecoder.GetString(-943658170) & Empresa, CLng(GetTextBoxSeries().Tag))
-                        Global.AppGlobals.WriteKeyValue(_objectType & StringDecoder.GetString(-943658139) & Empresa, CLng(GetTextBoxOrder().Tag))
+                        Global.Fenleza.AppGlobals.WriteKeyValue(_objectType & StringDecoder.GetString(-943658181) & Empresa, CLng(GetTextBoxDate().Tag))
+                        Global.Fenleza.AppGlobals.WriteKeyValue(_objectType & StringDecoder.GetString(-943658170) & Empresa, CLng(GetTextBoxSeries().Tag))
+                        Global.Fenleza.AppGlobals.WriteKeyValue(_objectType & StringDecoder.GetString(-943658139) & Empresa, CLng(GetTextBoxOrder().Tag))
                         ' An existing order must already have a header row, because Rows(0) is
                         ' read without a count check.
-                        Using wTemporada As DataTable = Global.AppGlobals.Connection.Consultar(StringDecoder.GetString(-943666821) & _documentId, StringDecoder.GetString(-943681577), True, True)
+                        Using wTemporada As DataTable = Global.Fenleza.AppGlobals.Connection.Consultar(StringDecoder.GetString(-943666821) & _documentId, StringDecoder.GetString(-943681577), True, True)
                             If Nuevo Then
                                 wRow = wTemporada.NewRow
                                 wTemporada.Rows.Add(wRow)
-                                Global.AppGlobals.Connection.ValoresPredeterminados(wTemporada, wRow)
+                                Global.Fenleza.AppGlobals.Connection.ValoresPredeterminados(wTemporada, wRow)
                                 wRow(StringDecoder.GetString(-943717296)) = Empresa
                                 wRow(StringDecoder.GetString(-943714845)) = wFecha
                                 wRow(StringDecoder.GetString(-943717840)) = _objectType
@@ -295,22 +295,22 @@ Partial Public Class frm_vnPresupuesto
                                 wRow(StringDecoder.GetString(-943621123)) = 0 'Indica que la venta no debe generar una nota de credito
                             End If
                             wRow(StringDecoder.GetString(-943696601)) = 1
-                            Global.AppGlobals.Connection.GuardarCamposVentana(Me, Campos, wTemporada, StringDecoder.GetString(-943666786), False)
+                            Global.Fenleza.AppGlobals.Connection.GuardarCamposVentana(Me, Campos, wTemporada, StringDecoder.GetString(-943666786), False)
 
-                            Global.AppGlobals.Connection.Guardar(StringDecoder.GetString(-943681577), True)
+                            Global.Fenleza.AppGlobals.Connection.Guardar(StringDecoder.GetString(-943681577), True)
                             ' The yearly and monthly queries below are built from this key, so it
                             ' must be read after the save and before they run.
                             _documentId = CLng(wRow(StringDecoder.GetString(-943717056)))
                             wRow = Nothing
                         End Using
-                        Using _VentaAnual As DataTable = Global.AppGlobals.Connection.Consultar(StringDecoder.GetString(-943667099) & _documentId & StringDecoder.GetString(-943667039), StringDecoder.GetString(-943667022), True, True)
-                            Using _EnVentaMensual As DataTable = Global.AppGlobals.Connection.Consultar(StringDecoder.GetString(-943666983) & _documentId, StringDecoder.GetString(-943681577), True, True)
+                        Using _VentaAnual As DataTable = Global.Fenleza.AppGlobals.Connection.Consultar(StringDecoder.GetString(-943667099) & _documentId & StringDecoder.GetString(-943667039), StringDecoder.GetString(-943667022), True, True)
+                            Using _EnVentaMensual As DataTable = Global.Fenleza.AppGlobals.Connection.Consultar(StringDecoder.GetString(-943666983) & _documentId, StringDecoder.GetString(-943681577), True, True)
                                 ' Only one monthly row is kept per document: it is created when
                                 ' missing, otherwise the first row is reused.
                                 If _EnVentaMensual.Rows.Count = 0 Then
                                     xfl = _EnVentaMensual.NewRow
                                     _EnVentaMensual.Rows.Add(xfl)
-                                    Global.AppGlobals.Connection.ValoresPredeterminados(_EnVentaMensual, xfl)
+                                    Global.Fenleza.AppGlobals.Connection.ValoresPredeterminados(_EnVentaMensual, xfl)
                                     xfl(StringDecoder.GetString(-943717296)) = _documentId
                                 Else
                                     xfl = _EnVentaMensual.Rows.Item(0)
@@ -320,30 +320,30 @@ Partial Public Class frm_vnPresupuesto
                                 ' Each text box is fetched, formatted by FormatoValor and written
                                 ' back, so the stored value and the text shown match.
                                 Texto = GetDocumentTextBox()
-                                Valor = Global.AppGlobals.Functions.FormatoValor(Texto, tvTipoCampo.Texto, 0)
+                                Valor = Global.Fenleza.AppGlobals.Functions.FormatoValor(Texto, tvTipoCampo.Texto, 0)
                                 SetDocumentTextBox(Texto)
                                 xfl(StringDecoder.GetString(-943715989)) = Valor
                                 ' The monthly row is saved before GuardarIndice, which receives
                                 ' that row's key.
-                                Global.AppGlobals.Connection.Guardar(StringDecoder.GetString(-943681577), False)
+                                Global.Fenleza.AppGlobals.Connection.Guardar(StringDecoder.GetString(-943681577), False)
 
                                 Texto = GetDocumentTextBox()
-                                Codigo = CStr(Global.AppGlobals.Functions.FormatoValor(Texto, tvTipoCampo.Texto, 0))
+                                Codigo = CStr(Global.Fenleza.AppGlobals.Functions.FormatoValor(Texto, tvTipoCampo.Texto, 0))
                                 SetDocumentTextBox(Texto)
                                 Texto = GetTextBoxTotal()
-                                Total = CStr(Global.AppGlobals.Functions.FormatoValor(Texto, tvTipoCampo.Texto, 0))
+                                Total = CStr(Global.Fenleza.AppGlobals.Functions.FormatoValor(Texto, tvTipoCampo.Texto, 0))
                                 SetTextBoxTotal(Texto)
                                 Texto = GetTextBoxNotes()
-                                Valor = Global.AppGlobals.Functions.FormatoValor(Texto, tvTipoCampo.Texto, 0)
+                                Valor = Global.Fenleza.AppGlobals.Functions.FormatoValor(Texto, tvTipoCampo.Texto, 0)
                                 SetTextBoxNotes(Texto)
                                 GuardarIndice(_VentaAnual, _documentId, Codigo, Total, CStr(Valor), GetCheckBoxAutoNumber().Checked, 0, 0, 1, CLng(xfl(StringDecoder.GetString(-943717056))))
                                 xfl = Nothing
-                                Global.AppGlobals.Connection.Guardar(StringDecoder.GetString(-943681577), True)
+                                Global.Fenleza.AppGlobals.Connection.Guardar(StringDecoder.GetString(-943681577), True)
                             End Using
                         End Using
                         ' The yearly table is saved only after the monthly row and the index entry
                         ' are written.
-                        Global.AppGlobals.Connection.Guardar(StringDecoder.GetString(-943667022), True)
+                        Global.Fenleza.AppGlobals.Connection.Guardar(StringDecoder.GetString(-943667022), True)
 
                 End Select
 
@@ -370,9 +370,9 @@ Partial Public Class frm_vnPresupuesto
                         ' starts a fresh bracket.
                         Do While Nuevo
                             If Not GetDocumentFolioControl().MostrarFolioAutomatico(True, String.Empty, String.Empty) Then Exit Function
-                            If Global.AppGlobals.Connection.GuardarCodigoEntidad(_objectType, Empresa, GetDocumentFolioControl().Serie, GetDocumentFolioControl().Folio) Then Exit Do
-                            Global.AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943712770), False)
-                            Global.AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943703920), False)
+                            If Global.Fenleza.AppGlobals.Connection.GuardarCodigoEntidad(_objectType, Empresa, GetDocumentFolioControl().Serie, GetDocumentFolioControl().Folio) Then Exit Do
+                            Global.Fenleza.AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943712770), False)
+                            Global.Fenleza.AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943703920), False)
                         Loop
 
                         Serie = GetDocumentFolioControl().Serie
@@ -382,14 +382,14 @@ Partial Public Class frm_vnPresupuesto
                         Consulta = StringDecoder.GetString(-943659660) & IndiceDocumentoModelo
                 End Select
 
-                Using _eMovimiento As DataTable = Global.AppGlobals.Connection.Consultar(Consulta, StringDecoder.GetString(-943681577), True, True)
+                Using _eMovimiento As DataTable = Global.Fenleza.AppGlobals.Connection.Consultar(Consulta, StringDecoder.GetString(-943681577), True, True)
                     ' A new row is added whenever Nuevo is set, even if the query returned rows.
                     ' Otherwise the first row is updated and the fields set once at creation are
                     ' left alone.
                     If _eMovimiento.Rows.Count = 0 Or Nuevo = True Then
                         wRow = _eMovimiento.NewRow
                         _eMovimiento.Rows.Add(wRow)
-                        Global.AppGlobals.Connection.ValoresPredeterminados(_eMovimiento, wRow)
+                        Global.Fenleza.AppGlobals.Connection.ValoresPredeterminados(_eMovimiento, wRow)
                         wRow(StringDecoder.GetString(-943717296)) = Empresa
                         wRow(StringDecoder.GetString(-943716875)) = IndiceEntidad
                         wRow(StringDecoder.GetString(-943716869)) = TipoEntidad
@@ -398,7 +398,7 @@ Partial Public Class frm_vnPresupuesto
                         wRow(StringDecoder.GetString(-943715995)) = Folio
                         wRow(StringDecoder.GetString(-943706937)) = FechaDocumento
                         wRow(StringDecoder.GetString(-943714849)) = FechaDocumento.Date
-                        wRow(StringDecoder.GetString(-943714839)) = Global.AppGlobals.FormatDateText(FechaDocumento)
+                        wRow(StringDecoder.GetString(-943714839)) = Global.Fenleza.AppGlobals.FormatDateText(FechaDocumento)
                         wRow(StringDecoder.GetString(-943703060)) = GetCurrencyDisplayControl().IndiceMoneda(Decimal.Zero)
                         wRow(StringDecoder.GetString(-943717442)) = GetCurrencyDisplayControl().TipoCambio
                         wRow(StringDecoder.GetString(-943704759)) = dcEstadoDocumento.Activo
@@ -450,18 +450,18 @@ Partial Public Class frm_vnPresupuesto
                         Case dcTipoObjeto.Cotizacion
                             wRow(StringDecoder.GetString(-943699405)) = GetPersonalControl().IndicePersonal
                     End Select
-                    Global.AppGlobals.Connection.GuardarCamposVentana(Me, Campos, _eMovimiento, StringDecoder.GetString(-943654285), False)
-                    Global.AppGlobals.Connection.Guardar(StringDecoder.GetString(-943681577), True)
+                    Global.Fenleza.AppGlobals.Connection.GuardarCamposVentana(Me, Campos, _eMovimiento, StringDecoder.GetString(-943654285), False)
+                    Global.Fenleza.AppGlobals.Connection.Guardar(StringDecoder.GetString(-943681577), True)
                     ' Notes and line items are saved against this key, so it has to be read after
                     ' the save.
                     IndiceDocumentoModelo = CLng(wRow(StringDecoder.GetString(-943717056)))
-                    Global.AppGlobals.Connection.GuardarObservaciones(_objectType, IndiceDocumentoModelo, GetTextBoxNotes().Text)
+                    Global.Fenleza.AppGlobals.Connection.GuardarObservaciones(_objectType, IndiceDocumentoModelo, GetTextBoxNotes().Text)
                     wRow = Nothing
                 End Using
 
                 ' The table is queried before the lines are saved, and the button list is rebuilt
                 ' from that result.
-                Using _eDocumento As DataTable = Global.AppGlobals.Connection.Consultar(StringDecoder.GetString(-943666368) & IndiceDocumentoModelo & StringDecoder.GetString(-943511622), True)
+                Using _eDocumento As DataTable = Global.Fenleza.AppGlobals.Connection.Consultar(StringDecoder.GetString(-943666368) & IndiceDocumentoModelo & StringDecoder.GetString(-943511622), True)
                     For Each Boton As ButtonListPanel.ListButton In GetHistoryInfo()._buttons
                         CType(GetPanelActions().Controls(Boton.ItemName), ProductLinesControl).SaveLines(IndiceDocumentoModelo, 0)
                     Next

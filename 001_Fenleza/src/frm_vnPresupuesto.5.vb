@@ -151,8 +151,8 @@ Partial Public Class frm_vnPresupuesto : Inherits frmDatos
         ' ReDim without Preserve zeroes the array and gives indices 0 and 1, so tax Numero must be
         ' 1 or 2.
         ReDim _taxAmounts(1)
-        For Each cic As ActivityTracker.ListButton In GetHistoryInfo()._buttons
-            Dim ctl As GroupDetailGrid = GetPanelActions().Controls(cic.ItemName)
+        For Each cic As ButtonListPanel.ListButton In GetHistoryInfo()._buttons
+            Dim ctl As ProductLinesControl = GetPanelActions().Controls(cic.ItemName)
             SubTotal += ctl.ValorSubTotal : Margen += ctl.ValorMargen : PrecioVenta += ctl.ValorPrecioVenta
             If ctl.EsNoInteres Then TotalFinanciado += ctl.ValorPrecioVenta
             For Each imp As celImpuesto In _taxes
@@ -181,19 +181,19 @@ Partial Public Class frm_vnPresupuesto : Inherits frmDatos
         Call ShowTotals()
     End Sub
     Private Sub ShowTotals()
-        AppGlobals.SetFieldText(GetPanelSeries(), "ValorSubTotal", Format(SubTotal, "C" & AmountSettings.DecimalImportesVenta))
-        AppGlobals.SetFieldText(GetPanelSeries(), "ValorMargen", Format(Margen, "C" & AmountSettings.DecimalImportesVenta))
-        AppGlobals.SetFieldText(GetPanelSeries(), "ValorPrecioVenta", Format(PrecioVenta, "C" & AmountSettings.DecimalImportesVenta))
-        AppGlobals.SetFieldText(GetPanelSeries(), "ValorTotal", Format(TotalConImpuestos, "C" & AmountSettings.DecimalImportesVenta))
+        AppGlobals.SetFieldText(GetPanelSeries(), "ValorSubTotal", Format(SubTotal, "C" & _datosEmpresa.DecimalImportesVenta))
+        AppGlobals.SetFieldText(GetPanelSeries(), "ValorMargen", Format(Margen, "C" & _datosEmpresa.DecimalImportesVenta))
+        AppGlobals.SetFieldText(GetPanelSeries(), "ValorPrecioVenta", Format(PrecioVenta, "C" & _datosEmpresa.DecimalImportesVenta))
+        AppGlobals.SetFieldText(GetPanelSeries(), "ValorTotal", Format(TotalConImpuestos, "C" & _datosEmpresa.DecimalImportesVenta))
         ' Same condition as in RecalculateTotals. When it is false, the interest fields are not
         ' written and keep their previous text.
         If GetClientTypeControl().IndiceFormaPago > 0 And Not GuardarVisible Then
-            AppGlobals.SetFieldText(GetPanelSeries(), "ValorTotalSinInt", Format(Intereses, "C" & AmountSettings.DecimalImportesVenta))
-            AppGlobals.SetFieldText(GetPanelSeries(), "ValorTotalConInt", Format(TotalFormaPago, "C" & AmountSettings.DecimalImportesVenta))
+            AppGlobals.SetFieldText(GetPanelSeries(), "ValorTotalSinInt", Format(Intereses, "C" & _datosEmpresa.DecimalImportesVenta))
+            AppGlobals.SetFieldText(GetPanelSeries(), "ValorTotalConInt", Format(TotalFormaPago, "C" & _datosEmpresa.DecimalImportesVenta))
         End If
         For Each imp As celImpuesto In _taxes
             ' Field names are built from Numero, so tax 1 writes ValorImpuesto01.
-            AppGlobals.SetFieldText(GetPanelSeries(), "ValorImpuesto0" & imp.Numero, Format(_taxAmounts(imp.Numero - 1), "C" & AmountSettings.DecimalImportesVenta))
+            AppGlobals.SetFieldText(GetPanelSeries(), "ValorImpuesto0" & imp.Numero, Format(_taxAmounts(imp.Numero - 1), "C" & _datosEmpresa.DecimalImportesVenta))
         Next
     End Sub
 
@@ -287,10 +287,10 @@ Partial Public Class frm_vnPresupuesto : Inherits frmDatos
             LineaFlujoTrabajo.IndiceDocumentoModelo = IndiceDocumentoModelo
             ' The two calls differ only in the tenth argument, which is False for counter sales.
             If LineaFlujoTrabajo.FlujoTrabajo <> flFlujoTrabajo.VentaMostrador Then
-                LineaFlujoTrabajo.GuardarPaso(IndiceDocumentoModelo, Fecha, PermissionChecker.CurrentUser.ID, flEstadoPaso.Completado, 1, _
+                LineaFlujoTrabajo.GuardarPaso(IndiceDocumentoModelo, Fecha, LicenseManager.CurrentUser.ID, flEstadoPaso.Completado, 1, _
                                               GetDocumentFolioControl().Serie & GetDocumentFolioControl().Folio, True, False, 0, True, False, True)
             Else
-                LineaFlujoTrabajo.GuardarPaso(IndiceDocumentoModelo, Fecha, PermissionChecker.CurrentUser.ID, flEstadoPaso.Completado, 1, _
+                LineaFlujoTrabajo.GuardarPaso(IndiceDocumentoModelo, Fecha, LicenseManager.CurrentUser.ID, flEstadoPaso.Completado, 1, _
                                               GetDocumentFolioControl().Serie & GetDocumentFolioControl().Folio, True, False, 0, False, False, True)
             End If
             ' This statement runs after the step is saved and before the process advances.

@@ -2,15 +2,15 @@ Imports DrataLor.Estructuras
 
 Partial Public NotInheritable Class AddendaContractForm
 
-    Public Overrides Sub OnLoadForm(ByVal reload As Boolean, ByVal id As Long, ByVal parentId As Long, ByVal extraId As Long, ByVal objectType As dcTipoObjeto)
-        MyBase.OnLoadForm(reload, id, parentId, extraId, objectType)
+    Public Overrides Sub Configure(ByVal reload As Boolean, ByVal id As Long, ByVal parentId As Long, ByVal extraId As Long, ByVal objectType As dcTipoObjeto)
+        MyBase.Configure(reload, id, parentId, extraId, objectType)
 
-        ' Loads only on the first call or when reload is requested; qq is set after loading so
+        ' Loads only on the first call or when reload is requested; IsLoaded is set after loading so
         ' later calls skip the query.
-        If reload Or Not qq Then
-            qv()
+        If reload Or Not IsLoaded Then
+            InitializeList()
             LoadRows()
-            qq = True
+            IsLoaded = True
         End If
 
     End Sub
@@ -28,7 +28,7 @@ Partial Public NotInheritable Class AddendaContractForm
             Case StringResolver.Decode(-2072617155)
                 OpenContract(False)
             Case StringResolver.Decode(-2072617195)
-                id = rc(False, False)
+                id = GetSelectedItemId(False, False)
                 ' Only a positive id runs the statement; zero or less does nothing.
                 If id > 0 Then
                     FormManager.Connection.Ejecutar(StringResolver.Decode(-2072592386) & CType(id, String) & StringResolver.Decode(-2072618526), False)
@@ -39,20 +39,20 @@ Partial Public NotInheritable Class AddendaContractForm
     End Sub
 
     Private Sub LoadRows()
-        rd(True)
+        BeginListUpdate(True)
 
-        Using table As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072592429) & CType(qr, String) & StringResolver.Decode(-2072592805), True)
+        Using table As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072592429) & CType(RecordId, String) & StringResolver.Decode(-2072592805), True)
             Dim row As DataRow
 
             For Each row In table.Rows
-                re(row(StringResolver.Decode(-2072614484)), row(StringResolver.Decode(-2072623971)), SessionManager.DecodeText(row(StringResolver.Decode(-2072614497))), String.Empty, False, String.Empty, String.Empty, String.Empty)
+                AddListItem(row(StringResolver.Decode(-2072614484)), row(StringResolver.Decode(-2072623971)), SessionManager.DecodeText(row(StringResolver.Decode(-2072614497))), String.Empty, False, String.Empty, String.Empty, String.Empty)
             Next row
         End Using
 
-        rg(False)
+        EndListUpdate(False)
     End Sub
 
-    Protected Overrides Sub __n9e069e98dfbadef91e0e3dd5()
+    Protected Overrides Sub EditSelectedItem()
         OpenContract(False)
     End Sub
 
@@ -61,7 +61,7 @@ Partial Public NotInheritable Class AddendaContractForm
         ' SI se va a editar se ocupa id
 
         If Not isNew Then
-            id = FormManager.Functions.ItemID(__n1f593609153f9ba2f6943b93())
+            id = FormManager.Functions.ItemID(ItemListView())
 
             ' With no selected item the id is 0 and the editor is not opened.
             If id = 0 Then Return
@@ -75,11 +75,11 @@ Partial Public NotInheritable Class AddendaContractForm
             End Using
         End If
 
-        ' re is handed to the editor as a callback.
-        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587271), qr, id, AddressOf re, 0, 0, qs, Nothing)
+        ' AddListItem is handed to the editor as a callback.
+        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587271), RecordId, id, AddressOf AddListItem, 0, 0, ObjectType, Nothing)
     End Sub
 
-    Public Overrides ReadOnly Property FormTitle() As String
+    Public Overrides ReadOnly Property ScreenName() As String
         Get
             Return StringResolver.Decode(-2072613975)
         End Get

@@ -16,17 +16,17 @@ Partial Public NotInheritable Class ConfigForm
 
 		MyBase.Configure(Activar, ObjetoID, ObjetoPadreID, IDOrigen, ObjetoTipo)
 
-		If (Activar = True Or DatosIniciados = False) Then
-			Limpiar_Datos()
+		If (Activar = True Or IsLoaded = False) Then
+			InitializeList()
 			Cargar_Datos()
-			DatosIniciados = True
+			IsLoaded = True
 		End If
 	End Sub
 
 #End Region
 
 #Region "Acciones"
-	Protected Overrides Sub ProcessCommand(strAccion As String)
+	Protected Overrides Sub ExecuteCommand(strAccion As String)
 		If (Me.IsDisposed = True) Then Exit Sub
 
 		Select Case strAccion
@@ -37,13 +37,13 @@ Partial Public NotInheritable Class ConfigForm
 				' A result of 1 shows message 2 and exits before the profile is reapplied. Any
 				' other positive result is taken as the T003_ID whose profile is reset to 1. Zero
 				' or less skips the reset but still reapplies the profile.
-				Dim intResp As Long = Preguntar_Operacion(True, True)
+				Dim intResp As Long = GetSelectedItemId(True, True)
 				If (intResp = 1) Then
-					MsgBox(FormManager.Languages.MensajePantallaReferencia(GetDisplayName, "MENSAJE", 2, String.Empty), MsgBoxStyle.Information, "Información")
+					MsgBox(FormManager.Languages.MensajePantallaReferencia(ScreenName, "MENSAJE", 2, String.Empty), MsgBoxStyle.Information, "Información")
 					Exit Sub
 				ElseIf (intResp > 0) Then
 					FormManager.Connection.Ejecutar("UPDATE T003_Configuracion SET T003_PerfilID = 1 WHERE T003_ID = " & CStr(intResp), False)
-					Preguntar_Operacion(True, False)
+					GetSelectedItemId(True, False)
 				End If
 				FormManager.Home.ApplyProfile(True)
 
@@ -55,7 +55,7 @@ Partial Public NotInheritable Class ConfigForm
 	Private Sub Mostrar_Configuracion(bolNueva As Boolean)
 		Dim lngID As Long
 		If (bolNueva = False) Then
-			lngID = FormManager.Functions.ItemID(ObtenerItemSeleccionado())
+			lngID = FormManager.Functions.ItemID(ItemListView())
 			If (lngID = 0) Then Exit Sub
 		Else
 			lngID = 0
@@ -63,16 +63,16 @@ Partial Public NotInheritable Class ConfigForm
 				' At most ten profiles: with ten or more rows, no form opens for a new one.
 				' Editing is not limited.
 				If (CLng(tblTotal.Rows(0)("Total")) >= 10) Then
-					MsgBox(FormManager.Languages.MensajePantallaReferencia(GetDisplayName, "MENSAJE", 4, String.Empty), MsgBoxStyle.Information, "Información")
+					MsgBox(FormManager.Languages.MensajePantallaReferencia(ScreenName, "MENSAJE", 4, String.Empty), MsgBoxStyle.Information, "Información")
 					Exit Sub
 				End If
 			End Using
 		End If
-		' An ID of 0 opens the form for a new profile. Agregar_Objeto is passed as the list
+		' An ID of 0 opens the form for a new profile. AddListItem is passed as the list
 		' refresh handler.
-		FormManager.OpenOrFocusForm(Estructuras.FichaGUID.Configuracion, FichaID, lngID,
-									New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf Agregar_Objeto),
-									0, 0, TipoObjeto, Nothing)
+		FormManager.OpenOrFocusForm(Estructuras.FichaGUID.Configuracion, RecordId, lngID,
+									New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem),
+									0, 0, ObjectType, Nothing)
 	End Sub
 #End Region
 
@@ -83,22 +83,22 @@ Partial Public NotInheritable Class ConfigForm
 #Region "Datos"
 	Private Sub Cargar_Datos()
 #Region "Res"
-		Me.Comenzar_Cargar_Datos(True)
+		Me.BeginListUpdate(True)
 		Using tblVistaGrid As DataTable = FormManager.Connection.Consultar("SELECT * FROM V003_ConperfilSelect", True)
 			Dim rowFila As DataRow
 			For Each rowFila In tblVistaGrid.Rows
-				Me.Agregar_Objeto(CLng(rowFila("T003_ID")), SessionManager.DecodeText(CStr(rowFila("V001_Nombre"))),
+				Me.AddListItem(CLng(rowFila("T003_ID")), SessionManager.DecodeText(CStr(rowFila("V001_Nombre"))),
 								  SessionManager.DecodeText(CStr(rowFila("T003_Tipo"))), SessionManager.DecodeText(CStr(rowFila("T003_Estado"))),
 								  False, String.Empty, String.Empty, String.Empty)
 			Next
 		End Using
-		Me.Finalizar_Cargar_Datos(False)
+		Me.EndListUpdate(False)
 #End Region
 	End Sub
 #End Region
 
 #Region "Acciones"
-	Protected Overrides Sub DrillDownEjecutarAccion()
+	Protected Overrides Sub EditSelectedItem()
 		Mostrar_Configuracion(False)
 	End Sub
 #End Region
@@ -106,7 +106,7 @@ Partial Public NotInheritable Class ConfigForm
 #End Region
 
 #Region "Datos"
-	Public Overrides ReadOnly Property GetDisplayName() As String
+	Public Overrides ReadOnly Property ScreenName() As String
 		Get
 			Return "ConfiguracionPerfil"
 		End Get

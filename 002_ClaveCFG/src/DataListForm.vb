@@ -8,12 +8,12 @@ Partial Public NotInheritable Class DataListForm
 
         MyBase.Configure(vfRellenalista, vnuID, vnuPadreID, vnuUltimoNivel, vitTipoObjeto)
 
-        ' Runs on the first call and on any call asking for a refill; setting loaded afterwards
+        ' Runs on the first call and on any call asking for a refill; setting IsLoaded afterwards
         ' makes later calls without that flag skip the reload.
-        If vfRellenalista Or Not Me.loaded Then
-            PrepararPantalla()
+        If vfRellenalista Or Not Me.IsLoaded Then
+            InitializeList()
             CargaListViewPlazaOpo()
-            Me.loaded = True
+            Me.IsLoaded = True
         End If
 
     End Sub
@@ -45,16 +45,16 @@ Partial Public NotInheritable Class DataListForm
                 vfncToolbarEditar(False)
             Case FormManager.tlbObjeto.tbbReferencia.Nombre
                 'Referencia
-                nuReferencia = vfncReferenciaSeleccionada(True, True)
+                nuReferencia = GetSelectedItemId(True, True)
 
                 ' Zero or less means no reference is selected, so the localized message is shown
                 ' instead.
                 If nuReferencia > 0 Then
-                    nuReferencia = vfncReferenciaSeleccionada(False, False)
+                    nuReferencia = GetSelectedItemId(False, False)
                     FormManager.Connection.Ejecutar("SELECT GOPTCbId FROM GOPT WHERE ITEMCtID=" & CStr(nuReferencia) & " AND GOPTCtID <= 1", False)
                 Else
                     Dim objIdiomas As DrataLor.clsIdiomas = FormManager.Languages
-                    Dim strPantalla As String = GetFormName()
+                    Dim strPantalla As String = ScreenName()
                     Dim strClave As String = objIdiomas.constRootSeleccioneIdioma
                     Dim strVacio As String = String.Empty
                     MsgBox(objIdiomas.MensajePantallaReferencia(strPantalla, strClave, 2, strVacio), MsgBoxStyle.Information, objIdiomas.mstrIdiomaInicializado)
@@ -71,24 +71,24 @@ Partial Public NotInheritable Class DataListForm
     Private Sub CargaListViewPlazaOpo()
         Dim rsData As DataRow
 
-        Me.IniciarCarga(True)
+        Me.BeginListUpdate(True)
 
         'Cargamos el Listview
         Using ConjRs As DataTable = FormManager.Connection.Consultar("SELECT ITEMCtID,ITEMCtNombre FROM ITEMCT, ITEMCP " _
-                                            + "WHERE ITEMCpItemCtID=ITEMCtID AND ITEMCpGOPtID=" & CStr(Me.recordId), True)
+                                            + "WHERE ITEMCpItemCtID=ITEMCtID AND ITEMCpGOPtID=" & CStr(Me.RecordId), True)
 
             For Each rsData In ConjRs.Rows
                 ' A null ID or name in a row makes CLng or CStr throw.
-                Me.AddObjeto(CLng(rsData("ITEMCtID")), CStr(rsData("ITEMCtNombre")), String.Empty, String.Empty, _
+                Me.AddListItem(CLng(rsData("ITEMCtID")), CStr(rsData("ITEMCtNombre")), String.Empty, String.Empty, _
                              False, String.Empty, String.Empty, String.Empty)
             Next
         End Using
 
-        Me.FinalizarCarga(False)
+        Me.EndListUpdate(False)
 
     End Sub
 
-    Protected Overrides Sub EliminarObjetos()
+    Protected Overrides Sub EditSelectedItem()
         Me.vfncToolbarEditar(False)
     End Sub
 
@@ -96,7 +96,7 @@ Partial Public NotInheritable Class DataListForm
         Dim lngID As Long
 
         If Not vpblnAccion Then
-            lngID = FormManager.Functions.ItemID(ConsultaItemSeleccionado())
+            lngID = FormManager.Functions.ItemID(ItemListView())
             ' Nothing selected yields 0, and nothing opens.
             If lngID = 0 Then Exit Sub
         Else
@@ -104,15 +104,17 @@ Partial Public NotInheritable Class DataListForm
             lngID = 0
         End If
 
-        ' AddObjeto is passed as the list refresh callback.
-        FormManager.OpenOrFocusForm("ITEMCT", Me.recordId, lngID, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddObjeto), 0, 0, Me.extraData, Nothing)
+        ' AddListItem is passed as the list refresh callback.
+        FormManager.OpenOrFocusForm("ITEMCT", Me.RecordId, lngID, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, Me.ObjectType, Nothing)
 
     End Sub
 
-    Public Overrides Function GetFormName() As String
-        ' Must match the designer Name, since it is passed as the screen key when fetching
-        ' language messages.
-        Return "frm_FichaShinw"
-    End Function
+    Public Overrides ReadOnly Property ScreenName() As String
+        Get
+            ' Must match the designer Name, since it is passed as the screen key when fetching
+            ' language messages.
+            Return "frm_FichaShinw"
+        End Get
+    End Property
 
 End Class

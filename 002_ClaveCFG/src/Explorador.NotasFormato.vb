@@ -1,22 +1,22 @@
 Partial Public NotInheritable Class ItemListForm
     Inherits BaseForm
 
-    Public Overrides Sub InitializeData(ByVal parametros As Boolean, ByVal id_pth As Long, ByVal id_opr As Long, ByVal id_padre As Long, ByVal id_tpo As DrataLor.Estructuras.dcTipoObjeto)
-        MyBase.InitializeData(parametros, id_pth, id_opr, id_padre, id_tpo)
+    Public Overrides Sub Configure(ByVal parametros As Boolean, ByVal id_pth As Long, ByVal id_opr As Long, ByVal id_padre As Long, ByVal id_tpo As DrataLor.Estructuras.dcTipoObjeto)
+        MyBase.Configure(parametros, id_pth, id_opr, id_padre, id_tpo)
 
         ' Controls and rows load once per form. A later call reloads them only when parametros is
         ' True.
-        If parametros = True Or Me.baCargado = False Then
+        If parametros = True Or Me.IsLoaded = False Then
 
-            MostrarControles()
+            InitializeList()
 
             RecuperarObjetos()
 
-            Me.baCargado = True
+            Me.IsLoaded = True
         End If
 
     End Sub
-    Protected Overrides Sub HandleCommand(ByVal mensaje As String)
+    Protected Overrides Sub ExecuteCommand(ByVal mensaje As String)
 
         ' Messages can still arrive after the form is closed, so they are ignored then.
         If Me.IsDisposed = True Then Exit Sub
@@ -35,10 +35,10 @@ Partial Public NotInheritable Class ItemListForm
 
             ' The second call runs only when the first returns an id above zero. Its result
             ' overwrites l_pth_id, so the statement below uses the second call's id.
-            l_pth_id = EliminarObjeto(True, True)
+            l_pth_id = GetSelectedItemId(True, True)
 
             If l_pth_id > 0 Then
-                l_pth_id = EliminarObjeto(False, False)
+                l_pth_id = GetSelectedItemId(False, False)
 
                 FormManager.Connection.Ejecutar(StringResolver.Decode(-2072556941) & CStr(l_pth_id) & StringResolver.Decode(-2072618526), False)
             End If
@@ -51,18 +51,18 @@ Partial Public NotInheritable Class ItemListForm
     End Sub
 
     Private Sub RecuperarObjetos()
-        PrepararLista(True)
+        BeginListUpdate(True)
 
-        Using l_tabla As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072556972) & CStr(Me.IdOperacion) & StringResolver.Decode(-2072556928), True)
+        Using l_tabla As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072556972) & CStr(Me.RecordId) & StringResolver.Decode(-2072556928), True)
             For Each l_fila As DataRow In l_tabla.Rows
-                AgregarElemento(CLng(l_fila(StringResolver.Decode(-2072614484))), CStr(l_fila(StringResolver.Decode(-2072623971))), CStr(l_fila(StringResolver.Decode(-2072614497))), CStr(l_fila(StringResolver.Decode(-2072616119))), False, String.Empty, String.Empty, String.Empty)
+                AddListItem(CLng(l_fila(StringResolver.Decode(-2072614484))), CStr(l_fila(StringResolver.Decode(-2072623971))), CStr(l_fila(StringResolver.Decode(-2072614497))), CStr(l_fila(StringResolver.Decode(-2072616119))), False, String.Empty, String.Empty, String.Empty)
             Next
         End Using
 
         TerminarLista(False)
     End Sub
 
-    Protected Overrides Sub NuevoPath()
+    Protected Overrides Sub EditSelectedItem()
 
         NuevoObjeto(False)
 
@@ -70,21 +70,23 @@ Partial Public NotInheritable Class ItemListForm
     Private Sub NuevoObjeto(ByVal pEsRaiz As Boolean)
         Dim l_ItemID As Long = 0
         If pEsRaiz = False Then
-            l_ItemID = FormManager.Functions.ItemID(Me.NombreSeccion())
+            l_ItemID = FormManager.Functions.ItemID(Me.ItemListView())
             ' With no item id, no form is opened.
             If l_ItemID = 0 Then Exit Sub
         Else
             l_ItemID = 0
         End If
 
-        ' A root opens with item id 0. AgregarElemento is handed over so the new item is added to
+        ' A root opens with item id 0. AddListItem is handed over so the new item is added to
         ' this list.
-        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587283), Me.IdOperacion, l_ItemID, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AgregarElemento), 0, 0, Me.Tipo_objeto, Nothing)
+        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587283), Me.RecordId, l_ItemID, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, Me.ObjectType, Nothing)
 
     End Sub
 
-    Public Overrides Function GetTitle() As String
-        Return StringResolver.Decode(-2072613987)
-    End Function
+    Public Overrides ReadOnly Property ScreenName() As String
+        Get
+            Return StringResolver.Decode(-2072613987)
+        End Get
+    End Property
 
 End Class

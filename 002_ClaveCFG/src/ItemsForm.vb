@@ -15,8 +15,8 @@ Public NotInheritable Class ItemsForm
         InitializeComponent()
     End Sub
 
-    Public Overrides Sub LoadData(ByVal forceReload As Boolean, ByVal parentItemId As Long, ByVal itemId As Long, ByVal relatedId As Long, ByVal objectKind As DrataLor.Estructuras.dcTipoObjeto)
-        MyBase.LoadData(forceReload, parentItemId, itemId, relatedId, objectKind)
+    Public Overrides Sub Configure(ByVal forceReload As Boolean, ByVal parentItemId As Long, ByVal itemId As Long, ByVal relatedId As Long, ByVal objectKind As DrataLor.Estructuras.dcTipoObjeto)
+        MyBase.Configure(forceReload, parentItemId, itemId, relatedId, objectKind)
         ' Rebuilds only on a forced reload or on the first load; later calls keep the current
         ' list.
         If forceReload Or Not Me.IsLoaded Then
@@ -28,7 +28,7 @@ Public NotInheritable Class ItemsForm
         End If
     End Sub
 
-    Protected Overrides Sub HandleAction(ByVal action As String)
+    Protected Overrides Sub ExecuteCommand(ByVal action As String)
         If Me.IsDisposed Then Exit Sub
         Dim serverId As Long
         Dim serverTable As DataTable
@@ -146,7 +146,7 @@ Public NotInheritable Class ItemsForm
         Else
             itemId = 0
         End If
-        FormManager.OpenOrFocusForm("fila.tokens", Me.ParentId, itemId, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf Me.RefreshList), 0, 0, Me.ObjectType, Nothing)
+        FormManager.OpenOrFocusForm("fila.tokens", Me.RecordId, itemId, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf Me.AddListItem), 0, 0, Me.ObjectType, Nothing)
     End Sub
 
     ''' <summary>

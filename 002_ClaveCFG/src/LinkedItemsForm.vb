@@ -6,22 +6,22 @@ Public NotInheritable Class LinkedItemsForm
     Private mID As Long
     Private mTipo As Estructuras.dcTipoObjeto
 
-    Public Overrides Sub Load(ByVal bNew As Boolean, ByVal lEmpresa As Long, ByVal lID As Long, ByVal lIDTipo As Long, ByVal lTipo As Estructuras.dcTipoObjeto)
+    Public Overrides Sub Configure(ByVal bNew As Boolean, ByVal lEmpresa As Long, ByVal lID As Long, ByVal lIDTipo As Long, ByVal lTipo As Estructuras.dcTipoObjeto)
 
-        MyBase.Load(bNew, lEmpresa, lID, lIDTipo, lTipo)
+        MyBase.Configure(bNew, lEmpresa, lID, lIDTipo, lTipo)
 
         mTipo = CType(lIDTipo, Estructuras.dcTipoObjeto)
         mID = lID
 
         ' decido si se carga el formulario o no
-        If bNew = True Or mblnCargado = False Then
-            Call InicializarFormulario()
+        If bNew = True Or IsLoaded = False Then
+            Call InitializeList()
 
             ' carga el formulario
             Call CargarFormulario()
 
             ' cargados
-            mblnCargado = True
+            IsLoaded = True
         End If
 
     End Sub
@@ -41,11 +41,11 @@ Public NotInheritable Class LinkedItemsForm
 
                 ' borrar
             Case clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Borrar
-                lngID = BorrarRegistro(False, False)
+                lngID = GetSelectedItemId(False, False)
                 If lngID > 0 Then
                     FormManager.Connection.Ejecutar(StringResolver.Decode(-2072605541) & CStr(lngID) & StringResolver.Decode(-2072618526), False)
 
-                    Using dtDatos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072605480) & CStr(lngEmpresa) & "AND IDObjetotipo=" & CStr(CInt(mTipo)) & StringResolver.Decode(-2072625302) & CStr(mID), True)
+                    Using dtDatos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072605480) & CStr(RecordId) & "AND IDObjetotipo=" & CStr(CInt(mTipo)) & StringResolver.Decode(-2072625302) & CStr(mID), True)
                         If dtDatos.Rows.Count > 0 AndAlso Not dtDatos.Rows(0).IsNull("CANAL_SALIENTE") Then
                             FormManager.Connection.Ejecutar(StringResolver.Decode(-2072604899) & CStr(dtDatos.Rows(0).Item("CANAL_SALIENTE")), False)
                         End If
@@ -66,27 +66,27 @@ Public NotInheritable Class LinkedItemsForm
         Dim drFila As DataRow
 
         ' pongo el control a cargar
-        Call Controlar_Inicio(True)
+        Call BeginListUpdate(True)
 
         ' obtengo los objetos
-        strSQL = "SELECT * FROM TFI_Objetos_Correos_saliente WHERE idEmpresa=" & CStr(lngEmpresa) & "AND IDObjetotipo=" & CStr(CInt(mTipo)) & StringResolver.Decode(-2072625302) & CStr(mID) & " ORDER BY DEFAULT_"
+        strSQL = "SELECT * FROM TFI_Objetos_Correos_saliente WHERE idEmpresa=" & CStr(RecordId) & "AND IDObjetotipo=" & CStr(CInt(mTipo)) & StringResolver.Decode(-2072625302) & CStr(mID) & " ORDER BY DEFAULT_"
 
         Using dtDatos As DataTable = FormManager.Connection.Consultar(strSQL, True)
             For Each drFila In dtDatos.Rows
                 strTexto = SessionManager.DecodeText(CStr(drFila("NOMBRE")))
-                If lngTipo <> Estructuras.dcTipoObjeto.DEFECTO AndAlso CByte(drFila(StringResolver.Decode(-2072637304))) = 1 Then
+                If ObjectType <> Estructuras.dcTipoObjeto.DEFECTO AndAlso CByte(drFila(StringResolver.Decode(-2072637304))) = 1 Then
                     strTexto = FormManager.Languages.MensajePantallaReferencia(ScreenName, StringResolver.Decode(-2072587006), 3, String.Empty) & StringResolver.Decode(-2072637500) & strTexto
                 End If
-                Call AnyadirObjeto(CLng(drFila("ID")), strTexto, SessionManager.DecodeText(CStr(drFila("idTipoObjeto"))), String.Empty, False, String.Empty, String.Empty, String.Empty)
+                Call AddListItem(CLng(drFila("ID")), strTexto, SessionManager.DecodeText(CStr(drFila("idTipoObjeto"))), String.Empty, False, String.Empty, String.Empty, String.Empty)
             Next
         End Using
 
         ' descargo el control de cargando
-        Call Controlar_Fin(False)
+        Call EndListUpdate(False)
 
     End Sub
 
-    Protected Overrides Sub ModificarRegistro()
+    Protected Overrides Sub EditSelectedItem()
         Call NuevoRegistro(False)
     End Sub
 
@@ -98,16 +98,16 @@ Public NotInheritable Class LinkedItemsForm
         If bNew = True Then
             lngID = 0
         Else
-            lngID = FormManager.Functions.ItemID(lstvResultadoTipos)
+            lngID = FormManager.Functions.ItemID(ItemListView)
             If lngID = 0 Then Exit Sub
         End If
 
-        If lngTipo <> Estructuras.dcTipoObjeto.DEFECTO Then
+        If ObjectType <> Estructuras.dcTipoObjeto.DEFECTO Then
 
             Dim fm As New ClaveCFG.frmCuentaCorreo
             Try
                 With fm
-                    .Cargar(lngID, lngEmpresa, mID, CInt(mTipo), lngTipo)
+                    .Cargar(lngID, RecordId, mID, CInt(mTipo), ObjectType)
                     .ShowDialog(FindForm)
                     Call CargarFormulario()
                 End With
@@ -117,7 +117,7 @@ Public NotInheritable Class LinkedItemsForm
 
         Else
             ' abre la ficha de documentos del tipo
-            FormManager.OpenOrFocusForm(StringResolver.Decode(-2072626824), lngEmpresa, lngID, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AnyadirObjeto), mID, CInt(mTipo), lngTipo, Nothing)
+            FormManager.OpenOrFocusForm(StringResolver.Decode(-2072626824), RecordId, lngID, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), mID, CInt(mTipo), ObjectType, Nothing)
         End If
 
     End Sub

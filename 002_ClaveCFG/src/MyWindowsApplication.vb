@@ -91,6 +91,6 @@ Partial Friend Class MyWindowsApplication
     End Sub
 
     Protected Overrides Sub OnCreateMainForm()
-        Me.MainForm = My.Forms.Principal
+        Me.MainForm = My.Forms.frmEntrada
     End Sub
 End Class

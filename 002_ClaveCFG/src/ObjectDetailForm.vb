@@ -11,15 +11,15 @@ Public NotInheritable Class ObjectDetailForm
 
 		MyBase.Configure(esNuevo, idObjeto, parametro, formaHandle, tipoObj)
 
-		If esNuevo Or Not Inicializado Then
+		If esNuevo Or Not IsLoaded Then
 			' Inicializa los misceláneos que son globales a todos los objetos de este tipo
-			vcMiselaneosObjeto()
+			InitializeList()
 			CargarLista()
-			Inicializado = True
+			IsLoaded = True
 		End If
 	End Sub
 
-	Protected Overrides Sub HandleCommand(ByVal opcion As String)
+	Protected Overrides Sub ExecuteCommand(ByVal opcion As String)
 
 		If Me.IsDisposed Then
 			Exit Sub
@@ -37,20 +37,20 @@ Public NotInheritable Class ObjectDetailForm
 
 			Case StringResolver.Decode(-2072617195)
 				' Pide confirmación
-				siguiente = vcPreguntaEliminarObjeto(False, True)
+				siguiente = GetSelectedItemId(False, True)
 				If siguiente > 0 Then
 					Using tabla As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072550258) & CStr(siguiente), True)
 						' The query must return a row and the flag must fit in a Byte; with no
 						' rows, Rows(0) throws. A flag of 1 shows a message and leaves before
 						' anything is deleted.
 						If CByte(tabla.Rows(0)(StringResolver.Decode(-2072630114))) = 1 Then
-							MsgBox(FormManager.Languages.MensajePantallaReferencia(GetCaption, StringResolver.Decode(-2072613175), 2, String.Empty), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
+							MsgBox(FormManager.Languages.MensajePantallaReferencia(ScreenName, StringResolver.Decode(-2072613175), 2, String.Empty), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
 							Exit Sub
 						End If
 					End Using
 
 					' The return value is not used; this is reached only for items not in use.
-					vcPreguntaEliminarObjeto(True, False)
+					GetSelectedItemId(True, False)
 					FormManager.Connection.Ejecutar(StringResolver.Decode(-2072550169) & CStr(siguiente) & StringResolver.Decode(-2072618526), False)
 				End If
 
@@ -64,20 +64,20 @@ Public NotInheritable Class ObjectDetailForm
 #Region "Funciones auxiliares"
 
 	Private Sub CargarLista()
-		vdIniciarCargaLista(True)
+		BeginListUpdate(True)
 
 		Using tabla As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072549582) & CStr(ObjetoID) & StringResolver.Decode(-2072637615), True)
 			For Each fila As DataRow In tabla.Rows
 				' An item flagged 1 gets the same reference text appended after its name. The
 				' fourth value is another column run through Format.
-				AgregarElementoLista(CLng(fila(StringResolver.Decode(-2072614484))), CStr(fila(StringResolver.Decode(-2072616119))), CStr(fila(StringResolver.Decode(-2072614497))) & CStr(IIf(CByte(fila(StringResolver.Decode(-2072630114))) = 1, StringResolver.Decode(-2072637500) & FormManager.Languages.MensajePantallaReferencia(GetCaption, StringResolver.Decode(-2072613175), 3, String.Empty), String.Empty)), Format(fila(StringResolver.Decode(-2072623971)), StringResolver.Decode(-2072580109)), False, String.Empty, String.Empty, String.Empty)
+				AddListItem(CLng(fila(StringResolver.Decode(-2072614484))), CStr(fila(StringResolver.Decode(-2072616119))), CStr(fila(StringResolver.Decode(-2072614497))) & CStr(IIf(CByte(fila(StringResolver.Decode(-2072630114))) = 1, StringResolver.Decode(-2072637500) & FormManager.Languages.MensajePantallaReferencia(ScreenName, StringResolver.Decode(-2072613175), 3, String.Empty), String.Empty)), Format(fila(StringResolver.Decode(-2072623971)), StringResolver.Decode(-2072580109)), False, String.Empty, String.Empty, String.Empty)
 			Next
 		End Using
 
 		vdFinalizarCargaLista(False)
 	End Sub
 
-	Protected Overrides Sub vdElementoActivado()
+	Protected Overrides Sub EditSelectedItem()
 		AbrirForma(False)
 	End Sub
 
@@ -85,7 +85,7 @@ Public NotInheritable Class ObjectDetailForm
 		Dim id As Long
 
 		If Not esNuevo Then
-			id = FormManager.Functions.ItemID(vcElementoSeleccionado())
+			id = FormManager.Functions.ItemID(ItemListView())
 			If id = 0 Then
 				Exit Sub
 			End If
@@ -94,10 +94,10 @@ Public NotInheritable Class ObjectDetailForm
 		End If
 
 		' Parameter 0 here, where the type list passes its type.
-		FormManager.OpenOrFocusForm(StringResolver.Decode(-2072588085), ObjetoID, id, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AgregarElementoLista), 0, 0, TipoObjeto, Nothing)
+		FormManager.OpenOrFocusForm(StringResolver.Decode(-2072588085), ObjetoID, id, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, TipoObjeto, Nothing)
 	End Sub
 
-	Public Overrides ReadOnly Property GetCaption() As String
+	Public Overrides ReadOnly Property ScreenName() As String
 		Get
 			Return StringResolver.Decode(-2072616591)
 		End Get

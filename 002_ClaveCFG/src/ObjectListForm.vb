@@ -3,19 +3,19 @@ Imports DrataLor
 Public NotInheritable Class ObjectListForm
     Inherits BaseForm
 
-    Public Overrides Sub Load(ByVal bNew As Boolean, ByVal lEmpresa As Long, ByVal lID As Long, ByVal lIDTipo As Long, ByVal lTipo As Estructuras.dcTipoObjeto)
+    Public Overrides Sub Configure(ByVal bNew As Boolean, ByVal lEmpresa As Long, ByVal lID As Long, ByVal lIDTipo As Long, ByVal lTipo As Estructuras.dcTipoObjeto)
 
-        MyBase.Load(bNew, lEmpresa, lID, lIDTipo, lTipo)
+        MyBase.Configure(bNew, lEmpresa, lID, lIDTipo, lTipo)
 
         ' decido si se carga el formulario o no
-        If bNew = True Or mblnCargado = False Then
-            Call InicializarFormulario()
+        If bNew = True Or IsLoaded = False Then
+            Call InitializeList()
 
             ' carga el formulario
             Call CargarFormulario()
 
             ' cargados
-            mblnCargado = True
+            IsLoaded = True
         End If
     End Sub
 
@@ -34,7 +34,7 @@ Public NotInheritable Class ObjectListForm
 
                 ' borrar
             Case clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Borrar
-                lngID = BorrarRegistro(False, False)
+                lngID = GetSelectedItemId(False, False)
                 If lngID > 0 Then
                     FormManager.Connection.Ejecutar(StringResolver.Decode(-2072608534) & CStr(lngID) & StringResolver.Decode(-2072618526), False)
                 End If
@@ -52,12 +52,12 @@ Public NotInheritable Class ObjectListForm
         Dim drFila As DataRow
 
         ' pongo el control a cargar
-        Call Controlar_Inicio(True)
+        Call BeginListUpdate(True)
 
         '************************************************************
         '** cargo el listview
         ' creo los grupos-tipo de objetos
-        With lstvResultadoTipos.Groups
+        With ItemListView.Groups
             If .Count = 0 Then
                 .Add(clsConstantesGlobales.CLAVE_DICCIONARIO_IDIOMAS_TIPOFICHADATO & CStr(Estructuras.dcTipoObjeto.LINK_WEB), FormManager.Variables.MostrarTipoObjeto(Estructuras.dcTipoObjeto.LINK_WEB))
                 .Add(clsConstantesGlobales.CLAVE_DICCIONARIO_IDIOMAS_TIPOFICHADATO & CStr(Estructuras.dcTipoObjeto.LINK_EMAIL), FormManager.Variables.MostrarTipoObjeto(Estructuras.dcTipoObjeto.LINK_EMAIL))
@@ -67,19 +67,19 @@ Public NotInheritable Class ObjectListForm
         End With
 
         ' obtengo los objetos
-        strSQL = "SELECT * FROM TFI_Objetos WHERE idTipoObjeto=" & lngEmpresa & " ORDER BY ID"
+        strSQL = "SELECT * FROM TFI_Objetos WHERE idTipoObjeto=" & RecordId & " ORDER BY ID"
         Using dtDatos As DataTable = FormManager.Connection.Consultar(strSQL, True)
             For Each drFila In dtDatos.Rows
-                Call AnyadirObjeto(CLng(drFila("ID")), CStr(drFila("NOMBRE")), String.Empty, String.Empty, False, clsConstantesGlobales.CLAVE_DICCIONARIO_IDIOMAS_TIPOFICHADATO & CStr(CLng(drFila("idTipoObjeto"))), String.Empty, String.Empty)
+                Call AddListItem(CLng(drFila("ID")), CStr(drFila("NOMBRE")), String.Empty, String.Empty, False, clsConstantesGlobales.CLAVE_DICCIONARIO_IDIOMAS_TIPOFICHADATO & CStr(CLng(drFila("idTipoObjeto"))), String.Empty, String.Empty)
             Next
         End Using
 
         ' descargo el control de cargando
-        Call Controlar_Fin(False)
+        Call EndListUpdate(False)
 
     End Sub
 
-    Protected Overrides Sub ModificarRegistro()
+    Protected Overrides Sub EditSelectedItem()
         Call NuevoRegistro(False)
     End Sub
 
@@ -91,11 +91,11 @@ Public NotInheritable Class ObjectListForm
         If bNew = True Then
             lngID = 0
         Else
-            lngID = FormManager.Functions.ItemID(lstvResultadoTipos)
+            lngID = FormManager.Functions.ItemID(ItemListView)
             If lngID = 0 Then Exit Sub
         End If
 
-        FormManager.OpenOrFocusForm(clsConstantesGlobales.CLAVE_DICCIONARIO_IDIOMAS_CORREOS_ELECTRONICOS, lngEmpresa, lngID, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AnyadirObjeto), 0, 0, lngTipo, Nothing)
+        FormManager.OpenOrFocusForm(clsConstantesGlobales.CLAVE_DICCIONARIO_IDIOMAS_CORREOS_ELECTRONICOS, RecordId, lngID, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, ObjectType, Nothing)
 
     End Sub
 

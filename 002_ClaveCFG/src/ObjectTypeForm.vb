@@ -4,19 +4,19 @@ Public NotInheritable Class ObjectTypeForm
 
 #Region " Códigos de Operación "
 
-    Public Overrides Sub Initialize(ByVal divulgar As Boolean, ByVal nObjeto As Long, ByVal nPadre As Long,
+    Public Overrides Sub Configure(ByVal divulgar As Boolean, ByVal nObjeto As Long, ByVal nPadre As Long,
                                     ByVal nSitio As Long, ByVal tObjeto As DrataLor.Estructuras.dcTipoObjeto)
-        MyBase.Initialize(divulgar, nObjeto, nPadre, nSitio, tObjeto)
+        MyBase.Configure(divulgar, nObjeto, nPadre, nSitio, tObjeto)
 
         ' Reloads only when a refresh is requested or the list has never been filled, so repeated
         ' calls on an open window keep the current list.
-        If divulgar Or Not Me.Revelado Then
+        If divulgar Or Not Me.IsLoaded Then
 
             ' Clears first so reloading does not duplicate rows.
-            Me.VaciarDatos()
+            Me.InitializeList()
             Me.CargarDatos()
 
-            Me.Revelado = True
+            Me.IsLoaded = True
         End If
 
     End Sub
@@ -34,7 +34,7 @@ Public NotInheritable Class ObjectTypeForm
             Case StringResolver.Decode(-2072617155)
                 Me.NuevoGrupo(False)
             Case StringResolver.Decode(-2072617195)
-                nObjeto = Me.ObtenerSeleccion(False, False)
+                nObjeto = Me.GetSelectedItemId(False, False)
                 ' Zero or less means nothing is selected, so no statement is sent.
                 If nObjeto > 0 Then
                     FormManager.Connection.Ejecutar(StringResolver.Decode(-2072558870) & nObjeto & StringResolver.Decode(-2072618526), False)
@@ -48,21 +48,21 @@ Public NotInheritable Class ObjectTypeForm
 
     Private Sub CargarDatos()
 
-        Me.IniciarCarga(True)
+        Me.BeginListUpdate(True)
 
-        Using tabla As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072552135) & Me.nTCatalogo & StringResolver.Decode(-2072617270), True)
+        Using tabla As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072552135) & Me.RecordId & StringResolver.Decode(-2072617270), True)
             For Each reg As DataRow In tabla.Rows
-                Me.AgregarGrupo(CLng(reg(StringResolver.Decode(-2072614484))), CStr(reg(StringResolver.Decode(-2072614497))), FormManager.Variables.MostrarTipoObjeto(CLng(reg(StringResolver.Decode(-2072623971)))), String.Empty, False,
+                Me.AddListItem(CLng(reg(StringResolver.Decode(-2072614484))), CStr(reg(StringResolver.Decode(-2072614497))), FormManager.Variables.MostrarTipoObjeto(CLng(reg(StringResolver.Decode(-2072623971)))), String.Empty, False,
                                 String.Empty, String.Empty, String.Empty)
 
             Next
         End Using
 
-        Me.TerminarCarga(False)
+        Me.EndListUpdate(False)
 
     End Sub
 
-    Protected Overrides Sub AbrirSeleccion()
+    Protected Overrides Sub EditSelectedItem()
         Me.NuevoGrupo(False)
     End Sub
 
@@ -71,20 +71,22 @@ Public NotInheritable Class ObjectTypeForm
         Dim nGrupo As Long = 0
 
         If Not nuevo Then
-            nGrupo = FormManager.Functions.ItemID(Me.ObtenerNodoSeleccionado())
+            nGrupo = FormManager.Functions.ItemID(Me.ItemListView())
             ' With no selection, no editor opens.
             If nGrupo = 0 Then Exit Sub
         End If
 
-        ' Group 0 opens the editor for a new group, and AgregarGrupo lets it add the saved group
+        ' Group 0 opens the editor for a new group, and AddListItem lets it add the saved group
         ' to this list.
-        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587494), Me.nTCatalogo, nGrupo, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf Me.AgregarGrupo), 0, 0, Me.Addins, Nothing)
+        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587494), Me.RecordId, nGrupo, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf Me.AddListItem), 0, 0, Me.ObjectType, Nothing)
 
     End Sub
 
-    Public Overrides Function GetTitle() As String
-        Return StringResolver.Decode(-2072615396)
-    End Function
+    Public Overrides ReadOnly Property ScreenName() As String
+        Get
+            Return StringResolver.Decode(-2072615396)
+        End Get
+    End Property
 
 #End Region
 

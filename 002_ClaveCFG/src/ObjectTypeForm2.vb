@@ -4,29 +4,29 @@ Partial Public NotInheritable Class ObjectTypeForm2
 #Region "Region de Variables y Propiedades"
     Private Modulo As DrataLor.Estructuras.dcTipoObjeto
 
-    Public Overrides ReadOnly Property Title As String
+    Public Overrides ReadOnly Property ScreenName As String
         Get
             Return StringResolver.Decode(-2072604677)
         End Get
     End Property
 #End Region
 
-#Region "Region de Inicializar y Abrir la PAntalla"
+#Region "Region de InitializeList y Abrir la PAntalla"
     Public Overloads Overrides Sub Configure(ByVal Nuevo As Boolean, ByVal ItemID As Long, ByVal Indice As Long, ByVal Tipo As Long, ByVal Modulo As DrataLor.Estructuras.dcTipoObjeto)
         MyBase.Configure(Nuevo, ItemID, Indice, Tipo, Modulo)
         ' Tipo carries the module here and is sent both to the list query and to the detail form.
         ' CInt throws OverflowException outside the Int32 range.
         Me.Modulo = CType(CInt(Tipo), DrataLor.Estructuras.dcTipoObjeto)
-        If Nuevo Or Not gInicializado Then
-            Inicializar()
+        If Nuevo Or Not IsLoaded Then
+            InitializeList()
             CargaInicial()
-            gInicializado = True
+            IsLoaded = True
         End If
     End Sub
 #End Region
 
-#Region "Region de Inicializar Pantalla"
-    Protected Overrides Sub OnCommand(ByVal Accion As String)
+#Region "Region de InitializeList Pantalla"
+    Protected Overrides Sub ExecuteCommand(ByVal Accion As String)
         'Si se encontró que está destruído, no ejecutar nada
         If Me.IsDisposed Then
             Exit Sub
@@ -41,7 +41,7 @@ Partial Public NotInheritable Class ObjectTypeForm2
                 AbrirItem(False)
 
             Case StringResolver.Decode(-2072617195)
-                Cual = ItemSeleccionado(False, False)
+                Cual = GetSelectedItemId(False, False)
                 ' The statement runs only for a positive selected id.
                 If Cual > 0 Then
                     FormManager.Connection.Ejecutar(StringResolver.Decode(-2072559093) & Cual, False)
@@ -57,20 +57,20 @@ Partial Public NotInheritable Class ObjectTypeForm2
 
 #Region "Region de Cargar los Datos Generales"
     Private Sub CargaInicial()
-        LimpiarGrid(True)
+        BeginListUpdate(True)
         'Asignar Grid
-        Using Datos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072559002) & CInt(Modulo) & StringResolver.Decode(-2072638447) & EntidadID & StringResolver.Decode(-2072558967), True)
+        Using Datos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072559002) & CInt(Modulo) & StringResolver.Decode(-2072638447) & RecordId & StringResolver.Decode(-2072558967), True)
             For Each Row As DataRow In Datos.Rows
-                AsignarGrid(CLng(Row(StringResolver.Decode(-2072614484))), CStr(Row(StringResolver.Decode(-2072614519))), String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
+                AddListItem(CLng(Row(StringResolver.Decode(-2072614484))), CStr(Row(StringResolver.Decode(-2072614519))), String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
             Next
         End Using
         'Deshabilitar campos
-        HabilitarSeleccion(False)
+        EndListUpdate(False)
     End Sub
 #End Region
 
 #Region "Region de Actualizar los Datos del Elemento Seleccionado"
-    Protected Overrides Sub EditarItem()
+    Protected Overrides Sub EditSelectedItem()
         AbrirItem(False)
     End Sub
 
@@ -78,7 +78,7 @@ Partial Public NotInheritable Class ObjectTypeForm2
         Dim Cuales As Long
 
         If Not Nuevo Then
-            Cuales = FormManager.Functions.ItemID(ListaItems())
+            Cuales = FormManager.Functions.ItemID(ItemListView())
             If Cuales = 0 Then
                 Exit Sub
             End If
@@ -88,8 +88,8 @@ Partial Public NotInheritable Class ObjectTypeForm2
             Cuales = 0
         End If
 
-        ' AsignarGrid is the refresh callback for the saved row.
-        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072588128), EntidadID, Cuales, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AsignarGrid), Modulo, 0, TipoObjeto, Nothing)
+        ' AddListItem is the refresh callback for the saved row.
+        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072588128), RecordId, Cuales, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), Modulo, 0, ObjectType, Nothing)
     End Sub
 #End Region
 

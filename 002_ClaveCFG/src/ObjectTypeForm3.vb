@@ -2,18 +2,18 @@ Public NotInheritable Class ObjectTypeForm3
 
     Private ctlTipoObjeto As DrataLor.Estructuras.dcTipoObjeto
 
-    Public Overrides Sub Initialize(reload As Boolean, objectId As Long, typeCode As Long, parentId As Long, objectType As DrataLor.Estructuras.dcTipoObjeto)
-        MyBase.Initialize(reload, objectId, typeCode, parentId, objectType)
+    Public Overrides Sub Configure(reload As Boolean, objectId As Long, typeCode As Long, parentId As Long, objectType As DrataLor.Estructuras.dcTipoObjeto)
+        MyBase.Configure(reload, objectId, typeCode, parentId, objectType)
 
         ctlTipoObjeto = typeCode
 
-        ' The block runs on the first call and on every reload; qq is set at the end, so a repeat
+        ' The block runs on the first call and on every reload; IsLoaded is set at the end, so a repeat
         ' call without reload leaves the list as it is.
-        If reload Or Not qq Then
-            qv()
+        If reload Or Not IsLoaded Then
+            InitializeList()
             LoadObjects()
-            rb()
-            qq = True
+            UpdateControls()
+            IsLoaded = True
         End If
     End Sub
 
@@ -48,11 +48,11 @@ Public NotInheritable Class ObjectTypeForm3
             Case DrataLor.Estructuras.dcTipoObjeto.Vista
                 filtro = StringResolver.Decode(-2072596364)
         End Select
-        rd(True)
+        BeginListUpdate(True)
 
         Dim drDeo As DataRow
         ' The table is disposed when the loop ends, so rows must not be kept past it.
-        Using dtDeo As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072596396) & qr & StringResolver.Decode(-2072596339) & filtro & StringResolver.Decode(-2072596231), True)
+        Using dtDeo As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072596396) & RecordId & StringResolver.Decode(-2072596339) & filtro & StringResolver.Decode(-2072596231), True)
             For Each drDeo In dtDeo.Rows
                 ' Starts at 1 and is cleared only by Case Else, so rows are listed only when their
                 ' type code is one of the cases below.
@@ -100,33 +100,33 @@ Public NotInheritable Class ObjectTypeForm3
                 End Select
                 ' Rows with any other type code are skipped and never reach the list.
                 If resultado = 1 Then
-                    re(drDeo.Item(StringResolver.Decode(-2072638336)), FormManager.Variables.MostrarTipoObjeto(drDeo.Item(StringResolver.Decode(-2072616119))), drDeo.Item(StringResolver.Decode(-2072614497)), drDeo.Item(StringResolver.Decode(-2072616119)), False, String.Empty, String.Empty, String.Empty)
+                    AddListItem(drDeo.Item(StringResolver.Decode(-2072638336)), FormManager.Variables.MostrarTipoObjeto(drDeo.Item(StringResolver.Decode(-2072616119))), drDeo.Item(StringResolver.Decode(-2072614497)), drDeo.Item(StringResolver.Decode(-2072616119)), False, String.Empty, String.Empty, String.Empty)
                 End If
             Next
         End Using
 
-        rg(False)
+        EndListUpdate(False)
     End Sub
 
-    Protected Overrides Sub __n9e069e98dfbadef91e0e3dd5()
+    Protected Overrides Sub EditSelectedItem()
         EditSelected()
     End Sub
 
     Private Sub EditSelected()
-        Dim ls As Long = FormManager.Functions.ItemID(__n1f593609153f9ba2f6943b93())
+        Dim ls As Long = FormManager.Functions.ItemID(ItemListView())
         ' A zero ID ends here without opening an editor.
         If ls = 0 Then Exit Sub
         ' CInt needs the third column's text to be a whole number. Region codes open one editor
         ' and every other code opens the other.
-        Select Case CInt(__n1f593609153f9ba2f6943b93().FocusedItem.SubItems(2).Text)
+        Select Case CInt(ItemListView().FocusedItem.SubItems(2).Text)
             Case DrataLor.Estructuras.dcTipoObjeto.RegionTablero, 205, 206, 218, 220
-                FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587353), qr, ls, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf re), 0, 0, qs, Nothing)
+                FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587353), RecordId, ls, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, ObjectType, Nothing)
             Case Else
-                FormManager.OpenOrFocusForm(StringResolver.Decode(-2072588146), qr, ls, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf re), 0, 0, qs, Nothing)
+                FormManager.OpenOrFocusForm(StringResolver.Decode(-2072588146), RecordId, ls, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, ObjectType, Nothing)
         End Select
     End Sub
 
-    Public Overrides ReadOnly Property FormKey() As String
+    Public Overrides ReadOnly Property ScreenName() As String
         Get
             Return StringResolver.Decode(-2072596243)
         End Get

@@ -18,15 +18,15 @@ Public NotInheritable Class ObjectTypeForm4
 
 		' The list loads only on a new form or the first Configure; later calls keep the rows
 		' already shown.
-		If esNuevo Or Not Inicializado Then
+		If esNuevo Or Not IsLoaded Then
 			' Inicializa los misceláneos que son globales a todos los objetos de este tipo
-			vcMiselaneosObjeto()
+			InitializeList()
 			CargarLista()
-			Inicializado = True
+			IsLoaded = True
 		End If
 	End Sub
 
-	Protected Overrides Sub HandleCommand(ByVal opcion As String)
+	Protected Overrides Sub ExecuteCommand(ByVal opcion As String)
 
 		If Me.IsDisposed Then
 			Exit Sub
@@ -44,7 +44,7 @@ Public NotInheritable Class ObjectTypeForm4
 
 			Case StringResolver.Decode(-2072617195)
 				' Pide confirmación
-				siguiente = vcPreguntaEliminarObjeto(False, False)
+				siguiente = GetSelectedItemId(False, False)
 				' Only a positive id from the confirmation runs the delete; zero or less does
 				' nothing.
 				If siguiente > 0 Then
@@ -61,18 +61,18 @@ Public NotInheritable Class ObjectTypeForm4
 #Region "Funciones auxiliares"
 
 	Private Sub CargarLista()
-		vdIniciarCargaLista(True)
+		BeginListUpdate(True)
 
 		Using tabla As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072595547) & CStr(ObjetoID) & StringResolver.Decode(-2072623350) & CStr(CInt(tipoObjetoLista)) & StringResolver.Decode(-2072617270), True)
 			For Each fila As DataRow In tabla.Rows
-				AgregarElementoLista(CLng(fila(StringResolver.Decode(-2072614484))), CStr(fila(StringResolver.Decode(-2072614497))), String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
+				AddListItem(CLng(fila(StringResolver.Decode(-2072614484))), CStr(fila(StringResolver.Decode(-2072614497))), String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
 			Next
 		End Using
 
 		vdFinalizarCargaLista(False)
 	End Sub
 
-	Protected Overrides Sub vdElementoActivado()
+	Protected Overrides Sub EditSelectedItem()
 		AbrirForma(False)
 	End Sub
 
@@ -80,7 +80,7 @@ Public NotInheritable Class ObjectTypeForm4
 		Dim id As Long
 
 		If Not esNuevo Then
-			id = FormManager.Functions.ItemID(vcElementoSeleccionado())
+			id = FormManager.Functions.ItemID(ItemListView())
 			' With no item selected, ItemID gives 0 and no form opens.
 			If id = 0 Then
 				Exit Sub
@@ -90,10 +90,10 @@ Public NotInheritable Class ObjectTypeForm4
 		End If
 
 		' Id 0 opens an empty record; the list type is passed on as the form's parameter.
-		FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587309), ObjetoID, id, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AgregarElementoLista), CInt(tipoObjetoLista), 0, TipoObjeto, Nothing)
+		FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587309), ObjetoID, id, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), CInt(tipoObjetoLista), 0, TipoObjeto, Nothing)
 	End Sub
 
-	Public Overrides ReadOnly Property GetCaption() As String
+	Public Overrides ReadOnly Property ScreenName() As String
 		Get
 			Return StringResolver.Decode(-2072595481)
 		End Get

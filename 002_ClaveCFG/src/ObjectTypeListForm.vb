@@ -3,27 +3,27 @@ Imports DrataLor.Estructuras
 
 ''' <summary>
 ''' Lists the object types of the type passed in IdAuxiliar. mModo, taken from IdAuxiliar2, picks a
-''' flat list (1) or a grouped list (2). Any other value loads nothing between IniciarCarga and
-''' FinalizarCarga.
+''' flat list (1) or a grouped list (2). Any other value loads nothing between BeginListUpdate and
+''' EndListUpdate.
 ''' </summary>
 Public NotInheritable Class ObjectTypeListForm
 
     Private mTipoObjeto As dcTipoObjeto
     Private mModo As Byte
 
-    Public Overrides Sub ApplyState(ByVal Inicio As Boolean, ByVal Identificador As Long, ByVal IdAuxiliar As Long, ByVal IdAuxiliar2 As Long, ByVal TipoObjetoAuxiliar As dcTipoObjeto)
-        MyBase.ApplyState(Inicio, Identificador, IdAuxiliar, IdAuxiliar2, TipoObjetoAuxiliar)
+    Public Overrides Sub Configure(ByVal Inicio As Boolean, ByVal Identificador As Long, ByVal IdAuxiliar As Long, ByVal IdAuxiliar2 As Long, ByVal TipoObjetoAuxiliar As dcTipoObjeto)
+        MyBase.Configure(Inicio, Identificador, IdAuxiliar, IdAuxiliar2, TipoObjetoAuxiliar)
         ' CByte throws an OverflowException when IdAuxiliar2 falls outside 0 to 255.
         mModo = CByte(IdAuxiliar2)
         mTipoObjeto = CType(IdAuxiliar, dcTipoObjeto)
 
         ' Mode and type are updated on every call, but the list is rebuilt only when Inicio is set
         ' or on the first load.
-        If Inicio Or Not Cargado Then
-            DefinirVistas()
+        If Inicio Or Not IsLoaded Then
+            InitializeList()
 
             CargarListado()
-            Cargado = True
+            IsLoaded = True
         End If
     End Sub
 
@@ -42,7 +42,7 @@ Public NotInheritable Class ObjectTypeListForm
 
                 ' The first call only supplies the value for the check and the delete statement.
                 ' The second call, with the flags swapped, is made only after the check passes.
-                Dim nElementos As Long = MarcarRegistroEliminado(False, True)
+                Dim nElementos As Long = GetSelectedItemId(False, True)
                 If nElementos > 0 Then
 
                     ' Only mode 1 checks for references. In mode 2 the delete goes ahead without
@@ -52,15 +52,15 @@ Public NotInheritable Class ObjectTypeListForm
                         Using dtComprobar
                             ' Rows(0) assumes the count query always returns exactly one row.
                             If CLng(dtComprobar.Rows(0).Item(StringResolver.Decode(-2072625316))) > 0 Then
-                                MsgBox(FormManager.Languages.MensajePantallaReferencia(GetCaption, StringResolver.Decode(-2072613175), 2, String.Empty), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
-                                ' Leaving here skips the second MarcarRegistroEliminado call and
+                                MsgBox(FormManager.Languages.MensajePantallaReferencia(ScreenName, StringResolver.Decode(-2072613175), 2, String.Empty), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
+                                ' Leaving here skips the second GetSelectedItemId call and
                                 ' the delete statement.
                                 Exit Sub
                             End If
                         End Using
                     End If
 
-                    MarcarRegistroEliminado(True, False)
+                    GetSelectedItemId(True, False)
                     FormManager.Connection.Ejecutar(StringResolver.Decode(-2072594775) & nElementos & StringResolver.Decode(-2072618526), False)
                 End If
 
@@ -71,13 +71,13 @@ Public NotInheritable Class ObjectTypeListForm
     End Sub
 
     Private Sub CargarListado()
-        IniciarCarga(True)
+        BeginListUpdate(True)
 
         Select Case mModo
             Case 1
                 Using dtDatos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072594812) & IdObjeto & StringResolver.Decode(-2072623250) & CInt(mTipoObjeto) & StringResolver.Decode(-2072630159), True)
                     For Each drDatos As DataRow In dtDatos.Rows
-                        AgregarElemento(CLng(drDatos.Item(StringResolver.Decode(-2072614484))), CStr(drDatos.Item(StringResolver.Decode(-2072614497))), String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
+                        AddListItem(CLng(drDatos.Item(StringResolver.Decode(-2072614484))), CStr(drDatos.Item(StringResolver.Decode(-2072614497))), String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
                     Next
                 End Using
 
@@ -86,7 +86,7 @@ Public NotInheritable Class ObjectTypeListForm
                 ' MostrarSistema. Each unit picks its group with the same prefix plus its byte
                 ' column.
                 If mTipoObjeto = dcTipoObjeto.toUnidad Then
-                    With Lista().Groups
+                    With ItemListView().Groups
                         .Clear()
                         .Add(StringResolver.Decode(-2072617090) & 1, FormManager.Variables.MostrarSistema(StringResolver.Decode(-2072629808), 1))
                         .Add(StringResolver.Decode(-2072617090) & 2, FormManager.Variables.MostrarSistema(StringResolver.Decode(-2072629808), 2))
@@ -94,12 +94,12 @@ Public NotInheritable Class ObjectTypeListForm
                     End With
                 Else
                     ' The guard keeps repeated reloads from removing columns beyond the fourth.
-                    If Lista().Columns.Count > 3 Then
-                        Lista().Columns.RemoveAt(3)
+                    If ItemListView().Columns.Count > 3 Then
+                        ItemListView().Columns.RemoveAt(3)
                     End If
 
                     Using dtDatos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072594812) & IdObjeto & StringResolver.Decode(-2072623250) & CInt(mTipoObjeto) & StringResolver.Decode(-2072630159), True)
-                        With Lista().Groups
+                        With ItemListView().Groups
                             .Clear()
 
                             For Each drDatos As DataRow In dtDatos.Rows
@@ -118,18 +118,18 @@ Public NotInheritable Class ObjectTypeListForm
                             Case dcTipoObjeto.toUnidad
                                 ' An empty value is shown as a fixed text instead of a blank cell.
                                 strValor = CStr(IIf(CStr(drDatos.Item(StringResolver.Decode(-2072630114))).Length = 0, StringResolver.Decode(-2072596035), CStr(drDatos.Item(StringResolver.Decode(-2072630114)))))
-                                AgregarElemento(CLng(drDatos.Item(StringResolver.Decode(-2072614484))), CStr(drDatos.Item(StringResolver.Decode(-2072616119))), CStr(drDatos.Item(StringResolver.Decode(-2072614497))), strValor, False, StringResolver.Decode(-2072617090) & CByte(drDatos.Item(StringResolver.Decode(-2072623181))), String.Empty, String.Empty)
+                                AddListItem(CLng(drDatos.Item(StringResolver.Decode(-2072614484))), CStr(drDatos.Item(StringResolver.Decode(-2072616119))), CStr(drDatos.Item(StringResolver.Decode(-2072614497))), strValor, False, StringResolver.Decode(-2072617090) & CByte(drDatos.Item(StringResolver.Decode(-2072623181))), String.Empty, String.Empty)
                             Case Else
-                                AgregarElemento(CLng(drDatos.Item(StringResolver.Decode(-2072614484))), CStr(drDatos.Item(StringResolver.Decode(-2072616119))), CStr(drDatos.Item(StringResolver.Decode(-2072614497))), String.Empty, False, StringResolver.Decode(-2072617090) & CStr(drDatos.Item(StringResolver.Decode(-2072623698))), String.Empty, String.Empty)
+                                AddListItem(CLng(drDatos.Item(StringResolver.Decode(-2072614484))), CStr(drDatos.Item(StringResolver.Decode(-2072616119))), CStr(drDatos.Item(StringResolver.Decode(-2072614497))), String.Empty, False, StringResolver.Decode(-2072617090) & CStr(drDatos.Item(StringResolver.Decode(-2072623698))), String.Empty, String.Empty)
                         End Select
                     Next
                 End Using
         End Select
 
-        FinalizarCarga(False)
+        EndListUpdate(False)
     End Sub
 
-    Protected Overrides Sub Abrir()
+    Protected Overrides Sub EditSelectedItem()
         NuevoElemento(False)
     End Sub
 
@@ -137,19 +137,19 @@ Public NotInheritable Class ObjectTypeListForm
         Dim nCodigo As Long
 
         If Not Inicio Then
-            nCodigo = FormManager.Functions.ItemID(Lista())
+            nCodigo = FormManager.Functions.ItemID(ItemListView())
             ' A zero from ItemID means nothing is selected, so editing does nothing.
             If nCodigo = 0 Then Exit Sub
         Else
             nCodigo = 0
         End If
 
-        ' AgregarElemento is passed as the refresh callback so the edit form can update this list.
+        ' AddListItem is passed as the refresh callback so the edit form can update this list.
         ' The type and mode go with it.
-        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587517), IdObjeto, nCodigo, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AgregarElemento), CInt(mTipoObjeto), mModo, TipoObjetoAux, Nothing)
+        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587517), IdObjeto, nCodigo, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), CInt(mTipoObjeto), mModo, ObjectType, Nothing)
     End Sub
 
-    Public Overrides ReadOnly Property GetCaption As String
+    Public Overrides ReadOnly Property ScreenName As String
         Get
             If mModo = 1 Then
                 Return StringResolver.Decode(-2072596054)

@@ -4,7 +4,7 @@ Option Strict On
 Partial Public NotInheritable Class RecordListForm
 
 
-    Public Overrides Sub InitializeData( _
+    Public Overrides Sub Configure( _
           ByVal Inicializado As Boolean,
           ByVal MiID As Long, _
           ByVal Actual As Long, _
@@ -12,20 +12,20 @@ Partial Public NotInheritable Class RecordListForm
           ByVal tipo As DrataLor.Estructuras.dcTipoObjeto
         )
 
-        MyBase.InitializeData(Inicializado, MiID, Actual, Clave, tipo)
+        MyBase.Configure(Inicializado, MiID, Actual, Clave, tipo)
 
-        ' Loads only on an explicit re-initialisation or the first call; InicDatos is set
+        ' Loads only on an explicit re-initialisation or the first call; IsLoaded is set
         ' afterwards so later calls skip the reload.
-        If Inicializado Or Not InicDatos Then
+        If Inicializado Or Not IsLoaded Then
             ' Debe de redefinirse en el fomulario de contenidos
-            Call AddOperaciones()
+            Call InitializeList()
             Call ListaDatos()
-            InicDatos = True
+            IsLoaded = True
         End If
 
     End Sub
 
-    Protected Overrides Sub HandleCommand(ByVal sender As String)
+    Protected Overrides Sub ExecuteCommand(ByVal sender As String)
 
         ' A command can arrive after the form has closed, so it is ignored rather than touching
         ' disposed controls.
@@ -40,7 +40,7 @@ Partial Public NotInheritable Class RecordListForm
             Case OP.Nuevo
                 NuevoVinculo(False)
             Case OP.Eliminar
-                v = ItemSeleccionado(False, False)
+                v = GetSelectedItemId(False, False)
                 ' Only a positive id is deleted; any other value leaves the table untouched.
                 If v > 0 Then
                     FormManager.Connection.Ejecutar("DELETE FROM " & CFG_OBJ_V5 & " WHERE ID = " & v & TC_And_DELETE_OK, False)
@@ -54,20 +54,20 @@ Partial Public NotInheritable Class RecordListForm
 
     Private Sub ListaDatos()
 
-        MarcarVacio(True)
+        BeginListUpdate(True)
 
         Using dtDatos = FormManager.Connection.Consultar("SELECT * FROM " & CFG_OBJ_V5 & " WHERE TIPO = " & MiTipo & " ORDER BY NUMERO", True)
             For Each dr As DataRow In dtDatos.Rows
-                AddItemToList(CLng(dr("ID")), CStr(dr("NUMERO")), "", "", False, "", "", "")
+                AddListItem(CLng(dr("ID")), CStr(dr("NUMERO")), "", "", False, "", "", "")
             Next
 
         End Using
 
-        Call ActualizarEstado(False)
+        Call EndListUpdate(False)
 
     End Sub
 
-    Protected Overrides Sub ListaDblClick()
+    Protected Overrides Sub EditSelectedItem()
         NuevoVinculo(False)
     End Sub
 
@@ -76,21 +76,23 @@ Partial Public NotInheritable Class RecordListForm
         ' nueva propiedad
         Dim c As Long = 0
         If Not duplicar Then
-            c = FormManager.Functions.ItemID(GetIdentifier())
+            c = FormManager.Functions.ItemID(ScreenName())
             ' An id of 0 opens no editor.
             If c = 0 Then
                 Exit Sub
             End If
         End If
 
-        ' AddItemToList is the callback the editor uses to report back to this list.
-        FormManager.OpenOrFocusForm("v", MiTipo, c, AddressOf AddItemToList, 0, 0, MiTipoObjeto, Nothing)
+        ' AddListItem is the callback the editor uses to report back to this list.
+        FormManager.OpenOrFocusForm("v", MiTipo, c, AddressOf AddListItem, 0, 0, MiTipoObjeto, Nothing)
 
     End Sub
 
 
-    Public Overrides Function GetIdentifier() As String
-        Return "saludo"
-    End Function
+    Public Overrides ReadOnly Property ScreenName() As String
+        Get
+            Return "saludo"
+        End Get
+    End Property
 
 End Class

@@ -8,17 +8,17 @@ Partial Public NotInheritable Class RecordListForm2
         MyBase.Configure(primeraVez, nivel1, nivel2, nivel3, tipoObj)
         ' Builds the list on the first configure or while not yet loaded; later calls skip it, so
         ' rows and groups are not added twice.
-        If primeraVez Or Not Me.Loaded Then
-            Me.InitializeLevels()
+        If primeraVez Or Not Me.IsLoaded Then
+            Me.InitializeList()
             Me.LoadList()
-            Me.Loaded = True
+            Me.IsLoaded = True
         End If
     End Sub
 
 #End Region
 
 
-    Protected Overrides Sub HandleCommand(ByVal tipoOper As String)
+    Protected Overrides Sub ExecuteCommand(ByVal tipoOper As String)
         ' Commands may still arrive after the form is disposed.
         If Me.IsDisposed Then Return
         Dim idItem As Long
@@ -28,7 +28,7 @@ Partial Public NotInheritable Class RecordListForm2
             Case Is = StringResolver.Decode(-2072617155)
                 Me.OpenItem(False)
             Case Is = StringResolver.Decode(-2072617195)
-                idItem = Me.GetSelectedID(False, False)
+                idItem = Me.GetSelectedItemId(False, False)
                 If idItem > 0 Then FormManager.Connection.Ejecutar(StringResolver.Decode(-2072606987) & idItem & StringResolver.Decode(-2072618526), False)
             Case Is = StringResolver.Decode(-2072583286)
                 Me.LoadList()
@@ -40,14 +40,14 @@ Partial Public NotInheritable Class RecordListForm2
         Me.BeginListUpdate(True)
         ' This group is added before the type groups because rows with an empty type fall back to
         ' its key below.
-        Me.GetListView().Groups.Add(StringResolver.Decode(-2072607040), StringResolver.Decode(-2072608450))
+        Me.ItemListView().Groups.Add(StringResolver.Decode(-2072607040), StringResolver.Decode(-2072608450))
         Dim dr As DataRow
-        Using dtTipos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072608480) & Me.NodeID & StringResolver.Decode(-2072608402), True)
+        Using dtTipos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072608480) & Me.RecordId & StringResolver.Decode(-2072608402), True)
             For Each drTipo As DataRow In dtTipos.Rows
-                Me.GetListView().Groups.Add(CStr(drTipo(StringResolver.Decode(-2072614497))), CStr(drTipo(StringResolver.Decode(-2072614497))))
+                Me.ItemListView().Groups.Add(CStr(drTipo(StringResolver.Decode(-2072614497))), CStr(drTipo(StringResolver.Decode(-2072614497))))
             Next
         End Using
-        Using dt As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072608445) & Me.NodeID & StringResolver.Decode(-2072608276), True)
+        Using dt As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072608445) & Me.RecordId & StringResolver.Decode(-2072608276), True)
             For Each dr In dt.Rows
 
                 Dim tipo As String = String.Empty
@@ -66,7 +66,7 @@ Partial Public NotInheritable Class RecordListForm2
                     campo = CStr(dr(StringResolver.Decode(-2072617040)))
                 End If
 
-                Me.SetItem(CLng(dr(StringResolver.Decode(-2072614484))), CStr(dr(StringResolver.Decode(-2072614497))), FormManager.Variables.MostrarSistema(StringResolver.Decode(-2072637288), CInt(dr(StringResolver.Decode(-2072637304)))), FormManager.Functions.Formato(dr(StringResolver.Decode(-2072632286)), DrataLor.Estructuras.tvTipoCampo.Text, 0, True, False), False, tipo, CStr(dr(StringResolver.Decode(-2072623077))), campo)
+                Me.AddListItem(CLng(dr(StringResolver.Decode(-2072614484))), CStr(dr(StringResolver.Decode(-2072614497))), FormManager.Variables.MostrarSistema(StringResolver.Decode(-2072637288), CInt(dr(StringResolver.Decode(-2072637304)))), FormManager.Functions.Formato(dr(StringResolver.Decode(-2072632286)), DrataLor.Estructuras.tvTipoCampo.Text, 0, True, False), False, tipo, CStr(dr(StringResolver.Decode(-2072623077))), campo)
             Next
         End Using
         Me.EndListUpdate(False)
@@ -74,7 +74,7 @@ Partial Public NotInheritable Class RecordListForm2
 #End Region
 
 #Region "Botones"
-    Protected Overrides Sub EditSelected()
+    Protected Overrides Sub EditSelectedItem()
         Me.OpenItem(False)
     End Sub
 
@@ -82,19 +82,19 @@ Partial Public NotInheritable Class RecordListForm2
     Private Sub OpenItem(ByVal Crear As Boolean)
         Dim idItem As Long
         If Crear = False Then
-            idItem = FormManager.Functions.ItemID(Me.GetListView())
+            idItem = FormManager.Functions.ItemID(Me.ItemListView())
             ' A Long compared with Nothing means zero, so with no selection nothing opens.
             If idItem = Nothing Then Return
         Else
             ' An id of zero tells the detail form to create a new item.
             idItem = 0
         End If
-        ' SetItem is passed as the callback the detail form uses to update this list.
-        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072637310), Me.NodeID, idItem, AddressOf Me.SetItem, 0, 0, Me.ObjectType, Nothing)
+        ' AddListItem is passed as the callback the detail form uses to update this list.
+        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072637310), Me.RecordId, idItem, AddressOf Me.AddListItem, 0, 0, Me.ObjectType, Nothing)
     End Sub
 #End Region
 
-    Public Overrides ReadOnly Property DisplayName As String
+    Public Overrides ReadOnly Property ScreenName As String
         Get
             Return StringResolver.Decode(-2072614039)
         End Get

@@ -3,16 +3,16 @@ Imports DrataLor.Estructuras
 Public NotInheritable Class RecordSyncForm
     Inherits BaseForm
 
-    Public Overrides Sub LoadState(ByVal e_Forzar As Boolean, ByVal e_Codigo As Long, ByVal e_Padre As Long, ByVal e_Auxiliar As Long, ByVal e_Tipo As dcTipoObjeto)
+    Public Overrides Sub Configure(ByVal e_Forzar As Boolean, ByVal e_Codigo As Long, ByVal e_Padre As Long, ByVal e_Auxiliar As Long, ByVal e_Tipo As dcTipoObjeto)
 
-        MyBase.LoadState(e_Forzar, e_Codigo, e_Padre, e_Auxiliar, e_Tipo)
+        MyBase.Configure(e_Forzar, e_Codigo, e_Padre, e_Auxiliar, e_Tipo)
 
-        ' Cargado is set only after listing succeeds, so if Listar throws, the next call loads
+        ' IsLoaded is set only after listing succeeds, so if Listar throws, the next call loads
         ' again.
-        If e_Forzar Or Not Me.Cargado Then
-            Me.InicializarControles()
+        If e_Forzar Or Not Me.IsLoaded Then
+            Me.InitializeList()
             Me.Listar()
-            Me.Cargado = True
+            Me.IsLoaded = True
         End If
 
     End Sub
@@ -30,7 +30,7 @@ Public NotInheritable Class RecordSyncForm
             Case ""
                 Me.AbrirItem(False)
             Case ""
-                l_Codigo = Me.ObtenerSeleccion(False, False)
+                l_Codigo = Me.GetSelectedItemId(False, False)
                 ' The database action runs only for a positive code, so nothing runs without a
                 ' selection.
                 If l_Codigo > 0 Then
@@ -48,19 +48,19 @@ Public NotInheritable Class RecordSyncForm
 
         Dim f_DtsInfo As DataRow
 
-        Me.ListB(True)
+        Me.ItemListView(True)
 
-        Using l_Datos As DataTable = FormManager.Connection.Consultar("" & Me.Codigo & "", True)
+        Using l_Datos As DataTable = FormManager.Connection.Consultar("" & Me.RecordId & "", True)
             For Each f_DtsInfo In l_Datos.Rows
-                Me.CargarItem(CLng(f_DtsInfo.Item("")), CStr(f_DtsInfo.Item("")), String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
+                Me.AddListItem(CLng(f_DtsInfo.Item("")), CStr(f_DtsInfo.Item("")), String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
             Next
         End Using
 
-        Me.FinalizarListado(False)
+        Me.EndListUpdate(False)
 
     End Sub
 
-    Protected Overrides Sub __n9e069e98dfbadef91e0e3dd5()
+    Protected Overrides Sub EditSelectedItem()
 
         Me.AbrirItem(False)
 
@@ -71,7 +71,7 @@ Public NotInheritable Class RecordSyncForm
         Dim l_Codigo As Long
 
         If Not e_Clonar Then
-            l_Codigo = FormManager.Functions.ItemID(Me.DatalistOne())
+            l_Codigo = FormManager.Functions.ItemID(Me.ItemListView())
             If l_Codigo = 0 Then Exit Sub
         Else
             ' Code 0 opens the editing window for a new record; the parent code is still passed
@@ -79,12 +79,14 @@ Public NotInheritable Class RecordSyncForm
             l_Codigo = 0
         End If
 
-        FormManager.OpenOrFocusForm("", Me.Codigo, l_Codigo, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf Me.CargarItem), 0, 0, Me.TipoObjeto, Nothing)
+        FormManager.OpenOrFocusForm("", Me.RecordId, l_Codigo, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf Me.AddListItem), 0, 0, Me.ObjectType, Nothing)
 
     End Sub
 
-    Public Overrides Function GetCaption() As String
-        Return ""
-    End Function
+    Public Overrides ReadOnly Property ScreenName() As String
+        Get
+            Return ""
+        End Get
+    End Property
 
 End Class

@@ -19,18 +19,18 @@ Partial Public NotInheritable Class ReminderPage
 
 
 #Region " M e t o d o s   H e r e n c i a d o s "
-  Public Overrides Sub __n5f2040fb4d522112754dac9c(ByVal Reiniciar As Boolean, ByVal ContenidoID As Long, ByVal ObjetoID As Long, ByVal DatoID As Long, ByVal TipoObjeto As dcTipoObjeto)
-    MyBase.__n5f2040fb4d522112754dac9c(Reiniciar, ContenidoID, ObjetoID, DatoID, TipoObjeto)
+  Public Overrides Sub Configure(ByVal Reiniciar As Boolean, ByVal ContenidoID As Long, ByVal ObjetoID As Long, ByVal DatoID As Long, ByVal TipoObjeto As dcTipoObjeto)
+    MyBase.Configure(Reiniciar, ContenidoID, ObjetoID, DatoID, TipoObjeto)
     ' The stage travels in ObjetoID and is set before the setup block because IniciarControles and
     ' CargarObjetos branch on it. The cast does not check the value: an unknown stage matches no
     ' Case in IniciarControles and falls into the query branch of CargarObjetos.
     Me.mEtapa = CType(ObjetoID, flEtapa)
 
     '-> Si se va a inicializar la pantalla por primera vez o se va a reiniciar toda la pantalla, proceder
-    If (Reiniciar = True) Or (Not Me.qq) Then
+    If (Reiniciar = True) Or (Not Me.IsLoaded) Then
 
       '-> Establecer el Icono de la Pantalla
-      Call Me.qv()
+      Call Me.InitializeList()
 
       '-> Iniciar los controles del formulario
       Call Me.IniciarControles()
@@ -39,7 +39,7 @@ Partial Public NotInheritable Class ReminderPage
       Call Me.CargarObjetos()
 
       '-> Marcar Pantalla Inicializada
-      Me.qq = True
+      Me.IsLoaded = True
 
     End If
 
@@ -51,35 +51,35 @@ Partial Public NotInheritable Class ReminderPage
     Select Case Me.mEtapa
 
       Case flEtapa.LlamadoEntrante
-        Me.__n1f593609153f9ba2f6943b93.Columns.Item(0).Text = FormManager.Variables.MostrarTipoObjeto(dcTipoObjeto.ModuloProcesamiento)
+        Me.ItemListView.Columns.Item(0).Text = FormManager.Variables.MostrarTipoObjeto(dcTipoObjeto.ModuloProcesamiento)
 
         ' These button keys are the same ones handled by the new-workflow and delete cases in
-        ' __nbe8d957a429858bd045c9cda. Both call stages pass True here, and the general stage
+        ' ExecuteCommand. Both call stages pass True here, and the general stage
         ' below passes False.
-        FormManager.Functions.BotonVisible(Me.__n16f54bfcafded83c4e33ad57, StringResolver.Decode(-2072617195), True, True)
-        FormManager.Functions.BotonVisible(Me.__n16f54bfcafded83c4e33ad57, StringResolver.Decode(-2072617754), True, True)
+        FormManager.Functions.BotonVisible(Me.ItemStrip, StringResolver.Decode(-2072617195), True, True)
+        FormManager.Functions.BotonVisible(Me.ItemStrip, StringResolver.Decode(-2072617754), True, True)
 
       Case flEtapa.LlamadoSaliente
-        Me.__n1f593609153f9ba2f6943b93.Columns.Item(0).Text = FormManager.Variables.MostrarTipoObjeto(dcTipoObjeto.ModuloVerificacion)
+        Me.ItemListView.Columns.Item(0).Text = FormManager.Variables.MostrarTipoObjeto(dcTipoObjeto.ModuloVerificacion)
 
-        FormManager.Functions.BotonVisible(Me.__n16f54bfcafded83c4e33ad57, StringResolver.Decode(-2072617195), True, True)
-        FormManager.Functions.BotonVisible(Me.__n16f54bfcafded83c4e33ad57, StringResolver.Decode(-2072617754), True, True)
+        FormManager.Functions.BotonVisible(Me.ItemStrip, StringResolver.Decode(-2072617195), True, True)
+        FormManager.Functions.BotonVisible(Me.ItemStrip, StringResolver.Decode(-2072617754), True, True)
 
       Case flEtapa.Ninguna
         Dim CabPrincipal As String = StringResolver.Decode(-2072587006)
         Dim TipoRef As String = String.Empty
 
-        Me.__n1f593609153f9ba2f6943b93.Columns.Item(0).Text = FormManager.Languages.MensajePantallaReferencia(Me.__nf2aeec82791328433234f7b4, CabPrincipal, 1, TipoRef)
+        Me.ItemListView.Columns.Item(0).Text = FormManager.Languages.MensajePantallaReferencia(Me.ScreenName, CabPrincipal, 1, TipoRef)
 
-        FormManager.Functions.BotonVisible(Me.__n16f54bfcafded83c4e33ad57, StringResolver.Decode(-2072617195), False, True)
-        FormManager.Functions.BotonVisible(Me.__n16f54bfcafded83c4e33ad57, StringResolver.Decode(-2072617754), False, True)
+        FormManager.Functions.BotonVisible(Me.ItemStrip, StringResolver.Decode(-2072617195), False, True)
+        FormManager.Functions.BotonVisible(Me.ItemStrip, StringResolver.Decode(-2072617754), False, True)
 
     End Select
 
   End Sub
 
 
-  Protected Overrides Sub __nbe8d957a429858bd045c9cda(ByVal Bot As String)
+  Protected Overrides Sub ExecuteCommand(ByVal Bot As String)
     ' Button clicks that arrive after the form is disposed are dropped.
     If Me.IsDisposed Then Exit Sub
 
@@ -91,7 +91,7 @@ Partial Public NotInheritable Class ReminderPage
         Call Me.AbrirFlujoTrabajo(False)
 
       Case StringResolver.Decode(-2072617195)
-        Dim FlujoTrabajoID As Long = Me.rc(False, False)
+        Dim FlujoTrabajoID As Long = Me.GetSelectedItemId(False, False)
 
         ' The two statements run only for a positive ID. Zero or less does nothing.
         If FlujoTrabajoID > 0 Then
@@ -108,11 +108,11 @@ Partial Public NotInheritable Class ReminderPage
   ''' <summary>
   ''' The default action opens the selected workflow, the same as the open button.
   ''' </summary>
-  Protected Overrides Sub __n9e069e98dfbadef91e0e3dd5()
+  Protected Overrides Sub EditSelectedItem()
     Call Me.AbrirFlujoTrabajo(False)
   End Sub
 
-  Public Overrides ReadOnly Property __nf2aeec82791328433234f7b4() As String
+  Public Overrides ReadOnly Property ScreenName() As String
     Get
       Return StringResolver.Decode(-2072604711)
     End Get
@@ -126,9 +126,9 @@ Partial Public NotInheritable Class ReminderPage
     Dim AbrFlujoTrabajo As String
 
     '-> Borrar todos los nodos
-    Call Me.rd(True)
+    Call Me.BeginListUpdate(True)
 
-    With Me.__n1f593609153f9ba2f6943b93
+    With Me.ItemListView
 
       '-> Grupo 1:
       If Me.mEtapa = flEtapa.Ninguna Then
@@ -138,42 +138,42 @@ Partial Public NotInheritable Class ReminderPage
         .Groups.Add(StringResolver.Decode(-2072606807), FormManager.Variables.MostrarFlujoTrabajo(StringResolver.Decode(-2072582723), CByte(102)))
         .Groups.Add(StringResolver.Decode(-2072606813), FormManager.Variables.MostrarFlujoTrabajo(StringResolver.Decode(-2072582723), CByte(103)))
 
-        Call Me.re(flFlujoTrabajo.ContratoNuevo, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.qr, flFlujoTrabajo.ContratoNuevo), String.Empty, String.Empty, False, StringResolver.Decode(-2072606785), String.Empty, String.Empty)
-        Call Me.re(flFlujoTrabajo.DesistimientoNuevo, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.qr, flFlujoTrabajo.DesistimientoNuevo), String.Empty, String.Empty, False, StringResolver.Decode(-2072606785), String.Empty, String.Empty)
+        Call Me.AddListItem(flFlujoTrabajo.ContratoNuevo, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.RecordId, flFlujoTrabajo.ContratoNuevo), String.Empty, String.Empty, False, StringResolver.Decode(-2072606785), String.Empty, String.Empty)
+        Call Me.AddListItem(flFlujoTrabajo.DesistimientoNuevo, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.RecordId, flFlujoTrabajo.DesistimientoNuevo), String.Empty, String.Empty, False, StringResolver.Decode(-2072606785), String.Empty, String.Empty)
 
         ' Client and trainer workflows are listed only when SessionManager.EnableAudit is True.
         ' The same check guards all four of them.
         If SessionManager.EnableAudit Then
-          Call Me.re(flFlujoTrabajo.ClienteNuevo, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.qr, flFlujoTrabajo.ClienteNuevo), String.Empty, String.Empty, False, StringResolver.Decode(-2072606807), String.Empty, String.Empty)
+          Call Me.AddListItem(flFlujoTrabajo.ClienteNuevo, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.RecordId, flFlujoTrabajo.ClienteNuevo), String.Empty, String.Empty, False, StringResolver.Decode(-2072606807), String.Empty, String.Empty)
         End If
 
         If SessionManager.EnableAudit Then
-          Call Me.re(flFlujoTrabajo.CapacitadorNuevo, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.qr, flFlujoTrabajo.CapacitadorNuevo), String.Empty, String.Empty, False, StringResolver.Decode(-2072606807), String.Empty, String.Empty)
+          Call Me.AddListItem(flFlujoTrabajo.CapacitadorNuevo, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.RecordId, flFlujoTrabajo.CapacitadorNuevo), String.Empty, String.Empty, False, StringResolver.Decode(-2072606807), String.Empty, String.Empty)
         End If
 
-        Call Me.re(flFlujoTrabajo.ContratoModificacion, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.qr, flFlujoTrabajo.ContratoModificacion), String.Empty, String.Empty, False, StringResolver.Decode(-2072606813), String.Empty, String.Empty)
-        Call Me.re(flFlujoTrabajo.ClienteModificacion, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.qr, flFlujoTrabajo.ClienteModificacion), String.Empty, String.Empty, False, StringResolver.Decode(-2072606813), String.Empty, String.Empty)
+        Call Me.AddListItem(flFlujoTrabajo.ContratoModificacion, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.RecordId, flFlujoTrabajo.ContratoModificacion), String.Empty, String.Empty, False, StringResolver.Decode(-2072606813), String.Empty, String.Empty)
+        Call Me.AddListItem(flFlujoTrabajo.ClienteModificacion, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.RecordId, flFlujoTrabajo.ClienteModificacion), String.Empty, String.Empty, False, StringResolver.Decode(-2072606813), String.Empty, String.Empty)
 
-        Call Me.re(flFlujoTrabajo.ContratoCancelacion, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.qr, flFlujoTrabajo.ContratoCancelacion), String.Empty, String.Empty, False, StringResolver.Decode(-2072606785), String.Empty, String.Empty)
-        Call Me.re(flFlujoTrabajo.DesistimientoCancelacion, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.qr, flFlujoTrabajo.DesistimientoCancelacion), String.Empty, String.Empty, False, StringResolver.Decode(-2072606785), String.Empty, String.Empty)
+        Call Me.AddListItem(flFlujoTrabajo.ContratoCancelacion, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.RecordId, flFlujoTrabajo.ContratoCancelacion), String.Empty, String.Empty, False, StringResolver.Decode(-2072606785), String.Empty, String.Empty)
+        Call Me.AddListItem(flFlujoTrabajo.DesistimientoCancelacion, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.RecordId, flFlujoTrabajo.DesistimientoCancelacion), String.Empty, String.Empty, False, StringResolver.Decode(-2072606785), String.Empty, String.Empty)
 
         If SessionManager.EnableAudit Then
-          Call Me.re(flFlujoTrabajo.ClienteCancelacion, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.qr, flFlujoTrabajo.ClienteCancelacion), String.Empty, String.Empty, False, StringResolver.Decode(-2072606807), String.Empty, String.Empty)
+          Call Me.AddListItem(flFlujoTrabajo.ClienteCancelacion, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.RecordId, flFlujoTrabajo.ClienteCancelacion), String.Empty, String.Empty, False, StringResolver.Decode(-2072606807), String.Empty, String.Empty)
         End If
 
         If SessionManager.EnableAudit Then
-          Call Me.re(flFlujoTrabajo.CapacitadorCancelacion, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.qr, flFlujoTrabajo.CapacitadorCancelacion), String.Empty, String.Empty, False, StringResolver.Decode(-2072606807), String.Empty, String.Empty)
+          Call Me.AddListItem(flFlujoTrabajo.CapacitadorCancelacion, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.RecordId, flFlujoTrabajo.CapacitadorCancelacion), String.Empty, String.Empty, False, StringResolver.Decode(-2072606807), String.Empty, String.Empty)
         End If
 
-        Call Me.re(flFlujoTrabajo.ContratoFirmasExtras, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.qr, flFlujoTrabajo.ContratoFirmasExtras), String.Empty, String.Empty, False, StringResolver.Decode(-2072606813), String.Empty, String.Empty)
-        Call Me.re(flFlujoTrabajo.ClienteFirmasExtras, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.qr, flFlujoTrabajo.ClienteFirmasExtras), String.Empty, String.Empty, False, StringResolver.Decode(-2072606813), String.Empty, String.Empty)
+        Call Me.AddListItem(flFlujoTrabajo.ContratoFirmasExtras, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.RecordId, flFlujoTrabajo.ContratoFirmasExtras), String.Empty, String.Empty, False, StringResolver.Decode(-2072606813), String.Empty, String.Empty)
+        Call Me.AddListItem(flFlujoTrabajo.ClienteFirmasExtras, FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, Me.RecordId, flFlujoTrabajo.ClienteFirmasExtras), String.Empty, String.Empty, False, StringResolver.Decode(-2072606813), String.Empty, String.Empty)
       Else
         Dim ConTrabs As String = String.Empty
         Dim DTTrabajos As DataTable
 
         ' The stage is converted with CByte, so its value must fit 0 to 255 or this line throws
         ' OverflowException.
-        ConTrabs = StringResolver.Decode(-2072606819) & 601 & StringResolver.Decode(-2072607110) & Me.qr & StringResolver.Decode(-2072622838) & CByte(7) & StringResolver.Decode(-2072622722) & CByte(3) & StringResolver.Decode(-2072607149) & CByte(Me.mEtapa) & StringResolver.Decode(-2072607161)
+        ConTrabs = StringResolver.Decode(-2072606819) & 601 & StringResolver.Decode(-2072607110) & Me.RecordId & StringResolver.Decode(-2072622838) & CByte(7) & StringResolver.Decode(-2072622722) & CByte(3) & StringResolver.Decode(-2072607149) & CByte(Me.mEtapa) & StringResolver.Decode(-2072607161)
         DTTrabajos = FormManager.Connection.Consultar(ConTrabs, True)
 
         Try
@@ -189,7 +189,7 @@ Partial Public NotInheritable Class ReminderPage
             End If
 
             ' Rows from the query get an empty group key, so they are listed without a group.
-            Call Me.re(CLng(DRDatos.Item(StringResolver.Decode(-2072614484))), AbrFlujoTrabajo, String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
+            Call Me.AddListItem(CLng(DRDatos.Item(StringResolver.Decode(-2072614484))), AbrFlujoTrabajo, String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
           Next
         Finally
           ' Dispose still runs when a row conversion throws. The Nothing check keeps Finally from
@@ -204,7 +204,7 @@ Partial Public NotInheritable Class ReminderPage
     End With
 
     '-> Redibujar el control
-    Call Me.rg(False)
+    Call Me.EndListUpdate(False)
   End Sub
 
   Private Sub AbrirFlujoTrabajo(ByVal Nuevo As Boolean)
@@ -212,7 +212,7 @@ Partial Public NotInheritable Class ReminderPage
     Dim NODATOID As Long
 
     If Nuevo = False Then
-      NODATOID = FormManager.Functions.ItemID(Me.__n1f593609153f9ba2f6943b93)
+      NODATOID = FormManager.Functions.ItemID(Me.ItemListView)
       ' If nothing is selected the ID is 0, and no window opens.
       If NODATOID = 0 Then Exit Sub
 
@@ -232,23 +232,23 @@ Partial Public NotInheritable Class ReminderPage
 
     Select Case Me.mEtapa
       Case flEtapa.LlamadoEntrante
-        ' Both call stages pass Etapa and a ListRefreshHandler on re, and use the same argument
+        ' Both call stages pass Etapa and a ListRefreshHandler on AddListItem, and use the same argument
         ' order.
-        Call FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587743), Me.qr, NODATOID, New ListRefreshHandler(AddressOf Me.re), CUInt(Etapa), 0, Me.qs, Nothing)
+        Call FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587743), Me.RecordId, NODATOID, New ListRefreshHandler(AddressOf Me.AddListItem), CUInt(Etapa), 0, Me.ObjectType, Nothing)
 
       Case flEtapa.LlamadoSaliente
-        Call FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587766), Me.qr, NODATOID, New ListRefreshHandler(AddressOf Me.re), CUInt(Etapa), 0, Me.qs, Nothing)
+        Call FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587766), Me.RecordId, NODATOID, New ListRefreshHandler(AddressOf Me.AddListItem), CUInt(Etapa), 0, Me.ObjectType, Nothing)
 
       Case flEtapa.Ninguna
         ' The general stage passes no list callback. Instead, a save triggers RefrescarFlujos,
         ' which reloads the whole fixed list.
-        Call FormManager.OpenOrFocusForm(StringResolver.Decode(-2072641183), Me.qr, NODATOID, Nothing, NODATOID, 0, Nothing, New WindowSavedHandler(AddressOf Me.RefrescarFlujos))
+        Call FormManager.OpenOrFocusForm(StringResolver.Decode(-2072641183), Me.RecordId, NODATOID, Nothing, NODATOID, 0, Nothing, New WindowSavedHandler(AddressOf Me.RefrescarFlujos))
     End Select
   End Sub
 
   ''' <summary>
   ''' Donde is ignored. Only the general stage reloads, because the call stages get their updates
-  ''' through re.
+  ''' through AddListItem.
   ''' </summary>
   Private Sub RefrescarFlujos(ByVal Donde As Long)
     If Me.mEtapa = flEtapa.Ninguna Then

@@ -1,13 +1,13 @@
 Public NotInheritable Class SimpleListForm
 
-    Public Overrides Sub ApplyState(ByVal val_Activacion As Boolean, ByVal val_Seleccionado As Long, ByVal val_Recursivo As Long, ByVal val_Contador As Long, ByVal val_Tipo_ID As DrataLor.Estructuras.dcTipoObjeto)
-        MyBase.ApplyState(val_Activacion, val_Seleccionado, val_Recursivo, val_Contador, val_Tipo_ID)
+    Public Overrides Sub Configure(ByVal val_Activacion As Boolean, ByVal val_Seleccionado As Long, ByVal val_Recursivo As Long, ByVal val_Contador As Long, ByVal val_Tipo_ID As DrataLor.Estructuras.dcTipoObjeto)
+        MyBase.Configure(val_Activacion, val_Seleccionado, val_Recursivo, val_Contador, val_Tipo_ID)
 
         ' Rebuilds the list when the window is activated or on its first state call only.
-        If val_Activacion = True Or Me.p1_Cargado = False Then
-            Me.p2_Inicializar_Ficha()
+        If val_Activacion = True Or Me.IsLoaded = False Then
+            Me.InitializeList()
             Me.p4_Datos_Leer()
-            Me.p1_Cargado = True
+            Me.IsLoaded = True
         End If
     End Sub
 
@@ -26,8 +26,8 @@ Public NotInheritable Class SimpleListForm
                 Call Me.p_Abrir_Ficha(False)
 
             Case StringResolver.Decode(-2072617195)
-                i_Resultado = Me.p4_Borrar(False, False)
-                ' The follow-up statement runs only for a positive ID from p4_Borrar, and that ID
+                i_Resultado = Me.GetSelectedItemId(False, False)
+                ' The follow-up statement runs only for a positive ID from GetSelectedItemId, and that ID
                 ' is joined into its text.
                 If i_Resultado > 0 Then
                     Call FormManager.Connection.Ejecutar(StringResolver.Decode(-2072557470) & i_Resultado & StringResolver.Decode(-2072618526), False)
@@ -42,17 +42,17 @@ Public NotInheritable Class SimpleListForm
     Private Sub p4_Datos_Leer()
         Dim odRow As System.Data.DataRow
 
-        Me.p8_Progreso_Modo(True)
+        Me.BeginListUpdate(True)
 
         ' Each row fills only the ID and the first text column; the other columns stay empty and
         ' no group is used.
-        Using odTable As System.Data.DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072557391) & Me.i_IDFichaActual & StringResolver.Decode(-2072557325), True)
+        Using odTable As System.Data.DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072557391) & Me.RecordId & StringResolver.Decode(-2072557325), True)
             For Each odRow In odTable.Rows
-                Call Me.p8_Anadir(CLng(odRow(StringResolver.Decode(-2072614484))), CStr(odRow(StringResolver.Decode(-2072614497))), String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
+                Call Me.AddListItem(CLng(odRow(StringResolver.Decode(-2072614484))), CStr(odRow(StringResolver.Decode(-2072614497))), String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
             Next
         End Using
 
-        Me.p8_Actualizacion_Modo(False)
+        Me.EndListUpdate(False)
     End Sub
 
     Protected Overrides Sub EditSelectedItem()
@@ -63,19 +63,21 @@ Public NotInheritable Class SimpleListForm
         Dim i_Seleccionado As Long
 
         If Not val_Nuevo Then
-            i_Seleccionado = FormManager.Functions.ItemID(Me.lv_Datos)
+            i_Seleccionado = FormManager.Functions.ItemID(Me.ItemListView)
             ' With nothing selected, editing does nothing; a new entry opens with ID 0.
             If i_Seleccionado = 0 Then Exit Sub
         Else
             i_Seleccionado = 0
         End If
 
-        ' p8_Anadir is handed over so the editing window can put its result back into this list.
-        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587604), Me.i_IDFichaActual, i_Seleccionado, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf Me.p8_Anadir), 0, 0, Me.i_TipoFicha, Nothing)
+        ' AddListItem is handed over so the editing window can put its result back into this list.
+        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587604), Me.RecordId, i_Seleccionado, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf Me.AddListItem), 0, 0, Me.ObjectType, Nothing)
     End Sub
 
-    Public Overrides Function GetFormKey() As String
-        Return StringResolver.Decode(-2072614317)
-    End Function
+    Public Overrides ReadOnly Property ScreenName() As String
+        Get
+            Return StringResolver.Decode(-2072614317)
+        End Get
+    End Property
 
 End Class

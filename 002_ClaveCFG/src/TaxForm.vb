@@ -16,16 +16,16 @@ Partial Public NotInheritable Class TaxForm
 		' filters by it.
 		_ParamImpuesto = CType(ObjetoPadreID, Estructuras.imImpuestos)
 
-		If (Activar = True Or DatosIniciados = False) Then
-			Limpiar_Datos()
+		If (Activar = True Or IsLoaded = False) Then
+			InitializeList()
 			Cargar_Datos()
-			DatosIniciados = True
+			IsLoaded = True
 		End If
 	End Sub
 #End Region
 
 #Region "Acciones"
-	Protected Overrides Sub ProcessCommand(strAccion As String)
+	Protected Overrides Sub ExecuteCommand(strAccion As String)
 		If (Me.IsDisposed = True) Then Exit Sub
 
 		Select Case strAccion
@@ -38,13 +38,13 @@ Partial Public NotInheritable Class TaxForm
 	End Sub
 
 	Private Sub Mostrar_Impuesto()
-		Dim lngID As Long = FormManager.Functions.ItemID(ObtenerItemSeleccionado())
+		Dim lngID As Long = FormManager.Functions.ItemID(ItemListView())
 		If (lngID = 0) Then Exit Sub
 		' The tax type goes to the data form as its parent ID.
 		FormManager.OpenOrFocusForm(
-				Estructuras.FichaGUID.Impuesto, FichaID, lngID,
-				New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf Agregar_Objeto), CLng(_ParamImpuesto),
-				0, TipoObjeto, Nothing)
+				Estructuras.FichaGUID.Impuesto, RecordId, lngID,
+				New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), CLng(_ParamImpuesto),
+				0, ObjectType, Nothing)
 	End Sub
 #End Region
 
@@ -56,25 +56,25 @@ Partial Public NotInheritable Class TaxForm
 #Region "Datos"
 	Private Sub Cargar_Datos()
 #Region "Res"
-		Me.Comenzar_Cargar_Datos(True)
+		Me.BeginListUpdate(True)
 		' Only rows of this form and tax type are listed, ordered by name. Each row shows name and
 		' percentage joined by Car_SepLista, then the origin date in FormatoFecha.
-		Using tblVistaGrid As DataTable = FormManager.Connection.Consultar("SELECT * FROM T011_Impuesto WHERE T000_FichaID = " & CStr(FichaID) & " AND T011_TipoImpuestoID = " & CStr(_ParamImpuesto) & " ORDER BY T011_Nombre", True)
+		Using tblVistaGrid As DataTable = FormManager.Connection.Consultar("SELECT * FROM T011_Impuesto WHERE T000_FichaID = " & CStr(RecordId) & " AND T011_TipoImpuestoID = " & CStr(_ParamImpuesto) & " ORDER BY T011_Nombre", True)
 			For Each rowFila As DataRow In tblVistaGrid.Rows
-				Me.Agregar_Objeto(CLng(rowFila("T011_ID")),
+				Me.AddListItem(CLng(rowFila("T011_ID")),
 												 CStr(rowFila("T011_Nombre")) & Estructuras.Car_SepLista &
 												 CStr(rowFila("T011_Porcentaje")),
 												 Format(rowFila("T011_FechaOrigen"), Estructuras.FormatoFecha),
 												 String.Empty, False, String.Empty, String.Empty, String.Empty)
 			Next
 		End Using
-		Me.Finalizar_Cargar_Datos(False)
+		Me.EndListUpdate(False)
 #End Region
 	End Sub
 #End Region
 
 #Region "Acciones"
-	Protected Overrides Sub DrillDownEjecutarAccion()
+	Protected Overrides Sub EditSelectedItem()
 		Mostrar_Impuesto()
 	End Sub
 #End Region
@@ -82,7 +82,7 @@ Partial Public NotInheritable Class TaxForm
 #End Region
 
 #Region "Datos"
-	Public Overrides ReadOnly Property GetDisplayName() As String
+	Public Overrides ReadOnly Property ScreenName() As String
 		Get
 			Return "Impuestos"
 		End Get

@@ -11,15 +11,15 @@ Partial Public NotInheritable Class ProcessFormController
         MyBase.Configure(NuevoElemento, IdElemento, TipoObjeto, EstadoObjeto, InfoTablaConexion)
 
         ' The language combo is loaded after the list, only on the same first or new-element pass.
-        If NuevoElemento Or Not Inicializado Then
-            LimpiarControles()
+        If NuevoElemento Or Not IsLoaded Then
+            InitializeList()
             PrepararInterfaz()
-            CargarIdiomaComboBox()
-            Inicializado = True
+            UpdateControls()
+            IsLoaded = True
         End If
     End Sub
 
-    Protected Overrides Sub OnCommand(ByVal Accion As String)
+    Protected Overrides Sub ExecuteCommand(ByVal Accion As String)
         If Me.IsDisposed Then Exit Sub
 
         If Accion = DrataLor.clsConstantes.AccionNuevoItem Then
@@ -32,7 +32,7 @@ Partial Public NotInheritable Class ProcessFormController
 
         ElseIf Accion = DrataLor.clsConstantes.AccionEliminarItem Then
             '.:: Eliminar
-            Dim NumEliminados As Long = EliminarListaActual(False, False)
+            Dim NumEliminados As Long = GetSelectedItemId(False, False)
             If NumEliminados > 0 Then
                 FormManager.Connection.Ejecutar("dlookup(""toma_pantalla"",""dcTiposObjeto"",""idtipoobjeto=" & NumEliminados & """)", False)
             End If
@@ -46,7 +46,7 @@ Partial Public NotInheritable Class ProcessFormController
 #Region "Elementos de Lista"
     Private Sub PrepararInterfaz()
 
-        MostrarBarraProgreso(True)
+        BeginListUpdate(True)
 
         Dim Nombre As String
         Dim Notas As String
@@ -76,7 +76,7 @@ Partial Public NotInheritable Class ProcessFormController
                 If Not objRow.IsNull(StringResolver.Decode(-2072557452)) Then
                     Notas = SessionManager.DecodeText(CStr(objRow.Item(StringResolver.Decode(-2072557452))))
                 End If
-                AgregarItemElemento(
+                AddListItem(
                     CLng(objRow.Item("iddoctopago")), _
                     Nombre, _
                     CStr(objRow.Item(StringResolver.Decode(-2072616119))), _
@@ -95,24 +95,26 @@ Partial Public NotInheritable Class ProcessFormController
 
 #End Region
 
-    Protected Overrides Sub AbrirElemento()
+    Protected Overrides Sub EditSelectedItem()
         GuardarReporte(False)
     End Sub
 
     Private Sub GuardarReporte(ByVal NuevoRegistro As Boolean)
         Dim IdOrigen As Long
         If Not NuevoRegistro Then
-            IdOrigen = FormManager.Functions.ItemID(Obtenerformeditando())
+            IdOrigen = FormManager.Functions.ItemID(ItemListView())
             If IdOrigen = 0 Then Exit Sub
         Else
             IdOrigen = 0
         End If
         ' Unlike the report list, 0 is passed as the object type.
-        FormManager.OpenOrFocusForm("Pago Recibido de Proveedor", mIdElemento, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AgregarItemElemento), 0, 0, mInfoTablaConexion, Nothing)
+        FormManager.OpenOrFocusForm("Pago Recibido de Proveedor", mIdElemento, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, mInfoTablaConexion, Nothing)
     End Sub
 
-    Public Overrides Function GetCaption() As String
-        Return StringResolver.Decode(-2072614350)
-    End Function
+    Public Overrides ReadOnly Property ScreenName() As String
+        Get
+            Return StringResolver.Decode(-2072614350)
+        End Get
+    End Property
 
 End Class

@@ -10,14 +10,14 @@ Partial Public NotInheritable Class ReportFormController
           ByVal InfoTablaConexion As DrataLor.Estructuras.dcTipoObjeto)
         MyBase.Configure(NuevoElemento, IdElemento, TipoObjeto, EstadoObjeto, InfoTablaConexion)
 
-        If NuevoElemento Or Not Inicializado Then
-            LimpiarControles()
+        If NuevoElemento Or Not IsLoaded Then
+            InitializeList()
             PrepararInterfaz()
-            Inicializado = True
+            IsLoaded = True
         End If
     End Sub
 
-    Protected Overrides Sub OnCommand(ByVal Accion As String)
+    Protected Overrides Sub ExecuteCommand(ByVal Accion As String)
         If Me.IsDisposed Then Exit Sub
 
         If Accion = DrataLor.clsConstantes.AccionNuevoItem Then
@@ -30,11 +30,11 @@ Partial Public NotInheritable Class ReportFormController
 
         ElseIf Accion = DrataLor.clsConstantes.AccionEliminarItem Then
             '.:: Eliminar
-            Dim NumEliminados As Long = EliminarListaActual(False, True)
+            Dim NumEliminados As Long = GetSelectedItemId(False, True)
             ' With nothing removed, neither the second pass nor the lookup runs. The second pass
             ' swaps the two flags of the first.
             If NumEliminados > 0 Then
-                EliminarListaActual(True, False)
+                GetSelectedItemId(True, False)
                 FormManager.Connection.Ejecutar("dlookup(""toma_pantalla"",""dcTiposObjeto"",""idtipoobjeto=" & NumEliminados & """)", False)
             End If
 
@@ -47,7 +47,7 @@ Partial Public NotInheritable Class ReportFormController
 #Region "Elementos de Lista"
     Private Sub PrepararInterfaz()
 
-        MostrarBarraProgreso(True)
+        BeginListUpdate(True)
 
         Dim objRow As DataRow
 
@@ -56,7 +56,7 @@ Partial Public NotInheritable Class ReportFormController
             For Each objRow In dtLista.Rows
                 ' CDate throws on a null date, so both dates must be present. MMM is rendered with
                 ' the current culture's month abbreviations.
-                AgregarItemElemento(
+                AddListItem(
                     CLng(objRow.Item("iddoctopago")), _
                     CStr(objRow.Item("folio")), _
                     Format(CDate(objRow.Item("fechaelaboracion")), "dd-MMM-yyyy"), _
@@ -75,24 +75,26 @@ Partial Public NotInheritable Class ReportFormController
 
 #End Region
 
-    Protected Overrides Sub AbrirElemento()
+    Protected Overrides Sub EditSelectedItem()
         GuardarReporte(False)
     End Sub
 
     Private Sub GuardarReporte(ByVal NuevoRegistro As Boolean)
         Dim IdOrigen As Long
         If Not NuevoRegistro Then
-            IdOrigen = FormManager.Functions.ItemID(Obtenerformeditando())
+            IdOrigen = FormManager.Functions.ItemID(ItemListView())
             If IdOrigen = 0 Then Exit Sub
         Else
             IdOrigen = 0
         End If
         ' A 0 id opens the editor for a new record; a 0 from ItemID in edit mode opens nothing.
-        FormManager.OpenOrFocusForm("Pagos recibidos de proveedores", mIdElemento, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AgregarItemElemento), 0, 0, mInfoTablaConexion, Nothing)
+        FormManager.OpenOrFocusForm("Pagos recibidos de proveedores", mIdElemento, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, mInfoTablaConexion, Nothing)
     End Sub
 
-    Public Overrides Function GetCaption() As String
-        Return StringResolver.Decode(-2072614063)
-    End Function
+    Public Overrides ReadOnly Property ScreenName() As String
+        Get
+            Return StringResolver.Decode(-2072614063)
+        End Get
+    End Property
 
 End Class

@@ -23,14 +23,14 @@ Partial Public NotInheritable Class PlanningFormController
 
         mTipoReporte = CType(TipoObjeto, dcTipoObjeto)
 
-        If NuevoElemento Or Not Inicializado Then
-            LimpiarControles()
+        If NuevoElemento Or Not IsLoaded Then
+            InitializeList()
             PrepararInterfaz()
-            Inicializado = True
+            IsLoaded = True
         End If
     End Sub
 
-    Protected Overrides Sub OnCommand(ByVal Accion As String)
+    Protected Overrides Sub ExecuteCommand(ByVal Accion As String)
         ' A command can arrive after the form has closed; touching its controls then would fail.
         If Me.IsDisposed Then Exit Sub
 
@@ -44,13 +44,13 @@ Partial Public NotInheritable Class PlanningFormController
 
         ElseIf Accion = DrataLor.clsConstantes.AccionEliminarItem Then
             '.:: Eliminar
-            Dim NumEliminados As Long = EliminarListaActual(False, False)
+            Dim NumEliminados As Long = GetSelectedItemId(False, False)
             If NumEliminados > 0 Then
                 FormManager.Connection.Ejecutar("dlookup(""toma_pantalla"",""dcTiposObjeto"",""idtipoobjeto=" & NumEliminados & """)", False)
             End If
 
         ElseIf Accion = StringResolver.Decode(-2072582723) Then
-            FormManager.LastMessageResult = MsgBox(FormManager.Languages.MensajePantallaReferencia(GetCaption(), "Info.ReportesNoDisponibles", 2, String.Empty), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, StringResolver.Decode(-2072613549))
+            FormManager.LastMessageResult = MsgBox(FormManager.Languages.MensajePantallaReferencia(ScreenName(), "Info.ReportesNoDisponibles", 2, String.Empty), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, StringResolver.Decode(-2072613549))
             ' Answering No leaves the workflow untouched.
             If FormManager.LastMessageResult = MsgBoxResult.No Then Exit Sub
 
@@ -77,7 +77,7 @@ Partial Public NotInheritable Class PlanningFormController
 #Region "Elementos de Lista"
     Private Sub PrepararInterfaz()
 
-        MostrarBarraProgreso(True)
+        BeginListUpdate(True)
 
         Dim NomTipoObjeto As String = String.Empty
         ' Any type other than dcArea or dcNodo leaves NomTipoObjeto empty, and the query still
@@ -96,7 +96,7 @@ Partial Public NotInheritable Class PlanningFormController
 
             For Each objRow In dtLista.Rows
                 ' CStr throws on a DBNull memo_2, so every listed row needs that column filled.
-                AgregarItemElemento(
+                AddListItem(
                     CLng(objRow.Item("idreporte")), _
                     CStr(objRow.Item("memo_2")), _
                     String.Empty, _
@@ -115,7 +115,7 @@ Partial Public NotInheritable Class PlanningFormController
 
 #End Region
 
-    Protected Overrides Sub AbrirElemento()
+    Protected Overrides Sub EditSelectedItem()
         GuardarReporte(False)
     End Sub
 
@@ -126,18 +126,20 @@ Partial Public NotInheritable Class PlanningFormController
     Private Sub GuardarReporte(ByVal NuevoRegistro As Boolean)
         Dim IdOrigen As Long
         If Not NuevoRegistro Then
-            IdOrigen = FormManager.Functions.ItemID(Obtenerformeditando())
+            IdOrigen = FormManager.Functions.ItemID(ItemListView())
             If IdOrigen = 0 Then Exit Sub
         Else
             IdOrigen = 0
         End If
-        ' AgregarItemElemento is handed over as the refresh delegate so the opened form can call
+        ' AddListItem is handed over as the refresh delegate so the opened form can call
         ' back into this list.
-        FormManager.OpenOrFocusForm("Reporte de Factura", mIdElemento, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AgregarItemElemento), mTipoReporte, 0, mInfoTablaConexion, Nothing)
+        FormManager.OpenOrFocusForm("Reporte de Factura", mIdElemento, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), mTipoReporte, 0, mInfoTablaConexion, Nothing)
     End Sub
 
-    Public Overrides Function GetCaption() As String
-        Return StringResolver.Decode(-2072605087)
-    End Function
+    Public Overrides ReadOnly Property ScreenName() As String
+        Get
+            Return StringResolver.Decode(-2072605087)
+        End Get
+    End Property
 
 End Class

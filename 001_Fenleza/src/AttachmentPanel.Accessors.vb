@@ -1,0 +1,266 @@
+' Control fields of AttachmentPanel that its files reach through Get/Set accessors or the designer, with those accessors.
+Partial Class AttachmentPanel
+    Friend WithEvents ActiveClientSelector As New DrataLor.ocxCodigoCliente
+    Friend Function GetActiveClientSelector() As DrataLor.ocxCodigoCliente
+        Return ActiveClientSelector
+    End Function
+    Friend WithEvents AttachButton As New System.Windows.Forms.Button
+    Friend Function GetAttachButton() As System.Windows.Forms.Button
+        Return AttachButton
+    End Function
+    Friend WithEvents AttachmentList As New System.Windows.Forms.ListView
+    Friend Function GetAttachmentList() As System.Windows.Forms.ListView
+        Return AttachmentList
+    End Function
+    Friend WithEvents AttachmentPanel As New System.Windows.Forms.Panel
+    Friend Function GetAttachmentPanel() As System.Windows.Forms.Panel
+        Return AttachmentPanel
+    End Function
+    Friend WithEvents AttachmentsGroup As New System.Windows.Forms.GroupBox
+    Friend Function GetAttachmentsGroup() As System.Windows.Forms.GroupBox
+        Return AttachmentsGroup
+    End Function
+    Friend AttachmentsList As Object
+    Friend Function GetAttachmentsList() As Object
+        Return AttachmentsList
+    End Function
+    Friend WithEvents BodyBox As New System.Windows.Forms.TextBox
+    Friend Function GetBodyBox() As System.Windows.Forms.TextBox
+        Return BodyBox
+    End Function
+    Friend Browser As Object
+    Friend Function GetBrowser() As Object
+        Return Browser
+    End Function
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend Function GetCancelButton() As System.Windows.Forms.Button
+        Return CancelButton
+    End Function
+    Friend WithEvents ClientCodeBox As New System.Windows.Forms.TextBox
+    Friend Function GetClientCodeBox() As System.Windows.Forms.TextBox
+        Return ClientCodeBox
+    End Function
+    Friend WithEvents ClientLabel As New System.Windows.Forms.Label
+    Friend Function GetClientLabel() As System.Windows.Forms.Label
+        Return ClientLabel
+    End Function
+    Friend WithEvents ColumnHeaderArchivo As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeaderCorreo As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeaderDescripcion As System.Windows.Forms.ColumnHeader
+    Friend WithEvents CompanyBox As New System.Windows.Forms.TextBox
+    Friend Function GetCompanyBox() As System.Windows.Forms.TextBox
+        Return CompanyBox
+    End Function
+    Friend WithEvents CompanyButton As New System.Windows.Forms.Button
+    Friend Function GetCompanyButton() As System.Windows.Forms.Button
+        Return CompanyButton
+    End Function
+    Friend WithEvents CompanyCombo As New System.Windows.Forms.ComboBox
+    Friend Function GetCompanyCombo() As System.Windows.Forms.ComboBox
+        Return CompanyCombo
+    End Function
+    Friend WithEvents CompanyLabel As New System.Windows.Forms.Label
+    Friend Function GetCompanyLabel() As System.Windows.Forms.Label
+        Return CompanyLabel
+    End Function
+    Friend WithEvents CompanySelector As New DrataLor.ocxCodigoCliente
+    Friend Function GetCompanySelector() As DrataLor.ocxCodigoCliente
+        Return CompanySelector
+    End Function
+    Friend WithEvents ContactSelector As New DrataLor.ocxCodigoCliente
+    Friend Function GetContactSelector() As DrataLor.ocxCodigoCliente
+        Return ContactSelector
+    End Function
+    Friend WithEvents ContactsLabel As New System.Windows.Forms.Label
+    Friend Function GetContactsLabel() As System.Windows.Forms.Label
+        Return ContactsLabel
+    End Function
+    Friend ContentEditor As Object
+    Friend Function GetContentEditor() As Object
+        Return ContentEditor
+    End Function
+    Friend WithEvents ContentPanel As System.Windows.Forms.Panel
+    Friend Function GetContentPanel() As System.Windows.Forms.Panel
+        Return ContentPanel
+    End Function
+    Friend WithEvents CopyBox As New System.Windows.Forms.TextBox
+    Friend Function GetCopyBox() As System.Windows.Forms.TextBox
+        Return CopyBox
+    End Function
+    Friend WithEvents CopyButton As New System.Windows.Forms.Button
+    Friend Function GetCopyButton() As System.Windows.Forms.Button
+        Return CopyButton
+    End Function
+    Friend WithEvents CopyPanel As New System.Windows.Forms.Panel
+    Friend Function GetCopyPanel() As System.Windows.Forms.Panel
+        Return CopyPanel
+    End Function
+    Friend WithEvents DeleteButton As New System.Windows.Forms.Button
+    Friend Function GetDeleteButton() As System.Windows.Forms.Button
+        Return DeleteButton
+    End Function
+    Friend WithEvents DescriptionBox As New System.Windows.Forms.TextBox
+    Friend Function GetDescriptionBox() As System.Windows.Forms.TextBox
+        Return DescriptionBox
+    End Function
+    Friend WithEvents DetailPanel As System.Windows.Forms.Panel
+    Friend Editor As Object
+    Friend Function GetEditor() As Object
+        Return Editor
+    End Function
+    Friend WithEvents FilterActiveRadio As System.Windows.Forms.RadioButton
+    Friend Function GetFilterActiveRadio() As System.Windows.Forms.RadioButton
+        Return FilterActiveRadio
+    End Function
+    Friend WithEvents FilterAllRadio As System.Windows.Forms.RadioButton
+    Friend Function GetFilterAllRadio() As System.Windows.Forms.RadioButton
+        Return FilterAllRadio
+    End Function
+    Friend WithEvents FilterInactiveRadio As System.Windows.Forms.RadioButton
+    Friend Function GetFilterInactiveRadio() As System.Windows.Forms.RadioButton
+        Return FilterInactiveRadio
+    End Function
+    Friend Function GetFooterPanel() As System.Windows.Forms.Panel
+        Return FooterPanel
+    End Function
+    Friend Function GetFormatToolStrip() As System.Windows.Forms.ToolStrip
+        Return tls_titulo
+    End Function
+    Friend WithEvents ForwardButton As New System.Windows.Forms.Button
+    Friend Function GetForwardButton() As System.Windows.Forms.Button
+        Return ForwardButton
+    End Function
+    Friend WithEvents InactiveClientSelector As New DrataLor.ocxCodigoCliente
+    Friend Function GetInactiveClientSelector() As DrataLor.ocxCodigoCliente
+        Return InactiveClientSelector
+    End Function
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents ListPanel As System.Windows.Forms.Panel
+    Friend WithEvents LoadWorker As System.ComponentModel.BackgroundWorker
+    Friend Function GetLoadWorker() As System.ComponentModel.BackgroundWorker
+        Return LoadWorker
+    End Function
+    Friend LocationsList As Object
+    Friend Function GetLocationsList() As Object
+        Return LocationsList
+    End Function
+    Friend MessageEditor As Object
+    Friend Function GetMessageEditor() As Object
+        Return MessageEditor
+    End Function
+    Friend WithEvents NavigationPanel As System.Windows.Forms.Panel
+    Friend WithEvents NumberLabel As New System.Windows.Forms.Label
+    Friend Function GetNumberLabel() As System.Windows.Forms.Label
+        Return NumberLabel
+    End Function
+    Friend WithEvents OpportunityCodeBox As New System.Windows.Forms.TextBox
+    Friend Function GetOpportunityCodeBox() As System.Windows.Forms.TextBox
+        Return OpportunityCodeBox
+    End Function
+    Friend WithEvents OptionsToolStrip As System.Windows.Forms.ToolStrip
+    Friend Function GetOptionsToolStrip() As System.Windows.Forms.ToolStrip
+        Return OptionsToolStrip
+    End Function
+    Friend Sub SetOptionsToolStrip(ByVal value As System.Windows.Forms.ToolStrip)
+        OptionsToolStrip = value
+    End Sub
+    Friend WithEvents PlainTextBox As New System.Windows.Forms.TextBox
+    Friend Function GetPlainTextBox() As System.Windows.Forms.TextBox
+        Return PlainTextBox
+    End Function
+    Friend WithEvents PrintButton As New System.Windows.Forms.Button
+    Friend Function GetPrintButton() As System.Windows.Forms.Button
+        Return PrintButton
+    End Function
+    Friend WithEvents ReadTimer As New System.Windows.Forms.Timer
+    Friend Function GetReadTimer() As System.Windows.Forms.Timer
+        Return ReadTimer
+    End Function
+    Friend RecipientList As Object
+    Friend Function GetRecipientList() As Object
+        Return RecipientList
+    End Function
+    Friend ReferenceControl As Object
+    Friend Function GetReferenceControl() As Object
+        Return ReferenceControl
+    End Function
+    Friend Function GetRefreshTimer() As System.Windows.Forms.Timer
+        Return RefreshTimer
+    End Function
+    Friend WithEvents ReplyAllButton As New System.Windows.Forms.Button
+    Friend Function GetReplyAllButton() As System.Windows.Forms.Button
+        Return ReplyAllButton
+    End Function
+    Friend WithEvents ReplyButton As New System.Windows.Forms.Button
+    Friend Function GetReplyButton() As System.Windows.Forms.Button
+        Return ReplyButton
+    End Function
+    Friend WithEvents ResultsColumn As System.Windows.Forms.ColumnHeader
+    Friend WithEvents SaveButton As New System.Windows.Forms.Button
+    Friend Function GetSaveButton() As System.Windows.Forms.Button
+        Return SaveButton
+    End Function
+    Friend WithEvents SearchBox As System.Windows.Forms.TextBox
+    Friend Function GetSearchBox() As System.Windows.Forms.TextBox
+        Return SearchBox
+    End Function
+    Friend WithEvents StatusPanel As System.Windows.Forms.Panel
+    Friend WithEvents SubjectBox As New System.Windows.Forms.TextBox
+    Friend Function GetSubjectBox() As System.Windows.Forms.TextBox
+        Return SubjectBox
+    End Function
+    Friend WithEvents TitleBox As New System.Windows.Forms.TextBox
+    Friend Function GetTitleBox() As System.Windows.Forms.TextBox
+        Return TitleBox
+    End Function
+    Friend WithEvents TitleLabel As System.Windows.Forms.Label
+    Friend ToolBar As Object
+    Friend Function GetToolBar() As Object
+        Return ToolBar
+    End Function
+    Friend WithEvents ToolbarPanel As System.Windows.Forms.Panel
+    Friend WithEvents TypeLabel As New System.Windows.Forms.Label
+    Friend Function GetTypeLabel() As System.Windows.Forms.Label
+        Return TypeLabel
+    End Function
+    Friend WithEvents WebBrowser1 As System.Windows.Forms.WebBrowser
+    Friend WithEvents btn_agregar_archivo As System.Windows.Forms.Button
+    Friend WithEvents btn_agregar_direccion_correo_a_enviar_email As System.Windows.Forms.Button
+    Friend WithEvents btn_eliminar_archivo As System.Windows.Forms.Button
+    Friend WithEvents btn_eliminar_direcccion_correo_a_enviar_email As System.Windows.Forms.Button
+    Friend WithEvents btn_empresa As System.Windows.Forms.Button
+    Friend WithEvents lbl_archivos As System.Windows.Forms.Label
+    Friend WithEvents lbl_cliente_principal As System.Windows.Forms.Label
+    Friend WithEvents lbl_cliente_secundario As System.Windows.Forms.Label
+    Friend WithEvents lbl_empresa As System.Windows.Forms.Label
+    Friend WithEvents lvw_archivos As System.Windows.Forms.ListView
+    Friend WithEvents lvw_direcciones_envio_correo_email As System.Windows.Forms.ListView
+    Friend WithEvents ocx_cliente_principal As DrataLor.ocxCodigoCliente
+    Friend WithEvents ocx_cliente_secundario As DrataLor.ocxCodigoCliente
+    Friend WithEvents pnl_botones_enviar_correo_email As System.Windows.Forms.Panel
+    Friend WithEvents pnl_datos_archivos As System.Windows.Forms.Panel
+    Friend WithEvents pnl_datos_cfdi_enviar_correo As System.Windows.Forms.Panel
+    Friend WithEvents pnl_datos_cliente_principal As System.Windows.Forms.Panel
+    Friend WithEvents pnl_datos_cliente_secundario As System.Windows.Forms.Panel
+    Friend WithEvents pnl_datos_clientes As System.Windows.Forms.Panel
+    Friend WithEvents pnl_datos_destinatarios As System.Windows.Forms.Panel
+    Friend WithEvents pnl_datos_empresa As System.Windows.Forms.Panel
+    Friend WithEvents pnl_datos_mensaje_enviar As System.Windows.Forms.Panel
+    Friend WithEvents pnl_etiquetas_menu_enviar_correos As System.Windows.Forms.Panel
+    Friend WithEvents pnl_panel_mensaje_enviar As System.Windows.Forms.Panel
+    Friend WithEvents tls_titulo As System.Windows.Forms.ToolStrip
+    Friend WithEvents tmr_aviso_pdf_correo As System.Windows.Forms.Timer
+    Friend WithEvents tmr_seleccion As System.Windows.Forms.Timer
+    Friend WithEvents txt_asunto_enviar_correos As System.Windows.Forms.TextBox
+    Friend WithEvents txt_destinatario_enviar As System.Windows.Forms.TextBox
+    Friend WithEvents txt_html_mensaje_correo_a_enviar As DrataLor.ocxHTML
+    Friend WithEvents txt_mensaje_enviar_correos As System.Windows.Forms.TextBox
+    Friend WithEvents txt_texto_mensaje_correo_a_enviar As System.Windows.Forms.TextBox
+End Class

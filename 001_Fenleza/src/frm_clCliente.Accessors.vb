@@ -1,0 +1,751 @@
+' Control fields of frm_clCliente that its files reach through Get/Set accessors or the designer, with those accessors.
+Partial Class frm_clCliente
+    Friend WithEvents AccountsReceivablePanel As New System.Windows.Forms.Panel
+    Friend Function GetAccountsReceivablePanel() As System.Windows.Forms.Panel
+        Return AccountsReceivablePanel
+    End Function
+    Friend WithEvents ActionPanel As System.Windows.Forms.Panel
+    Friend Function GetActionPanel() As System.Windows.Forms.Panel
+        Return ActionPanel
+    End Function
+    Friend WithEvents ActionsPanel As New System.Windows.Forms.Panel
+    Friend Function GetActionsPanel() As System.Windows.Forms.Panel
+        Return ActionsPanel
+    End Function
+    Friend WithEvents ActiveCheckBox As System.Windows.Forms.CheckBox
+    Friend Function GetActiveCheckBox() As System.Windows.Forms.CheckBox
+        Return ActiveCheckBox
+    End Function
+    Friend WithEvents ActiveCheckBox2 As System.Windows.Forms.CheckBox
+    Friend WithEvents AddressEditor As ButtonListPanel
+    Friend Function GetAddressEditor() As ButtonListPanel
+        Return AddressEditor
+    End Function
+    Friend WithEvents AddressLabel As System.Windows.Forms.Label
+    Friend WithEvents AddressPanel As System.Windows.Forms.Panel
+    Friend AdvanceCapture As Object
+    Friend Function GetAdvanceCapture() As Object
+        Return AdvanceCapture
+    End Function
+    Friend WithEvents AliasTextBox As New System.Windows.Forms.TextBox
+    Friend Function GetAliasTextBox() As System.Windows.Forms.TextBox
+        Return AliasTextBox
+    End Function
+    Friend WithEvents AlternateCapture As New objCaptura.Captura
+    Friend Function GetAlternateCapture() As objCaptura.Captura
+        Return AlternateCapture
+    End Function
+    Friend WithEvents AssociationTextBox As New System.Windows.Forms.TextBox
+    Friend Function GetAssociationTextBox() As System.Windows.Forms.TextBox
+        Return AssociationTextBox
+    End Function
+    Friend WithEvents AutoCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents AutoReferenceOption As New System.Windows.Forms.RadioButton
+    Friend Function GetAutoReferenceOption() As System.Windows.Forms.RadioButton
+        Return AutoReferenceOption
+    End Function
+    Friend WithEvents BannerPanel As System.Windows.Forms.Panel
+    Friend Function GetBannerPanel() As System.Windows.Forms.Panel
+        Return BannerPanel
+    End Function
+    Friend WithEvents BottomCaption As System.Windows.Forms.Label
+    Friend WithEvents BottomPanel As System.Windows.Forms.Panel
+    Friend Property ButtonPanel() As System.Windows.Forms.Panel
+        Get
+            Return _buttonPanel
+        End Get
+        Set(ByVal value As System.Windows.Forms.Panel)
+            _buttonPanel = value
+        End Set
+    End Property
+    Friend WithEvents ButtonsPanel As System.Windows.Forms.Panel
+    Friend WithEvents CancelButton2 As System.Windows.Forms.Button
+    Friend Function GetCancelButton2() As System.Windows.Forms.Button
+        Return CancelButton2
+    End Function
+    Friend WithEvents Caption02 As System.Windows.Forms.Label
+    Friend WithEvents Caption09 As System.Windows.Forms.Label
+    Friend WithEvents Caption13 As System.Windows.Forms.Label
+    Friend WithEvents Caption15 As System.Windows.Forms.Label
+    Friend WithEvents Caption23 As System.Windows.Forms.Label
+    Friend WithEvents Caption24 As System.Windows.Forms.Label
+    Friend WithEvents Caption35 As System.Windows.Forms.Label
+    Friend WithEvents Caption41 As System.Windows.Forms.Label
+    Friend WithEvents Caption42 As System.Windows.Forms.Label
+    Friend WithEvents Caption45 As System.Windows.Forms.Label
+    Friend WithEvents CaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents CaptureControl As objCaptura.Captura
+    Friend Function GetCaptureControl() As objCaptura.Captura
+        Return CaptureControl
+    End Function
+    Friend WithEvents CaptureControl2 As objCaptura.Captura
+    Friend Function GetCaptureControl2() As objCaptura.Captura
+        Return CaptureControl2
+    End Function
+    Friend WithEvents CapturePanel As New System.Windows.Forms.Panel
+    Friend Function GetCapturePanel() As System.Windows.Forms.Panel
+        Return CapturePanel
+    End Function
+    Friend WithEvents CaptureSource As objCaptura.Captura
+    Friend Function GetCaptureSource() As objCaptura.Captura
+        Return CaptureSource
+    End Function
+    Friend WithEvents CaptureSource2 As ButtonListPanel
+    Friend Function GetCaptureSource2() As ButtonListPanel
+        Return CaptureSource2
+    End Function
+    Friend WithEvents ChargesButton As New System.Windows.Forms.Button
+    Friend Function GetChargesButton() As System.Windows.Forms.Button
+        Return ChargesButton
+    End Function
+    Friend WithEvents ChoiceLabel As System.Windows.Forms.Label
+    Friend WithEvents CityLabel As System.Windows.Forms.Label
+    Friend WithEvents CityTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ClientCapturePanel As New System.Windows.Forms.Panel
+    Friend Function GetClientCapturePanel() As System.Windows.Forms.Panel
+        Return ClientCapturePanel
+    End Function
+    Friend WithEvents ClientColumnHeader As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ClientList As System.Windows.Forms.ListView
+    Friend Function GetClientList() As System.Windows.Forms.ListView
+        Return ClientList
+    End Function
+    Friend WithEvents CodeLabel As System.Windows.Forms.Label
+    Friend WithEvents CodePanel As System.Windows.Forms.Panel
+    Friend WithEvents ConceptsCapture As New objCaptura.Captura
+    Friend Function GetConceptsCapture() As objCaptura.Captura
+        Return ConceptsCapture
+    End Function
+    Friend WithEvents ConditionsPanel As New System.Windows.Forms.Panel
+    Friend Function GetConditionsPanel() As System.Windows.Forms.Panel
+        Return ConditionsPanel
+    End Function
+    Friend ContactEditor As Object
+    Friend Function GetContactEditor() As Object
+        Return ContactEditor
+    End Function
+    Friend WithEvents ContactLabel As System.Windows.Forms.Label
+    Friend WithEvents ContactPanel As System.Windows.Forms.Panel
+    Friend WithEvents ContactTextBox As New System.Windows.Forms.TextBox
+    Friend Function GetContactTextBox() As System.Windows.Forms.TextBox
+        Return ContactTextBox
+    End Function
+    Friend WithEvents ContactsContainer As New System.Windows.Forms.Panel
+    Friend Function GetContactsContainer() As System.Windows.Forms.Panel
+        Return ContactsContainer
+    End Function
+    Friend WithEvents ContentPanel As System.Windows.Forms.Panel
+    Friend Function GetContentPanel() As System.Windows.Forms.Panel
+        Return ContentPanel
+    End Function
+    Friend WithEvents CountryLabel As System.Windows.Forms.Label
+    Friend WithEvents DefaultOption As New System.Windows.Forms.RadioButton
+    Friend Function GetDefaultOption() As System.Windows.Forms.RadioButton
+        Return DefaultOption
+    End Function
+    Friend DetailEditor As Object
+    Friend Function GetDetailEditor() As Object
+        Return DetailEditor
+    End Function
+    Friend WithEvents DetailGrid As System.Windows.Forms.DataGridView
+    Friend Function GetDetailGrid() As System.Windows.Forms.DataGridView
+        Return DetailGrid
+    End Function
+    Friend Sub SetDetailGrid(ByVal value As System.Windows.Forms.DataGridView)
+        DetailGrid = value
+    End Sub
+    Friend WithEvents DetailLabel As System.Windows.Forms.Label
+    Friend WithEvents DetailPanel As System.Windows.Forms.Panel
+    Friend Function GetDetailPanel() As System.Windows.Forms.Panel
+        Return DetailPanel
+    End Function
+    Friend WithEvents DetailsPage As System.Windows.Forms.Panel
+    Friend WithEvents DetailsPanel As System.Windows.Forms.Panel
+    Friend DiscountEditor As Object
+    Friend Function GetDiscountEditor() As Object
+        Return DiscountEditor
+    End Function
+    Friend WithEvents DocumentsPanel As New System.Windows.Forms.Panel
+    Friend Function GetDocumentsPanel() As System.Windows.Forms.Panel
+        Return DocumentsPanel
+    End Function
+    Friend DueDaysList As Object
+    Friend Function GetDueDaysList() As Object
+        Return DueDaysList
+    End Function
+    Friend EmailCapture As Object
+    Friend Function GetEmailCapture() As Object
+        Return EmailCapture
+    End Function
+    Friend WithEvents EmailTextBox As System.Windows.Forms.TextBox
+    Friend Function GetEmailTextBox() As System.Windows.Forms.TextBox
+        Return EmailTextBox
+    End Function
+    Friend WithEvents EmptyPanel As System.Windows.Forms.Panel
+    Friend Function GetEmptyPanel() As System.Windows.Forms.Panel
+        Return EmptyPanel
+    End Function
+    Friend WithEvents EnabledCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents EntityOption As New System.Windows.Forms.RadioButton
+    Friend Function GetEntityOption() As System.Windows.Forms.RadioButton
+        Return EntityOption
+    End Function
+    Friend WithEvents EntryLabel As System.Windows.Forms.Label
+    Friend WithEvents EntryPanel As System.Windows.Forms.Panel
+    Friend WithEvents EntryTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents EquipmentPanel As New System.Windows.Forms.Panel
+    Friend Function GetEquipmentPanel() As System.Windows.Forms.Panel
+        Return EquipmentPanel
+    End Function
+    Friend WithEvents ErrorLabel As System.Windows.Forms.Label
+    Friend WithEvents FaxEditor As ButtonListPanel
+    Friend Function GetFaxEditor() As ButtonListPanel
+        Return FaxEditor
+    End Function
+    Friend WithEvents FieldPanelContainer As New System.Windows.Forms.Panel
+    Friend Function GetFieldPanelContainer() As System.Windows.Forms.Panel
+        Return FieldPanelContainer
+    End Function
+    Friend WithEvents FieldsPanel As New System.Windows.Forms.Panel
+    Friend Function GetFieldsPanel() As System.Windows.Forms.Panel
+        Return FieldsPanel
+    End Function
+    Friend WithEvents FilterPanel As System.Windows.Forms.Panel
+    Friend Function GetFilterPanel() As System.Windows.Forms.Panel
+        Return FilterPanel
+    End Function
+    Friend WithEvents FilterPanel2 As System.Windows.Forms.Panel
+    Friend WithEvents FirstAddressCapture As objCaptura.Captura
+    Friend WithEvents FirstAddressLabel As System.Windows.Forms.Label
+    Friend WithEvents FirstAssignmentCapture As New objCaptura.Captura
+    Friend Function GetFirstAssignmentCapture() As objCaptura.Captura
+        Return FirstAssignmentCapture
+    End Function
+    Friend WithEvents FirstChoiceRadio As System.Windows.Forms.RadioButton
+    Friend FirstDaysList As Object
+    Friend Function GetFirstDaysList() As Object
+        Return FirstDaysList
+    End Function
+    Friend WithEvents FirstLineLabel As System.Windows.Forms.Label
+    Friend WithEvents FirstLineTextBox As System.Windows.Forms.TextBox
+    Friend FirstNameInput As Object
+    Friend Function GetFirstNameInput() As Object
+        Return FirstNameInput
+    End Function
+    Friend WithEvents FirstNoteLabel As System.Windows.Forms.Label
+    Friend WithEvents FirstOptionColumn As System.Windows.Forms.ColumnHeader
+    Friend WithEvents FirstOptionLabel As System.Windows.Forms.Label
+    Friend WithEvents FirstOptionList As System.Windows.Forms.ListView
+    Friend WithEvents FirstTypeRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents FooterPanel As System.Windows.Forms.Panel
+    Friend Function GetFooterPanel() As System.Windows.Forms.Panel
+        Return FooterPanel
+    End Function
+    Friend WithEvents FooterPanel2 As System.Windows.Forms.Panel
+    Friend Function GetFooterPanel2() As System.Windows.Forms.Panel
+        Return FooterPanel2
+    End Function
+    Friend WithEvents FourthChoiceRadio As System.Windows.Forms.RadioButton
+    Friend FreeFieldsCapture As Object
+    Friend Function GetFreeFieldsCapture() As Object
+        Return FreeFieldsCapture
+    End Function
+    Friend WithEvents FrequencyPanel As New System.Windows.Forms.Panel
+    Friend Function GetFrequencyPanel() As System.Windows.Forms.Panel
+        Return FrequencyPanel
+    End Function
+    Friend WithEvents GeneralPanel As New System.Windows.Forms.Panel
+    Friend Function GetGeneralPanel() As System.Windows.Forms.Panel
+        Return GeneralPanel
+    End Function
+    Friend GeneralSource As Object
+    Friend Function GetGeneralSource() As Object
+        Return GeneralSource
+    End Function
+    Friend WithEvents GeneralTab As System.Windows.Forms.Panel
+    Friend WithEvents GeneralTextBox As New System.Windows.Forms.TextBox
+    Friend Function GetGeneralTextBox() As System.Windows.Forms.TextBox
+        Return GeneralTextBox
+    End Function
+    Friend WithEvents GeneralToolsPanel As New System.Windows.Forms.Panel
+    Friend Function GetGeneralToolsPanel() As System.Windows.Forms.Panel
+        Return GeneralToolsPanel
+    End Function
+    Friend WithEvents GridPanel As System.Windows.Forms.Panel
+    Friend Function GetGridPanel() As System.Windows.Forms.Panel
+        Return GridPanel
+    End Function
+    Friend WithEvents GroupPanel As System.Windows.Forms.Panel
+    Friend WithEvents HeaderPanel As System.Windows.Forms.Panel
+    Friend WithEvents HeaderPanel2 As System.Windows.Forms.Panel
+    Friend WithEvents Hint40 As System.Windows.Forms.ToolTip
+    Friend WithEvents HintPanel As System.Windows.Forms.Panel
+    Friend WithEvents HistoryCapture As New objCaptura.Captura
+    Friend Function GetHistoryCapture() As objCaptura.Captura
+        Return HistoryCapture
+    End Function
+    Friend WithEvents HistoryPanel As New System.Windows.Forms.Panel
+    Friend Function GetHistoryPanel() As System.Windows.Forms.Panel
+        Return HistoryPanel
+    End Function
+    Friend WithEvents ImagePanel As System.Windows.Forms.Panel
+    Friend Function GetImagePanel() As System.Windows.Forms.Panel
+        Return ImagePanel
+    End Function
+    Friend Property InfoLabel() As System.Windows.Forms.Label
+        Get
+            Return _infoLabel
+        End Get
+        Set(ByVal value As System.Windows.Forms.Label)
+            _infoLabel = value
+        End Set
+    End Property
+    Friend WithEvents InfoPanel As System.Windows.Forms.Panel
+    Friend Function GetInfoPanel() As System.Windows.Forms.Panel
+        Return InfoPanel
+    End Function
+    Friend WithEvents Input12 As System.Windows.Forms.TextBox
+    Friend Function GetInput12() As System.Windows.Forms.TextBox
+        Return Input12
+    End Function
+    Friend WithEvents Input14 As System.Windows.Forms.TextBox
+    Friend WithEvents Input16 As System.Windows.Forms.TextBox
+    Friend WithEvents Input21 As System.Windows.Forms.TextBox
+    Friend WithEvents Input22 As System.Windows.Forms.TextBox
+    Friend WithEvents Input43 As System.Windows.Forms.TextBox
+    Friend WithEvents LeftPanel As System.Windows.Forms.Panel
+    Friend WithEvents LegalEntityCheck As New System.Windows.Forms.CheckBox
+    Friend Function GetLegalEntityCheck() As System.Windows.Forms.CheckBox
+        Return LegalEntityCheck
+    End Function
+    Friend LegalNameInput As Object
+    Friend Function GetLegalNameInput() As Object
+        Return LegalNameInput
+    End Function
+    Friend WithEvents ListsPanel As New System.Windows.Forms.Panel
+    Friend Function GetListsPanel() As System.Windows.Forms.Panel
+        Return ListsPanel
+    End Function
+    Friend WithEvents LocationPanel As New System.Windows.Forms.Panel
+    Friend Function GetLocationPanel() As System.Windows.Forms.Panel
+        Return LocationPanel
+    End Function
+    Friend WithEvents LogoPanel As System.Windows.Forms.Panel
+    Friend WithEvents MainPanel As System.Windows.Forms.Panel
+    Friend WithEvents MarginPanel As System.Windows.Forms.Panel
+    Friend WithEvents MaternalSurnameBox As New System.Windows.Forms.TextBox
+    Friend Function GetMaternalSurnameBox() As System.Windows.Forms.TextBox
+        Return MaternalSurnameBox
+    End Function
+    Friend MaxWidthControl As Object
+    Friend Function GetMaxWidthControl() As Object
+        Return MaxWidthControl
+    End Function
+    Friend WithEvents MessageLabel As System.Windows.Forms.Label
+    Friend WithEvents MessagesPanel As New System.Windows.Forms.Panel
+    Friend Function GetMessagesPanel() As System.Windows.Forms.Panel
+        Return MessagesPanel
+    End Function
+    Friend WithEvents MobileEditor As ButtonListPanel
+    Friend Function GetMobileEditor() As ButtonListPanel
+        Return MobileEditor
+    End Function
+    Friend NameCheckIcon As Object
+    Friend Function GetNameCheckIcon() As Object
+        Return NameCheckIcon
+    End Function
+    Friend NameInput As Object
+    Friend Function GetNameInput() As Object
+        Return NameInput
+    End Function
+    Friend WithEvents NameLabel As System.Windows.Forms.Label
+    Friend WithEvents NameTextBox As System.Windows.Forms.TextBox
+    Friend Function GetNameTextBox() As System.Windows.Forms.TextBox
+        Return NameTextBox
+    End Function
+    Friend WithEvents NameTextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents Navigator As ButtonListPanel
+    Friend Function GetNavigator() As ButtonListPanel
+        Return Navigator
+    End Function
+    Friend WithEvents NextCodeLabel As New System.Windows.Forms.Label
+    Friend Function GetNextCodeLabel() As System.Windows.Forms.Label
+        Return NextCodeLabel
+    End Function
+    Friend WithEvents NifTextBox As New System.Windows.Forms.TextBox
+    Friend Function GetNifTextBox() As System.Windows.Forms.TextBox
+        Return NifTextBox
+    End Function
+    Friend WithEvents NotesPanel As System.Windows.Forms.Panel
+    Friend Function GetNotesPanel() As System.Windows.Forms.Panel
+        Return NotesPanel
+    End Function
+    Friend WithEvents Option05 As System.Windows.Forms.CheckBox
+    Friend Function GetOption05() As System.Windows.Forms.CheckBox
+        Return Option05
+    End Function
+    Friend WithEvents Option06 As System.Windows.Forms.CheckBox
+    Friend WithEvents Option07 As System.Windows.Forms.CheckBox
+    Friend Function GetOption07() As System.Windows.Forms.CheckBox
+        Return Option07
+    End Function
+    Friend WithEvents Option08 As System.Windows.Forms.CheckBox
+    Friend WithEvents Option32 As System.Windows.Forms.CheckBox
+    Friend Function GetOption32() As System.Windows.Forms.CheckBox
+        Return Option32
+    End Function
+    Friend WithEvents Option33 As System.Windows.Forms.CheckBox
+    Friend Function GetOption33() As System.Windows.Forms.CheckBox
+        Return Option33
+    End Function
+    Friend WithEvents Option34 As System.Windows.Forms.CheckBox
+    Friend Function GetOption34() As System.Windows.Forms.CheckBox
+        Return Option34
+    End Function
+    Friend WithEvents Option44 As System.Windows.Forms.CheckBox
+    Friend Function GetOption44() As System.Windows.Forms.CheckBox
+        Return Option44
+    End Function
+    Friend WithEvents OptionCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents OptionLabel As System.Windows.Forms.Label
+    Friend OptionTwoDetail As Object
+    Friend Function GetOptionTwoDetail() As Object
+        Return OptionTwoDetail
+    End Function
+    Friend WithEvents OptionsCaption As System.Windows.Forms.Label
+    Friend WithEvents OptionsPage As System.Windows.Forms.Panel
+    Friend WithEvents OptionsPanel As System.Windows.Forms.Panel
+    Friend WithEvents OriginRegionGroup As New System.Windows.Forms.GroupBox
+    Friend Function GetOriginRegionGroup() As System.Windows.Forms.GroupBox
+        Return OriginRegionGroup
+    End Function
+    Friend WithEvents OtherDataPanel As New System.Windows.Forms.Panel
+    Friend Function GetOtherDataPanel() As System.Windows.Forms.Panel
+        Return OtherDataPanel
+    End Function
+    Friend WithEvents PaternalSurnameBox As New System.Windows.Forms.TextBox
+    Friend Function GetPaternalSurnameBox() As System.Windows.Forms.TextBox
+        Return PaternalSurnameBox
+    End Function
+    Friend PaymentDaysList As Object
+    Friend Function GetPaymentDaysList() As Object
+        Return PaymentDaysList
+    End Function
+    Friend PhoneCapture As Object
+    Friend Function GetPhoneCapture() As Object
+        Return PhoneCapture
+    End Function
+    Friend WithEvents PhoneEditor As ButtonListPanel
+    Friend Function GetPhoneEditor() As ButtonListPanel
+        Return PhoneEditor
+    End Function
+    Friend WithEvents PhoneLabel As System.Windows.Forms.Label
+    Friend WithEvents PhonePanel As System.Windows.Forms.Panel
+    Friend WithEvents PhoneTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents PhonesPanel As New System.Windows.Forms.Panel
+    Friend Function GetPhonesPanel() As System.Windows.Forms.Panel
+        Return PhonesPanel
+    End Function
+    Friend WithEvents Photo36 As System.Windows.Forms.PictureBox
+    Friend Function GetPhoto36() As System.Windows.Forms.PictureBox
+        Return Photo36
+    End Function
+    Friend WithEvents Photo37 As System.Windows.Forms.PictureBox
+    Friend Function GetPhoto37() As System.Windows.Forms.PictureBox
+        Return Photo37
+    End Function
+    Friend WithEvents Photo38 As System.Windows.Forms.PictureBox
+    Friend WithEvents PreviewPanel As System.Windows.Forms.Panel
+    Friend Function GetPreviewPanel() As System.Windows.Forms.Panel
+        Return PreviewPanel
+    End Function
+    Friend PriceEditor As Object
+    Friend Function GetPriceEditor() As Object
+        Return PriceEditor
+    End Function
+    Friend WithEvents PrimaryCapture As objCaptura.Captura
+    Friend Function GetPrimaryCapture() As objCaptura.Captura
+        Return PrimaryCapture
+    End Function
+    Friend PrimaryOptions As Object
+    Friend Function GetPrimaryOptions() As Object
+        Return PrimaryOptions
+    End Function
+    Friend WithEvents PrimaryTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ProfilePage As System.Windows.Forms.Panel
+    Friend WithEvents PurchaseCommentTextBox As New System.Windows.Forms.TextBox
+    Friend Function GetPurchaseCommentTextBox() As System.Windows.Forms.TextBox
+        Return PurchaseCommentTextBox
+    End Function
+    Friend WithEvents RadioOptionAlternate As New System.Windows.Forms.RadioButton
+    Friend Function GetRadioOptionAlternate() As System.Windows.Forms.RadioButton
+        Return RadioOptionAlternate
+    End Function
+    Friend WithEvents RadioOptionOne As System.Windows.Forms.RadioButton
+    Friend Function GetRadioOptionOne() As System.Windows.Forms.RadioButton
+        Return RadioOptionOne
+    End Function
+    Friend WithEvents RadioOptionThree As New System.Windows.Forms.RadioButton
+    Friend Function GetRadioOptionThree() As System.Windows.Forms.RadioButton
+        Return RadioOptionThree
+    End Function
+    Friend WithEvents RadioOptionTwo As System.Windows.Forms.RadioButton
+    Friend Function GetRadioOptionTwo() As System.Windows.Forms.RadioButton
+        Return RadioOptionTwo
+    End Function
+    Friend WithEvents RecordNavigator As ActionButton
+    Friend Function GetRecordNavigator() As ActionButton
+        Return RecordNavigator
+    End Function
+    Friend WithEvents RecordsGrid As System.Windows.Forms.DataGridView
+    Friend Function GetRecordsGrid() As System.Windows.Forms.DataGridView
+        Return RecordsGrid
+    End Function
+    Friend Sub SetRecordsGrid(ByVal value As System.Windows.Forms.DataGridView)
+        RecordsGrid = value
+    End Sub
+    Friend ReferenceCapture As Object
+    Friend Function GetReferenceCapture() As Object
+        Return ReferenceCapture
+    End Function
+    Friend WithEvents ReferenceCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents ReferenceLabel As System.Windows.Forms.Label
+    Friend WithEvents ReferenceOption As New System.Windows.Forms.RadioButton
+    Friend Function GetReferenceOption() As System.Windows.Forms.RadioButton
+        Return ReferenceOption
+    End Function
+    Friend WithEvents ReferenceTextBox As System.Windows.Forms.TextBox
+    Friend Function GetReferenceTextBox() As System.Windows.Forms.TextBox
+        Return ReferenceTextBox
+    End Function
+    Friend WithEvents RefreshTimer39 As System.Windows.Forms.Timer
+    Friend Function GetRefreshTimer39() As System.Windows.Forms.Timer
+        Return RefreshTimer39
+    End Function
+    Friend WithEvents ReportPanel As System.Windows.Forms.Panel
+    Friend Function GetReportPanel() As System.Windows.Forms.Panel
+        Return ReportPanel
+    End Function
+    Friend RequestSource As Object
+    Friend Function GetRequestSource() As Object
+        Return RequestSource
+    End Function
+    Friend WithEvents RfcTextBox As New System.Windows.Forms.TextBox
+    Friend Function GetRfcTextBox() As System.Windows.Forms.TextBox
+        Return RfcTextBox
+    End Function
+    Friend WithEvents SaveButton As System.Windows.Forms.Button
+    Friend Function GetSaveButton() As System.Windows.Forms.Button
+        Return SaveButton
+    End Function
+    Friend WithEvents SaveButton2 As System.Windows.Forms.Button
+    Friend WithEvents SearchPanel As System.Windows.Forms.Panel
+    Friend Function GetSearchPanel() As System.Windows.Forms.Panel
+        Return SearchPanel
+    End Function
+    Friend WithEvents SearchPanel2 As System.Windows.Forms.Panel
+    Friend Function GetSearchPanel2() As System.Windows.Forms.Panel
+        Return SearchPanel2
+    End Function
+    Friend Property SearchTextBox() As System.Windows.Forms.TextBox
+        Get
+            Return _searchTextBox
+        End Get
+        Set(ByVal value As System.Windows.Forms.TextBox)
+            _searchTextBox = value
+        End Set
+    End Property
+    Friend WithEvents SecondAddressCapture As objCaptura.Captura
+    Friend WithEvents SecondAddressLabel As System.Windows.Forms.Label
+    Friend SecondAssignmentCapture As Object
+    Friend Function GetSecondAssignmentCapture() As Object
+        Return SecondAssignmentCapture
+    End Function
+    Friend WithEvents SecondChoiceRadio As System.Windows.Forms.RadioButton
+    Friend SecondDaysList As Object
+    Friend Function GetSecondDaysList() As Object
+        Return SecondDaysList
+    End Function
+    Friend WithEvents SecondLineLabel As System.Windows.Forms.Label
+    Friend WithEvents SecondLineTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents SecondNoteLabel As System.Windows.Forms.Label
+    Friend WithEvents SecondNotesTextBox As New System.Windows.Forms.TextBox
+    Friend Function GetSecondNotesTextBox() As System.Windows.Forms.TextBox
+        Return SecondNotesTextBox
+    End Function
+    Friend WithEvents SecondOptionColumn As System.Windows.Forms.ColumnHeader
+    Friend WithEvents SecondOptionLabel As System.Windows.Forms.Label
+    Friend WithEvents SecondOptionList As System.Windows.Forms.ListView
+    Friend WithEvents SecondTypeRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents SecondaryCapture As objCaptura.Captura
+    Friend Function GetSecondaryCapture() As objCaptura.Captura
+        Return SecondaryCapture
+    End Function
+    Friend SecondaryCaptureSource As Object
+    Friend Function GetSecondaryCaptureSource() As Object
+        Return SecondaryCaptureSource
+    End Function
+    Friend WithEvents SecondaryLabel As System.Windows.Forms.Label
+    Friend SecondaryOptions As Object
+    Friend Function GetSecondaryOptions() As Object
+        Return SecondaryOptions
+    End Function
+    Friend WithEvents SecondaryTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Section03 As System.Windows.Forms.Panel
+    Friend WithEvents Section04 As System.Windows.Forms.Panel
+    Friend Function GetSection04() As System.Windows.Forms.Panel
+        Return Section04
+    End Function
+    Friend WithEvents Section08 As System.Windows.Forms.Panel
+    Friend Function GetSection08() As System.Windows.Forms.Panel
+        Return Section08
+    End Function
+    Friend WithEvents Section10 As System.Windows.Forms.Panel
+    Friend WithEvents Section11 As System.Windows.Forms.Panel
+    Friend Function GetSection11() As System.Windows.Forms.Panel
+        Return Section11
+    End Function
+    Friend WithEvents Section18 As System.Windows.Forms.Panel
+    Friend WithEvents Section19 As System.Windows.Forms.Panel
+    Friend Function GetSection19() As System.Windows.Forms.Panel
+        Return Section19
+    End Function
+    Friend WithEvents Section20 As System.Windows.Forms.Panel
+    Friend WithEvents Section25 As System.Windows.Forms.Panel
+    Friend WithEvents Section26 As System.Windows.Forms.Panel
+    Friend Function GetSection26() As System.Windows.Forms.Panel
+        Return Section26
+    End Function
+    Friend WithEvents Section28 As System.Windows.Forms.Panel
+    Friend WithEvents Section29 As System.Windows.Forms.Panel
+    Friend Function GetSection29() As System.Windows.Forms.Panel
+        Return Section29
+    End Function
+    Friend WithEvents Section30 As System.Windows.Forms.Panel
+    Friend WithEvents Section31 As System.Windows.Forms.Panel
+    Friend Function GetSection31() As System.Windows.Forms.Panel
+        Return Section31
+    End Function
+    Friend SectionSelector As Object
+    Friend Function GetSectionSelector() As Object
+        Return SectionSelector
+    End Function
+    Friend ShortNameInput As Object
+    Friend Function GetShortNameInput() As Object
+        Return ShortNameInput
+    End Function
+    Friend ShortSurnameInput As Object
+    Friend Function GetShortSurnameInput() As Object
+        Return ShortSurnameInput
+    End Function
+    Friend WithEvents ShortTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents SidePanel As System.Windows.Forms.Panel
+    Friend Function GetSidePanel() As System.Windows.Forms.Panel
+        Return SidePanel
+    End Function
+    Friend WithEvents Source As ButtonListPanel
+    Friend Function GetSource() As ButtonListPanel
+        Return Source
+    End Function
+    Friend WithEvents SpacerPanel As System.Windows.Forms.Panel
+    Friend WithEvents StatusLabel As System.Windows.Forms.Label
+    Friend WithEvents StatusLabel2 As System.Windows.Forms.Label
+    Friend StreetInput As Object
+    Friend Function GetStreetInput() As Object
+        Return StreetInput
+    End Function
+    Friend WithEvents SummaryCaption As System.Windows.Forms.Label
+    Friend WithEvents SummaryPanel As System.Windows.Forms.Panel
+    Friend Function GetSummaryPanel() As System.Windows.Forms.Panel
+        Return SummaryPanel
+    End Function
+    Friend WithEvents SummaryPanel2 As System.Windows.Forms.Panel
+    Friend Surname1Input As Object
+    Friend Function GetSurname1Input() As Object
+        Return Surname1Input
+    End Function
+    Friend Surname2Input As Object
+    Friend Function GetSurname2Input() As Object
+        Return Surname2Input
+    End Function
+    Friend WithEvents SurnameTextBox As New System.Windows.Forms.TextBox
+    Friend Function GetSurnameTextBox() As System.Windows.Forms.TextBox
+        Return SurnameTextBox
+    End Function
+    Friend TaskCapture1 As Object
+    Friend Function GetTaskCapture1() As Object
+        Return TaskCapture1
+    End Function
+    Friend TaskCapture2 As Object
+    Friend Function GetTaskCapture2() As Object
+        Return TaskCapture2
+    End Function
+    Friend WithEvents TasksPanel As New System.Windows.Forms.Panel
+    Friend Function GetTasksPanel() As System.Windows.Forms.Panel
+        Return TasksPanel
+    End Function
+    Friend WithEvents TaxCheckBox As New System.Windows.Forms.CheckBox
+    Friend Function GetTaxCheckBox() As System.Windows.Forms.CheckBox
+        Return TaxCheckBox
+    End Function
+    Friend WithEvents TaxLabel As System.Windows.Forms.Label
+    Friend WithEvents TaxRateTextBox As New System.Windows.Forms.TextBox
+    Friend Function GetTaxRateTextBox() As System.Windows.Forms.TextBox
+        Return TaxRateTextBox
+    End Function
+    Friend WithEvents TaxTextBox As System.Windows.Forms.TextBox
+    Friend Function GetTaxTextBox() As System.Windows.Forms.TextBox
+        Return TaxTextBox
+    End Function
+    Friend WithEvents TemplateLabel As New System.Windows.Forms.Label
+    Friend Function GetTemplateLabel() As System.Windows.Forms.Label
+        Return TemplateLabel
+    End Function
+    Friend WithEvents TemplateTextBox As New System.Windows.Forms.TextBox
+    Friend Function GetTemplateTextBox() As System.Windows.Forms.TextBox
+        Return TemplateTextBox
+    End Function
+    Friend WithEvents ThirdChoiceRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents ThirdLineLabel As System.Windows.Forms.Label
+    Friend WithEvents ThirdLineTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents TitleLabel As System.Windows.Forms.Label
+    Friend WithEvents TitleLabel2 As System.Windows.Forms.Label
+    Friend ToolTipProvider As Object
+    Friend Function GetToolTipProvider() As Object
+        Return ToolTipProvider
+    End Function
+    Friend WithEvents Toolbar27 As System.Windows.Forms.ToolStrip
+    Friend Function GetToolbar27() As System.Windows.Forms.ToolStrip
+        Return Toolbar27
+    End Function
+    Friend Sub SetToolbar27(ByVal value As System.Windows.Forms.ToolStrip)
+        Toolbar27 = value
+    End Sub
+    Friend WithEvents ToolbarPanel As System.Windows.Forms.Panel
+    Friend Function GetToolbarPanel() As System.Windows.Forms.Panel
+        Return ToolbarPanel
+    End Function
+    Friend WithEvents ToolbarPanel2 As System.Windows.Forms.Panel
+    Friend Function GetToolbarPanel2() As System.Windows.Forms.Panel
+        Return ToolbarPanel2
+    End Function
+    Friend WithEvents TopPanel As System.Windows.Forms.Panel
+    Friend Function GetTopPanel() As System.Windows.Forms.Panel
+        Return TopPanel
+    End Function
+    Friend TradeNameInput As Object
+    Friend Function GetTradeNameInput() As Object
+        Return TradeNameInput
+    End Function
+    Friend WithEvents TypeOptionPanel As System.Windows.Forms.Panel
+    Friend WithEvents TypesCapture As New objCaptura.Captura
+    Friend Function GetTypesCapture() As objCaptura.Captura
+        Return TypesCapture
+    End Function
+    Friend WithEvents VisitsCapture As New objCaptura.Captura
+    Friend Function GetVisitsCapture() As objCaptura.Captura
+        Return VisitsCapture
+    End Function
+    Friend WithEvents ZipLabel As System.Windows.Forms.Label
+    Friend WithEvents ZipTextBox As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,151 @@
+Imports DrataLor.Estructuras
+
+''' <summary>
+''' Base of the list pages that MainForm shows in its content panel: a toolbar over a list of
+''' records. A page fills the list in Configure, handles its toolbar buttons in ExecuteCommand and
+''' opens the selected row in EditSelectedItem (double click or Enter).
+''' </summary>
+Public Class BaseForm
+    Inherits System.Windows.Forms.UserControl
+
+    Private WithEvents mStrip As New ToolStrip With {.Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden}
+    Private WithEvents mList As New ListView With {.Dock = DockStyle.Fill, .View = View.Details, .FullRowSelect = True, .HideSelection = False, .MultiSelect = False}
+
+    ' Set by Configure: the record the page lists for and the object type passed on to the
+    ' record windows.
+    Protected RecordId As Long
+    Protected ObjectType As dcTipoObjeto
+    ' True once the page has filled its list; Configure(False, ...) keeps the list then.
+    Protected IsLoaded As Boolean = False
+
+    Public Sub New()
+        Controls.Add(mList)
+        Controls.Add(mStrip)
+    End Sub
+
+    Public Overridable Sub Configure(ByVal reload As Boolean, ByVal id As Long, ByVal parentId As Long, ByVal relatedId As Long, ByVal objectType As dcTipoObjeto)
+        RecordId = id
+        Me.ObjectType = objectType
+    End Sub
+
+    ''' <summary>Handles a toolbar button; the command is the button's name.</summary>
+    Protected Overridable Sub ExecuteCommand(ByVal command As String)
+    End Sub
+
+    ''' <summary>Opens the selected row.</summary>
+    Protected Overridable Sub EditSelectedItem()
+    End Sub
+
+    ''' <summary>The page's name in the language tables (window texts and messages).</summary>
+    Public Overridable ReadOnly Property ScreenName() As String
+        Get
+            Return Me.Name
+        End Get
+    End Property
+
+    Protected ReadOnly Property ItemListView() As ListView
+        Get
+            Return mList
+        End Get
+    End Property
+
+    Protected ReadOnly Property ItemStrip() As ToolStrip
+        Get
+            Return mStrip
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Loads the page's texts and builds the toolbar once: new, edit, delete and refresh, each
+    ''' named with the command ExecuteCommand receives.
+    ''' </summary>
+    Protected Sub InitializeList()
+        FormManager.Languages.CargarOpcionesVentana(Me, 2, ScreenName, False, True, Nothing, True, Nothing)
+        If mStrip.Items.Count = 0 Then
+            FormManager.AddSeparator(mStrip, StringResolver.Decode(-2072617850))
+            AddCommand(StringResolver.Decode(-2072617754), 1)
+            AddCommand(StringResolver.Decode(-2072617155), 2)
+            AddCommand(StringResolver.Decode(-2072617195), 3)
+            AddCommand(StringResolver.Decode(-2072583286), 4)
+        End If
+    End Sub
+
+    Private Sub AddCommand(ByVal command As String, ByVal position As Integer)
+        FormManager.AddToolStripButton(ScreenName, mStrip, command, position, command, String.Empty, 0, AddressOf Command_Click, 1)
+    End Sub
+
+    Private Sub Command_Click(ByVal sender As Object, ByVal e As EventArgs)
+        ExecuteCommand(CType(sender, ToolStripItem).Name)
+    End Sub
+
+    ''' <summary>Selects the first row when none is selected.</summary>
+    Protected Sub UpdateControls()
+        If mList.Items.Count > 0 AndAlso mList.SelectedItems.Count = 0 Then
+            FormManager.Functions.SeleccionarUltimo(mList, 0, True)
+        End If
+    End Sub
+
+    ''' <summary>Stops drawing the list while it is filled; clear empties it first.</summary>
+    Protected Sub BeginListUpdate(ByVal clear As Boolean)
+        Me.Cursor = Cursors.WaitCursor
+        mList.BeginUpdate()
+        If clear Then
+            mList.Items.Clear()
+            mList.Groups.Clear()
+        End If
+    End Sub
+
+    ''' <summary>Draws the list again; selectLast selects its last row.</summary>
+    Protected Sub EndListUpdate(ByVal selectLast As Boolean)
+        mList.EndUpdate()
+        If selectLast AndAlso mList.Items.Count > 0 Then
+            FormManager.Functions.SeleccionarUltimo(mList, mList.Items.Count - 1)
+        End If
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' Adds a row keyed by its id, or with update True changes the row of that id (adding it
+    ''' when missing). A record window calls it through ListRefreshHandler after saving.
+    ''' </summary>
+    Protected Sub AddListItem(ByVal id As Long, ByVal text As String, ByVal text2 As String, ByVal text3 As String, ByVal update As Boolean, ByVal group As String, ByVal toolTip As String, ByVal imageKey As String)
+        Dim item As ListViewItem
+        Dim key As String = CStr(id)
+        If update AndAlso mList.Items.ContainsKey(key) Then
+            item = mList.Items(key)
+            item.SubItems.Clear()
+            item.Text = text
+        Else
+            item = New ListViewItem(text) With {.Name = key, .Tag = id}
+            mList.Items.Add(item)
+        End If
+        item.SubItems.Add(text2)
+        item.SubItems.Add(text3)
+        If group <> String.Empty Then item.Group = mList.Groups(group)
+        item.ToolTipText = toolTip
+        If imageKey <> String.Empty Then item.ImageKey = imageKey
+        If update Then FormManager.Functions.SeleccionarUltimo(mList, item.Index)
+    End Sub
+
+    ''' <summary>
+    ''' The id of the selected row, 0 when none. Unless silent, asks first and gives 0 on No;
+    ''' unless keep, the row leaves the list. The caller deletes the record itself.
+    ''' </summary>
+    Protected Function GetSelectedItemId(ByVal silent As Boolean, ByVal keep As Boolean) As Long
+        Dim id As Long = FormManager.Functions.ItemID(mList)
+        If id = 0 Then Return 0
+        If Not silent Then
+            If MsgBox(FormManager.Languages.MensajePantallaReferencia(ScreenName, "MENSAJE", 1, String.Empty), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, mList.SelectedItems(0).Text) <> MsgBoxResult.Yes Then Return 0
+        End If
+        If Not keep Then mList.Items.Remove(mList.SelectedItems(0))
+        Return id
+    End Function
+
+    Private Sub RecordList_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles mList.DoubleClick
+        EditSelectedItem()
+    End Sub
+
+    Private Sub RecordList_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles mList.KeyDown
+        If e.KeyCode = Keys.Enter Then EditSelectedItem()
+    End Sub
+End Class
