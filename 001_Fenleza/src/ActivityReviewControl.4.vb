@@ -211,13 +211,13 @@ Partial Public NotInheritable Class ActivityReviewControl
                         GetDescriptionTextBox().Text = code
                     Case acRevisionActividad.ListaContactos
                         GetStepEditor().MostrarObjetivo = AppGlobals.Variables.MostrarActividadNombre(AppGlobals.Connection, _workflowLine.IndiceActividad)
-                        GetStepEditor().LoadContacts(True, _workflowLine.Empresa, _workflowLine.IndiceCliente, _workflowLine.IndiceProcesoLineaFlujoTrabajo, dcTipoObjeto.Actividad, _workflowLine.IndiceActividad, dcTipoObjeto.Tarea, LicenseManager.CurrentUser.ID, _workflowLine, 0, acTipoActividad.PasosManuales)
+                        GetStepEditor().Initialize(True, _workflowLine.Empresa, _workflowLine.IndiceCliente, _workflowLine.IndiceProcesoLineaFlujoTrabajo, dcTipoObjeto.Actividad, _workflowLine.IndiceActividad, dcTipoObjeto.Tarea, LicenseManager.CurrentUser.ID, _workflowLine, 0, acTipoActividad.PasosManuales)
 
                         Select Case _objectType
                             Case dcTipoObjeto.Flujo, dcTipoObjeto.Tarea, dcTipoObjeto.FlujoLinea
-                                GetStepEditor().SetEditable(False)
+                                GetStepEditor().SetEditMode(False)
                             Case Else
-                                GetStepEditor().SetEditable(True)
+                                GetStepEditor().SetEditMode(True)
                         End Select
 
                     Case acRevisionActividad.Correo

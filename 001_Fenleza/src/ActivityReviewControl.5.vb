@@ -311,7 +311,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         If e = flEstadoPaso.Pendiente Then
             AppGlobals.Connection.Ejecutar("Call spIUFP_EliminarFlujoTrabajoTransaccionDocumento(" & _workflowLine.IndiceProcesoLineaFlujoTrabajo & " And IndiceTipoDocumento=" & 2 & " And IndiceDocumento=" & a, False)
         End If
-        Me.ReloadActivity()
+        Me.ResetRevision(True)
     End Sub
 
     Private Shared Function QuoteSqlText(ByVal value As String) As String

@@ -123,9 +123,9 @@ Partial Public NotInheritable Class ActivityReviewControl
 
         Select Case ReviewState
             Case acRevisionActividad.Autorizacion
-                If Not GetStepEditor().IsInitialized Then
+                If Not GetStepEditor().IsEditing Then
                     GetStepEditor().Initialize(True, _workflowLine.Empresa, _workflowLine.IndiceCliente, _workflowLine.IndiceProcesoLineaFlujoTrabajo, dcTipoObjeto.ProcesoLineaFlujoTrabajo, _workflowLine.IndiceActividad, dcTipoObjeto.Actividad, LicenseManager.CurrentUser.ID, _workflowLine, 0, acTipoActividad.Autorizacion)
-                    GetStepEditor().LockEditing(False)
+                    GetStepEditor().SetEditMode(False)
                 End If
             Case acRevisionActividad.Captura
             Case acRevisionActividad.Consulta
@@ -147,7 +147,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         ' failure returns False, and only a full pass raises the change notice with True.
         If _actionFlags(1) AndAlso Not SaveReviewData() Then Return False
         If _actionFlags(4) AndAlso Not TryCloseReview() Then Return False
-        If Not GetStepEditor().SaveChanges(False) Then Return False
+        If Not GetStepEditor().TrySave(False) Then Return False
 
         If _activityChanged IsNot Nothing Then
             _activityChanged.Invoke(True)

@@ -80,14 +80,6 @@ Partial Class ActivityReviewControl
         Return StepEditor
     End Function
     Friend WithEvents StepPanel As System.Windows.Forms.Panel
-    Friend StepState As Object
-    Friend Sub SetStepState(ByVal value As Object)
-        StepState = value
-    End Sub
-    Friend StepStatus As Object
-    Friend Sub SetStepStatus(ByVal value As Object)
-        StepStatus = value
-    End Sub
     Friend WithEvents SummaryPanel As System.Windows.Forms.Panel
     Friend Function GetSummaryPanel() As System.Windows.Forms.Panel
         Return SummaryPanel

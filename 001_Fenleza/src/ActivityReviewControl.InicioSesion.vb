@@ -102,9 +102,9 @@ Partial Public NotInheritable Class ActivityReviewControl
 
                 ' Each tag on TaskList makes its step mandatory. A missing tag skips that step's
                 ' check.
-                If TaskList.Tags.Contains(StringDecoder.GetString(-943457242)) AndAlso _
+                If TaskList._buttons.Contains(StringDecoder.GetString(-943457242)) AndAlso _
                     ComputeStepState(acRevisionActividad.Servicio) <> flEstadoPaso.Revisado Then Exit Sub
-                If TaskList.Tags.Contains(StringDecoder.GetString(-943668181)) AndAlso _
+                If TaskList._buttons.Contains(StringDecoder.GetString(-943668181)) AndAlso _
                     ComputeStepState(acRevisionActividad.Refaccion) <> flEstadoPaso.Revisado Then Exit Sub
 
                 If Not _flowHandler Is Nothing Then _flowHandler()
@@ -188,7 +188,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                 Case acRevisionActividad.Refaccion
                     Return DocumentationControl.BarraBotones
                 Case acRevisionActividad.Traslado
-                    Return StepEditor.Toolbar
+                    Return StepEditor.GetToolStripMain()
                 Case acRevisionActividad.Refacturacion
                     ' For Refacturacion the toolbar depends on the phase. Phase 0 uses
                     ' FooterToolbar, phase 1 uses StepEditor, and any other phase has none.
@@ -196,7 +196,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                         Case 0
                             Return FooterToolbar
                         Case 1
-                            Return StepEditor.Toolbar
+                            Return StepEditor.GetToolStripMain()
                         Case Else
                             Return Nothing
                     End Select
@@ -421,17 +421,17 @@ Partial Public NotInheritable Class ActivityReviewControl
                 Case dcTipoObjeto.Servicio
                     ' With both tags present, both steps must be Revisado. With only one tag, only
                     ' that step counts. With neither tag, the buttons stay hidden.
-                    If TaskList.Tags.Contains(StringDecoder.GetString(-943457242)) And _
-                        TaskList.Tags.Contains(StringDecoder.GetString(-943668181)) Then
+                    If TaskList._buttons.Contains(StringDecoder.GetString(-943457242)) And _
+                        TaskList._buttons.Contains(StringDecoder.GetString(-943668181)) Then
                         If ComputeStepState(acRevisionActividad.Servicio) = flEstadoPaso.Revisado And _
                             ComputeStepState(acRevisionActividad.Refaccion) = flEstadoPaso.Revisado Then
                             bo = True
                         End If
-                    ElseIf TaskList.Tags.Contains(StringDecoder.GetString(-943457242)) Then
+                    ElseIf TaskList._buttons.Contains(StringDecoder.GetString(-943457242)) Then
                         If ComputeStepState(acRevisionActividad.Servicio) = flEstadoPaso.Revisado Then
                             bo = True
                         End If
-                    ElseIf TaskList.Tags.Contains(StringDecoder.GetString(-943668181)) Then
+                    ElseIf TaskList._buttons.Contains(StringDecoder.GetString(-943668181)) Then
                         If ComputeStepState(acRevisionActividad.Refaccion) = flEstadoPaso.Revisado Then
                             bo = True
                         End If

@@ -63,7 +63,7 @@ Friend Module AppGlobals
         Connection.GuardarLlave(llave, valor)
     End Sub
 
-    Friend Sub AddToolStripButton(ByVal grupo As String, ByRef barra As System.Windows.Forms.ToolStrip, ByVal nombre As String, ByVal indiceImagen As Integer, ByVal texto As String, ByVal clave As String, ByVal valor As Long, ByVal evento As EventHandler, ByVal nombrePadre As String, ByVal tipo As Byte)
+    Friend Sub AddToolStripButton(ByVal grupo As String, ByRef barra As System.Windows.Forms.ToolStrip, ByVal nombre As String, ByVal indiceImagen As Integer, ByVal texto As String, ByVal clave As String, ByVal valor As Long, ByVal evento As EventHandler, Optional ByVal nombrePadre As String = "", Optional ByVal tipo As Byte = 1)
         Dim objControl As System.Windows.Forms.Control
         objControl = barra
         Languages.AgregarBoton(grupo, objControl, nombre, indiceImagen, texto, clave, valor, evento, nombrePadre, tipo)
@@ -219,7 +219,7 @@ Friend Module AppGlobals
     ''' <summary>
     ''' Opens a window with indiceOrigen fixed at 0.
     ''' </summary>
-    Friend Function OpenFormByName(ByVal NombreVentana As String, ByVal idRegistro As Long, ByVal idSubRegistro As Long, ByVal filaEnlace As Long, ByVal idLineaFlujoTrabajo As Long, ByVal idDocumentacionLista As Long, ByVal IdRegistroPlantilla As Long, ByVal tipoObjeto As DrataLor.Estructuras.dcTipoObjeto, ByVal objLineaFlujoTrabajo As DrataLor.clsLineaFlujoTrabajo, ByVal ctrControlOrigen As System.Windows.Forms.Control, ByVal ventanaGuardado As Fenleza.frmDatos.GuardadoHandler, ByVal anteriorSiguiente As Fenleza.frmDatos.NavegacionHandler, ByVal cargarAsincrono As Boolean, ByVal idDocumento As Long, ByVal grTipoBitacora As Long, ByVal idMovimientoAvance As Long) As Fenleza.frmDatos
+    Friend Function OpenFormByName(ByVal NombreVentana As String, ByVal idRegistro As Long, Optional ByVal idSubRegistro As Long = 0, Optional ByVal filaEnlace As Long = 0, Optional ByVal idLineaFlujoTrabajo As Long = 0, Optional ByVal idDocumentacionLista As Long = 0, Optional ByVal IdRegistroPlantilla As Long = 0, Optional ByVal tipoObjeto As DrataLor.Estructuras.dcTipoObjeto = 0, Optional ByVal objLineaFlujoTrabajo As DrataLor.clsLineaFlujoTrabajo = Nothing, Optional ByVal ctrControlOrigen As System.Windows.Forms.Control = Nothing, Optional ByVal ventanaGuardado As Fenleza.frmDatos.GuardadoHandler = Nothing, Optional ByVal anteriorSiguiente As Fenleza.frmDatos.NavegacionHandler = Nothing, Optional ByVal cargarAsincrono As Boolean = False, Optional ByVal idDocumento As Long = 0, Optional ByVal grTipoBitacora As Long = 0, Optional ByVal idMovimientoAvance As Long = 0) As Fenleza.frmDatos
         Dim indiceOrigen As Long = 0
         Return CreateOrShowForm(indiceOrigen, NombreVentana, idRegistro, idSubRegistro, filaEnlace, idLineaFlujoTrabajo, idDocumentacionLista, IdRegistroPlantilla, tipoObjeto, objLineaFlujoTrabajo, ctrControlOrigen, ventanaGuardado, anteriorSiguiente, cargarAsincrono, idDocumento, grTipoBitacora, idMovimientoAvance)
     End Function

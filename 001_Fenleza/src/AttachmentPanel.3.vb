@@ -148,8 +148,8 @@ Partial Friend NotInheritable Class AttachmentPanel
                             Me.GetFilterActiveRadio().Checked = True
                             Me.GetFilterInactiveRadio().Hide()
                     End Select
-                    If IdChangedCallback IsNot Nothing Then
-                        IdChangedCallback(Me.GetCompanyCombo().Tag)
+                    If IdChangedCallbackEvent IsNot Nothing Then
+                        IdChangedCallbackEvent(Me.GetCompanyCombo().Tag)
                     End If
                     Me.GetContactSelector().MostrarGuardar(False, False)
                     Me.GetCompanySelector().MostrarGuardar(False, False)

@@ -160,7 +160,7 @@ Partial Friend NotInheritable Class AttachmentPanel
         End Select
         ClientIndex = CLng(.Item(StringDecoder.GetString(-943665329)))
 
-        cambioId = IdChangedCallback
+        cambioId = IdChangedCallbackEvent
         If cambioId IsNot Nothing Then
           cambioId.Invoke(CLng(GetCompanyBox().Tag))
         End If
@@ -309,7 +309,7 @@ Partial Friend NotInheritable Class AttachmentPanel
           GetReadTimer().Start()
         End If
 
-        cambioSeleccion = Session
+        cambioSeleccion = SessionEvent
         If cambioSeleccion IsNot Nothing Then
           cambioSeleccion.Invoke(CStr(.Item(StringDecoder.GetString(-943714839))))
         End If

@@ -9,8 +9,8 @@ Partial Friend NotInheritable Class AttachmentPanel
             ' action.
             Select Case CType(a, System.Windows.Forms.ToolStripItem).Name
                 Case "BotonNuevo"
-                    If Not ResultViewState Is Nothing Then
-                        ResultViewState(True)
+                    If Not ResultViewStateEvent Is Nothing Then
+                        ResultViewStateEvent(True)
                     End If
                     If Not Handler Is Nothing Then
                         Handler()
@@ -178,16 +178,16 @@ Partial Friend NotInheritable Class AttachmentPanel
         ' The colour always follows the checked state. Callbacks run only while
         ' _clientSelectionEnabled is set, so changing the radios from code can skip them.
         If _clientSelectionEnabled = False Then Exit Sub
-        If Not Me.ResultViewState Is Nothing Then Me.ResultViewState(True)
+        If Not Me.ResultViewStateEvent Is Nothing Then Me.ResultViewStateEvent(True)
         UpdateControlVisibility()
         If Me.GetFilterAllRadio().Checked = True Then
             ' The "all" filter drops the selected client index.
             ClientIndex = 0
         End If
-        If Not Me.IdChangedCallback Is Nothing Then Me.IdChangedCallback(CLng(Me.TipoDireccion.Tag))
+        If Not Me.IdChangedCallbackEvent Is Nothing Then Me.IdChangedCallbackEvent(CLng(Me.TipoDireccion.Tag))
     End Sub
     Private Sub OnActivated(a As System.Object, e As System.EventArgs)
-        If Not Me.ResultViewState Is Nothing Then Me.ResultViewState(True)
+        If Not Me.ResultViewStateEvent Is Nothing Then Me.ResultViewStateEvent(True)
     End Sub
     Private Sub UpdateControlVisibility()
         ' These panels need a positive address-type Tag, and _companyAlwaysHidden must be off.
@@ -220,12 +220,12 @@ Partial Friend NotInheritable Class AttachmentPanel
                             ' does not spin. The host is disabled through Updater for that time.
                             .Show(Me.FindForm)
                             AddHandler .Seleccionados, AddressOf FillSelectedItems
-                            If Not Updater Is Nothing Then Updater(False)
+                            If Not UpdaterEvent Is Nothing Then UpdaterEvent(False)
                             While .Abierto = True
                                 Application.DoEvents()
                                 Threading.Thread.Sleep(AppGlobals.PollIntervalMs)
                             End While
-                            If Not Updater Is Nothing Then Updater(True)
+                            If Not UpdaterEvent Is Nothing Then UpdaterEvent(True)
                             ' The handler is removed after the window closes so a reused form does
                             ' not add rows twice.
                             RemoveHandler .Seleccionados, AddressOf FillSelectedItems
@@ -263,7 +263,7 @@ Partial Friend NotInheritable Class AttachmentPanel
         Loop
     End Sub
     Private Sub OnGeneralEnabledChanged(a As Boolean)
-        If Not Updater Is Nothing Then Updater(a)
+        If Not UpdaterEvent Is Nothing Then UpdaterEvent(a)
     End Sub
     Private Sub FillSelectedItems(a As Collection)
         For Each ItemContacto As celValores In a

@@ -427,7 +427,7 @@ Partial Friend NotInheritable Class AttachmentPanel
         ' This is reached only when no case has left early with Exit Sub. An empty selection, or a
         ' reference without usable text, never raises it. Case Else and unknown command ids still
         ' raise it, always with True.
-        Dim handler As CompanyLoadedEventHandler = Me.ResultViewState
+        Dim handler As CompanyLoadedEventHandler = Me.ResultViewStateEvent
         If handler IsNot Nothing Then handler.Invoke(True)
     End Sub
 

@@ -86,7 +86,7 @@ Partial Friend NotInheritable Class AttachmentPanel
     Private Sub NotifyReady(ByVal listo As Boolean)
         ' The handler is copied to a local so it cannot become Nothing between the check and the
         ' call.
-        Dim handler As CompanyLoadedEventHandler = ResultViewState
+        Dim handler As CompanyLoadedEventHandler = ResultViewStateEvent
         If handler IsNot Nothing Then
             handler.Invoke(True)
         End If

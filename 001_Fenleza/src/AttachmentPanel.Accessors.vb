@@ -38,8 +38,8 @@ Partial Class AttachmentPanel
     Friend Function GetCancelButton() As System.Windows.Forms.Button
         Return CancelButton
     End Function
-    Friend WithEvents ClientCodeBox As New System.Windows.Forms.TextBox
-    Friend Function GetClientCodeBox() As System.Windows.Forms.TextBox
+    Friend WithEvents ClientCodeBox As New DrataLor.ocxCodigoCliente
+    Friend Function GetClientCodeBox() As DrataLor.ocxCodigoCliente
         Return ClientCodeBox
     End Function
     Friend WithEvents ClientLabel As New System.Windows.Forms.Label
@@ -77,9 +77,8 @@ Partial Class AttachmentPanel
     Friend Function GetContactsLabel() As System.Windows.Forms.Label
         Return ContactsLabel
     End Function
-    Friend ContentEditor As Object
-    Friend Function GetContentEditor() As Object
-        Return ContentEditor
+    Friend Function GetContentEditor() As DrataLor.ocxHTML
+        Return txt_html_mensaje_correo_a_enviar
     End Function
     Friend WithEvents ContentPanel As System.Windows.Forms.Panel
     Friend Function GetContentPanel() As System.Windows.Forms.Panel
@@ -151,17 +150,16 @@ Partial Class AttachmentPanel
     Friend Function GetLocationsList() As Object
         Return LocationsList
     End Function
-    Friend MessageEditor As Object
-    Friend Function GetMessageEditor() As Object
-        Return MessageEditor
+    Friend Function GetMessageEditor() As DrataLor.ocxHTML
+        Return txt_html_mensaje_correo_a_enviar
     End Function
     Friend WithEvents NavigationPanel As System.Windows.Forms.Panel
     Friend WithEvents NumberLabel As New System.Windows.Forms.Label
     Friend Function GetNumberLabel() As System.Windows.Forms.Label
         Return NumberLabel
     End Function
-    Friend WithEvents OpportunityCodeBox As New System.Windows.Forms.TextBox
-    Friend Function GetOpportunityCodeBox() As System.Windows.Forms.TextBox
+    Friend WithEvents OpportunityCodeBox As New DrataLor.ocxCodigoCliente
+    Friend Function GetOpportunityCodeBox() As DrataLor.ocxCodigoCliente
         Return OpportunityCodeBox
     End Function
     Friend WithEvents OptionsToolStrip As System.Windows.Forms.ToolStrip
@@ -221,9 +219,8 @@ Partial Class AttachmentPanel
         Return TitleBox
     End Function
     Friend WithEvents TitleLabel As System.Windows.Forms.Label
-    Friend ToolBar As Object
-    Friend Function GetToolBar() As Object
-        Return ToolBar
+    Friend Function GetToolBar() As System.Windows.Forms.ToolStrip
+        Return tls_titulo
     End Function
     Friend WithEvents ToolbarPanel As System.Windows.Forms.Panel
     Friend WithEvents TypeLabel As New System.Windows.Forms.Label

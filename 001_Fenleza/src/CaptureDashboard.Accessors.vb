@@ -13,7 +13,7 @@ Partial Class CaptureDashboard
     Friend Sub SetButtonPanel(ByVal value As System.Windows.Forms.Panel)
         ButtonPanel = value
     End Sub
-    Friend WithEvents CancelButton As System.Windows.Forms.Button
+    Friend Shadows WithEvents CancelButton As System.Windows.Forms.Button
     Friend Function GetCancelButton() As System.Windows.Forms.Button
         Return CancelButton
     End Function
@@ -27,7 +27,7 @@ Partial Class CaptureDashboard
     Friend Sub SetCaptionLabel(ByVal value As System.Windows.Forms.Label)
         CaptionLabel = value
     End Sub
-    Friend WithEvents Capture As objCaptura.Captura
+    Friend Shadows WithEvents Capture As objCaptura.Captura
     Friend Function GetCapture() As objCaptura.Captura
         Return Capture
     End Function

@@ -132,7 +132,7 @@ Partial Class ColumnSetupControl
             ' The switches that follow run in order, and a later one overrides an earlier one on
             ' the same column. The parent-type switch runs first, then the document-type switches,
             ' so a type listed in both ends up with the document-type setting.
-            Select Case Me._parentType
+            Select Case Me._objectType
                 Case Estructuras.dcTipoObjeto.Busquedas
 
                     Select Case Me._documentType
@@ -210,7 +210,7 @@ Partial Class ColumnSetupControl
 
                     ' This is a second switch on the parent type. Parent types not listed here
                     ' leave every column and the flag as they are.
-                    Select Case Me._parentType
+                    Select Case Me._objectType
                         Case Estructuras.dcTipoObjeto.FichasTecnicas, Estructuras.dcTipoObjeto.MacrosColaborativos, Estructuras.dcTipoObjeto.HTML5Dos
                             GetResultsGrid().Columns(StringDecoder.GetString(-943626180)).Visible = False
                             GetResultsGrid().Columns(StringDecoder.GetString(-943716088)).Visible = False
@@ -289,13 +289,13 @@ Partial Class ColumnSetupControl
                     Case Estructuras.dcTipoObjeto.Documentos
                         ' VB's Or does not short-circuit, so HasPermission is called even when the
                         ' parent type alone already makes this True.
-                        formatocampos = (LicenseManager.HasPermission(StringDecoder.GetString(-943480614), Me._contextId)) Or (Me._parentType = Estructuras.dcTipoObjeto.FichasTecnicas) Or (Me._parentType = Estructuras.dcTipoObjeto.MacrosColaborativos)
+                        formatocampos = (LicenseManager.HasPermission(StringDecoder.GetString(-943480614), Me._contextId)) Or (Me._objectType = Estructuras.dcTipoObjeto.FichasTecnicas) Or (Me._objectType = Estructuras.dcTipoObjeto.MacrosColaborativos)
 
                     Case Estructuras.dcTipoObjeto.Hipervinculos
-                        formatocampos = (LicenseManager.HasPermission(StringDecoder.GetString(-943643334), Me._contextId)) Or (Me._parentType = Estructuras.dcTipoObjeto.FichasTecnicas) Or (Me._parentType = Estructuras.dcTipoObjeto.MacrosColaborativos)
+                        formatocampos = (LicenseManager.HasPermission(StringDecoder.GetString(-943643334), Me._contextId)) Or (Me._objectType = Estructuras.dcTipoObjeto.FichasTecnicas) Or (Me._objectType = Estructuras.dcTipoObjeto.MacrosColaborativos)
 
                     Case Estructuras.dcTipoObjeto.FichasTecnicasDatos
-                        formatocampos = (LicenseManager.HasPermission(StringDecoder.GetString(-943642361), Me._contextId)) Or (Me._parentType = Estructuras.dcTipoObjeto.MacrosColaborativos)
+                        formatocampos = (LicenseManager.HasPermission(StringDecoder.GetString(-943642361), Me._contextId)) Or (Me._objectType = Estructuras.dcTipoObjeto.MacrosColaborativos)
 
                     Case Estructuras.dcTipoObjeto.Catalogos
                         formatocampos = (LicenseManager.HasPermission(StringDecoder.GetString(-943480603), Me._contextId))
@@ -339,7 +339,7 @@ Partial Class ColumnSetupControl
                 ' gets no button at all.
                 xb = 1
 
-                If (Me._parentType = Estructuras.dcTipoObjeto.CapturaSecciones Or Me._parentType = Estructuras.dcTipoObjeto.DatosFicha) Then
+                If (Me._objectType = Estructuras.dcTipoObjeto.CapturaSecciones Or Me._objectType = Estructuras.dcTipoObjeto.DatosFicha) Then
                     Select Case Me._documentType
                         Case Estructuras.dcTipoObjeto.Tablas
                             If (LicenseManager.HasPermission(StringDecoder.GetString(-943479921), Me._contextId)) Then
@@ -377,7 +377,7 @@ Partial Class ColumnSetupControl
 
             ' Under the Busquedas parent, the extra button depends on _filterType, not on
             ' _documentType.
-            If Me._parentType = Estructuras.dcTipoObjeto.Busquedas Then
+            If Me._objectType = Estructuras.dcTipoObjeto.Busquedas Then
                 Select Case Me._filterType
                     Case Estructuras.dcTipoObjeto.CapturaSecciones
                         bar = GetToolBar()
@@ -421,7 +421,7 @@ Partial Class ColumnSetupControl
                     cicloexterno = True
             End Select
 
-            Select Case Me._parentType
+            Select Case Me._objectType
                 Case Estructuras.dcTipoObjeto.CapturaSecciones
                     If (LicenseManager.HasPermission(StringDecoder.GetString(-943480298), Me._contextId)) Then
                         cicloexterno = True
@@ -435,7 +435,7 @@ Partial Class ColumnSetupControl
 
             ' Even when the flag is True, the report separator, menu items and button are added
             ' only under these three parent types.
-            Select Case Me._parentType
+            Select Case Me._objectType
                 Case Estructuras.dcTipoObjeto.Busquedas, Estructuras.dcTipoObjeto.CapturaSecciones, Estructuras.dcTipoObjeto.DatosFicha
                     If (cicloexterno) Then
                         bar = GetToolBar()
@@ -450,7 +450,7 @@ Partial Class ColumnSetupControl
         End If
 
         ' This block is outside the empty-toolbar check, so it runs on every call.
-        Select Case Me._parentType
+        Select Case Me._objectType
             Case Estructuras.dcTipoObjeto.CapturaSecciones
                 If Me._documentType = Estructuras.dcTipoObjeto.Consultas Then
                     If (LicenseManager.HasPermission(StringDecoder.GetString(-943513467), Me._contextId)) Then
@@ -504,15 +504,15 @@ Partial Class ColumnSetupControl
         ' numeric value, so Nombre "Campos" with a type value of 7 gives "Campos7".
         GetDateSelector().Iniciar(My.Application.Info, Me._contextId, Nothing, Nombre & Me._documentType, False)
         GetDateSelector().Cargar(GetSearchPanel())
-        GetReportOptions().Cargar(False)
+        GetSearchBox().Cargar(False)
 
-        Select Case Me._parentType
+        Select Case Me._objectType
             ' For these parent types the command bar and report options are hidden after
             ' everything is built, and two toolbar items are hidden by name. Those items must
             ' already have been added above.
             Case Estructuras.dcTipoObjeto.FichasTecnicas, Estructuras.dcTipoObjeto.MacrosColaborativos, Estructuras.dcTipoObjeto.PaginasHTML5, Estructuras.dcTipoObjeto.HTML5Dos, Estructuras.dcTipoObjeto.Tablas, Estructuras.dcTipoObjeto.SubContenidos
                 GetCommandBar().Hide()
-                GetReportOptions().Hide()
+                GetSearchBox().Hide()
                 Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943597625), False, True)
                 Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943485207), False, True)
 
@@ -520,7 +520,7 @@ Partial Class ColumnSetupControl
         ' The top panel colour is set on every call, after the parent-type hides.
         GetTopPanel().BackColor = ColorPalette.FondoEstado
 
-        Select Case Me._parentType
+        Select Case Me._objectType
             Case Estructuras.dcTipoObjeto.CapturaSecciones, Estructuras.dcTipoObjeto.DatosFicha
                 Dim vaControl As Control
                 For Each vaControl In GetStatusPanel().Controls
@@ -528,7 +528,7 @@ Partial Class ColumnSetupControl
                         ' The stored value and each radio's Tag are both compared as integers. A
                         ' radio whose Tag is Nothing counts as 0, and a non-numeric Tag makes CInt
                         ' throw. If no Tag matches, no radio is checked here.
-                        If CInt(ReadKeyValue(StringDecoder.GetString(-943587267) & Nombre & Me._parentType, 1)) = CInt(vaControl.Tag) Then
+                        If CInt(ReadKeyValue(StringDecoder.GetString(-943587267) & Nombre & Me._objectType, 1)) = CInt(vaControl.Tag) Then
                             CType(vaControl, RadioButton).Checked = True
                         End If
                     End If

@@ -370,7 +370,7 @@ Partial Public NotInheritable Class ColumnSetupControl
         Me.LoadRecords(DrataLor.Estructuras.grTipoFiltro.Referencia, String.Empty)
     End Sub
     Public Sub FocusSearch()
-        Me.ctlBuscar.DarFoco(String.Empty, False)
+        Me.GetSearchBox().DarFoco(String.Empty, False)
     End Sub
     Private Sub SelectGrid(seleccionar As Boolean)
         Me.ResultsGrid.Select()
@@ -383,7 +383,7 @@ Partial Public NotInheritable Class ColumnSetupControl
         ctl.Select()
 
         ' The position comes from the command bar, based on the panel width.
-        Dim pnt As Point = Me.ctlComandos.Posicion(nombre, ctl.Width)
+        Dim pnt As Point = Me.GetCommandBar().Posicion(nombre, ctl.Width)
         If ctl IsNot Nothing Then ctl.Location = pnt : ctl.Show() : ctl.BringToFront()
     End Sub
     Private Sub HideControls()
@@ -401,7 +401,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                 If pnl.Name.Contains("pnl_") Then pnl.Hide()
             End If
         Next
-        If limpiarUltimo = True Then Me.ctlComandos.UltimoMostrado = String.Empty
+        If limpiarUltimo = True Then Me.GetCommandBar().UltimoMostrado = String.Empty
     End Sub
     Public Sub FocusGrid()
         AppGlobals.Functions.DarFoco(Me.ResultsGrid, False)

@@ -158,7 +158,7 @@ Partial Public NotInheritable Class ColumnSetupControl
     Private Sub SetControlsEnabled(ByVal enabled As Boolean)
         ' el control ya ha sido destruido.
         If Me.IsDisposed Then Exit Sub
-        tsMain.Enabled = enabled
+        GetToolBar().Enabled = enabled
         ResultsGrid.Enabled = enabled
     End Sub
 #End Region

@@ -11,16 +11,9 @@ Partial Class ColumnSetupControl
     Friend Function GetBottomPanel() As System.Windows.Forms.Panel
         Return _bottomPanel
     End Function
-    Friend Property CommandBar() As System.Windows.Forms.ToolStrip
-        Get
-            Return _commandBar
-        End Get
-        Set(ByVal value As System.Windows.Forms.ToolStrip)
-            _commandBar = value
-        End Set
-    End Property
-    Friend Function GetCommandBar() As System.Windows.Forms.ToolStrip
-        Return _commandBar
+    Friend CommandBar As DrataLor.ocxComandos
+    Friend Function GetCommandBar() As DrataLor.ocxComandos
+        Return CommandBar
     End Function
     Friend WithEvents DateSelector As DrataLor.ocxSeleccionFecha
     Friend Function GetDateSelector() As DrataLor.ocxSeleccionFecha
@@ -105,10 +98,6 @@ Partial Class ColumnSetupControl
         Return MenuStrip
     End Function
     Friend WithEvents MiddlePanel As System.Windows.Forms.Panel
-    Friend Navigator As Object
-    Friend Function GetNavigator() As Object
-        Return Navigator
-    End Function
     Friend Property NinthRadio() As System.Windows.Forms.RadioButton
         Get
             Return _ninthRadio
@@ -135,10 +124,6 @@ Partial Class ColumnSetupControl
     End Function
     Friend Function GetRefreshTimer() As System.Windows.Forms.Timer
         Return Timer1
-    End Function
-    Friend ReportOptions As Object
-    Friend Function GetReportOptions() As Object
-        Return ReportOptions
     End Function
     Friend Property ResultsGrid() As System.Windows.Forms.DataGridView
         Get

@@ -150,7 +150,7 @@ Partial Public NotInheritable Class ColumnSetupControl
             (Codigo >= Asc("0") AndAlso Codigo <= Asc("9")) OrElse
             (Codigo >= Asc("a") AndAlso Codigo <= Asc("z")) Then
 
-            GetNavigator().DarFoco(CStr(e.KeyChar), False)
+            GetSearchBox().DarFoco(CStr(e.KeyChar), False)
 
             ' Marking the key handled stops the grid from also processing it.
             e.Handled = True

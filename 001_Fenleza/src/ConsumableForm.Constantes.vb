@@ -1,5 +1,7 @@
 ' Stand-in: the keys and texts these constants held are missing from this copy; each holds its own name.
 Partial Class ConsumableForm
+    Private Const BDNumeroEstadoConsumibleBajo As String = "BDNumeroEstadoConsumibleBajo"
+    Private Const BDNumeroEstadoConsumibleNormal As String = "BDNumeroEstadoConsumibleNormal"
     Private Const ColumnaCobertura As String = "ColumnaCobertura"
     Private Const ColumnaConsumible As String = "ColumnaConsumible"
     Private Const ColumnaCostoDiarioOperacion As String = "ColumnaCostoDiarioOperacion"
@@ -11,10 +13,13 @@ Partial Class ConsumableForm
     Private Const ColumnaNivelAlerta As String = "ColumnaNivelAlerta"
     Private Const ColumnaNivelReferencia As String = "ColumnaNivelReferencia"
     Private Const ColumnaNumeroParte As String = "ColumnaNumeroParte"
+    Private Const ColumnaNumeroSerie As String = "ColumnaNumeroSerie"
     Private Const ColumnaPorcentajeSaludBateria As String = "ColumnaPorcentajeSaludBateria"
     Private Const ColumnaPromedioCambio As String = "ColumnaPromedioCambio"
     Private Const ColumnaRendimientoOptimo As String = "ColumnaRendimientoOptimo"
     Private Const ColumnaUbicacion As String = "ColumnaUbicacion"
+    Private Const ItemOP_CapturaConsumible As String = "ItemOP_CapturaConsumible"
+    Private Const ItemOP_CapturaCuestionario As String = "ItemOP_CapturaCuestionario"
     Private Const MenuCapCuestionarioPregunta As String = "MenuCapCuestionarioPregunta"
     Private Const MenuConsumible As String = "MenuConsumible"
     Private Const MenuConsumibleSel As String = "MenuConsumibleSel"

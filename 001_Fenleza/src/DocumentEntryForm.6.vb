@@ -1053,7 +1053,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     End If
 
                     GetValidationState().Show()
-                    GetValidationState().MostrarFecha(CDate(xRow(StringDecoder.GetString(-943706937))), 15, CStr(xRow(StringDecoder.GetString(-943686608))))
+                    GetValidationState().SetValue(CDate(xRow(StringDecoder.GetString(-943706937))), 15, CStr(xRow(StringDecoder.GetString(-943686608))))
 
                     If GetVehicleTextBox().Text.Length > 0 Then
                         GetPanel11().Visible = True

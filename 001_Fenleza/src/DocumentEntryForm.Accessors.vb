@@ -67,7 +67,7 @@ Partial Class DocumentEntryForm
     Friend Sub SetButtonsPanel(ByVal value As System.Windows.Forms.Panel)
         ButtonsPanel = value
     End Sub
-    Friend WithEvents CancelButton As System.Windows.Forms.Button
+    Friend Shadows WithEvents CancelButton As System.Windows.Forms.Button
     Friend Function GetCancelButton() As System.Windows.Forms.Button
         Return CancelButton
     End Function
@@ -207,13 +207,11 @@ Partial Class DocumentEntryForm
     Friend Sub SetDocumentFolioControl(ByVal value As DrataLor.ocxFolioDocumento)
         DocumentFolioControl = value
     End Sub
-    Friend Documento As Object
-    Friend Function GetDocumento() As Object
-        Return Documento
+    Friend Function GetDocumento() As DrataLor.ocxFormaPago
+        Return PaymentMethodControl
     End Function
-    Friend ExpenseCaptureControl As Object
-    Friend Function GetExpenseCaptureControl() As Object
-        Return ExpenseCaptureControl
+    Friend Function GetExpenseCaptureControl() As DrataLor.ocxFormaPago
+        Return PaymentMethodControl
     End Function
     Friend WithEvents ExtraButton As New System.Windows.Forms.Button
     Friend Function GetExtraButton() As System.Windows.Forms.Button
@@ -554,9 +552,8 @@ Partial Class DocumentEntryForm
     Friend Function GetPaymentControl() As DrataLor.ocxFormaPago
         Return PaymentMethodControl
     End Function
-    Friend WithEvents PaymentFormControl As New DrataLor.ocxCodigoCliente
-    Friend Function GetPaymentFormControl() As DrataLor.ocxCodigoCliente
-        Return PaymentFormControl
+    Friend Function GetPaymentFormControl() As DrataLor.ocxFormaPago
+        Return PaymentMethodControl
     End Function
     Friend WithEvents PaymentMethodControl As DrataLor.ocxFormaPago
     Friend Function GetPaymentMethodControl() As DrataLor.ocxFormaPago

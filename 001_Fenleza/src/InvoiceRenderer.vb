@@ -364,7 +364,10 @@ Partial Public NotInheritable Class InvoiceRenderer
                 ' Each bitmap becomes one PDF page, anchored at 0,0 and scaled to fit Letter.
                 For i = 1 To lienteros.Count
                     pdfDoc.NewPage()
-                    img = iTextSharp.text.Image.GetInstance(CType(lienteros(i), System.Drawing.Image), System.Drawing.Imaging.ImageFormat.Png)
+                    Using pagina As New IO.MemoryStream
+                        CType(lienteros(i), System.Drawing.Image).Save(pagina, System.Drawing.Imaging.ImageFormat.Png)
+                        img = iTextSharp.text.Image.GetInstance(pagina.ToArray())
+                    End Using
                     img.SetAbsolutePosition(0, 0)
                     img.ScaleToFit(pdfDoc.PageSize.Width, pdfDoc.PageSize.Height)
                     pdfDoc.Add(img)

@@ -163,14 +163,14 @@ Partial Public NotInheritable Class ItemEditorControl
                 AddHandler .CrearCotizacion, QuoteCreatedHandler
                 AppGlobals.Functions.CentrarForma(FindForm, f)
                 .Show(FindForm)
-                RaiseEvent RefreshHandler(False)
+                RaiseEvent ItemChanged(False)
                 'Ciclo que espera a que cierre el formulario alterno.
                 Do While .Abierto
                     Application.DoEvents()
                     System.Threading.Thread.Sleep(AppGlobals.PollIntervalMs)
                 Loop
 
-                RaiseEvent RefreshHandler(True)
+                RaiseEvent ItemChanged(True)
                 RemoveHandler .CrearCotizacion, QuoteCreatedHandler
             End With
         End Using
@@ -327,7 +327,7 @@ Partial Public NotInheritable Class ItemEditorControl
     End Sub
 
     Private Sub OnActionRequested(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        RaiseEvent ActionHandler()
+        RaiseEvent ValueChanged()
     End Sub
 
 #End Region
@@ -362,14 +362,14 @@ Partial Public NotInheritable Class ItemEditorControl
                 .Cargar(WorkflowId, 0, CType(Me.GetItemListView().SelectedItems(0).Tag, ItemState).RecordId, dcTipoObjeto.Asunto)
                 AppGlobals.Functions.CentrarForma(FindForm, f)
                 .ShowInTaskbar = False : .Show(Me)
-                RaiseEvent RefreshHandler(False)
+                RaiseEvent ItemChanged(False)
                 'Ciclo que espera a que cierre el formulario alterno.
                 Do While .Abierto
                     Application.DoEvents()
                     System.Threading.Thread.Sleep(AppGlobals.PollIntervalMs)
                 Loop
 
-                RaiseEvent RefreshHandler(True)
+                RaiseEvent ItemChanged(True)
 
             End With
         End Using

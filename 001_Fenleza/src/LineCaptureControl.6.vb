@@ -162,7 +162,7 @@ Partial Public NotInheritable Class LineCaptureControl
                 objLinea.Valor(StringDecoder.GetString(-943640565)) = DC.ColN(1)
                 objLinea.Adicional(StringDecoder.GetString(-943640565)) = DC.Indice
         End Select
-        RaiseEvent Changed(Me, GetTextBox03().Text)
+        RaiseEvent RecordChanged(Me, GetTextBox03().Text)
     End Sub
 
     Private Sub OnDateSelected(selectedDate As Date, cancelled As Boolean, position As Integer)
@@ -236,7 +236,7 @@ Partial Public NotInheritable Class LineCaptureControl
         Next
         ' Remembered per event type and used as the default date the next time a row is inserted.
         AppGlobals.WriteKeyValue(StringDecoder.GetString(-943422873) & _eventType, selectedDate.Date)
-        RaiseEvent Changed(Me, GetTextBox03().Text)
+        RaiseEvent RecordChanged(Me, GetTextBox03().Text)
     End Sub
 
     Private Sub OnAutoTrigger(sender As System.Object, e As System.EventArgs)
@@ -244,6 +244,6 @@ Partial Public NotInheritable Class LineCaptureControl
         If AutoPrint = False Then Exit Sub
         If _isBusy Then Exit Sub
         ApplyEventLayout()
-        RaiseEvent Changed(Me, GetTextBox03().Text)
+        RaiseEvent RecordChanged(Me, GetTextBox03().Text)
     End Sub
 End Class

@@ -26,7 +26,7 @@ Public NotInheritable Class ShippingClient
             ' Disposing the writer flushes the JSON and closes the request stream. This must
             ' happen before GetResponse, or the body is incomplete.
             Using (logica)
-                logica.Write(JsonHelper.ToJson(solicitud))
+                logica.Write(JsonHelper2.ToJson(solicitud))
             End Using
 
             ' GetResponse throws WebException for 4xx and 5xx statuses, so those reach the
@@ -92,7 +92,7 @@ Public NotInheritable Class ShippingClient
             End With
 
             Using (logica)
-                logica.Write(JsonHelper.ToJson(solicitud))
+                logica.Write(JsonHelper2.ToJson(solicitud))
             End Using
 
             response = client.GetResponse()
@@ -172,7 +172,7 @@ Public NotInheritable Class ShippingClient
             End With
 
             Using (logica)
-                logica.Write(JsonHelper.ToJson(servicio))
+                logica.Write(JsonHelper2.ToJson(servicio))
             End Using
 
             response = client.GetResponse()

@@ -18,6 +18,10 @@ Friend NotInheritable Class StartupRegistry
         ''' </summary>
         ''' <remarks></remarks>
         Unavailable = 1
+        ' The program that should open a location, a GPS monitor or a work route; any value apart from the others serves.
+        Test40 = 2
+        MonitorGps = 3
+        Generales = 4
         Version7 = 7000
         Version8 = 8000
         Version9 = 9000

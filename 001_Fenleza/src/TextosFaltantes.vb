@@ -230,3 +230,230 @@ Friend Module clsContactosDatosFactura
         Friend Const _CodigoContacto As String = "_CodigoContacto"
     End Class
 End Module
+
+' Stand-in enumerations: the members other code versions named; their values only tell them apart.
+Friend Module IconosGeneral8Nombres
+    Friend Const Correo As String = "Correo"
+    Friend Const pdf As String = "pdf"
+End Module
+Friend Enum PosiblesEstados
+    Reportado = 0
+    Clasificado = 1
+    Mantenido = 2
+End Enum
+Friend Enum TipoArchivoMenuImprimir
+    Cargar = 0
+End Enum
+Friend Enum TipoIDFicha
+    ID = 0
+End Enum
+Friend Enum ajoRelacionMensaje
+    Dirigido = 0
+End Enum
+Friend Enum bdfSubtotales
+    PrecioVentaObjetoMaterialCartera = 0
+End Enum
+Friend Module clsAlmacenes
+    Friend NotInheritable Class Nombres
+        Friend Const Nombre As String = "Nombre"
+    End Class
+End Module
+Friend Module clsCategorias
+    Friend NotInheritable Class Nombres
+        Friend Const Nombre As String = "Nombre"
+    End Class
+End Module
+Friend Module clsCentrosContables
+    Friend NotInheritable Class Nombres
+        Friend Const Nombre As String = "Nombre"
+    End Class
+End Module
+Friend Module clsCondicionesPago
+    Friend NotInheritable Class Nombres
+        Friend Const Tipo As String = "Tipo"
+    End Class
+End Module
+Friend Module clsImpuestosMovimientosVenta
+    Friend Const NombreColumnaImp As String = "NombreColumnaImp"
+End Module
+Friend Module clsMensajes
+    Friend Const WM_KEYDOWN As String = "WM_KEYDOWN"
+    Friend Const WM_SYSKEYDOWN As String = "WM_SYSKEYDOWN"
+End Module
+Friend Module clsPrecio
+    Friend NotInheritable Class Nombres
+        Friend Const Precio As String = "Precio"
+    End Class
+End Module
+Friend Module clsSeriesEspeciales
+    Friend NotInheritable Class Nombres
+        Friend Const Numero As String = "Numero"
+    End Class
+End Module
+Friend Module clsUnidades
+    Friend NotInheritable Class Nombres
+        Friend Const Nombre As String = "Nombre"
+        Friend Const Simbolo As String = "Simbolo"
+    End Class
+End Module
+Friend Enum damFiltrosSQLServer
+    AñoReporte = 0
+End Enum
+Friend Enum dcBooleana
+    Si = 0
+End Enum
+Friend Enum dcCampos
+    GrupoTrabajo = 0
+End Enum
+Friend Enum dcEstatusIngresoPoliza
+    Adelanto = 0
+End Enum
+Friend Enum dcIndice
+    Sin = 0
+End Enum
+Friend Enum dcModulos
+    Solicitud = 0
+End Enum
+Friend Enum dcNombreBotonesEstado
+    Estado = 0
+    RestaurarReporte = 1
+End Enum
+Friend Enum dcParametroSistemaEntidad
+    ReporteEstado = 0
+End Enum
+Friend Enum dcProcesoSistema
+    DatosTotales = 0
+End Enum
+Friend Enum dcSiNo
+    Si = 0
+End Enum
+Friend Enum dcTipoAperturaVariosObjetos
+    Modal = 0
+End Enum
+Friend Enum dcTipoCampoEsp
+    Otro = 0
+End Enum
+Friend Enum dcTipoContenido
+    RTF = 0
+    HTML = 1
+End Enum
+Friend Enum dcTipoCreditoCFD
+    CuentaPorPagar = 0
+    Cheque = 1
+End Enum
+Friend Enum dcTipoObjetoRelacion
+    deSurtidoBI = 0
+    deSurtidoFA = 1
+    daFacturacion = 2
+End Enum
+Friend Enum dcTipoRelacion
+    Representante = 0
+End Enum
+Friend Enum dcTrueFalse
+    Falso = 0
+End Enum
+Friend Enum dctTablas
+    TiposContacto = 0
+End Enum
+Friend Enum dtTipoEvento
+    Documento = 0
+End Enum
+Friend Enum eClaveSistemas
+    CuentaCorriente = 0
+End Enum
+Friend Enum eModulosTraduccion
+    Forma = 0
+End Enum
+Friend Enum flSentido
+    Salida = 0
+End Enum
+Friend Enum flTipoFiliacion
+    Invocacion = 0
+End Enum
+Friend Enum gpTipoSubClaseELDETOR
+    CodigoRespuesta = 0
+End Enum
+Friend Enum lisMetodoPago
+    Name = 0
+End Enum
+Friend Module modLc_SolicitudPlantillasCredito
+    Friend Const Nombre_Objeto_Usuario As String = "Nombre_Objeto_Usuario"
+End Module
+Friend Enum rsaRelacionEstadoActividad
+    Enviada = 0
+    Terminada = 1
+End Enum
+Friend Enum tcAgente
+    Almacen = 0
+End Enum
+Friend Enum tcOperacion
+    Ingreso = 0
+End Enum
+Friend Enum tnControlActivacionSerieLote
+    PorcompraVenta_SinCaptura = 0
+    EnCaptura = 1
+End Enum
+Friend Enum tpMovimientoP
+    ecConsignacionEntrada = 0
+End Enum
+Friend Enum tvTipoAltaBaja
+    Periodo = 0
+End Enum
+Friend Module Tablas
+    Friend NotInheritable Class TiposContacto
+        Friend Const CampoEstaBorrado As String = "CampoEstaBorrado"
+        Friend Const CampoIdioma As String = "CampoIdioma"
+        Friend Const CampoIndice As String = "CampoIndice"
+        Friend Const CampoTipoCampo As String = "CampoTipoCampo"
+        Friend Const CampoTipoClaveTrabajo As String = "CampoTipoClaveTrabajo"
+        Friend Const CampoTipoCliente As String = "CampoTipoCliente"
+        Friend Const CampoTipoContacto As String = "CampoTipoContacto"
+        Friend Const CampoTipoTipoObjeto As String = "CampoTipoTipoObjeto"
+        Friend Const CampoValor As String = "CampoValor"
+    End Class
+End Module
+Friend Module Iconos
+    Friend Const Products As String = "Products"
+    Friend Const Select_All As String = "Select_All"
+    Friend Const Serial As String = "Serial"
+End Module
+Friend Enum Justificacion
+    Left = 0
+    Right = 1
+    Center = 2
+End Enum
+Friend Enum SubModulo
+    Productivo = 0
+End Enum
+Friend Module capFactorUnidadBasica
+    Friend Const Name As String = "capFactorUnidadBasica"
+End Module
+Friend Module capIdentificador
+    Friend Const Name As String = "capIdentificador"
+End Module
+Friend Module capLineaUnidades
+    Friend Const Name As String = "capLineaUnidades"
+End Module
+Friend Module capNombreUnidadBasica
+    Friend Const Name As String = "capNombreUnidadBasica"
+End Module
+Friend Module capUnidadBasica
+    Friend Const Name As String = "capUnidadBasica"
+End Module
+Friend Module cnfRepository
+    Friend Const Idioma_Detalle_Ficha As String = "Idioma_Detalle_Ficha"
+End Module
+Friend Enum dcTipoActividad
+    Mensaje = 0
+End Enum
+Friend Module dgrCamposTablasELDETOR
+    Friend Const Personas_Clientes_Ocultos As String = "Personas_Clientes_Ocultos"
+    Friend Const Personas_Recepciones_Traslados_Filtros As String = "Personas_Recepciones_Traslados_Filtros"
+End Module
+Friend Module objFacturacion
+    Friend Const mCnsOt As String = "mCnsOt"
+End Module
+Friend Module objInventario
+    Friend Const mCns As String = "mCns"
+    Friend Const mCnsF As String = "mCnsF"
+End Module

@@ -1,6 +1,7 @@
 ' Stand-in: the keys and texts these constants held are missing from this copy; each holds its own name.
 Partial Class frmImportarFactura
     Private Const cgNodo_Complemento As String = "cgNodo_Complemento"
+    Private Const cgNodo_Comprobante As String = "cgNodo_Comprobante"
     Private Const cgNodo_TimbreFiscal As String = "cgNodo_TimbreFiscal"
     Private Const cgTextoFormatoTotales As String = "cgTextoFormatoTotales"
     Private Const cnTablaCFD As String = "cnTablaCFD"

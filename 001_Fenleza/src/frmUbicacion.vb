@@ -43,4 +43,8 @@ Partial Public Class frmUbicacion
 
     End Sub
 
+    Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Me.Close()
+    End Sub
+
 End Class

@@ -181,4 +181,9 @@ Public Class frmUbicacionDireccion
         InvocarScript("PedirCambioDir:dire:" + Me.NombreCortoUsuario + ":valida:no")
     End Sub
 
+    Private Sub frmUbicacionDireccion_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+        ' The page script must not run once the window is closing.
+        Me.Timer1.Stop()
+    End Sub
+
 End Class

@@ -145,7 +145,7 @@ Public Class frm_alGrupoCompatible
             Me.BloqueoPorUso = False
             ' Linked index 0 and lines for 0, so a new group's line list starts empty.
             Me.fraPadre.LoadWindow(Me.Empresa, _datosEmpresa, Me.ocxCapacidadUtilizada, Me.BloqueoPorUso, 0, 0, Me.TipoProducto)
-            Me.fraPadre.txtNumero.Text = AppGlobals.Functions.Formato(0, tvTipoCampo.Numerico, 6, True, False)
+            Me.fraPadre.ProductCodeBox.Text = AppGlobals.Functions.Formato(0, tvTipoCampo.Numerico, 6, True, False)
             Me.fraPadre.LoadLines(0, 0, 0, 0)
             '-------------------------------------------------------------
             Call Me.MostrarGuardar(True)
@@ -182,7 +182,7 @@ Public Class frm_alGrupoCompatible
                         If mDatosPadre.Rows.Count > 0 Then
                             With mDatosPadre.Rows(0)
                                 Me.fraPadre.LoadWindow(Me.Empresa, _datosEmpresa, Me.ocxCapacidadUtilizada, Me.BloqueoPorUso, 0, 0, Me.TipoProducto)
-                                Me.fraPadre.txtNumero.Text = AppGlobals.Functions.Formato(CDec(.Item(StringDecoder.GetString(-943714819))), tvTipoCampo.Numerico, 6, True, False)
+                                Me.fraPadre.ProductCodeBox.Text = AppGlobals.Functions.Formato(CDec(.Item(StringDecoder.GetString(-943714819))), tvTipoCampo.Numerico, 6, True, False)
                                 Me.fraPadre.LoadLines(Me.mIndicePadre, .Item(StringDecoder.GetString(-943717056)), 0, 0)
                             End With
                         End If

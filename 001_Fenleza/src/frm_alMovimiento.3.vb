@@ -67,7 +67,7 @@ Partial Public Class frm_alMovimiento
                         GetPersonalInput().IndicePersonal = .Item(StringTable.GetString(-943699405))
 
                         GetRegistroActual().Show()
-                        GetRegistroActual().AsignarObjeto(.Item(StringTable.GetString(-943717819)), tvTipoCampo.PROyecto, .Item(StringTable.GetString(-943686608)))
+                        GetRegistroActual().SetValue(.Item(StringTable.GetString(-943717819)), tvTipoCampo.PROyecto, .Item(StringTable.GetString(-943686608)))
 
                         GetClientCodeInput().IndiceCliente = .Item(StringTable.GetString(-943716875))
                         GetCurrencyDisplay().IndiceMoneda(.Item(StringTable.GetString(-943717442))) = .Item(StringTable.GetString(-943703060))

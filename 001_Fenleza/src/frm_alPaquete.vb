@@ -186,10 +186,10 @@ Public Class frm_alPaquete
             Me.ValueDateButton.Tag = Now.Date
             Me.ValueDateButton.Text = AppGlobals.Functions.Formato(Now.Date, tvTipoCampo.SoloFecha, 0, True, False)
             Me.PriceCostPanel.LoadWindow(Empresa, _datosEmpresa, Me.CurrencyDisplay, Me.BloqueoPorUso, 0, 0, dcTipoObjeto.CostoPrecio)
-            Me.PriceCostPanel.GetCostTextBox().Text = AppGlobals.Functions.Formato(0, tvTipoCampo.Decimal, 6, True, False)
+            Me.PriceCostPanel.ProductCodeBox.Text = AppGlobals.Functions.Formato(0, tvTipoCampo.Decimal, 6, True, False)
             Me.PriceCostPanel.LoadLines(0, 0, 0, 0)
             Me.SalePricePanel.LoadWindow(Empresa, _datosEmpresa, Me.CurrencyDisplay, Me.BloqueoPorUso, 0, 0, dcTipoObjeto.CostoPrecioArbol)
-            Me.SalePricePanel.GetCostTextBox().Text = AppGlobals.Functions.Formato(0, tvTipoCampo.Decimal, 6, True, False)
+            Me.SalePricePanel.ProductCodeBox.Text = AppGlobals.Functions.Formato(0, tvTipoCampo.Decimal, 6, True, False)
             Me.SalePricePanel.LoadLines(0, 0, 0, 0)
             Me.MarginLabel.Text = AppGlobals.Functions.Formato(mfa_PrecioSubtotal, tvTipoCampo.Decimal, _datosEmpresa.DecimalImportesVenta, True, False)
             Me.SubtotalValueLabel.Text = AppGlobals.Functions.Formato(mfa_PrecioIVA, tvTipoCampo.Decimal, _datosEmpresa.DecimalImportesVenta, True, False)
@@ -260,7 +260,7 @@ Public Class frm_alPaquete
                         If rsP.Rows.Count > 0 Then
                             With rsP.Rows(0)
                                 Me.PriceCostPanel.LoadWindow(Empresa, _datosEmpresa, Me.CurrencyDisplay, Me.BloqueoPorUso, 0, 0, dcTipoObjeto.CostoPrecio)
-                                Me.PriceCostPanel.GetCostTextBox().Text = AppGlobals.Functions.Formato(CDec(.Item(StringDecoder.GetString(-943714819))), tvTipoCampo.Decimal, 6, True, False)
+                                Me.PriceCostPanel.ProductCodeBox.Text = AppGlobals.Functions.Formato(CDec(.Item(StringDecoder.GetString(-943714819))), tvTipoCampo.Decimal, 6, True, False)
                                 Me.PriceCostPanel.GetDiscountCheck().Checked = CByte(.Item(StringDecoder.GetString(-943715301))) = 1
                                 Me.PriceCostPanel.GetNoInterestCheck().Checked = CByte(.Item(StringDecoder.GetString(-943658020))) = 1
                                 Me.PriceCostPanel.LoadLines(mPrecio, CLng(.Item(StringDecoder.GetString(-943717056))), 0, 0)

@@ -1,6 +1,6 @@
 ' Control fields of frm_alProducto that its files reach through Get/Set accessors or the designer, with those accessors.
 Partial Class frm_alProducto
-    Friend WithEvents AcceptButton As System.Windows.Forms.Button
+    Friend Shadows WithEvents AcceptButton As System.Windows.Forms.Button
     Friend Function GetAcceptButton() As System.Windows.Forms.Button
         Return AcceptButton
     End Function

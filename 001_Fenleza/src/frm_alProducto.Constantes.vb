@@ -30,6 +30,10 @@ Partial Class frm_alProducto
     Private Const mCnsWhereRel1 As String = "mCnsWhereRel1"
     Private Const mCnsWhereRel2 As String = "mCnsWhereRel2"
     Private Const mCnsWhereTipo As String = "mCnsWhereTipo"
+    Private Const mIngDis As String = "mIngDis"
+    Private Const mTomId As String = "mTomId"
+    Private Const mTomIdCtl As String = "mTomIdCtl"
+    Private Const mcnsControles As String = "mcnsControles"
     Private Const mnsAtencion As String = "mnsAtencion"
     Private Const mnsPers_Duplicado As String = "mnsPers_Duplicado"
 End Class

@@ -91,18 +91,18 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                     ' index.
                     If _appliesToFirstProcess Then
                         GetTertiaryDetailGrid().AplicarIndiceProcesoLineaFlujoTrabajo = _workflowLine.IndiceProcesoLineaFlujoTrabajo
-                        GetTertiaryDetailGrid().dol(Empresa, dcTipoObjeto._201_Registro_Mantenimiento_, _workflowLine.IndiceCliente, dcTipoObjeto._602_Conclusion_OT_, DocumentIndex, dcTipoObjeto._602_Conclusion_OT_)
-                        GetTertiaryDetailGrid().dpa(ContractConditionIndex, DocumentIndex, 0, ContractId, GetResponsibleSelector().IndicePersonal, CounterIndex)
+                        GetTertiaryDetailGrid().SetObjectFilters(Empresa, dcTipoObjeto._201_Registro_Mantenimiento_, _workflowLine.IndiceCliente, dcTipoObjeto._602_Conclusion_OT_, DocumentIndex, dcTipoObjeto._602_Conclusion_OT_)
+                        GetTertiaryDetailGrid().SetFilters(ContractConditionIndex, DocumentIndex, 0, ContractId, GetResponsibleSelector().IndicePersonal, CounterIndex)
                     End If
                     If _appliesToSecondProcess Then
                         GetSecondaryDetailGrid().AplicarIndiceProcesoLineaFlujoTrabajo = _workflowLine.IndiceProcesoLineaFlujoTrabajo
-                        GetSecondaryDetailGrid().dol(Empresa, dcTipoObjeto._202_Registro_MantenimientoCounters_, _workflowLine.IndiceCliente, dcTipoObjeto._602_Conclusion_OT_, DocumentIndex, dcTipoObjeto._602_Conclusion_OT_)
-                        GetSecondaryDetailGrid().dpa(ContractConditionIndex, DocumentIndex, 0, ContractId, GetResponsibleSelector().IndicePersonal, CounterIndex)
+                        GetSecondaryDetailGrid().SetObjectFilters(Empresa, dcTipoObjeto._202_Registro_MantenimientoCounters_, _workflowLine.IndiceCliente, dcTipoObjeto._602_Conclusion_OT_, DocumentIndex, dcTipoObjeto._602_Conclusion_OT_)
+                        GetSecondaryDetailGrid().SetFilters(ContractConditionIndex, DocumentIndex, 0, ContractId, GetResponsibleSelector().IndicePersonal, CounterIndex)
                     End If
                     If _appliesToThirdProcess Then
                         GetPrimaryDetailGrid().AplicarIndiceProcesoLineaFlujoTrabajo = _workflowLine.IndiceProcesoLineaFlujoTrabajo
-                        GetPrimaryDetailGrid().dol(Empresa, dcTipoObjeto._211_Insumos_, _workflowLine.IndiceCliente, dcTipoObjeto._602_Conclusion_OT_, DocumentIndex, dcTipoObjeto._602_Conclusion_OT_)
-                        GetPrimaryDetailGrid().dpa(ContractConditionIndex, DocumentIndex, 0, ContractId, GetResponsibleSelector().IndicePersonal, CounterIndex)
+                        GetPrimaryDetailGrid().SetObjectFilters(Empresa, dcTipoObjeto._211_Insumos_, _workflowLine.IndiceCliente, dcTipoObjeto._602_Conclusion_OT_, DocumentIndex, dcTipoObjeto._602_Conclusion_OT_)
+                        GetPrimaryDetailGrid().SetFilters(ContractConditionIndex, DocumentIndex, 0, ContractId, GetResponsibleSelector().IndicePersonal, CounterIndex)
                     End If
 
                     ' Special-series combos are reset to index 0. ValidateForm rejects index 0, so
@@ -137,7 +137,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                             GetFolioDocumento().Serie = .Item(StringTable.GetString(-943715989))
                             GetFolioDocumento().Folio = .Item(StringTable.GetString(-943715995))
                             GetConclusionEditor().Show()
-                            GetConclusionEditor().awb(.Item(StringTable.GetString(-943714845)), tvTipoCampo.vbFechaHora, .Item(StringTable.GetString(-943704649)))
+                            GetConclusionEditor().SetValue(.Item(StringTable.GetString(-943714845)), tvTipoCampo.vbFechaHora, .Item(StringTable.GetString(-943704649)))
                             ClientId = .Item(StringTable.GetString(-943716875))
                             IndiceResponsable = .Item(StringTable.GetString(-943689321))
                             _documentState = .Item(StringTable.GetString(-943687729))

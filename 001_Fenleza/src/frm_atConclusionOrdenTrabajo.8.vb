@@ -267,7 +267,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
         ' Design is the only stage that also needs permission 604 for the company.
         If Not ptVerificar.SinProceso And LicenseManager.HasPermission("604", Me.Empresa) Then
             Me._appliesToFirstProcess = True
-            Me.ObtenerSelector().Agregar("Diseño", Estructuras.dcTipoObjeto.ConclusionDiseño, "", True, "", 0, 0)
+            Me.ObtenerSelector().AddObjectItem("Diseño", Estructuras.dcTipoObjeto.ConclusionDiseño, "", True, "", 0, 0)
             Dim pdiseño As Fichas = Me.ObtenerFichas()
             Call AppGlobals.AddToolStripButtonFor(Me.Nombre, pdiseño, StringTable.GetString(-943643323), 2, StringTable.GetString(-943674868), "", 2, Nothing, Nothing, 1)
             Me.EstablecerFichas(pdiseño)
@@ -278,7 +278,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
         ptVerificar.AvanzarDocumento(Estructuras.dcTipoObjeto.ConclusionSoporteTecnico)
         If Not ptVerificar.SinProceso Then
             Me._appliesToSecondProcess = True
-            Me.ObtenerSelector().Agregar(StringTable.GetString(-943711011), Estructuras.dcTipoObjeto.ConclusionSoporteTecnico, "", True, "", 0, 0)
+            Me.ObtenerSelector().AddObjectItem(StringTable.GetString(-943711011), Estructuras.dcTipoObjeto.ConclusionSoporteTecnico, "", True, "", 0, 0)
             ptFicha = Me.ObtenerFichas()
             Call AppGlobals.AddToolStripButtonFor(Me.Nombre, ptFicha, StringTable.GetString(-943643306), 3, StringTable.GetString(-943674868), "", 3, Nothing, Nothing, 1)
             Me.EstablecerFichas(ptFicha)
@@ -316,17 +316,17 @@ Partial Public Class frm_atConclusionOrdenTrabajo
         Select Case mTipoObjeto
 
             Case Estructuras.dcTipoObjeto.ConclusionSoporteTecnico
-                Me.GetSecondaryDetailGrid().CargarOrdenTrabajo(Me.ContractConditionIndex, Me.DocumentIndex, 0, Me.ContractId, Me.GetConclusionControl().IndicePersonal, Me.CounterIndex)
-                Me.GetSecondaryDetailGrid().CancelarOrden(True, CType(0, Estructuras.dcTipoObjeto))
+                Me.GetSecondaryDetailGrid().SetFilters(Me.ContractConditionIndex, Me.DocumentIndex, 0, Me.ContractId, Me.GetConclusionControl().IndicePersonal, Me.CounterIndex)
+                Me.GetSecondaryDetailGrid().OpenObject(True, CType(0, Estructuras.dcTipoObjeto))
 
             Case Estructuras.dcTipoObjeto.ConclusionDiseño
-                Me.GetTertiaryDetailGrid().CargarOrdenTrabajo(Me.ContractConditionIndex, Me.DocumentIndex, 0, Me.ContractId, Me.GetConclusionControl().IndicePersonal, Me.CounterIndex)
-                Me.GetTertiaryDetailGrid().CancelarOrden(True, CType(0, Estructuras.dcTipoObjeto))
+                Me.GetTertiaryDetailGrid().SetFilters(Me.ContractConditionIndex, Me.DocumentIndex, 0, Me.ContractId, Me.GetConclusionControl().IndicePersonal, Me.CounterIndex)
+                Me.GetTertiaryDetailGrid().OpenObject(True, CType(0, Estructuras.dcTipoObjeto))
 
             Case Estructuras.dcTipoObjeto.ConclusionHojaServicio
-                Me.GetPrimaryDetailGrid().CargarOrdenTrabajo(Me.ContractConditionIndex, Me.DocumentIndex, 0, Me.ContractId, Me.GetConclusionControl().IndicePersonal, Me.CounterIndex)
+                Me.GetPrimaryDetailGrid().SetFilters(Me.ContractConditionIndex, Me.DocumentIndex, 0, Me.ContractId, Me.GetConclusionControl().IndicePersonal, Me.CounterIndex)
 
-                Me.GetPrimaryDetailGrid().CancelarOrden(True, CType(0, Estructuras.dcTipoObjeto))
+                Me.GetPrimaryDetailGrid().OpenObject(True, CType(0, Estructuras.dcTipoObjeto))
 
         End Select
         MyBase.SeleccionObjetoAccionAplicada(mNombre, mTipoObjeto)

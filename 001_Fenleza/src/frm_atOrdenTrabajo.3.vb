@@ -29,7 +29,7 @@ Partial Public Class frm_atOrdenTrabajo
                     ' Tag 0 clears any author process left from a previous load.
                     Me.GetConfirmButton02().Tag = 0
                     Me.GetConfirmButton02().Text = String.Empty
-                    Me.GetHeaderPanel().Hide()
+                    Me.Bz01.Hide()
                     Me.GetTitlePanel().Hide()
                     Me._documentState = Estructuras.dcEstadoDocumento.Capturado
 
@@ -105,8 +105,8 @@ Partial Public Class frm_atOrdenTrabajo
                             Me.GetFolioDocumento().IndiceFolio = .Item("IndiceFolio")
                             Me.GetFolioDocumento().Serie = .Item("Serie")
                             Me.GetFolioDocumento().Folio = .Item("Folio")
-                            Me.GetHeaderPanel().Show()
-                            Me.GetHeaderPanel().MostrarFecha(CDate(.Item("FechaDocumento")), Estructuras.tvTipoCampo.Fecha, CStr(.Item("SerieFolio")))
+                            Me.Bz01.Show()
+                            Me.Bz01.SetValue(CDate(.Item("FechaDocumento")), Estructuras.tvTipoCampo.Fecha, CStr(.Item("SerieFolio")))
                             Me.GetTitleLabel().Text = AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "lbl_Paso.Text", 16, String.Empty) & " " & AppGlobals.Functions.Formato(CDate(.Item("FechaPaso")), Estructuras.tvTipoCampo.Fecha, 0, True, False)
                             Me._clientIndex = .Item("IndiceCliente")
                             Me.ContactIndex = .Item("DiasServicio")
@@ -254,7 +254,7 @@ Partial Public Class frm_atOrdenTrabajo
                     End If
 
                     Me.GetMainPanel().Show()
-                    Me.GetHeaderPanel().SendToBack()
+                    Me.Bz01.SendToBack()
 
                     Me.GetTitlePanel().Visible = Me.IsReadOnly
 
@@ -279,8 +279,8 @@ Partial Public Class frm_atOrdenTrabajo
 
                     If Me._hasLinePanel Then
                         Me.GetFyHelper01().AplicarIndiceProcesoLineaFlujoTrabajo = Me._workflowLine.IndiceProcesoLineaFlujoTrabajo
-                        Me.GetFyHelper01().CargarLista(Me.Empresa, Estructuras.dcTipoObjeto.Refaccion, Me._workflowLine.IndiceCliente, Estructuras.dcTipoObjeto.OrdenTrabajo, Me.Indice, Estructuras.dcTipoObjeto.OrdenTrabajo)
-                        Me.GetFyHelper01().AplicarCondicionComercial(Me._conditionIndex, Me.Indice, 0, Me._contractIndex, Me.GetPersonalControl().IndicePersonal, Me._lineNumber)
+                        Me.GetFyHelper01().SetObjectFilters(Me.Empresa, Estructuras.dcTipoObjeto.Refaccion, Me._workflowLine.IndiceCliente, Estructuras.dcTipoObjeto.OrdenTrabajo, Me.Indice, Estructuras.dcTipoObjeto.OrdenTrabajo)
+                        Me.GetFyHelper01().SetFilters(Me._conditionIndex, Me.Indice, 0, Me._contractIndex, Me.GetPersonalControl().IndicePersonal, Me._lineNumber)
                         ' Quantities cannot be edited once the step is completed.
                         If Me.StepCompleted Then
                             AppGlobals.Functions.BotonVisible(Me.GetFyHelper01().GetToolStrip(), "Cantidades", False, True)
@@ -291,8 +291,8 @@ Partial Public Class frm_atOrdenTrabajo
                     ' it is not loaded and its Cantidades button stays hidden.
                     Me.GetFyHelper02().AplicarIndiceProcesoLineaFlujoTrabajo = Me._workflowLine.IndiceProcesoLineaFlujoTrabajo
                     If Me._hasDispatchSelection Then
-                        Me.GetFyHelper02().CargarLista(Me.Empresa, Estructuras.dcTipoObjeto.Mensaje, Me._workflowLine.IndiceCliente, Estructuras.dcTipoObjeto.OrdenTrabajo, Me.Indice, Estructuras.dcTipoObjeto.OrdenTrabajo)
-                        Me.GetFyHelper02().AplicarCondicionComercial(Me._conditionIndex, Me.Indice, 0, Me._contractIndex, Me.GetPersonalControl().IndicePersonal, Me._lineNumber)
+                        Me.GetFyHelper02().SetObjectFilters(Me.Empresa, Estructuras.dcTipoObjeto.Mensaje, Me._workflowLine.IndiceCliente, Estructuras.dcTipoObjeto.OrdenTrabajo, Me.Indice, Estructuras.dcTipoObjeto.OrdenTrabajo)
+                        Me.GetFyHelper02().SetFilters(Me._conditionIndex, Me.Indice, 0, Me._contractIndex, Me.GetPersonalControl().IndicePersonal, Me._lineNumber)
                         If Me.StepCompleted Then
                             AppGlobals.Functions.BotonVisible(Me.GetFyHelper02().GetToolStrip(), "Cantidades", False, True)
                         End If
@@ -302,8 +302,8 @@ Partial Public Class frm_atOrdenTrabajo
 
                     If Me._hasSpecialMenu Then
                         Me.GetFyHelper03().AplicarIndiceProcesoLineaFlujoTrabajo = Me._workflowLine.IndiceProcesoLineaFlujoTrabajo
-                        Me.GetFyHelper03().CargarLista(Me.Empresa, Estructuras.dcTipoObjeto.OrdenTrabajoAdicional, Me._workflowLine.IndiceCliente, Estructuras.dcTipoObjeto.OrdenTrabajo, Me.Indice, Estructuras.dcTipoObjeto.OrdenTrabajo)
-                        Me.GetFyHelper03().AplicarCondicionComercial(Me._conditionIndex, Me.Indice, 0, Me._contractIndex, Me.GetPersonalControl().IndicePersonal, Me._lineNumber)
+                        Me.GetFyHelper03().SetObjectFilters(Me.Empresa, Estructuras.dcTipoObjeto.OrdenTrabajoAdicional, Me._workflowLine.IndiceCliente, Estructuras.dcTipoObjeto.OrdenTrabajo, Me.Indice, Estructuras.dcTipoObjeto.OrdenTrabajo)
+                        Me.GetFyHelper03().SetFilters(Me._conditionIndex, Me.Indice, 0, Me._contractIndex, Me.GetPersonalControl().IndicePersonal, Me._lineNumber)
                         If Me.StepCompleted Then
                             AppGlobals.Functions.BotonVisible(Me.GetFyHelper03().GetToolStrip(), "Cantidades", False, True)
                         End If

@@ -406,7 +406,7 @@ Partial Public Class frm_atOrdenTrabajo
                 Me._hasLinePanel = True
 
                 If Not Me.StepCompleted Then
-                    Me.ObtenerSelector().dgv(StringTable.GetString(-943661133), dcTipoObjeto.Hora, String.Empty, True, String.Empty, 0, 0)
+                    Me.ObtenerSelector().AddObjectItem(StringTable.GetString(-943661133), dcTipoObjeto.Hora, String.Empty, True, String.Empty, 0, 0)
                 End If
 
                 xFichas = Me.ObtenerFichas()
@@ -422,7 +422,7 @@ Partial Public Class frm_atOrdenTrabajo
                 Me._hasDispatchSelection = True
 
                 If Not Me.StepCompleted Then
-                    Me.ObtenerSelector().dgv(StringTable.GetString(-943711011), dcTipoObjeto.Movimiento, String.Empty, True, String.Empty, 0, 0)
+                    Me.ObtenerSelector().AddObjectItem(StringTable.GetString(-943711011), dcTipoObjeto.Movimiento, String.Empty, True, String.Empty, 0, 0)
                 End If
 
                 xFichas = Me.ObtenerFichas()
@@ -466,14 +466,14 @@ Partial Public Class frm_atOrdenTrabajo
             Case dcTipoObjeto.Movimiento
                 ' Movimiento maps to helper 02, Hora to 01 and DireccionEntrega to 03, all loaded
                 ' with the same condition, contract, technician and line number.
-                Me.GetFyHelper02().dpa(Me._conditionIndex, Me.Indice, 0, Me._contractIndex, Me.GetPersonalControl().IndicePersonal, Me._lineNumber)
-                Me.GetFyHelper02().dor(True, 0)
+                Me.GetFyHelper02().SetFilters(Me._conditionIndex, Me.Indice, 0, Me._contractIndex, Me.GetPersonalControl().IndicePersonal, Me._lineNumber)
+                Me.GetFyHelper02().OpenObject(True, 0)
             Case dcTipoObjeto.Hora
-                Me.GetFyHelper01().dpa(Me._conditionIndex, Me.Indice, 0, Me._contractIndex, Me.GetPersonalControl().IndicePersonal, Me._lineNumber)
-                Me.GetFyHelper01().dor(True, 0)
+                Me.GetFyHelper01().SetFilters(Me._conditionIndex, Me.Indice, 0, Me._contractIndex, Me.GetPersonalControl().IndicePersonal, Me._lineNumber)
+                Me.GetFyHelper01().OpenObject(True, 0)
             Case dcTipoObjeto.DireccionEntrega
-                Me.GetFyHelper03().dpa(Me._conditionIndex, Me.Indice, 0, Me._contractIndex, Me.GetPersonalControl().IndicePersonal, Me._lineNumber)
-                Me.GetFyHelper03().dor(True, 0)
+                Me.GetFyHelper03().SetFilters(Me._conditionIndex, Me.Indice, 0, Me._contractIndex, Me.GetPersonalControl().IndicePersonal, Me._lineNumber)
+                Me.GetFyHelper03().OpenObject(True, 0)
         End Select
         ' The base handler runs for every object type, including unmatched ones.
         MyBase.SeleccionObjetoAccionAplicada(mNombre, mTipoObjeto)

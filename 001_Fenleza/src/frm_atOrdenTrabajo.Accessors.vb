@@ -118,10 +118,6 @@ Partial Class frm_atOrdenTrabajo
     Friend Function GetFyHelper05() As Object
         Return FyHelper05
     End Function
-    Friend WithEvents HeaderPanel As New System.Windows.Forms.Panel
-    Friend Function GetHeaderPanel() As System.Windows.Forms.Panel
-        Return HeaderPanel
-    End Function
     Friend WithEvents InvoicePanel As ColumnSetupControl
     Friend WithEvents Label01 As System.Windows.Forms.Label
     Friend Function GetLabel01() As System.Windows.Forms.Label

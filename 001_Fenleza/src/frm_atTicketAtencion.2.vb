@@ -40,8 +40,8 @@ Partial Public Class frm_atTicketAtencion
       AppGlobals.BuildSidebarPanel(mControl, 7)
 
       If mIndiceCliente > 0 Then
-         ctlEncabezado.IndiceCliente = mIndiceCliente
-         ctlEncabezado.MostrarGuardar(False, True)
+         CodeClientControl.IndiceCliente = mIndiceCliente
+         CodeClientControl.MostrarGuardar(False, True)
 
          ' A failed client load disposes the form and skips everything below, including the client
          ' panel fill.
@@ -51,11 +51,11 @@ Partial Public Class frm_atTicketAtencion
          End If
 
          ObtenerFichas().BotonSeleccionado(False, False) = 1
-         AppGlobals.Variables.MostrarDatosCliente(AppGlobals.Connection, _clientRecord, ctlEncabezado.IndiceCliente, True, Me.Empresa, 0)
+         AppGlobals.Variables.MostrarDatosCliente(AppGlobals.Connection, _clientRecord, CodeClientControl.IndiceCliente, True, Me.Empresa, 0)
 
          ' The client selector is filled only for new tickets and when MaxTerminals is 5 or more.
          If Me.Nuevo And LicenseManager.MaxTerminals > 4 Then
-            _clientSelector.LoadItems(ctlEncabezado.IndiceCliente, Nothing, Me.Empresa)
+            _clientSelector.LoadItems(CodeClientControl.IndiceCliente, Nothing, Me.Empresa)
          End If
       End If
 
@@ -77,8 +77,8 @@ Partial Public Class frm_atTicketAtencion
          Case 1
             UpdateLockState()
             If Me.Activado Then
-               If ctlEncabezado.IndiceCliente = 0 Then
-                  ctlEncabezado.DarFoco()
+               If CodeClientControl.IndiceCliente = 0 Then
+                  CodeClientControl.DarFoco()
                Else
                   If Me.Nuevo Then
                      AppGlobals.Functions.DarFoco(Me.GetClickableButton(), False)
@@ -90,9 +90,9 @@ Partial Public Class frm_atTicketAtencion
 
          Case 5
             'Infomación de Recepcion
-            _lookupOne.SetObjectFilters(Me.Empresa, PosiblesEstados.Reportado, _workflowLine.IndiceCliente, dcTipoObjeto.Expediente, Me.Indice, dcTipoObjeto.Expediente)
-            AppGlobals.Functions.BotonVisible(_lookupOne.GetToolBar(), StringTable.GetString(-943642693), False, True)
-            _lookupOne.FocusGrid()
+            GetTopObjectPanel().SetObjectFilters(Me.Empresa, PosiblesEstados.Reportado, _workflowLine.IndiceCliente, dcTipoObjeto.Expediente, Me.Indice, dcTipoObjeto.Expediente)
+            AppGlobals.Functions.BotonVisible(GetTopObjectPanel().GetToolBar(), StringTable.GetString(-943642693), False, True)
+            GetTopObjectPanel().FocusGrid()
 
          Case 6
             'Infomación de Clasificacion
@@ -103,8 +103,8 @@ Partial Public Class frm_atTicketAtencion
          ' Unlike tabs 5 and 6, this tab does not change the menu button's visibility.
          Case 7
             'Infomación de Mantenimiento
-            _lookupTwo.SetObjectFilters(Me.Empresa, PosiblesEstados.Mantenido, _workflowLine.IndiceCliente, dcTipoObjeto.Expediente, Me.Indice, dcTipoObjeto.Expediente)
-            _lookupTwo.FocusGrid()
+            GetMiddleObjectPanel().SetObjectFilters(Me.Empresa, PosiblesEstados.Mantenido, _workflowLine.IndiceCliente, dcTipoObjeto.Expediente, Me.Indice, dcTipoObjeto.Expediente)
+            GetMiddleObjectPanel().FocusGrid()
 
       End Select
 
@@ -116,7 +116,7 @@ Partial Public Class frm_atTicketAtencion
    End Sub
 
    Private Sub UpdateLockState()
-      If ctlEncabezado.IndiceCliente = 0 Then
+      If CodeClientControl.IndiceCliente = 0 Then
          ' Ticket lines cannot be entered until a client is chosen.
          GetCaptureControl().Bloqueado(True) = True
       Else

@@ -333,7 +333,7 @@ Partial Public Class frm_atTicketAtencion
                         lngEquiposID(lngEquiposID.Length - 1I) = miLineaLocal.ID
                     End If
                 Next
-                GetClientSelector().LimpiaSeleccionGeneral(GetTicketHeader().IndiceCliente, lngEquiposID, Empresa)
+                GetClientSelector().LoadItems(GetTicketHeader().IndiceCliente, lngEquiposID, Empresa)
             End If
         End Using
 

@@ -27,7 +27,7 @@ Partial Public Class frm_atTicketAtencion
                 lineIds(lineIds.Length - 1) = linea.ID
             End If
         Next
-        GetClientSelector().fzf(GetCustomerHeader().IndiceCliente, lineIds, Empresa)
+        GetClientSelector().LoadItems(GetCustomerHeader().IndiceCliente, lineIds, Empresa)
     End Sub
     Private Sub ApplyWorkflowState()
         If _workflowLine Is Nothing Then Exit Sub

@@ -59,6 +59,7 @@ Partial Class frm_clCliente
         End Set
     End Property
     Friend WithEvents ButtonsPanel As System.Windows.Forms.Panel
+    Friend Shadows WithEvents CancelButton As System.Windows.Forms.Button
     Friend WithEvents CancelButton2 As System.Windows.Forms.Button
     Friend Function GetCancelButton2() As System.Windows.Forms.Button
         Return CancelButton2
@@ -120,8 +121,8 @@ Partial Class frm_clCliente
     Friend Function GetConditionsPanel() As System.Windows.Forms.Panel
         Return ConditionsPanel
     End Function
-    Friend ContactEditor As Object
-    Friend Function GetContactEditor() As Object
+    Friend WithEvents ContactEditor As New ButtonListPanel
+    Friend Function GetContactEditor() As ButtonListPanel
         Return ContactEditor
     End Function
     Friend WithEvents ContactLabel As System.Windows.Forms.Label
@@ -143,8 +144,8 @@ Partial Class frm_clCliente
     Friend Function GetDefaultOption() As System.Windows.Forms.RadioButton
         Return DefaultOption
     End Function
-    Friend DetailEditor As Object
-    Friend Function GetDetailEditor() As Object
+    Friend WithEvents DetailEditor As New ButtonListPanel
+    Friend Function GetDetailEditor() As ButtonListPanel
         Return DetailEditor
     End Function
     Friend WithEvents DetailGrid As System.Windows.Forms.DataGridView
@@ -258,8 +259,8 @@ Partial Class frm_clCliente
     Friend Function GetGeneralPanel() As System.Windows.Forms.Panel
         Return GeneralPanel
     End Function
-    Friend GeneralSource As Object
-    Friend Function GetGeneralSource() As Object
+    Friend WithEvents GeneralSource As New ActivityDetailControl
+    Friend Function GetGeneralSource() As ActivityDetailControl
         Return GeneralSource
     End Function
     Friend WithEvents GeneralTab As System.Windows.Forms.Panel
@@ -680,8 +681,8 @@ Partial Class frm_clCliente
     Friend Function GetTaskCapture2() As Object
         Return TaskCapture2
     End Function
-    Friend WithEvents TasksPanel As New System.Windows.Forms.Panel
-    Friend Function GetTasksPanel() As System.Windows.Forms.Panel
+    Friend WithEvents TasksPanel As New ButtonListPanel
+    Friend Function GetTasksPanel() As ButtonListPanel
         Return TasksPanel
     End Function
     Friend WithEvents TaxCheckBox As New System.Windows.Forms.CheckBox

@@ -262,7 +262,7 @@ Partial Public Class frm_cmCompra
 
                         Me.GetPaymentSelector().Show()
 
-                        Me.GetPaymentSelector().AsignarFechaComentario(CDate(rwE(StringTable.GetString(-943717819))), 15, CStr(rwE(StringTable.GetString(-943686608))))
+                        Me.GetPaymentSelector().SetValue(CDate(rwE(StringTable.GetString(-943717819))), 15, CStr(rwE(StringTable.GetString(-943686608))))
                         If _objectType = dcTipoObjeto.ReciboVenta Then
                             Me.GetPaymentPanel().Visible = True
                         Else

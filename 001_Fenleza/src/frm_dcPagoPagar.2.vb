@@ -125,8 +125,8 @@ Partial Public Class frm_dcPagoPagar
                 ElseIf Me._objectType = DrataLor.Estructuras.dcTipoObjeto.ftFacturaAbono Then
                     mTipoEF = DrataLor.Estructuras.dcTipoObjeto.ftFacturaAbonoAnterior
                 End If
-                _customerBalance.SetObjectFilters(Empresa, mTipoEF, Me._clientIndex, Me._objectType, Me.Indice, Me._objectType)
-                _customerBalance.FocusGrid()
+                GetOperations().SetObjectFilters(Empresa, mTipoEF, Me._clientIndex, Me._objectType, Me.Indice, Me._objectType)
+                GetOperations().FocusGrid()
 
         End Select
 

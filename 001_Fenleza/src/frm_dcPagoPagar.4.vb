@@ -164,7 +164,7 @@ Partial Public Class frm_dcPagoPagar
                         GetLch().EstadoPaso(LineaFlujoTrabajo)
 
                         GetLch().IndiceFolio = rwFicha("IndiceFuncionAsignarFolio")
-                        GetLdk().blMostrarFechaHoraObjeto(rwFicha("FechaInicioDocumento"), tvTipoCampo.tvstLargo, rwFicha("IndiceUsuarioModifico"))
+                        GetLdk().SetValue(rwFicha("FechaInicioDocumento"), tvTipoCampo.tvstLargo, rwFicha("IndiceUsuarioModifico"))
 
                         GetLcb().Text = AppGlobals.Connection.LeerObservaciones(_objectType, Indice)
                         ' Reversa = 2 keeps the modify right but sets RequiresCancel, and it

@@ -34,7 +34,7 @@ Partial Class frm_dcPagoPagar
     Friend Sub SetButtonPanel(ByVal value As System.Windows.Forms.Panel)
         _buttonPanel = value
     End Sub
-    Friend WithEvents CancelButton As System.Windows.Forms.Button
+    Friend Shadows WithEvents CancelButton As System.Windows.Forms.Button
     Friend Function GetCancelButton() As System.Windows.Forms.Button
         Return CancelButton
     End Function
@@ -119,8 +119,8 @@ Partial Class frm_dcPagoPagar
     Friend Function GetFirstTaxCatalogControl() As Object
         Return FirstTaxCatalogControl
     End Function
-    Friend FiscalCodeSelector As Object
-    Friend Function GetFiscalCodeSelector() As Object
+    Friend WithEvents FiscalCodeSelector As New DrataLor.ocxCatalogoFiscal
+    Friend Function GetFiscalCodeSelector() As DrataLor.ocxCatalogoFiscal
         Return FiscalCodeSelector
     End Function
     Friend Function GetHeaderPanel() As System.Windows.Forms.Panel

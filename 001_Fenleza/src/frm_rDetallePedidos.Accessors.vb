@@ -1,9 +1,5 @@
 ' Control fields of frm_rDetallePedidos that its files reach through Get/Set accessors or the designer, with those accessors.
 Partial Class frm_rDetallePedidos
-    Friend ChildIndex As Object
-    Friend Sub SetChildIndex(ByVal value As Object)
-        ChildIndex = value
-    End Sub
     Friend Function GetClientSelector() As DrataLor.ocxCodigoCliente
         Return CustomerCodeControl
     End Function
@@ -20,9 +16,8 @@ Partial Class frm_rDetallePedidos
     Friend Function GetDateRangeControl() As DrataLor.ocxSeleccionFecha
         Return DateRangeControl
     End Function
-    Friend FilterBar As Object
-    Friend Function GetFilterBar() As Object
-        Return FilterBar
+    Friend Function GetFilterBar() As DrataLor.ocxBuscar
+        Return SearchControl
     End Function
     Friend WithEvents GridOrders As System.Windows.Forms.DataGridView
     Friend Function GetGridOrders() As System.Windows.Forms.DataGridView

@@ -6,13 +6,11 @@ Partial Class frm_rEmbarques
     Friend Function GetDatePanel() As System.Windows.Forms.Panel
         Return DatePanel
     End Function
-    Friend DateRangeControl As Object
-    Friend Function GetDateRangeControl() As Object
-        Return DateRangeControl
+    Friend Function GetDateRangeControl() As DrataLor.ocxSeleccionFecha
+        Return scusFecha
     End Function
-    Friend DateRangeSelector As Object
-    Friend Function GetDateRangeSelector() As Object
-        Return DateRangeSelector
+    Friend Function GetDateRangeSelector() As DrataLor.ocxSeleccionFecha
+        Return scusFecha
     End Function
     Friend Function GetDateSelectionPanel() As System.Windows.Forms.Panel
         Return DateSelectionPanel
@@ -23,21 +21,16 @@ Partial Class frm_rEmbarques
     Friend Function GetFilterTabControl() As System.Windows.Forms.TabControl
         Return tabConsulta
     End Function
-    Friend FirstCommandsControl As Object
-    Friend Function GetFirstCommandsControl() As Object
+    Friend WithEvents FirstCommandsControl As New DrataLor.ocxComandos
+    Friend Function GetFirstCommandsControl() As DrataLor.ocxComandos
         Return FirstCommandsControl
     End Function
     Friend Function GetFooterPanel() As System.Windows.Forms.Panel
         Return FooterPanel
     End Function
-    Friend GridSearch As Object
-    Friend Function GetGridSearch() As Object
-        Return GridSearch
+    Friend Function GetGridSearch() As DrataLor.ocxBuscar
+        Return scBuscar
     End Function
-    Friend WithEvents PanelValue As System.Windows.Forms.Panel
-    Friend Sub SetPanelValue(ByVal value As System.Windows.Forms.Panel)
-        PanelValue = value
-    End Sub
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
     Friend ReportLoaderControl As Object
     Friend Function GetReportLoaderControl() As Object

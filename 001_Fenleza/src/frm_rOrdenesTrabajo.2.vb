@@ -179,7 +179,7 @@ Partial Public Class frm_rOrdenesTrabajo
                 Call _reportProfile.Cargar(_reportName, Empresa, _optionCode)
                 Call _reportProfile.CargarReporte(-Indice)
 
-                Call SearchBox.Cargar(True)
+                Call GetSearchBox().Cargar(True)
 
                 With CommandBar01
                     Call .Iniciar(My.Application.Info, Empresa, Nombre, Panel02, tltAyuda)
@@ -214,11 +214,11 @@ Partial Public Class frm_rOrdenesTrabajo
                     ListaEstados = .AgregarComando(AddressOf GeneralHabilitado, cns_gActivo, 13, CType(15, DrataLor.Estructuras.tsgTipoSeleccion), "", False, _reportProfile, 100, "", False)
                 End With
 
-                Call DateSelector.Iniciar(My.Application.Info, Empresa, _reportProfile, "", False)
-                Call DateSelector.Cargar(Panel01)
+                Call GetDateSelector().Iniciar(My.Application.Info, Empresa, _reportProfile, "", False)
+                Call GetDateSelector().Cargar(Panel01)
 
 
-                TabHost.TabPages(cns_dgwCriterio).Text = AppGlobals.Languages.MensajePantallaReferencia(Nombre, "Criterio", 1, "")
+                GetTabHost().TabPages(cns_dgwCriterio).Text = AppGlobals.Languages.MensajePantallaReferencia(Nombre, "Criterio", 1, "")
 
                 Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), "0", 0, 200, DataGridViewContentAlignment.MiddleRight, CType(2, DrataLor.Estructuras.tvTipoCampo), 0, "")
                 Call AppGlobals.AddGridColumn(Me.Nombre, GetGrid(), "19", 25, 60, DataGridViewContentAlignment.MiddleRight, CType(6, DrataLor.Estructuras.tvTipoCampo), 0, "")
@@ -264,8 +264,8 @@ Partial Public Class frm_rOrdenesTrabajo
                 GetGrid().ColumnHeadersHeight = 45
 
 
-                ClientCodeEditor.Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(2, DrataLor.Estructuras.dcTipoObjeto), False, False)
-                ClientCodeEditor.MostrarRazonSocial = True
+                GetClientCodeEditor().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(2, DrataLor.Estructuras.dcTipoObjeto), False, False)
+                GetClientCodeEditor().MostrarRazonSocial = True
 
                 LoadRadioButtonStates()
 
@@ -342,7 +342,7 @@ Partial Public Class frm_rOrdenesTrabajo
 
         ListaEstados.Recargar()
 
-        DateSelector.Recargar()
+        GetDateSelector().Recargar()
 
         ' The radio buttons are reloaded together with the lists, so both show the same profile
         ' state.

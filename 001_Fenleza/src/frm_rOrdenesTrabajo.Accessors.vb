@@ -11,17 +11,16 @@ Partial Class frm_rOrdenesTrabajo
     Friend Function GetClientCodeEditor() As DrataLor.ocxCodigoCliente
         Return OcxCodigoCliente1
     End Function
-    Friend CommandBar01 As Object
-    Friend Function GetCommandBar01() As Object
+    Friend WithEvents CommandBar01 As New DrataLor.ocxComandos
+    Friend Function GetCommandBar01() As DrataLor.ocxComandos
         Return CommandBar01
     End Function
-    Friend CommandBar02 As Object
-    Friend Function GetCommandBar02() As Object
+    Friend WithEvents CommandBar02 As New DrataLor.ocxComandos
+    Friend Function GetCommandBar02() As DrataLor.ocxComandos
         Return CommandBar02
     End Function
-    Friend DateSelector As Object
-    Friend Function GetDateSelector() As Object
-        Return DateSelector
+    Friend Function GetDateSelector() As DrataLor.ocxSeleccionFecha
+        Return ocxFecha
     End Function
     Friend Function GetGrid() As System.Windows.Forms.DataGridView
         Return dgvArchivos
@@ -71,9 +70,8 @@ Partial Class frm_rOrdenesTrabajo
     Friend WithEvents RadioButton12 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton13 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
-    Friend WithEvents SearchBox As New System.Windows.Forms.TextBox
-    Friend Function GetSearchBox() As System.Windows.Forms.TextBox
-        Return SearchBox
+    Friend Function GetSearchBox() As DrataLor.ocxBuscar
+        Return OcxBuscar1
     End Function
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
     Friend Function GetTabHost() As System.Windows.Forms.TabControl

@@ -578,7 +578,7 @@ Public Class frm_rPronosticoPartes
         ' Find searches only PanelInferior's direct children, which works because Prepara
         ' moved the filter panels there. Item(0) throws when a command has no panel named
         ' after it.
-        Dim Control As Control = PanelInferior.Controls.Find(StringTable.GetString(-943599054) & mComando, False).Item(0)
+        Dim Control As Control = PanelInferior.Controls.Find(StringTable.GetString(-943599054) & mComando, False)(0)
         Control.Select()
         Dim oLocalizacion As Point = ComandosSecundario.Posicion(mComando, Control.Width)
         If Not Control Is Nothing Then
@@ -589,7 +589,7 @@ Public Class frm_rPronosticoPartes
     End Sub
 
     Private Sub clicCliIndep(ByVal mComando As String) Handles ComandosPrincipal.BotonAplicado
-        Dim Control As Control = PanelInferior.Controls.Find(StringTable.GetString(-943599054) & mComando, False).Item(0)
+        Dim Control As Control = PanelInferior.Controls.Find(StringTable.GetString(-943599054) & mComando, False)(0)
         Control.Select()
         Dim oLocalizacion As Point = ComandosPrincipal.Posicion(mComando, Control.Width)
         If Not Control Is Nothing Then

@@ -32,7 +32,7 @@ Partial Class frm_srServicioNumeroSerie
     Friend Sub SetButtonPanel(ByVal value As System.Windows.Forms.Panel)
         _buttonPanel = value
     End Sub
-    Friend WithEvents CancelButton As New System.Windows.Forms.Button
+    Friend Shadows WithEvents CancelButton As New System.Windows.Forms.Button
     Friend Function GetCancelButton() As System.Windows.Forms.Button
         Return CancelButton
     End Function
@@ -43,8 +43,8 @@ Partial Class frm_srServicioNumeroSerie
     Friend Sub SetCaptureControl(ByVal value As objCaptura.Captura)
         CaptureControl = value
     End Sub
-    Friend ChildForm As Object
-    Friend Function GetChildForm() As Object
+    Friend WithEvents ChildForm As New ItemEditorControl
+    Friend Function GetChildForm() As ItemEditorControl
         Return ChildForm
     End Function
     Friend Function GetCodeLabel() As System.Windows.Forms.Label

@@ -235,7 +235,7 @@ Partial Public Class frm_vnPresupuesto
                                     Me._costCenterId = CLng(.Item(StringTable.GetString(-943636718)))
                                     Me._subType = CType(.Item(StringTable.GetString(-943714562)), DrataLor.Estructuras.dcSubTipoObjeto)
                                     Me.GetSummaryView().Show()
-                                    Me.GetSummaryView().ShowLastChange(CDate(.Item(StringTable.GetString(-943717819))), DrataLor.Estructuras.tvTipoCampo.FechaHora, CStr(.Item(StringTable.GetString(-943686608))))
+                                    Me.GetSummaryView().SetValue(CDate(.Item(StringTable.GetString(-943717819))), DrataLor.Estructuras.tvTipoCampo.FechaHora, CStr(.Item(StringTable.GetString(-943686608))))
                                     
                             End Select
                             

@@ -59,7 +59,7 @@ EncontroLlave:
             .GetDiscountCheck().Checked = ilIva = 1
             .GetNoInterestCheck().Checked = iluen = 1
 
-            .GetPercentageBox().Text = Functions.Formato(hdcPrecio, tvTipoCampo.Moneda, 6, True, False)
+            .ProductCodeBox.Text = Functions.Formato(hdcPrecio, tvTipoCampo.Moneda, 6, True, False)
 
             .Left = 300
             .Dock = DockStyle.Fill

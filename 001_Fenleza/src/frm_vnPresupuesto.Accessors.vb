@@ -55,8 +55,8 @@ Partial Class frm_vnPresupuesto
     Friend Function GetFolioTextBox() As System.Windows.Forms.TextBox
         Return FolioTextBox
     End Function
-    Friend Function GetHistoryInfo() As objCaptura.Captura
-        Return CaptureRecord
+    Friend Function GetHistoryInfo() As ButtonListPanel
+        Return _itemsHost
     End Function
     Friend Sub SetItemsHost(ByVal value As ButtonListPanel)
         _itemsHost = value
@@ -304,11 +304,12 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetPaymentMethodControl(ByVal value As DrataLor.ocxFormaPago)
         _paymentMethodControl = value
     End Sub
-    Friend Function GetPaymentPanel() As System.Windows.Forms.Panel
-        Return _paymentPanel
+    Friend PaymentPanel As PaymentSummaryControl
+    Friend Function GetPaymentPanel() As PaymentSummaryControl
+        Return PaymentPanel
     End Function
-    Friend Sub SetPaymentPanel(ByVal value As System.Windows.Forms.Panel)
-        _paymentPanel = value
+    Friend Sub SetPaymentPanel(ByVal value As PaymentSummaryControl)
+        PaymentPanel = value
     End Sub
     Friend Function GetPaymentTermsControl() As DrataLor.ocxFormaPago
         Return _paymentMethodControl
