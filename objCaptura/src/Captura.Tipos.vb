@@ -17,6 +17,7 @@ Partial Public Class Captura
         Nunca = 0
         SinEditar = 0
         SoloLectura = 0
+        [ReadOnly] = 0
         Lectura = 0
         CeldaLectura = 0
         CeldaNoEditable = 0
@@ -331,6 +332,13 @@ Partial Public Class Captura
         Public ReadOnly Property Index As Integer
             Get
                 Return Fila.Index + 1
+            End Get
+        End Property
+
+        ''' <summary>True once the line has been removed from the grid.</summary>
+        Public ReadOnly Property Eliminado As Boolean
+            Get
+                Return Fila.DataGridView Is Nothing
             End Get
         End Property
 
