@@ -3,7 +3,17 @@
 ''' database of the session (AppUtilities.AppTitle) and gc_CadenaCierre closes the quoted series.
 ''' The lot queries themselves are not in the project: each is its own name.
 ''' </summary>
-Friend Module Constantes
+Public Module Constantes
+    ''' <summary>The title of a name column (002's folio lists).</summary>
+    Public Const Nombre As String = "Nombre"
+
+    ''' <summary>An activity's due state in 001's workflow view: 0 none, then overdue and expired.</summary>
+    Public Enum General As Byte
+        Ninguno = 0
+        Vencido = 1
+        Expirado = 2
+    End Enum
+
     Friend Const SerieLote As String = "SerieLote"
     Friend Const DetalleDocumentosSinInventario As String = "DetalleDocumentosSinInventario"
     Friend Const busqLoteSerie As String = "busqLoteSerie"
@@ -39,3 +49,8 @@ Friend Module Revision
     Friend Const FiltroSuperior As String = "1 = 1 "
     Friend Const FiltroInferior As String = ""
 End Module
+
+''' <summary>clsConexion.TipoConexion: 1 is a local link (the 'Local case of OpenConnection).</summary>
+Public Enum enTipoConexion As Byte
+    Local = 1
+End Enum

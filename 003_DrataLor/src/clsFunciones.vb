@@ -14,6 +14,13 @@ Imports DrataLor.Estructuras
 ''' </summary>
 Public Class clsFunciones
 
+    ''' <summary>The program name DrataLor's message boxes carry (clsConexion.Iniciar's second value).</summary>
+    Public Shared ReadOnly Property AppName As String
+        Get
+            Return AppUtilities.CurrentUserName
+        End Get
+    End Property
+
     Private iTimerUltimo As Integer
     Private iTimerObjeto As ListView
     Private fProgress As frmProgreso
@@ -46,6 +53,12 @@ Public Class clsFunciones
         Public Sub New()
             iColumn = 0
         End Sub
+
+        ''' <summary>The orders mOrden takes: 1 ascending, any other value descending.</summary>
+        Public Enum enumOrden As Integer
+            Ascendente = 1
+            Descendente = 2
+        End Enum
 
         Public Sub New(ByVal column As Integer, ByVal mOrden As Integer)
             iColumn = column
@@ -834,6 +847,25 @@ Public Class clsFunciones
         ' LeerImagenVentana undoes these steps in reverse order. Encoding.Default is the machine's
         ' ANSI code page, so characters it cannot represent are not kept.
         IO.File.WriteAllText(strArchivo, SecurityProbe.EncodeText(Convert.ToBase64String(System.Text.Encoding.Default.GetBytes(strTexto))))
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the window images GuardarImagenVentana stored for a form and company, whatever
+    ''' their index; the property files of GuardarPropiedadVentana (one separator fewer) stay.
+    ''' </summary>
+    Public Sub BorrarImagenVentana(ByVal Nombre As String, ByVal Empresa As Int64)
+        Dim strSeparador As String = ResourceStringDecoder.GetString(1884948887)
+        Dim strPrefijo As String = IO.Path.GetTempPath & ResourceStringDecoder.GetString(1884970501) & Nombre & strSeparador & Empresa & strSeparador
+        Dim strCarpeta As String = IO.Path.GetDirectoryName(strPrefijo)
+        If Not IO.Directory.Exists(strCarpeta) Then Exit Sub
+        For Each strArchivo As String In IO.Directory.GetFiles(strCarpeta)
+            If strArchivo.StartsWith(strPrefijo) AndAlso Split(strArchivo.Substring(strPrefijo.Length), strSeparador).Length >= 3 Then
+                Try
+                    IO.File.Delete(strArchivo)
+                Catch ex As IO.IOException
+                End Try
+            End If
+        Next
     End Sub
 
     Public Sub GuardarPropiedadVentana(ByVal Nombre As String, ByVal Empresa As Int64, ByVal Indice As Int64, ByVal NombrePropiedad As String, ByVal Valor As String, Optional ByVal Nuevo As Boolean = False)

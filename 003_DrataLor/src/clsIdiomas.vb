@@ -159,6 +159,37 @@ Public Class clsIdiomas
         Return AppUtilities.Messages
     End Function
 
+    ''' <summary>The kind CargarOpcionesVentana lays out: 1 a form, 2 a user control.</summary>
+    Public Enum tvTipoVentana As Byte
+        enForma = 1
+        enUserControl = 2
+    End Enum
+
+    ''' <summary>tvTipoVentana under the name 001's service-monitor form uses.</summary>
+    Public Enum TIPOVENTANA As Byte
+        Venta_mantenedor = tvTipoVentana.enForma
+    End Enum
+
+    ''' <summary>The caption of the program's message boxes, as clsFunciones.AppName.</summary>
+    Public ReadOnly Property MensajeTitulo As String
+        Get
+            Return clsFunciones.AppName
+        End Get
+    End Property
+
+    ''' <summary>MensajeTitulo under the names 002's message boxes use.</summary>
+    Public ReadOnly Property sSoftw As String
+        Get
+            Return MensajeTitulo
+        End Get
+    End Property
+
+    Public ReadOnly Property mstrIdiomaInicializado As String
+        Get
+            Return MensajeTitulo
+        End Get
+    End Property
+
     Public Sub CargarOpcionesVentana(ByRef mForma As System.Windows.Forms.Control, ByVal mTipo As Byte, ByVal mNombreContenedor As String, Optional ByVal mMaximizado As Boolean = False, Optional ByVal mBorrarTodo As Boolean = True, Optional ByRef mCampos As Collection = Nothing, Optional ByVal mTituloGuion As Boolean = True, Optional ByVal intAyuda As objContenidos.clsMensajeAyuda = Nothing)
         UiHelpers.ApplyFormLayout(mForma, mTipo, mNombreContenedor, mMaximizado, mBorrarTodo, mCampos, mTituloGuion, intAyuda)
     End Sub

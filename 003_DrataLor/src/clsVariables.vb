@@ -6,6 +6,13 @@ Imports DrataLor.Estructuras
 ''' new instance overwrites the previous one's settings.
 ''' </summary>
 Public Class clsVariables
+    ''' <summary>The program name, as clsFunciones.AppName.</summary>
+    Public ReadOnly Property pgNombrePrograma As String
+        Get
+            Return clsFunciones.AppName
+        End Get
+    End Property
+
     Public FuenteSistemaMenuEmpresa As Font = Nothing
     Public FuenteSistemaMenuNormal As Font = Nothing
     Public FuenteSistemaMenuNormalNegrita As Font = Nothing

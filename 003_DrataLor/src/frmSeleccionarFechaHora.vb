@@ -116,6 +116,19 @@ Public Class frmSeleccionarFechaHora
     End Property
 
 #Region "Manejo de fecha"
+    ''' <summary>
+    ''' Sets the limits, whether only a day is picked, the index the events hand back and whether
+    ''' the Agenda button shows; the picked date starts at now, kept inside the limits.
+    ''' </summary>
+    Public Sub Cargar(ByVal FechaMinima As DateTime, ByVal FechaMaxima As DateTime, ByVal SoloDia As Boolean, ByVal Index As Integer, ByVal SoloFechaHora As Boolean)
+        MinFecha = FechaMinima
+        MaxFecha = FechaMaxima
+        bolSoloDia = SoloDia
+        mIndex = Index
+        bolSoloFechaHora = SoloFechaHora
+        Fecha = If(Now < MinFecha, MinFecha, If(Now > MaxFecha, MaxFecha, Now))
+    End Sub
+
     Public Property Fecha() As DateTime
         Get
             Dim mFechaSeleccionada As DateTime = Calendar.SelectionRange.Start

@@ -36,6 +36,13 @@ Public Class ocxConceptoDocumento
         mTipoRelacion = TipoRelacion
     End Sub
 
+    ''' <summary>The kind of concept given to Iniciar.</summary>
+    Public ReadOnly Property TipoConcepto As dcTipoConcepto
+        Get
+            Return mTipoConcepto
+        End Get
+    End Property
+
     ''' <summary>Zero clears the concept.</summary>
     Public Property IndiceConceptoDocumento As Long
         Get

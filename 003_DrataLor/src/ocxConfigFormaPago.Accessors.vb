@@ -958,4 +958,15 @@ Partial Class ocxConfigFormaPago
     Friend Function GetThirdListView() As System.Windows.Forms.ListView
         Return ThirdListView
     End Function
+    ' The boxes named txtCampo_5 and txtCampo_6 (down-payment percentage and term), under the names 002's payment test reads.
+    Public ReadOnly Property txtCampo_5 As System.Windows.Forms.TextBox
+        Get
+            Return FieldText5
+        End Get
+    End Property
+    Public ReadOnly Property txtCampo_6 As System.Windows.Forms.TextBox
+        Get
+            Return FieldText6
+        End Get
+    End Property
 End Class

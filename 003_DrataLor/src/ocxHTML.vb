@@ -18,9 +18,13 @@ Public Class ocxHTML
     Public TipoMensaje As Byte = 1
     Public ObjetoHTMLWeb As WebBrowser
 
+    ''' <summary>Raised with True when the user changes the rich text.</summary>
+    Public Event Modificado(ByVal Activo As Boolean)
+
     Public Sub New()
         Controls.Add(rtbContenido)
         Controls.Add(pnlWeb)
+        AddHandler rtbContenido.TextChanged, Sub() If rtbContenido.Focused Then RaiseEvent Modificado(True)
     End Sub
 
     Public Sub Cargar(ByVal TipoObjeto As dcTipoObjeto)

@@ -43,6 +43,20 @@ Namespace Estructuras
         Dim DecimalCantidades As Integer
         Dim DecimalPreciosVenta As Integer
         Dim DecimalImportesVenta As Integer
+
+        ''' <summary>The street with its outside and inside numbers, as the print formats join them.</summary>
+        Public ReadOnly Property CalleCompleta As String
+            Get
+                Return Calle & CStr(IIf(String.IsNullOrEmpty(Exterior), String.Empty, ResourceStringDecoder.GetString(1885023831) & Exterior)) & CStr(IIf(String.IsNullOrEmpty(Interior), String.Empty, ResourceStringDecoder.GetString(1885023779) & Interior))
+            End Get
+        End Property
+
+        ''' <summary>The country, Pais under the name 001's shipping request uses.</summary>
+        Public ReadOnly Property CodigoPais As String
+            Get
+                Return Pais
+            End Get
+        End Property
     End Structure
 
 End Namespace

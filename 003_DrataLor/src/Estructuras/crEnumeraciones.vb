@@ -5,6 +5,13 @@ Namespace Estructuras
         PlantillaPersonal = 2
         Promocion = 3
         CorreoMasivo = 4
+
+        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        dtTipoFirmaEmpresa = 5
+        Electronica = 6
+        c40Firm_FichaDocumento = 7
+        c40Firm_FichaDocumentoArchivo = 8
+        c40Firm_Fichero = 9
     End Enum
 
     ''' <summary>

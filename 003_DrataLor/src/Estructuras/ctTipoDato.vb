@@ -9,6 +9,13 @@ Namespace Estructuras
         FechaIni = 3
         FechaFin = 4
         ClavePublica = 5
+
+        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        Vigencia = 6
+        FechaVencimiento = 7
+        AmbasLlaves = 8
+        LLave = 9
+        NoSerie = 10
     End Enum
 
 End Namespace

@@ -17,6 +17,7 @@ Namespace Estructuras
         InicioSesion = 1
         CierreSesion = 2
         Nuevo = 3
+        ctNueva = Nuevo
         Modificado = 4
         Cancelado = 5
         Eliminado = 6
@@ -28,6 +29,31 @@ Namespace Estructuras
         FinAppMovil = 12
         IniIntermedioAppMovil = 13
         FinIntermedioAppMovil = 14
+
+        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        Baja = 15
+        Actualizacion = 16
+        Modificar = 17
+        Creacion = 18
+        Creado = 19
+        Alta = 20
+        Insertar = 21
+        wbtGuardadoModificado = 22
+        wbtGuardadoAdicion = 23
+        Salida = 24
+        btInsertarRegistro = 25
+        btActualizarRegistro = 26
+        Agregar = 27
+        Consulta = 28
+        Modificacion = 29
+        ctEditada = 30
+        ModificacionNueva = 31
+        ModificacionGuardar = 32
+        Cambiado = 33
+        dcBitModificacion = 34
+        Visualizacion = 35
+        grSinFecha = 36
+        Login = 37
     End Enum
 
     Public Enum evErroresValidacion As Byte
@@ -37,12 +63,22 @@ Namespace Estructuras
         RFCInvalido = 4
         SeleccionarOpcion = 5
         CorreoElectronicoInvalido = 6
+
+        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        CampoNuloConDefault = 7
+        ValorRequerido = 8
+        TipoDatoInvalido = 9
     End Enum
 
     Public Enum grTipoNotificacion As Byte
         Ninguno = 1
         Iusacell = 2
         CorreoElectronico = 3
+
+        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        nNotificacionViaSMS = 4
+        nNotificacionEmail = 5
+        nNotificacionViaDocumento = 6
     End Enum
 
     ''' <summary>
@@ -57,15 +93,151 @@ Namespace Estructuras
         Personalizado = 10
         Volumen = 21
         Requerimiento = 22
+
+        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        Semanas = 23
+        Meses = 24
+        Dias = 25
+        Quincenas = 26
+        QuincenasA_B = 27
+        Días = 28
     End Enum
 
     Public Enum grTipoTiempo As Byte
         DiasHoras = 1
         HorasMinutos = 2
+        Horas_Minutos = HorasMinutos
         MinutosSegundos = 3
         HorasMinutosSegundos = 4
         Dias = 5
+        tpt_Dias = Dias
         DiasMeses = 6
+
+        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        grHoraMinuto = 7
+        Horas = 8
+        dctCorto = 9
+        ctgMinuto = 10
+        MostrarDias = 11
+        SegundosHoras = 12
+        Minutos = 13
+        MostrarHoras = 14
+        SegundosMinutos = 15
+    End Enum
+
+    ' Enumerations that 001 and 002 name in Estructuras, with only the members they use. Where no
+    ' caller or kin shows a value, the members are numbered from 1 in the order the callers use
+    ' them, and a "none" or "all" member is 0.
+
+    ''' <summary>The positions LineCaptureControl hands SeleccionGeneral: 1 type, 2 part number,
+    ''' 3 product code, 4 unit factor, 5 warehouse.</summary>
+    Public Enum csPosicionSeleccion As Integer
+        csPosicionTipo = 1
+        csPosicionNumPartida = 2
+        csPosicionCodigoProducto = 3
+        csPosicionFactorUnidad = 4
+        csPosicionAlmacen = 5
+        csPosicionConcepto = 6
+        csPosicionRedactor = 7
+    End Enum
+
+    ''' <summary>clsConexion.Conectar's result; 3 is connected.</summary>
+    Public Enum enumEstadoConexion As Byte
+        Conectado = 3
+    End Enum
+
+    ''' <summary>The index of ocxHTML.ContenidoBin that holds a message.</summary>
+    Public Enum hcTipoContenidoHTML As Integer
+        Mensaje = 1
+    End Enum
+
+    ''' <summary>The kind CargarOpcionesVentana lays out: 1 a form, 2 a user control.</summary>
+    Public Enum btnCategoria As Byte
+        GestionContactoPersona = 1
+    End Enum
+
+    Public Enum tpIU As Byte
+        Busqueda = 2
+    End Enum
+
+    ''' <summary>A workflow's state, as dcEstadoDocumento.Abierto.</summary>
+    Public Enum EstadoFlujoTrabajo As Byte
+        Abierto = dcEstadoDocumento.Abierto
+    End Enum
+
+    Public Enum srTipoContadorTomado As Byte
+        NormalizoFalla = 1
+        Reinicio = 2
+    End Enum
+
+    Public Enum tiTipoMensaje As Integer
+        Informacion = 1
+        Pregunta = 2
+    End Enum
+
+    Public Enum pfPlanesFicheros As Byte
+        Responsables = 1
+        Ficheros = 2
+    End Enum
+
+    Public Enum regLogico As Byte
+        Inactivo = 0
+    End Enum
+
+    Public Enum dcCatalogoEmpleado As Byte
+        Todos = 0
+    End Enum
+
+    Public Enum eSegmentoCatalogoContable As Byte
+        Ninguno = 0
+    End Enum
+
+    Public Enum dcSistemas As Integer
+        Producto = 1
+    End Enum
+
+    Public Enum cTablasGrupos As Byte
+        Cobertura_Dscto_Adicional = 1
+    End Enum
+
+    Public Enum dcTipoDocumento As Byte
+        Notificacion_electronica_Envio = 1
+    End Enum
+
+    Public Enum tpTipoDocumento As Byte
+        Notificacion_electronica = 1
+    End Enum
+
+    Public Enum actTipoActuacion As Byte
+        Envio_notificacion = 1
+    End Enum
+
+    Public Enum egEstadosGeneral As Byte
+        Privado = 1
+    End Enum
+
+    Public Enum Privilegios As Byte
+        Perfil = 1
+    End Enum
+
+    Public Enum dcTipoOrden As Byte
+        DescuentosAutorizados = 1
+    End Enum
+
+    Public Enum tvCvePrivilegio As Byte
+        TotalDescuento = 1
+    End Enum
+
+    Public Enum uaUnidadAdministrativa As Byte
+        caSistema = 1
+    End Enum
+
+    Public Enum tsgOpcionesVisibles As Byte
+        Producto = 1
+    End Enum
+
+    Public Enum tmTipoCatalogo As Byte
+        Productos = 1
     End Enum
 
 End Namespace
