@@ -86,8 +86,8 @@ Partial Public NotInheritable Class ActivityReviewControl
         GetHistoryList().LoadUnnamedGroup(_workflowLine.Empresa, _helpMessage)
 
         ' Toolbar state is refreshed only after the capture fields exist.
-        InitializeCaptureFields()
-        RefreshToolbarState()
+        InicializarCamposControladoresVisuales()
+        CalcularEstadoFlujo()
 
         ' Types not listed here keep the panel layout they already have.
         Select Case _objectType
@@ -269,10 +269,10 @@ Partial Public NotInheritable Class ActivityReviewControl
             CancelReview()
 
         ElseIf sName = StringDecoder.GetString(-943457009) Then
-            ShowResponses()
+            DeclinarPaso()
 
         ElseIf sName = StringDecoder.GetString(-943456993) Then
-            ShowDocuments()
+            DeclinarFlujo()
 
         ElseIf sName = StringDecoder.GetString(-943456894) Then
             ShowHistory()

@@ -357,7 +357,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                 GetNoteTextBox().BorderStyle = Windows.Forms.BorderStyle.FixedSingle
         End Select
 
-        UpdateToolbarState()
+        CalcularEstadoFlujo()
 
     End Sub
 
@@ -413,7 +413,7 @@ Partial Public NotInheritable Class ActivityReviewControl
 
         ' If validation fails, edit mode and the action flag stay as they are, so the user can
         ' correct the data.
-        If Not ValidateReviewState(ReviewState) Then Return False
+        If Not ValidarActividad(ReviewState) Then Return False
 
         Using lineTable As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943621192) & _workflowLine.IndiceCliente, StringDecoder.GetString(-943459638), True, True)
             With lineTable.Rows(0)
@@ -503,7 +503,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         Next
 
         If allDone = 1 Then
-            SetStepState(acRevisionActividad.Correo, flEstadoPaso.Terminado)
+            CambiarEstadoPaso(acRevisionActividad.Correo, flEstadoPaso.Terminado)
             ResetRevision(True)
             _activityChanged?.Invoke(False)
 

@@ -18,7 +18,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         Dim act As Boolean = True
         Select Case ReviewState
             Case acRevisionActividad.JuntaPreviaPrincipal
-                UpdateActivityStep(acRevisionActividad.JuntaPreviaPrincipal, ComputeStepState(acRevisionActividad.JuntaPreviaPrincipal))
+                CambiarEstadoPaso(acRevisionActividad.JuntaPreviaPrincipal, ComputeStepState(acRevisionActividad.JuntaPreviaPrincipal))
                 For Each ajp As ActivityOption In _activityItems
                     pgb = ajp.MostrarEstado
                     msg = AppGlobals.Connection.Consultar("Select * From FlujoTrabajoTransaccionDocumento Where IndiceFlujoTrabajoTransaccion=" & _workflowLine.IndiceProcesoLineaFlujoTrabajo & " And IndiceTipoDocumento=1 And Contenido=" & QuoteSqlText(CStr(ajp._stepTitle)), "FlujoTrabajoTransaccionDocumento", True, True)
@@ -50,7 +50,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                     End Try
                 Next
             Case acRevisionActividad.Documentacion
-                UpdateActivityStep(acRevisionActividad.Documentacion, ComputeStepState(acRevisionActividad.Documentacion))
+                CambiarEstadoPaso(acRevisionActividad.Documentacion, ComputeStepState(acRevisionActividad.Documentacion))
                 If GetDocumentationControl().Documentos Is Nothing Then Exit Select
                 For Each elemento As celDocumento In GetDocumentationControl().Documentos
                     ' Only documents whose Contenido is 2 get a stored decision row. All documents
@@ -88,7 +88,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                 ' one that clears it.
                 act = False
             Case acRevisionActividad.Registro
-                UpdateActivityStep(acRevisionActividad.Registro, ComputeStepState(acRevisionActividad.Registro))
+                CambiarEstadoPaso(acRevisionActividad.Registro, ComputeStepState(acRevisionActividad.Registro))
             Case acRevisionActividad.Cierre
         End Select
         ' The handler only hears about the save while the workflow line is still Pendiente, and it

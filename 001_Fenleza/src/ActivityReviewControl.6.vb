@@ -48,7 +48,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                         _activityHandler.Invoke(0, flEstadoPaso.Pendiente, stateDate, True)
                     End If
                 Else
-                    SetStepStatus(acRevisionActividad.Autorizacion, flEstadoPaso.Autorizado)
+                    CambiarEstadoPaso(acRevisionActividad.Autorizacion, flEstadoPaso.Autorizado)
                     ResetRevision(True)
                 End If
 
@@ -95,7 +95,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                 ' third sets it True and marks the step authorized.
                 Using totals As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943458123) & _workflowLine.IndiceProcesoLineaFlujoTrabajo & StringDecoder.GetString(-943669785) & acRevisionActividad.Revision & StringDecoder.GetString(-943708889) & flEstadoPaso.Autorizado & StringDecoder.GetString(-943457535), True)
                     If CLng(totals.Rows(0)(StringDecoder.GetString(-943711212))) >= _requiredCount Then
-                        SetStepStatus(acRevisionActividad.Revision, flEstadoPaso.Autorizado)
+                        CambiarEstadoPaso(acRevisionActividad.Revision, flEstadoPaso.Autorizado)
                         finalize = True
                     Else
                         finalize = False
@@ -178,7 +178,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                 ' The step is set to Pendiente, then one EnRevision row is added per required
                 ' revision, numbered from 1. A count of 3 gives indexes 1, 2 and 3.
                 If table.Rows.Count = 0 Then
-                    SetStepStatus(acRevisionActividad.Revision, flEstadoPaso.Pendiente)
+                    CambiarEstadoPaso(acRevisionActividad.Revision, flEstadoPaso.Pendiente)
                     For index As Integer = 1 To _requiredCount
                         Dim row As DataRow = table.NewRow()
                         table.Rows.Add(row)
@@ -339,6 +339,38 @@ Partial Public NotInheritable Class ActivityReviewControl
         Public _stepTitle As String
         Public _commentBox As TextBox
         Public _recordId As Long
+
+        ''' <summary>
+        ''' Builds one review row (check box plus state label) for a field, in the owner's list panel.
+        ''' The check box is named Tabla & Campo, the key the owner finds the option by.
+        ''' </summary>
+        Public Sub New(ByVal owner As ActivityReviewControl, ByVal stepControl As DataEntryControl, ByVal field As celMensaje, ByVal stepIndex As Byte, ByVal selected As Boolean, ByVal state As flEstadoPaso, ByVal title As String, ByVal commentBox As TextBox, ByVal recordId As Long)
+            _owner = owner
+            _stepControl = stepControl
+            _stepIndex = stepIndex
+            _isSelected = selected
+            _stepTitle = If(title.Length > 0, title, field.Mensaje)
+            _commentBox = commentBox
+            _recordId = recordId
+            _stepPanel = New Panel With {.Dock = DockStyle.Top, .Height = 22, .Visible = selected}
+            _stateLabel = New Label With {.Dock = DockStyle.Left, .Width = 6}
+            _stepCheckBox = New CheckBox With {.Name = field.Tabla & field.Campo, .Text = _stepTitle, .Dock = DockStyle.Fill}
+            _stepPanel.Controls.Add(_stepCheckBox)
+            _stepPanel.Controls.Add(_stateLabel)
+            _owner.GetListPanel().Controls.Add(_stepPanel)
+            MostrarEstado = state
+            AddHandler _stepCheckBox.CheckedChanged, AddressOf _owner.HabilitarControlEstados
+            _isLoaded = True
+        End Sub
+
+        Private Sub Dispose(ByVal disposing As Boolean)
+            If Not _isLoaded Then Exit Sub
+            _isLoaded = False
+            If disposing Then
+                RemoveHandler _stepCheckBox.CheckedChanged, AddressOf _owner.HabilitarControlEstados
+                _stepPanel.Dispose()
+            End If
+        End Sub
 
         ''' <summary>
         ''' An option that is not selected always reads as Autorizado, whatever state was set.

@@ -77,7 +77,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                 ' nothing is applied or saved.
                 If ComputeStepState(ReviewState) <> flEstadoPaso.Revisado Then Exit Sub
 
-                AplicarCambios()
+                SaveActivityReview()
                 ' These two statements bracket the save, the state change and the flow handler.
                 Connection.Ejecutar(StringDecoder.GetString(-943703920), False)
 
@@ -98,7 +98,7 @@ Partial Public NotInheritable Class ActivityReviewControl
 
                 ' Changes are applied before the tag checks, so they stay applied even when a
                 ' required step is not yet reviewed.
-                AplicarCambios()
+                SaveActivityReview()
 
                 ' Each tag on TaskList makes its step mandatory. A missing tag skips that step's
                 ' check.
@@ -111,7 +111,7 @@ Partial Public NotInheritable Class ActivityReviewControl
 
             Case dcTipoObjeto.Traslado
 
-                AplicarCambios()
+                SaveActivityReview()
 
                 If ComputeStepState(acRevisionActividad.Refacturacion) <> flEstadoPaso.Revisado Then Exit Sub
 
@@ -161,7 +161,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         LastMsgBoxResult = MsgBox(Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 1, String.Empty), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, StringDecoder.GetString(-943712925))
         If LastMsgBoxResult = MsgBoxResult.No Then Exit Sub
 
-        AplicarCambios()
+        SaveActivityReview()
 
         bz = New clsLineaFlujoTrabajo(_workflowLine.IndiceProcesoLineaFlujoTrabajo, Connection)
         bz.DeclinarFlujoTrabajo(StringDecoder.GetString(-943457039) & bx)

@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class AttachmentPanel
             ' A source DocumentId is loaded first so that its labels, locations, description and
             ' date can feed the summary header built below.
             If Me.DocumentId > 0 Then
-                Me.LoadRecord(Me.DocumentId)
+                Me.LoadItem(Me.DocumentId)
                 Dim sb2 As System.Text.StringBuilder
                 sb2 = New System.Text.StringBuilder
                 With sb2
@@ -69,7 +69,7 @@ Partial Friend NotInheritable Class AttachmentPanel
                         Me.GetLocationsList().Items.Clear()
                         Me.GetDescriptionBox().Text = StringDecoder.GetString(-943437487) & Me.GetDescriptionBox().Text
                         Me.GetSearchBox().Text = String.Empty
-                        Me.ResetLocations()
+                        Me.LoadAttachmentContents()
                     Case 2
                         Me.GetDescriptionBox().Text = StringDecoder.GetString(-943437462) & Me.GetDescriptionBox().Text
                         Me.GetSearchBox().Text = String.Empty
@@ -221,7 +221,7 @@ Partial Friend NotInheritable Class AttachmentPanel
             Me.GetContentPanel().Hide()
         Else
             CType(Me.GetEditor(), Control).Hide()
-            Me.LoadRecord(Me._recordId)
+            Me.LoadItem(Me._recordId)
             ' Status -2 opens the stored record for editing, with the same hidden actions as a new
             ' item. Any other status shows it read-only.
             If Me.ItemStatus = -2 Then
@@ -233,7 +233,7 @@ Partial Friend NotInheritable Class AttachmentPanel
                 Me.GetPrintButton().Hide()
                 Me.GetDeleteButton().Hide()
                 AppGlobals.Functions.DarFoco(Me.GetTitleBox(), False)
-                ResetLocations()
+                LoadAttachmentContents()
             Else
                 AppGlobals.Functions.DarFoco(Me.GetPlainTextBox(), False)
                 AppGlobals.Functions.DarFoco(Me.GetBrowser(), False)
@@ -359,7 +359,7 @@ Partial Friend NotInheritable Class AttachmentPanel
                     ' nested items too, to store _objectId in its Tag.
                     AppGlobals.AddToolStripButton(String.Empty, tsOpcion, StringDecoder.GetString(-943663214) & c._parentId, 0, String.Empty, c._objectName, 0, AddressOf Me.OnToolbarClick, StringDecoder.GetString(-943437380), 3)
                     Me.SetOptionsToolStrip(tsOpcion)
-                    Me.GetOptionsToolStrip().Items.Find(StringDecoder.GetString(-943663214) & c._parentId, True).Item(0).Tag = c._objectId
+                    Me.GetOptionsToolStrip().Items.Find(StringDecoder.GetString(-943663214) & c._parentId, True)(0).Tag = c._objectId
                 Next
             End If
         End If

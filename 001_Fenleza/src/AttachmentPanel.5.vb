@@ -49,7 +49,7 @@ Partial Friend NotInheritable Class AttachmentPanel
                     ' The title changes only for a positive folder id. Zero or a negative value is
                     ' still stored.
                     If SelectedFolderId > 0 Then
-                        CType(Me.ToolStrip1.Items.Item("Titulo"), System.Windows.Forms.ToolStripItem).Text = AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "ContactoTitulo", 4, String.Empty) & " " & .Text
+                        CType(Me.tls_titulo.Items.Item("Titulo"), System.Windows.Forms.ToolStripItem).Text = AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "ContactoTitulo", 4, String.Empty) & " " & .Text
                     End If
                 Else
                     OpenDataForm(CType(.Tag, Long), CLng(.Name.Replace("Guid", String.Empty)))

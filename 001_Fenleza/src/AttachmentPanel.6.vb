@@ -262,7 +262,7 @@ Partial Friend NotInheritable Class AttachmentPanel
                         ocxT.Cargar(dcTipoObjeto.Editor)
                         ocxT.ContenidoBin(dcTipoContenido.RTF) = CType(drTexto(StringDecoder.GetString(-943716409)), Byte())
                         ocxT.CopiarContenido()
-                        Me.frmControl1.PegarContenido(dcTipoContenido.HTML)
+                        Me.GetMessageEditor().PegarContenido(dcTipoContenido.HTML)
                     End Using
                     drTexto = Nothing
                 End Using

@@ -199,7 +199,7 @@ Partial Friend NotInheritable Class AttachmentPanel
                     ' Open the current document for writing
                     .Document.OpenNew(True)
 
-                    .Document.Write(ocxMCE1.Text)
+                    .Document.Write(GetMessageEditor().Text)
                 End If
 
                 ' Any failure above is swallowed by the empty Catch, so the print dialog is not
@@ -227,7 +227,7 @@ Partial Friend NotInheritable Class AttachmentPanel
     Public Sub ShowContent(ByVal Contenido As String, ByVal Titulo As String, ByVal Item As String, ByVal Valor As String)
 
         GetFilterAllRadio().Checked = True
-        mhtbEditor.ContenidoTexto = Contenido
+        GetMessageEditor().ContenidoTexto = Contenido
         txtFichaAsunto.Text = Titulo
         ' The tag list is cleared so it ends up holding exactly this one Item/Valor row.
         lvwTags.Items.Clear()
@@ -262,16 +262,16 @@ Partial Friend NotInheritable Class AttachmentPanel
                         ' The stored content is pasted through the clipboard, then the "%punto%"
                         ' text is pasted after it. Whatever the clipboard held before is lost.
                         oHTML.CopiarContenido()
-                        mhtbEditor.PegarContenido(1)
+                        GetMessageEditor().PegarContenido(1)
 
                         Clipboard.SetText("%punto%")
 
-                        mhtbEditor.PegarContenido(1)
+                        GetMessageEditor().PegarContenido(1)
                     Catch
                     End Try
 
                     ' Runs even when copying or pasting failed.
-                    mhtbEditor.SeleccionarInicio()
+                    GetMessageEditor().SeleccionarInicio()
 
                 End Using
 

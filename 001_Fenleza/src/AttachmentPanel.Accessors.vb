@@ -28,9 +28,8 @@ Partial Class AttachmentPanel
     Friend Function GetBodyBox() As System.Windows.Forms.TextBox
         Return BodyBox
     End Function
-    Friend Browser As Object
-    Friend Function GetBrowser() As Object
-        Return Browser
+    Friend Function GetBrowser() As System.Windows.Forms.WebBrowser
+        Return WebBrowser1
     End Function
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents Button2 As System.Windows.Forms.Button
@@ -105,9 +104,8 @@ Partial Class AttachmentPanel
         Return DescriptionBox
     End Function
     Friend WithEvents DetailPanel As System.Windows.Forms.Panel
-    Friend Editor As Object
-    Friend Function GetEditor() As Object
-        Return Editor
+    Friend Function GetEditor() As DrataLor.ocxHTML
+        Return txt_html_mensaje_correo_a_enviar
     End Function
     Friend WithEvents FilterActiveRadio As System.Windows.Forms.RadioButton
     Friend Function GetFilterActiveRadio() As System.Windows.Forms.RadioButton
@@ -169,9 +167,8 @@ Partial Class AttachmentPanel
     Friend Sub SetOptionsToolStrip(ByVal value As System.Windows.Forms.ToolStrip)
         OptionsToolStrip = value
     End Sub
-    Friend WithEvents PlainTextBox As New System.Windows.Forms.TextBox
     Friend Function GetPlainTextBox() As System.Windows.Forms.TextBox
-        Return PlainTextBox
+        Return txt_texto_mensaje_correo_a_enviar
     End Function
     Friend WithEvents PrintButton As New System.Windows.Forms.Button
     Friend Function GetPrintButton() As System.Windows.Forms.Button

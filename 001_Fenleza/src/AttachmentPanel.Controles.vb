@@ -13,4 +13,24 @@ Partial Class AttachmentPanel
     Friend WithEvents uxpnlEntrada As New System.Windows.Forms.Panel
     Friend WithEvents uxpnlMovimientos As New System.Windows.Forms.Panel
     Friend WithEvents uxpnlPrincipal As New System.Windows.Forms.Panel
+    Friend WithEvents uxctrlBarraMenuRepresentantes As New System.Windows.Forms.ToolStrip
+    Friend WithEvents uxctrlBarraMenuGeneral As New System.Windows.Forms.ToolStripButton
+    Friend WithEvents uxctrlBarraMenu As New System.Windows.Forms.ToolStripButton
+    Friend WithEvents uxctrlBarraMenuFirmas As New System.Windows.Forms.ToolStripButton
+    Friend WithEvents uxctrlBarraMenuDirecciones As New System.Windows.Forms.ToolStripButton
+    Friend WithEvents uxctrlBarraMenuContactos As New System.Windows.Forms.ToolStripButton
+    Friend WithEvents uxctrlBarraMenuMaestroProveedor As New System.Windows.Forms.ToolStripButton
+    Friend WithEvents uxcotLicite As New DrataLor.ocxCodigoCliente
+    Friend WithEvents uxcFotoEmpresa As New DrataLor.ocxCodigoCliente
+    Friend WithEvents uxcbxTipoEmpresa As New System.Windows.Forms.ComboBox
+    Friend WithEvents TimerMapa As New System.Windows.Forms.Timer
+    Friend WithEvents ListaContactos As New System.Windows.Forms.ListView
+    Friend WithEvents TextoNite As New System.Windows.Forms.TextBox
+    Friend WithEvents TextoID As New System.Windows.Forms.TextBox
+    Friend WithEvents TextoNombreCapturado As New DrataLor.ocxHTML
+    Friend WithEvents TipoDireccion As New System.Windows.Forms.Panel
+    Friend WithEvents PanelDatosFiscales As New System.Windows.Forms.Panel
+    Friend WithEvents DireccionesConGrupo As New System.Windows.Forms.Panel
+    Friend WithEvents GuidEmpresa As New System.Windows.Forms.Panel
+    Friend WithEvents DatosGestorClienteEtiqueta As New System.Windows.Forms.Label
 End Class

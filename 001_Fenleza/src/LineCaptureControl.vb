@@ -65,7 +65,7 @@ Partial Public NotInheritable Class LineCaptureControl
 
         ' Runs after the styles are applied, so anything it does already paints with double
         ' buffering.
-        ezl()
+        InitializeComponent()
 
     End Sub
 

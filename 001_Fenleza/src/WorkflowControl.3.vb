@@ -422,7 +422,7 @@ Partial Public NotInheritable Class WorkflowControl
         RefreshTrackedItems(AppGlobals.Connection)
         LoadNotifications(AppGlobals.Connection)
 
-        ConstruirSolicitudesMuestreos(AppGlobals.Connection)
+        UpdateSchedules(AppGlobals.Connection)
         ScheduleTimeAlerts(AppGlobals.Connection)
         ' RunWorkerAsync throws on a busy worker, so a refresh still running is not restarted.
         If Not GetRefreshWorker().IsBusy Then
@@ -430,7 +430,7 @@ Partial Public NotInheritable Class WorkflowControl
         End If
 
         ' Both sides are evaluated, because And does not short-circuit.
-        If AppGlobals.IsInitialized And AppGlobals.MainForm.RecepcionEmbarquesEntradas Then
+        If AppGlobals.IsInitialized And AppGlobals.MainForm.AccountVerified Then
             AppGlobals.MainForm.EventoProcesarCorreoServidor(3, False, False)
         End If
 

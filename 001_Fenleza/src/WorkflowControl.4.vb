@@ -306,7 +306,7 @@ Partial Public NotInheritable Class WorkflowControl
         'Consulta los datos
         RefreshTrackedItems(AppGlobals.Connection)
         LoadNotifications(AppGlobals.Connection)
-        LoadPendingSections(AppGlobals.Connection)
+        SyncWorkflowItems(AppGlobals.Connection)
         RefreshPendingItems()
         SyncWorkflowPanels(AppGlobals.Connection)
         SyncScheduleItems()
@@ -319,8 +319,8 @@ Partial Public NotInheritable Class WorkflowControl
     'Actualizar los pendientes en el principal
     Private Sub RefreshPendingItems()
         ' The main pending view is refreshed only when it exists, is not disposed and is visible.
-        If AppGlobals.MainForm.PendingView IsNot Nothing AndAlso (Not AppGlobals.MainForm.PendingView.IsDisposed) AndAlso AppGlobals.MainForm.PendingView.Visible Then
-            AppGlobals.MainForm.PendingView.ActualizarPendientes(True)
+        If AppGlobals.MainForm.AgendaForm IsNot Nothing AndAlso (Not AppGlobals.MainForm.AgendaForm.IsDisposed) AndAlso AppGlobals.MainForm.AgendaForm.Visible Then
+            AppGlobals.MainForm.AgendaForm.ActualizarPendientes(True)
         End If
     End Sub
 #End Region

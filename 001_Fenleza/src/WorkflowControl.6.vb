@@ -83,7 +83,7 @@ Partial Public NotInheritable Class WorkflowControl
                 ' connection with nothing done.
                 If conexion.Conectar(False, False) = 3 Then
                     conexion.Seguridad(LicenseManager.LicenseNumber, LicenseManager.LicenseEdition)
-                    LoadInitialRecords(conexion)
+                    ProcessDueSchedules(conexion)
                 End If
             End Using
         Catch ex As Exception
@@ -150,7 +150,7 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
 
     Private Sub StartFourthConnectionThread()
-        Dim hilo As New Thread(AddressOf FourthThreadWork)
+        Dim hilo As New Thread(AddressOf RunFourthConnectionTask)
         hilo.Start()
     End Sub
 
@@ -174,7 +174,7 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
 
     Private Sub StartFifthConnectionThread()
-        Dim hilo As New Thread(AddressOf FifthThreadWork)
+        Dim hilo As New Thread(AddressOf RunFifthConnectionTask)
         hilo.Start()
     End Sub
 
@@ -197,7 +197,7 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
 
     Private Sub StartSixthConnectionThread()
-        Dim hilo As New Thread(AddressOf SixthThreadWork)
+        Dim hilo As New Thread(AddressOf RunSixthConnectionTask)
         hilo.Start()
     End Sub
 
@@ -220,7 +220,7 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
 
     Private Sub StartSeventhConnectionThread()
-        Dim hilo As New Thread(AddressOf SeventhThreadWork)
+        Dim hilo As New Thread(AddressOf RunSeventhConnectionTask)
         hilo.Start()
     End Sub
 
@@ -243,7 +243,7 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
 
     Private Sub StartEighthConnectionThread()
-        Dim hilo As New Thread(AddressOf EighthThreadWork)
+        Dim hilo As New Thread(AddressOf RunEighthConnectionTask)
         hilo.Start()
     End Sub
 

@@ -483,6 +483,35 @@ Partial Public NotInheritable Class WorkflowControl
 
         End Function
 
+        ''' <summary>
+        ''' Builds the entry's panel at the top of the owner's list: the type icon and the caption. The
+        ''' controls carry the entry's key, so a click marks the entry and a double click opens it.
+        ''' </summary>
+        Private Sub CreateControls()
+            ContentPanel = New Panel With {.Dock = DockStyle.Top, .Height = 52, .Tag = Title}
+            _headerPanel = New Panel With {.Dock = DockStyle.Left, .Width = 52, .Tag = Title}
+            _iconBox = New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.CenterImage, .Tag = Title}
+            _iconBox.Image = AppGlobals.Functions.ImagenTipoObjeto48(CInt(_shownObjectType))
+            _captionLabel = New Label With {.Dock = DockStyle.Fill, .TextAlign = System.Drawing.ContentAlignment.MiddleLeft, .Tag = Title}
+            _headerPanel.Controls.Add(_iconBox)
+            ContentPanel.Controls.Add(_captionLabel)
+            ContentPanel.Controls.Add(_headerPanel)
+            For Each ctl As Control In New Control() {ContentPanel, _iconBox, _captionLabel}
+                AddHandler ctl.Click, AddressOf _owner.HandleActionButtonClick
+                AddHandler ctl.DoubleClick, AddressOf _owner.OnNotificationClick
+            Next
+            _owner._mainPanel.Controls.Add(ContentPanel)
+            RefreshVisibility()
+        End Sub
+
+        Protected Sub ReleaseResources(ByVal disposing As Boolean)
+            If Not _isDisposed AndAlso disposing AndAlso ContentPanel IsNot Nothing Then
+                ContentPanel.Dispose()
+                ContentPanel = Nothing
+            End If
+            _isDisposed = True
+        End Sub
+
         Public Sub RefreshVisibility()
 
             ' Level 1 shows the caption. Level 2 hides it and shows its text as the icon tooltip.

@@ -268,7 +268,7 @@ Partial Public NotInheritable Class WorkflowControl
             _pollCounter = 0
             StartEighthConnectionThread()
         End If
-        If AppGlobals.IsInitialized And AppGlobals.MainForm.guh Then
+        If AppGlobals.IsInitialized And AppGlobals.MainForm.AccountVerified Then
             ' The threshold is in minutes scaled to ticks; for example, a RetryLimit of 5 gives 5
             ' * 60 = 300 ticks, about five minutes.
             If _mailCounter >= AppGlobals.RetryLimit * 60 Then

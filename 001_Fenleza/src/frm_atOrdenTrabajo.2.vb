@@ -83,24 +83,24 @@ Partial Public Class frm_atOrdenTrabajo
         GetFyHelper01().SetObjectFilters(Me.Empresa, 201, _workflowLine.IndiceCliente, 602, Me.Indice, 602)
         GetFyHelper01().FocusGrid()
       Case 3
-        kC_odt_falla_solucion().SetObjectFilters(Me.Empresa, 202, _workflowLine.IndiceCliente, 602, Me.Indice, 602)
+        GetFyHelper02().SetObjectFilters(Me.Empresa, 202, _workflowLine.IndiceCliente, 602, Me.Indice, 602)
         ' The button is hidden here only when there is no dispatch selection; tabs 6 and 7 always
         ' hide the same button.
         If Me._hasDispatchSelection = False Then
-          AppGlobals.Functions.BotonVisible(kC_odt_falla_solucion().GetToolBar(), StringTable.GetString(-943642693), False, True)
+          AppGlobals.Functions.BotonVisible(GetFyHelper02().GetToolBar(), StringTable.GetString(-943642693), False, True)
         End If
-        kC_odt_falla_solucion().FocusGrid()
+        GetFyHelper02().FocusGrid()
       Case 4
         GetFyHelper03().SetObjectFilters(Me.Empresa, 211, _workflowLine.IndiceCliente, 602, Me.Indice, 602)
         GetFyHelper03().FocusGrid()
       Case 6
-        _codeLookup.SetObjectFilters(Me.Empresa, 204, _workflowLine.IndiceCliente, 602, Me.Indice, 602)
-        AppGlobals.Functions.BotonVisible(_codeLookup.GetToolBar(), StringTable.GetString(-943642693), False, True)
-        _codeLookup.FocusGrid()
+        InvoicePanel.SetObjectFilters(Me.Empresa, 204, _workflowLine.IndiceCliente, 602, Me.Indice, 602)
+        AppGlobals.Functions.BotonVisible(InvoicePanel.GetToolBar(), StringTable.GetString(-943642693), False, True)
+        InvoicePanel.FocusGrid()
       Case 7
-        _codeSecondLookup.SetObjectFilters(Me.Empresa, 210, _workflowLine.IndiceCliente, 602, Me.Indice, 602)
-        AppGlobals.Functions.BotonVisible(_codeSecondLookup.GetToolBar(), StringTable.GetString(-943642693), False, True)
-        _codeSecondLookup.FocusGrid()
+        ShipmentPanel.SetObjectFilters(Me.Empresa, 210, _workflowLine.IndiceCliente, 602, Me.Indice, 602)
+        AppGlobals.Functions.BotonVisible(ShipmentPanel.GetToolBar(), StringTable.GetString(-943642693), False, True)
+        ShipmentPanel.FocusGrid()
     End Select
 
     Cargando = False

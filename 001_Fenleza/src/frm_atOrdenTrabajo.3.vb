@@ -317,10 +317,10 @@ Partial Public Class frm_atOrdenTrabajo
                     AppGlobals.Functions.BotonVisible(Me.GetToolStrip01(), "CreditoEspecial", Me._contractIndex > 0, True)
 
                 Case 6
-                    Me.GetFyHelper04().AplicarIndiceProcesoLineaFlujoTrabajo = Me._workflowLine.IndiceProcesoLineaFlujoTrabajo
+                    Me.InvoicePanel.AplicarIndiceProcesoLineaFlujoTrabajo = Me._workflowLine.IndiceProcesoLineaFlujoTrabajo
 
                 Case 7
-                    Me.GetFyHelper05().AplicarIndiceProcesoLineaFlujoTrabajo = Me._workflowLine.IndiceProcesoLineaFlujoTrabajo
+                    Me.ShipmentPanel.AplicarIndiceProcesoLineaFlujoTrabajo = Me._workflowLine.IndiceProcesoLineaFlujoTrabajo
 
             End Select
 

@@ -110,14 +110,6 @@ Partial Class frm_atOrdenTrabajo
     Friend Function GetFyHelper03() As ColumnSetupControl
         Return FyHelper03
     End Function
-    Friend FyHelper04 As Object
-    Friend Function GetFyHelper04() As Object
-        Return FyHelper04
-    End Function
-    Friend FyHelper05 As Object
-    Friend Function GetFyHelper05() As Object
-        Return FyHelper05
-    End Function
     Friend WithEvents InvoicePanel As ColumnSetupControl
     Friend WithEvents Label01 As System.Windows.Forms.Label
     Friend Function GetLabel01() As System.Windows.Forms.Label
