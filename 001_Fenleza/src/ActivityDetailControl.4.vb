@@ -171,7 +171,7 @@ Partial Public NotInheritable Class ActivityDetailControl
         If useTransaction Then AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943708796), False) : SetBusyStatus(False)
 
         'Enviar Correo.-
-        If _activityType = acTipoActividad.acDiagnostico And GetCheckBoxEnabled().Checked And AppGlobals.MainForm.guh Then
+        If _activityType = acTipoActividad.acDiagnostico And GetCheckBoxEnabled().Checked And AppGlobals.MainForm.AccountVerified Then
             Using frm As New Fenleza.frm_flEnvioNotificacion
                 With frm
                     ' An upper bound of 4 gives five elements, indexes 0 to 4.
@@ -184,7 +184,7 @@ Partial Public NotInheritable Class ActivityDetailControl
                     dvr(4) = GetTextBoxFirst().Text
 
                     .Cargar(_clientId2, New Long() {CLng(GetButtonTertiary().Tag)}, dvr, 0, dcTipoObjeto.acDiagnostico, Nothing, 0)
-                    If Not .SendNotification(False) Then MsgBox(StringDecoder.GetString(-943446944), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
+                    If Not .EnviarMensajes(False) Then MsgBox(StringDecoder.GetString(-943446944), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                 End With
             End Using
         End If

@@ -258,99 +258,7 @@ Friend Module AppGlobals
             End If
         Next
 
-        Dim form As Fenleza.frmDatos = Nothing
-
-        ' Several names map to the same class, and the form tells them apart through form.Name,
-        ' set below. A name with no case leaves form as Nothing, and the With block then fails on
-        ' .Form.IndiceOrigen. Every name passed in therefore needs a case here.
-        Select Case NombreVentana
-
-            Case "frmClCliente" : form = New Fenleza.frm_clCliente
-            Case "frmAlProducto" : form = New Fenleza.frm_alProducto
-            Case "frmAlServicio" : form = New Fenleza.frm_alServicio
-            Case "frmAlPaquete" : form = New Fenleza.frm_alPaquete
-            Case "frmAlGrupoCompatible" : form = New Fenleza.frm_alGrupoCompatible
-            Case "frmCmFacturaCompraGastosVarios" : form = New DocumentEntryForm
-            Case "frmVnFacturaVentaGastosVarios" : form = New DocumentEntryForm
-            Case "frmVnFacturaVentaServicio" : form = New DocumentEntryForm
-            Case "frmCmFacturaCompraServicio" : form = New DocumentEntryForm
-            Case "frmAlMovimientoEntradaInventario" : form = New Fenleza.frm_alMovimiento
-            Case "frmAlMovimientoSalidaInventario" : form = New Fenleza.frm_alMovimiento
-            Case "frmAlMovimientoServicio" : form = New Fenleza.frm_alMovimiento
-            Case "frmCmSolicitudCompra" : form = New Fenleza.frm_cmCompra
-            Case "frmCmCompra" : form = New Fenleza.frm_cmCompra
-            Case "frmCmFacturaRH" : form = New DocumentEntryForm
-            Case "frmCmOrdenCompra" : form = New Fenleza.frm_cmCompra
-            Case "frmCmPagoeInternetCreditoInversion" : form = New Fenleza.frm_dcPago
-            Case "frmDcPago" : form = New Fenleza.frm_dcPago
-            Case "frmAcAccionSeguimiento" : form = New Fenleza.frm_acAccionSeguimiento
-            Case "frmAcNotaMensaje" : form = New Fenleza.frm_acNotaMensaje
-            Case "frmAcActividad" : form = New Fenleza.frm_acActividad
-            Case "frmAtTicketAtencion" : form = New Fenleza.frm_atTicketAtencion
-            Case "frmAtOrdenTrabajo" : form = New Fenleza.frm_atOrdenTrabajo
-            Case "frmVnFacturaVenta" : form = New DocumentEntryForm
-            Case "frmVnEntrega" : form = New Fenleza.frm_vnEntrega
-            Case "frmAtConclusionOrdenTrabajo" : form = New Fenleza.frm_atConclusionOrdenTrabajo
-            Case "frmFlConclusion" : form = New Fenleza.frm_flConclusion
-            Case "frmCmRecepcion" : form = New FollowUpForm
-            Case "frmVnPresupuesto" : form = New Fenleza.frm_vnPresupuesto
-            Case "frmVnVentaMostrador" : form = New Fenleza.frm_vnPresupuesto
-            Case "frmAlListaPrecio" : form = New Fenleza.frm_alListaPrecios
-            Case "frmSrServicioNumeroSerie" : form = New Fenleza.frm_srServicioNumeroSerie
-            Case "frmSrCondicionContrato" : form = New Fenleza.frm_srCondicionContrato
-            Case "frmSrContrato" : form = New Fenleza.frm_srContrato
-            Case "frmSrTomaLectura" : form = New Fenleza.frm_srTomaLectura
-            Case "frmAcAviso" : form = New Fenleza.frm_acAviso
-            Case "frmAlTipoCambio" : form = New Fenleza.frm_alTipoCambio
-            Case "frmRFolioFiscal" : form = New Fenleza.frm_rFolioFiscal
-            Case "frmRFolioFiscalDetalle" : form = New Fenleza.frm_rFolioFiscalDetalle
-            Case "frmDcPagoPagar" : form = New Fenleza.frm_dcPagoPagar
-            Case "frmCrMensaje" : form = New Fenleza.frm_crMensaje
-            Case "frmAlCategoriaModelo" : form = New Fenleza.frm_alCategoriaModelo
-            Case "frmClProductoCompetencia" : form = New Fenleza.frm_clProductoCompetencia
-            Case "frmFlFlujoTrabajo" : form = New Fenleza.frm_flFlujoTrabajo
-            Case "frmAcDocumentacion" : form = New Fenleza.frm_acDocumentacion
-            Case "frmRFacturacion" : form = New Fenleza.frm_rFacturacion
-            Case "frmRFacturacionLaborServicio" : form = New Fenleza.frm_rFacturacion
-            Case "frmRExistenciaFisica" : form = New Fenleza.frm_rExistenciaFisica
-            Case "frmRCobranzaVencida" : form = New Fenleza.frm_rCobranza
-            Case "frmRCobranzaNoVencida" : form = New Fenleza.frm_rCobranza
-            Case "frmROrdenesTrabajo" : form = New Fenleza.frm_rOrdenesTrabajo
-            Case "frmRPronosticoPartes" : form = New Fenleza.frm_rPronosticoPartes
-            Case "frmRPagos" : form = New Fenleza.frm_rPagos
-            Case "frmRPagosPendientes" : form = New Fenleza.frm_rPagos
-            Case "frmRProductoPendiente" : form = New Fenleza.frm_rProductoPendiente
-            Case "frmRExistenciaMinima" : form = New Fenleza.frm_rExistenciaMinima
-            Case "frmCrPlantillaCorreo" : form = New Fenleza.frm_crPlantillaCorreo
-            Case "frmRLaborVenta" : form = New Fenleza.frm_rLaborVenta
-            Case "frmRDetalleVentas" : form = New Fenleza.frm_rDetalleVentas
-            Case "frmRDetalleVentasIndividual" : form = New Fenleza.frm_rDetalleVentas
-            Case "frmRInventarioResumen" : form = New Fenleza.frm_rInventarioResumen
-            Case "frmRDetallePedidos" : form = New Fenleza.frm_rDetallePedidos
-            Case "frmRDetallePedidosIndividual" : form = New Fenleza.frm_rDetallePedidos
-            Case "frmRDetallePedidosAbiertos" : form = New Fenleza.frm_rDetallePedidos
-            Case "frmRDetallePresupuestos" : form = New Fenleza.frm_rDetalleCotizaciones
-            Case "frmRRevisionDocumentos" : form = New Fenleza.frm_rDocumentosProceso
-            Case "frmRRendimintoPartes" : form = New Fenleza.frm_rRendimientoPartes
-            Case "frmREmbarques" : form = New Fenleza.frm_rEmbarques
-            Case "frmRBitacora" : form = New Fenleza.frm_rBitacora
-            Case "frmRClientesDatosGenerales" : form = New Fenleza.frm_rClientes
-            Case "frmRClientesContactos" : form = New Fenleza.frm_rClientes
-            Case "frmRTicketsAtencion" : form = New Fenleza.frm_rTicketAtencion
-            Case "frmRActividades" : form = New Fenleza.frm_rActividades
-            Case "frmRAgenda" : form = New Fenleza.frm_rAgenda
-            Case "frmAlUbicacionInicial" : form = New Fenleza.frm_alUbicacionInicial
-            Case "frmRMovimientos" : form = New Fenleza.frm_rMovimientos
-            Case "frmCrContacto" : form = New Fenleza.frm_crContacto
-            Case "frmRServicioNumeroSerie" : form = New Fenleza.frm_rServicioNumeroSerie
-            Case "frmRCoberturaServicio" : form = New Fenleza.frm_rCoberturaServicio
-            Case "frmREventoServicio" : form = New Fenleza.frm_rEventoServicio
-            Case "frmFlActividadGeneral" : form = New Fenleza.frm_flActividadGeneral
-            Case "frmCrCuentaCorreo" : form = New Fenleza.frm_crCuentaCorreo
-            Case "frmClSeguimientoHistorial" : form = New Fenleza.frm_clSeguimientoHistorial
-            Case "frmRRutaTrabajo" : form = New Fenleza.frm_rRutaTrabajo
-
-        End Select
+        Dim form As Fenleza.frmDatos = NewFormForName(NombreVentana)
 
         ' New entries start with SavedWindowState Maximized. A reopened sizable form restores that
         ' state until SetFormWindowState records another one.
@@ -446,6 +354,107 @@ Friend Module AppGlobals
             Return Nothing
 
         End If
+    End Function
+
+    ''' <summary>
+    ''' The launcher table: a new window, not yet loaded, of the class a name stands for; Nothing for a
+    ''' name the table doesn't hold.
+    ''' </summary>
+    Friend Function NewFormForName(ByVal NombreVentana As String) As Fenleza.frmDatos
+        Dim form As Fenleza.frmDatos = Nothing
+
+        ' Several names map to the same class, and the form tells them apart through form.Name,
+        ' set by CreateOrShowForm. A name with no case leaves form as Nothing, and the With block
+        ' there then fails on .Form.IndiceOrigen. Every name passed in therefore needs a case here.
+        Select Case NombreVentana
+
+            Case "frmClCliente" : form = New Fenleza.frm_clCliente
+            Case "frmAlProducto" : form = New Fenleza.frm_alProducto
+            Case "frmAlServicio" : form = New Fenleza.frm_alServicio
+            Case "frmAlPaquete" : form = New Fenleza.frm_alPaquete
+            Case "frmAlGrupoCompatible" : form = New Fenleza.frm_alGrupoCompatible
+            Case "frmCmFacturaCompraGastosVarios" : form = New DocumentEntryForm
+            Case "frmVnFacturaVentaGastosVarios" : form = New DocumentEntryForm
+            Case "frmVnFacturaVentaServicio" : form = New DocumentEntryForm
+            Case "frmCmFacturaCompraServicio" : form = New DocumentEntryForm
+            Case "frmAlMovimientoEntradaInventario" : form = New Fenleza.frm_alMovimiento
+            Case "frmAlMovimientoSalidaInventario" : form = New Fenleza.frm_alMovimiento
+            Case "frmAlMovimientoServicio" : form = New Fenleza.frm_alMovimiento
+            Case "frmCmSolicitudCompra" : form = New Fenleza.frm_cmCompra
+            Case "frmCmCompra" : form = New Fenleza.frm_cmCompra
+            Case "frmCmFacturaRH" : form = New DocumentEntryForm
+            Case "frmCmOrdenCompra" : form = New Fenleza.frm_cmCompra
+            Case "frmCmPagoeInternetCreditoInversion" : form = New Fenleza.frm_dcPago
+            Case "frmDcPago" : form = New Fenleza.frm_dcPago
+            Case "frmAcAccionSeguimiento" : form = New Fenleza.frm_acAccionSeguimiento
+            Case "frmAcNotaMensaje" : form = New Fenleza.frm_acNotaMensaje
+            Case "frmAcActividad" : form = New Fenleza.frm_acActividad
+            Case "frmAtTicketAtencion" : form = New Fenleza.frm_atTicketAtencion
+            Case "frmAtOrdenTrabajo" : form = New Fenleza.frm_atOrdenTrabajo
+            Case "frmVnFacturaVenta" : form = New DocumentEntryForm
+            Case "frmVnEntrega" : form = New Fenleza.frm_vnEntrega
+            Case "frmAtConclusionOrdenTrabajo" : form = New Fenleza.frm_atConclusionOrdenTrabajo
+            Case "frmFlConclusion" : form = New Fenleza.frm_flConclusion
+            Case "frmCmRecepcion" : form = New FollowUpForm
+            Case "frmVnPresupuesto" : form = New Fenleza.frm_vnPresupuesto
+            Case "frmVnVentaMostrador" : form = New Fenleza.frm_vnPresupuesto
+            Case "frmAlListaPrecio" : form = New Fenleza.frm_alListaPrecios
+            Case "frmSrServicioNumeroSerie" : form = New Fenleza.frm_srServicioNumeroSerie
+            Case "frmSrCondicionContrato" : form = New Fenleza.frm_srCondicionContrato
+            Case "frmSrContrato" : form = New Fenleza.frm_srContrato
+            Case "frmSrTomaLectura" : form = New Fenleza.frm_srTomaLectura
+            Case "frmAcAviso" : form = New Fenleza.frm_acAviso
+            Case "frmAlTipoCambio" : form = New Fenleza.frm_alTipoCambio
+            Case "frmRFolioFiscal" : form = New Fenleza.frm_rFolioFiscal
+            Case "frmRFolioFiscalDetalle" : form = New Fenleza.frm_rFolioFiscalDetalle
+            Case "frmDcPagoPagar" : form = New Fenleza.frm_dcPagoPagar
+            Case "frmCrMensaje" : form = New Fenleza.frm_crMensaje
+            Case "frmAlCategoriaModelo" : form = New Fenleza.frm_alCategoriaModelo
+            Case "frmClProductoCompetencia" : form = New Fenleza.frm_clProductoCompetencia
+            Case "frmFlFlujoTrabajo" : form = New Fenleza.frm_flFlujoTrabajo
+            Case "frmAcDocumentacion" : form = New Fenleza.frm_acDocumentacion
+            Case "frmRFacturacion" : form = New Fenleza.frm_rFacturacion
+            Case "frmRFacturacionLaborServicio" : form = New Fenleza.frm_rFacturacion
+            Case "frmRExistenciaFisica" : form = New Fenleza.frm_rExistenciaFisica
+            Case "frmRCobranzaVencida" : form = New Fenleza.frm_rCobranza
+            Case "frmRCobranzaNoVencida" : form = New Fenleza.frm_rCobranza
+            Case "frmROrdenesTrabajo" : form = New Fenleza.frm_rOrdenesTrabajo
+            Case "frmRPronosticoPartes" : form = New Fenleza.frm_rPronosticoPartes
+            Case "frmRPagos" : form = New Fenleza.frm_rPagos
+            Case "frmRPagosPendientes" : form = New Fenleza.frm_rPagos
+            Case "frmRProductoPendiente" : form = New Fenleza.frm_rProductoPendiente
+            Case "frmRExistenciaMinima" : form = New Fenleza.frm_rExistenciaMinima
+            Case "frmCrPlantillaCorreo" : form = New Fenleza.frm_crPlantillaCorreo
+            Case "frmRLaborVenta" : form = New Fenleza.frm_rLaborVenta
+            Case "frmRDetalleVentas" : form = New Fenleza.frm_rDetalleVentas
+            Case "frmRDetalleVentasIndividual" : form = New Fenleza.frm_rDetalleVentas
+            Case "frmRInventarioResumen" : form = New Fenleza.frm_rInventarioResumen
+            Case "frmRDetallePedidos" : form = New Fenleza.frm_rDetallePedidos
+            Case "frmRDetallePedidosIndividual" : form = New Fenleza.frm_rDetallePedidos
+            Case "frmRDetallePedidosAbiertos" : form = New Fenleza.frm_rDetallePedidos
+            Case "frmRDetallePresupuestos" : form = New Fenleza.frm_rDetalleCotizaciones
+            Case "frmRRevisionDocumentos" : form = New Fenleza.frm_rDocumentosProceso
+            Case "frmRRendimintoPartes" : form = New Fenleza.frm_rRendimientoPartes
+            Case "frmREmbarques" : form = New Fenleza.frm_rEmbarques
+            Case "frmRBitacora" : form = New Fenleza.frm_rBitacora
+            Case "frmRClientesDatosGenerales" : form = New Fenleza.frm_rClientes
+            Case "frmRClientesContactos" : form = New Fenleza.frm_rClientes
+            Case "frmRTicketsAtencion" : form = New Fenleza.frm_rTicketAtencion
+            Case "frmRActividades" : form = New Fenleza.frm_rActividades
+            Case "frmRAgenda" : form = New Fenleza.frm_rAgenda
+            Case "frmAlUbicacionInicial" : form = New Fenleza.frm_alUbicacionInicial
+            Case "frmRMovimientos" : form = New Fenleza.frm_rMovimientos
+            Case "frmCrContacto" : form = New Fenleza.frm_crContacto
+            Case "frmRServicioNumeroSerie" : form = New Fenleza.frm_rServicioNumeroSerie
+            Case "frmRCoberturaServicio" : form = New Fenleza.frm_rCoberturaServicio
+            Case "frmREventoServicio" : form = New Fenleza.frm_rEventoServicio
+            Case "frmFlActividadGeneral" : form = New Fenleza.frm_flActividadGeneral
+            Case "frmCrCuentaCorreo" : form = New Fenleza.frm_crCuentaCorreo
+            Case "frmClSeguimientoHistorial" : form = New Fenleza.frm_clSeguimientoHistorial
+            Case "frmRRutaTrabajo" : form = New Fenleza.frm_rRutaTrabajo
+
+        End Select
+        Return form
     End Function
 
     ''' <summary>

@@ -347,7 +347,7 @@ Partial Friend NotInheritable Class AttachmentPanel
                 Return False
             End If
 
-            sConsulta = StringDecoder.GetString(-943436397) & AppGlobals.MainForm.guo & StringDecoder.GetString(-943486012) & sCondicion & StringDecoder.GetString(-943436736)
+            sConsulta = StringDecoder.GetString(-943436397) & AppGlobals.MainForm._currentPath & StringDecoder.GetString(-943486012) & sCondicion & StringDecoder.GetString(-943436736)
 
             _items = New Collection
 

@@ -311,9 +311,9 @@ LIMPIAR:
         If secSubnivel Then
             ' For a new subcategory the selected node becomes its parent; when editing, the form
             ' receives the edited node's parent.
-            lfrmCategoria.DatoNeutro = lnodSeleccionado
+            lfrmCategoria.Categoria(False) = lnodSeleccionado
         Else
-            lfrmCategoria.DatoNeutro = lnodSeleccionado.Parent
+            lfrmCategoria.Categoria(False) = lnodSeleccionado.Parent
         End If
 
     End Sub
@@ -332,7 +332,7 @@ LIMPIAR:
         End If
 
         Dim lfrmModelo As Fenleza.frm_alCategoriaModelo = CType(AppGlobals.OpenFormByName(StringDecoder.GetString(-943668209), Me.mlngAmuleto, lintGUID, 2, 0, 0, 0, Nothing, Nothing, Nothing, New Fenleza.frmDatos.GuardadoHandler(AddressOf OnSaved), Nothing, False, 0, 0, 0), Fenleza.frm_alCategoriaModelo)
-        lfrmModelo.DatoNeutro = lnodSeleccionado
+        lfrmModelo.Categoria(False) = lnodSeleccionado
 
     End Sub
     ''' <summary>

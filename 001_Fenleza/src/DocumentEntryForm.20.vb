@@ -442,7 +442,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
         If Not secondLine Is Nothing Then
             balance -= CType(secondLine.Valor(StringDecoder.GetString(-943706520)), Decimal)
         End If
-        GetConceptAccount().CalculateBalance(balance, Me.InterestRate, GetPaymentFormControl())
+        GetConceptAccount().ShowPaymentDetails(balance, Me.InterestRate, GetPaymentFormControl())
     End Sub
 
     Private Sub OpenLinkedForm()

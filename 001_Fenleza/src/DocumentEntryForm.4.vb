@@ -430,7 +430,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 ' Boton 3 matches tab 3, which Boton 0 adds only for 201, 202 and 204. Here it
                 ' only sets decimals on the concept account.
                 Case 3
-                    GetConceptAccount().EstablecerDecimales(_datosEmpresa.DecimalImportesVenta)
+                    GetConceptAccount().ApplyDecimalDigits(_datosEmpresa.DecimalImportesVenta)
             End Select
             'Fin de Preparando Botones
         End If

@@ -36,4 +36,9 @@ Partial Class DocumentLinesPanel
     Private Const gcCampoTerminoNumero As String = "gcCampoTerminoNumero"
     Private Const gcCampoTipoObjeto As String = "gcCampoTipoObjeto"
     Private Const gcCantidadEntregada As String = "gcCantidadEntregada"
+    Private Const gcEmpresa As String = "gcEmpresa"
+    Private Const gcEjercicio As String = "gcEjercicio"
+    Private Const gcFormatoNumeroDocumento As String = "gcFormatoNumeroDocumento"
+    Private Const PrefijoDefinitivo As String = "PrefijoDefinitivo"
+    Private Const PrefijoSeguimiento As String = "PrefijoSeguimiento"
 End Class

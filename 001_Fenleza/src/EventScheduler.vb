@@ -301,6 +301,10 @@ Public NotInheritable Class EventScheduler
             Return "TimeLine"
         End Get
     End Property
+
+    Friend Sub SetTitleStrip(ByVal value As System.Windows.Forms.ToolStrip)
+        TitleStrip = value
+    End Sub
 #End Region
 #End Region
 

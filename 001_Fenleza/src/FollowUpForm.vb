@@ -97,6 +97,19 @@ Partial Friend NotInheritable Class FollowUpForm
     ''' Boton 0 builds the form once: tabs, labels and selector items. For other tabs, it only marks
     ''' the tab prepared the first time; later calls return at once.
     ''' </summary>
+    ''' <summary>
+    ''' Adds to the main toolbar, once, the actions BotonClick handles; the workflow one uses the
+    ''' workflow image the other windows use.
+    ''' </summary>
+    Private Sub MostrarMenuBotonFicha(ByVal Boton As Long)
+        If BarraPrincipal.Items.ContainsKey("FlujoTrabajo") Then Exit Sub
+        AppGlobals.AddToolStripSeparator(BarraPrincipal, "sepAcciones", String.Empty)
+        For Each accion As String In New String() {"Historial", "Asistente", "Reasignar", "Baja_Cliente"}
+            AppGlobals.AddToolStripButton(Me.Nombre, BarraPrincipal, accion, 0, accion, String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
+        Next
+        AppGlobals.AddToolStripButton(String.Empty, BarraPrincipal, "FlujoTrabajo", 17, "FlujoTrabajo", String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
+    End Sub
+
     Private Sub MostrarBotonesFicha(ByVal Boton As Long)
         If Boton = 0 Then
             ' Tabs are added only when none exist, so a repeated load does not duplicate them.

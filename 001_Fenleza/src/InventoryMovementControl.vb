@@ -1063,6 +1063,18 @@ Partial Public NotInheritable Class InventoryMovementControl
         RefreshRows(False)
     End Sub
 
+    ''' <summary>The page-break option of the report (frm_rProductoPendiente), as ContentCard has it.</summary>
+    Friend ReadOnly opcCortesPaginas As New CheckBox
+
+    ''' <summary>Builds the list for the company again; Imprimir also prints it (the print command).</summary>
+    Public Sub cmdConstruirReporte(ByVal Imprimir As Boolean)
+        RefreshRows(False)
+        If Not Imprimir Then Exit Sub
+        For Each printItem As ToolStripItem In ToolStripActions.Items.Find("cue", True)
+            ToolStripItem_Click(printItem, EventArgs.Empty)
+        Next
+    End Sub
+
     Private Sub GridItems_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles GridItems.KeyDown
         'Si hay renglones
         If GridItems.SelectedRows.Count = 0 Then Exit Sub

@@ -80,4 +80,21 @@ Partial Public NotInheritable Class ItemEditorControl
 proximaFila:
         Next
     End Sub
+
+    ''' <summary>
+    ''' Loads the list again for the ids of the last InitializeWindow, releasing the old entries.
+    ''' </summary>
+    Public Sub Reset()
+        DisposeListItems()
+        LoadItems()
+    End Sub
+
+    ''' <summary>
+    ''' Reloads the list; with keepSelection the row that was selected is selected again.
+    ''' </summary>
+    Public Sub RefreshView(ByVal keepSelection As Boolean)
+        Dim selected As Integer = If(GetItemListView().SelectedIndices.Count > 0, GetItemListView().SelectedIndices(0), -1)
+        Reset()
+        If keepSelection AndAlso selected >= 0 AndAlso selected < GetItemListView().Items.Count Then GetItemListView().Items(selected).Selected = True
+    End Sub
 End Class

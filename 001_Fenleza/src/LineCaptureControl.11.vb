@@ -189,7 +189,7 @@ Partial Public NotInheritable Class LineCaptureControl
         ' is.
         Select Case DirectCast(sender, System.Windows.Forms.Control).Name
             Case StringDecoder.GetString(-943520364)
-                GetNameTextBox().DarFoco(False)
+                AppGlobals.Functions.DarFoco(GetNameTextBox(), False)
             Case StringDecoder.GetString(-943594012)
                 AppGlobals.Functions.DarFoco(GetTextBox04(), False)
             Case StringDecoder.GetString(-943421758)

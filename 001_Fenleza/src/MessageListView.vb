@@ -653,6 +653,23 @@ Public NotInheritable Class MessageListView
 
     End Sub
 
+    ''' <summary>
+    ''' Records the message (xitemID, or the selected row when 0) as read, with xAccion as its reading
+    ''' state when one is given. Unless xSoloMarcar, the message then opens in the message window,
+    ''' whose previous and next buttons move the selection of this list (SeleccionItem).
+    ''' </summary>
+    Private Sub AccionesGuardarRevision(ByVal xSoloMarcar As Boolean, ByVal xAccion As Byte, ByVal xitemID As Long)
+        If xitemID = 0 Then xitemID = ElementoSeleccionado
+        If xitemID = 0 Then Exit Sub
+
+        AppGlobals.Connection.Ejecutar("UPDATE [" & _folderTag & "] SET `Lectura` = " & CStr(If(xAccion > 0, xAccion, 1)) & " WHERE id = " & CStr(xitemID), False)
+        HighlightRow(xitemID)
+
+        If xSoloMarcar Then Exit Sub
+
+        AppGlobals.OpenFormInstance(0, "frmCrMensaje", 0, xitemID, _folderId, 0, 0, 0, dcTipoObjeto.NoDefinido, Nothing, Nothing, Nothing, AddressOf SeleccionItem, True, LicenseManager.CurrentUser.ID, 0, 0)
+    End Sub
+
     Public Sub NavigateSelection(ByVal xAccion As Byte, ByVal xitemID As Long)
         AccionesGuardarRevision(True, xAccion, xitemID)
     End Sub

@@ -426,7 +426,7 @@ Partial Public NotInheritable Class ObjectListControl2
                 vlWhere = StringDecoder.GetString(-943624331) & vlWhere & StringDecoder.GetString(-943695351)
 
                 vlSQL = StringDecoder.GetString(-943471118) & vlTablas & StringDecoder.GetString(-943471565) &
-                    AppGlobals.MainForm.guo & StringDecoder.GetString(-943471528) & vlWhere
+                    AppGlobals.MainForm._currentPath & StringDecoder.GetString(-943471528) & vlWhere
             End If
             Exit Do
         Loop

@@ -440,7 +440,7 @@ Public NotInheritable Class ObjectListControl3
                         Exit Sub
                     End If
                 Else
-                    ConsultaSQL = StringDecoder.GetString(-943486082) & AppGlobals.MainForm.guo & StringDecoder.GetString(-943486012) & CadenaBusq & StringDecoder.GetString(-943624320) & CampoTipoObjeto & StringDecoder.GetString(-943485998)
+                    ConsultaSQL = StringDecoder.GetString(-943486082) & AppGlobals.MainForm._currentPath & StringDecoder.GetString(-943486012) & CadenaBusq & StringDecoder.GetString(-943624320) & CampoTipoObjeto & StringDecoder.GetString(-943485998)
 
                 End If
             End If

@@ -7,4 +7,6 @@ Partial Class ObjectListControl4
     Private Const glbT0_Verticl_Separador As String = "glbT0_Verticl_Separador"
     Private Const glbT0_Verticl_Siguiente As String = "glbT0_Verticl_Siguiente"
     Private Const glbT0_Verticl_Titulo As String = "glbT0_Verticl_Titulo"
+    Private Const glbT0_Verticl_Descripcion As String = "glbT0_Verticl_Descripcion"
+    Private Const glbT0_Verticl_Item_No As String = "glbT0_Verticl_Item_No"
 End Class

@@ -31,6 +31,13 @@ Partial Public Class PrincipalPRIROLIX
         End Get
     End Property
 
+    ''' <summary>More than one company has its report list in the window (LoadAgenda builds one per company).</summary>
+    Friend ReadOnly Property MultiEmpresa() As Boolean
+        Get
+            Return BannerPanel.Controls.Count > 1
+        End Get
+    End Property
+
     Friend ReadOnly Property IsLoaded() As Boolean
         Get
             Return _alternateLayout
@@ -42,6 +49,42 @@ Partial Public Class PrincipalPRIROLIX
         GetTopPanel().Hide()
         GetCoverPanel().Hide()
         MailNoticePanel.Hide()
+        PlaceButtons()
+    End Sub
+
+    ''' <summary>
+    ''' The window's buttons: agenda, mail and data deletion are the three rows of the side menu (icon
+    ''' and caption of each open the same window); settings and logout sit in the top bar beside the
+    ''' user's name.
+    ''' </summary>
+    Private Sub PlaceButtons()
+        _agendaButton = NavButton
+        _mailButton = SaveButton
+        _deleteDataButton = CancelButton
+        AddHandler ApplyButton.Click, AddressOf OnDeleteDataClick
+        AddHandler _deleteDataButton.Click, AddressOf OnDeleteDataClick
+        _logoutButton = New Button With {.Text = "Cerrar sesión", .Dock = DockStyle.Right, .AutoSize = True, .FlatStyle = FlatStyle.Flat, .ForeColor = Color.White, .TabStop = False}
+        _settingsButton = New Button With {.Text = "Configuración", .Dock = DockStyle.Right, .AutoSize = True, .FlatStyle = FlatStyle.Flat, .ForeColor = Color.White, .TabStop = False}
+        _logoutButton.FlatAppearance.BorderSize = 0
+        _settingsButton.FlatAppearance.BorderSize = 0
+        ContentPanel.Controls.Add(_settingsButton)
+        ContentPanel.Controls.Add(_logoutButton)
+        AddHandler _settingsButton.Click, AddressOf OnSettingsClick
+        AddHandler _logoutButton.Click, AddressOf OnLogoutClick
+    End Sub
+
+    Private Sub OnDeleteDataClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        Me.AbrirEliminacionDatos()
+    End Sub
+
+    ''' <summary>Opens the settings start page (ConfigurationControl) in the middle area.</summary>
+    Private Sub OnSettingsClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        OpenPage(StringDecoder.GetString(-943710320), 1, 0)
+    End Sub
+
+    ''' <summary>Closing the window asks through frmCerrarSistema whether to leave or go back to the login.</summary>
+    Private Sub OnLogoutClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        Me.Close()
     End Sub
 
     ''' <summary>A report list item or chip was selected: opens its page for the record.</summary>
@@ -87,6 +130,38 @@ Partial Public Class PrincipalPRIROLIX
 
     Friend Sub ReportMailError(ByVal esError As Boolean, ByVal mensaje As String)
         If esError Then AppGlobals.ShowBalloonNotice(Me.Text, mensaje)
+    End Sub
+
+    ''' <summary>
+    ''' The message list of the open mail window, or Nothing when none is open. With a folder, only
+    ''' while the list shows that folder.
+    ''' </summary>
+    Friend Function BandejaCorreo(Optional ByVal Carpeta As Long = 0) As MessageListView
+        If _mailForm Is Nothing OrElse _mailForm.IsDisposed Then Return Nothing
+        Dim lista As MessageListView = _mailForm.ListaMensajes
+        If lista Is Nothing OrElse (Carpeta <> 0 AndAlso lista._folderId <> Carpeta) Then Return Nothing
+        Return lista
+    End Function
+
+    ''' <summary>A folder was created (frm_crCarpeta): the open mail window shows it.</summary>
+    Friend Sub AgregarCarpeta(ByVal Nombre As String, ByVal Indice As Long, ByVal IndicePadre As Long)
+        If BandejaCorreo() IsNot Nothing Then _mailForm.MostrarCarpeta(Indice, Nombre)
+    End Sub
+
+    ''' <summary>The folder shown was renamed: the mail window takes the new name.</summary>
+    Friend Sub ModificarCarpeta(ByVal Nombre As String)
+        If BandejaCorreo() IsNot Nothing Then _mailForm.Text = Nombre
+    End Sub
+
+    ''' <summary>A folder was deleted (MessageListView.DeleteFolder): the mail window goes back to the inbox.</summary>
+    Friend Sub EliminarCarpeta()
+        If BandejaCorreo() IsNot Nothing Then _mailForm.MostrarCarpeta(0, String.Empty)
+    End Sub
+
+    ''' <summary>The progress bar goes away a while after the last process ends (AppGlobals.EndProgress starts this timer).</summary>
+    Private Sub OnProgressEndTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SyncTimer.Tick
+        SyncTimer.Stop()
+        AppGlobals.HideProgress()
     End Sub
 
     Private Sub OnOpenMailClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkButton.Click, SaveButton.Click

@@ -48,7 +48,7 @@ Public NotInheritable Class RecordGridControl
             Me.aux_AccesoDeDatos = True
 
             'Seteo información para ayuda
-            Call AppGlobals.RegisterControlTracker(Me, NombreFormulario)
+            Call AppGlobals.RegisterControlTracker(Me, Me.Nombre)
         End If
 
         Call Me.ActualizarSegunNovedadesSinFiltro()

@@ -264,6 +264,11 @@ Public NotInheritable Class ShippingClient
         Public Property address_from() As Address
         Public Property parcels() As List(Of ParcelDimensions)
         Public Property address_to() As Address
+
+        ''' <summary>A quote request for one parcel.</summary>
+        Public Sub New(ByVal parcel As ParcelDimensions)
+            parcels = New List(Of ParcelDimensions) From {parcel}
+        End Sub
     End Class
 
     'MODELO PARA DESERIALIZAR RESPUESTA DE COTIZACIÓN

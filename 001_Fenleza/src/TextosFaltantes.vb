@@ -241,9 +241,6 @@ Friend Enum PosiblesEstados
     Clasificado = 1
     Mantenido = 2
 End Enum
-Friend Enum TipoArchivoMenuImprimir
-    Cargar = 0
-End Enum
 Friend Enum TipoIDFicha
     ID = 0
 End Enum
@@ -456,4 +453,23 @@ End Module
 Friend Module objInventario
     Friend Const mCns As String = "mCns"
     Friend Const mCnsF As String = "mCnsF"
+End Module
+Friend Enum ano
+    TotalSeleccionado = 0
+End Enum
+Friend Enum dcEstado
+    Agotado = 0
+End Enum
+' The layer number CargarOpcionesVentana takes: 2 is the one the other user controls pass.
+Friend NotInheritable Class Astronave
+    Friend Enum enCapa As Byte
+        Presentacion = 2
+    End Enum
+End Class
+Friend Module ConstantesComunes
+    Friend Const GuardarRetornarHistorial As String = "GuardarRetornarHistorial"
+    Friend Const Historial As String = "Historial"
+End Module
+Friend Module It
+    Friend Const HA0106 As String = "HA0106"
 End Module

@@ -412,7 +412,7 @@ Partial Public NotInheritable Class WorkflowControl
         ToggleBlink()
     End Sub
 
-    Private Sub OnTimerTick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnTimerTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles _secondaryTimer.Tick
         ' While the application is stopped, the tick does nothing and no timer is restarted.
         If AppGlobals.Connection.GeneralAplicacionDetenida Then
             Exit Sub

@@ -294,7 +294,7 @@ Partial Public NotInheritable Class WorkflowControl
     End Function
 
     'Inicializa las consultas de cada sección
-    Private Sub OnRefreshTimerTick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnRefreshTimerTick(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshTimer.Tick
         ' While the application is stopped, the tick does nothing and both timers keep running.
         If AppGlobals.Connection.GeneralAplicacionDetenida Then Return
 
@@ -423,18 +423,18 @@ Partial Public NotInheritable Class WorkflowControl
         End If
     End Sub
 
-    Private Sub OnWorkerDoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub OnWorkerDoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles PrintWorker.DoWork
         ' _isLoaded stays False from the start of the work until OnWorkerCompleted runs.
         _isLoaded = False
         e.Result = CType(e.Argument, PrintJob).PrintDocument
     End Sub
 
-    Private Sub OnWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub OnWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles PrintWorker.RunWorkerCompleted
         _isLoaded = True
     End Sub
 
     'Inicia el hilo para actualizar un pendiente
-    Private Sub OnJobDoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub OnJobDoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles _refreshWorker.DoWork
         ' Each run creates a new BackgroundJob, and OnJobCompleted disposes it. The result is set
         ' only when the job is not already Completed.
         _activeFilter = New BackgroundJob(Me)
@@ -444,7 +444,7 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
 
     'Termina el hilo para actualizar pendientes
-    Private Sub OnJobCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub OnJobCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles _refreshWorker.RunWorkerCompleted
         _activeFilter.Dispose()
         _activeFilter = Nothing
     End Sub

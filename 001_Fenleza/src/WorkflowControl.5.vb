@@ -234,7 +234,7 @@ Partial Public NotInheritable Class WorkflowControl
 
     End Function
 
-    Private Sub OnStatusWorkerDoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub OnStatusWorkerDoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles _syncWorker.DoWork
         With Me
             ' This runs on the worker thread and relies on RunStatusWorker having assigned
             ' _filterCache first.
@@ -340,7 +340,7 @@ Partial Public NotInheritable Class WorkflowControl
 
     End Sub
 
-    Private Sub OnAlertWorkerDoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub OnAlertWorkerDoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles _notifyWorker.DoWork
         With Me
             ' This runs on the worker thread; a disposed _alertWorker leaves e.Result unset.
             If Not ._alertWorker._isDisposed Then e.Result = ._alertWorker.LoadRecords()

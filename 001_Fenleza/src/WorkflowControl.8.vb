@@ -177,6 +177,17 @@ Partial Public NotInheritable Class WorkflowControl
             Return True
         End Function
 
+        ''' <summary>
+        ''' The line's client reached a rotation level: the client goes to the rotation configured for its
+        ''' company and workflow, trying the level's configurations in order (an assignment made by one
+        ''' leaves the others nothing to do, since the client then has a document), citing the document.
+        ''' </summary>
+        Private Sub RunWorkflowStep(ByVal cn As clsConexion, ByVal empresa As Long, ByVal rotation As Estructuras.grRotacionCliente, ByVal line As clsLineaFlujoTrabajo, ByVal documentId As Long, ByVal registry As ItemRegistry)
+            For Each configuration As ItemKey In registry._keyedItems
+                ClientRotationService.AsignarRotacionCliente(empresa, line.FlujoTrabajo, rotation, line.IndiceCliente, configuration.LineIndex, CStr(documentId), cn)
+            Next
+        End Sub
+
     End Class
 
 End Class

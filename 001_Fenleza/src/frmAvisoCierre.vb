@@ -4,7 +4,7 @@ Public Class frmAvisoCierre
         Me.Icon = AppGlobals.MainForm.Icon
 
         '40101 Se olvida la conexion
-        AppGlobals.MainForm.ConnectionMonitor.Forget()
+        AppGlobals.MainForm.Tracker.StopMonitoring()
 
     End Sub
 

@@ -40,6 +40,21 @@ Public Class frmCorreo
         If Not Descargando And Bandeja._folderId <> 0 Then Bandeja.LoadFolder(Bandeja._folderId, True)
     End Sub
 
+    ''' <summary>The message list; Nothing until Cargar has loaded a folder.</summary>
+    Friend ReadOnly Property ListaMensajes() As MessageListView
+        Get
+            If Not Bandeja._isLoaded Then Return Nothing
+            Return Bandeja
+        End Get
+    End Property
+
+    ''' <summary>Shows a folder of the mail; 0 goes back to the inbox.</summary>
+    Friend Sub MostrarCarpeta(ByVal Carpeta As Long, ByVal Nombre As String)
+        If Carpeta = 0 Then Carpeta = CarpetaEntrada
+        Bandeja.LoadFolder(Carpeta, True)
+        If Nombre.Length > 0 Then Me.Text = Nombre
+    End Sub
+
     ''' <summary>
     ''' Empties the list before the window is disposed.
     ''' </summary>

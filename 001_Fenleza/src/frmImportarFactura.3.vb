@@ -293,7 +293,7 @@ Partial Public Class frmImportarFactura
 
     Private Sub SetControlsEnabled(ByVal Habilitado As Boolean)
 
-        Call ApplyControlsEnabled(Habilitado)
+        Call HabilitarPantalla(Habilitado)
 
     End Sub
 

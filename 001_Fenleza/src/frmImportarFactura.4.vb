@@ -35,7 +35,7 @@ Partial Public Class frmImportarFactura
 
         ' Runs before any check, so every comparison below reads the labels as they stand after
         ' the recalculation.
-        RecalculateBalances()
+        CalcularIEPS()
 
         If GetTaxLabel().Text <> Company.RFC Then
 
@@ -262,7 +262,7 @@ Partial Public Class frmImportarFactura
 
         End If
 
-        RecalculateBalances()
+        CalcularIEPS()
 
     End Sub
 

@@ -488,7 +488,7 @@ Partial Public Class frmImportarFactura
     ''' </summary>
     Private Sub SyncCheckBoxEnabled(ByVal sender As Object, ByVal e As System.EventArgs)
         GetRetentionCheckBox().Enabled = GetActiveCheckBox().Checked
-        TipoCambioAplicableAPesos()
+        CalcularIEPS()
 
     End Sub
 

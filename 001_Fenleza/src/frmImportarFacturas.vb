@@ -136,6 +136,13 @@ Partial Public Class frmImportarFactura
                                                                0, 0, AddressOf FolioSeleccionado, True, 1, StringDecoder.GetString(-943676686), Nothing, 0, False, String.Empty, String.Empty, Me.FindForm(), Nothing, False)
     End Sub
 
+    ''' <summary>
+    ''' Shows on the folio button the folio last picked, kept under the key FolioSeleccionado writes.
+    ''' </summary>
+    Private Sub ShowFolio()
+        GetSaveButton().Text = CStr(AppGlobals.ReadKeyValue(StringDecoder.GetString(-943675396), String.Empty))
+    End Sub
+
     Private Sub HabilitarPantalla(ByVal A As Boolean)
         Enabled = A
     End Sub

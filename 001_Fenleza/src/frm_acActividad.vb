@@ -789,6 +789,11 @@ Public Class frm_acActividad
 
 #Region "Eventos"
 
+    ''' <summary>Reads the activity's notes again into the notes panel.</summary>
+    Private Sub CargarObservaciones()
+        Me.Notes.LoadActivityData()
+    End Sub
+
     Private Sub RefrescarObservaciones() Handles Report.StatusChanged
         CargarObservaciones()
     End Sub

@@ -87,6 +87,11 @@ Public Class frm_acNota
         End Get
     End Property
 
+    ''' <summary>Shows the full text of the current note.</summary>
+    Private Sub bttCmnVer_Click(ByVal sender As Object, ByVal e As EventArgs)
+        CambiaNota(miIDActual, True)
+    End Sub
+
     Private Sub CambiaNota(ByVal IDAlerta As Long, ByVal Detallado As Boolean)
         Using Tabla As DataTable = Connection.Consultar("SELECT Notas From es_AlertasUsuarios WHERE IDAlerta=" & CStr(IDAlerta), True)
             ' Throws when no row matches the ID.

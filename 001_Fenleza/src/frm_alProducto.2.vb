@@ -48,10 +48,10 @@ Partial Public Class frm_alProducto
         GetTextBox03.CharacterCasing = CharacterCasing.Upper
 
 
-        TituloVentana(CType(GetTitleControl, Control))
+        TituloVentana(CType(GetAdditionalDescriptionTextBox(), Control))
         AppGlobals.BuildSidebarPanel(ObtenerPanelCabecera, 2)
 
-        CambiarTitulo(GetTitleControl)
+        CambiarTitulo(GetAdditionalDescriptionTextBox())
 
         CambiarTitulo(GetTextBox03)
 

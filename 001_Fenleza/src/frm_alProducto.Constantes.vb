@@ -36,4 +36,5 @@ Partial Class frm_alProducto
     Private Const mcnsControles As String = "mcnsControles"
     Private Const mnsAtencion As String = "mnsAtencion"
     Private Const mnsPers_Duplicado As String = "mnsPers_Duplicado"
+    Private Const mImg As String = "mImg"
 End Class

@@ -368,7 +368,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                         Dim estado As dcEstadoDocumento = dcEstadoDocumento.Vigente
                         AppGlobals.Variables.EstadoDocumento(AppGlobals.Connection, estado, "", Nothing, Nothing, fechaCondicion, ContractConditionIndex)
                         If estado = dcEstadoDocumento.Vencido Then
-                            ClientRotationService.RegistrarRotacion(Empresa, flFlujoTrabajo.AtencionTecnica, grRotacionCliente.ServicioConcluido, ClientId, indiceCondicion, "", AppGlobals.Connection)
+                            ClientRotationService.AsignarRotacionCliente(Empresa, flFlujoTrabajo.AtencionTecnica, grRotacionCliente.ServicioConcluido, ClientId, indiceCondicion, "", AppGlobals.Connection)
                         End If
                     End If
 

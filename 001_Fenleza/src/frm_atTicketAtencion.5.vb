@@ -25,7 +25,7 @@ Partial Public Class frm_atTicketAtencion
             Dim StyleEncabezado As New DataGridViewCellStyle
             With StyleEncabezado
                 .Alignment = DataGridViewContentAlignment.MiddleRight
-                .Format = StringDecoder.GetString(-943679844) & DecimalCantidades
+                .Format = StringDecoder.GetString(-943679844) & _datosEmpresa.DecimalCantidades
                 .WrapMode = DataGridViewTriState.False
                 .BackColor = Color.FromArgb(255, 224, 224, 224)
                 .Font = New Font(Me.GetItemsGrid().Columns(0).CellTemplate.Style.Font, FontStyle.Bold)

@@ -675,7 +675,7 @@ Public Class frm_clFlujoTrabajo
 
         CancelarAlertas()
 
-        ClientRotationService.aqx(mEmpresaActual, mTipoFlujo, CType(4, DrataLor.Estructuras.grRotacionCliente), mClienteActual, 0, AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, mEmpresaActual, mTipoFlujo), AppGlobals.Connection)
+        ClientRotationService.AsignarRotacionCliente(mEmpresaActual, mTipoFlujo, CType(4, DrataLor.Estructuras.grRotacionCliente), mClienteActual, 0, AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, mEmpresaActual, mTipoFlujo), AppGlobals.Connection)
 
         AppGlobals.Connection.Ejecutar("COMMIT TRANSACTION", False)
         AppGlobals.SetFormBusy(Me, False, mMensajeCursor, String.Empty)

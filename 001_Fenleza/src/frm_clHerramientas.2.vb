@@ -41,7 +41,7 @@ Partial Public Class frm_clHerramientas
         IconButton4.Image = AppGlobals.Functions.IconosGeneral.Images(StringTable.GetString(-943620780))
 
         Call SecondaryHourSelector.Cargar()
-        Call TipoArchivoMenuImprimir.Cargar()
+        Call PrimaryHourSelector.Cargar()
 
         Call AppGlobals.AddToolStripSeparator(tolOpciones, StringTable.GetString(-943682002), String.Empty)
         Call AppGlobals.AddToolStripButton(String.Empty, tolOpciones, StringTable.GetString(-943681577), 24, StringTable.GetString(-943673723), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)

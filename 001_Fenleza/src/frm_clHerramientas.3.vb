@@ -157,7 +157,7 @@ Partial Public Class frm_clHerramientas
         End Select
     End Sub
 
-    Public WriteOnly Property Listado(ByVal mColumnaListado As String) As DataGridView
+    Default Public WriteOnly Property Listado(ByVal mColumnaListado As String) As DataGridView
         Set(ByVal value As DataGridView)
             ListGrid = value
             ListColumnName = mColumnaListado

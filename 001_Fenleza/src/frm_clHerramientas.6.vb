@@ -80,7 +80,7 @@ Partial Public Class frm_clHerramientas
         vlTipoGeneracionDocumentos = CByte(IIf(GetNoDelayRadioButton().Checked, 0, 1))
         vlTipoAsignacion = CByte(IIf(GetNinthRadioButton().Checked, 1, 0))
         ' Called with the starting date here and again each time the schedule rolls to a new day.
-        Consecutivo(vlFecha)
+        FijarSegundo0(vlFecha)
         GetDataGrid().Rows.Clear()
 
         Select Case TipoOperacion
@@ -200,7 +200,7 @@ Partial Public Class frm_clHerramientas
                                     ' the new date.
                                     If vlFecha.TimeOfDay > GetScheduleTimeControl().Hora.TimeOfDay Then
                                         vlFecha = vlFecha.AddDays(1)
-                                        Consecutivo(vlFecha)
+                                        FijarSegundo0(vlFecha)
                                     End If
                                 End If
                             End If
@@ -314,7 +314,7 @@ Partial Public Class frm_clHerramientas
                                 vlFecha = vlFecha.AddMinutes(vlIntervaloDocumentos)
                                 If vlFecha.TimeOfDay > GetScheduleTimeControl().Hora.TimeOfDay Then
                                     vlFecha = vlFecha.AddDays(1)
-                                    Consecutivo(vlFecha)
+                                    FijarSegundo0(vlFecha)
                                 End If
                             End If
                             iEstadoNuevo = 4
@@ -559,7 +559,7 @@ Partial Public Class frm_clHerramientas
                     AppGlobals.Connection.Ejecutar(StringTable.GetString(-943708796), False)
                     AppGlobals.Functions.TerminarProgreso()
                     ' Tasks are refreshed only after the save and the close statement.
-                    AppGlobals.MainForm.TaskPanel.RefreshTasks()
+                    If AppGlobals.MainForm.AgendaForm IsNot Nothing AndAlso Not AppGlobals.MainForm.AgendaForm.IsDisposed AndAlso AppGlobals.MainForm.AgendaForm.Visible Then AppGlobals.MainForm.AgendaForm.ActualizarPendientes(True)
                 End Using
             Case 6
                 ' On failure, returns before the button state is updated.

@@ -4,6 +4,15 @@ Partial Public Class frm_clHerramientas
     Inherits frmDatos
 
     ''' <summary>
+    ''' Puts Fecha on its own day at the start time of the schedule (the secondary hour selector),
+    ''' with seconds at 0, so each day's documents start from the same hour.
+    ''' </summary>
+    Private Sub FijarSegundo0(ByRef Fecha As Date)
+        Dim Inicio As Date = GetSecondaryHourSelector().Hora
+        Fecha = Fecha.Date.AddHours(Inicio.Hour).AddMinutes(Inicio.Minute)
+    End Sub
+
+    ''' <summary>
     ''' Imports every row of the primary grid as a customer with sub-records, contact and reference.
     ''' It optionally adds a pending workflow document with two activities and writes one result row
     ''' per grid row. Returns False only when no user row is found.

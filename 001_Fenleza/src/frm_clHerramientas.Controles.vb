@@ -3,4 +3,9 @@ Partial Class frm_clHerramientas
     Friend WithEvents lstDias As New System.Windows.Forms.ListBox
     Friend WithEvents pnlOpcionesInferiores As New System.Windows.Forms.Panel
     Friend WithEvents tolOpciones As New System.Windows.Forms.ToolStrip
+    Friend WithEvents IconButton1 As New System.Windows.Forms.Button
+    Friend WithEvents IconButton2 As New System.Windows.Forms.Button
+    Friend WithEvents IconButton3 As New System.Windows.Forms.Button
+    Friend WithEvents IconButton4 As New System.Windows.Forms.Button
+    Friend WithEvents FontReferenceControl As New System.Windows.Forms.Label
 End Class

@@ -39,8 +39,8 @@ Public Class frm_crMensaje
 
         ' The attachment panel's bar is moved onto this form and becomes its main bar, so buttons
         ' added or hidden later act on the bar the user sees.
-        ucFrmCorreo.BarraPrincipal.Parent = Me
-        Me.BarraPrincipal = ucFrmCorreo.BarraPrincipal
+        ucFrmCorreo.GetToolBar().Parent = Me
+        Me.BarraPrincipal = ucFrmCorreo.GetToolBar()
 
         ' CType from Long to Byte throws an OverflowException when the type is outside 0 to 255.
         Me.mTipo = CType(mTipo, Byte)
@@ -93,19 +93,19 @@ Public Class frm_crMensaje
             'Ver si puede ver los botones para avanzar iluminación
             If (Not AppGlobals.FindOpenEntry(IndiceOrigen, Me.Name, Empresa, Indice) Is Nothing AndAlso Not AppGlobals.FindOpenEntry(IndiceOrigen, Me.Name, Empresa, Indice).NavigateHandler Is Nothing) And Not Nuevo Then
                 With Me.ucFrmCorreo
-                    AppGlobals.AddToolStripSeparator(.BarraPrincipal, "gcsi_tlb", String.Empty)
-                    AppGlobals.AddToolStripButton("", .BarraPrincipal, StringTable.GetString(-943679612), 21, StringTable.GetString(-943679612), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
-                    AppGlobals.AddToolStripButton("", .BarraPrincipal, StringTable.GetString(-943681552), 22, StringTable.GetString(-943681552), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
+                    AppGlobals.AddToolStripSeparator(.GetToolBar(), "gcsi_tlb", String.Empty)
+                    AppGlobals.AddToolStripButton("", .GetToolBar(), StringTable.GetString(-943679612), 21, StringTable.GetString(-943679612), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
+                    AppGlobals.AddToolStripButton("", .GetToolBar(), StringTable.GetString(-943681552), 22, StringTable.GetString(-943681552), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                 End With
             End If
 
             ' Anyone other than the user who loaded the message loses save and mailbox commands.
             If LicenseManager.CurrentUser.ID <> Me.mIndiceUsuarioCarga Then
-                AppGlobals.Functions.BotonVisible(Me.ucFrmCorreo.BarraPrincipal, "ctr_guardar", False, True)
-                AppGlobals.Functions.BotonVisible(Me.ucFrmCorreo.BarraPrincipal, "ctr_mail_recibidos", False, True)
-                AppGlobals.Functions.BotonVisible(Me.ucFrmCorreo.BarraPrincipal, "ctr_mail_redactado", False, True)
-                AppGlobals.Functions.BotonVisible(Me.ucFrmCorreo.BarraPrincipal, "ctr_ver_papelera", False, True)
-                AppGlobals.Functions.BotonVisible(Me.ucFrmCorreo.BarraPrincipal, "ctr_nuevo_correo", False, True)
+                AppGlobals.Functions.BotonVisible(Me.ucFrmCorreo.GetToolBar(), "ctr_guardar", False, True)
+                AppGlobals.Functions.BotonVisible(Me.ucFrmCorreo.GetToolBar(), "ctr_mail_recibidos", False, True)
+                AppGlobals.Functions.BotonVisible(Me.ucFrmCorreo.GetToolBar(), "ctr_mail_redactado", False, True)
+                AppGlobals.Functions.BotonVisible(Me.ucFrmCorreo.GetToolBar(), "ctr_ver_papelera", False, True)
+                AppGlobals.Functions.BotonVisible(Me.ucFrmCorreo.GetToolBar(), "ctr_nuevo_correo", False, True)
             End If
             Me.OcultarConfig()
             Me.EmpresaSiempreOculta = True
@@ -347,8 +347,8 @@ Public Class frm_crMensaje
 
     Private Sub MandaraCorreoRecepcion(ByVal IndiceCliente As Long, ByVal Fecha As Date, ByVal Texto1 As String, ByVal Texto2 As String, ByVal Texto3 As String) Handles ucFrmCorreo.ErrorOccurred
         ' Stopping before starting restarts the outbox timer's full interval.
-        AppGlobals.MainForm.TemporizadorBandejaSalida.Stop()
-        AppGlobals.MainForm.TemporizadorBandejaSalida.Start()
+        AppGlobals.MainForm.PollTimer.Stop()
+        AppGlobals.MainForm.PollTimer.Start()
     End Sub
 
     Private Sub MensajeCorreoEnviado(ByVal Tipo As Byte, ByVal IndiceCorreo As Long) Handles ucFrmCorreo.Closed

@@ -167,7 +167,7 @@ Partial Public Class frm_dcPagoPagar
                             TaxDocument.CalcularImpuestosSubDocumento(TaxSummary, AmountToPay, TaxTotal, True)
 
                             Dim nImpDoc As clsImpuestosDocumento.celImpuestoDocumento
-                            For Each nImpDoc In TaxSummary.Impuestos()
+                            For Each nImpDoc In TaxSummary.Impuestos
 
                                 Dim nItem As ComboBox = CType(GetLdc().Controls(StringTable.GetString(-943589968) & nImpDoc.NumeroImpuesto).Controls(StringTable.GetString(-943589921) & nImpDoc.NumeroImpuesto), ComboBox)
                                 nItem.Items.Add(New celValores(0, Format(nImpDoc.Porcentaje, StringTable.GetString(-943710070)) & StringTable.GetString(-943589491), CStr(nImpDoc.Porcentaje), String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))

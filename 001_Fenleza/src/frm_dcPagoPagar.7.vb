@@ -19,7 +19,7 @@ Partial Public Class frm_dcPagoPagar
                 Dim fila As DataRow
 
                 Dim fechaDocumento As Date
-                fechaDocumento = CDate(ctrFechaHora.Tag).Date
+                fechaDocumento = CDate(GetDateButton().Tag).Date
                 Dim fechaServidor As Date = AppGlobals.Connection.HoraServidor()
                 Select Case _objectType
                     ' Cash and cheque payments are dated with the server clock, not the date
@@ -47,7 +47,7 @@ Partial Public Class frm_dcPagoPagar
 
                 Select Case _objectType
                     Case dcTipoObjeto.dcCncEfectivo, dcTipoObjeto.dcCncCheques, dcTipoObjeto.dcCncBanco
-                        AppGlobals.WriteKeyValue("Select ruta_codigo_fiscal From crm_cte_cliente_sucursal where id_empresa = " & _objectType & " and id_indice_sucursal = " & celClienteSeleccionado.IndiceCliente, cbUsoCFDI.CodigoFiscal)
+                        AppGlobals.WriteKeyValue("Select ruta_codigo_fiscal From crm_cte_cliente_sucursal where id_empresa = " & _objectType & " and id_indice_sucursal = " & GetClientSelector().IndiceCliente, cbUsoCFDI.CodigoFiscal)
                 End Select
 
                 Select Case _objectType
@@ -271,7 +271,7 @@ Partial Public Class frm_dcPagoPagar
                     ' If the linked charge differs from the one used on the last save, the earlier
                     ' charge is rewritten first. Otherwise the current charge is remembered.
                     If Not (CustomerIndex = LastCustomerIndex) And LastCustomerIndex > 0 Then
-                        AppGlobals.Connection.Ejecutar("update dc_cobro set importe = " & importeAplicado & ", fecha_hora_modificacion = " & AppGlobals.Functions.FechaHoraMySQL(CDate(ctrFechaHora.Tag), True) & " where id_dc_cobro = " & LastCustomerIndex & StringDecoder.GetString(-943703518), False)
+                        AppGlobals.Connection.Ejecutar("update dc_cobro set importe = " & importeAplicado & ", fecha_hora_modificacion = " & AppGlobals.Functions.FechaHoraMySQL(CDate(GetDateButton().Tag), True) & " where id_dc_cobro = " & LastCustomerIndex & StringDecoder.GetString(-943703518), False)
                         AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943703501) & LastCustomerIndex & StringDecoder.GetString(-943703518), False)
                         AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943703364) & LastCustomerIndex & StringDecoder.GetString(-943703518), False)
                     Else
@@ -281,9 +281,9 @@ Partial Public Class frm_dcPagoPagar
                     ' The charge is marked settled when, at cent precision, less than one unit
                     ' remains. For example, 100.40 - 99.50 = 0.90 counts as settled.
                     If Decimal.Round(BalanceDue * GetLcf().TipoCambio * ExchangeRate, 2) - Decimal.Round(importeAplicado, 2) < Decimal.One Then
-                        AppGlobals.Connection.Ejecutar("update dc_cobro set estado_saldo = 1, fecha_hora_modificacion = " & AppGlobals.Functions.FechaHoraMySQL(CDate(ctrFechaHora.Tag), True) & " where id_dc_cobro = " & CustomerIndex & StringDecoder.GetString(-943703518), False)
+                        AppGlobals.Connection.Ejecutar("update dc_cobro set estado_saldo = 1, fecha_hora_modificacion = " & AppGlobals.Functions.FechaHoraMySQL(CDate(GetDateButton().Tag), True) & " where id_dc_cobro = " & CustomerIndex & StringDecoder.GetString(-943703518), False)
                     Else
-                        AppGlobals.Connection.Ejecutar("update dc_cobro set importe = " & importeAplicado & ", estado_saldo = 0, fecha_hora_modificacion = " & AppGlobals.Functions.FechaHoraMySQL(CDate(ctrFechaHora.Tag), True) & " where id_dc_cobro = " & CustomerIndex & StringDecoder.GetString(-943703518), False)
+                        AppGlobals.Connection.Ejecutar("update dc_cobro set importe = " & importeAplicado & ", estado_saldo = 0, fecha_hora_modificacion = " & AppGlobals.Functions.FechaHoraMySQL(CDate(GetDateButton().Tag), True) & " where id_dc_cobro = " & CustomerIndex & StringDecoder.GetString(-943703518), False)
                     End If
                 End If
                 ' The payment is recorded against itself, then against the customer branch, and,

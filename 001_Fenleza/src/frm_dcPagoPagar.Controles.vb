@@ -2,4 +2,5 @@
 Partial Class frm_dcPagoPagar
     Friend WithEvents cbPersonalDestino As New DrataLor.ocxPersonal
     Friend WithEvents cbUsoCFDI As New DrataLor.ocxCatalogoFiscal
+    Friend WithEvents btDatosFiscales As New System.Windows.Forms.Button
 End Class

@@ -768,9 +768,9 @@ Public Class frm_flConclusion
                     ' edits included. It uses ContratoConcluido only when the origin was a
                     ' contract document.
                     If mTipoDocumentoAnterior = dcTipoObjeto.AlterarContratoDocumento Then
-                        Call ClientRotationService.EnviarSistemaProyecto(Empresa, LineaFlujoTrabajo.FlujoTrabajo, grRotacionCliente.ContratoConcluido, mIndiceCliente, 0, AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Empresa, LineaFlujoTrabajo.FlujoTrabajo), AppGlobals.Connection)
+                        Call ClientRotationService.AsignarRotacionCliente(Empresa, LineaFlujoTrabajo.FlujoTrabajo, grRotacionCliente.ContratoConcluido, mIndiceCliente, 0, AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Empresa, LineaFlujoTrabajo.FlujoTrabajo), AppGlobals.Connection)
                     Else
-                        Call ClientRotationService.EnviarSistemaProyecto(Empresa, LineaFlujoTrabajo.FlujoTrabajo, grRotacionCliente.ServicioConcluido, mIndiceCliente, 0, AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Empresa, LineaFlujoTrabajo.FlujoTrabajo), AppGlobals.Connection)
+                        Call ClientRotationService.AsignarRotacionCliente(Empresa, LineaFlujoTrabajo.FlujoTrabajo, grRotacionCliente.ServicioConcluido, mIndiceCliente, 0, AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, Empresa, LineaFlujoTrabajo.FlujoTrabajo), AppGlobals.Connection)
                     End If
 
                 End If

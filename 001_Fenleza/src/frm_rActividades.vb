@@ -1041,7 +1041,7 @@ Partial Public Class frm_rActividades
         frmHerramientas = New frm_clHerramientas
         With frmHerramientas
             .Cargar(0, Empresa, 0, 0, 0, 0, dcTipoObjeto.Empresas, Nothing)
-            .Lista("Actividad") = Lista
+            .Listado("Actividad") = Lista
             .Show()
         End With
     End Sub

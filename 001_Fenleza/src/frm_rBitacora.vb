@@ -264,6 +264,16 @@ Partial Public Class frm_rBitacora
         End If
     End Sub
 
+    ''' <summary>
+    ''' A click on a row restarts the location timer, so the location window follows once the
+    ''' clicking stops.
+    ''' </summary>
+    Private Sub Filtro_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+        If e.RowIndex < 0 Then Return
+        Me.TimerLocation.Stop()
+        Me.TimerLocation.Start()
+    End Sub
+
     Private Sub Filtro_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles GridRecords.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter

@@ -703,6 +703,15 @@ Public Class frm_rClientes
     End Sub
 
     ''' <summary>
+    ''' Fills the cells of a client's row whose column names are fields of the client's record.
+    ''' </summary>
+    Private Sub llenarDatosCliente(ByVal celdas As DataGridViewCellCollection, ByVal drCliente As DataRow)
+        For Each celda As DataGridViewCell In celdas
+            If drCliente.Table.Columns.Contains(celda.OwningColumn.Name) Then celda.Value = drCliente(celda.OwningColumn.Name)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Returns the group for the key, creating its grid, static and cross-table columns on first
     ''' use. Empty arguments fall back to a system text.
     ''' </summary>

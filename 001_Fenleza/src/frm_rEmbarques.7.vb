@@ -31,7 +31,7 @@ Partial Public Class frm_rEmbarques
                 ' Applies to every filter tab, the summary tab included, so all grids show the
                 ' same columns. Each grid must have a column at columnIndex.
                 For Each filterTab In _filterTabs
-                    With filterTab.Filtro.Columns(columnIndex)
+                    With filterTab.Filtro.Columns(CInt(columnIndex))
                         If .Visible <> isVisible Then
                             .Visible = isVisible
                         End If

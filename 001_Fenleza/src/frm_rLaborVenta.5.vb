@@ -33,7 +33,7 @@ Partial Public Class frm_rLaborVenta
 		If _pageIndex <> totalType Or
 			_pageCount <> dateType Or
 			_reportYear <> breakdownMenu Or
-			breakdown <> _breakdownType Or
+			breakdown <> _columnCount Or
 			startDate <> _fromDate Or
 			_toDate <> endDate Or
 			startType <> _rowCount Then
@@ -46,7 +46,7 @@ Partial Public Class frm_rLaborVenta
 		_rowCount = startType
 		_pageCount = dateType
 		_reportYear = breakdownMenu
-		_breakdownType = breakdown
+		_columnCount = breakdown
 
 		' Totals must be zeroed before the loop, because every row adds to them.
 		ResetTotals()

@@ -118,7 +118,7 @@ Partial Public Class frm_rLaborVenta
 
         With _toolsForm
             .Cargar(0, Empresa, 0, 0, 0, 0, dcTipoObjeto.dcGrid, Nothing)
-            .Objeto = grid
+            .Listado(StringTable.GetString(-943686942)) = grid
             .Show()
         End With
     End Sub

@@ -215,7 +215,7 @@ Partial Public Class frm_rOrdenesTrabajo
                 End With
 
                 Call GetDateSelector().Iniciar(My.Application.Info, Empresa, _reportProfile, "", False)
-                Call GetDateSelector().Cargar(Panel01)
+                Call GetDateSelector().Cargar(Panel1)
 
 
                 GetTabHost().TabPages(cns_dgwCriterio).Text = AppGlobals.Languages.MensajePantallaReferencia(Nombre, "Criterio", 1, "")

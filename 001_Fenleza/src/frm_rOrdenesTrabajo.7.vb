@@ -248,7 +248,7 @@ Partial Public Class frm_rOrdenesTrabajo
 
         Next total
 
-        AppGlobals.Functions.AgregarLineaSuma(filtroTotal.Filtro, StringTable.GetString(-943686942), DecimalImportesVenta, estGrupo)
+        AppGlobals.Functions.AgregarLineaSuma(filtroTotal.Filtro, StringTable.GetString(-943686942), _datosEmpresa.DecimalImportesVenta, estGrupo)
 
         Dim cols As String() = {StringTable.GetString(-943546161), StringTable.GetString(-943546208), StringTable.GetString(-943642138), StringTable.GetString(-943642124), StringTable.GetString(-943546134), StringTable.GetString(-943586359), StringTable.GetString(-943558027)}
 

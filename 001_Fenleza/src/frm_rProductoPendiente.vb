@@ -34,7 +34,7 @@ Public Class frm_rProductoPendiente
 
         Select Case IndiceContenido
             Case 1
-                AppGlobals.ButtonManager.DarFoco(FichaPEND, False)
+                AppGlobals.Functions.DarFoco(FichaPEND, False)
         End Select
 
         MyBase.FichaClick(mBoton, IndiceContenido, Cancelar)
@@ -74,6 +74,13 @@ Public Class frm_rProductoPendiente
     Public Overrides ReadOnly Property Nombre() As String
         Get
             Return "RESULTADO_BUSQUEDA"
+        End Get
+    End Property
+
+    ''' <summary>The report of the window, the pending-products list, which the main window builds.</summary>
+    Friend ReadOnly Property RepoteControlVisor() As InventoryMovementControl
+        Get
+            Return FichaPEND
         End Get
     End Property
 

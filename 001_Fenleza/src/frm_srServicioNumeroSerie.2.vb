@@ -79,15 +79,15 @@ Partial Class frm_srServicioNumeroSerie
                 GetAvailableScheduleControl.DarFoco()
             Case 4
                 GetInfoProvider.SetContext(Empresa, GetCustomerCodeControl.IndiceCliente, 0, dcTipoObjeto.ServicioNumeroSerie, Indice)
-                GetInfoProvider.LoadData()
+                GetInfoProvider.SetFocusToGrid()
             Case 5
                 LoadGridRows()
                 AppGlobals.Functions.DarFoco(GetDetailGrid, False)
             Case 6
-                GetDataSource.SetContext(Empresa, Indice, 0, 0, GetReferenceBox.Text & StringDecoder.GetString(-943680817) & GetInputBox.Text, dcTipoObjeto.ServicioNumeroSerie)
-                GetDataSource.LoadData()
+                GetDataSource.LoadDocument(Empresa, Indice, 0, 0, GetReferenceBox.Text & StringDecoder.GetString(-943680817) & GetInputBox.Text, dcTipoObjeto.ServicioNumeroSerie)
+                GetDataSource.FocusGrid()
             Case 7
-                GetDocumentsControl.SetContext(Empresa, dcTipoObjeto.Documento, Indice, dcTipoObjeto.ServicioNumeroSerie, 0, dcTipoObjeto.Ninguno)
+                GetValueSource.SetObjectFilters(Empresa, dcTipoObjeto.Documento, Indice, dcTipoObjeto.ServicioNumeroSerie, 0, dcTipoObjeto.Ninguno)
                 ' The key check means this separator and button are added once per form, and only
                 ' when HasLinkedDocuments is True. The permission check only governs this first
                 ' button.
@@ -105,7 +105,7 @@ Partial Class frm_srServicioNumeroSerie
                     AppGlobals.AddToolStripSeparator(_actionToolStrip, StringDecoder.GetString(-943519876), String.Empty)
                     AppGlobals.AddToolStripButton(String.Empty, _actionToolStrip, StringDecoder.GetString(-943519913), 15, StringDecoder.GetString(-943648226), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                 End If
-                GetDocumentsControl.LoadData()
+                GetValueSource.FocusGrid()
                 CargarPartidas()
             Case 8
                 GetValidationSource.SetContext(Empresa, Indice, GetCustomerCodeControl.IndiceCliente, dcTipoObjeto.ServicioNumeroSerie)

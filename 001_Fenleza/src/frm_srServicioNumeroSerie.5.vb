@@ -126,8 +126,8 @@ Partial Public Class frm_srServicioNumeroSerie
         ' and it is not new.
         AppGlobals.Functions.BotonVisible(GetActionToolStrip(), StringDecoder.GetString(-943519772), FI And GuardarVisible And Not Nuevo, True)
 
-        AppGlobals.Functions.BotonVisible(GetOptionsButton().GetDropDownStrip(), StringDecoder.GetString(-943519998), Not GuardarVisible, False)
-        AppGlobals.Functions.BotonVisible(GetOptionsButton().GetDropDownStrip(), StringDecoder.GetString(-943519934), Not GuardarVisible, False)
+        AppGlobals.Functions.BotonVisible(GetActionToolStrip(), StringDecoder.GetString(-943519998), Not GuardarVisible, False)
+        AppGlobals.Functions.BotonVisible(GetActionToolStrip(), StringDecoder.GetString(-943519934), Not GuardarVisible, False)
         GetCaptureControl().Bloqueado(True) = Not GuardarVisible
 
         ' The reference is always read-only, so a model can only be set through the selector,

@@ -531,7 +531,7 @@ Public Class frm_srTomaLectura
                     estado = CType(8, dcEstadoDocumento)
                     AppGlobals.Variables.EstadoDocumento(AppGlobals.Connection, estado, String.Empty, Nothing, Nothing, fechaCondicion, idCondicionContrato)
                     If estado = CType(10, dcEstadoDocumento) Then
-                        ClientRotationService.aqx(Empresa, CType(7, flFlujoTrabajo), CType(7, grRotacionCliente), idCliente, indiceCondicion, String.Empty, AppGlobals.Connection)
+                        ClientRotationService.AsignarRotacionCliente(Empresa, CType(7, flFlujoTrabajo), CType(7, grRotacionCliente), idCliente, indiceCondicion, String.Empty, AppGlobals.Connection)
                     End If
                     ' Each series is disposed once it has been processed here. The collection is
                     ' then cleared, so none stay held after the save.

@@ -58,7 +58,7 @@ Partial Public Class frm_vnPresupuesto : Inherits frmDatos
 
     Protected Overrides Sub Modificar(ByVal IndiceContenido As Long)
         ' Editing is refused only when the save button is hidden and the record is not new.
-        If Not ObtenerBarraBotones().Items("Guardar").Visible And Not Nuevo Then Exit Sub
+        If Not GetToolbar().Items("Guardar").Visible And Not Nuevo Then Exit Sub
 
         ObtenerFichas().BotonSeleccionado(False, False) = IndiceContenido
         Select Case IndiceContenido
