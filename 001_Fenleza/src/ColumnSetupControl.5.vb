@@ -353,7 +353,7 @@ Partial Public NotInheritable Class ColumnSetupControl
             ' The sum row is appended as the last grid row, which is why RowCount - 1 addresses it
             ' below.
             Call AppGlobals.Functions.AgregarLineaSuma(Me.ResultsGrid, "Suma", 2)
-            ncl = {"Cantidad", "0", clsConstantes.dcStringFormatoDecimales, "0"}
+            ncl = {"Cantidad", "0", DrataLor.clsConstantes.dcStringFormatoDecimales, "0"}
             cll = {"Total"}
             Call AppGlobals.Functions.ProcesarColumnaSuma(Me.ResultsGrid, ncl, Me.ResultsGrid.RowCount - 1, "Subtipo_Objeto", 0, cll)
         Else

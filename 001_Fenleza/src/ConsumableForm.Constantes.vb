@@ -21,6 +21,7 @@ Partial Class ConsumableForm
     Private Const ItemOP_CapturaConsumible As String = "ItemOP_CapturaConsumible"
     Private Const ItemOP_CapturaCuestionario As String = "ItemOP_CapturaCuestionario"
     Private Const MenuCapCuestionarioPregunta As String = "MenuCapCuestionarioPregunta"
+    Private Const MonitoreoServicio As String = "MonitoreoServicio"
     Private Const MenuConsumible As String = "MenuConsumible"
     Private Const MenuConsumibleSel As String = "MenuConsumibleSel"
     Private Const MenuDesmarcarTodos As String = "MenuDesmarcarTodos"

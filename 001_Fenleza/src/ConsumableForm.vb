@@ -198,7 +198,7 @@ Public Class ConsumableForm
         Dim conV As New Fenleza.monitoreo.Operaciones
 
         conV.Timeout = 120000 '2 minutos de tiempo de espera
-        conV.Url = AppGlobals.Connection.Credenciales.WebService
+        conV.Url = My.MySettings.Default.Fenleza_monitoreo_Operaciones
 
         Me.FindForm.Cursor = Cursors.WaitCursor
         Dim conson() As Fenleza.monitoreo.Consumible2 = Nothing
@@ -208,13 +208,13 @@ Public Class ConsumableForm
             conson = conV.ObtenerConsumibleBajo(1, CInt(lngContrato))
             ' When nothing is returned, the grid is left as it was and only the message is shown.
             If conson Is Nothing OrElse conson.Length = 0 Then
-                MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, cadAdic, 1, String.Empty), MsgBoxStyle.Information, AppGlobals.Connection.Credenciales.MonitoreoServicio)
+                MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, cadAdic, 1, String.Empty), MsgBoxStyle.Information, MonitoreoServicio)
                 Exit Sub
             End If
 
         Catch ex As Exception
             ' A service failure is shown as a message and the grid is left untouched.
-            MsgBox(ex.Message, MsgBoxStyle.Information, AppGlobals.Connection.Credenciales.MonitoreoServicio)
+            MsgBox(ex.Message, MsgBoxStyle.Information, MonitoreoServicio)
             Exit Sub
         Finally
             ' Finally restores the cursor on both early exits as well.
@@ -460,7 +460,7 @@ Public Class ConsumableForm
 
         Dim conV As New Fenleza.monitoreo.Operaciones
         conV.Timeout = 120000 '2 minutos de tiempo de espera
-        conV.Url = AppGlobals.Connection.Credenciales.WebService
+        conV.Url = My.MySettings.Default.Fenleza_monitoreo_Operaciones
 
         Dim intPrimerRegistro As Integer = 0
 
@@ -512,7 +512,7 @@ Public Class ConsumableForm
                 ' On an error the user decides: No stops the run and leaves the failing row
                 ' selected, Yes goes on with the next group.
                 If strErr.Length > 0 Then
-                    If MsgBox(strErr & ", " & MenuCapCuestionarioPregunta, MsgBoxStyle.YesNo Or MsgBoxStyle.Information, AppGlobals.Connection.Credenciales.MonitoreoServicio) = MsgBoxResult.No Then
+                    If MsgBox(strErr & ", " & MenuCapCuestionarioPregunta, MsgBoxStyle.YesNo Or MsgBoxStyle.Information, MonitoreoServicio) = MsgBoxResult.No Then
                         'Seleccionamos el registro que no se actualizo
                         row.Selected = True
                         Exit For
@@ -676,7 +676,7 @@ Public Class ConsumableForm
     Private Sub CambioConsumible(ByVal lngid As Long, ByVal pRegistrado As Boolean)
         Dim conV As New Fenleza.monitoreo.Operaciones
         conV.Timeout = 120000 '2 minutos de tiempo de espera
-        conV.Url = AppGlobals.Connection.Credenciales.WebService
+        conV.Url = My.MySettings.Default.Fenleza_monitoreo_Operaciones
         Dim seleccionados As New List(Of DataGridViewRow)
         'Verificamos todos los consumibles que cambio el cliente responsable
         Using dt As Data.DataTable = AppGlobals.Connection.Consultar("SELECT * FROM Equipot006 WHERE IndiceEvento=" & CStr(lngid), True)

@@ -138,5 +138,43 @@ Public NotInheritable Class StepCard
 
     Public Version As Long
 
+    ''' <summary>
+    ''' Puts the card of one workflow document in the card strip of the workflow window that holds
+    ''' Contenedor, after the cards already there (154 pixels each), keyed in its Fichas by the
+    ''' entity. Returns False, and adds nothing, when Contenedor is in no workflow window or the
+    ''' entity already has a card.
+    ''' </summary>
+    Public Function Crear(ByVal Contenedor As Control, ByVal IndiceEntidad As Long, ByVal TipoObjeto As DrataLor.Estructuras.dcTipoObjeto, ByVal IndiceDocumento As Long, ByVal Proyecto As Boolean, ByVal FechaPrevista As DateTime, ByVal Opcional As Integer, ByVal TextoCustomizado As String) As Boolean
+        miFomaFlow = TryCast(Contenedor.FindForm(), Fenleza.frm_flFlujoTrabajo)
+        If miFomaFlow Is Nothing OrElse miFomaFlow.Fichas.Contains(CStr(IndiceEntidad)) Then Return False
+
+        Serial = IndiceEntidad
+        ItemCode = CStr(IndiceEntidad)
+        Id = IndiceDocumento
+        ObjectType = TipoObjeto
+        Timestamp = FechaPrevista
+
+        Label1.Text = AppGlobals.Variables.MostrarTipoObjeto(TipoObjeto)
+        Label2.Text = TextoCustomizado
+        Label3.Text = AppGlobals.Functions.Formato(FechaPrevista, DrataLor.Estructuras.tvTipoCampo.fcFechaHora, 0, True, False)
+        Seleccionado = False
+
+        miFomaFlow.Fichas.Add(Me, ItemCode)
+        Position = miFomaFlow.Fichas.Count
+        Location = New System.Drawing.Point((Position - 1) * 154, 5)
+        miFomaFlow.PanelTitleBar.Controls.Add(Me)
+        AddHandler Select_, AddressOf miFomaFlow.ElementoClick
+        Return True
+    End Function
+
+    ''' <summary>Gives the card the focus, as when the user enters it.</summary>
+    Public Sub FichasActividad_Enter(ByVal sender As Object)
+        Me.Select()
+    End Sub
+
+    ''' <summary>Shows the hand cursor over the card, which a click selects.</summary>
+    Public Sub FichasActividad_MouseMove(ByVal sender As Object)
+        Me.Cursor = Cursors.Hand
+    End Sub
 
 End Class

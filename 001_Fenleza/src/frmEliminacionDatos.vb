@@ -24,7 +24,7 @@ Public Class frmEliminacionDatos
         CargarBotonesHerramientas()
         ActualizarDatos()
         blnCargado = True
-        AppGlobals.TerminarCarga(Me, dcTipoObjeto.EliminacionDatos)
+        AppGlobals.MostrarVentana(Me, dcTipoObjeto.EliminacionDatos)
     End Sub
     Private Sub CargarBotonesHerramientas()
         If blnCargado Then Exit Sub

@@ -382,6 +382,49 @@ Partial Public Class frmImportarFactura
     End Function
 
     ''' <summary>
+    ''' Stores the stamp data of the imported XML as the CFD row of the pending record too, as
+    ''' ImportXmlInvoice does for the invoice: the file is read again from SignatureBytes, with
+    ''' the same prefix check and its Comprobante total.
+    ''' </summary>
+    Private Sub pActualizarFacturaXML(ByVal IndiceRegistro As Long)
+        Dim objDocumentoCFDI As New XmlDocument
+        Using objFlujoDatos As New IO.MemoryStream(SignatureBytes)
+            objDocumentoCFDI.Load(objFlujoDatos)
+        End Using
+        Dim strNSXML As String = String.Empty
+        If System.Text.Encoding.UTF8.GetString(SignatureBytes).Contains("cfdi:") Then strNSXML = "cfdi:"
+        Dim xmlComprobante As XmlElement = CType(objDocumentoCFDI.GetElementsByTagName(strNSXML & "Comprobante")(0), XmlElement)
+        Dim strFolioFiscal As String = String.Empty
+        Call ImportXmlInvoice(IndiceRegistro, objDocumentoCFDI, strNSXML, CDec(Val(xmlComprobante.GetAttribute("Total"))), strFolioFiscal)
+    End Sub
+
+    ''' <summary>
+    ''' Adds the IVA that the screen added to the imported total (the amount kept in the retention
+    ''' label's Tag) as one more line of the invoice, in the import's currency and exchange rate,
+    ''' with the same columns as the lines read from the file.
+    ''' </summary>
+    Private Sub GuardarConceptoIVAImportado(ByVal lgCodigoDocumento As Long, ByVal strNSXML As String, ByVal strCodigoClienteFactura As String, ByVal fdFechaCFDI As Date)
+        Dim dcImporteIVA As Decimal = Decimal.Round(CDec(Val(GetRetentionLabel().Tag)) * GetCurrencyDisplay().TipoCambio, 6)
+        Using tblDetalles As DataTable = AppGlobals.Connection.Consultar("FacturaDetalle", "Factura", True, True)
+            Dim drwDetalles As DataRow = tblDetalles.NewRow()
+            tblDetalles.Rows.Add(drwDetalles)
+            AppGlobals.Connection.ValoresPredeterminados(tblDetalles, drwDetalles)
+            drwDetalles.Item("IdEmpresa") = lgCodigoDocumento
+            drwDetalles.Item("IdTipoDetalle") = dcTipoObjeto.Producto
+            drwDetalles.Item("IdMoneda") = GetCurrencyDisplay().IndiceMoneda
+            drwDetalles.Item("TipoCambio") = GetCurrencyDisplay().TipoCambio
+            drwDetalles.Item("IdTipoProducto") = 1
+            drwDetalles.Item("Partida") = "IVA"
+            drwDetalles.Item("CantidadADeducir") = Mid(GetRetentionLabel().Text, 1, 255)
+            drwDetalles.Item("Cantidad") = Decimal.Round(1, 6)
+            drwDetalles.Item("PrecioUnitario") = dcImporteIVA
+            drwDetalles.Item("CantidadFacturar") = dcImporteIVA
+            drwDetalles.Item("Total") = dcImporteIVA
+            AppGlobals.Connection.Guardar("Factura", True)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Stores the fiscal stamp data of an imported XML as one CFD row. Complement fields and the QR
     ''' code are read and written only for cgNodo_Comprobante.
     ''' </summary>

@@ -54,7 +54,7 @@ Public Class frm_acNota
     End Sub
 
     Private Sub frm_acNota_Load(sender As Object, e As EventArgs) Handles Me.Load
-        CargaVentana(Me, dcTipoObjeto.Formulario)
+        Languages.CargarOpcionesVentana(Me, 1, Me.Nombre, False, True, Nothing, True, Nothing)
     End Sub
 
 #Region "Resuelta"
@@ -62,7 +62,7 @@ Public Class frm_acNota
         Dim Mensaje As String
         Mensaje = Languages.MensajePantallaReferencia(Me.Nombre, "Cuadro de Texto", 1, String.Empty)
         LastMsgBoxResult = MsgBox(Mensaje, _
-                    MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, DrataLor.Compartidas.clsNombre)
+                    MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, Languages.MensajeTitulo)
 
         If LastMsgBoxResult = MsgBoxResult.No Then
             Exit Sub

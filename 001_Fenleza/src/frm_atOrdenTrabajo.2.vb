@@ -72,7 +72,7 @@ Partial Public Class frm_atOrdenTrabajo
             AppGlobals.Functions.DarFoco(GetTextBox01(), False)
           Else
             AppGlobals.Functions.DarFoco(GetConfirmButton02(), False)
-            AppGlobals.Functions.DarFoco(kDomicilio(), False)
+            AppGlobals.Functions.DarFoco(GetCodigoClienteControl(), False)
             AppGlobals.Functions.DarFoco(GetTextBox06(), False)
           End If
         End If

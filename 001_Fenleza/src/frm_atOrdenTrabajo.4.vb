@@ -323,6 +323,15 @@ Partial Public Class frm_atOrdenTrabajo
         MyBase.BotonClick(mNombre, IndiceContenido)
     End Sub
 
+    ''' <summary>
+    ''' Assigns the order to a person: the order is opened for editing and the personnel list is
+    ''' shown; the choice is kept when the order is saved.
+    ''' </summary>
+    Private Sub AsignarActividad()
+        Modificar(1)
+        GetPersonalControl().SeleccionarPersonal()
+    End Sub
+
     Private Sub HideActionButton(ByVal sender As Object, ByVal e As System.EventArgs)
         accBoton.Hide()
     End Sub

@@ -221,7 +221,7 @@ Public Class frm_clLaborVentaReasignar
         ' throws. The 10000 ms lock timeout set just before stays in force until it is reset to 0
         ' after the workflow step.
         Using dtTemp As DataTable = AppGlobals.Connection.Consultar("Select * From LaboresOrigenes (NoLock) Where " & _
-                                                        "Origen = " & mIndiceLabor, , True, True)
+                                                        "Origen = " & mIndiceLabor, "LaboresOrigenes", True, True)
             With dtTemp.Rows(0)
 
                 ' Instanciar ruta operaciones
@@ -256,7 +256,7 @@ Public Class frm_clLaborVentaReasignar
 
                 .Item("Estatus") = 0
 
-                AppGlobals.Connection.Guardar(, True)
+                AppGlobals.Connection.Guardar("LaboresOrigenes", True)
 
             End With
 
@@ -267,7 +267,7 @@ Public Class frm_clLaborVentaReasignar
                                                               "EmpresaOrigen = " & mIndiceEmpresa & _
                                                               " And Cliente = " & mIndiceCliente & _
                                                               " And Ejercicio = " & mIndiceLabor & _
-                                                              " And Tipo = " & 30, , True, True)
+                                                              " And Tipo = " & 30, "LaboresAsignaciones", True, True)
 
             ' If there are no pending assignments, the loop does nothing and the save below still
             ' runs.
@@ -277,13 +277,13 @@ Public Class frm_clLaborVentaReasignar
             Next
 
             ' Importante
-            AppGlobals.Connection.Guardar(, True)
+            AppGlobals.Connection.Guardar("LaboresAsignaciones", True)
 
         End Using
 
         ' The query is used for its column layout, and the new row is appended to whatever it
         ' returns.
-        Using dtLabor As DataTable = AppGlobals.Connection.Consultar("Select * From Labores (NoLock) Where Indice = 0", , True, True)
+        Using dtLabor As DataTable = AppGlobals.Connection.Consultar("Select * From Labores (NoLock) Where Indice = 0", "Labores", True, True)
 
             drLabor = dtLabor.NewRow
             dtLabor.Rows.Add(drLabor)
@@ -312,7 +312,7 @@ Public Class frm_clLaborVentaReasignar
             ' Guardar
             AppGlobals.Connection.GuardarCamposVentana(Me, Campos, dtLabor, , False)
 
-            AppGlobals.Connection.Guardar(, True)
+            AppGlobals.Connection.Guardar("Labores", True)
 
         End Using
 

@@ -319,8 +319,8 @@ Partial Public Class frm_rLaborVenta
     If (nOpcion = 0 Or nIndice = 0) Then
       Exit Sub
     Else
-      GetCommands02().BotonHabilitado("Cliente") = True
-      GetCommands02().BotonHabilitado("Buscar") = True
+      GetCommands02().BotonHabilitado("Cliente", True)
+      GetCommands02().BotonHabilitado("Buscar", True)
       GetOptionsPanel().Enabled = True
     End If
 
@@ -333,8 +333,8 @@ Partial Public Class frm_rLaborVenta
         _clerkList.Cargar("LaborVenta_Lista_Grupo_" & nIndice, False, False)
       Case 4
         ' Option 4 loads no list and disables the client and search controls.
-        GetCommands02().BotonHabilitado("Cliente") = False
-        GetCommands02().BotonHabilitado("Buscar") = False
+        GetCommands02().BotonHabilitado("Cliente", False)
+        GetCommands02().BotonHabilitado("Buscar", False)
         GetOptionsPanel().Enabled = False
     End Select
   End Sub
@@ -362,8 +362,8 @@ Partial Public Class frm_rLaborVenta
   End Sub
   Private Sub RefreshGrid(ByVal sender As Object, ByVal e As EventArgs)
     AppGlobals.Functions.DarFoco(GetTabControl().SelectedTab.Controls(0), False)
-    CType(GetSearchControl(), DrataLor.ocxCuadroClave).Borrar(String.Empty)
-    CType(GetSearchControl(), DrataLor.ocxCuadroClave).MostrarTodo(CType(GetCurrentGrid(False), DataGridView))
+    GetSearchControl().Borrar(String.Empty)
+    GetSearchControl().MostrarTodo(CType(GetCurrentGrid(False), DataGridView))
 
     ' desplazar a la derecha
     With CType(GetCurrentGrid(False), DataGridView)

@@ -54,3 +54,11 @@ End Module
 Public Enum enTipoConexion As Byte
     Local = 1
 End Enum
+
+''' <summary>
+''' A named text of 001's grids (the column format of a sum row). The text is missing from this
+''' copy: it holds its own name.
+''' </summary>
+Public NotInheritable Class clsConstantes
+    Public Const dcStringFormatoDecimales As String = "dcStringFormatoDecimales"
+End Class

@@ -115,7 +115,7 @@ Partial Public Class clsConexion
         SecurityProbe.SetSeed(SecurityProbe.Seed)
     End Sub
 
-    Public Function ValidarCamposVentana(ByVal Objeto As Windows.Forms.Control, ByRef Campos As Collection, ByVal mTabla As String, Optional ByVal ForzarValor As Boolean = False) As Estructuras.ValidacionCampo
+    Public Function ValidarCamposVentana(ByVal Objeto As Windows.Forms.Control, ByRef Campos As Collection, Optional ByVal mTabla As String = "", Optional ByVal ForzarValor As Boolean = False) As Estructuras.ValidacionCampo
         ValidarCamposVentana = ValidateControlTree(Objeto, Campos, mTabla, ForzarValor)
     End Function
 

@@ -269,7 +269,7 @@ Partial Public Class clsConexion : Implements IDisposable
     ''' <param name="mCifrar">Determina si los datos guardados deben de ser cifrados al momento de la inserción
     '''                       El valor es predeterminado a falso.</param>
     Public Sub GuardarCamposVentana(ByVal Objeto As Control, ByRef Campos As Collection, ByVal mDatos As DataTable,
-                                    ByVal mTabla As String, Optional ByVal mCifrar As Boolean = False)
+                                    Optional ByVal mTabla As String = "", Optional ByVal mCifrar As Boolean = False)
         FillTableFromControls(Objeto, Campos, mDatos, mTabla, mCifrar)
     End Sub
     ''' <summary>
@@ -359,8 +359,8 @@ Partial Public Class clsConexion : Implements IDisposable
     Public Function CodigoEntidad(ByVal mTipoObjeto As Estructuras.dcTipoObjeto,
                                   ByVal mEmpresa As Long,
                                   ByRef mAuto As Boolean, ByRef mCodigo As String,
-                                  ByRef mSerie As String, ByRef mIndiceFolio As Long,
-                                  ByRef mTipoFolio As Estructuras.dcTipoFolio,
+                                  Optional ByRef mSerie As String = "", Optional ByRef mIndiceFolio As Long = 0,
+                                  Optional ByRef mTipoFolio As Estructuras.dcTipoFolio = Nothing,
                                   Optional ByRef mIndiceProveedor As Long = 0) As Long
 
         ' NextFolioNumber takes the series ByVal, so the caller's mSerie is never changed.

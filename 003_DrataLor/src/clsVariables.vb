@@ -110,7 +110,7 @@ Public Class clsVariables
     Public Sub MostrarDatosEmpresa(ByVal intConexion As clsConexion, ByRef emEmpresa As celEmpresa, ByVal mIndiceDireccion As Long)
         Call DataQueries.LoadCompanyAddress(intConexion, emEmpresa, mIndiceDireccion)
     End Sub
-    Public Function MostrarCodigoAlmacen(ByVal intConexion As clsConexion, ByVal IndiceAlmacen As Long, ByRef mSerie As String) As String
+    Public Function MostrarCodigoAlmacen(ByVal intConexion As clsConexion, ByVal IndiceAlmacen As Long, Optional ByRef mSerie As String = "") As String
         Return DataQueries.GetUserNameWithCode(intConexion, IndiceAlmacen, mSerie)
     End Function
     Public Function MostrarTipoCambio(ByVal intConexion As clsConexion, ByVal IndiceMoneda As Long) As Decimal
@@ -128,7 +128,7 @@ Public Class clsVariables
     Public Function MostrarCodigoConcepto(ByVal intConexion As clsConexion, ByVal Valor As Long) As String
         Return DataQueries.GetCodeById(intConexion, Valor)
     End Function
-    Public Function MostrarSistema(ByVal Objeto As String, ByVal Valor As Integer) As String
+    Public Function MostrarSistema(ByVal Objeto As String, Optional ByVal Valor As Integer = 0) As String
         Return DataQueries.PadStringToLength(Objeto, Valor)
     End Function
     Public Function MostrarTipoActividad(ByVal Valor As Integer) As String
@@ -228,7 +228,7 @@ Public Class clsVariables
         Return DataQueries.GetLongValueById(intConexion, Valor)
     End Function
     Public Function MostrarProducto_AlmacenPrincipal(ByVal intConexion As clsConexion, ByVal mIndiceProducto As Long, _
-                                              ByVal mIndiceClasificacion As Long, ByVal mIndiceVendedor As Long, ByRef mCodigoAlmacen As String, ByRef mSerie As String) As Long
+                                              Optional ByVal mIndiceClasificacion As Long = 0, Optional ByVal mIndiceVendedor As Long = 0, Optional ByRef mCodigoAlmacen As String = "", Optional ByRef mSerie As String = "") As Long
         Return ObtenerAlmacenPrincipal(intConexion, mIndiceProducto, mIndiceClasificacion, mIndiceVendedor, mCodigoAlmacen, mSerie)
     End Function
     ''' <summary>

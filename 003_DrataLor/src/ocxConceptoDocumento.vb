@@ -22,6 +22,9 @@ Public Class ocxConceptoDocumento
     Public Codigo As String = String.Empty
     Public RelacionarCliente As Byte
     Public MostrarNoAplica As Boolean
+    ''' <summary>The bank account of the concept (number and the bank's RFC) that 001's payment complement reads.</summary>
+    Public NumeroCuenta As String = String.Empty
+    Public RFCCuenta As String = String.Empty
 
     Public Sub New()
         Controls.Add(txtConcepto)
@@ -52,6 +55,8 @@ Public Class ocxConceptoDocumento
             mIndice = value
             If value = 0 Then
                 Codigo = String.Empty
+                NumeroCuenta = String.Empty
+                RFCCuenta = String.Empty
                 txtConcepto.Text = String.Empty
             End If
         End Set

@@ -969,4 +969,41 @@ Partial Class ocxConfigFormaPago
             Return FieldText6
         End Get
     End Property
+    ' The rate boxes txtCampo_8, txtCampo_9 and txtCampo_19 (fixed, global and levelled interest) and
+    ' the four interest options opcTipoInteres_1..4, under the names 002's payment test reads.
+    Public ReadOnly Property txtCampo_8 As System.Windows.Forms.TextBox
+        Get
+            Return FieldText8
+        End Get
+    End Property
+    Public ReadOnly Property txtCampo_9 As System.Windows.Forms.TextBox
+        Get
+            Return FieldText9
+        End Get
+    End Property
+    Public ReadOnly Property txtCampo_19 As System.Windows.Forms.TextBox
+        Get
+            Return PaymentTextBox19
+        End Get
+    End Property
+    Public ReadOnly Property opcTipoInteres_1 As System.Windows.Forms.RadioButton
+        Get
+            Return InterestOptionOne
+        End Get
+    End Property
+    Public ReadOnly Property opcTipoInteres_2 As System.Windows.Forms.RadioButton
+        Get
+            Return InterestOptionTwo
+        End Get
+    End Property
+    Public ReadOnly Property opcTipoInteres_3 As System.Windows.Forms.RadioButton
+        Get
+            Return InterestOptionThree
+        End Get
+    End Property
+    Public ReadOnly Property opcTipoInteres_4 As System.Windows.Forms.RadioButton
+        Get
+            Return InterestOptionFour
+        End Get
+    End Property
 End Class

@@ -94,6 +94,37 @@ Public Class ocxHTML
         Clipboard.SetDataObject(mDatos, True)
     End Sub
 
+    ''' <summary>The rich text box itself, for callers that format its selection.</summary>
+    Public ReadOnly Property ObjetoTexto As RichTextBox
+        Get
+            Return rtbContenido
+        End Get
+    End Property
+
+    ''' <summary>The rich text as plain text; setting it replaces the content.</summary>
+    Public Property ContenidoTexto As String
+        Get
+            Return rtbContenido.Text
+        End Get
+        Set(ByVal value As String)
+            rtbContenido.Text = value
+        End Set
+    End Property
+
+    Public Sub DarFoco()
+        rtbContenido.Focus()
+    End Sub
+
+    ''' <summary>Pastes what the clipboard holds at the caret (Tipo is the content type the caller copied).</summary>
+    Public Sub PegarContenido(ByVal Tipo As Integer)
+        rtbContenido.Paste()
+    End Sub
+
+    Public Sub SeleccionarInicio()
+        rtbContenido.Select(0, 0)
+        rtbContenido.ScrollToCaret()
+    End Sub
+
     Private Function Sustituciones(ByVal mTexto As String) As String
         If CampoSustituir Is Nothing Then Return mTexto
         For Each mSustitucion As String In CampoSustituir

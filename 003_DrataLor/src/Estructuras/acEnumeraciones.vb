@@ -229,6 +229,16 @@ Namespace Estructuras
         FigurasGeometricas = 168
         ComponerAnimacion = 169
         Recordatorios = 170
+        Soles = 171
+        TestOpcion = 172
+        VestidoPlantilla = 173
+        VestidoCapas = 174
+        ElejirAcertadoCapas = 175
+        TestOpcionRespuesta = 176
+        AutoevaluaciónRespuesta = 177
+        OrdenarDirecciones = 178
+        OrdenarTipos = 179
+        TestMedida = 180
     End Enum
 
     ''' <summary>

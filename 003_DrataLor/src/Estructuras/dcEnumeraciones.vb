@@ -1883,6 +1883,8 @@ Namespace Estructuras
         Venta = 2080
         Ventas = Venta
         fmtDocumentoFlujoTrabajo = 2081
+        devEntradaSinMovimiento = 2082
+        devEntradaSinDocumento = 2083
     End Enum
 
     ''' <summary>

@@ -240,4 +240,23 @@ Namespace Estructuras
         Productos = 1
     End Enum
 
+    ''' <summary>
+    ''' The modes of ocxSeleccionFecha.TipoFecha (1 week, 2 to the day, 3 from the day, 4 range,
+    ''' 5 fortnight). dcMes is mode 2, the one that starts on the first day of the month.
+    ''' </summary>
+    Public Enum tsgTipoFechaSelector As Byte
+        dcMes = 2
+    End Enum
+
+    ''' <summary>The text kind of a folio field (002's fiscal folios): a memo or a single line.</summary>
+    Public Enum tsSubTipoObjeto As Byte
+        tsTextoMemo = 1
+        tsTextoMonoLinea = 2
+    End Enum
+
+    ''' <summary>The 1-based line of ocxDocumentacion.NombreArchivo that 002's activities name.</summary>
+    Public Enum tsCampoNombre As Byte
+        tsNumerico1 = 1
+    End Enum
+
 End Namespace
