@@ -38,6 +38,13 @@ Partial Public Class PrincipalPRIROLIX
         End Get
     End Property
 
+    ''' <summary>
+    ''' Window options read by the activity screens (the extra follow-up panel, the linked-object
+    ''' item). No code of this copy loads them, so they stay False until some code sets them.
+    ''' </summary>
+    Friend ShowExtraPanel As Boolean = False
+    Friend MostrarLigadas As Boolean = False
+
     Friend ReadOnly Property IsLoaded() As Boolean
         Get
             Return _alternateLayout

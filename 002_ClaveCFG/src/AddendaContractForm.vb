@@ -61,7 +61,7 @@ Partial Public NotInheritable Class AddendaContractForm
         ' SI se va a editar se ocupa id
 
         If Not isNew Then
-            id = FormManager.Functions.ItemID(ItemListView())
+            id = FormManager.Functions.ItemID(ItemListView)
 
             ' With no selected item the id is 0 and the editor is not opened.
             If id = 0 Then Return

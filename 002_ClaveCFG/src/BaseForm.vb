@@ -8,8 +8,8 @@ Imports DrataLor.Estructuras
 Public Class BaseForm
     Inherits System.Windows.Forms.UserControl
 
-    Private WithEvents mStrip As New ToolStrip With {.Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden}
-    Private WithEvents mList As New ListView With {.Dock = DockStyle.Fill, .View = View.Details, .FullRowSelect = True, .HideSelection = False, .MultiSelect = False}
+    Private mStrip As New ToolStrip With {.Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden}
+    Protected WithEvents ItemListView As New ListView With {.Dock = DockStyle.Fill, .View = View.Details, .FullRowSelect = True, .HideSelection = False, .MultiSelect = False}
 
     ' Set by Configure: the record the page lists for and the object type passed on to the
     ' record windows.
@@ -19,7 +19,11 @@ Public Class BaseForm
     Protected IsLoaded As Boolean = False
 
     Public Sub New()
-        Controls.Add(mList)
+        ' One column per text of AddListItem; the pages title them.
+        ItemListView.Columns.Add(String.Empty, 250)
+        ItemListView.Columns.Add(String.Empty, 150)
+        ItemListView.Columns.Add(String.Empty, 150)
+        Controls.Add(ItemListView)
         Controls.Add(mStrip)
     End Sub
 
@@ -40,12 +44,6 @@ Public Class BaseForm
     Public Overridable ReadOnly Property ScreenName() As String
         Get
             Return Me.Name
-        End Get
-    End Property
-
-    Protected ReadOnly Property ItemListView() As ListView
-        Get
-            Return mList
         End Get
     End Property
 
@@ -80,26 +78,26 @@ Public Class BaseForm
 
     ''' <summary>Selects the first row when none is selected.</summary>
     Protected Sub UpdateControls()
-        If mList.Items.Count > 0 AndAlso mList.SelectedItems.Count = 0 Then
-            FormManager.Functions.SeleccionarUltimo(mList, 0, True)
+        If ItemListView.Items.Count > 0 AndAlso ItemListView.SelectedItems.Count = 0 Then
+            FormManager.Functions.SeleccionarUltimo(ItemListView, 0, True)
         End If
     End Sub
 
     ''' <summary>Stops drawing the list while it is filled; clear empties it first.</summary>
     Protected Sub BeginListUpdate(ByVal clear As Boolean)
         Me.Cursor = Cursors.WaitCursor
-        mList.BeginUpdate()
+        ItemListView.BeginUpdate()
         If clear Then
-            mList.Items.Clear()
-            mList.Groups.Clear()
+            ItemListView.Items.Clear()
+            ItemListView.Groups.Clear()
         End If
     End Sub
 
     ''' <summary>Draws the list again; selectLast selects its last row.</summary>
     Protected Sub EndListUpdate(ByVal selectLast As Boolean)
-        mList.EndUpdate()
-        If selectLast AndAlso mList.Items.Count > 0 Then
-            FormManager.Functions.SeleccionarUltimo(mList, mList.Items.Count - 1)
+        ItemListView.EndUpdate()
+        If selectLast AndAlso ItemListView.Items.Count > 0 Then
+            FormManager.Functions.SeleccionarUltimo(ItemListView, ItemListView.Items.Count - 1)
         End If
         Me.Cursor = Cursors.Default
     End Sub
@@ -108,23 +106,23 @@ Public Class BaseForm
     ''' Adds a row keyed by its id, or with update True changes the row of that id (adding it
     ''' when missing). A record window calls it through ListRefreshHandler after saving.
     ''' </summary>
-    Protected Sub AddListItem(ByVal id As Long, ByVal text As String, ByVal text2 As String, ByVal text3 As String, ByVal update As Boolean, ByVal group As String, ByVal toolTip As String, ByVal imageKey As String)
+    Protected Sub AddListItem(ByVal id As Long, ByVal text As String, ByVal text2 As String, ByVal text3 As String, ByVal update As Boolean, ByVal group As String, ByVal toolTip As String, Optional ByVal imageKey As String = "")
         Dim item As ListViewItem
         Dim key As String = CStr(id)
-        If update AndAlso mList.Items.ContainsKey(key) Then
-            item = mList.Items(key)
+        If update AndAlso ItemListView.Items.ContainsKey(key) Then
+            item = ItemListView.Items(key)
             item.SubItems.Clear()
             item.Text = text
         Else
             item = New ListViewItem(text) With {.Name = key, .Tag = id}
-            mList.Items.Add(item)
+            ItemListView.Items.Add(item)
         End If
         item.SubItems.Add(text2)
         item.SubItems.Add(text3)
-        If group <> String.Empty Then item.Group = mList.Groups(group)
+        If group <> String.Empty Then item.Group = ItemListView.Groups(group)
         item.ToolTipText = toolTip
         If imageKey <> String.Empty Then item.ImageKey = imageKey
-        If update Then FormManager.Functions.SeleccionarUltimo(mList, item.Index)
+        If update Then FormManager.Functions.SeleccionarUltimo(ItemListView, item.Index)
     End Sub
 
     ''' <summary>
@@ -132,20 +130,27 @@ Public Class BaseForm
     ''' unless keep, the row leaves the list. The caller deletes the record itself.
     ''' </summary>
     Protected Function GetSelectedItemId(ByVal silent As Boolean, ByVal keep As Boolean) As Long
-        Dim id As Long = FormManager.Functions.ItemID(mList)
+        Dim id As Long = FormManager.Functions.ItemID(ItemListView)
         If id = 0 Then Return 0
         If Not silent Then
-            If MsgBox(FormManager.Languages.MensajePantallaReferencia(ScreenName, "MENSAJE", 1, String.Empty), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, mList.SelectedItems(0).Text) <> MsgBoxResult.Yes Then Return 0
+            If MsgBox(FormManager.Languages.MensajePantallaReferencia(ScreenName, "MENSAJE", 1, String.Empty), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, ItemListView.SelectedItems(0).Text) <> MsgBoxResult.Yes Then Return 0
         End If
-        If Not keep Then mList.Items.Remove(mList.SelectedItems(0))
+        If Not keep Then ItemListView.Items.Remove(ItemListView.SelectedItems(0))
         Return id
     End Function
 
-    Private Sub RecordList_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles mList.DoubleClick
+    ''' <summary>Empties the list before the page is disposed.</summary>
+    Public Sub ClearList()
+        ItemListView.Items.Clear()
+        ItemListView.Groups.Clear()
+        IsLoaded = False
+    End Sub
+
+    Private Sub ItemListView_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles ItemListView.DoubleClick
         EditSelectedItem()
     End Sub
 
-    Private Sub RecordList_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles mList.KeyDown
+    Private Sub ItemListView_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles ItemListView.KeyDown
         If e.KeyCode = Keys.Enter Then EditSelectedItem()
     End Sub
 End Class

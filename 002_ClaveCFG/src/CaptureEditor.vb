@@ -10,6 +10,13 @@ Public NotInheritable Class CaptureEditor
 
     Public Event CambioValor As ChangeCallback
 
+    Public Sub AddChangeCallback(ByVal handler As ChangeCallback)
+        AddHandler CambioValor, handler
+    End Sub
+    Public Sub RemoveChangeCallback(ByVal handler As ChangeCallback)
+        RemoveHandler CambioValor, handler
+    End Sub
+
     Public Sub New()
         MyBase.New()
 

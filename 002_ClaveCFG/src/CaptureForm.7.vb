@@ -735,7 +735,7 @@ Partial Friend NotInheritable Class CaptureForm
 
         ' Runs after the per-record loop and before the last section, with _endTicks as the record
         ' key.
-        FormManager.Connection.GuardarCamposRequeridos(_elapsedTicks, GetToolBar(), dcTipoObjeto.Nota_de_credito, _endTicks)
+        FormManager.Connection.GuardarCamposRequeridos(_elapsedTicks, GetRequiredFields(), dcTipoObjeto.Nota_de_credito, _endTicks)
 
         Using Valores As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072623922) & _endTicks & StringResolver.Decode(-2072623350) & dcTipoObjeto.Nota_de_credito & StringResolver.Decode(-2072623236) & tsSeccion.Seccion_35 & StringResolver.Decode(-2072623250) & dcTipoObjeto.Objeto_13, StringResolver.Decode(-2072623147), True, True)
             For Each item As ListViewItem In GetSection35List().Items

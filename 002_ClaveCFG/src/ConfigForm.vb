@@ -55,7 +55,7 @@ Partial Public NotInheritable Class ConfigForm
 	Private Sub Mostrar_Configuracion(bolNueva As Boolean)
 		Dim lngID As Long
 		If (bolNueva = False) Then
-			lngID = FormManager.Functions.ItemID(ItemListView())
+			lngID = FormManager.Functions.ItemID(ItemListView)
 			If (lngID = 0) Then Exit Sub
 		Else
 			lngID = 0

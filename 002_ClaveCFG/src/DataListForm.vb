@@ -96,7 +96,7 @@ Partial Public NotInheritable Class DataListForm
         Dim lngID As Long
 
         If Not vpblnAccion Then
-            lngID = FormManager.Functions.ItemID(ItemListView())
+            lngID = FormManager.Functions.ItemID(ItemListView)
             ' Nothing selected yields 0, and nothing opens.
             If lngID = 0 Then Exit Sub
         Else

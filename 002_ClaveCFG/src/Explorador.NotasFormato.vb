@@ -59,7 +59,7 @@ Partial Public NotInheritable Class ItemListForm
             Next
         End Using
 
-        TerminarLista(False)
+        EndListUpdate(False)
     End Sub
 
     Protected Overrides Sub EditSelectedItem()
@@ -70,7 +70,7 @@ Partial Public NotInheritable Class ItemListForm
     Private Sub NuevoObjeto(ByVal pEsRaiz As Boolean)
         Dim l_ItemID As Long = 0
         If pEsRaiz = False Then
-            l_ItemID = FormManager.Functions.ItemID(Me.ItemListView())
+            l_ItemID = FormManager.Functions.ItemID(Me.ItemListView)
             ' With no item id, no form is opened.
             If l_ItemID = 0 Then Exit Sub
         Else

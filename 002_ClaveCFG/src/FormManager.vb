@@ -20,6 +20,7 @@ Module FormManager
     Friend Home As MainForm
     Friend SettingsKey As String = My.Resources.BTN_DEVOLVER
     Friend Placeholder As String = String.Empty
+    Friend tlbObjeto As New ObjectToolbar
 
     Public Function ReadKey(ByVal key As String, ByVal defaultValue As Object) As Object
         Return Connection.LeerLlave(key, defaultValue)
@@ -85,44 +86,7 @@ Module FormManager
                 Return existing.Form
             End If
         Next
-        Dim frm As frmDatos = Nothing
-        ' The name must match one of these cases. Otherwise frm stays Nothing while its entry is
-        ' still added below.
-        Select Case name
-            Case My.Resources.TXT_USUARIO : frm = New frmUsuario
-            Case My.Resources.TXT_TIPO_DOCUMENTACION : frm = New frmTipoDocumentacion
-            Case My.Resources.TXT_CONTADOR : frm = New frmCodigo
-            Case My.Resources.TXT_EMPRESA : frm = New frmEmpresa
-            Case My.Resources.TXT_PERSONAL : frm = New frmPersonal
-            Case My.Resources.TXT_ALMACEN : frm = New frmAlmacen
-            Case My.Resources.TXT_PROVEEDOR_SERVICIO : frm = New frmProveedorServicio
-            Case My.Resources.TXT_MONEDA : frm = New frmMoneda
-            Case My.Resources.TXT_IMPUESTO_RETENCION : frm = New frmImpuestoRetencion
-            Case My.Resources.TXT_TIPO_UNIDAD : frm = New frmTipoUnidad
-            Case My.Resources.TXT_TIPO_UNIDAD_FACTOR : frm = New frmTipoUnidadFactor
-            Case My.Resources.TXT_CLASIFICACION : frm = New frmClasificacion
-            Case My.Resources.TXT_ACTIVIDAD : frm = New frmActividad
-            Case My.Resources.TXT_SECTOR : frm = New frmActividad
-            Case My.Resources.TXT_FORMA_PAGO : frm = New frmFormaPago
-            Case My.Resources.TXT_CERTIFICADO : frm = New frmCertificado
-            Case My.Resources.TXT_FOLIO_DOCUMENTO : frm = New frmFolioDocumento
-            Case My.Resources.TXT_PAC : frm = New frmPAC
-            Case My.Resources.TXT_ADDENDA : frm = New frmAddenda
-            Case My.Resources.TXT_RFC_BANCOS : frm = New frmRFCBancos
-            Case My.Resources.TXT_CONTACTO : frm = New frmContacto
-            Case My.Resources.TXT_TIPO_CONTADOR : frm = New frmTipoContador
-            Case My.Resources.TXT_FLUJO_TRABAJO_DIA_D : frm = New frmFlujoTrabajoAtencionCliente
-            Case My.Resources.TXT_FLUJO_TRABAJO_DIA_I : frm = New frmFlujoTrabajoAtencionCliente
-            Case My.Resources.TXT_CUENTA_CORREO : frm = New frmCuentaCorreo
-            Case My.Resources.TXT_FORMATO_IMPRESION : frm = New frmFormatoImpresion
-            Case My.Resources.TXT_FOLIO_FISCAL : frm = New frmFolioFiscal
-            Case My.Resources.TXT_TIPO_COBERTURA : frm = New frmTipoCobertura
-            Case My.Resources.TXT_ZONAS : frm = New frmZonas
-            Case My.Resources.TXT_PRODUCTO_COMPETENCIA : frm = New frmProductoCompetencia
-            Case My.Resources.TXT_FLUJO_TRABAJO_VISITA : frm = New frmFlujoTrabajoLaborVenta
-            Case My.Resources.TIT_FOLIO_CONCEPTO : frm = New frmFolioConcepto
-            Case My.Resources.TXT_FOLIO_METODO_PAGO : frm = New frmFolioMetodoPago
-        End Select
+        Dim frm As frmDatos = NewFormFor(name)
         Dim entry As New OpenFormEntry
         With entry
             .Key = name
@@ -167,6 +131,49 @@ Module FormManager
             End If
         Next
         frm.Show()
+        Return frm
+    End Function
+
+    ''' <summary>The record window that a name of the table opens; Nothing for any other name.</summary>
+    Friend Function NewFormFor(ByVal name As String) As frmDatos
+        Dim frm As frmDatos = Nothing
+        ' The name must match one of these cases. Otherwise frm stays Nothing while its entry is
+        ' still added below.
+        Select Case name
+            Case My.Resources.TXT_USUARIO : frm = New frmUsuario
+            Case My.Resources.TXT_TIPO_DOCUMENTACION : frm = New frmTipoDocumentacion
+            Case My.Resources.TXT_CONTADOR : frm = New frmCodigo
+            Case My.Resources.TXT_EMPRESA : frm = New frmEmpresa
+            Case My.Resources.TXT_PERSONAL : frm = New frmPersonal
+            Case My.Resources.TXT_ALMACEN : frm = New frmAlmacenUbicacion
+            Case My.Resources.TXT_PROVEEDOR_SERVICIO : frm = New frmProveedorServicio
+            Case My.Resources.TXT_MONEDA : frm = New frmMoneda
+            Case My.Resources.TXT_IMPUESTO_RETENCION : frm = New frmImpuestoRetencion
+            Case My.Resources.TXT_TIPO_UNIDAD : frm = New frmTipoUnidad
+            Case My.Resources.TXT_TIPO_UNIDAD_FACTOR : frm = New frmTipoUnidadFactor
+            Case My.Resources.TXT_CLASIFICACION : frm = New frmClasificacion
+            Case My.Resources.TXT_ACTIVIDAD : frm = New frmActividad
+            Case My.Resources.TXT_SECTOR : frm = New frmActividad
+            Case My.Resources.TXT_FORMA_PAGO : frm = New frmFormaPago
+            Case My.Resources.TXT_CERTIFICADO : frm = New frmCertificado
+            Case My.Resources.TXT_FOLIO_DOCUMENTO : frm = New frmFolioDocumento
+            Case My.Resources.TXT_PAC : frm = New frmPAC
+            Case My.Resources.TXT_ADDENDA : frm = New frmAddenda
+            Case My.Resources.TXT_RFC_BANCOS : frm = New frmRFCBancos
+            Case My.Resources.TXT_CONTACTO : frm = New frmContacto
+            Case My.Resources.TXT_TIPO_CONTADOR : frm = New frmTipoContador
+            Case My.Resources.TXT_FLUJO_TRABAJO_DIA_D : frm = New frmFlujoTrabajoAtencionCliente
+            Case My.Resources.TXT_FLUJO_TRABAJO_DIA_I : frm = New frmFlujoTrabajoAtencionCliente
+            Case My.Resources.TXT_CUENTA_CORREO : frm = New frmCuentaCorreo
+            Case My.Resources.TXT_FORMATO_IMPRESION : frm = New frmFormatoImpresion
+            Case My.Resources.TXT_FOLIO_FISCAL : frm = New frmFolioFiscal
+            Case My.Resources.TXT_TIPO_COBERTURA : frm = New frmTipoCobertura
+            Case My.Resources.TXT_ZONAS : frm = New frmZonas
+            Case My.Resources.TXT_PRODUCTO_COMPETENCIA : frm = New frmProductoCompetencia
+            Case My.Resources.TXT_FLUJO_TRABAJO_VISITA : frm = New frmFlujoTrabajoLaborVenta
+            Case My.Resources.TIT_FOLIO_CONCEPTO : frm = New frmFolioConcepto
+            Case My.Resources.TXT_FOLIO_METODO_PAGO : frm = New frmFolioMetodoPago
+        End Select
         Return frm
     End Function
 
@@ -488,7 +495,7 @@ Module FormManager
                 If CByte(row.Item(StringResolver.Decode(-2072623077))) = 1 Then
                     Connection.Guardar(StringResolver.Decode(-2072598410), True)
                     Connection.Ejecutar(My.Resources.WHR_ID_LABOR_VENTA & CStr(CLng(row.Item(StringResolver.Decode(-2072614484)))) & StringResolver.Decode(-2072618526), False)
-                    My.Forms.frmVisitaPendiente.ShowDialog(Home)
+                    My.Forms.frmAvisoCierre.ShowDialog(Home)
                     Return
                 End If
             End If

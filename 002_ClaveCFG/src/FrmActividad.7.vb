@@ -24,7 +24,7 @@ Partial Public Class frmActividad
     Protected Overrides Sub Cancelar()
         ' When mc(1L) is False, a form opened with TotalNuevo closes instead of going back to view
         ' mode.
-        If Not GetRecordList().mc(1L) Then
+        If Not GetRecordList().IsFlaggedById(1L) Then
             If TotalNuevo Then
                 Close()
             Else
@@ -33,7 +33,7 @@ Partial Public Class frmActividad
         Else
             ' This reloads activity 1 before the save controls are hidden, so the form shows the
             ' stored values again.
-            GetRecordList().mh(1L, False)
+            GetRecordList().SetLockedById(1L, False)
             LoadActivity(1L)
             MostrarGuardar(False)
         End If
@@ -43,7 +43,7 @@ Partial Public Class frmActividad
         ' Or evaluates every operand. The method returns until the form is loaded and activated,
         ' and it also returns while a load is in progress.
         If Not Cargado Or Not Activado Or Cargando Then Return
-        GetRecordList().md(1L, True)
+        GetRecordList().SetFlaggedById(1L, True)
         UpdateControlStates()
     End Sub
 
@@ -262,7 +262,7 @@ Partial Public Class frmActividad
             If Not Saltar.Items.ContainsKey(StringResolver.Decode(-2072622682) & celda.Indice) Then Saltar.Items.Add(New ListViewItem With {.Text = celda.ColN(1), .Tag = celda.Indice, .Name = StringResolver.Decode(-2072622682) & celda.Indice})
         Next
         ' This is the same md call that InitializeIfReady makes after a selection is applied.
-        GetRecordList().md(1L, True)
+        GetRecordList().SetFlaggedById(1L, True)
         FormManager.Functions.DarFoco(Saltar, False)
     End Sub
 End Class

@@ -866,7 +866,7 @@ Public NotInheritable Class InventoryCostingForm
 
     End Sub
 
-    Private Sub LoadData()
+    Friend Sub LoadData()
 
         'Productos globales
         ItemList.Items.Clear()

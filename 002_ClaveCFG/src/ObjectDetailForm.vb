@@ -66,7 +66,7 @@ Public NotInheritable Class ObjectDetailForm
 	Private Sub CargarLista()
 		BeginListUpdate(True)
 
-		Using tabla As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072549582) & CStr(ObjetoID) & StringResolver.Decode(-2072637615), True)
+		Using tabla As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072549582) & CStr(RecordId) & StringResolver.Decode(-2072637615), True)
 			For Each fila As DataRow In tabla.Rows
 				' An item flagged 1 gets the same reference text appended after its name. The
 				' fourth value is another column run through Format.
@@ -74,7 +74,7 @@ Public NotInheritable Class ObjectDetailForm
 			Next
 		End Using
 
-		vdFinalizarCargaLista(False)
+		EndListUpdate(False)
 	End Sub
 
 	Protected Overrides Sub EditSelectedItem()
@@ -85,7 +85,7 @@ Public NotInheritable Class ObjectDetailForm
 		Dim id As Long
 
 		If Not esNuevo Then
-			id = FormManager.Functions.ItemID(ItemListView())
+			id = FormManager.Functions.ItemID(ItemListView)
 			If id = 0 Then
 				Exit Sub
 			End If
@@ -94,7 +94,7 @@ Public NotInheritable Class ObjectDetailForm
 		End If
 
 		' Parameter 0 here, where the type list passes its type.
-		FormManager.OpenOrFocusForm(StringResolver.Decode(-2072588085), ObjetoID, id, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, TipoObjeto, Nothing)
+		FormManager.OpenOrFocusForm(StringResolver.Decode(-2072588085), RecordId, id, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, ObjectType, Nothing)
 	End Sub
 
 	Public Overrides ReadOnly Property ScreenName() As String

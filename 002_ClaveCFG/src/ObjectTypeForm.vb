@@ -71,7 +71,7 @@ Public NotInheritable Class ObjectTypeForm
         Dim nGrupo As Long = 0
 
         If Not nuevo Then
-            nGrupo = FormManager.Functions.ItemID(Me.ItemListView())
+            nGrupo = FormManager.Functions.ItemID(Me.ItemListView)
             ' With no selection, no editor opens.
             If nGrupo = 0 Then Exit Sub
         End If

@@ -78,7 +78,7 @@ Partial Public NotInheritable Class ObjectTypeForm2
         Dim Cuales As Long
 
         If Not Nuevo Then
-            Cuales = FormManager.Functions.ItemID(ItemListView())
+            Cuales = FormManager.Functions.ItemID(ItemListView)
             If Cuales = 0 Then
                 Exit Sub
             End If

@@ -113,12 +113,12 @@ Public NotInheritable Class ObjectTypeForm3
     End Sub
 
     Private Sub EditSelected()
-        Dim ls As Long = FormManager.Functions.ItemID(ItemListView())
+        Dim ls As Long = FormManager.Functions.ItemID(ItemListView)
         ' A zero ID ends here without opening an editor.
         If ls = 0 Then Exit Sub
         ' CInt needs the third column's text to be a whole number. Region codes open one editor
         ' and every other code opens the other.
-        Select Case CInt(ItemListView().FocusedItem.SubItems(2).Text)
+        Select Case CInt(ItemListView.FocusedItem.SubItems(2).Text)
             Case DrataLor.Estructuras.dcTipoObjeto.RegionTablero, 205, 206, 218, 220
                 FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587353), RecordId, ls, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, ObjectType, Nothing)
             Case Else

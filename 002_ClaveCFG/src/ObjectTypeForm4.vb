@@ -63,13 +63,13 @@ Public NotInheritable Class ObjectTypeForm4
 	Private Sub CargarLista()
 		BeginListUpdate(True)
 
-		Using tabla As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072595547) & CStr(ObjetoID) & StringResolver.Decode(-2072623350) & CStr(CInt(tipoObjetoLista)) & StringResolver.Decode(-2072617270), True)
+		Using tabla As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072595547) & CStr(RecordId) & StringResolver.Decode(-2072623350) & CStr(CInt(tipoObjetoLista)) & StringResolver.Decode(-2072617270), True)
 			For Each fila As DataRow In tabla.Rows
 				AddListItem(CLng(fila(StringResolver.Decode(-2072614484))), CStr(fila(StringResolver.Decode(-2072614497))), String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
 			Next
 		End Using
 
-		vdFinalizarCargaLista(False)
+		EndListUpdate(False)
 	End Sub
 
 	Protected Overrides Sub EditSelectedItem()
@@ -80,7 +80,7 @@ Public NotInheritable Class ObjectTypeForm4
 		Dim id As Long
 
 		If Not esNuevo Then
-			id = FormManager.Functions.ItemID(ItemListView())
+			id = FormManager.Functions.ItemID(ItemListView)
 			' With no item selected, ItemID gives 0 and no form opens.
 			If id = 0 Then
 				Exit Sub
@@ -90,7 +90,7 @@ Public NotInheritable Class ObjectTypeForm4
 		End If
 
 		' Id 0 opens an empty record; the list type is passed on as the form's parameter.
-		FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587309), ObjetoID, id, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), CInt(tipoObjetoLista), 0, TipoObjeto, Nothing)
+		FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587309), RecordId, id, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), CInt(tipoObjetoLista), 0, ObjectType, Nothing)
 	End Sub
 
 	Public Overrides ReadOnly Property ScreenName() As String

@@ -48,7 +48,7 @@ Public NotInheritable Class ObjectTypeListForm
                     ' Only mode 1 checks for references. In mode 2 the delete goes ahead without
                     ' this query.
                     If mModo = 1 Then
-                        Dim dtComprobar As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072594831) & IdObjeto & StringResolver.Decode(-2072594873) & nElementos & StringResolver.Decode(-2072618137), True)
+                        Dim dtComprobar As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072594831) & RecordId & StringResolver.Decode(-2072594873) & nElementos & StringResolver.Decode(-2072618137), True)
                         Using dtComprobar
                             ' Rows(0) assumes the count query always returns exactly one row.
                             If CLng(dtComprobar.Rows(0).Item(StringResolver.Decode(-2072625316))) > 0 Then
@@ -75,7 +75,7 @@ Public NotInheritable Class ObjectTypeListForm
 
         Select Case mModo
             Case 1
-                Using dtDatos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072594812) & IdObjeto & StringResolver.Decode(-2072623250) & CInt(mTipoObjeto) & StringResolver.Decode(-2072630159), True)
+                Using dtDatos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072594812) & RecordId & StringResolver.Decode(-2072623250) & CInt(mTipoObjeto) & StringResolver.Decode(-2072630159), True)
                     For Each drDatos As DataRow In dtDatos.Rows
                         AddListItem(CLng(drDatos.Item(StringResolver.Decode(-2072614484))), CStr(drDatos.Item(StringResolver.Decode(-2072614497))), String.Empty, String.Empty, False, String.Empty, String.Empty, String.Empty)
                     Next
@@ -86,7 +86,7 @@ Public NotInheritable Class ObjectTypeListForm
                 ' MostrarSistema. Each unit picks its group with the same prefix plus its byte
                 ' column.
                 If mTipoObjeto = dcTipoObjeto.toUnidad Then
-                    With ItemListView().Groups
+                    With ItemListView.Groups
                         .Clear()
                         .Add(StringResolver.Decode(-2072617090) & 1, FormManager.Variables.MostrarSistema(StringResolver.Decode(-2072629808), 1))
                         .Add(StringResolver.Decode(-2072617090) & 2, FormManager.Variables.MostrarSistema(StringResolver.Decode(-2072629808), 2))
@@ -94,12 +94,12 @@ Public NotInheritable Class ObjectTypeListForm
                     End With
                 Else
                     ' The guard keeps repeated reloads from removing columns beyond the fourth.
-                    If ItemListView().Columns.Count > 3 Then
-                        ItemListView().Columns.RemoveAt(3)
+                    If ItemListView.Columns.Count > 3 Then
+                        ItemListView.Columns.RemoveAt(3)
                     End If
 
-                    Using dtDatos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072594812) & IdObjeto & StringResolver.Decode(-2072623250) & CInt(mTipoObjeto) & StringResolver.Decode(-2072630159), True)
-                        With ItemListView().Groups
+                    Using dtDatos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072594812) & RecordId & StringResolver.Decode(-2072623250) & CInt(mTipoObjeto) & StringResolver.Decode(-2072630159), True)
+                        With ItemListView.Groups
                             .Clear()
 
                             For Each drDatos As DataRow In dtDatos.Rows
@@ -111,7 +111,7 @@ Public NotInheritable Class ObjectTypeListForm
                     End Using
                 End If
 
-                Using dtElementos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072594746) & IdObjeto & StringResolver.Decode(-2072623250) & CInt(mTipoObjeto) & StringResolver.Decode(-2072596116), True)
+                Using dtElementos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072594746) & RecordId & StringResolver.Decode(-2072623250) & CInt(mTipoObjeto) & StringResolver.Decode(-2072596116), True)
                     For Each drDatos As DataRow In dtElementos.Rows
                         Dim strValor As String
                         Select Case mTipoObjeto
@@ -137,7 +137,7 @@ Public NotInheritable Class ObjectTypeListForm
         Dim nCodigo As Long
 
         If Not Inicio Then
-            nCodigo = FormManager.Functions.ItemID(ItemListView())
+            nCodigo = FormManager.Functions.ItemID(ItemListView)
             ' A zero from ItemID means nothing is selected, so editing does nothing.
             If nCodigo = 0 Then Exit Sub
         Else
@@ -146,7 +146,7 @@ Public NotInheritable Class ObjectTypeListForm
 
         ' AddListItem is passed as the refresh callback so the edit form can update this list.
         ' The type and mode go with it.
-        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587517), IdObjeto, nCodigo, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), CInt(mTipoObjeto), mModo, ObjectType, Nothing)
+        FormManager.OpenOrFocusForm(StringResolver.Decode(-2072587517), RecordId, nCodigo, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), CInt(mTipoObjeto), mModo, ObjectType, Nothing)
     End Sub
 
     Public Overrides ReadOnly Property ScreenName As String

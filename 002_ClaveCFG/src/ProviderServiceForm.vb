@@ -119,7 +119,7 @@ Partial Public NotInheritable Class ProviderServiceForm
         Dim Cuales As Long
 
         If Not Nuevo Then
-            Cuales = FormManager.Functions.ItemID(ItemListView())
+            Cuales = FormManager.Functions.ItemID(ItemListView)
             If Cuales = 0 Then
                 Exit Sub
             End If
@@ -129,7 +129,7 @@ Partial Public NotInheritable Class ProviderServiceForm
                 ' Catalogo and INET allow a single entry, so New is refused with a message once
                 ' the list holds any row.
                 Case DrataLor.Estructuras.srTipoProveedorServicio.Catalogo, DrataLor.Estructuras.srTipoProveedorServicio.INET
-                    If ItemListView().Items.Count >= 1 Then
+                    If ItemListView.Items.Count >= 1 Then
                         MsgBox(FormManager.Languages.MensajePantallaReferencia(ScreenName, StringResolver.Decode(-2072613175), 2, String.Empty), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
                         Exit Sub
                     End If

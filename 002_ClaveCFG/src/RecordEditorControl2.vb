@@ -28,6 +28,25 @@ Public Class RecordEditorControl2
     Public Event ExitRequested As ExitRequestedHandler
     Public Event ActionRequested As ActionRequestedHandler
 
+    Public Sub AddSearchTextChangedListener(ByVal handler As SearchTextChangedHandler)
+        AddHandler SearchTextChanged, handler
+    End Sub
+    Public Sub RemoveSearchTextChangedListener(ByVal handler As SearchTextChangedHandler)
+        RemoveHandler SearchTextChanged, handler
+    End Sub
+    Public Sub AddValidationFailedListener(ByVal handler As ValidationFailedHandler)
+        AddHandler ValidationFailed, handler
+    End Sub
+    Public Sub RemoveValidationFailedListener(ByVal handler As ValidationFailedHandler)
+        RemoveHandler ValidationFailed, handler
+    End Sub
+    Public Sub AddActionRequestedListener(ByVal handler As ActionRequestedHandler)
+        AddHandler ActionRequested, handler
+    End Sub
+    Public Sub RemoveActionRequestedListener(ByVal handler As ActionRequestedHandler)
+        RemoveHandler ActionRequested, handler
+    End Sub
+
 
     Public Sub LoadEditor(ByVal MensajeAyuda As objContenidos.clsMensajeAyuda)
         _EventoControlIniciado = True

@@ -56,7 +56,7 @@ Partial Public NotInheritable Class RecordListForm
 
         BeginListUpdate(True)
 
-        Using dtDatos = FormManager.Connection.Consultar("SELECT * FROM " & CFG_OBJ_V5 & " WHERE TIPO = " & MiTipo & " ORDER BY NUMERO", True)
+        Using dtDatos = FormManager.Connection.Consultar("SELECT * FROM " & CFG_OBJ_V5 & " WHERE TIPO = " & RecordId & " ORDER BY NUMERO", True)
             For Each dr As DataRow In dtDatos.Rows
                 AddListItem(CLng(dr("ID")), CStr(dr("NUMERO")), "", "", False, "", "", "")
             Next
@@ -76,7 +76,7 @@ Partial Public NotInheritable Class RecordListForm
         ' nueva propiedad
         Dim c As Long = 0
         If Not duplicar Then
-            c = FormManager.Functions.ItemID(ScreenName())
+            c = FormManager.Functions.ItemID(ItemListView)
             ' An id of 0 opens no editor.
             If c = 0 Then
                 Exit Sub
@@ -84,7 +84,7 @@ Partial Public NotInheritable Class RecordListForm
         End If
 
         ' AddListItem is the callback the editor uses to report back to this list.
-        FormManager.OpenOrFocusForm("v", MiTipo, c, AddressOf AddListItem, 0, 0, MiTipoObjeto, Nothing)
+        FormManager.OpenOrFocusForm("v", RecordId, c, AddressOf AddListItem, 0, 0, ObjectType, Nothing)
 
     End Sub
 

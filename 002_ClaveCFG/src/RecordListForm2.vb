@@ -40,11 +40,11 @@ Partial Public NotInheritable Class RecordListForm2
         Me.BeginListUpdate(True)
         ' This group is added before the type groups because rows with an empty type fall back to
         ' its key below.
-        Me.ItemListView().Groups.Add(StringResolver.Decode(-2072607040), StringResolver.Decode(-2072608450))
+        Me.ItemListView.Groups.Add(StringResolver.Decode(-2072607040), StringResolver.Decode(-2072608450))
         Dim dr As DataRow
         Using dtTipos As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072608480) & Me.RecordId & StringResolver.Decode(-2072608402), True)
             For Each drTipo As DataRow In dtTipos.Rows
-                Me.ItemListView().Groups.Add(CStr(drTipo(StringResolver.Decode(-2072614497))), CStr(drTipo(StringResolver.Decode(-2072614497))))
+                Me.ItemListView.Groups.Add(CStr(drTipo(StringResolver.Decode(-2072614497))), CStr(drTipo(StringResolver.Decode(-2072614497))))
             Next
         End Using
         Using dt As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072608445) & Me.RecordId & StringResolver.Decode(-2072608276), True)
@@ -82,7 +82,7 @@ Partial Public NotInheritable Class RecordListForm2
     Private Sub OpenItem(ByVal Crear As Boolean)
         Dim idItem As Long
         If Crear = False Then
-            idItem = FormManager.Functions.ItemID(Me.ItemListView())
+            idItem = FormManager.Functions.ItemID(Me.ItemListView)
             ' A Long compared with Nothing means zero, so with no selection nothing opens.
             If idItem = Nothing Then Return
         Else

@@ -48,7 +48,7 @@ Public NotInheritable Class RecordSyncForm
 
         Dim f_DtsInfo As DataRow
 
-        Me.ItemListView(True)
+        Me.BeginListUpdate(True)
 
         Using l_Datos As DataTable = FormManager.Connection.Consultar("" & Me.RecordId & "", True)
             For Each f_DtsInfo In l_Datos.Rows
@@ -71,7 +71,7 @@ Public NotInheritable Class RecordSyncForm
         Dim l_Codigo As Long
 
         If Not e_Clonar Then
-            l_Codigo = FormManager.Functions.ItemID(Me.ItemListView())
+            l_Codigo = FormManager.Functions.ItemID(Me.ItemListView)
             If l_Codigo = 0 Then Exit Sub
         Else
             ' Code 0 opens the editing window for a new record; the parent code is still passed

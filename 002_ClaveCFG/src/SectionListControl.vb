@@ -90,6 +90,9 @@ Partial Public NotInheritable Class SectionListControl
 	Public Delegate Sub SelectionHandler(strClave As String, lngOpcionID As Long, lngItemID As Long)
 
 	Public Event NuevaOpcionPrincipal As SelectionHandler
+	Public Sub AddSelectionListener(ByVal handler As SelectionHandler)
+		AddHandler NuevaOpcionPrincipal, handler
+	End Sub
 	Private Sub Generar_NuevaOpcionPrincipal(handleritem As String, opcionID As Long)
 		' Pending window messages are processed before the wait cursor is shown and the handler
 		' runs.
@@ -286,17 +289,17 @@ Partial Public NotInheritable Class SectionListControl
 				lblItem.BackColor = FormManager.Colors.FondoSeleccionSecundaria
 				lblItem.Font = New Font(lblItem.Font, FontStyle.Bold)
 				lblItem.ForeColor = Color.White
-				If (FormManager.Home.DetailPanel.Controls.Count > 0) Then
-					FormManager.Home.DetailPanel.Controls.Remove(FormManager.Home.DetailPanel.Controls(0))
+				If (FormManager.Home.TabStripPanel.Controls.Count > 0) Then
+					FormManager.Home.TabStripPanel.Controls.Remove(FormManager.Home.TabStripPanel.Controls(0))
 				End If
-				FormManager.Home.DetailPanel.Controls.Add(_content)
-				_content.SetWidth(FormManager.Home.DetailPanel.Width)
+				FormManager.Home.TabStripPanel.Controls.Add(_content)
+				_content.SetWidth(FormManager.Home.TabStripPanel.Width)
 			Else
 				lblItem.BackColor = Color.White
 				lblItem.Font = New Font(lblItem.Font, FontStyle.Regular)
 				lblItem.ForeColor = Color.Black
-				If (FormManager.Home.DetailPanel.Controls.ContainsKey(Key)) Then
-					FormManager.Home.DetailPanel.Controls.Remove(_content)
+				If (FormManager.Home.TabStripPanel.Controls.ContainsKey(Key)) Then
+					FormManager.Home.TabStripPanel.Controls.Remove(_content)
 				End If
 			End If
 		End Sub

@@ -38,11 +38,11 @@ Partial Public NotInheritable Class TaxForm
 	End Sub
 
 	Private Sub Mostrar_Impuesto()
-		Dim lngID As Long = FormManager.Functions.ItemID(ItemListView())
+		Dim lngID As Long = FormManager.Functions.ItemID(ItemListView)
 		If (lngID = 0) Then Exit Sub
 		' The tax type goes to the data form as its parent ID.
 		FormManager.OpenOrFocusForm(
-				Estructuras.FichaGUID.Impuesto, RecordId, lngID,
+				My.Resources.TXT_IMPUESTO_RETENCION, RecordId, lngID,
 				New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), CLng(_ParamImpuesto),
 				0, ObjectType, Nothing)
 	End Sub

@@ -25,9 +25,9 @@ Public NotInheritable Class UnitFactorListForm
         Using dtTipo As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072585429) & mTipoUnidad, True)
             If dtTipo.Rows.Count > 0 Then
                 If CByte(dtTipo.Rows(0).Item(StringResolver.Decode(-2072616119))) = 1 Then
-                    ItemListView().Columns(1).Width = 150
+                    ItemListView.Columns(1).Width = 150
                 Else
-                    ItemListView().Columns(1).Width = 0
+                    ItemListView.Columns(1).Width = 0
                 End If
             End If
         End Using
@@ -91,7 +91,7 @@ Public NotInheritable Class UnitFactorListForm
         Dim nCodigo As Long
 
         If Not Inicio Then
-            nCodigo = FormManager.Functions.ItemID(ItemListView())
+            nCodigo = FormManager.Functions.ItemID(ItemListView)
             ' A zero from ItemID means nothing is selected.
             If nCodigo = 0 Then Exit Sub
         Else
@@ -102,7 +102,7 @@ Public NotInheritable Class UnitFactorListForm
         ' whether or not anything was saved.
         Using frmEditar As New ClaveCFG.frmTipoUnidadFactor()
             With frmEditar
-                .Cargar(nCodigo, IdObjeto, mTipoUnidad, 0, Nothing)
+                .Cargar(nCodigo, RecordId, mTipoUnidad, 0, Nothing)
                 .ShowDialog(Me.FindForm)
                 CargarListado()
             End With

@@ -1,7 +1,7 @@
 Partial Public Class frmActividad
     Inherits frmDatos
 
-    Friend WithEvents searchText As System.Windows.Forms.TextBox
+    Friend searchText As System.Windows.Forms.TextBox
     Friend WithEvents descriptionText As System.Windows.Forms.TextBox
     Friend WithEvents codeLabel As System.Windows.Forms.Label
     Friend WithEvents lblAuthor As System.Windows.Forms.Label
@@ -90,10 +90,10 @@ Partial Public Class frmActividad
             refreshButton.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621192))
             btn402.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621192))
 
-            BotonGeneral(toolStrip)
+            BotonGeneral(_toolStrip)
 
             ' The configuration menu entry is added only while recordList is empty.
-            If recordList.Cantidad() = 0 Then
+            If recordList.GetItemCount() = 0 Then
                 AgregarMenuConfig(StringDecoder.Decode(-2072621196), 1, 1)
             End If
 
@@ -126,11 +126,11 @@ Partial Public Class frmActividad
 
             ' This skips tabs that are already loaded, so Marcar runs only on the first visit to
             ' each tab.
-            If recordList.Cargada(Indice) Then
+            If recordList.IsEnabledById(Indice) Then
                 Exit Sub
             End If
 
-            recordList.Marcar(Indice, True)
+            recordList.SetEnabledById(Indice, True)
 
         End If
 

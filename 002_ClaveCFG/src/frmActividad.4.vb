@@ -12,13 +12,13 @@ Partial Public Class frmActividad
 
         ' A key already in the record list returns at once, so a repeated call does not query
         ' again or add list items twice.
-        If GetRecordList().Contains(e) Then Exit Sub
+        If GetRecordList().IsLockedById(e) Then Exit Sub
         ' A new entry reads nothing and always works on record 1, leaving _activityType as it
         ' was.
         If Nuevo Then
             UpdateIcons(1)
-            GetRecordList().SetNew(1, False)
-            GetRecordList().SetSelected(1, True)
+            GetRecordList().SetFlaggedById(1, False)
+            GetRecordList().SetLockedById(1, True)
             MostrarGuardar(True)
         Else
             Dim r As DataRow
@@ -420,8 +420,8 @@ Partial Public Class frmActividad
 
             ' This runs for every key that reaches the non-new path, including keys that
             ' loaded nothing.
-            Me.GetRecordList().SetNew(e, False)
-            Me.GetRecordList().SetSelected(e, True)
+            Me.GetRecordList().SetFlaggedById(e, False)
+            Me.GetRecordList().SetLockedById(e, True)
             ' For keys other than 1, _activityType still holds the type from an earlier load.
             Select Case _activityType
 

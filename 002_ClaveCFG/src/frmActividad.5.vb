@@ -17,7 +17,7 @@ Partial Public Class frmActividad
 
     Protected Overrides Function Guardar() As Boolean
         ' Si el sujeto se está creando, comprobar los derechos de creacion
-        If Nuevo And Not GetRecordList().mc(1) Then Return False
+        If Nuevo And Not GetRecordList().IsFlaggedById(1) Then Return False
 
         ' Validation must pass before the action is applied, so a failed check leaves the stored
         ' record unchanged.
@@ -27,12 +27,12 @@ Partial Public Class frmActividad
         If Nuevo Then
             Indice = 0
             FormManager.Functions.LimpiarVentana(Me)
-            GetRecordList().ls(1)
-            GetRecordList().mh(1, False)
+            GetRecordList().SelectByNumber(1)
+            GetRecordList().SetLockedById(1, False)
             LoadActivity(1)
         Else
             MostrarGuardar(False)
-            GetRecordList().md(1, False)
+            GetRecordList().SetFlaggedById(1, False)
         End If
         TotalNuevo = False
 
@@ -42,7 +42,7 @@ Partial Public Class frmActividad
 
     Private Function ValidateActivity(ByVal e As Long) As Boolean
         ' When mc(e) is false, validation is skipped and the save proceeds.
-        If Not GetRecordList().mc(e) Then Return True
+        If Not GetRecordList().IsFlaggedById(e) Then Return True
 
 
         Select Case e
@@ -54,7 +54,7 @@ Partial Public Class frmActividad
                 If Not vcampo.Valido Then
                     ' Shows the content page that holds the failing field before the message and
                     ' focus, so the focused control is visible.
-                    GetRecordList().ls(vcampo.IndiceContenido)
+                    GetRecordList().SelectByNumber(vcampo.IndiceContenido)
                     MsgBox(FormManager.Variables.MostrarSistema(StringResolver.Decode(-2072623998), vcampo.MensajeError), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
                     FormManager.Functions.DarFoco(vcampo.Objeto, True)
                     Return False

@@ -10,7 +10,7 @@ Partial Public Class frmActividad
         ' Returns True on every path, so the caller cannot tell a skipped save from a
         ' completed one, and failures surface only as exceptions. When mc gives False for this
         ' Accion, nothing below runs.
-        If Not GetRecordList().mc(Accion) Then Return True
+        If Not GetRecordList().IsFlaggedById(Accion) Then Return True
 
         ' Only Accion 1 does any work. Any other value that passes the check above goes
         ' straight to the final Return True without touching the data.

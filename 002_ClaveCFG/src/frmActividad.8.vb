@@ -55,7 +55,7 @@ Partial Public Class frmActividad
         End Select
 
 
-        GetRecordList().MarkModified(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     ''' <summary>
@@ -74,7 +74,7 @@ Partial Public Class frmActividad
 
 
         End Select
-        GetRecordList().MarkModified(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Private Sub MoveItemDown(ByVal listNumber As Integer)
@@ -90,7 +90,7 @@ Partial Public Class frmActividad
 
 
         End Select
-        GetRecordList().MarkModified(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Public Overrides ReadOnly Property Nombre() As String
@@ -117,7 +117,7 @@ Partial Public Class frmActividad
 
         _documentation.CargarDocumento(False)
 
-        GetRecordList().MarkModified(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Protected Overrides Sub BorrarPrincipal()
@@ -135,7 +135,7 @@ Partial Public Class frmActividad
             ' Without the save option the click is undone by restoring the current state.
             e.NewValue = e.CurrentValue
         Else
-            GetRecordList().MarkModified(1, True)
+            GetRecordList().SetFlaggedById(1, True)
         End If
     End Sub
 
@@ -163,7 +163,7 @@ Partial Public Class frmActividad
     End Sub
 
     Private Sub RefreshState(ByVal value As Boolean)
-        GetRecordList().MarkModified(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Private Sub MarkSelected(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -194,7 +194,7 @@ Partial Public Class frmActividad
 
 
     Private Sub RefreshForm(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetRecordList().MarkModified(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
 

@@ -42,7 +42,7 @@ Public Class frmAddenda
         If IndiceContenido = 0 Then
             BotonGeneral(Toolbar)
 
-            If GetRecordList().lw() = 0 Then AgregarMenuConfig("Configuración", 1, 1)
+            If GetRecordList().GetItemCount() = 0 Then AgregarMenuConfig("Configuración", 1, 1)
 
             ' The customer control is initialised only on the first load, when IndiceContenido is
             ' 0.
@@ -65,8 +65,8 @@ Public Class frmAddenda
                 End Select
             Next
 
-            If GetRecordList().mk(IndiceContenido) Then Exit Sub
-            GetRecordList().ml(IndiceContenido, True)
+            If GetRecordList().IsEnabledById(IndiceContenido) Then Exit Sub
+            GetRecordList().SetEnabledById(IndiceContenido, True)
         End If
 
     End Sub
@@ -77,12 +77,12 @@ Public Class frmAddenda
     Private Sub CargarFichasDatos(ByVal IndiceContenido As Long)
         Dim Datos As DataTable
 
-        If GetRecordList().mg(IndiceContenido) Then Exit Sub
+        If GetRecordList().IsLockedById(IndiceContenido) Then Exit Sub
 
         If Nuevo Then
             CargarFichas(1)
-            GetRecordList().md(1, False)
-            GetRecordList().mh(1, True)
+            GetRecordList().SetFlaggedById(1, False)
+            GetRecordList().SetLockedById(1, True)
             MostrarGuardar(True)
         Else
 
@@ -117,15 +117,15 @@ Public Class frmAddenda
 
             End Select
 
-            GetRecordList().md(IndiceContenido, False)
+            GetRecordList().SetFlaggedById(IndiceContenido, False)
 
-            GetRecordList().mh(IndiceContenido, True)
+            GetRecordList().SetLockedById(IndiceContenido, True)
         End If
 
     End Sub
 
     Protected Overrides Function Guardar() As Boolean
-        If Nuevo And Not GetRecordList().mc(1) Then Return False
+        If Nuevo And Not GetRecordList().IsFlaggedById(1) Then Return False
 
         ' Validation runs before the write, so a malformed template never reaches the table.
         If Not GuardarFichasDatos(1) Then Return False
@@ -141,14 +141,14 @@ Public Class frmAddenda
 
         MostrarGuardar(False)
 
-        GetRecordList().md(1, False)
+        GetRecordList().SetFlaggedById(1, False)
 
         Return MyBase.Guardar()
     End Function
     Private Function GuardarFichasDatos(ByVal IndiceContenido As Long) As Boolean
 
 
-        If Not GetRecordList().mc(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
 
@@ -156,7 +156,7 @@ Public Class frmAddenda
 
                 Dim EsquemaValido As DrataLor.Estructuras.ValidacionCampo = FormManager.Connection.ValidarCamposVentana(Me, Campos, "Encabezado", False)
                 If Not EsquemaValido.Valido Then
-                    GetRecordList().ls(EsquemaValido.IndiceContenido)
+                    GetRecordList().SelectByNumber(EsquemaValido.IndiceContenido)
 
                     MsgBox(FormManager.Variables.MostrarSistema("37", EsquemaValido.MensajeError), MsgBoxStyle.Information, "Información")
                     FormManager.Functions.DarFoco(EsquemaValido.Objeto, True)
@@ -190,7 +190,7 @@ Public Class frmAddenda
         Dim Dato As DataRow
 
 
-        If Not GetRecordList().mc(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
         Select Case IndiceContenido
 
             Case 1
@@ -256,8 +256,8 @@ Public Class frmAddenda
 
     Protected Overrides Sub Cancelar()
 
-        If GetRecordList().mc(1) Then
-            GetRecordList().mh(1, False)
+        If GetRecordList().IsFlaggedById(1) Then
+            GetRecordList().SetLockedById(1, False)
             ' Stored values are reloaded, discarding unsaved edits.
             CargarFichasDatos(1)
         End If
@@ -276,7 +276,7 @@ Public Class frmAddenda
     End Sub
     Private Sub ComboModificado(ByVal sender As Object, ByVal e As Boolean) Handles CustomerCode.Modificado
 
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
 
@@ -307,6 +307,6 @@ Public Class frmAddenda
     End Sub
 
     Private Sub TextoModificado(ByVal sender As Object, ByVal e As System.EventArgs) Handles FirstBox.TextChanged, SecondBox.TextChanged, ExtraBox.TextChanged
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 End Class

@@ -67,7 +67,7 @@ Public Class frmAlmacenUbicacion
             BotonGeneral(ToolStrip_General)
 
             ' Consulta. 
-            If GetRecordList.lw() = 0 Then AgregarMenuConfig(Idioma.BOTON_CONSULTA, 1, 1)
+            If GetRecordList.GetItemCount() = 0 Then AgregarMenuConfig(Idioma.BOTON_CONSULTA, 1, 1)
 
             MostrarGuardar(False)
 
@@ -75,24 +75,24 @@ Public Class frmAlmacenUbicacion
 
         Else
             ' Inicio algunas propiedades
-            If GetRecordList.mk(IndiceContenido) Then Exit Sub
+            If GetRecordList.IsEnabledById(IndiceContenido) Then Exit Sub
 
-            GetRecordList.ml(IndiceContenido, True)
+            GetRecordList.SetEnabledById(IndiceContenido, True)
 
         End If
 
     End Sub
 
     Private Sub ContenidoClick(ByVal IndiceContenido As Long)
-        If GetRecordList.mg(IndiceContenido) Then Exit Sub
+        If GetRecordList.IsLockedById(IndiceContenido) Then Exit Sub
 
         ' A new record reads nothing from the database; the save button is shown at once.
         If Nuevo Then
             ViaCliente(1)
 
-            GetRecordList.md(1, False)
+            GetRecordList.SetFlaggedById(1, False)
 
-            GetRecordList.mh(1, True)
+            GetRecordList.SetLockedById(1, True)
             MostrarGuardar(True)
         Else
             ' Cargar Datos Negocio Contenido IndiceContenido=1
@@ -105,9 +105,9 @@ Public Class frmAlmacenUbicacion
                     End Using
             End Select
 
-            GetRecordList.md(IndiceContenido, False)
+            GetRecordList.SetFlaggedById(IndiceContenido, False)
 
-            GetRecordList.mh(IndiceContenido, True)
+            GetRecordList.SetLockedById(IndiceContenido, True)
 
         End If
 
@@ -118,7 +118,7 @@ Public Class frmAlmacenUbicacion
     ' --------------------------------------------------------------------------------
 
     Protected Overrides Function Guardar() As Boolean
-        If Nuevo And Not GetRecordList.mc(1) Then Return False
+        If Nuevo And Not GetRecordList.IsFlaggedById(1) Then Return False
 
         ' Validation runs before saving, so a failed check writes nothing and returns False.
         If Not ValidarContenido(1) Then Return False
@@ -132,17 +132,17 @@ Public Class frmAlmacenUbicacion
 
             Functions.LimpiarVentana(Me)
 
-            GetRecordList.ls(1)
+            GetRecordList.SelectByNumber(1)
 
-            GetRecordList.mh(1, False)
-            GetRecordList.md(1, False)
+            GetRecordList.SetLockedById(1, False)
+            GetRecordList.SetFlaggedById(1, False)
 
             ContenidoClick(1)
         Else
             ' Only an edited record leaves entry mode here; a new one stays ready for the next
             ' entry.
             MostrarGuardar(False)
-            GetRecordList.md(1, False)
+            GetRecordList.SetFlaggedById(1, False)
         End If
 
         ' The base Guardar runs only after the content has been stored.
@@ -153,14 +153,14 @@ Public Class frmAlmacenUbicacion
     Private Function ValidarContenido(ByVal IndiceContenido As Long) As Boolean
         Dim Mensaje() As String
 
-        If Not GetRecordList.mc(IndiceContenido) Then Return True
+        If Not GetRecordList.IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1
                 Dim rValidar As ValidacionCampo = Connection.ValidarCamposVentana(Me, Campos, "EDITAR_ALMACEN_UBICACION", False)
 
                 If Not rValidar.Valido Then
-                    GetRecordList.ls(rValidar.IndiceContenido)
+                    GetRecordList.SelectByNumber(rValidar.IndiceContenido)
 
                     ' The message is shown before focus moves to the field that failed.
                     MsgBox(Variables.MostrarSistema("1026", rValidar.MensajeError), MsgBoxStyle.Information, MsgTitulo)
@@ -198,7 +198,7 @@ Public Class frmAlmacenUbicacion
     Private Function GuardarContenido(ByVal IndiceContenido As Long) As Boolean
         Dim rDatos2 As DataRow
 
-        If Not GetRecordList.mc(IndiceContenido) Then Return True
+        If Not GetRecordList.IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1
@@ -250,7 +250,7 @@ Public Class frmAlmacenUbicacion
     ''' </summary>
     Protected Overrides Sub Cancelar()
         ' Cancelar Igual que clic en la Ficha del contenido
-        If GetRecordList.mc(1) Then GetRecordList.mh(1, False) : ContenidoClick(1)
+        If GetRecordList.IsFlaggedById(1) Then GetRecordList.SetLockedById(1, False) : ContenidoClick(1)
 
         MostrarGuardar(False)
     End Sub         ' Fin - Cancelar
@@ -262,6 +262,6 @@ Public Class frmAlmacenUbicacion
     End Property
 
     Private Sub DescripcionAlmacen_Cambio(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetRecordList.md(1, True)
+        GetRecordList.SetFlaggedById(1, True)
     End Sub
 End Class

@@ -2,7 +2,7 @@ Public Class frmAvisoCierre
 
     Private Sub Cerrar(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Icon = Home.Icon
-        Home.Timer1.Stop()
+        Home.RefreshTimer.Stop()
     End Sub
 
     ''' <summary>

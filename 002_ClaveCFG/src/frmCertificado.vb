@@ -43,15 +43,15 @@ Partial Public Class frmCertificado
             Case 0
                 Me.Text = Me.Text.Replace(QRig & " " & My.Resources.Resources.FUNC_DE & " ", String.Empty)
                 Me.BotonGeneral(smToolStrip)
-                If (GetRecordList.ConteoContenidos() = 0) Then
+                If (GetRecordList.GetItemCount() = 0) Then
                     Me.AgregarMenuConfig(My.Resources.Resources.DatosGenerales, 1, 1)
                 End If
                 FormManager.Functions.BotonVisible(smToolStrip, My.Resources.Resources.Favoritos, False, True)
                 Me.MostrarGuardar(False)
 
             Case Else
-                If Not GetRecordList.EstadoControl(Indice) Then
-                    GetRecordList.CrearControles(Indice, True)
+                If Not GetRecordList.IsEnabledById(Indice) Then
+                    GetRecordList.SetEnabledById(Indice, True)
                 End If
 
         End Select
@@ -60,7 +60,7 @@ Partial Public Class frmCertificado
 
     Private Sub FichaDatos(ByVal Indice As Long)
 
-        If GetRecordList.DatosCargados(Indice) Then Return
+        If GetRecordList.IsLockedById(Indice) Then Return
 
         If Nuevo Then
             Me.FichaControl(1)
@@ -71,8 +71,8 @@ Partial Public Class frmCertificado
             Me.cmdCertificado.Tag = String.Empty
             Me.cmdKey.Tag = String.Empty
             Me.rbdTipoConfirmacionNuevo.Checked = True
-            GetRecordList.CambiosEnFicha(1, False)
-            GetRecordList.DatosCargados(1, True)
+            GetRecordList.SetFlaggedById(1, False)
+            GetRecordList.SetLockedById(1, True)
             Me.MostrarGuardar(True)
         Else
             Dim d As DataRow
@@ -107,28 +107,28 @@ Partial Public Class frmCertificado
                     End Using
             End Select
 
-            GetRecordList.CambiosEnFicha(Indice, False)
-            GetRecordList.DatosCargados(Indice, True)
+            GetRecordList.SetFlaggedById(Indice, False)
+            GetRecordList.SetLockedById(Indice, True)
         End If
 
     End Sub
 
     Protected Overrides Function Guardar() As Boolean
 
-        If Nuevo And Not GetRecordList.CambiosEnFicha(1) Then Return False
+        If Nuevo And Not GetRecordList.IsFlaggedById(1) Then Return False
         If Not GuardarDatos(1) Then Return False
         If Not GuardarDatosBD(1) Then Return False
 
         If Me.Nuevo Then
             Me.Indice = 0
             FormManager.Functions.LimpiarVentana(Me)
-            GetRecordList.Inicializar(1)
-            GetRecordList.DatosCargados(1, False)
+            GetRecordList.SelectByNumber(1)
+            GetRecordList.SetLockedById(1, False)
             FichaDatos(1)
             Me.Close()
         Else
             MostrarGuardar(False)
-            GetRecordList.CambiosEnFicha(1, False)
+            GetRecordList.SetFlaggedById(1, False)
         End If
 
         Return MyBase.Guardar()
@@ -140,7 +140,7 @@ Partial Public Class frmCertificado
         Dim rsaK As System.Security.Cryptography.RSACryptoServiceProvider
         Dim PwdLetra As Char
 
-        If Not GetRecordList.CambiosEnFicha(Indice) Then Return True
+        If Not GetRecordList.IsFlaggedById(Indice) Then Return True
 
         Select Case Indice
             Case 1
@@ -236,7 +236,7 @@ Partial Public Class frmCertificado
         Dim Pwd As Byte()
 
         TmpDr = Nothing
-        If Not GetRecordList.CambiosEnFicha(Indice) Then Return True
+        If Not GetRecordList.IsFlaggedById(Indice) Then Return True
 
         Select Case Indice
             Case 1
@@ -320,8 +320,8 @@ Partial Public Class frmCertificado
 
     Protected Overrides Sub Cancelar()
 
-        If GetRecordList.CambiosEnFicha(1) Then
-            GetRecordList.DatosCargados(1, False)
+        If GetRecordList.IsFlaggedById(1) Then
+            GetRecordList.SetLockedById(1, False)
             Me.FichaDatos(1)
         End If
 
@@ -419,7 +419,7 @@ Partial Public Class frmCertificado
 
             Me.lblCtCliente_DS.Text = FormManager.Languages.MensajePantallaReferencia(Me.Nombre, "Referencia", 3, String.Empty)
 
-            GetRecordList.CambiosEnFicha(1, True)
+            GetRecordList.SetFlaggedById(1, True)
         End If
     End Sub
 
@@ -431,12 +431,12 @@ Partial Public Class frmCertificado
             Dim llaveBytes As Byte()
             llaveBytes = System.IO.File.ReadAllBytes(na)
             MuestraDatosCertificado(llaveBytes)
-            GetRecordList.CambiosEnFicha(1, True)
+            GetRecordList.SetFlaggedById(1, True)
         End If
     End Sub
 
     Private Sub txtCtClave_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCtClave.TextChanged
-        GetRecordList.CambiosEnFicha(1, True)
+        GetRecordList.SetFlaggedById(1, True)
     End Sub
 
     Protected Overrides Sub MostrarGuardar(ByVal Valor As Boolean)

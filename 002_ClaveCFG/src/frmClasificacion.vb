@@ -50,7 +50,7 @@ Public Class frmClasificacion
         Select Case IndiceContenido
             Case 0
                 BotonGeneral(Me.ToolStrip)
-                If GetRecordList().lw() = 0 Then
+                If GetRecordList().GetItemCount() = 0 Then
                     'Cargar las fichas de datos
                     AgregarMenuConfig("1082", 1, 1)
                 End If
@@ -67,8 +67,8 @@ Public Class frmClasificacion
 
                 MostrarGuardar(False)
             Case Else
-                If GetRecordList().mk(IndiceContenido) Then Exit Sub
-                GetRecordList().ml(IndiceContenido, True)
+                If GetRecordList().IsEnabledById(IndiceContenido) Then Exit Sub
+                GetRecordList().SetEnabledById(IndiceContenido, True)
                 Select Case IndiceContenido
                     Case 1
                         If Me.Registro = 1 Then
@@ -139,14 +139,14 @@ Public Class frmClasificacion
 
     Private Sub CargarContenido(ByVal IndiceContenido As Long)
 
-        If GetRecordList().mg(IndiceContenido) Then Exit Sub
+        If GetRecordList().IsLockedById(IndiceContenido) Then Exit Sub
 
         ' Caso de Nuevo carga valores predeterminados
         If Nuevo Then
             CargarFicha(1)
             Me.FiscalCatalog.CodigoFiscal = String.Empty
-            GetRecordList().md(1, False)
-            GetRecordList().mh(1, True)
+            GetRecordList().SetFlaggedById(1, False)
+            GetRecordList().SetLockedById(1, True)
             MostrarGuardar(True)
         Else
             Select Case IndiceContenido
@@ -168,8 +168,8 @@ Public Class frmClasificacion
                     End Using
             End Select
 
-            GetRecordList().md(IndiceContenido, False)
-            GetRecordList().mh(IndiceContenido, True)
+            GetRecordList().SetFlaggedById(IndiceContenido, False)
+            GetRecordList().SetLockedById(IndiceContenido, True)
         End If
 
     End Sub
@@ -178,7 +178,7 @@ Public Class frmClasificacion
 
     Protected Overrides Function Guardar() As Boolean
 
-        If Nuevo And Not GetRecordList().mc(1) Then Exit Function
+        If Nuevo And Not GetRecordList().IsFlaggedById(1) Then Exit Function
 
         If Not ValidarContenidos(1) Then Exit Function
         If Not GuardarContenidos(1) Then Exit Function
@@ -187,12 +187,12 @@ Public Class frmClasificacion
         If Nuevo Then
             Indice = 0
             FormManager.Functions.LimpiarVentana(Me)
-            GetRecordList().ls(1)
-            GetRecordList().mh(1, False)
+            GetRecordList().SelectByNumber(1)
+            GetRecordList().SetLockedById(1, False)
             CargarContenido(1)
         Else
             MostrarGuardar(False)
-            GetRecordList().md(1, False)
+            GetRecordList().SetFlaggedById(1, False)
         End If
 
         ' The base save is reached only when validation and saving both succeed; each Exit
@@ -203,7 +203,7 @@ Public Class frmClasificacion
 
     Private Function ValidarContenidos(ByVal IndiceContenido As Long) As Boolean
 
-        If Not GetRecordList().mc(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1
@@ -211,7 +211,7 @@ Public Class frmClasificacion
                 VC = FormManager.Connection.ValidarCamposVentana(Me, Campos, String.Empty, False)
 
                 If Not VC.Valido Then
-                    GetRecordList().ls(VC.IndiceContenido)
+                    GetRecordList().SelectByNumber(VC.IndiceContenido)
                     MsgBox(FormManager.Variables.MostrarSistema("190", CInt(VC.MensajeError)), MsgBoxStyle.Information, "Validación de campos")
                     FormManager.Functions.DarFoco(VC.Objeto, True)
                     Return False
@@ -258,7 +258,7 @@ Public Class frmClasificacion
                     ' SubtypeListBox.SelectedItem without checking it.
                     If Me.SubtypeListBox.SelectedItem Is Nothing Then
                         MsgBox(FormManager.Languages.MensajePantallaReferencia(Nombre, "-", 2, String.Empty), MsgBoxStyle.Information, "Validación de campos")
-                        GetRecordList().ls(1)
+                        GetRecordList().SelectByNumber(1)
                         Return False
                     End If
 
@@ -280,7 +280,7 @@ Public Class frmClasificacion
 
     Private Function GuardarContenidos(ByVal IndiceContenido As Long) As Boolean
 
-        If Not GetRecordList().mc(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1
@@ -414,8 +414,8 @@ Public Class frmClasificacion
     End Sub
 
     Protected Overrides Sub Cancelar()
-        If GetRecordList().mc(1) Then
-            GetRecordList().mh(1, False)
+        If GetRecordList().IsFlaggedById(1) Then
+            GetRecordList().SetLockedById(1, False)
             CargarContenido(1)
         End If
         MostrarGuardar(False)
@@ -423,7 +423,7 @@ Public Class frmClasificacion
     End Sub
 
     Private Sub SubtypeListBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SubtypeListBox.SelectedIndexChanged
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
 
         If Me.SubtypeListBox.SelectedItem Is Nothing Then
             Me.SubtypeListBox.Hide()
@@ -440,7 +440,7 @@ Public Class frmClasificacion
     End Sub
 
     Private Sub TypeListBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TypeListBox.SelectedIndexChanged
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Private Sub ColorButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ColorButton.Click
@@ -451,16 +451,16 @@ Public Class frmClasificacion
             ' The record is only marked modified when the colour actually changes.
             If Me.ColorButton.BackColor = .Color Then Exit Sub
             Me.ColorButton.BackColor = .Color
-            GetRecordList().md(1, True)
+            GetRecordList().SetFlaggedById(1, True)
         End With
     End Sub
 
     Private Sub EnabledCheckBox_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles EnabledCheckBox.CheckedChanged
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Private Sub FiscalCatalog_Modificado(ByVal sender As Object, ByVal Valor As Boolean) Handles FiscalCatalog.Modificado
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
         ' After a fiscal code change, focus moves on to the next control.
         SendKeys.Send("{TAB}")
     End Sub

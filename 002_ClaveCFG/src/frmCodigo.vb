@@ -50,7 +50,7 @@ Public Class frmCodigo
 
             BotonGeneral(ToolStripBottom)
 
-            If GetRecordList.lw() = 0 Then
+            If GetRecordList.GetItemCount() = 0 Then
                 AgregarMenuConfig(StringResolver.Decode(-2072621196), 1, 1)
             End If
 
@@ -94,23 +94,23 @@ Public Class frmCodigo
 
             MostrarGuardar(False)
         Else
-            If GetRecordList.mk(e) Then
+            If GetRecordList.IsEnabledById(e) Then
                 Exit Sub
             End If
 
-            GetRecordList.ml(e, True)
+            GetRecordList.SetEnabledById(e, True)
         End If
     End Sub
     Private Sub MostrarContenido(ByVal e As Long)
-        If GetRecordList.mg(e) Then
+        If GetRecordList.IsLockedById(e) Then
             Exit Sub
         End If
 
         If Nuevo Then
             Menu(1)
 
-            GetRecordList.md(1, False)
-            GetRecordList.mh(1, True)
+            GetRecordList.SetFlaggedById(1, False)
+            GetRecordList.SetLockedById(1, True)
 
             MostrarGuardar(True)
         Else
@@ -149,11 +149,11 @@ Public Class frmCodigo
                         dtr = Nothing
                     End Using
 
-                    If GetRecordList.kx.Contains(StringResolver.Decode(-2072624658)) Then
+                    If GetRecordList.Items.Contains(StringResolver.Decode(-2072624658)) Then
                         Select Case mTipoObjeto
                             Case dcTipoObjeto.Cuenta, dcTipoObjeto.Actividad, dcTipoObjeto.SubCuenta, dcTipoObjeto.SubSubCuenta, dcTipoObjeto.SubSubSubCuenta, dcTipoObjeto.Proyecto, dcTipoObjeto.SubProyecto, dcTipoObjeto.Prospecto, dcTipoObjeto.Asociado, dcTipoObjeto.AsociadoFiscal, dcTipoObjeto.Proveedor, dcTipoObjeto.Empleado, dcTipoObjeto.OrdenCompraAdquisicion, dcTipoObjeto.OrdenTrabajo, dcTipoObjeto.OrdenTrabajoDestajo, dcTipoObjeto.FacturaProveedor, dcTipoObjeto.Requisicion, dcTipoObjeto.CotizacionAdquisicion, dcTipoObjeto.CotizacionVenta, dcTipoObjeto.Presupuesto, dcTipoObjeto.RemisionEntrada, dcTipoObjeto.RemisionSalida, dcTipoObjeto.FacturaAsociado, dcTipoObjeto.Bitacora, dcTipoObjeto.AsientoPoliza, dcTipoObjeto.Remuneracion, dcTipoObjeto.AvancePrestacion, dcTipoObjeto.RequiereDiseño, dcTipoObjeto.AplicaAvanceObra
-                                GetRecordList.mm(StringResolver.Decode(-2072624658))
-                                GetRecordList.lk(True)
+                                GetRecordList.RemoveItem(StringResolver.Decode(-2072624658))
+                                GetRecordList.SetHighlighted(True)
                         End Select
                     End If
 
@@ -187,8 +187,8 @@ Public Class frmCodigo
                     Formas()
             End Select
 
-            GetRecordList.md(e, False)
-            GetRecordList.mh(e, True)
+            GetRecordList.SetFlaggedById(e, False)
+            GetRecordList.SetLockedById(e, True)
         End If
     End Sub
     Private Sub Objetos()
@@ -259,7 +259,7 @@ Public Class frmCodigo
     Protected Overrides Function Guardar() As Boolean
         ' Each Exit Function here returns False, the default Boolean, so MyBase.Guardar is not
         ' reached.
-        If Nuevo And Not GetRecordList.mc(1) Then
+        If Nuevo And Not GetRecordList.IsFlaggedById(1) Then
             Exit Function
         End If
 
@@ -275,13 +275,13 @@ Public Class frmCodigo
             Indice = 0
             FormManager.Functions.LimpiarVentana(Me)
 
-            GetRecordList.ls(1)
-            GetRecordList.mh(1, False)
+            GetRecordList.SelectByNumber(1)
+            GetRecordList.SetLockedById(1, False)
             MostrarContenido(1)
         Else
             MostrarGuardar(False)
 
-            GetRecordList.md(1, False)
+            GetRecordList.SetFlaggedById(1, False)
 
             ' For an existing record the window closes after saving, and MyBase.Guardar runs after
             ' Close.
@@ -292,7 +292,7 @@ Public Class frmCodigo
     End Function
     Private Function ValidarCampos(ByVal e As Long) As Boolean
         'Cuando cancela la validación
-        If Not GetRecordList.mc(e) Then
+        If Not GetRecordList.IsFlaggedById(e) Then
             Return True
         End If
 
@@ -313,7 +313,7 @@ Public Class frmCodigo
                 vc = FormManager.Connection.ValidarCamposVentana(Me, Campos, StringResolver.Decode(-2072630765), False)
 
                 If Not vc.Valido Then
-                    GetRecordList.ls(vc.IndiceContenido)
+                    GetRecordList.SelectByNumber(vc.IndiceContenido)
 
                     MsgBox(FormManager.Variables.MostrarSistema(StringResolver.Decode(-2072623998), vc.MensajeError), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
                     FormManager.Functions.DarFoco(vc.Objeto, True)
@@ -331,7 +331,7 @@ Public Class frmCodigo
         Return True
     End Function
     Private Function GuardarContenido(ByVal e As Long) As Boolean
-        If Not GetRecordList.mc(e) Then
+        If Not GetRecordList.IsFlaggedById(e) Then
             Return True
         End If
 
@@ -465,9 +465,9 @@ Public Class frmCodigo
         MostrarGuardar(True)
     End Sub
     Protected Overrides Sub Cancelar()
-        If GetRecordList.mc(1) Then
+        If GetRecordList.IsFlaggedById(1) Then
             'Método de cancelación por contenido
-            GetRecordList.mh(1, False)
+            GetRecordList.SetLockedById(1, False)
             MostrarContenido(1)
         End If
 
@@ -483,7 +483,7 @@ Public Class frmCodigo
             Exit Sub
         End If
 
-        GetRecordList.md(1, True)
+        GetRecordList.SetFlaggedById(1, True)
     End Sub
 #End Region
     Protected Overrides Sub Texto_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -498,7 +498,7 @@ Public Class frmCodigo
             Exit Sub
         End If
 
-        GetRecordList.mb(GetRecordList.mn(), True)
+        GetRecordList.SetFlagged(GetRecordList.GetSelectedName(), True)
 
         ' The flag is set before FormatoTexto because formatting rewrites tb.Text and raises this
         ' handler again. The nested call sees ModificandoCampo and exits at the guard above.
@@ -674,7 +674,7 @@ Public Class frmCodigo
                 TextHeader.Text = v.ColN(1)
         End Select
 
-        GetRecordList.md(1, True)
+        GetRecordList.SetFlaggedById(1, True)
     End Sub
     Private Sub Botones(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonSearch.Click, ButtonAction.Click, ButtonFooter.Click
         Dim n As String

@@ -60,7 +60,7 @@ Partial Public Class frmContacto
             BotonGeneral(MainToolStrip)
 
             ' The attachments menu option is only added while the record list is empty.
-            If GetRecordList().Count = 0 Then
+            If GetRecordList().GetItemCount() = 0 Then
                 'Activa la opción de archivos adjuntos
                 AgregarMenuConfig("A", 1, 1)
             End If
@@ -77,9 +77,9 @@ Partial Public Class frmContacto
 
         ' Activo makes the list filling below run once per content. Without it, each FichaClick
         ' would append the five entries again.
-        If GetRecordList().Activo(IndiceContenido) Then Exit Sub
+        If GetRecordList().IsEnabledById(IndiceContenido) Then Exit Sub
 
-        GetRecordList().Activo(IndiceContenido) = True
+        GetRecordList().SetEnabledById(IndiceContenido, True)
         Select Case IndiceContenido
             Case 1
                 Dim ctlControl As Control
@@ -108,7 +108,7 @@ Partial Public Class frmContacto
     'Carga los datos del contenido recibido por parámetro
     Private Sub CargarFicha(ByVal IndiceContenido As Long)
         'Si ya se han cargado los datos del contenido
-        If GetRecordList().Carga(IndiceContenido) Then Exit Sub
+        If GetRecordList().IsLockedById(IndiceContenido) Then Exit Sub
 
         'Si es Nuevo
         If Nuevo Then
@@ -125,8 +125,8 @@ Partial Public Class frmContacto
             ' This is reset after the SelectedIndex assignments above fired HayCambios. Otherwise
             ' an untouched new record would count as edited, and Guardar would no longer return
             ' False for it.
-            GetRecordList().Modificado(1) = False
-            GetRecordList().Carga(1) = True
+            GetRecordList().SetFlaggedById(1, False)
+            GetRecordList().SetLockedById(1, True)
             MostrarGuardar(True)
             Exit Sub
         End If
@@ -164,8 +164,8 @@ Partial Public Class frmContacto
         End Select
 
         'Almacena que se ha cargado la ficha correspondiente
-        GetRecordList().Modificado(IndiceContenido) = False
-        GetRecordList().Carga(IndiceContenido) = True
+        GetRecordList().SetFlaggedById(IndiceContenido, False)
+        GetRecordList().SetLockedById(IndiceContenido, True)
     End Sub
 
 
@@ -177,7 +177,7 @@ Partial Public Class frmContacto
     'Invoca a guardar un contenido cuando ha sido editado
     Protected Overrides Function Guardar() As Boolean
         ' A new record with no edits is not saved, and the call reports False.
-        If Nuevo And Not (GetRecordList().Modificado(1)) Then
+        If Nuevo And Not (GetRecordList().IsFlaggedById(1)) Then
             Return False
         End If
 
@@ -197,14 +197,14 @@ Partial Public Class frmContacto
             ' because reloading the lists sets it.
             Indice = 0
             FormManager.Functions.LimpiarVentana(Me)
-            GetRecordList().Seleccionar(1)
-            GetRecordList().Carga(1) = False
+            GetRecordList().SelectByNumber(1)
+            GetRecordList().SetLockedById(1, False)
             CargarFicha(1)
-            GetRecordList().Modificado(1) = False
+            GetRecordList().SetFlaggedById(1, False)
         Else
             'Desactiva el botón de guardar
             MostrarGuardar(False)
-            GetRecordList().Modificado(1) = False
+            GetRecordList().SetFlaggedById(1, False)
         End If
         'Invoca al evento guardar y vuelve a cargar la ficha
         Return MyBase.Guardar()
@@ -213,7 +213,7 @@ Partial Public Class frmContacto
     'Comprueba que los contenidos obligatorios del contenido recibido tienen valores, sino se lanza un mensaje
     Private Function ComprobarValidacion(ByVal IndiceContenido As Long) As Boolean
         ' Content that was not modified passes without checks.
-        If Not GetRecordList().Modificado(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1
@@ -222,7 +222,7 @@ Partial Public Class frmContacto
                 If Not mValidacion.Valido Then
                     ' The content holding the invalid field is selected before the message is
                     ' shown and focus is given.
-                    GetRecordList().Seleccionar(mValidacion.IndiceContenido)
+                    GetRecordList().SelectByNumber(mValidacion.IndiceContenido)
                     MsgBox(FormManager.Variables.MostrarSistema("CampoObligatorio", CInt(mValidacion.MensajeError)), MsgBoxStyle.Information, "Clave")
                     FormManager.Functions.DarFoco(mValidacion.Objeto, True)
                     Return False
@@ -247,7 +247,7 @@ Partial Public Class frmContacto
 
     'Comprueba que el contenido recibido es correcto para guardarse
     Private Function Comprobar(ByVal IndiceContenido As Long) As Boolean
-        If Not GetRecordList().Modificado(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1 'Datos
@@ -360,9 +360,9 @@ Partial Public Class frmContacto
 
     'Descarta los cambios volviendo a cargar la ficha y oculta el botón de guardar
     Protected Overrides Sub Cancelar()
-        If GetRecordList().Modificado(1) Then
+        If GetRecordList().IsFlaggedById(1) Then
             ' Carga is reset so CargarFicha queries the record again instead of exiting early.
-            GetRecordList().Carga(1) = False
+            GetRecordList().SetLockedById(1, False)
             CargarFicha(1)
         End If
 
@@ -375,7 +375,7 @@ Partial Public Class frmContacto
     'Marca la ficha Datos como modificada cuando cambia alguna de las listas
     Private Sub HayCambios(ByVal o As Object, ByVal Sender As System.EventArgs) Handles PrimaryCombo.SelectedIndexChanged, DocTypeCombo.SelectedIndexChanged, StateCombo.SelectedIndexChanged, CurrencyCombo.SelectedIndexChanged, CityCombo.SelectedIndexChanged, PaymentCombo.SelectedIndexChanged
         ' This also fires for the programmatic SelectedIndex = 0 assignments made while loading.
-        GetRecordList().Modificado(1) = True
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
 #Region "YA MODIFICADO"
@@ -413,7 +413,7 @@ Partial Public Class frmContacto
                 FormManager.Functions.QuitarElemento(Me.ItemsListView, FormManager.Languages.MensajePantallaReferencia(Nombre, "Elemento", 1, String.Empty))
         End Select
         ' Content 1 is marked modified even when nothing is removed.
-        GetRecordList().Modificado(1) = True
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
 #End Region
@@ -447,7 +447,7 @@ Partial Public Class frmContacto
                 mLista.Items.Add(lItem)
                 lItem = Nothing
 
-                GetRecordList().Modificado(1) = True
+                GetRecordList().SetFlaggedById(1, True)
             End If
         Next
 
@@ -456,7 +456,7 @@ Partial Public Class frmContacto
 
     'Marca la ficha Datos como modificada cuando cambia alguna de las casillas
     Private Sub PermisosCambiados(ByVal o As Object, ByVal e As System.EventArgs) Handles PermitMailCheck.CheckedChanged, PermitCallCheck.CheckedChanged, PermitSmsCheck.CheckedChanged, PermitVisitCheck.CheckedChanged, PermitPostCheck.CheckedChanged, PermitFaxCheck.CheckedChanged
-        GetRecordList().Modificado(1) = True
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
 End Class

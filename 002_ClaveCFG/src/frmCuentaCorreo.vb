@@ -41,7 +41,7 @@ Public Class frmCuentaCorreo
         If IndiceContenido = 0 Then
             BotonGeneral(ToolBar)
 
-            If (RecordList.Count() = 0) Then
+            If (RecordList.GetItemCount() = 0) Then
                 AgregarMenuConfig("Args", 1, 1)
             End If
 
@@ -66,15 +66,15 @@ Public Class frmCuentaCorreo
             Exit Sub
         End If
 
-        If RecordList.ExisteFicha(IndiceContenido) Then
+        If RecordList.IsEnabledById(IndiceContenido) Then
             Exit Sub
         End If
 
-        RecordList.AgregarFicha(IndiceContenido, True)
+        RecordList.SetEnabledById(IndiceContenido, True)
     End Sub
 
     Private Sub ModificarContenido(ByVal IndiceContenido As Long)
-        If RecordList.LlenadoFicha(IndiceContenido) Then
+        If RecordList.IsLockedById(IndiceContenido) Then
             Exit Sub
         End If
 
@@ -91,8 +91,8 @@ Public Class frmCuentaCorreo
 
             AuthCheckBox.Checked = True
 
-            RecordList.SetearGuardado(1, False)
-            RecordList.SetearModificado(1, True)
+            RecordList.SetFlaggedById(1, False)
+            RecordList.SetLockedById(1, True)
 
             MostrarGuardar(True)
         Else
@@ -107,14 +107,14 @@ Public Class frmCuentaCorreo
                     End Using
             End Select
 
-            RecordList.SetearGuardado(IndiceContenido, False)
-            RecordList.SetearModificado(IndiceContenido, True)
+            RecordList.SetFlaggedById(IndiceContenido, False)
+            RecordList.SetLockedById(IndiceContenido, True)
         End If
 
     End Sub
 
     Protected Overrides Function Guardar() As Boolean
-        If (Nuevo And Not RecordList.ModificadoFicha(1)) Then
+        If (Nuevo And Not RecordList.IsFlaggedById(1)) Then
             Return False
         End If
 
@@ -129,7 +129,7 @@ Public Class frmCuentaCorreo
         If Nuevo Then
             Nuevo = False
 
-            RecordList.SetearModificado(1, False)
+            RecordList.SetLockedById(1, False)
 
             FormManager.RekeyForm(Me.Name, Empresa, Indice, 0)
 
@@ -137,18 +137,18 @@ Public Class frmCuentaCorreo
 
             MostrarGuardar(False)
 
-            RecordList.SetearGuardado(1, False)
+            RecordList.SetFlaggedById(1, False)
         Else
             MostrarGuardar(False)
 
-            RecordList.SetearGuardado(1, False)
+            RecordList.SetFlaggedById(1, False)
         End If
 
         Return MyBase.Guardar
     End Function
 
     Private Function ValidarDatos(ByVal IndiceContenido As Long) As Boolean
-        If Not RecordList.ModificadoFicha(IndiceContenido) Then
+        If Not RecordList.IsFlaggedById(IndiceContenido) Then
             Return True
         End If
 
@@ -156,7 +156,7 @@ Public Class frmCuentaCorreo
             Case 1
                 With FormManager.Connection.ValidarCamposVentana(Me, Campos, "vgsysCorreoCuenta", False)
                     If Not .Valido Then
-                        RecordList.PrimerNodoKeyAFoco(.IndiceContenido)
+                        RecordList.SelectByNumber(.IndiceContenido)
 
                         MsgBox(FormManager.Variables.MostrarSistema("249", CInt(.MensajeError)), MsgBoxStyle.Information, "Clave Cuenta")
 
@@ -171,7 +171,7 @@ Public Class frmCuentaCorreo
     End Function
 
     Private Function GuardarDatos(ByVal IndiceContenido As Long) As Boolean
-        If Not RecordList.ModificadoFicha(IndiceContenido) Then
+        If Not RecordList.IsFlaggedById(IndiceContenido) Then
             Return True
         End If
 
@@ -236,8 +236,8 @@ Public Class frmCuentaCorreo
     End Sub
 
     Protected Overrides Sub Cancelar()
-        If RecordList.ModificadoFicha(1) Then
-            RecordList.SetearModificado(1, False)
+        If RecordList.IsFlaggedById(1) Then
+            RecordList.SetLockedById(1, False)
 
             ModificarContenido(1)
         End If
@@ -388,7 +388,7 @@ Public Class frmCuentaCorreo
             Exit Sub
         End If
 
-        RecordList.SetearGuardado(1, True)
+        RecordList.SetFlaggedById(1, True)
     End Sub
 #End Region
 

@@ -22,15 +22,15 @@ Partial Public NotInheritable Class ProcessFormController
     Protected Overrides Sub ExecuteCommand(ByVal Accion As String)
         If Me.IsDisposed Then Exit Sub
 
-        If Accion = DrataLor.clsConstantes.AccionNuevoItem Then
+        If Accion = clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Nuevo Then
             '.:: Nuevo
             GuardarReporte(True)
 
-        ElseIf Accion = DrataLor.clsConstantes.AccionEditarItem Then
+        ElseIf Accion = clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Modificar Then
             '.:: Editar
             GuardarReporte(False)
 
-        ElseIf Accion = DrataLor.clsConstantes.AccionEliminarItem Then
+        ElseIf Accion = clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Borrar Then
             '.:: Eliminar
             Dim NumEliminados As Long = GetSelectedItemId(False, False)
             If NumEliminados > 0 Then
@@ -52,7 +52,7 @@ Partial Public NotInheritable Class ProcessFormController
         Dim Notas As String
         Dim objRow As DataRow
 
-        Using dtLista As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072557244) & mIdElemento & StringResolver.Decode(-2072590634), True)
+        Using dtLista As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072557244) & RecordId & StringResolver.Decode(-2072590634), True)
 
             For Each objRow In dtLista.Rows
                 ' Reset on every row so a row with null notes shows the default instead of the
@@ -89,7 +89,7 @@ Partial Public NotInheritable Class ProcessFormController
             Next
         End Using
 
-        MostrarCursorEspera(False)
+        EndListUpdate(False)
 
     End Sub
 
@@ -102,13 +102,13 @@ Partial Public NotInheritable Class ProcessFormController
     Private Sub GuardarReporte(ByVal NuevoRegistro As Boolean)
         Dim IdOrigen As Long
         If Not NuevoRegistro Then
-            IdOrigen = FormManager.Functions.ItemID(ItemListView())
+            IdOrigen = FormManager.Functions.ItemID(ItemListView)
             If IdOrigen = 0 Then Exit Sub
         Else
             IdOrigen = 0
         End If
         ' Unlike the report list, 0 is passed as the object type.
-        FormManager.OpenOrFocusForm("Pago Recibido de Proveedor", mIdElemento, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, mInfoTablaConexion, Nothing)
+        FormManager.OpenOrFocusForm("Pago Recibido de Proveedor", RecordId, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, ObjectType, Nothing)
     End Sub
 
     Public Overrides ReadOnly Property ScreenName() As String

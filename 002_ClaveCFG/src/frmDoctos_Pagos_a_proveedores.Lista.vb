@@ -20,15 +20,15 @@ Partial Public NotInheritable Class ReportFormController
     Protected Overrides Sub ExecuteCommand(ByVal Accion As String)
         If Me.IsDisposed Then Exit Sub
 
-        If Accion = DrataLor.clsConstantes.AccionNuevoItem Then
+        If Accion = clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Nuevo Then
             '.:: Nuevo
             GuardarReporte(True)
 
-        ElseIf Accion = DrataLor.clsConstantes.AccionEditarItem Then
+        ElseIf Accion = clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Modificar Then
             '.:: Editar
             GuardarReporte(False)
 
-        ElseIf Accion = DrataLor.clsConstantes.AccionEliminarItem Then
+        ElseIf Accion = clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Borrar Then
             '.:: Eliminar
             Dim NumEliminados As Long = GetSelectedItemId(False, True)
             ' With nothing removed, neither the second pass nor the lookup runs. The second pass
@@ -51,7 +51,7 @@ Partial Public NotInheritable Class ReportFormController
 
         Dim objRow As DataRow
 
-        Using dtLista As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072594464) & mIdElemento & StringResolver.Decode(-2072594916), True)
+        Using dtLista As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072594464) & RecordId & StringResolver.Decode(-2072594916), True)
 
             For Each objRow In dtLista.Rows
                 ' CDate throws on a null date, so both dates must be present. MMM is rendered with
@@ -69,7 +69,7 @@ Partial Public NotInheritable Class ReportFormController
             Next
         End Using
 
-        MostrarCursorEspera(False)
+        EndListUpdate(False)
 
     End Sub
 
@@ -82,13 +82,13 @@ Partial Public NotInheritable Class ReportFormController
     Private Sub GuardarReporte(ByVal NuevoRegistro As Boolean)
         Dim IdOrigen As Long
         If Not NuevoRegistro Then
-            IdOrigen = FormManager.Functions.ItemID(ItemListView())
+            IdOrigen = FormManager.Functions.ItemID(ItemListView)
             If IdOrigen = 0 Then Exit Sub
         Else
             IdOrigen = 0
         End If
         ' A 0 id opens the editor for a new record; a 0 from ItemID in edit mode opens nothing.
-        FormManager.OpenOrFocusForm("Pagos recibidos de proveedores", mIdElemento, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, mInfoTablaConexion, Nothing)
+        FormManager.OpenOrFocusForm("Pagos recibidos de proveedores", RecordId, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, ObjectType, Nothing)
     End Sub
 
     Public Overrides ReadOnly Property ScreenName() As String

@@ -13,7 +13,7 @@ Partial Public Class frmEmpresa
       BotonGeneral(GetGeneralButtons())
 
       'Menú configuración
-      If GetRecordList().lw() = 0 Then
+      If GetRecordList().GetItemCount() = 0 Then
         AgregarMenuConfig(StringDecoder.Decode(-2072621196), 1, 1)
         AgregarMenuConfig(StringDecoder.Decode(-2072628485), 2, 2)
         AgregarMenuConfig(StringDecoder.Decode(-2072628497), 4, 4)
@@ -43,9 +43,9 @@ Partial Public Class frmEmpresa
       ' The catalog panel is shown only on a server connection.
       GetCatalogPanel().Visible = AppGlobals.Connection.EsServidor
     Else
-      If GetRecordList().mk(Grupo) Then Exit Sub
+      If GetRecordList().IsEnabledById(Grupo) Then Exit Sub
 
-      GetRecordList().ml(Grupo, True)
+      GetRecordList().SetEnabledById(Grupo, True)
 
       Select Case Grupo
         Case 3 : GetDocumentation47().Iniciar(My.Application.Info, Indice, dcTipoObjeto.dctEmpresa)
@@ -73,7 +73,7 @@ Partial Public Class frmEmpresa
 
   'OK
   Private Sub RestoreTab(ByVal Grupo As Long)
-    If GetRecordList().mg(Grupo) Then Exit Sub
+    If GetRecordList().IsLockedById(Grupo) Then Exit Sub
 
     If Nuevo Then
       '
@@ -94,13 +94,13 @@ Partial Public Class frmEmpresa
       GetThirdOptionRadio().Checked = True
 
       'Checando que renglones se van a cargar sin importar que esten deshabilitados
-      GetRecordList().md(1, False)
-      GetRecordList().md(2, True)
-      GetRecordList().md(4, True)
+      GetRecordList().SetFlaggedById(1, False)
+      GetRecordList().SetFlaggedById(2, True)
+      GetRecordList().SetFlaggedById(4, True)
 
-      GetRecordList().mh(1, True)
-      GetRecordList().mh(2, True)
-      GetRecordList().mh(4, True)
+      GetRecordList().SetLockedById(1, True)
+      GetRecordList().SetLockedById(2, True)
+      GetRecordList().SetLockedById(4, True)
 
       MostrarGuardar(True)
 
@@ -146,8 +146,8 @@ Partial Public Class frmEmpresa
           LoadRows()
       End Select
 
-      GetRecordList().md(Grupo, False)
-      GetRecordList().mh(Grupo, True)
+      GetRecordList().SetFlaggedById(Grupo, False)
+      GetRecordList().SetLockedById(Grupo, True)
     End If
 
   End Sub
@@ -156,7 +156,7 @@ Partial Public Class frmEmpresa
   Protected Overrides Function Guardar() As Boolean
 
     'No hay renglones por guardar
-    If Nuevo And Not GetRecordList().mc(1) Then Return False
+    If Nuevo And Not GetRecordList().IsFlaggedById(1) Then Return False
 
     'Validar
     If Not ValidateTab(1) Then Return False
@@ -198,9 +198,9 @@ Partial Public Class frmEmpresa
       AgregarMenuConfig(StringDecoder.Decode(-2072628513), 3, 3)
 
       'Nueva empresa. Permitir duplicar
-      GetRecordList().lk(True)
+      GetRecordList().SetHighlighted(True)
 
-      GetRecordList().ls(1)
+      GetRecordList().SelectByNumber(1)
 
       ' The form is re-registered under the key it received on this save.
       AppGlobals.RekeyForm(Me.Name, Empresa, Indice, 0)
@@ -209,9 +209,9 @@ Partial Public Class frmEmpresa
     MostrarGuardar(False)
 
     'Renglones no modificados
-    GetRecordList().md(1, False)
-    GetRecordList().md(2, False)
-    GetRecordList().md(4, False)
+    GetRecordList().SetFlaggedById(1, False)
+    GetRecordList().SetFlaggedById(2, False)
+    GetRecordList().SetFlaggedById(4, False)
 
     Return MyBase.Guardar()
 
@@ -220,7 +220,7 @@ Partial Public Class frmEmpresa
   'OK
   Private Function ValidateTab(ByVal Grupo As Long) As Boolean
     ' When mc reports False for the group, nothing is checked and the group counts as valid.
-    If Not GetRecordList().mc(Grupo) Then Return True
+    If Not GetRecordList().IsFlaggedById(Grupo) Then Return True
 
     Dim nCodigo As String
     Select Case Grupo
@@ -234,7 +234,7 @@ Partial Public Class frmEmpresa
         vdr = AppGlobals.Connection.ValidarCamposVentana(Me, Campos, StringDecoder.Decode(-2072638112), False)
 
         If Not vdr.Valido Then
-          GetRecordList().ls(vdr.IndiceContenido)
+          GetRecordList().SelectByNumber(vdr.IndiceContenido)
           MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.Decode(-2072623998), CInt(vdr.MensajeError)), vbInformation, StringDecoder.Decode(-2072613549))
           AppGlobals.Functions.DarFoco(vdr.Objeto, True)
           Return False
@@ -246,7 +246,7 @@ Partial Public Class frmEmpresa
            Val(GetTextBox42().Text) > 6 Or _
            Val(GetTextBox38().Text) > 6 Or _
            Val(GetFourthTextBox().Text) > 6 Then
-          GetRecordList().ls(2)
+          GetRecordList().SelectByNumber(2)
           AppGlobals.Functions.DarFoco(GetTextBox44(), False)
           MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.Decode(-2072623920), 1, String.Empty), vbInformation, StringDecoder.Decode(-2072613549))
           Return False
@@ -273,12 +273,12 @@ Partial Public Class frmEmpresa
         End If
 
       Case 4
-        Dim ctl As FormItem
+        Dim ctl As RecordEditorControl2
         ' The first item that fails validation switches to tab 4, selects its row and stops the
         ' check.
         For Each ctl In GetGridPanel().Controls
           If Not ctl.ValidateInput() Then
-            GetRecordList().ls(4)
+            GetRecordList().SelectByNumber(4)
             SelectRowById(ctl._currentId)
             Return False
           End If
@@ -291,7 +291,7 @@ Partial Public Class frmEmpresa
   'OK
   Private Function SaveTab(ByVal Grupo As Long) As Boolean
     ' When mc reports False for the group, nothing is written and the group counts as saved.
-    If Not GetRecordList().mc(Grupo) Then Return True
+    If Not GetRecordList().IsFlaggedById(Grupo) Then Return True
 
     Select Case Grupo
       Case 1
@@ -389,10 +389,10 @@ Partial Public Class frmEmpresa
         ActualizarListaDatos(Indice, GetTextBox3().Text, GetTextBox29().Text, GetTextBox5().Text, String.Empty, _
                              String.Empty, String.Empty)
 
-        AppGlobals.Home.aki(True)
+        AppGlobals.Home.ApplyProfile(True)
 
       Case 4
-        Dim ctl As FormItem
+        Dim ctl As RecordEditorControl2
 
         Using dt As DataTable = AppGlobals.Connection.Consultar(StringDecoder.Decode(-2072637678) & Indice & StringDecoder.Decode(-2072637615), True)
           For Each ctl In GetGridPanel().Controls
@@ -437,18 +437,18 @@ Partial Public Class frmEmpresa
   Protected Overrides Sub Cancelar()
 
     ' Only groups for which mc reports True are reloaded; mh is set to False before each reload.
-    If GetRecordList().mc(1) Then
-      GetRecordList().mh(1, False)
+    If GetRecordList().IsFlaggedById(1) Then
+      GetRecordList().SetLockedById(1, False)
       RestoreTab(1)
     End If
 
-    If GetRecordList().mc(2) Then
-      GetRecordList().mh(2, False)
+    If GetRecordList().IsFlaggedById(2) Then
+      GetRecordList().SetLockedById(2, False)
       RestoreTab(2)
     End If
 
-    If GetRecordList().mc(4) Then
-      GetRecordList().mh(4, False)
+    If GetRecordList().IsFlaggedById(4) Then
+      GetRecordList().SetLockedById(4, False)
       RestoreTab(4)
     End If
 
@@ -462,7 +462,7 @@ Partial Public Class frmEmpresa
     ' the fields in code does not count as an edit.
     If Not Cargado Or Cargando Then Exit Sub
 
-    GetRecordList().md(1, True)
+    GetRecordList().SetFlaggedById(1, True)
 
   End Sub
 
@@ -472,7 +472,7 @@ Partial Public Class frmEmpresa
 
     ' The container of the changed control is recoloured in addition to the change being recorded.
     DirectCast(sender, Control).Parent.BackColor = AppGlobals.Colors.FondoVentana(False)
-    GetRecordList().md(1, True)
+    GetRecordList().SetFlaggedById(1, True)
 
   End Sub
 

@@ -8,24 +8,24 @@ Partial Public Class frmEmpresa
         ' result.
         If Not Me.Cargado = True Or Me.Cargando = True Then Exit Sub
 
-        Me.GetRecordList().md(1, True)
+        Me.GetRecordList().SetFlaggedById(1, True)
 
     End Sub
     Private Sub SendKeysAfterNavigate(ByVal sender As Object, ByVal valor As Boolean)
 
-        Me.GetRecordList().md(1, True)
+        Me.GetRecordList().SetFlaggedById(1, True)
         ' The key goes to whichever control is active after md has run.
         SendKeys.Send(".")
 
     End Sub
     Private Sub OnNavigateFirstHandler(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Me.GetRecordList().md(1, True)
+        Me.GetRecordList().SetFlaggedById(1, True)
 
     End Sub
     Private Sub OnActivatedDisableNavigation(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        If Me.Activado Then Me.GetRecordList().md(1, False)
+        If Me.Activado Then Me.GetRecordList().SetFlaggedById(1, False)
 
     End Sub
 

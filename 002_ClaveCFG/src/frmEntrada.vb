@@ -143,7 +143,7 @@ Salir:
                 FormManager.Home = Nothing
             End If
             If Command().ToLower.Contains(StringResolver.Decode(-2072640491)) And FormManager.Connection.EsServidor = True Then
-                MyModule.Forms.ServerForm.Show()
+                MyModule.Forms.frmBorrarBase.Show()
             Else
                 FormManager.Home = New MainForm
                 FormManager.Home.Show()
@@ -201,13 +201,17 @@ Salir:
         Me.EnsureDefaultUser()
         Return True
     End Function
+    ''' <summary>The fields of a silent-login command line: user, password and optionally a database and its server.</summary>
+    Friend Shared Function ParseLoginLine(ByVal line As String) As String()
+        Return Split(System.Text.Encoding.UTF8.GetString(SessionManager.UnscrambleBytes(Convert.FromBase64String(line), 12345678)), StringResolver.Decode(-2072639648))
+    End Function
     Private Sub AutoLogin()
         If Command().ToLower.Contains(StringResolver.Decode(-2072640491)) Then Exit Sub
         If Command().ToLower.Contains(StringResolver.Decode(-2072639744)) Then Exit Sub
         If Command().ToLower.Contains(StringResolver.Decode(-2072639625)) Then Exit Sub
 
         If Command().Length > 0 Then
-            Dim parts() As String = Split(System.Text.Encoding.UTF8.GetString(SessionManager.UnscrambleBytes(Convert.FromBase64String(Command()), 12345678)), StringResolver.Decode(-2072639648))
+            Dim parts() As String = ParseLoginLine(Command())
             If parts.Length < 2 Then Exit Sub
             Me.UserTextBox.Text = parts(0)
             Me.PasswordTextBox.Text = parts(1)

@@ -20,7 +20,7 @@ Partial Class frmFlujoTrabajoAtencionCliente
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.PanelContenedor = New System.Windows.Forms.Panel
-        Me.ContenidoPrincipal = New ContentPanel
+        Me.ContenidoPrincipal = New WorkflowView
         Me.PanelContenedor.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -55,6 +55,6 @@ Partial Class frmFlujoTrabajoAtencionCliente
 
     End Sub
     Friend WithEvents PanelContenedor As System.Windows.Forms.Panel
-    Friend WithEvents ContenidoPrincipal As ContentPanel
+    Friend WithEvents ContenidoPrincipal As WorkflowView
 
 End Class

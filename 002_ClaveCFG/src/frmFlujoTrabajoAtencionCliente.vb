@@ -40,7 +40,7 @@ Public Class frmFlujoTrabajoAtencionCliente
                 If RecordList.GetItemCount() = 0 Then AgregarMenuConfig(app__NuevoRegistro, 1, 1)
 
                 ' Reopens the panel only when its data version check fails.
-                If Not ContenidoPrincipal.CheckDataVersion() Then ContenidoPrincipal.Open(Empresa, objCaptura, flObjContenido.flcntCaptura, EtapaFlujo, TipoObjetoPropietario)
+                If Not ContenidoPrincipal.CheckDataVersion() Then ContenidoPrincipal.Open(Empresa, flFlujoTrabajo.AtencionCliente, flObjContenido.flcntCaptura, EtapaFlujo, TipoObjetoPropietario)
 
                 ' Only reception and exit set the title; any other stage keeps the previous one.
                 Select Case EtapaFlujo

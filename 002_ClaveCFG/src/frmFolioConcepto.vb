@@ -39,7 +39,7 @@ Public Class frmFolioConcepto
         Select Case IndiceContenido
             Case 0
                 BotonGeneral(GetToolStrip)
-                If Me.GetRecordList.lw = 0 Then AgregarMenuConfig(OtrasOpcionesClave, 1, 1)
+                If Me.GetRecordList.GetItemCount = 0 Then AgregarMenuConfig(OtrasOpcionesClave, 1, 1)
                 MostrarGuardar(False)
                 Select Case mTipoFolio
                     Case dcTipoObjeto.dcObjeto_MonedaChica, dcTipoObjeto.dcObjeto_TipoNota, dcTipoObjeto.dcObjeto_Moneda, dcTipoObjeto.dcObjeto_Impuesto, dcTipoObjeto.dcObjeto_FolioParaGenerar, dcTipoObjeto.dcObjeto_Sucursal, dcTipoObjeto.dcObjeto_DocumentoAsociado, dcTipoObjeto.dcObjeto_Representante, dcTipoObjeto.dcObjeto_FormaPago, dcTipoObjeto.dcObjeto_Deducciones, dcTipoObjeto.dcObjeto_Percepciones, dcTipoObjeto.dcObjeto_Conceptos, dcTipoObjeto.dcObjeto_CuentaBancaria, dcTipoObjeto.dcObjeto_OrigenMovimiento, dcTipoObjeto.dcObjeto_Unidades, dcTipoObjeto.dcObjeto_Competencia, dcTipoObjeto.dcObjeto_Almacen, dcTipoObjeto.dcObjeto_Departamento
@@ -68,8 +68,8 @@ Public Class frmFolioConcepto
                 ' Checking a radio raises Radio_CheckedChanged.
                 GetOptionThreeRadio.Checked = True
             Case Else
-                If Me.GetRecordList.mk(IndiceContenido) Then Exit Sub
-                Me.GetRecordList.ml(IndiceContenido, True)
+                If Me.GetRecordList.IsEnabledById(IndiceContenido) Then Exit Sub
+                Me.GetRecordList.SetEnabledById(IndiceContenido, True)
         End Select
     End Sub
 
@@ -80,14 +80,14 @@ Public Class frmFolioConcepto
 #End Region
 #Region "MOSTRAR COMPONENTES"
     Private Sub MostrarComponentes(ByVal IndiceContenido As Long)
-        If Me.GetRecordList.mg(IndiceContenido) Then Exit Sub
+        If Me.GetRecordList.IsLockedById(IndiceContenido) Then Exit Sub
         If Nuevo Then
             ' Defaults for a new record are set before the tab is configured.
             GetOptionThreeRadio.Checked = True
             GetAlternateRadio.Checked = True
             ConfiguracionFichas(1)
-            Me.GetRecordList.md(1, False)
-            Me.GetRecordList.mh(1, True)
+            Me.GetRecordList.SetFlaggedById(1, False)
+            Me.GetRecordList.SetLockedById(1, True)
             MostrarGuardar(True)
         Else
             Select Case IndiceContenido
@@ -96,8 +96,8 @@ Public Class frmFolioConcepto
                         AppGlobals.Connection.CargarCamposVentana(Me, Campos, cDatos, Tabla_Folios, False)
                     End Using
             End Select
-            Me.GetRecordList.md(IndiceContenido, False)
-            Me.GetRecordList.mh(IndiceContenido, True)
+            Me.GetRecordList.SetFlaggedById(IndiceContenido, False)
+            Me.GetRecordList.SetLockedById(IndiceContenido, True)
         End If
         ' Sub-panel visibility is synced after loading or defaulting, since either may change the
         ' radio state.
@@ -109,7 +109,7 @@ Public Class frmFolioConcepto
 
 #Region "GUARDAR - MATENIMIENTO AL CATALOGO"
     Protected Overrides Function Guardar() As Boolean
-        If Nuevo And Not Me.GetRecordList.mc(1) Then Return False
+        If Nuevo And Not Me.GetRecordList.IsFlaggedById(1) Then Return False
         If Not GuardarValidar(1) Then Return False
         If Not GuardarCatalogo(1) Then Return False
         If Nuevo Then
@@ -117,12 +117,12 @@ Public Class frmFolioConcepto
             ' clearing the window prepares the form for another new entry.
             Indice = 0
             AppGlobals.Functions.LimpiarVentana(Me)
-            Me.GetRecordList.ls(1)
-            Me.GetRecordList.mh(1, False)
+            Me.GetRecordList.SelectByNumber(1)
+            Me.GetRecordList.SetLockedById(1, False)
             MostrarComponentes(1)
         Else
             MostrarGuardar(False)
-            Me.GetRecordList.md(1, False)
+            Me.GetRecordList.SetFlaggedById(1, False)
         End If
         ' The base save runs only after validation and storage succeed.
         Return MyBase.Guardar()
@@ -130,12 +130,12 @@ Public Class frmFolioConcepto
 
     Private Function GuardarValidar(ByVal IndiceContenido As Long) As Boolean
         ' Nothing to validate when the first check fails; saving may go on.
-        If Not Me.GetRecordList.mc(IndiceContenido) Then Return True
+        If Not Me.GetRecordList.IsFlaggedById(IndiceContenido) Then Return True
         Select Case IndiceContenido
             Case 1
                 Dim mValidacion As DrataLor.Estructuras.ValidacionCampo = AppGlobals.Connection.ValidarCamposVentana(Me, Campos, Tabla_Folios, False)
                 If Not mValidacion.Valido Then
-                    Me.GetRecordList.ls(mValidacion.IndiceContenido)
+                    Me.GetRecordList.SelectByNumber(mValidacion.IndiceContenido)
                     MsgBox(AppGlobals.Variables.MostrarSistema(Mensaje_PorFavor, mValidacion.MensajeError), vbInformation, Titulo_Validacion)
                     AppGlobals.Functions.DarFoco(mValidacion.Objeto, True)
                     Return False
@@ -154,7 +154,7 @@ Public Class frmFolioConcepto
     End Function
 
     Private Function GuardarCatalogo(ByVal IndiceContenido As Long) As Boolean
-        If Not Me.GetRecordList.mc(IndiceContenido) Then Return True
+        If Not Me.GetRecordList.IsFlaggedById(IndiceContenido) Then Return True
         Select Case IndiceContenido
             Case 1
                 Using cDatos As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM Folios WHERE llave_folio=" & Indice, Tabla_Folios, True, True)
@@ -199,8 +199,8 @@ Public Class frmFolioConcepto
     End Sub
 
     Protected Overrides Sub Cancelar()
-        If Me.GetRecordList.mc(1) Then
-            Me.GetRecordList.mh(1, False)
+        If Me.GetRecordList.IsFlaggedById(1) Then
+            Me.GetRecordList.SetLockedById(1, False)
             MostrarComponentes(1)
         End If
         MostrarGuardar(False)
@@ -219,7 +219,7 @@ Public Class frmFolioConcepto
     ''' Any radio change calls md(1, True) and re-syncs the sub-panel.
     ''' </summary>
     Private Sub Radio_CheckedChanged(sender As Object, e As EventArgs) Handles GetDefaultRadio.CheckedChanged, GetAlternateRadio.CheckedChanged, GetFixedRadio.CheckedChanged, GetSubPanelRadio.CheckedChanged, GetOptionOneRadio.CheckedChanged, GetOptionTwoRadio.CheckedChanged, GetOptionThreeRadio.CheckedChanged
-        Me.GetRecordList.md(1, True)
+        Me.GetRecordList.SetFlaggedById(1, True)
         MostrarComponenteten()
     End Sub
     Private Sub MostrarComponenteten()
@@ -227,10 +227,10 @@ Public Class frmFolioConcepto
         Me.GetSubPanel.Visible = Me.GetSubPanelRadio.Checked
     End Sub
     Private Sub Check_CheckedChanged(sender As Object, e As EventArgs)
-        Me.GetRecordList.md(1, True)
+        Me.GetRecordList.SetFlaggedById(1, True)
     End Sub
     Private Sub Check_CheckedChanged(sender As Object, e As Boolean)
-        Me.GetRecordList.md(1, True)
+        Me.GetRecordList.SetFlaggedById(1, True)
     End Sub
     Protected Overrides Sub MostrarGuardar(ByVal Valor As Boolean)
         MyBase.MostrarGuardar(Valor)

@@ -68,7 +68,7 @@ Public Class frmFolioDocumento
             BotonGeneral(Toolbar_Principal)
 
             ' The configuration menu entry is added only when the record list is empty.
-            If GetRecordList().Count() = 0 Then AgregarMenuConfig((gDocumentos & " " & gFolios), 1, 1)
+            If GetRecordList().GetItemCount() = 0 Then AgregarMenuConfig((gDocumentos & " " & gFolios), 1, 1)
 
             'Lista Conceptos
             If ListView1.Columns.Count = 0 Then
@@ -108,9 +108,9 @@ Public Class frmFolioDocumento
             ' Save stays hidden until Modificar reports an edit.
             MostrarGuardar(False)
         Else
-            If GetRecordList().IsBuilt(IndiceContenido) Then Exit Sub
+            If GetRecordList().IsEnabledById(IndiceContenido) Then Exit Sub
 
-            GetRecordList().SetBuilt(IndiceContenido, True)
+            GetRecordList().SetEnabledById(IndiceContenido, True)
 
         End If
 
@@ -125,12 +125,12 @@ Public Class frmFolioDocumento
         Dim ListaItem As ListViewItem
         Dim DatosRow As DataRow
 
-        If GetRecordList().IsRefreshed(IndiceContenido) Then Exit Sub
+        If GetRecordList().IsLockedById(IndiceContenido) Then Exit Sub
 
         If Nuevo = True Then
             FichaBuild(1)
-            GetRecordList().SetModified(1, False)
-            GetRecordList().SetRefreshed(1, True)
+            GetRecordList().SetFlaggedById(1, False)
+            GetRecordList().SetLockedById(1, True)
             MostrarGuardar(True)
 
         Else
@@ -201,11 +201,11 @@ Public Class frmFolioDocumento
                         Next
                     End Using
 
-                    If GetRecordList().Keys.Contains(Documento.Serie & Documento.Es) Then
+                    If GetRecordList().Items.Contains(Documento.Serie & Documento.Es) Then
                         Select Case mTipoDocumento
                             Case dcTipoObjeto.Cliente, dcTipoObjeto.Proveedor, dcTipoObjeto.Factura, dcTipoObjeto.Remision, dcTipoObjeto.NotaCredito, dcTipoObjeto.PagoCliente, dcTipoObjeto.PagoProveedor, dcTipoObjeto.BusquedaPagosCliente, dcTipoObjeto.BusquedaPagosProveedor, dcTipoObjeto.BusquedaComplementoPago, dcTipoObjeto.BusquedaDevoluciones, dcTipoObjeto.BusquedaTraspasos, dcTipoObjeto.OrdenCompra, dcTipoObjeto.ComplementoPago, dcTipoObjeto.Anticipo, dcTipoObjeto.Producto, dcTipoObjeto.Cotizacion, dcTipoObjeto.BusquedaFactura, dcTipoObjeto.BusquedaOrdendeCompra, dcTipoObjeto.BusquedaCancelacionFiscal, dcTipoObjeto.BusquedaCotizaciones, dcTipoObjeto.EntradaAlmacen, dcTipoObjeto.SalidaAlmacen, dcTipoObjeto.Traspaso, dcTipoObjeto.BusquedaAnticipos, dcTipoObjeto.BusquedaSalidasAlmacen, dcTipoObjeto.Pedido, dcTipoObjeto.BusquedaEntradasAlmacen, dcTipoObjeto.Devolucion
-                                GetRecordList().RemoveKey(Documento.Serie & Documento.Es)
-                                GetRecordList().Rebuild(True)
+                                GetRecordList().RemoveItem(Documento.Serie & Documento.Es)
+                                GetRecordList().SetHighlighted(True)
                         End Select
                     End If
 
@@ -217,8 +217,8 @@ Public Class frmFolioDocumento
             End Select
 
             ' Flags are reset after any refresh so the next tab click does not query again.
-            GetRecordList().SetModified(IndiceContenido, False)
-            GetRecordList().SetRefreshed(IndiceContenido, True)
+            GetRecordList().SetFlaggedById(IndiceContenido, False)
+            GetRecordList().SetLockedById(IndiceContenido, True)
         End If
     End Sub
 
@@ -287,7 +287,7 @@ Public Class frmFolioDocumento
     ''' record with no edits returns False without saving.
     ''' </summary>
     Protected Overrides Function Guardar() As Boolean
-        If Nuevo And Not GetRecordList().IsModified(1) Then Return False
+        If Nuevo And Not GetRecordList().IsFlaggedById(1) Then Return False
         If Not FichaRequired(1) Then Return False
         If Not FichaValidate(1) Then Return False
 
@@ -298,14 +298,14 @@ Public Class frmFolioDocumento
 
             Functions.LimpiarVentana(Me)
 
-            GetRecordList().SelectTab(1)
+            GetRecordList().SelectByNumber(1)
 
-            GetRecordList().SetRefreshed(1, False)
+            GetRecordList().SetLockedById(1, False)
             FichaRefresh(1)
         Else
             MostrarGuardar(False)
 
-            GetRecordList().SetModified(1, False)
+            GetRecordList().SetFlaggedById(1, False)
 
         End If
 
@@ -320,14 +320,14 @@ Public Class frmFolioDocumento
     Private Function FichaRequired(ByVal IndiceContenido As Long) As Boolean
         Dim ValidacionDatos As ValidacionCampo
 
-        If Not GetRecordList().IsModified(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1
                 ValidacionDatos = Connection.ValidarCamposVentana(Me, Campos, Tablas.Folio, False)
 
                 If Not ValidacionDatos.Valido Then
-                    GetRecordList().SelectTab(ValidacionDatos.IndiceContenido)
+                    GetRecordList().SelectByNumber(ValidacionDatos.IndiceContenido)
 
                     MsgBox(Variables.MostrarSistema(gSubTitulo, ValidacionDatos.MensajeError), MsgBoxStyle.Information, gTitulo)
 
@@ -346,7 +346,7 @@ Public Class frmFolioDocumento
     Private Function FichaValidate(ByVal IndiceContenido As Long) As Boolean
         Dim DatosRow As DataRow
 
-        If Not GetRecordList().IsModified(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1
@@ -392,10 +392,10 @@ Public Class frmFolioDocumento
 
 #Region "Cancelar Registro"
     Protected Overrides Sub Cancelar()
-        If GetRecordList().IsModified(1) Then
+        If GetRecordList().IsFlaggedById(1) Then
             ' The refreshed flag must be cleared first, or FichaRefresh exits without reloading
             ' and the edits stay on screen.
-            GetRecordList().SetRefreshed(1, False)
+            GetRecordList().SetLockedById(1, False)
             FichaRefresh(1)
         End If
 

@@ -16,7 +16,7 @@ Partial Public Class frmFolioFiscal
                 Me.BotonGeneral(Me.GetDefaultButtons())
 
                 ' The configuration menu entries are added only at security level 0.
-                If Me.GetRecordList().GetSecurityLevel() = 0 Then
+                If Me.GetRecordList().GetItemCount() = 0 Then
                     Me.AgregarMenuConfig(StringResolver.Decode(-2072621196), 1, 1)
 
                     Me.AgregarMenuConfig(StringResolver.Decode(-2072616734), 4, 4)
@@ -33,9 +33,9 @@ Partial Public Class frmFolioFiscal
             Case Else
                 ' Each page index above 0 is configured only once. Case 0 sets up the toolbar, the
                 ' menu and the content table instead.
-                If Me.GetRecordList().IsConfigured(e) Then Exit Sub
+                If Me.GetRecordList().IsEnabledById(e) Then Exit Sub
 
-                Me.GetRecordList().SetConfigured(e, True)
+                Me.GetRecordList().SetEnabledById(e, True)
 
         End Select
     End Sub
@@ -47,7 +47,7 @@ Partial Public Class frmFolioFiscal
     End Sub
 
     Private Sub LoadFolio(ByVal e As Long)
-        If Me.GetRecordList().IsLoaded(e) Then Exit Sub
+        If Me.GetRecordList().IsLockedById(e) Then Exit Sub
 
         ' A new record marks all four pages as loaded, so later calls for any page exit at the
         ' first check.
@@ -74,12 +74,12 @@ Partial Public Class frmFolioFiscal
 
             ' Page 1 is set back to unmodified after the defaults and combos are filled. Guardar
             ' then refuses to save a new record until the user changes something.
-            Me.GetRecordList().SetModified(1, False)
+            Me.GetRecordList().SetFlaggedById(1, False)
 
-            Me.GetRecordList().SetLoaded(1, True) 'Datos
-            Me.GetRecordList().SetLoaded(2, True) 'Impresión
-            Me.GetRecordList().SetLoaded(3, True) 'Conceptos + Aduana
-            Me.GetRecordList().SetLoaded(4, True) 'Notas
+            Me.GetRecordList().SetLockedById(1, True) 'Datos
+            Me.GetRecordList().SetLockedById(2, True) 'Impresión
+            Me.GetRecordList().SetLockedById(3, True) 'Conceptos + Aduana
+            Me.GetRecordList().SetLockedById(4, True) 'Notas
 
             Me.MostrarGuardar(True)
         Else
@@ -166,14 +166,14 @@ Partial Public Class frmFolioFiscal
                     Call UpdateControlVisibility()
             End Select
 
-            Me.GetRecordList().SetModified(e, False)
-            Me.GetRecordList().SetLoaded(e, True)
+            Me.GetRecordList().SetFlaggedById(e, False)
+            Me.GetRecordList().SetLockedById(e, True)
         End If
     End Sub
 
     Protected Overrides Function Guardar() As Boolean
         ' A new record with no edits returns False and is not saved.
-        If Me.Nuevo And Not Me.GetRecordList().IsModified(1) Then Return False
+        If Me.Nuevo And Not Me.GetRecordList().IsFlaggedById(1) Then Return False
 
         ' Validation runs before SaveFolioData. A failed check returns False with nothing written.
         If Not Me.ValidateFields(1) Then Return False
@@ -183,13 +183,13 @@ Partial Public Class frmFolioFiscal
         ' A new record closes the form after RekeyForm. An existing record stays open with the
         ' save option hidden.
         If Me.Nuevo Then
-            Me.GetRecordList().SetModified(1, False)
+            Me.GetRecordList().SetFlaggedById(1, False)
             RekeyForm(Me.Name, Empresa, Me.Indice, 0)
 
             Me.Close()
         Else
             Me.MostrarGuardar(False)
-            Me.GetRecordList().SetModified(1, False)
+            Me.GetRecordList().SetFlaggedById(1, False)
         End If
 
         Return MyBase.Guardar()
@@ -197,7 +197,7 @@ Partial Public Class frmFolioFiscal
 
     Private Function ValidateFields(ByVal e As Long) As Boolean
         ' A page with no changes passes without any checks.
-        If Not Me.GetRecordList().IsModified(e) Then Return True
+        If Not Me.GetRecordList().IsFlaggedById(e) Then Return True
 
         Select Case e
             Case 1
@@ -221,7 +221,7 @@ Partial Public Class frmFolioFiscal
                 Dim va As DrataLor.Estructuras.ValidacionCampo = Connection.ValidarCamposVentana(Me, Me.Campos, StringResolver.Decode(-2072635790), False)
 
                 If Not va.Valido Then
-                    Me.GetRecordList().SelectTab(va.IndiceContenido)
+                    Me.GetRecordList().SelectByNumber(va.IndiceContenido)
 
                     MsgBox(Variables.MostrarSistema(StringResolver.Decode(-2072623998), va.MensajeError), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
 

@@ -6,7 +6,7 @@ Partial Public Class frmFolioFiscal
 
     Private Function SaveFolioData(ByVal contentIndex As Long) As Boolean
         ' A content index with no pending change is skipped and still reported as success.
-        If Not GetRecordList().mc(contentIndex) Then Return True
+        If Not GetRecordList().IsFlaggedById(contentIndex) Then Return True
         Select Case contentIndex
             Case 1
                 If Nuevo Then
@@ -146,8 +146,8 @@ Partial Public Class frmFolioFiscal
     ''' loaded back.
     ''' </summary>
     Protected Overrides Sub Cancelar()
-        If GetRecordList().mc(1) Then
-            GetRecordList().mh(1, False)
+        If GetRecordList().IsFlaggedById(1) Then
+            GetRecordList().SetLockedById(1, False)
             LoadFolio(1)
         End If
         MostrarGuardar(False)
@@ -161,7 +161,7 @@ Partial Public Class frmFolioFiscal
     Private Sub HandleActivatedEnable(sender As Object, e As System.EventArgs)
         ' Skipped until the window reports itself as activated.
         If Not Activado Then Exit Sub
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
     Private Sub HandleActivatedLoad(sender As Object, e As System.EventArgs)
         If Not Activado Then Exit Sub
@@ -226,7 +226,7 @@ Partial Public Class frmFolioFiscal
         End Try
     End Sub
     Private Sub HandleChangeRequest(sender As Object, e As System.EventArgs)
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
     Private Sub ToggleDatePickerEnabled(sender As Object, e As System.EventArgs)
         ' Val reads the leading number, e.g. "12abc" enables the picker, while "", "0" or "abc"
@@ -245,7 +245,7 @@ Partial Public Class frmFolioFiscal
         End Select
     End Sub
     Private Sub HandleTextChanged(sender As Object, e As System.EventArgs)
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
     Private Sub HandleSelectionButtonClick(sender As Object, e As System.EventArgs)
         ' The last two characters of the button name pick the dialog, e.g. a name ending in "04"

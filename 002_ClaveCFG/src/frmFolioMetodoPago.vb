@@ -54,13 +54,13 @@ Public Class frmFolioMetodoPago
 
                 ' The menu entry is added only when none exist, so repeated set-up does not
                 ' duplicate it.
-                If GetRecordList.CantidadMenus() = 0 Then
+                If GetRecordList.GetItemCount() = 0 Then
 
                     Call AgregarMenuConfig(daContenidos.Serie.Folio_metodo_pago, 1, 1)
 
                 End If
 
-                Call CatalogoFiscal.Iniciar(Connection, DrataLor.clsFunciones.TABLA_METODO_PAGO)
+                Call CatalogoFiscal.Iniciar(Connection, TABLA_METODO_PAGO)
 
                 Call MostrarGuardar(False)
 
@@ -68,9 +68,9 @@ Public Class frmFolioMetodoPago
 
         End Select
 
-        If GetRecordList.ContenidoIniciado(IndiceContenido) Then Exit Sub
+        If GetRecordList.IsEnabledById(IndiceContenido) Then Exit Sub
 
-        Call GetRecordList.EstablecerIniciado(IndiceContenido, True)
+        Call GetRecordList.SetEnabledById(IndiceContenido, True)
     End Sub
 
     Public Overrides Sub GeneralHabilitado(ByVal Valor As Boolean) Handles CatalogoFiscal.GeneralHabilitado
@@ -81,7 +81,7 @@ Public Class frmFolioMetodoPago
     Private Sub CargarContenido(ByVal IndiceContenido As Long)
 
         ' Content already loaded is not read again, so pending edits are not overwritten.
-        If GetRecordList.ContenidoCargado(IndiceContenido) Then Exit Sub
+        If GetRecordList.IsLockedById(IndiceContenido) Then Exit Sub
 
         ' A new record reads nothing. Content 1 starts with an empty code, marked loaded and
         ' unmodified, with saving enabled.
@@ -90,8 +90,8 @@ Public Class frmFolioMetodoPago
             Me.CatalogoFiscal.CodigoFiscal = String.Empty
 
             Call IniciarContenido(1)
-            Call GetRecordList.EstablecerModificado(1, False)
-            Call GetRecordList.EstablecerCargado(1, True)
+            Call GetRecordList.SetFlaggedById(1, False)
+            Call GetRecordList.SetLockedById(1, True)
 
             Call MostrarGuardar(True)
 
@@ -120,15 +120,15 @@ Public Class frmFolioMetodoPago
 
         End Select
 
-        Call GetRecordList.EstablecerModificado(IndiceContenido, False)
-        Call GetRecordList.EstablecerCargado(IndiceContenido, True)
+        Call GetRecordList.SetFlaggedById(IndiceContenido, False)
+        Call GetRecordList.SetLockedById(IndiceContenido, True)
 
 
     End Sub
 
     Protected Overrides Function Guardar() As Boolean
         ' A new record nobody has touched has nothing to save, so the base save is not run.
-        If Me.Nuevo And Not GetRecordList.ContenidoModificado(1) Then
+        If Me.Nuevo And Not GetRecordList.IsFlaggedById(1) Then
             Return False
         End If
 
@@ -139,14 +139,14 @@ Public Class frmFolioMetodoPago
 
             Me.Indice = 0
             Call Functions.LimpiarVentana(Me)
-            Call GetRecordList.MostrarContenido(1)
+            Call GetRecordList.SelectByNumber(1)
             ' The loaded flag is cleared first, otherwise CargarContenido would return at its
             ' guard without reloading.
-            Call GetRecordList.EstablecerCargado(1, False)
+            Call GetRecordList.SetLockedById(1, False)
             Call CargarContenido(1)
         Else
             Call MostrarGuardar(False)
-            Call GetRecordList.EstablecerModificado(1, False)
+            Call GetRecordList.SetFlaggedById(1, False)
         End If
         Return MyBase.Guardar()
 
@@ -155,7 +155,7 @@ Public Class frmFolioMetodoPago
     Private Function ValidarContenido(ByVal IndiceContenido As Long) As Boolean
 
         ' Unchanged content passes without any check.
-        If Not GetRecordList.ContenidoModificado(IndiceContenido) Then Return True
+        If Not GetRecordList.IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
 
@@ -174,7 +174,7 @@ Public Class frmFolioMetodoPago
 
                 If Not mValidacion.Valido Then
 
-                    Call GetRecordList.MostrarContenido(mValidacion.IndiceContenido)
+                    Call GetRecordList.SelectByNumber(mValidacion.IndiceContenido)
                     MsgBox(Variables.MostrarSistema("Validacion", mValidacion.MensajeError), MsgBoxStyle.Information, ClaveCFG.msgCFG)
                     Call Functions.DarFoco(mValidacion.Objeto, True)
 
@@ -203,7 +203,7 @@ Public Class frmFolioMetodoPago
 
     Private Function GuardarContenido(ByVal IndiceContenido As Long) As Boolean
         ' Unchanged content is skipped and still counts as success.
-        If Not GetRecordList.ContenidoModificado(IndiceContenido) Then Return True
+        If Not GetRecordList.IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
 
@@ -269,10 +269,10 @@ Public Class frmFolioMetodoPago
 
     Protected Overrides Sub Cancelar()
 
-        If GetRecordList.ContenidoModificado(1) Then
+        If GetRecordList.IsFlaggedById(1) Then
 
             ' Clearing the loaded flag forces a reread, which discards the unsaved edits.
-            Call GetRecordList.EstablecerCargado(1, False)
+            Call GetRecordList.SetLockedById(1, False)
             Call CargarContenido(1)
 
         End If
@@ -289,7 +289,7 @@ Public Class frmFolioMetodoPago
     ''' Any change in the control marks content 1 modified, then a Tab keystroke moves focus on.
     ''' </summary>
     Private Sub CatalogoFiscal_Modificado(ByVal Valor As Object, ByVal e As Boolean) Handles CatalogoFiscal.Modificado
-        Call GetRecordList.EstablecerModificado(1, True)
+        Call GetRecordList.SetFlaggedById(1, True)
         SendKeys.Send("{" & vbTab & "}")
 
     End Sub

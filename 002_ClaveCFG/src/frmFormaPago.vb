@@ -428,10 +428,10 @@ Public Class frmFormaPago
         Select Case Valor
             Case 1 '- Boton1
                 AppGlobals.Functions.QuitarElemento(PrimaryListView, _
-                AppGlobals.Languages.MensajePantallaReferencia(Nombre, vcBloqueIdioma2:=1))
+                AppGlobals.Languages.MensajePantallaReferencia(Nombre, String.Empty, 1))
             Case 2 '- Boton2
                 AppGlobals.Functions.QuitarElemento(SecondaryListView, _
-                AppGlobals.Languages.MensajePantallaReferencia(Nombre, vcBloqueIdioma2:=1))
+                AppGlobals.Languages.MensajePantallaReferencia(Nombre, String.Empty, 1))
         End Select
         ' Tab 1 is flagged after any removal attempt, whichever list was used.
         GetRecordList.SetFlaggedById(1, True)

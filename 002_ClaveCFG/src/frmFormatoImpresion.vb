@@ -44,7 +44,7 @@ Public Class frmFormatoImpresion
     Private Sub ConfigurarVentana(ByVal IndiceContenido As Long)
         If IndiceContenido = 0 Then
             Call BotonGeneral(ToolStripAcciones)
-            If GetRecordList().lw() = 0 Then
+            If GetRecordList().GetItemCount() = 0 Then
                 Call AgregarMenuConfig("General", 1, 1)
             End If
             Call MostrarGuardar(False)
@@ -68,8 +68,8 @@ Public Class frmFormatoImpresion
             OcxFormato.Logos.Parent = PanelLogos
             OcxFormato.Logos.Dock = DockStyle.Fill
         Else
-            If GetRecordList().mk(IndiceContenido) Then Exit Sub
-            Call GetRecordList().ml(IndiceContenido, True)
+            If GetRecordList().IsEnabledById(IndiceContenido) Then Exit Sub
+            Call GetRecordList().SetEnabledById(IndiceContenido, True)
         End If
     End Sub
     Private Sub CargarListaClaves(ByVal mTipoObjeto As Estructuras.dcTipoObjeto)
@@ -84,14 +84,14 @@ Public Class frmFormatoImpresion
         End If
     End Sub
     Private Sub SeleccionarContenido(ByVal IndiceContenido As Long)
-        If GetRecordList().mg(IndiceContenido) Then Exit Sub
+        If GetRecordList().IsLockedById(IndiceContenido) Then Exit Sub
 
         If Nuevo Then
             Call ConfigurarVentana(1)
             TextBoxAlto.Text = "Formato negro"
             TextBoxAncho.Text = "Formato negro"
-            Call GetRecordList().md(1, False)
-            Call GetRecordList().mh(1, True)
+            Call GetRecordList().SetFlaggedById(1, False)
+            Call GetRecordList().SetLockedById(1, True)
             Call MostrarGuardar(True)
 
         Else
@@ -106,10 +106,10 @@ Public Class frmFormatoImpresion
                     End Using
                     ' Sections 2 and 3 are added behind the "Configuraciones" check, so reloading
                     ' section 1 does not add them twice.
-                    If GetRecordList().kx.Contains("Configuraciones") = False Then
+                    If GetRecordList().Items.Contains("Configuraciones") = False Then
                         Call AgregarMenuConfig("Configuraciones", 2, 2)
                         Call AgregarMenuConfig("Logos de imágenes", 3, 3)
-                        Call GetRecordList().lk(True)
+                        Call GetRecordList().SetHighlighted(True)
                         PanelImagenes.Show()
                     End If
                     Call CargarCatalogosYPermisos()
@@ -125,8 +125,8 @@ Public Class frmFormatoImpresion
                     OcxFormato.CargarLogos(Indice, TipoObjeto)
             End Select
 
-            Call GetRecordList().md(IndiceContenido, False)
-            Call GetRecordList().mh(IndiceContenido, True)
+            Call GetRecordList().SetFlaggedById(IndiceContenido, False)
+            Call GetRecordList().SetLockedById(IndiceContenido, True)
         End If
     End Sub
     Private Sub CargarCatalogosYPermisos()
@@ -155,7 +155,7 @@ Public Class frmFormatoImpresion
     Protected Overrides Function Guardar() As Boolean
         ' Validation runs before any write. Nuevo is cleared only after GuardarDatosVentana has
         ' set Indice, so RekeyForm gets the new key.
-        If Nuevo And GetRecordList().mc(1) = False Then Return False
+        If Nuevo And GetRecordList().IsFlaggedById(1) = False Then Return False
         If ValidarDatosVentana(1) = False Then Return False
         If GuardarDatosVentana(1) = False Then Return False
         If Nuevo Then
@@ -165,10 +165,10 @@ Public Class frmFormatoImpresion
             Call AgregarMenuConfig("Configuraciones", 2, 2)
             Call AgregarMenuConfig("Logos de imágenes", 3, 3)
             PanelImagenes.Show()
-            Call GetRecordList().lk(True)
-            Call GetRecordList().mh(2, False)
+            Call GetRecordList().SetHighlighted(True)
+            Call GetRecordList().SetLockedById(2, False)
             Call InicializarValoresTxts()
-            Call GetRecordList().mh(2, True)
+            Call GetRecordList().SetLockedById(2, True)
             Call FormManager.RekeyForm(Me.Name, Empresa, Indice, 0)
         End If
         ' The designer is cleared and reloaded with the saved measures. The two checkboxes are
@@ -176,16 +176,16 @@ Public Class frmFormatoImpresion
         OcxFormato.BorrarObjetos(True)
         OcxFormato.CargarFormato(Indice, TipoObjeto, CType(ComboTipoFolio.SelectedItem, Estructuras.celValores).Indice, AltoMedida, AnchoMedida, IIf(CheckOpcion1.Checked = True, 1, 0), IIf(CheckGeneral.Checked = True, 1, 0))
         Call MostrarGuardar(False)
-        Call GetRecordList().md(1, False)
+        Call GetRecordList().SetFlaggedById(1, False)
         Return MyBase.Guardar
     End Function
     Private Function ValidarDatosVentana(ByVal IndiceContenido As Long) As Boolean
-        If GetRecordList().mc(IndiceContenido) = False Then Return True
+        If GetRecordList().IsFlaggedById(IndiceContenido) = False Then Return True
         Select Case IndiceContenido
             Case 1
                 With FormManager.Connection.ValidarCamposVentana(Me, Campos, "3112", False)
                     If .Valido = False Then
-                        Call GetRecordList().ls(.IndiceContenido)
+                        Call GetRecordList().SelectByNumber(.IndiceContenido)
                         MsgBox(FormManager.Variables.MostrarSistema("615", .MensajeError), MsgBoxStyle.Information + MsgBoxStyle.DefaultButton1, "Aviso")
                         Call FormManager.Functions.DarFoco(.Objeto, True)
                         Return False
@@ -195,7 +195,7 @@ Public Class frmFormatoImpresion
         Return True
     End Function
     Private Function GuardarDatosVentana(ByVal IndiceContenido As Long) As Boolean
-        If GetRecordList().mc(IndiceContenido) = False Then Return True
+        If GetRecordList().IsFlaggedById(IndiceContenido) = False Then Return True
         Select Case IndiceContenido
             Case 1
                 Using Tabla As DataTable = FormManager.Connection.Consultar("SELECT * FROM catalogo WHERE Indice = " & Indice, "catalogo", True, True)
@@ -236,8 +236,8 @@ Public Class frmFormatoImpresion
         Call MostrarGuardar(True)
     End Sub
     Protected Overrides Sub Cancelar()
-        If GetRecordList().mc(1) = True Then
-            Call GetRecordList().mh(1, False)
+        If GetRecordList().IsFlaggedById(1) = True Then
+            Call GetRecordList().SetLockedById(1, False)
             Call SeleccionarContenido(1)
         End If
         Call MostrarGuardar(False)
@@ -297,7 +297,7 @@ Public Class frmFormatoImpresion
                 CheckOpcion1.Checked = False
                 CheckOpcion1.Visible = False
         End Select
-        Call GetRecordList().md(1, True)
+        Call GetRecordList().SetFlaggedById(1, True)
     End Sub
     Private Sub InicializarValoresTxts()
         ' Both measures are stored in the scaled form returned by EscalaPX. They are compared
@@ -384,7 +384,7 @@ Public Class frmFormatoImpresion
     End Sub
 
     Private Sub CheckOpciones_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckGeneral.CheckedChanged, CheckOpcion1.CheckedChanged, CheckOpcion3.CheckedChanged
-        Call GetRecordList().md(1, True)
+        Call GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Private Sub ButtonQuitarCabecera_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonQuitarCabecera.Click

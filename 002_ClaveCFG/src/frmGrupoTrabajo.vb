@@ -859,6 +859,15 @@ ContinuarOpcionesVentana:
         nBloqueoMarcado = False
     End Sub
 
+    ''' <summary>Checks react only while a list has focus, so filling the lists marks nothing.</summary>
+    Private Sub EntrarLista(ByVal sender As Object, ByVal e As EventArgs)
+        AddHandler CType(sender, ListView).ItemChecked, AddressOf lvw_ItemCheck
+    End Sub
+
+    Private Sub SalirLista(ByVal sender As Object, ByVal e As EventArgs)
+        RemoveHandler CType(sender, ListView).ItemChecked, AddressOf lvw_ItemCheck
+    End Sub
+
 
     Private Sub MarcarTodosClick(sender As Object, e As EventArgs) Handles btnMarcarTodos.Click
         ' Only the selected tab's list is affected.

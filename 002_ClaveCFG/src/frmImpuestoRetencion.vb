@@ -45,7 +45,7 @@ Public Class frmImpuestoRetencion
             BotonGeneral(tsBarra)
 
             ' The "Conceptos" menu entry is added only when the list holds no objects.
-            If GetRecordList().NumeroObjetos() = 0 Then AgregarMenuConfig("Conceptos", 1, 1)
+            If GetRecordList().GetItemCount() = 0 Then AgregarMenuConfig("Conceptos", 1, 1)
 
             MostrarGuardar(False)
 
@@ -56,7 +56,7 @@ Public Class frmImpuestoRetencion
         Else
 
             ' A nonzero tab locks its record before it is shown, and is locked only once.
-            If Not GetRecordList().Bloqueado(IndiceContenido) Then GetRecordList().Bloquear(IndiceContenido, True)
+            If Not GetRecordList().IsEnabledById(IndiceContenido) Then GetRecordList().SetEnabledById(IndiceContenido, True)
 
         End If
 
@@ -71,7 +71,7 @@ Public Class frmImpuestoRetencion
 
         ' A tab that has already been read is not reloaded, so unsaved edits survive switching
         ' tabs. Cancelar clears the flag to force a reread.
-        If GetRecordList().Leido(Ficha) Then Exit Sub
+        If GetRecordList().IsLockedById(Ficha) Then Exit Sub
 
         If Nuevo Then
             ' A new record also goes through the locking branch of ConfigurarToolBar.
@@ -79,8 +79,8 @@ Public Class frmImpuestoRetencion
 
             ocxCatalogoFiscal.CodigoFiscal = String.Empty
 
-            GetRecordList().AsignarModificado(1, False)
-            GetRecordList().AsignarLeido(1, True)
+            GetRecordList().SetFlaggedById(1, False)
+            GetRecordList().SetLockedById(1, True)
 
             MostrarGuardar(True)
         Else
@@ -98,18 +98,18 @@ Public Class frmImpuestoRetencion
                         With Tabla.Rows(0)
                             ' ValorImpVen is set only here. A new record keeps the Integer default
                             ' of 0, which hides the catalogue's save button in MostrarGuardar.
-                            ValorImpVen = CType(.Item(DrataLor.imImpuestos.Campos.ImpuestoVenta), Byte)
+                            ValorImpVen = CType(.Item(CamposImpuesto.ImpuestoVenta), Byte)
 
-                            ocxCatalogoFiscal.CodigoFiscal = CStr(.Item(DrataLor.imImpuestos.Campos.CodigoFiscal))
+                            ocxCatalogoFiscal.CodigoFiscal = CStr(.Item(CamposImpuesto.CodigoFiscal))
                         End With
                     End Using
 
             End Select
 
             ' Por si acaso, asignar que NO se han modificado los datos contenidos en los valores del diccionario
-            GetRecordList().AsignarModificado(Ficha, False)
+            GetRecordList().SetFlaggedById(Ficha, False)
 
-            GetRecordList().AsignarLeido(Ficha, True)
+            GetRecordList().SetLockedById(Ficha, True)
 
         End If
     End Sub
@@ -117,7 +117,7 @@ Public Class frmImpuestoRetencion
     Protected Overrides Function Guardar() As Boolean
 
         ' A new record the user never touched is not saved, and Guardar reports failure.
-        If Nuevo And Not GetRecordList().Modificado(1) Then Return False
+        If Nuevo And Not GetRecordList().IsFlaggedById(1) Then Return False
 
         ' Validation must run before Guardar_Ficha1 writes the row. Guardar_Ficha1 also parses
         ' txtPorcentaje with CDec, which throws on non-numeric text.
@@ -136,8 +136,8 @@ Public Class frmImpuestoRetencion
             AppGlobals.Functions.LimpiarVentana(Me)
 
             ' Volvemos a decirle que la ficha 1 está cargada como NO LEÍDA. Para que se cargue la setencia NUEVO
-            GetRecordList().MostrarFicha(1)
-            GetRecordList().AsignarLeido(1, False)
+            GetRecordList().SelectByNumber(1)
+            GetRecordList().SetLockedById(1, False)
 
             Cargar_Ficha(1)
         Else
@@ -146,7 +146,7 @@ Public Class frmImpuestoRetencion
             MostrarGuardar(False)
 
             'indicamos que la ficha está cargada como NO MODIFICADO.
-            GetRecordList().AsignarModificado(1, False)
+            GetRecordList().SetFlaggedById(1, False)
 
         End If
 
@@ -160,7 +160,7 @@ Public Class frmImpuestoRetencion
     Private Function Guardar_Ficha(ByVal Ficha As Long) As Boolean
 
         ' Si la ficha no ha sido modificada, no hay que guardar
-        If Not GetRecordList().Modificado(Ficha) Then Return True
+        If Not GetRecordList().IsFlaggedById(Ficha) Then Return True
 
         Select Case Ficha
             Case 1
@@ -175,7 +175,7 @@ Public Class frmImpuestoRetencion
                 ' PASO 1 --> VALIDAR QUE TODOS LOS DATOS SON CORRECTOS
                 With AppGlobals.Connection.ValidarCamposVentana(Me, Campos, cCadena, False)
                     If Not .Valido Then
-                        GetRecordList().MostrarFicha(.IndiceContenido)
+                        GetRecordList().SelectByNumber(.IndiceContenido)
                         MsgBox(AppGlobals.Variables.MostrarSistema("", CInt(.MensajeError)), MsgBoxStyle.Information, "Atención")
                         AppGlobals.Functions.DarFoco(.Objeto, True)
                         Return False
@@ -189,7 +189,7 @@ Public Class frmImpuestoRetencion
 
     Private Function Guardar_Ficha1(ByVal Ficha As Long) As Boolean
 
-        If Not GetRecordList().Modificado(Ficha) Then Return True
+        If Not GetRecordList().IsFlaggedById(Ficha) Then Return True
 
         Select Case Ficha
 
@@ -205,8 +205,8 @@ Public Class frmImpuestoRetencion
                     With Tabla.Rows(0)
                         ' PASO 3 --> CARGAMOS TODOS LOS DATOS EN EL RECORDSET
                         ' Campos que están relacionados con el ocx
-                        .Item(DrataLor.imImpuestos.Campos.NumeroConcepto) = ocxCatalogoFiscal.NombreConcepto
-                        .Item(DrataLor.imImpuestos.Campos.CodigoFiscal) = ocxCatalogoFiscal.CodigoFiscal
+                        .Item(CamposImpuesto.NumeroConcepto) = ocxCatalogoFiscal.NombreConcepto
+                        .Item(CamposImpuesto.CodigoFiscal) = ocxCatalogoFiscal.CodigoFiscal
 
                         ' PASO 2 --> CARGAMOS TODOS LOS DATOS EN LOS CAMPOS DEL RECORDSET
                         ' Carga de los valores en el Recordset desde la ventana.
@@ -216,11 +216,11 @@ Public Class frmImpuestoRetencion
                         AppGlobals.Connection.Guardar(cBloqueo, True)
 
                         ' PASO 5 --> CARGAMOS EL CÓDIGO DEL REGISTRO PRINCIPAL PARA PODER CONTROLAR CUANDO ESTE GUARDADO EL REGISTRO
-                        Indice = CType(.Item(DrataLor.imImpuestos.Campos.Numero), Long)
+                        Indice = CType(.Item(CamposImpuesto.Numero), Long)
 
                         ' Se actualiza la lista con los datos actualizados por la clase
                         ActualizarListaDatos(Indice,
-                            CType(.Item(DrataLor.imImpuestos.Campos.ImpuestoVenta), String) & cIgual & ocxCatalogoFiscal.NombreConcepto,
+                            CType(.Item(CamposImpuesto.ImpuestoVenta), String) & cIgual & ocxCatalogoFiscal.NombreConcepto,
                             Format(CDec(txtPorcentaje.Text), cNumero2Decimales),
                             String.Empty, String.Empty, String.Empty, String.Empty)
                     End With
@@ -258,8 +258,8 @@ Public Class frmImpuestoRetencion
     Protected Overrides Sub Cancelar()
         ' The tab is reread from the database only when something changed. Otherwise the controls
         ' already hold the stored values.
-        If GetRecordList().Modificado(1) Then
-            GetRecordList().AsignarLeido(1, False)
+        If GetRecordList().IsFlaggedById(1) Then
+            GetRecordList().SetLockedById(1, False)
             Cargar_Ficha(1)
         End If
         MostrarGuardar(False)
@@ -269,13 +269,13 @@ Public Class frmImpuestoRetencion
         ' Changes are ignored before the window is loaded or activated, and while it is being
         ' filled.
         If Not Cargado Or Cargando Or Not Activado Then Return
-        GetRecordList().AsignarModificado(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Private Sub ocxCatalogoFiscal_Modificado(ByVal Objeto As Object, ByVal bTamaño As Boolean) Handles ocxCatalogoFiscal.Modificado
         ' Any change in the catalogue control marks tab 1 as modified, without the Cargando check
         ' used for chkActivo.
-        GetRecordList().AsignarModificado(1, True)
+        GetRecordList().SetFlaggedById(1, True)
         SendKeys.Send(dcActualizarTamaño)
     End Sub
 

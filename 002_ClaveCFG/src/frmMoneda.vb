@@ -26,14 +26,14 @@ Public Class frmMoneda
 	Private Sub Contenido(ByVal IndiceContenido As Long)
 		If IndiceContenido = 0 Then
 			BotonGeneral(ToolBar)
-			If GetRecordList().MaximoContenido() = 0 Then
+			If GetRecordList().GetItemCount() = 0 Then
 				AgregarMenuConfig("Redondear", 1, 1)
 			End If
 			CatalogoFiscal.Iniciar(Connection, "MEX")
 			MostrarGuardar(False)
 
-		ElseIf Not GetRecordList().ContenidoCargado(IndiceContenido) Then
-			GetRecordList().SetContenidoCargado(IndiceContenido, True)
+		ElseIf Not GetRecordList().IsEnabledById(IndiceContenido) Then
+			GetRecordList().SetEnabledById(IndiceContenido, True)
 
 			Select Case IndiceContenido
 				Case 1
@@ -60,7 +60,7 @@ Public Class frmMoneda
 	End Sub
 
 	Private Sub Dato(ByVal IndiceContenido As Long)
-		If GetRecordList().DatoObtenido(IndiceContenido) Then Exit Sub
+		If GetRecordList().IsLockedById(IndiceContenido) Then Exit Sub
 
 		If Nuevo Then
 			Contenido(1)
@@ -69,8 +69,8 @@ Public Class frmMoneda
 			CentsNameLabel.Show()
 			ValorTextBox.Show()
 			CatalogoFiscal.CodigoFiscal = String.Empty
-			GetRecordList().SetDatoCargando(1, False)
-			GetRecordList().SetDatoObtenido(1, True)
+			GetRecordList().SetFlaggedById(1, False)
+			GetRecordList().SetLockedById(1, True)
 			MostrarGuardar(True)
 		Else
 			Select Case IndiceContenido
@@ -97,14 +97,14 @@ Public Class frmMoneda
 					End Using
 			End Select
 			AmountInWordsLabel.Text = Functions.CantidadLetra(0D, SingularNameTextBox.Text, PluralNameTextBox.Text, CentsNameTextBox.Text)
-			GetRecordList().SetDatoCargando(IndiceContenido, False)
-			GetRecordList().SetDatoObtenido(IndiceContenido, True)
+			GetRecordList().SetFlaggedById(IndiceContenido, False)
+			GetRecordList().SetLockedById(IndiceContenido, True)
 		End If
 	End Sub
 
 	Protected Overrides Function Guardar() As Boolean
 		' A new record with no edits returns False without validating or writing.
-		If Nuevo And Not GetRecordList().DatoCargando(1) Then Return False
+		If Nuevo And Not GetRecordList().IsFlaggedById(1) Then Return False
 		If Not ValidarDatos(1) Then Return False
 		If Not GuardarDato(1) Then Return False
 		' After a new record is saved, the form resets to Indice 0. DatoObtenido is cleared so
@@ -112,25 +112,25 @@ Public Class frmMoneda
 		If Nuevo Then
 			Indice = 0
 			Functions.LimpiarVentana(Me)
-			GetRecordList().SetContenidoActual(1)
-			GetRecordList().SetDatoObtenido(1, False)
+			GetRecordList().SelectByNumber(1)
+			GetRecordList().SetLockedById(1, False)
 			Dato(1)
 		Else
 			MostrarGuardar(False)
 		End If
-		GetRecordList().SetDatoCargando(1, False)
+		GetRecordList().SetFlaggedById(1, False)
 		Return MyBase.Guardar()
 	End Function
 
 	Private Function ValidarDatos(ByVal IndiceDato As Long) As Boolean
 		' If nothing was edited, there is nothing to check, and this counts as valid.
-		If Not GetRecordList().DatoCargando(IndiceDato) Then Return True
+		If Not GetRecordList().IsFlaggedById(IndiceDato) Then Return True
 		Dim mValidacion As DrataLor.Estructuras.ValidacionCampo
 		Select Case IndiceDato
 			Case 1
 				mValidacion = Connection.ValidarCamposVentana(Me, Campos, "Id", False)
 				If Not mValidacion.Valido Then
-					GetRecordList().SetContenidoActual(mValidacion.IndiceContenido)
+					GetRecordList().SelectByNumber(mValidacion.IndiceContenido)
 					MsgBox(Variables.MostrarSistema("MensajeCapturaObligatorio", CInt(mValidacion.MensajeError)), MsgBoxStyle.Information, "Sistema")
 					Functions.DarFoco(mValidacion.Objeto, True)
 					Return False
@@ -148,7 +148,7 @@ Public Class frmMoneda
 
 	Private Function GuardarDato(ByVal IndiceDato As Long) As Boolean
 		' If nothing was edited, nothing is written, and this counts as a successful save.
-		If Not GetRecordList().DatoCargando(IndiceDato) Then Return True
+		If Not GetRecordList().IsFlaggedById(IndiceDato) Then Return True
 		Dim Campo As DataRow, CampoTra As DataRow
 
 		Select Case IndiceDato
@@ -205,14 +205,14 @@ Public Class frmMoneda
 	End Sub
 
 	Protected Overrides Sub Cancelar()
-		If GetRecordList().DatoCargando(1) Then GetRecordList().SetDatoObtenido(1, False) : Dato(1)
+		If GetRecordList().IsFlaggedById(1) Then GetRecordList().SetLockedById(1, False) : Dato(1)
 		MostrarGuardar(False)
 	End Sub
 
 	Private Sub PanelClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CurrencyListView.SelectedIndexChanged
 		If Not Cargado Or Cargando Or Not Activado Then Exit Sub
 		If GuardarVisible Then
-			GetRecordList().SetDatoCargando(1, True)
+			GetRecordList().SetFlaggedById(1, True)
 			CurrencyListView.BackColor = Colors.FondoVentana(False)
 		End If
 	End Sub
@@ -237,7 +237,7 @@ Public Class frmMoneda
 	End Sub
 
 	Private Sub CatalogoFiscalModificado(ByVal sender As Object, ByVal Evento As Boolean) Handles CatalogoFiscal.Modificado
-		GetRecordList().SetDatoCargando(1, True)
+		GetRecordList().SetFlaggedById(1, True)
 		System.Windows.Forms.SendKeys.Send("{ENTER}")
 	End Sub
 End Class

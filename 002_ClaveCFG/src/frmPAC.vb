@@ -31,7 +31,7 @@ Public Class frmPAC
             Case 0
 
                 BotonGeneral(tlsCFG_Herramientas)
-                If TipoIdentificadorFiscal() = 0 Then
+                If GetRecordList().GetItemCount() = 0 Then
 
                     AgregarMenuConfig(FormManager.Languages.MensajePantalla(1383), 1, 1)
 
@@ -47,10 +47,10 @@ Public Class frmPAC
                 rdbServicio_Demo.Visible = SessionManager.FeatureFlags(3)
 
                 'Si el contenido se esta modificando, no tocamos nada
-                If GetRecordList().Modificando(ID) Then Exit Sub
+                If GetRecordList().IsEnabledById(ID) Then Exit Sub
 
                 'Ocultamos el último y mostramos el seleccionado
-                GetRecordList().Mostrar(ID, True)
+                GetRecordList().SetEnabledById(ID, True)
 
         End Select
 
@@ -58,16 +58,15 @@ Public Class frmPAC
 
     Private Sub CargarDatos(ByVal ID As Long)
 
-        If GetRecordList().CargandoDatos(ID) Then Exit Sub
+        If GetRecordList().IsLockedById(ID) Then Exit Sub
 
         If Nuevo Then
 
             ' A new record is shown marked as unmodified, so Guardar returns False until the user
             ' edits something.
             CargarContenido(1)
-            GetRecordList().Modificado(1) = False
-            GetRecordList().Cargado(1) = True
-
+            GetRecordList().SetFlaggedById(1, False)
+            GetRecordList().SetLockedById(1, True)
             MostrarGuardar(True)
 
         Else
@@ -89,9 +88,8 @@ Public Class frmPAC
 
             End Select
 
-            GetRecordList().Modificado(ID) = False
-            GetRecordList().Cargado(ID) = True
-
+            GetRecordList().SetFlaggedById(ID, False)
+            GetRecordList().SetLockedById(ID, True)
         End If
 
     End Sub
@@ -99,7 +97,7 @@ Public Class frmPAC
     Protected Overrides Function Guardar() As Boolean
 
         ' A new record that was never edited is not saved.
-        If Nuevo And Not GetRecordList().Modificado(1) Then Return False
+        If Nuevo And Not GetRecordList().IsFlaggedById(1) Then Return False
         If Not ValidarDatos(1) Then Return False
         If Not GuardarDatos(1) Then Return False
 
@@ -111,8 +109,7 @@ Public Class frmPAC
         End If
 
         MostrarGuardar(False)
-        GetRecordList().Modificado(1) = False
-
+        GetRecordList().SetFlaggedById(1, False)
         Return MyBase.Guardar
 
     End Function
@@ -120,7 +117,7 @@ Public Class frmPAC
     Private Function ValidarDatos(ByVal ID As Long) As Boolean
 
         'Si el contenido no ha sido modificado, es valido
-        If Not GetRecordList().Modificado(ID) Then Return True
+        If Not GetRecordList().IsFlaggedById(ID) Then Return True
         Select Case ID
 
             Case 1
@@ -128,7 +125,7 @@ Public Class frmPAC
                 Dim v As ValidacionCampo = FormManager.Connection.ValidarCamposVentana(Me, Campos, "pnlLienzo", False)
                 If Not v.Valido Then
 
-                    GetRecordList().Foco(v.IndiceContenido)
+                    GetRecordList().SelectByNumber(v.IndiceContenido)
                     MsgBox(FormManager.Variables.MostrarSistema("Mensajeria", v.MensajeError), MsgBoxStyle.Information, NombreAplicacion)
                     FormManager.Functions.DarFoco(v.Objeto, True)
                     Return False
@@ -175,7 +172,7 @@ Public Class frmPAC
         Dim oRow As DataRow
 
         'Si el contenido no ha sido modificado, es valido
-        If Not GetRecordList().Modificado(ID) Then Return True
+        If Not GetRecordList().IsFlaggedById(ID) Then Return True
         Select Case ID
 
             Case 1
@@ -237,11 +234,11 @@ Public Class frmPAC
 
     Protected Overrides Sub Cancelar()
 
-        If GetRecordList().Modificado(1) Then
+        If GetRecordList().IsFlaggedById(1) Then
 
             ' Clearing Cargado makes CargarDatos read the record from the database again, dropping
             ' the edits.
-            GetRecordList().Cargado(1) = False
+            GetRecordList().SetLockedById(1, False)
             CargarDatos(1)
 
         End If
@@ -261,8 +258,7 @@ Public Class frmPAC
             If .ReadOnly Or Cargando Or Not Cargado Or .Tag Is Nothing Then Exit Sub
 
             Select Case .Name
-                Case txtUsuario.Name, txtPassword.Name : GetRecordList().Modificado(1) = True
-
+                Case txtUsuario.Name, txtPassword.Name : GetRecordList().SetFlaggedById(1, True)
             End Select
 
         End With
@@ -271,7 +267,7 @@ Public Class frmPAC
 
     Private Sub rdbServicioElegido_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles rdbServicio_Produccion.CheckedChanged, rdbServicio_Prueba.CheckedChanged
 
-        GetRecordList().Modificado(1) = True
+        GetRecordList().SetFlaggedById(1, True)
         With DirectCast(sender, RadioButton)
 
             If .Text.Length = 0 Then
@@ -286,8 +282,7 @@ Public Class frmPAC
 
     Private Sub chkActivar_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkActivar.CheckedChanged
 
-        GetRecordList().Modificado(1) = True
-
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
 End Class

@@ -56,7 +56,7 @@ Public Class frmPersonal
         If e = 0 Then
             Call CargarDetalles()
             BotonGeneral(tsgGrupo)
-            If Me.GetRecordList().lw() = 0 Then
+            If Me.GetRecordList().GetItemCount() = 0 Then
                 AgregarMenuConfig(StringResolver.Decode(-2072621196), 1, 1)
                 If Not Nuevo Then
                     AgregarMenuConfig(StringResolver.Decode(-2072628513), 2, 2)
@@ -78,8 +78,8 @@ Public Class frmPersonal
                 Me.chkDocumento2.Hide()
             End If
         Else
-            If Me.GetRecordList().mk(e) Then Exit Sub
-            Me.GetRecordList().ml(e, True)
+            If Me.GetRecordList().IsEnabledById(e) Then Exit Sub
+            Me.GetRecordList().SetEnabledById(e, True)
 
             Select Case e
                 Case 2
@@ -89,7 +89,7 @@ Public Class frmPersonal
     End Sub
 
     Private Sub CargarContenido(ByVal e As Long)
-        If Me.GetRecordList().mg(e) Then
+        If Me.GetRecordList().IsLockedById(e) Then
             Exit Sub
         End If
 
@@ -102,10 +102,10 @@ Public Class frmPersonal
             Me.cmdFecha.Tag = Now
             Me.txtUsuario.Text = FormManager.Variables.MostrarUsuario(FormManager.Connection, 0)
             Me.txtDato7.Text = StringResolver.Decode(-2072638178)
-            Me.GetRecordList().md(1, False)
-            Me.GetRecordList().md(5, False)
-            Me.GetRecordList().mh(1, True)
-            Me.GetRecordList().mh(5, True)
+            Me.GetRecordList().SetFlaggedById(1, False)
+            Me.GetRecordList().SetFlaggedById(5, False)
+            Me.GetRecordList().SetLockedById(1, True)
+            Me.GetRecordList().SetLockedById(5, True)
             Me.MostrarGuardar(True)
             Exit Sub
         End If
@@ -137,12 +137,12 @@ Public Class frmPersonal
                 mDocumentos.AgregarDocumentos(Estructuras.dcTipoObjeto.Identidad, Me.Indice, 0, 0, 0, True)
         End Select
 
-        Me.GetRecordList().md(e, False)
-        Me.GetRecordList().mh(e, True)
+        Me.GetRecordList().SetFlaggedById(e, False)
+        Me.GetRecordList().SetLockedById(e, True)
     End Sub
 
     Protected Overrides Function Guardar() As Boolean
-        If Me.Nuevo And Not Me.GetRecordList().mc(1) Then Return False
+        If Me.Nuevo And Not Me.GetRecordList().IsFlaggedById(1) Then Return False
         If Not DatosValidos(1) Then Return False
         If Not DatosValidos(5) Then Return False
         If Not Guardado(1) Then Return False
@@ -152,27 +152,27 @@ Public Class frmPersonal
             Me.Nuevo = False
             AgregarMenuConfig(StringResolver.Decode(-2072628513), 2, 2)
 
-            Me.GetRecordList().lk(True)
-            Me.GetRecordList().ls(1)
+            Me.GetRecordList().SetHighlighted(True)
+            Me.GetRecordList().SelectByNumber(1)
             FormManager.RekeyForm(Me.Name, Me.Empresa, Me.Indice, 0)
         End If
 
         MostrarGuardar(False)
 
-        Me.GetRecordList().md(1, False)
-        Me.GetRecordList().md(5, False)
+        Me.GetRecordList().SetFlaggedById(1, False)
+        Me.GetRecordList().SetFlaggedById(5, False)
 
         Return MyBase.Guardar
     End Function
 
     Private Function DatosValidos(ByVal e As Long) As Boolean
-        If Not Me.GetRecordList().mc(e) Then Return True
+        If Not Me.GetRecordList().IsFlaggedById(e) Then Return True
 
         Select Case e
             Case 1
                 Dim mValidacion As Estructuras.ValidacionCampo = FormManager.Connection.ValidarCamposVentana(Me, Campos, StringResolver.Decode(-2072579531), False)
                 If Not mValidacion.Valido Then
-                    Me.GetRecordList().ls(mValidacion.IndiceContenido)
+                    Me.GetRecordList().SelectByNumber(mValidacion.IndiceContenido)
                     MsgBox(FormManager.Variables.MostrarSistema(StringResolver.Decode(-2072623998), CInt(mValidacion.MensajeError)), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
                     FormManager.Functions.DarFoco(mValidacion.Objeto, True)
                     Return False
@@ -180,7 +180,7 @@ Public Class frmPersonal
 
                 If CLng(Me.txtUsuario.Tag) > 0 Then
                     If FormManager.Connection.Duplicado(StringResolver.Decode(-2072579572) & Me.Empresa & StringResolver.Decode(-2072579509) & CLng(Me.txtUsuario.Tag) & StringResolver.Decode(-2072618137), Me.Indice) Then
-                        Me.GetRecordList().ls(1)
+                        Me.GetRecordList().SelectByNumber(1)
                         MsgBox(FormManager.Languages.MensajePantallaReferencia(Me.Name, StringResolver.Decode(-2072623920), 2, String.Empty), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
                         FormManager.Functions.DarFoco(Me.txtUsuario, False)
                         Return False
@@ -189,7 +189,7 @@ Public Class frmPersonal
 
                 If Me.txtDocumento1.Text.Length > 0 Then
                     If FormManager.Connection.Duplicado(StringResolver.Decode(-2072579395) & Me.Empresa & StringResolver.Decode(-2072579336) & Me.txtDocumento1.Text.Replace("'", "''") & StringResolver.Decode(-2072616111), Me.Indice) Then
-                        Me.GetRecordList().ls(1)
+                        Me.GetRecordList().SelectByNumber(1)
                         MsgBox(FormManager.Languages.MensajePantallaReferencia(Me.Name, StringResolver.Decode(-2072623920), 3, String.Empty), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
                         FormManager.Functions.DarFoco(Me.txtDocumento1, False)
                         Return False
@@ -197,7 +197,7 @@ Public Class frmPersonal
                 End If
                 If Me.txtDocumento2.Text.Length > 0 Then
                     If FormManager.Connection.Duplicado(StringResolver.Decode(-2072579395) & Me.Empresa & StringResolver.Decode(-2072579366) & Me.txtDocumento2.Text.Replace("'", "''") & StringResolver.Decode(-2072616111), Me.Indice) Then
-                        Me.GetRecordList().ls(1)
+                        Me.GetRecordList().SelectByNumber(1)
                         MsgBox(FormManager.Languages.MensajePantallaReferencia(Me.Name, StringResolver.Decode(-2072623920), 4, String.Empty), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
                         FormManager.Functions.DarFoco(Me.txtDocumento2, False)
                         Return False
@@ -205,7 +205,7 @@ Public Class frmPersonal
                 End If
                 If Me.txtDocumento3.Text.Length > 0 Then
                     If FormManager.Connection.Duplicado(StringResolver.Decode(-2072579395) & Me.Empresa & StringResolver.Decode(-2072588996) & Me.txtDocumento3.Text.Replace("'", "''") & StringResolver.Decode(-2072616111), Me.Indice) Then
-                        Me.GetRecordList().ls(1)
+                        Me.GetRecordList().SelectByNumber(1)
                         MsgBox(FormManager.Languages.MensajePantallaReferencia(Me.Name, StringResolver.Decode(-2072623920), 5, String.Empty), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
                         FormManager.Functions.DarFoco(Me.txtDocumento3, False)
                         Return False
@@ -213,7 +213,7 @@ Public Class frmPersonal
                 End If
                 If Me.txtDocumento4.Text.Length > 0 Then
                     If FormManager.Connection.Duplicado(StringResolver.Decode(-2072579395) & Me.Empresa & StringResolver.Decode(-2072589026) & Me.txtDocumento4.Text.Replace("'", "''") & StringResolver.Decode(-2072616111), Me.Indice) Then
-                        Me.GetRecordList().ls(1)
+                        Me.GetRecordList().SelectByNumber(1)
                         MsgBox(FormManager.Languages.MensajePantallaReferencia(Me.Name, StringResolver.Decode(-2072623920), 6, String.Empty), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
                         FormManager.Functions.DarFoco(Me.txtDocumento4, False)
                         Return False
@@ -225,7 +225,7 @@ Public Class frmPersonal
     End Function
 
     Private Function Guardado(ByVal e As Long) As Boolean
-        If Not Me.GetRecordList().mc(e) Then Return True
+        If Not Me.GetRecordList().IsFlaggedById(e) Then Return True
 
         Select Case e
             Case 1
@@ -239,7 +239,7 @@ Public Class frmPersonal
                 End If
 
                 If FormManager.Connection.Duplicado(StringResolver.Decode(-2072588944) & Me.Empresa & StringResolver.Decode(-2072588865) & Valor.Replace("'", "''") & StringResolver.Decode(-2072616111), Me.Indice) Then
-                    Me.GetRecordList().lr(StringResolver.Decode(-2072621196))
+                    Me.GetRecordList().SelectByName(StringResolver.Decode(-2072621196))
                     MsgBox(FormManager.Languages.MensajePantallaReferencia(Me.Name, StringResolver.Decode(-2072623920), 1, String.Empty), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
                     FormManager.Functions.DarFoco(Me.txtClave, False)
                     Return False
@@ -370,13 +370,13 @@ Public Class frmPersonal
     End Sub
 
     Protected Overrides Sub Cancelar()
-        If Me.GetRecordList().mc(1) Then
-            Me.GetRecordList().mh(1, False)
+        If Me.GetRecordList().IsFlaggedById(1) Then
+            Me.GetRecordList().SetLockedById(1, False)
             CargarContenido(1)
         End If
 
-        If Me.GetRecordList().mc(5) Then
-            Me.GetRecordList().mh(5, False)
+        If Me.GetRecordList().IsFlaggedById(5) Then
+            Me.GetRecordList().SetLockedById(5, False)
             CargarContenido(5)
         End If
 
@@ -386,7 +386,7 @@ Public Class frmPersonal
     Private Sub Opcion_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbnGrupo1A.CheckedChanged, rbnGrupo1B.CheckedChanged, rbnGrupo2A.CheckedChanged, rbnGrupo2B.CheckedChanged
         If Not Me.Cargado Or Cargando Then Exit Sub
         CType(sender, Control).Parent.BackColor = FormManager.Colors.FondoVentana(False)
-        Me.GetRecordList().md(1, True)
+        Me.GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Protected Overrides Sub Texto_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -524,7 +524,7 @@ Public Class frmPersonal
         FormManager.Functions.DarFoco(Me.txtClave, False)
         UnatCelValores = Nothing
 
-        Me.GetRecordList().md(1, True)
+        Me.GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Protected Overrides Sub BorrarPrincipal()
@@ -535,7 +535,7 @@ Public Class frmPersonal
     End Sub
 
     Private Sub Documento_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkDocumento4.CheckedChanged, chkDocumento3.CheckedChanged, chkDocumento2.CheckedChanged, chkDocumento1.CheckedChanged
-        Me.GetRecordList().md(1, True)
+        Me.GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Protected Overrides Sub MostrarGuardar(ByVal Valor As Boolean)
@@ -568,7 +568,7 @@ Public Class frmPersonal
         Me.cmdFecha.Tag = Fecha
         Me.cmdFecha.Text = FormManager.Functions.Formato(Fecha, Estructuras.tvTipoCampo.Fecha, 0, True, False)
         Me.lblEdad.Text = FormManager.Functions.EdadTotal(Fecha, 1)
-        Me.GetRecordList().md(1, True)
+        Me.GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Private Sub Texto_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtColonia.KeyDown, txtMunicipio.KeyDown, txtEstado.KeyDown, txtCodigoPostal.KeyDown

@@ -49,7 +49,7 @@ Public Class frmPregunta
                 BotonGeneral(TitleToolStrip)
                 ' The config menu is added only while the record list has no tabs, so repeated
                 ' calls do not duplicate it.
-                If GetRecordList().CantidadFichas() = 0 Then
+                If GetRecordList().GetItemCount() = 0 Then
                     AgregarMenuConfig(sDatos, 1, 1)
 
                 End If
@@ -72,8 +72,8 @@ Public Class frmPregunta
                 End With
             Case Else
                 ' Repeated calls for an existing tab return without adding it again.
-                If GetRecordList().EncontrarFicha(IndiceContenido) Then Exit Sub
-                GetRecordList().AgregarFicha(IndiceContenido, True)
+                If GetRecordList().IsEnabledById(IndiceContenido) Then Exit Sub
+                GetRecordList().SetEnabledById(IndiceContenido, True)
         End Select
     End Sub
 
@@ -81,7 +81,7 @@ Public Class frmPregunta
     Const sIncluir As String = "Incluir"
 
     Private Sub CargarFicha(ByVal IndiceContenido As Long)
-        If GetRecordList().FichaCargada(IndiceContenido) Then Exit Sub
+        If GetRecordList().IsLockedById(IndiceContenido) Then Exit Sub
         Dim I As Integer
 
         If Nuevo Then
@@ -97,9 +97,8 @@ Public Class frmPregunta
             ' The new tab is marked loaded and unmodified, so Guardar skips saving until a grid
             ' edit sets LineaModificada.
             AgregarFichas(1)
-            GetRecordList().LineaModificada(1) = False
-            GetRecordList().FichaCargada(1) = True
-
+            GetRecordList().SetFlaggedById(1, False)
+            GetRecordList().SetLockedById(1, True)
             MostrarGuardar(True)
 
         Else
@@ -130,9 +129,8 @@ Public Class frmPregunta
                         If dtPreguntas IsNot Nothing Then dtPreguntas.Dispose()
                     End Try
             End Select
-            GetRecordList().LineaModificada(IndiceContenido) = False
-            GetRecordList().FichaCargada(IndiceContenido) = True
-
+            GetRecordList().SetFlaggedById(IndiceContenido, False)
+            GetRecordList().SetLockedById(IndiceContenido, True)
         End If
     End Sub
 
@@ -140,7 +138,7 @@ Public Class frmPregunta
     Protected Overrides Function Guardar() As Boolean
         ' A new question the user never edited is not saved, and Exit Function leaves the result
         ' False.
-        If Nuevo And Not GetRecordList().LineaModificada(1) Then Exit Function
+        If Nuevo And Not GetRecordList().IsFlaggedById(1) Then Exit Function
         If Not ValidarDatos(1) Then Exit Function
         If Not GuardarDatos(1) Then Exit Function
         ' Raised after GuardarDatos has refreshed Indice, so listeners of a new question receive
@@ -148,12 +146,11 @@ Public Class frmPregunta
         RaiseEvent PreguntaGuardado(Indice, QuestionBox.Text, Nuevo)
 
         If Nuevo Then
-            GetRecordList().LineaModificada(1) = False
+            GetRecordList().SetFlaggedById(1, False)
             Me.Close()
         Else
             MostrarGuardar(False)
-            GetRecordList().LineaModificada(1) = False
-
+            GetRecordList().SetFlaggedById(1, False)
         End If
 
         Return MyBase.Guardar()
@@ -161,19 +158,19 @@ Public Class frmPregunta
 
     Private Function ValidarDatos(ByVal Ficha As Long) As Boolean
         ' An unchanged tab passes validation without running any checks.
-        If GetRecordList().LineaModificada(Ficha) = False Then Return True
+        If GetRecordList().IsFlaggedById(Ficha) = False Then Return True
 
         Select Case Ficha
             Case 1
                 Dim Res As DrataLor.Estructuras.ValidacionCampo = Connection.ValidarCamposVentana(Me, Campos, "Pregunta", False)
                 If Not Res.Valido Then
-                    GetRecordList().MostrarFicha(Res.IndiceContenido)
+                    GetRecordList().SelectByNumber(Res.IndiceContenido)
                     MsgBox(Variables.MostrarSistema("24", Res.MensajeError), MsgBoxStyle.Information, MyApplication.Titulo)
                     Functions.DarFoco(Res.Objeto, True)
                     Return False
                 End If
                 If Not ValidarCeldasCaptura(CaptureGrid, Ficha, True) Then
-                    GetRecordList().MostrarFicha(1)
+                    GetRecordList().SelectByNumber(1)
                     Return False
                 End If
         End Select
@@ -183,7 +180,7 @@ Public Class frmPregunta
     Private Function GuardarDatos(ByVal Ficha As Long) As Boolean
         Dim drPrincipal As DataRow
 
-        If GetRecordList().LineaModificada(Ficha) = False Then Return True
+        If GetRecordList().IsFlaggedById(Ficha) = False Then Return True
 
         Select Case Ficha
             Case 1
@@ -240,10 +237,10 @@ Public Class frmPregunta
     End Sub
 
     Protected Overrides Sub Cancelar()
-        If GetRecordList().LineaModificada(1) Then
+        If GetRecordList().IsFlaggedById(1) Then
             ' Clearing the loaded flag gets CargarFicha past its early exit; an existing question
             ' is reread, a new one goes back to ten blank rows.
-            GetRecordList().FichaCargada(1) = False
+            GetRecordList().SetLockedById(1, False)
             'Recargar datos
             CargarFicha(1)
         End If
@@ -282,7 +279,7 @@ Public Class frmPregunta
     Private Sub CaptureGrid_CampoModificado(ByVal sender As objCaptura.Captura, ByVal NombreCampo As String, ByVal Linea As Integer) Handles CaptureGrid.CampoModificado
         ' Any grid edit marks tab 1 as changed, and ValidarDatos and GuardarDatos do nothing
         ' without that flag.
-        GetRecordList().LineaModificada(1) = True
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Private Sub CaptureGrid_Errores(ByVal sender As objCaptura.Captura, ByVal NombreCampo As String, ByVal Linea As Integer, ByRef Valor As Object, ByVal Error1 As objCaptura.Captura.celError) Handles CaptureGrid.Errores

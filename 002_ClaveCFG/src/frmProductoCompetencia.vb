@@ -35,21 +35,21 @@ Public Class frmProductoCompetencia
         Select Case Contenido
             Case 0
                 BotonGeneral(stsSegundario)
-                If GetRecordList.lw = 0 Then
+                If GetRecordList.GetItemCount = 0 Then
                     AgregarMenuConfig("Objetos", 1, 1)
                 End If
                 MostrarGuardar(False)
 
             Case Else
-                If GetRecordList.mk(Contenido) = True Then
+                If GetRecordList.IsEnabledById(Contenido) = True Then
                     Exit Sub
                 End If
-                GetRecordList.ml(Contenido, True)
+                GetRecordList.SetEnabledById(Contenido, True)
         End Select
     End Sub
 
     Private Sub ModificarContenido(ByVal Contenido As Long)
-        If GetRecordList.mg(Contenido) = True Then
+        If GetRecordList.IsLockedById(Contenido) = True Then
             Exit Sub
         End If
 
@@ -61,12 +61,12 @@ Public Class frmProductoCompetencia
                         FormManager.Connection.CargarCamposVentana(Me, Campos, dtCatalogo, "vwCDEC_ProductoCompetencia", False)
                     End Using
             End Select
-            GetRecordList.md(Contenido, False)
-            GetRecordList.mh(Contenido, True)
+            GetRecordList.SetFlaggedById(Contenido, False)
+            GetRecordList.SetLockedById(Contenido, True)
         Else
             CargarContenido(1)
-            GetRecordList.md(1, False)
-            GetRecordList.mh(1, True)
+            GetRecordList.SetFlaggedById(1, False)
+            GetRecordList.SetLockedById(1, True)
             MostrarGuardar(True)
         End If
     End Sub
@@ -74,9 +74,9 @@ Public Class frmProductoCompetencia
     Protected Overrides Function Guardar() As Boolean
         Dim ctlControl As Control
 
-        ' A new record is refused unless GetRecordList.mc(1) is True, because GuardarValidacion
+        ' A new record is refused unless GetRecordList.IsFlaggedById(1) is True, because GuardarValidacion
         ' and GuardarContenido return True without writing anything when it is False.
-        If Nuevo = True And GetRecordList.mc(1) = False Then
+        If Nuevo = True And GetRecordList.IsFlaggedById(1) = False Then
             Return False
         End If
 
@@ -91,20 +91,20 @@ Public Class frmProductoCompetencia
             Indice = 0
             ctlControl = Me
             FormManager.Functions.LimpiarVentana(ctlControl)
-            GetRecordList.ls(1)
-            GetRecordList.mh(1, False)
-            GetRecordList.md(1, False)
+            GetRecordList.SelectByNumber(1)
+            GetRecordList.SetLockedById(1, False)
+            GetRecordList.SetFlaggedById(1, False)
             ModificarContenido(1)
         Else
             MostrarGuardar(False)
-            GetRecordList.md(1, False)
+            GetRecordList.SetFlaggedById(1, False)
         End If
 
         Return MyBase.Guardar()
     End Function
 
     Private Function GuardarValidacion(ByVal Contenido As Long) As Boolean
-        If GetRecordList.mc(Contenido) = False Then Return True
+        If GetRecordList.IsFlaggedById(Contenido) = False Then Return True
 
         Select Case Contenido
             Case 1
@@ -112,7 +112,7 @@ Public Class frmProductoCompetencia
                 If resValidacionCampo.Valido = False Then
                     ' The content holding the failing field is shown before the message and focus
                     ' move to it.
-                    GetRecordList.ls(resValidacionCampo.IndiceContenido)
+                    GetRecordList.SelectByNumber(resValidacionCampo.IndiceContenido)
                     MsgBox(FormManager.Variables.MostrarSistema("Sistema", resValidacionCampo.MensajeError), MsgBoxStyle.Information, CurrentApp)
                     FormManager.Functions.DarFoco(resValidacionCampo.Objeto, True)
                     Return False
@@ -122,7 +122,7 @@ Public Class frmProductoCompetencia
     End Function
 
     Private Function GuardarContenido(ByVal Contenido As Long) As Boolean
-        If GetRecordList.mc(Contenido) = False Then Return True
+        If GetRecordList.IsFlaggedById(Contenido) = False Then Return True
 
         Select Case Contenido
             Case 1
@@ -172,8 +172,8 @@ Public Class frmProductoCompetencia
     End Sub
 
     Protected Overrides Sub Cancelar()
-        If Me.GetRecordList.mc(1) = True Then
-            Me.GetRecordList.mh(1, False)
+        If Me.GetRecordList.IsFlaggedById(1) = True Then
+            Me.GetRecordList.SetLockedById(1, False)
             ' For an existing record this reloads content 1 from the view, discarding unsaved
             ' edits.
             ModificarContenido(1)

@@ -67,7 +67,7 @@ Partial Public Class frmProveedorServicio
             
             ' The Conceptos tab is added only when the list has no tabs yet, so repeated setup
             ' does not duplicate it.
-            If GetRecordList.TotalFichas() = 0 Then Call AgregarMenuConfig("Conceptos", 1, 1)
+            If GetRecordList.GetItemCount() = 0 Then Call AgregarMenuConfig("Conceptos", 1, 1)
   
             GetCustomerCode1.Iniciar(FormManager.Connection, My.Application.Info, Empresa, dcTipoObjeto.dcCliente, False, False)
             GetCustomerCode1.MostrarRazonSocial = True
@@ -127,9 +127,9 @@ Partial Public Class frmProveedorServicio
         Else
 
             ' An index that is already a tab page returns here without being selected again.
-            If GetRecordList.EsTabPage(IndiceContenido) Then Exit Sub
+            If GetRecordList.IsEnabledById(IndiceContenido) Then Exit Sub
 
-            GetRecordList.SeleccionarTabPage(IndiceContenido, True)
+            GetRecordList.SetEnabledById(IndiceContenido, True)
 
         End If
 
@@ -139,7 +139,7 @@ Partial Public Class frmProveedorServicio
     Private Sub ConfigurarControles(ByVal IndiceContenido As Long)
 
         ' A tab whose fields are already loaded is not queried again.
-        If GetRecordList.CamposCargados(IndiceContenido) Then Exit Sub
+        If GetRecordList.IsLockedById(IndiceContenido) Then Exit Sub
 
         If Nuevo Then
 
@@ -159,8 +159,8 @@ Partial Public Class frmProveedorServicio
                     GetTextBox2.Text = StringResolver.Decode(-2072589699)
             End Select
 
-            GetRecordList.CampoCargado(1, False)
-            GetRecordList.EnableTabPage(1, True)
+            GetRecordList.SetFlaggedById(1, False)
+            GetRecordList.SetLockedById(1, True)
             Me.MostrarGuardar(True)
 
         Else
@@ -322,8 +322,8 @@ Partial Public Class frmProveedorServicio
 
             ' The tab's fields are recorded as loaded, which the check at the top of
             ' ConfigurarControles reads.
-            GetRecordList.CampoCargado(IndiceContenido, False)
-            GetRecordList.EnableTabPage(IndiceContenido, True)
+            GetRecordList.SetFlaggedById(IndiceContenido, False)
+            GetRecordList.SetLockedById(IndiceContenido, True)
 
         End If
 
@@ -333,7 +333,7 @@ Partial Public Class frmProveedorServicio
     Protected Overrides Function Guardar() As Boolean
 
         ' The Conceptos tab is checked for required values only when the record is new.
-        If Nuevo And Not GetRecordList.ValidarGuardar(1) Then Return False
+        If Nuevo And Not GetRecordList.IsFlaggedById(1) Then Return False
 
         If ValidateBeforeAction(1) = False Then Return False
 
@@ -362,7 +362,7 @@ Partial Public Class frmProveedorServicio
         End If
 
         ' After saving, tab 1 is recorded as loaded again and the save button is hidden.
-        GetRecordList.CampoCargado(1, False)
+        GetRecordList.SetFlaggedById(1, False)
 
         Call MostrarGuardar(False)
 

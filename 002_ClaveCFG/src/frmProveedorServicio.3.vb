@@ -10,7 +10,7 @@ Partial Public Class frmProveedorServicio
     Private Function ValidateBeforeAction(ByVal e As Long) As Boolean
 
         ' When this check on e is false, no validation runs and the action is allowed.
-        If Not GetRecordList().mc(e) Then
+        If Not GetRecordList().IsFlaggedById(e) Then
             Return True
         End If
 
@@ -35,7 +35,7 @@ Partial Public Class frmProveedorServicio
                     End If
 
                     If mostrarMensaje = 1 Then
-                        GetRecordList().ls(asuperCurrent.IndiceContenido)
+                        GetRecordList().SelectByNumber(asuperCurrent.IndiceContenido)
                         MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.Decode(-2072623998), asuperCurrent.MensajeError) _
                                 , MsgBoxStyle.Information _
                                 , StringDecoder.Decode(-2072613549))

@@ -12,7 +12,7 @@ Partial Public Class frmProveedorServicio
 	 ByVal seccion As Long) _
 	 As Boolean
 
-		If GetRecordList().IsModified(seccion) = False Then Return True
+		If GetRecordList().IsFlaggedById(seccion) = False Then Return True
 
 		' Only section 1 writes anything. Any other modified section returns True without changes.
 		Select Case seccion

@@ -123,13 +123,19 @@ Partial Public Class frmProveedorServicio
     Protected Overloads Overrides Sub Cancelar()
         ' Only a record still marked as new is restored; an existing record keeps its fields when
         ' editing is cancelled.
-        If Me.GetRecordList().IsNew(1) Then
-            Me.GetRecordList().SetNew(1, False)
+        If Me.GetRecordList().IsFlaggedById(1) Then
+            Me.GetRecordList().SetFlaggedById(1, False)
             Me.RestoreRecord(1)
         End If
 
         'Mostramos los controles de guardado
         MostrarGuardar(False)
+    End Sub
+
+    ''' <summary>Loads the tab's stored values again, over the cancelled edits.</summary>
+    Private Sub RestoreRecord(ByVal IndiceContenido As Long)
+        GetRecordList().SetLockedById(IndiceContenido, False)
+        ConfigurarControles(IndiceContenido)
     End Sub
 #End Region
 
@@ -228,7 +234,7 @@ Partial Public Class frmProveedorServicio
                 Next
 
                 FormManager.Functions.DarFoco(ListaDestino, False)
-                GetRecordList().MarkChanged(1, True)
+                GetRecordList().SetFlaggedById(1, True)
 
             Case 2, 3, 4, 5
                 'Producto
@@ -270,7 +276,7 @@ Partial Public Class frmProveedorServicio
                 End Select
 
                 'Marcar el contenido como que ha cambiado.
-                GetRecordList().MarkChanged(1, True)
+                GetRecordList().SetFlaggedById(1, True)
 
         End Select
     End Sub
@@ -283,7 +289,7 @@ Partial Public Class frmProveedorServicio
         End Select
 
         'Marcar el contenido como que ha cambiado.
-        GetRecordList().MarkChanged(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 #End Region
 
@@ -310,12 +316,12 @@ Partial Public Class frmProveedorServicio
 
     Private Sub OnFocusEntered(ByVal sender As System.Object, ByVal Valor As Boolean)
         ' Entering the control counts as a change before focus moves on to the grid.
-        Me.GetRecordList().MarkChanged(1, True)
+        Me.GetRecordList().SetFlaggedById(1, True)
         FormManager.Functions.DarFoco(Me.GetGrid1(), False)
     End Sub
 
     Private Sub OnFocusLeft(ByVal sender As System.Object, ByVal Valor As Boolean)
-        Me.GetRecordList().MarkChanged(1, True)
+        Me.GetRecordList().SetFlaggedById(1, True)
     End Sub
 #End Region
 

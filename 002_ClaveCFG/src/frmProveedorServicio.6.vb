@@ -141,7 +141,7 @@ Partial Public Class frmProveedorServicio
         Xml.Dispose()
 
         '+++++
-        Me.GetRecordList().md(1, True)
+        Me.GetRecordList().SetFlaggedById(1, True)
     End Sub
 
 
@@ -351,6 +351,6 @@ Partial Public Class frmProveedorServicio
 
 
     Private Sub RefreshGrid(sender As Object, e As EventArgs)
-        Me.GetRecordList().md(1, True)
+        Me.GetRecordList().SetFlaggedById(1, True)
     End Sub
 End Class

@@ -27,31 +27,31 @@ Public Class frmRFCBancos
         Select Case IndiceContenido
             Case 0
                 BotonGeneral(TitleBar)
-                If GetRecordList().Count() = 0 Then
+                If GetRecordList().GetItemCount() = 0 Then
                     AgregarMenuConfig(StringResolver.Decode(-2072621196), 1, 1)
                 End If
                 MostrarGuardar(False)
                 DescriptionBox.CharacterCasing = CharacterCasing.Upper
             Case Else
                 ' A page is made visible only the first time it is requested.
-                If GetRecordList().IsVisible(IndiceContenido) Then Exit Sub
+                If GetRecordList().IsEnabledById(IndiceContenido) Then Exit Sub
 
-                GetRecordList().SetVisible(IndiceContenido, True)
+                GetRecordList().SetEnabledById(IndiceContenido, True)
         End Select
     End Sub
 
     Private Sub CargarDatos(ByVal IndiceContenido As Long)
         ' Pages load once. Repeated tab clicks do not reread until the loaded flag is cleared, as
         ' Cancelar and Guardar do.
-        If GetRecordList().IsLoaded(IndiceContenido) Then Exit Sub
+        If GetRecordList().IsLockedById(IndiceContenido) Then Exit Sub
 
         If Me.Nuevo Then
             CargarVentana(1)
-            GetRecordList().SetModified(1, False)
+            GetRecordList().SetFlaggedById(1, False)
             ' A new record has nothing in the database, so pages 1 and 2 are marked loaded without
             ' any query.
-            GetRecordList().SetLoaded(1, True)
-            GetRecordList().SetLoaded(2, True)
+            GetRecordList().SetLockedById(1, True)
+            GetRecordList().SetLockedById(2, True)
             MostrarGuardar(True)
         Else
             Dim rsCuentas As DataTable
@@ -64,14 +64,14 @@ Public Class frmRFCBancos
                     End Using
             End Select
 
-            GetRecordList().SetModified(IndiceContenido, False)
-            GetRecordList().SetLoaded(IndiceContenido, True)
+            GetRecordList().SetFlaggedById(IndiceContenido, False)
+            GetRecordList().SetLockedById(IndiceContenido, True)
         End If
     End Sub
 
     Protected Overrides Function Guardar() As Boolean
         ' A new record with no edits is not saved, and Guardar returns False.
-        If Me.Nuevo And Not GetRecordList().IsModified(1) Then
+        If Me.Nuevo And Not GetRecordList().IsFlaggedById(1) Then
             Return False
         ElseIf Not ValidarDatos(1) Then
             Return False
@@ -85,13 +85,13 @@ Public Class frmRFCBancos
 
                 FormManager.Functions.LimpiarVentana(Me)
 
-                GetRecordList().SelectTab(1)
-                GetRecordList().SetLoaded(1, False)
-                GetRecordList().SetModified(1, False)
+                GetRecordList().SelectByNumber(1)
+                GetRecordList().SetLockedById(1, False)
+                GetRecordList().SetFlaggedById(1, False)
                 Me.CargarDatos(1)
             Else
                 MostrarGuardar(False)
-                GetRecordList().SetModified(1, False)
+                GetRecordList().SetFlaggedById(1, False)
             End If
             Return MyBase.Guardar()
         End If
@@ -99,7 +99,7 @@ Public Class frmRFCBancos
 
     Private Function ValidarDatos(ByVal IndiceContenido As Long) As Boolean
         ' Pages with no edits pass without validation.
-        If Not GetRecordList().IsModified(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1
@@ -109,7 +109,7 @@ Public Class frmRFCBancos
                     If Not mValidacionCampo.Valido Then
                         ' On failure, the tab holding the bad field is shown before its message
                         ' and focus.
-                        GetRecordList().SelectTab(mValidacionCampo.IndiceContenido)
+                        GetRecordList().SelectByNumber(mValidacionCampo.IndiceContenido)
                         MsgBox(FormManager.Variables.MostrarSistema(StringResolver.Decode(-2072623998), mValidacionCampo.MensajeError), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
                         FormManager.Functions.DarFoco(mValidacionCampo.Objeto, True)
                         Return False
@@ -124,7 +124,7 @@ Public Class frmRFCBancos
         Dim rwRegistro As DataRow
 
 
-        If Not GetRecordList().IsModified(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1
@@ -170,10 +170,10 @@ Public Class frmRFCBancos
     End Sub
 
     Protected Overrides Sub Cancelar()
-        If GetRecordList().IsModified(1) Then
+        If GetRecordList().IsFlaggedById(1) Then
             ' Clearing the loaded flag makes CargarDatos reread the stored values, which discards
             ' the edits.
-            GetRecordList().SetLoaded(1, False)
+            GetRecordList().SetLockedById(1, False)
             CargarDatos(1)
         End If
         MostrarGuardar(False)

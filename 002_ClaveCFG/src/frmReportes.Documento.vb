@@ -9,7 +9,7 @@ Partial Public NotInheritable Class PlanningFormController
     Private mTipoReporte As dcTipoObjeto
 
     ''' <summary>
-    ''' The base call runs first so mIdElemento and mInfoTablaConexion are set before the list is
+    ''' The base call runs first so RecordId and ObjectType are set before the list is
     ''' rebuilt. The list is reloaded only for a new element or on the first call, so reconfiguring
     ''' an already loaded element keeps its items.
     ''' </summary>
@@ -34,15 +34,15 @@ Partial Public NotInheritable Class PlanningFormController
         ' A command can arrive after the form has closed; touching its controls then would fail.
         If Me.IsDisposed Then Exit Sub
 
-        If Accion = DrataLor.clsConstantes.AccionNuevoItem Then
+        If Accion = clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Nuevo Then
             '.:: Nuevo
             GuardarReporte(True)
 
-        ElseIf Accion = DrataLor.clsConstantes.AccionEditarItem Then
+        ElseIf Accion = clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Modificar Then
             '.:: Editar
             GuardarReporte(False)
 
-        ElseIf Accion = DrataLor.clsConstantes.AccionEliminarItem Then
+        ElseIf Accion = clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Borrar Then
             '.:: Eliminar
             Dim NumEliminados As Long = GetSelectedItemId(False, False)
             If NumEliminados > 0 Then
@@ -57,7 +57,7 @@ Partial Public NotInheritable Class PlanningFormController
             ' The workflow line is built only to supply IndicePasoFlujoTrabajo to
             ' RegenerateSchedule, and is released right after.
             Dim objLinea As New DrataLor.clsLineaFlujoTrabajo(
-                  mIdElemento, CType(1, DrataLor.Estructuras.flFlujoTrabajo), _
+                  RecordId, CType(1, DrataLor.Estructuras.flFlujoTrabajo), _
                   DrataLor.Estructuras.flFase.EjercerControl, _
                   DrataLor.Estructuras.flEtapa.EjecutarControl, _
                   DrataLor.Estructuras.dcTipoObjeto.dcReporte, _
@@ -92,7 +92,7 @@ Partial Public NotInheritable Class PlanningFormController
         Dim objRow As DataRow
 
         Using dtLista As DataTable = FormManager.Connection.Consultar(
-            StringResolver.Decode(-2072608669) & mIdElemento & StringResolver.Decode(-2072608603) & NomTipoObjeto & StringResolver.Decode(-2072608634), True)
+            StringResolver.Decode(-2072608669) & RecordId & StringResolver.Decode(-2072608603) & NomTipoObjeto & StringResolver.Decode(-2072608634), True)
 
             For Each objRow In dtLista.Rows
                 ' CStr throws on a DBNull memo_2, so every listed row needs that column filled.
@@ -109,7 +109,7 @@ Partial Public NotInheritable Class PlanningFormController
             Next
         End Using
 
-        MostrarCursorEspera(False)
+        EndListUpdate(False)
 
     End Sub
 
@@ -126,14 +126,14 @@ Partial Public NotInheritable Class PlanningFormController
     Private Sub GuardarReporte(ByVal NuevoRegistro As Boolean)
         Dim IdOrigen As Long
         If Not NuevoRegistro Then
-            IdOrigen = FormManager.Functions.ItemID(ItemListView())
+            IdOrigen = FormManager.Functions.ItemID(ItemListView)
             If IdOrigen = 0 Then Exit Sub
         Else
             IdOrigen = 0
         End If
         ' AddListItem is handed over as the refresh delegate so the opened form can call
         ' back into this list.
-        FormManager.OpenOrFocusForm("Reporte de Factura", mIdElemento, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), mTipoReporte, 0, mInfoTablaConexion, Nothing)
+        FormManager.OpenOrFocusForm("Reporte de Factura", RecordId, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), mTipoReporte, 0, ObjectType, Nothing)
     End Sub
 
     Public Overrides ReadOnly Property ScreenName() As String

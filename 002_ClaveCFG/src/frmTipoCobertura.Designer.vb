@@ -28,9 +28,9 @@ Partial Class frmTipoCobertura
         Me.ToolBar = New System.Windows.Forms.ToolStrip
         Me.DetailPanel = New System.Windows.Forms.Panel
         Me.RightPanel = New System.Windows.Forms.Panel
-        Me.RightGrid = New ClaveCFG.SelectionBox
+        Me.RightGrid = New WorkflowPanel
         Me.LeftPanel = New System.Windows.Forms.Panel
-        Me.LeftGrid = New ClaveCFG.SelectionBox
+        Me.LeftGrid = New WorkflowPanel
         Me.Tabs = New objFichas.Fichas
         Me.OuterPanel.SuspendLayout()
         Me.ScrollPanel.SuspendLayout()
@@ -195,9 +195,9 @@ Partial Class frmTipoCobertura
     Friend WithEvents ToolBar As System.Windows.Forms.ToolStrip
     Friend WithEvents DetailPanel As System.Windows.Forms.Panel
     Friend WithEvents RightPanel As System.Windows.Forms.Panel
-    Friend WithEvents RightGrid As ClaveCFG.SelectionBox
+    Friend WithEvents RightGrid As WorkflowPanel
     Friend WithEvents LeftPanel As System.Windows.Forms.Panel
-    Friend WithEvents LeftGrid As ClaveCFG.SelectionBox
+    Friend WithEvents LeftGrid As WorkflowPanel
     Friend WithEvents Tabs As objFichas.Fichas
 
 End Class

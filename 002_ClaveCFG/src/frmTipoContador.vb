@@ -37,7 +37,7 @@ Public Class frmTipoContador
             Case 0
                 'Configurar los botones de la toolbar
                 BotonGeneral(ToolStrip)
-                If GetRecordList().lw() = 0 Then
+                If GetRecordList().GetItemCount() = 0 Then
                     'Añadir opciones en el menú de Configuración
                     AgregarMenuConfig(My.Resources.OpcionesContenidos, 1, 1)
                 End If
@@ -57,22 +57,22 @@ Public Class frmTipoContador
                 MostrarGuardar(False)
 
             Case Else
-                If GetRecordList().mk(IndiceContenido) Then Exit Sub
-                GetRecordList().ml(IndiceContenido, True)
+                If GetRecordList().IsEnabledById(IndiceContenido) Then Exit Sub
+                GetRecordList().SetEnabledById(IndiceContenido, True)
         End Select
     End Sub
 
     Private Sub CargarContenido(ByVal IndiceContenido As Long)
         Dim Tabla As DataTable
 
-        If GetRecordList().mg(IndiceContenido) Then Exit Sub
+        If GetRecordList().IsLockedById(IndiceContenido) Then Exit Sub
 
         ' New entries start linked to a module, with Save already shown.
         If Nuevo Then
             ConfigurarContenido(1)
             FirstCheckBox.Checked = True
-            GetRecordList().md(1, False)
-            GetRecordList().mh(1, True)
+            GetRecordList().SetFlaggedById(1, False)
+            GetRecordList().SetLockedById(1, True)
             MostrarGuardar(True)
         Else
             Select Case IndiceContenido
@@ -84,12 +84,12 @@ Public Class frmTipoContador
             End Select
         End If
 
-        GetRecordList().md(IndiceContenido, False)
-        GetRecordList().mh(IndiceContenido, True)
+        GetRecordList().SetFlaggedById(IndiceContenido, False)
+        GetRecordList().SetLockedById(IndiceContenido, True)
     End Sub
 
     Protected Overrides Function Guardar() As Boolean
-        If Nuevo And Not GetRecordList().mc(1) Then Return False
+        If Nuevo And Not GetRecordList().IsFlaggedById(1) Then Return False
         If Not ValidarContenido(1) Then Return False
         If Not GuardarContenido(1) Then Return False
 
@@ -99,13 +99,13 @@ Public Class frmTipoContador
             Indice = 0
 
             FormManager.Functions.LimpiarVentana(Me)
-            GetRecordList().ls(1)
-            GetRecordList().mh(1, False)
+            GetRecordList().SelectByNumber(1)
+            GetRecordList().SetLockedById(1, False)
 
             CargarContenido(1)
         Else
             MostrarGuardar(False)
-            GetRecordList().md(1, False)
+            GetRecordList().SetFlaggedById(1, False)
         End If
 
         Return MyBase.Guardar()
@@ -114,13 +114,13 @@ Public Class frmTipoContador
     Private Function ValidarContenido(ByVal IndiceContenido As Long) As Boolean
         Dim Validacion As DrataLor.Estructuras.ValidacionCampo
 
-        If Not GetRecordList().mc(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1
                 Validacion = FormManager.Connection.ValidarCamposVentana(Me, Campos, "TiposModulos", False)
                 If Not Validacion.Valido Then
-                    GetRecordList().ls(Validacion.IndiceContenido)
+                    GetRecordList().SelectByNumber(Validacion.IndiceContenido)
                     ' MensajeError is converted with CInt, so a value that is not numeric throws
                     ' instead of showing the message.
                     MsgBox(FormManager.Variables.MostrarSistema("10010", CInt(Validacion.MensajeError)), MsgBoxStyle.Information, CAPTION)
@@ -141,7 +141,7 @@ Public Class frmTipoContador
         Dim Tabla As DataTable
         Dim Fila As DataRow
 
-        If Not GetRecordList().mc(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1
@@ -184,8 +184,8 @@ Public Class frmTipoContador
 
     Protected Overrides Sub Cancelar()
         ' Reloading page 1 discards unsaved edits.
-        If GetRecordList().mc(1) Then
-            GetRecordList().mh(1, False)
+        If GetRecordList().IsFlaggedById(1) Then
+            GetRecordList().SetLockedById(1, False)
             CargarContenido(1)
         End If
 
@@ -197,13 +197,13 @@ Public Class frmTipoContador
         ' are not treated as user edits.
         If Not Cargado Or Cargando Or Not Activado Then Exit Sub
 
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Private Sub TypeComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TypeComboBox.SelectedIndexChanged
         If Not Cargado Or Cargando Or Not Activado Then Exit Sub
 
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 
 End Class

@@ -64,21 +64,21 @@ Public Class frmTipoDocumentacion
                 btnReferencia.Image = FormManager.Functions.IconosGeneral.Images("Quitar")
 
                 BotonGeneral(tbsFicha)
-                If GetRecordList().lw() = 0 Then
+                If GetRecordList().GetItemCount() = 0 Then
                     AgregarMenuConfig("Documentacion", 1, 1)
                 End If
 
                 MostrarGuardar(False)
             Case Else
-                If GetRecordList().mk(Ficha) = True Then Exit Sub
-                GetRecordList().ml(Ficha, True)
+                If GetRecordList().IsEnabledById(Ficha) = True Then Exit Sub
+                GetRecordList().SetEnabledById(Ficha, True)
         End Select
     End Sub
 
     Private Sub AplicacionCargarDatos(ByVal Ficha As Long)
         'Si la ficha ya está cargada, salimos
         'Si no, marcarla como cargada
-        If GetRecordList().mg(Ficha) = True Then Exit Sub
+        If GetRecordList().IsLockedById(Ficha) = True Then Exit Sub
         ' A new record is filled with defaults without querying the database.
         If Nuevo = True Then
             'Valores
@@ -91,8 +91,8 @@ Public Class frmTipoDocumentacion
             ' stored Pais of 0.
             txtRazonSocial.Text = FormManager.Variables.MostrarUsuario(FormManager.Connection, 0)
 
-            GetRecordList().md(1, False)
-            GetRecordList().mh(1, True)
+            GetRecordList().SetFlaggedById(1, False)
+            GetRecordList().SetLockedById(1, True)
 
             MostrarGuardar(True)
         Else
@@ -146,15 +146,15 @@ Public Class frmTipoDocumentacion
             End Select
 
             'La ficha ha sido cargada
-            GetRecordList().md(Ficha, False)
-            GetRecordList().mh(Ficha, True)
+            GetRecordList().SetFlaggedById(Ficha, False)
+            GetRecordList().SetLockedById(Ficha, True)
         End If
     End Sub
 #End Region
 #Region "Fichas: Guardar"
     Protected Overrides Function Guardar() As Boolean
-        ' In Nuevo mode nothing is validated or saved unless GetRecordList().mc(1) is True.
-        If Nuevo = True And GetRecordList().mc(1) = False Then Return False
+        ' In Nuevo mode nothing is validated or saved unless GetRecordList().IsFlaggedById(1) is True.
+        If Nuevo = True And GetRecordList().IsFlaggedById(1) = False Then Return False
 
         'Validar solo la ficha que estamos grabando
         If Validado(1) = False Then Return False
@@ -169,8 +169,8 @@ Public Class frmTipoDocumentacion
             'aunque dentro de Guardar existe una posibilidad de que se "Quede" en modo Nuevo
             Indice = 0
             FormManager.Functions.LimpiarVentana(Me)
-            GetRecordList().ls(1)
-            GetRecordList().mh(1, False)
+            GetRecordList().SelectByNumber(1)
+            GetRecordList().SetLockedById(1, False)
 
             'Actualizo la ficha con los datos, dentro de Nuevo
             AplicacionCargarDatos(1)
@@ -179,7 +179,7 @@ Public Class frmTipoDocumentacion
             '    pues podemos dejar de guardar y seguir con el proceso normal
             'No podremos grabar hasta que cambiemos algo
             MostrarGuardar(False)
-            GetRecordList().md(1, False)
+            GetRecordList().SetFlaggedById(1, False)
         End If
 
         ' The base Guardar runs only after this ficha has been validated and written.
@@ -189,7 +189,7 @@ Public Class frmTipoDocumentacion
     Private Function Validado(ByVal Ficha As Long) As Boolean
         ' Validado and Save test the same condition, so a ficha skipped here is also skipped when
         ' saving.
-        If GetRecordList().mc(Ficha) = False Then Return True
+        If GetRecordList().IsFlaggedById(Ficha) = False Then Return True
 
         Dim mVal As ValidacionCampo
         Select Case Ficha
@@ -197,7 +197,7 @@ Public Class frmTipoDocumentacion
                 'Validar los controles de la ficha
                 mVal = FormManager.Connection.ValidarCamposVentana(Me, Campos, "TiposDocumentacion", False)
                 If mVal.Valido = False Then
-                    GetRecordList().ls(mVal.IndiceContenido)
+                    GetRecordList().SelectByNumber(mVal.IndiceContenido)
                     MsgBox(FormManager.Variables.MostrarSistema("4083", mVal.MensajeError), MsgBoxStyle.Information, "Aviso")
                     FormManager.Functions.DarFoco(mVal.Objeto, True)
                     Return False
@@ -207,7 +207,7 @@ Public Class frmTipoDocumentacion
     End Function
 
     Private Function Save(ByVal Ficha As Long) As Boolean
-        If GetRecordList().mc(Ficha) = False Then Return True
+        If GetRecordList().IsFlaggedById(Ficha) = False Then Return True
         Select Case Ficha
             Case 1
                 'Grabar los datos en la tabla TiposDocumentacion
@@ -365,8 +365,8 @@ Public Class frmTipoDocumentacion
     Protected Overrides Sub Cancelar()
         ' Ficha 1 is refilled through AplicacionCargarDatos before the save buttons are hidden, so
         ' the controls drop the cancelled edits.
-        If GetRecordList().mc(1) = True Then
-            GetRecordList().mh(1, False)
+        If GetRecordList().IsFlaggedById(1) = True Then
+            GetRecordList().SetLockedById(1, False)
             AplicacionCargarDatos(1)
         End If
 
@@ -376,7 +376,7 @@ Public Class frmTipoDocumentacion
     Private Sub Check_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles chbTitulacion.CheckedChanged, chbTematico.CheckedChanged
         'Pongo el codigo en esta rutina y asi me aseguro no hacerlo 2 veces.
         If Cargado = False Or Cargando = True Then Exit Sub
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
 
         ' The branch is chosen by control name, so renaming either check box silently disables the
         ' exclusion logic.
@@ -479,7 +479,7 @@ Public Class frmTipoDocumentacion
                         txtRazonSocial.Text = oValor.ColN(1)
                 End Select
                 oValor = Nothing
-                GetRecordList().md(1, True)
+                GetRecordList().SetFlaggedById(1, True)
             Case 2
                 Dim lvLista As ListView = Nothing
                 Select Case mTipo
@@ -499,7 +499,7 @@ Public Class frmTipoDocumentacion
                         End With
                         lvLista.Items.Add(Item)
                         Item = Nothing
-                        GetRecordList().md(1, True)
+                        GetRecordList().SetFlaggedById(1, True)
                     End If
                 Next
                 FormManager.Functions.DarFoco(lvLista, False)
@@ -511,7 +511,7 @@ Public Class frmTipoDocumentacion
             Case 1
                 FormManager.Functions.QuitarElemento(lvReferencias, FormManager.Languages.MensajePantallaReferencia(Nombre, "Referencia", 2, ""))
         End Select
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 #End Region
 

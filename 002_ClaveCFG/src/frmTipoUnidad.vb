@@ -38,12 +38,12 @@ Public Class frmTipoUnidad
             Case 0
                 Call BotonGeneral(MenuToolStrip)
 
-                If GetRecordList().lw() = 0 Then
-                    Call AgregarMenuConfig(DrataLor.Nombres.Ajustes, 1, 1)
+                If GetRecordList().GetItemCount() = 0 Then
+                    Call AgregarMenuConfig(Nombres.Ajustes, 1, 1)
 
                     ' The Restos menu is only added for existing records. A new record gets it
                     ' after its first successful save.
-                    If Nuevo = False Then Call AgregarMenuConfig(DrataLor.Nombres.Restos, 2, 2)
+                    If Nuevo = False Then Call AgregarMenuConfig(Nombres.Restos, 2, 2)
                 End If
 
                 Call MostrarGuardar(False)
@@ -54,22 +54,22 @@ Public Class frmTipoUnidad
                 InactiveRadio.Text = FormManager.Variables.MostrarTipoObjeto(7)
                 HiddenRadio.Text = FormManager.Variables.MostrarTipoObjeto(37)
             Case Else
-                If GetRecordList().mk(IndiceContenido) = True Then Exit Sub
-                Call GetRecordList().ml(IndiceContenido, True)
+                If GetRecordList().IsEnabledById(IndiceContenido) = True Then Exit Sub
+                Call GetRecordList().SetEnabledById(IndiceContenido, True)
         End Select
     End Sub
 
     Private Sub CargarDatos(ByVal IndiceContenido As Long)
 
-        If GetRecordList().mg(IndiceContenido) = True Then Exit Sub
+        If GetRecordList().IsLockedById(IndiceContenido) = True Then Exit Sub
 
 
         ' A new record has no row to read, so nothing is loaded here for any tab.
         If Nuevo = True Then
             Call ConfigurarCampos(1)
 
-            Call GetRecordList().md(1, False)
-            Call GetRecordList().mh(1, True)
+            Call GetRecordList().SetFlaggedById(1, False)
+            Call GetRecordList().SetLockedById(1, True)
             Call MostrarGuardar(True)
 
         Else
@@ -80,12 +80,12 @@ Public Class frmTipoUnidad
                     End Using
 
                 Case 2
-                    Call DataEditor.ApplyState(False, Empresa, Indice, 0, Nothing)
+                    Call DataEditor.Configure(False, Empresa, Indice, 0, Nothing)
 
             End Select
 
-            Call GetRecordList().md(IndiceContenido, False)
-            Call GetRecordList().mh(IndiceContenido, True)
+            Call GetRecordList().SetFlaggedById(IndiceContenido, False)
+            Call GetRecordList().SetLockedById(IndiceContenido, True)
 
         End If
 
@@ -94,7 +94,7 @@ Public Class frmTipoUnidad
     Protected Overrides Function Guardar() As Boolean
         ' A new record is rejected when mc(1) is False. For an existing record, ValidarCampos and
         ' GuardarCampos return True without doing any work.
-        If Nuevo = True And GetRecordList().mc(1) = False Then Return False
+        If Nuevo = True And GetRecordList().IsFlaggedById(1) = False Then Return False
         If ValidarCampos(1) = False Then Return False
 
 
@@ -104,7 +104,7 @@ Public Class frmTipoUnidad
         ' After the first save, Nuevo is cleared and the form is rekeyed with the Indice set in
         ' GuardarCampos. From then on it is handled as an existing record.
         If Nuevo = True Then
-            Call AgregarMenuConfig(DrataLor.Nombres.Restos, 2, 2)
+            Call AgregarMenuConfig(Nombres.Restos, 2, 2)
 
             Nuevo = False
 
@@ -112,7 +112,7 @@ Public Class frmTipoUnidad
         End If
 
         Call MostrarGuardar(False)
-        Call GetRecordList().md(1, False)
+        Call GetRecordList().SetFlaggedById(1, False)
 
         Return MyBase.Guardar
 
@@ -120,14 +120,14 @@ Public Class frmTipoUnidad
 
     Private Function ValidarCampos(ByVal IndiceContenido As Long) As Boolean
 
-        If GetRecordList().mc(IndiceContenido) = False Then Return True
+        If GetRecordList().IsFlaggedById(IndiceContenido) = False Then Return True
 
         Select Case IndiceContenido
             Case 1
                 Dim VC As DrataLor.Estructuras.ValidacionCampo = FormManager.Connection.ValidarCamposVentana(Me, Campos, "ConfiguracionID", False)
 
                 If VC.Valido = False Then
-                    Call GetRecordList().ls(VC.IndiceContenido)
+                    Call GetRecordList().SelectByNumber(VC.IndiceContenido)
                     MsgBox(FormManager.Variables.MostrarSistema("4242", VC.MensajeError), MsgBoxStyle.Information, NombreSistema)
                     Call FormManager.Functions.DarFoco(VC.Objeto, True)
 
@@ -156,7 +156,7 @@ Public Class frmTipoUnidad
 
     Private Function GuardarCampos(ByVal IndiceContenido As Long) As Boolean
 
-        If GetRecordList().mc(IndiceContenido) = False Then Return True
+        If GetRecordList().IsFlaggedById(IndiceContenido) = False Then Return True
 
         Select Case IndiceContenido
             Case 1
@@ -241,8 +241,8 @@ Public Class frmTipoUnidad
     Protected Overrides Sub Cancelar()
         ' The fields are reloaded from the table, which discards the edits, but only when mc(1) is
         ' True.
-        If GetRecordList().mc(1) = True Then
-            Call GetRecordList().mh(1, False)
+        If GetRecordList().IsFlaggedById(1) = True Then
+            Call GetRecordList().SetLockedById(1, False)
             Call CargarDatos(1)
         End If
 
@@ -254,7 +254,7 @@ Public Class frmTipoUnidad
 
         ' Only user changes made after loading, with the form active, call md(1, True).
         If Cargado = False Or Cargando = True Or Activado = False Then Exit Sub
-        Call GetRecordList().md(1, True)
+        Call GetRecordList().SetFlaggedById(1, True)
     End Sub
 
     Private Sub Opciones(ByVal sender As System.Object, ByVal e As System.EventArgs) _
@@ -262,7 +262,7 @@ Public Class frmTipoUnidad
 
 
         If Cargado = False Or Cargando = True Or Activado = False Then Exit Sub
-        Call GetRecordList().md(1, True)
+        Call GetRecordList().SetFlaggedById(1, True)
     End Sub
 
 End Class

@@ -68,7 +68,7 @@ Public Class frmTipoUnidadFactor
                 'Ajustar controles de la barra de herramientas
                 BotonGeneral(TBSuperior)
                 ' The configuration menu item is added only when DDAgregarPresionada returns 0.
-                If GetRecordList().DDAgregarPresionada() = 0 Then
+                If GetRecordList().GetItemCount() = 0 Then
                     AgregarMenuConfig("NO_IMPLEMENTADO", 1, 1)
                 End If
 
@@ -80,8 +80,8 @@ Public Class frmTipoUnidadFactor
 
             Case Else
                 'Si el contenido ya fue cargado, entonces no cargarlo nuevamente
-                If Not GetRecordList().Contenido_Cargado(IndiceContenido) Then
-                    GetRecordList().Contenido_Cargado(IndiceContenido, True)
+                If Not GetRecordList().IsEnabledById(IndiceContenido) Then
+                    GetRecordList().SetEnabledById(IndiceContenido, True)
                 End If
 
         End Select
@@ -96,7 +96,7 @@ Public Class frmTipoUnidadFactor
 
         ' Content that is already enabled is not reloaded. Guardar and Cancelar disable content 1
         ' first so that this call reloads it from the database.
-        If GetRecordList().Contenido_Habilitar(IndiceContenido) Then
+        If GetRecordList().IsLockedById(IndiceContenido) Then
             Exit Sub
         End If
 
@@ -113,9 +113,9 @@ Public Class frmTipoUnidadFactor
             ' Marks content 1 as loaded.
             CargarFicha(1)
             CodigoFiscal.CodigoFiscal() = String.Empty
-            GetRecordList().modificado(1, False)
+            GetRecordList().SetFlaggedById(1, False)
 
-            GetRecordList().Contenido_Habilitar(1, True)
+            GetRecordList().SetLockedById(1, True)
             MostrarGuardar(True)
         Else
             Select Case IndiceContenido
@@ -147,8 +147,8 @@ Public Class frmTipoUnidadFactor
                     End Using
             End Select
 
-            GetRecordList().modificado(IndiceContenido, False)
-            GetRecordList().Contenido_Habilitar(IndiceContenido, True)
+            GetRecordList().SetFlaggedById(IndiceContenido, False)
+            GetRecordList().SetLockedById(IndiceContenido, True)
 
         End If
 
@@ -156,7 +156,7 @@ Public Class frmTipoUnidadFactor
 
     Protected Overrides Function Guardar() As Boolean
         'Si se está agregando un registro, entonces
-        If Nuevo And Not GetRecordList().modificado(1) Then
+        If Nuevo And Not GetRecordList().IsFlaggedById(1) Then
             Return False
         End If
 
@@ -176,15 +176,15 @@ Public Class frmTipoUnidadFactor
             ' instead of an index.
             Indice = 0
             AppGlobals.Functions.LimpiarVentana(Me)
-            GetRecordList().Contenido_SeleccionarHabilitar(1)
+            GetRecordList().SelectByNumber(1)
             ' Content 1 has to be disabled here, or HerramientasGrid would exit early and leave
             ' the saved values in the window.
-            GetRecordList().Contenido_Habilitar(1, False)
+            GetRecordList().SetLockedById(1, False)
             HerramientasGrid(1)
 
         Else
             MostrarGuardar(False)
-            GetRecordList().modificado(1, False)
+            GetRecordList().SetFlaggedById(1, False)
         End If
         'En caso de ser un nuevo registro, enviar un 0 en vez de un indice
 
@@ -194,7 +194,7 @@ Public Class frmTipoUnidadFactor
 
     Private Function GuardarValidaTexto(ByVal IndiceContenido As Long) As Boolean
         'Validar
-        If Not GetRecordList().modificado(IndiceContenido) Then
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then
             Return True
         End If
 
@@ -205,7 +205,7 @@ Public Class frmTipoUnidadFactor
                 'Contenido Texto
                 Dim mValidacion As DrataLor.Estructuras.ValidacionCampo = AppGlobals.Connection.ValidarCamposVentana(Me, Campos, "TIPOUNIDADALTERNATIVO", False)
                 If Not mValidacion.Valido Then
-                    GetRecordList().Contenido_SeleccionarHabilitar(mValidacion.IndiceContenido)
+                    GetRecordList().SelectByNumber(mValidacion.IndiceContenido)
                     ' Selects the content that holds the failing field before showing the message
                     ' and giving that field focus.
                     MsgBox(AppGlobals.Variables.MostrarSistema("1186", mValidacion.MensajeError), MsgBoxStyle.Information, Caption)
@@ -239,7 +239,7 @@ Public Class frmTipoUnidadFactor
 
     Private Function GuardarCarga(ByVal IndiceContenido As Long) As Boolean
         'Validar
-        If Not GetRecordList().modificado(IndiceContenido) Then
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then
             Return True
         End If
 
@@ -295,8 +295,8 @@ Public Class frmTipoUnidadFactor
 
     Protected Overrides Sub Cancelar()
         'Regresar los registros a su estado anterior
-        If GetRecordList().modificado(1) Then
-            GetRecordList().Contenido_Habilitar(1, False)
+        If GetRecordList().IsFlaggedById(1) Then
+            GetRecordList().SetLockedById(1, False)
             HerramientasGrid(1)
         End If
         MostrarGuardar(False)
@@ -315,7 +315,7 @@ Public Class frmTipoUnidadFactor
     Private Sub ModificadoCatalogoFiscal(ByVal Sender As Object, ByVal Cancelar As Boolean) _
     Handles CodigoFiscal.Modificado
         'Refrescar el tablero
-        GetRecordList().modificado(1, True)
+        GetRecordList().SetFlaggedById(1, True)
         'Mandar el cambio al tablero
         SendKeys.Send("{ESC}")
     End Sub

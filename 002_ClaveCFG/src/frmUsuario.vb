@@ -55,7 +55,7 @@ Public Class frmUsuario
             'Barra de Herramientas
             BotonGeneral(tsCampos)
 
-            If GetRecordList().lw() = 0 Then AgregarMenuConfig(DrataLor.clsIdiomas.MensajePantalla(2118), 1, 1)
+            If GetRecordList().GetItemCount() = 0 Then AgregarMenuConfig(DrataLor.clsIdiomas.MensajePantalla(2118), 1, 1)
 
             objMenúUsuarios = New LinkedItemsForm
             objMenúUsuarios.Dock = System.Windows.Forms.DockStyle.Fill
@@ -63,18 +63,18 @@ Public Class frmUsuario
 
             MostrarGuardar(False)
         Else
-            If GetRecordList().mk(IndiceContenido) Then Exit Sub
-            GetRecordList().ml(IndiceContenido, True)
+            If GetRecordList().IsEnabledById(IndiceContenido) Then Exit Sub
+            GetRecordList().SetEnabledById(IndiceContenido, True)
         End If
     End Sub
 
     Private Sub CargarDatos(ByVal IndiceContenido As Long)
-        If GetRecordList().mg(IndiceContenido) Then Exit Sub
-        If Nuevo() Then
+        If GetRecordList().IsLockedById(IndiceContenido) Then Exit Sub
+        If Nuevo Then
             CargarFicha(1)
             rbUsuario.Checked = True
-            GetRecordList().md(1, False)
-            GetRecordList().mh(1, True)
+            GetRecordList().SetFlaggedById(1, False)
+            GetRecordList().SetLockedById(1, True)
 
             MostrarGuardar(True)
         Else
@@ -98,30 +98,30 @@ Public Class frmUsuario
                     txtPassword.Text = Predeterminado
 
                 Case 2          'Menú Datos
-                    objMenúUsuarios.Load(False, Empresa, Indice, DrataLor.Estructuras.dcTipoObjeto.Usuario, DrataLor.Estructuras.dcTipoObjeto.Usuario)
+                    objMenúUsuarios.Configure(False, Empresa, Indice, DrataLor.Estructuras.dcTipoObjeto.Usuario, DrataLor.Estructuras.dcTipoObjeto.Usuario)
             End Select
-            GetRecordList().md(IndiceContenido, False)
-            GetRecordList().mh(IndiceContenido, True)
+            GetRecordList().SetFlaggedById(IndiceContenido, False)
+            GetRecordList().SetLockedById(IndiceContenido, True)
         End If
     End Sub
 
     Protected Overrides Function Guardar() As Boolean
-        If Nuevo And Not GetRecordList().mc(1) Then Return False
+        If Nuevo And Not GetRecordList().IsFlaggedById(1) Then Return False
 
         If Not Guardar_Datos(1) Then Return False
         If Not Guardar_MenuDatos(1) Then Return False
 
-        If Nuevo() Then
+        If Nuevo Then
             Indice = 0
             FormManager.Functions.LimpiarVentana(Me)
 
-            GetRecordList().ls(1)
-            GetRecordList().mh(1, False)
+            GetRecordList().SelectByNumber(1)
+            GetRecordList().SetLockedById(1, False)
 
             CargarDatos(1)
         Else
             MostrarGuardar(False)
-            GetRecordList().md(1, False)
+            GetRecordList().SetFlaggedById(1, False)
         End If
 
         'Devolver
@@ -129,7 +129,7 @@ Public Class frmUsuario
     End Function
 
     Private Function Guardar_Datos(ByVal IndiceContenido As Long) As Boolean
-        If Not GetRecordList().mc(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1      'Datos
@@ -138,7 +138,7 @@ Public Class frmUsuario
                 Dim mValidacion As DrataLor.Estructuras.ValidacionCampo = FormManager.Connection.ValidarCamposVentana(Me, Campos, "tblClave", False)
                 If Not mValidacion.Valido Then
                     'Indica que validación pasó
-                    GetRecordList().ls(mValidacion.IndiceContenido)
+                    GetRecordList().SelectByNumber(mValidacion.IndiceContenido)
 
                     'Mensaje al usuario
                     MsgBox(FormManager.Variables.MostrarSistema(Moneda, CInt(mValidacion.MensajeError)), MsgBoxStyle.Information, CReferencia)
@@ -171,7 +171,7 @@ Public Class frmUsuario
         Return True
     End Function
     Private Function Guardar_MenuDatos(ByVal IndiceContenido As Long) As Boolean
-        If Not GetRecordList().mc(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1  'Datos
@@ -185,7 +185,7 @@ Public Class frmUsuario
 
                 Using dtTransacciones As DataTable = FormManager.Connection.Consultar("SELECT * FROM tblClave WHERE IndiceNK=" & CStr(Indice), Objeto, True, True)
                     Dim rowDatos As DataRow
-                    If Nuevo() Then
+                    If Nuevo Then
                         rowDatos = dtTransacciones.NewRow
                         dtTransacciones.Rows.Add(rowDatos)
 
@@ -247,8 +247,8 @@ Public Class frmUsuario
     End Sub
 
     Protected Overrides Sub Cancelar()
-        If GetRecordList().mc(1) Then
-            GetRecordList().mh(1, False)
+        If GetRecordList().IsFlaggedById(1) Then
+            GetRecordList().SetLockedById(1, False)
             CargarDatos(1)
         End If
         MostrarGuardar(False)
@@ -261,7 +261,7 @@ Public Class frmUsuario
         If Texto.ReadOnly Or Cargando Or Not Cargado Or Texto.Tag Is Nothing Then Exit Sub
         Select Case Texto.Name
             Case "txtNombre", "txtPassword"
-                GetRecordList().md(1, True)
+                GetRecordList().SetFlaggedById(1, True)
         End Select
     End Sub
 
@@ -269,11 +269,11 @@ Public Class frmUsuario
         MyBase.BorrarPrincipal()
 
         panBlancoDatos.Controls.Remove(objMenúUsuarios)
-        objMenúUsuarios.qz()
+        objMenúUsuarios.ClearList()
         objMenúUsuarios.Dispose()
     End Sub
 
     Private Sub rbRadio_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbUsuario.CheckedChanged, rbPropietario.CheckedChanged, rbAdministrador.CheckedChanged
-        GetRecordList().md(1, True)
+        GetRecordList().SetFlaggedById(1, True)
     End Sub
 End Class

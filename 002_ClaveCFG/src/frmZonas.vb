@@ -44,7 +44,7 @@ Public Class frmZonas
         If IndiceFicha = 0 Then
 
             Call BotonGeneral(ToolStrip1)
-            If GetRecordList().lw() = 0 Then
+            If GetRecordList().GetItemCount() = 0 Then
                 Call AgregarMenuConfig("General", 1, 1)
             End If
 
@@ -62,8 +62,8 @@ Public Class frmZonas
             lblCodigo.Text += Variables.MostrarTipoObjeto(TipoObjetoPropietario)
             Me.Text = Variables.MostrarTipoObjeto(TipoObjetoPropietario) + " (Selección)"
             Exit Sub
-        ElseIf Not GetRecordList().mk(IndiceFicha) Then
-            GetRecordList().ml(IndiceFicha, True)
+        ElseIf Not GetRecordList().IsEnabledById(IndiceFicha) Then
+            GetRecordList().SetEnabledById(IndiceFicha, True)
         End If
 
     End Sub
@@ -71,15 +71,15 @@ Public Class frmZonas
     Private Sub ActualizarDatosContenido(ByVal IndiceContenido As Long)
         Dim mDatos As DataTable
 
-        If GetRecordList().mg(IndiceContenido) Then Exit Sub
+        If GetRecordList().IsLockedById(IndiceContenido) Then Exit Sub
 
 
         If Nuevo Then
 
             Call CargarContenido(1)
 
-            GetRecordList().md(1, False)
-            GetRecordList().mh(1, True)
+            GetRecordList().SetFlaggedById(1, False)
+            GetRecordList().SetLockedById(1, True)
             MostrarGuardar(True)
         Else
 
@@ -103,15 +103,15 @@ Public Class frmZonas
 
             End Select
 
-            GetRecordList().md(IndiceContenido, False)
-            GetRecordList().mh(IndiceContenido, True)
+            GetRecordList().SetFlaggedById(IndiceContenido, False)
+            GetRecordList().SetLockedById(IndiceContenido, True)
         End If
     End Sub
 
     Protected Overrides Function Guardar() As Boolean
         ' Validation runs before any write, and the base Guardar runs only when every earlier step
         ' succeeds.
-        If Nuevo And (Not GetRecordList().mc(1)) Then
+        If Nuevo And (Not GetRecordList().IsFlaggedById(1)) Then
             GoTo NoGuardoTodo
         End If
 
@@ -129,13 +129,13 @@ Public Class frmZonas
         If Nuevo Then
             Indice = 0
             Call Functions.LimpiarVentana(Me)
-            GetRecordList().ls(1)
-            GetRecordList().mh(1, False)
-            GetRecordList().md(1, False)
+            GetRecordList().SelectByNumber(1)
+            GetRecordList().SetLockedById(1, False)
+            GetRecordList().SetFlaggedById(1, False)
             Call ActualizarDatosContenido(1)
         Else
             MostrarGuardar(False)
-            GetRecordList().md(1, False)
+            GetRecordList().SetFlaggedById(1, False)
         End If
 
         Return MyBase.Guardar
@@ -147,7 +147,7 @@ NoGuardoTodo:
     Private Function GuardarContenido(ByVal IndiceContenido As Long) As Boolean
 
         ' Returning True here means a page with nothing to save does not stop the save.
-        If Not GetRecordList().mc(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1
@@ -158,7 +158,7 @@ NoGuardoTodo:
 
                     ' Moves to the page holding the failing field before the message and the
                     ' focus.
-                    GetRecordList().ls(vDV.IndiceContenido)
+                    GetRecordList().SelectByNumber(vDV.IndiceContenido)
 
                     MsgBox(Variables.MostrarSistema("167", vDV.MensajeError), MsgBoxStyle.Information, Aplicacion)
 
@@ -176,7 +176,7 @@ NoGuardoTodo:
         Dim mDatos As DataTable
 
 
-        If Not GetRecordList().mc(IndiceContenido) Then Return True
+        If Not GetRecordList().IsFlaggedById(IndiceContenido) Then Return True
 
         Select Case IndiceContenido
             Case 1
@@ -261,9 +261,9 @@ NoGuardoTodo:
     Protected Overrides Sub Cancelar()
 
         ' Page 1 is reloaded through ActualizarDatosContenido only when mc(1) holds.
-        If GetRecordList().mc(1) Then
+        If GetRecordList().IsFlaggedById(1) Then
 
-            GetRecordList().mh(1, False)
+            GetRecordList().SetLockedById(1, False)
             ActualizarDatosContenido(1)
         End If
 
