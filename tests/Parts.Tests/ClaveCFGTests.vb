@@ -6,6 +6,7 @@ Imports Xunit
 ''' ClaveCFG's own rules behind its login checks. Texts that the program keeps hidden come from
 ''' the StringResolver stand-in, which gives each id's own number.
 ''' </summary>
+<Collection("ClaveCFG windows")>
 Public Class ClaveCFGTests
 
     ''' <summary>
@@ -77,4 +78,9 @@ Public Class ClaveCFGTests
         Assert.Null(FormManager.NewFormFor("ITEMCT"))
     End Sub
 
+End Class
+
+''' <summary>ClaveCFG's tests create its windows, so they run alone, after the parallel tests.</summary>
+<CollectionDefinition("ClaveCFG windows", DisableParallelization:=True)>
+Public Class ClaveCFGWindowsCollection
 End Class
