@@ -121,6 +121,13 @@ Partial Public Class PrincipalPRIROLIX
     End Sub
     Private Sub RunObjectAction(ByVal category As String, ByVal action As dcTipoObjeto)
 
+        ' A workspace group item (AddWorkspace) acts on no record: its name is the page key, opened for
+        ' the container shown (SelectFolder) at the group's first page, as the item keeps no index.
+        If action >= dcTipoObjeto.clavGrupoCatalogosSistema AndAlso action <= dcTipoObjeto.clavPlantillas Then
+            Me.OpenPage(category, 1, Me._selectedId)
+            Exit Sub
+        End If
+
         Dim objectId As Long = 0
         Dim objectType As dcTipoObjeto = dcTipoObjeto.NoDefinido
         Dim companyId As Long = Me._selectedId
