@@ -252,7 +252,7 @@ Public Class clsPop3
         Do
             Dim line As String = Response()
 
-            If line = "." Or line = "-ERR" Then Exit Do 'No more data
+            If line = "." & vbCrLf Or line = "-ERR" Then Exit Do 'No more data
 
             'Extract the ID and byte count for each message and store in array
             Dim newMsg As New POP3Message
@@ -282,7 +282,7 @@ Public Class clsPop3
         Do
             Dim line As String = Response()
 
-            If line = "." Or line = "-ERR" Then Exit Do 'No more data
+            If line = "." & vbCrLf Or line = "-ERR" Then Exit Do 'No more data
 
             'Extract the ID and unique ID for each message and store in array
             Dim newMsg As New POP3Message
@@ -312,7 +312,7 @@ Public Class clsPop3
         Do
             Dim line As String = Response()
 
-            If line = "." Or line = "+OK" Or line = "-ERR" Then Exit Do
+            If line = "." & vbCrLf Or line = "+OK" Or line = "-ERR" Then Exit Do
             msg.Message &= line
             ' Headers over 500000 characters are dropped and Message is left as Nothing.
             If msg.Message.Length > 500000 Then

@@ -58,11 +58,11 @@ Public Class DrataLorTests
     End Sub
 
     ''' <summary>
-    ''' clsPop3 logs in, reads the mailbox statistics and retrieves a message from a small POP3
+    ''' clsPop3 logs in, reads the mailbox statistics and listing and retrieves a message from a small POP3
     ''' server on the loopback interface, then says QUIT.
     ''' </summary>
     <Fact>
-    Public Sub Pop3_LogsInCountsAndRetrieves()
+    Public Sub Pop3_LogsInListsAndRetrieves()
         Dim servidor As New TcpListener(IPAddress.Loopback, 0)
         servidor.Start()
         Dim puerto As Integer = CType(servidor.LocalEndpoint, IPEndPoint).Port
@@ -82,6 +82,7 @@ Public Class DrataLorTests
                         ordenes.Add(orden)
                         Select Case orden.Split(" "c)(0)
                             Case "STAT" : escribir("+OK 2 320" & vbCrLf)
+                            Case "LIST" : escribir("+OK 2 mensajes" & vbCrLf & "1 120" & vbCrLf & "2 200" & vbCrLf & "." & vbCrLf)
                             Case "RETR" : escribir("+OK 41 octets" & vbCrLf & "Subject: prueba" & vbCrLf & vbCrLf & "hola" & vbCrLf & "." & vbCrLf)
                             Case "QUIT" : escribir("+OK adios" & vbCrLf) : Exit Do
                             Case Else : escribir("+OK" & vbCrLf)
@@ -95,6 +96,9 @@ Public Class DrataLorTests
             pop.Connect("localhost", "usuario", "clave", puerto)
             Assert.True(pop.Conectado)
             Assert.Equal(New Integer() {2, 320}, pop.Statistics())
+            Dim lista As ArrayList = pop.List()
+            Assert.Equal(2, lista.Count)
+            Assert.Equal(200, CType(lista(1), POP3Message).ByteCount)
             Dim mensaje As POP3Message = pop.Retrieve(New POP3Message With {.MailID = 1, .ByteCount = 41})
             Assert.Contains("Subject: prueba", mensaje.Message)
             Assert.EndsWith("hola" & vbCrLf & "." & vbCrLf, mensaje.Message)
@@ -103,6 +107,6 @@ Public Class DrataLorTests
         dialogo.Join(10000)
         servidor.Stop()
 
-        Assert.Equal(New String() {"USER usuario", "PASS clave", "STAT", "RETR 1", "QUIT"}, ordenes.ToArray())
+        Assert.Equal(New String() {"USER usuario", "PASS clave", "STAT", "LIST", "RETR 1", "QUIT"}, ordenes.ToArray())
     End Sub
 End Class
