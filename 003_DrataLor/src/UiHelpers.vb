@@ -310,11 +310,11 @@ Module UiHelpers
         End If
 
         'buscar el nombre del objeto y agregar segun la posicion
-        Select Case target.Name.Substring(0, 5)
-            Case "objFichas"
+        Select Case True
+            Case TypeOf target Is objFichas.Fichas
                 Dim fch As objFichas.Fichas = DirectCast(target, objFichas.Fichas)
                 fch.AgregarBoton(caption, itemName, imageKey, CInt(tagValue), parentKey, msj2)
-            Case "btn"
+            Case TypeOf target Is ToolStrip
                 Dim mnu As Object = Nothing
                 Select Case itemKind
                     '   Boton principal
