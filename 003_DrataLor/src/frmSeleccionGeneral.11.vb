@@ -16,23 +16,22 @@ Partial Public Class frmSeleccionGeneral
         End Get
     End Property
 
-    ' The loaders of users, activity types and conclusions, currencies, suppliers and follow-up
-    ' conclusions are not in the project, nor are their queries. For those types the list shows
-    ' only the fixed rows. RunSearch calls the same loaders by their Buscar names.
+    ' Cargar and RunSearch name the loaders of users, activity types and conclusions, currencies,
+    ' suppliers and follow-up conclusions by these names; each is the form's loader of that list.
     Private Sub LoadUsers(ByVal searchText As String, ByVal todos As Boolean)
-        ShowFixedRowsOnly(searchText)
+        LoadSelections(searchText, todos)
     End Sub
     Private Sub LoadConclusions(ByVal searchText As String, ByVal mode As Byte)
-        ShowFixedRowsOnly(searchText)
+        LoadFields(searchText, mode)
     End Sub
     Private Sub LoadCurrencies(ByVal searchText As String)
-        ShowFixedRowsOnly(searchText)
+        LoadProposals(searchText)
     End Sub
     Private Sub LoadSuppliers(ByVal searchText As String)
-        ShowFixedRowsOnly(searchText)
+        LoadContacts(searchText)
     End Sub
     Private Sub LoadFollowUpConclusions(ByVal searchText As String)
-        ShowFixedRowsOnly(searchText)
+        LoadWorkflowStages(searchText)
     End Sub
     Private Sub BuscarTicketUsuarios(ByVal searchText As String, ByVal todos As Boolean)
         LoadUsers(searchText, todos)
@@ -48,13 +47,5 @@ Partial Public Class frmSeleccionGeneral
     End Sub
     Private Sub BuscarConclusionSeguimiento(ByVal searchText As String)
         LoadFollowUpConclusions(searchText)
-    End Sub
-
-    Private Sub ShowFixedRowsOnly(ByVal searchText As String)
-        Dim terms() As String = {}
-        CadenaBuscar(searchText, terms)
-        BeginReload(True)
-        EndReload()
-        RefreshListView(searchText, terms)
     End Sub
 End Class

@@ -195,7 +195,7 @@ Partial Public Class frmSeleccionGeneral
 
 #Region "Eventos"
 
-    Private Sub OnSearchKeyDown2(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub OnSearchKeyDown2(ByVal sender As Object, ByVal e As KeyEventArgs) Handles _searchBox.KeyDown
         Select Case e.KeyData
             Case Keys.Enter
                 Call ConfirmSelection()
@@ -213,7 +213,7 @@ Partial Public Class frmSeleccionGeneral
         End Select
     End Sub
 
-    Private Sub RunSearch(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RunSearch(ByVal sender As Object, ByVal e As EventArgs) Handles _refreshTimer.Tick
         ' No query runs once the application connection reports it has been stopped.
         If AppUtilities.Connection.GeneralAplicacionDetenida Then Exit Sub
 
@@ -350,7 +350,7 @@ Partial Public Class frmSeleccionGeneral
         End Select
     End Sub
 
-    Private Sub RestartSearchTimer(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RestartSearchTimer(ByVal sender As Object, ByVal e As EventArgs) Handles _searchBox.TextChanged
         ' Ignored until the form has loaded, so text set during setup does not start a search.
         ' Stop then Start restarts the interval, so the search runs only after typing pauses
         ' for the full timer period.

@@ -42,7 +42,7 @@ Partial Public Class frmSeleccionGeneral
     ''' <summary>
     '''     Evento que se genera cuando se selecciona un nodo en el treeview.
     ''' </summary>
-    Private Sub HandleTreeNodeSelected(ByVal sender As Object, ByVal e As TreeViewEventArgs)
+    Private Sub HandleTreeNodeSelected(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles _navigationTree.AfterSelect
         Dim nodSeleccionado As TreeNode = CType(sender, TreeView).SelectedNode
         'Debe haber algún nodo seleccionado
         If nodSeleccionado Is Nothing Then Exit Sub
@@ -63,7 +63,7 @@ Partial Public Class frmSeleccionGeneral
                 LoadChildNodes(nodSeleccionado)
         End Select
     End Sub
-    Private Sub HandleConfirmClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HandleConfirmClick(ByVal sender As Object, ByVal e As EventArgs) Handles _navigationTree.DoubleClick
         ConfirmSelection()
     End Sub
     Private Sub FillGrid(ByVal texto As String)
@@ -104,20 +104,20 @@ Partial Public Class frmSeleccionGeneral
             ConfigureGridLayout()
         End If
     End Sub
-    Private Sub HandleGridCellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs)
+    Private Sub HandleGridCellMouseDown(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles _resultsGrid.CellMouseDown
         If e.RowIndex < 0 Then Exit Sub
         GetResultsGrid().Rows(e.RowIndex).Selected = True
         ConfirmSelection()
     End Sub
-    Private Sub HandleGridCellSelect(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+    Private Sub HandleGridCellSelect(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles _resultsGrid.CellMouseEnter
         If e.RowIndex < 0 Then Exit Sub
         GetResultsGrid().Rows(e.RowIndex).Selected = True
     End Sub
-    Private Sub HandleGridCellDeselect(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+    Private Sub HandleGridCellDeselect(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles _resultsGrid.CellMouseLeave
         If e.RowIndex < 0 Then Exit Sub
         GetResultsGrid().Rows(e.RowIndex).Selected = False
     End Sub
-    Private Sub HandleGridKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub HandleGridKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles _resultsGrid.KeyDown
         Select Case e.KeyData
             Case Keys.Enter
                 If GetResultsGrid().SelectedRows.Count = 0 AndAlso GetResultsGrid().Rows.Count > 0 Then
@@ -241,7 +241,7 @@ Partial Public Class frmSeleccionGeneral
     ''' </summary>
     ''' <param name="sender">Parámetro que regresa la referencia al control que recibe el evento.</param>
     ''' <param name="e">Parámetro que contiene los datos del evento.</param>
-    Private Sub HandleFormKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub HandleFormKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles _navigationTree.KeyDown
         If e.Control Then Exit Sub
         Select Case e.KeyData
             Case Keys.Enter

@@ -1,27 +1,23 @@
 ' Control fields of frmSeleccionGeneral that its files reach through Get/Set accessors or the designer, with those accessors.
 Partial Class frmSeleccionGeneral
-    Friend WithEvents AvailableList As New System.Windows.Forms.ListBox
     Friend Function GetAvailableList() As System.Windows.Forms.ListBox
-        Return AvailableList
+        Return _leftListBox
     End Function
     Friend WithEvents ColumnsCombo As New System.Windows.Forms.ComboBox
     Friend Function GetColumnsCombo() As System.Windows.Forms.ComboBox
         Return ColumnsCombo
     End Function
-    Friend WithEvents ContactsList As New System.Windows.Forms.ListBox
     Friend Function GetContactsList() As System.Windows.Forms.ListBox
-        Return ContactsList
+        Return _leftListBox
     End Function
     Friend Function GetFilterTimer() As System.Windows.Forms.Timer
         Return _filterTimer
     End Function
-    Friend WithEvents FixedList As New System.Windows.Forms.ListBox
     Friend Function GetFixedList() As System.Windows.Forms.ListBox
-        Return FixedList
+        Return _rightListBox
     End Function
-    Friend WithEvents ItemsList As New System.Windows.Forms.ListBox
     Friend Function GetItemsList() As System.Windows.Forms.ListBox
-        Return ItemsList
+        Return _leftListBox
     End Function
     Friend Function GetListPanel() As System.Windows.Forms.Panel
         Return _listPanel
@@ -42,9 +38,8 @@ Partial Class frmSeleccionGeneral
     Friend Function GetRefreshTimer() As System.Windows.Forms.Timer
         Return _refreshTimer
     End Function
-    Friend WithEvents ResultList As New System.Windows.Forms.ListBox
     Friend Function GetResultList() As System.Windows.Forms.ListBox
-        Return ResultList
+        Return _leftListBox
     End Function
     Friend Function GetResultsGrid() As System.Windows.Forms.DataGridView
         Return _resultsGrid
@@ -52,9 +47,8 @@ Partial Class frmSeleccionGeneral
     Friend Function GetSearchBox() As System.Windows.Forms.TextBox
         Return _searchBox
     End Function
-    Friend WithEvents SearchList As New System.Windows.Forms.ListBox
     Friend Function GetSearchList() As System.Windows.Forms.ListBox
-        Return SearchList
+        Return _rightListBox
     End Function
     Friend Function GetToolbar() As System.Windows.Forms.ToolStrip
         Return _toolbar
