@@ -22,7 +22,7 @@ Partial Public Class ocxFormatoImpresion
         End With
     End Function
 
-    Private Sub OnBoldChecked(ByVal e As Object, ByVal x As System.EventArgs)
+    Private Sub OnBoldChecked(ByVal e As Object, ByVal x As System.EventArgs) Handles OptionFour.CheckedChanged
         ' Changes made while locked or busy are ignored, so loading a format into the option boxes
         ' does not write back into the cells.
         If IsLocked Or IsBusy Then Exit Sub
@@ -39,7 +39,7 @@ Partial Public Class ocxFormatoImpresion
         SaveControlFormat(Cte)
     End Sub
 
-    Private Sub OnItalicChecked(ByVal e As Object, ByVal x As System.EventArgs)
+    Private Sub OnItalicChecked(ByVal e As Object, ByVal x As System.EventArgs) Handles OptionThree.CheckedChanged
         If IsLocked Or IsBusy Then Exit Sub
 
         Dim Cte As Control = GetSelectedControl()
@@ -52,7 +52,7 @@ Partial Public Class ocxFormatoImpresion
         SaveControlFormat(Cte)
     End Sub
 
-    Private Sub OnUnderlineChecked(ByVal e As Object, ByVal x As System.EventArgs)
+    Private Sub OnUnderlineChecked(ByVal e As Object, ByVal x As System.EventArgs) Handles OptionTwo.CheckedChanged
         If IsLocked Or IsBusy Then Exit Sub
 
         Dim Cte As Control = GetSelectedControl()
@@ -65,7 +65,7 @@ Partial Public Class ocxFormatoImpresion
         SaveControlFormat(Cte)
     End Sub
 
-    Private Sub OnJustifyChecked(ByVal e As Object, ByVal x As System.EventArgs)
+    Private Sub OnJustifyChecked(ByVal e As Object, ByVal x As System.EventArgs) Handles OptionOne.CheckedChanged
         If IsLocked Or IsBusy Then Exit Sub
 
         Dim Cte As Control = GetSelectedControl()
@@ -179,7 +179,7 @@ Partial Public Class ocxFormatoImpresion
 
     End Sub
 
-    Private Sub ForceRedraw(ByVal e As Object, ByVal x As System.EventArgs)
+    Private Sub ForceRedraw(ByVal e As Object, ByVal x As System.EventArgs) Handles CopiesSpinBox.ValueChanged, MarginSpinBox.ValueChanged
         If Me.FormatId = 0 Then Exit Sub
         If IsLocked Or IsBusy Then Exit Sub
         ' Switching the timer off and on restarts its interval, so a burst of changes ends in a
@@ -188,7 +188,7 @@ Partial Public Class ocxFormatoImpresion
         GetRefreshTimer().Enabled = True
     End Sub
 
-    Private Sub ApplyZoom(ByVal e As Object, ByVal x As System.EventArgs)
+    Private Sub ApplyZoom(ByVal e As Object, ByVal x As System.EventArgs) Handles _refreshTimer.Tick
         If AppUtilities.Connection.GeneralAplicacionDetenida Then Exit Sub
         If Me.FormatId = 0 Then Exit Sub
         If IsLocked Or IsBusy Then Exit Sub

@@ -423,7 +423,7 @@ Partial Public Class ocxFormatoImpresion
         Me.FindForm().Cursor = Cursors.Default
     End Sub
 
-    Private Sub FixedWidthCheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub FixedWidthCheckChanged(ByVal sender As Object, ByVal e As EventArgs) Handles OptionFive.CheckedChanged
         If (IsLocked Or IsBusy) Then Exit Sub
         Dim selected As Control = GetSelectedControl()
         If selected Is Nothing Then Exit Sub
@@ -451,7 +451,7 @@ Partial Public Class ocxFormatoImpresion
         End Select
     End Sub
 
-    Private Sub RepeatCheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RepeatCheckChanged(ByVal sender As Object, ByVal e As EventArgs) Handles OptionSix.CheckedChanged
         If (IsLocked Or IsBusy) Then Exit Sub
         Dim selected As Control = GetSelectedControl()
         If selected Is Nothing Then Exit Sub

@@ -23,21 +23,18 @@ Partial Class ocxFormatoImpresion
     Friend Function GetCopiesSpinBox() As System.Windows.Forms.NumericUpDown
         Return CopiesSpinBox
     End Function
-    Friend WithEvents DataFontSizeSpinBox As New System.Windows.Forms.NumericUpDown
     Friend Function GetDataFontSizeSpinBox() As System.Windows.Forms.NumericUpDown
-        Return DataFontSizeSpinBox
+        Return MarginSpinBox
     End Function
     Friend WithEvents DetailPanel As System.Windows.Forms.Panel
     Friend Function GetDetailPanel() As System.Windows.Forms.Panel
         Return DetailPanel
     End Function
-    Friend WithEvents FixedWidthOption As New System.Windows.Forms.CheckBox
     Friend Function GetFixedWidthOption() As System.Windows.Forms.CheckBox
-        Return FixedWidthOption
+        Return OptionFive
     End Function
-    Friend WithEvents FocusControl As New System.Windows.Forms.Control
     Friend Function GetFocusControl() As System.Windows.Forms.Control
-        Return FocusControl
+        Return _headerPanel
     End Function
     Friend Property FooterPanel As Panel
         Get
@@ -63,9 +60,8 @@ Partial Class ocxFormatoImpresion
         Return IconList
     End Function
     Friend WithEvents InfoPanel As System.Windows.Forms.Panel
-    Friend WithEvents ItalicOption As New System.Windows.Forms.CheckBox
     Friend Function GetItalicOption() As System.Windows.Forms.CheckBox
-        Return ItalicOption
+        Return OptionThree
     End Function
     Friend WithEvents ItemsListView As System.Windows.Forms.ListView
     Friend Function GetItemsListView() As System.Windows.Forms.ListView
@@ -141,9 +137,8 @@ Partial Class ocxFormatoImpresion
     Friend Function GetOptionTwo() As System.Windows.Forms.CheckBox
         Return OptionTwo
     End Function
-    Friend WithEvents PagePanel As New System.Windows.Forms.Panel
     Friend Function GetPagePanel() As System.Windows.Forms.Panel
-        Return PagePanel
+        Return pnlPagina
     End Function
     Friend WithEvents PrintPanel As System.Windows.Forms.Panel
     Friend Function GetPrintPanel() As System.Windows.Forms.Panel
@@ -160,9 +155,8 @@ Partial Class ocxFormatoImpresion
     Friend Function GetRefreshTimer() As Timer
         Return _refreshTimer
     End Function
-    Friend WithEvents ScaleSpinBox As New System.Windows.Forms.NumericUpDown
     Friend Function GetScaleSpinBox() As System.Windows.Forms.NumericUpDown
-        Return ScaleSpinBox
+        Return MarginSpinBox
     End Function
     Friend WithEvents StatusPanel As System.Windows.Forms.Panel
     Friend Function GetStatusPanel() As System.Windows.Forms.Panel
