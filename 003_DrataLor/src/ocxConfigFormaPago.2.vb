@@ -5,8 +5,6 @@ Partial Public Class ocxConfigFormaPago
 
     ' One copy: the column is declared as headerColumn in ocxConfigFormaPago.4.Designer.vb.
     'Friend WithEvents _headerColumn As System.Windows.Forms.ColumnHeader
-    Friend WithEvents _interestLabelA As System.Windows.Forms.Label
-    Friend WithEvents _interestLabelB As System.Windows.Forms.Label
     ''' <summary>
     ''' Must run before PrepararDatos, which uses the connection, company and application context
     ''' stored here. _flags must already have at least mPAC.Length elements, since values are copied

@@ -261,7 +261,7 @@ Partial Public Class ocxConfigFormaPago
         End Select
     End Sub
 
-    Private Sub OnItemCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs)
+    Private Sub OnItemCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ListView05.ItemCheck, ListView03.ItemCheck, ListView14.ItemCheck
         If _dataLoaded = False Or _isLoadedB = True Then Exit Sub
 
         If _isDirtyA = False Then
@@ -286,7 +286,7 @@ Partial Public Class ocxConfigFormaPago
         Return False
     End Function
 
-    Private Sub OnProbar(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnProbar(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSlot14.Click
         RaiseEvent Probar()
     End Sub
 End Class

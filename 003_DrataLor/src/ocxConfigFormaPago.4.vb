@@ -169,25 +169,25 @@ Partial Public Class ocxConfigFormaPago
         Me.GetSearchPanel().Hide()
     End Sub
 
-    Private Sub OnButtonTagClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnButtonTagClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSlot37.Click
         Me.RunSelector(CStr(CType(sender, Button).Tag))
     End Sub
 
-    Private Sub RaiseModified(ByVal sender As Object, ByVal Valor As Boolean)
+    Private Sub RaiseModified(ByVal sender As Object, ByVal Valor As Boolean) Handles Document37.Modificado, Document41.Modificado, Document20.Modificado, Document24.Modificado, Document34.Modificado
         CType(sender, ocxConceptoDocumento).BackColor = AppUtilities.Colors.FondoVentana(False)
         ' Modificado always reports True here, whatever Valor was passed in.
         RaiseEvent Modificado(Me, True)
         SendKeys.Send(ResourceStringDecoder.GetString(1884988682))
     End Sub
 
-    Private Sub AddRecordFromButton(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AddRecordFromButton(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button02.Click, Button05.Click
         Dim xsNombre As String = CType(sender, Button).Name
         ' The button name must end in two digits that pick the list, e.g. a name ending "03" opens
         ' case 3. Non-numeric endings make CInt throw.
         ShowSelectionDialog(CInt(xsNombre.Substring(xsNombre.Length - 2)), True)
     End Sub
 
-    Private Sub RemoveRecordFromButton(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RemoveRecordFromButton(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button01.Click, Button04.Click
         Dim xsNombre As String = CType(sender, Button).Name
         ' This uses the same two-digit name suffix as AddRecordFromButton. Only 1 and 3 remove
         ' anything.
@@ -244,7 +244,7 @@ Partial Public Class ocxConfigFormaPago
         AppUtilities.ClearControls(Me)
     End Sub
 
-    Private Sub HandleSecondSelection(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleSecondSelection(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button03.Click
         ' The second picker opens only while _isDirtyA is set.
         If Me._isDirtyA Then
             Me.ShowSelectionDialog(2, True)
@@ -264,12 +264,12 @@ Partial Public Class ocxConfigFormaPago
         End Get
     End Property
 
-    Private Sub ApplyFrameColors(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ApplyFrameColors(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSlot14.MouseEnter
         Me.GetButtonSlot14().BackColor = AppUtilities.Colors.FondoMarco
         Me.GetButtonSlot14().ForeColor = AppUtilities.Colors.TextoMarco
     End Sub
 
-    Private Sub ResetFrameColors(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ResetFrameColors(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSlot14.MouseLeave
         Me.GetButtonSlot14().BackColor = System.Drawing.Color.White
         Me.GetButtonSlot14().ForeColor = System.Drawing.Color.Black
     End Sub

@@ -116,13 +116,11 @@ Partial Class ocxConfigFormaPago
     Friend Sub SetColumnHeader15(ByVal value As System.Windows.Forms.ColumnHeader)
         ColumnHeader15 = value
     End Sub
-    Friend WithEvents DocInterestRadio As New System.Windows.Forms.RadioButton
     Friend Function GetDocInterestRadio() As System.Windows.Forms.RadioButton
-        Return DocInterestRadio
+        Return RadioButtonSlot8
     End Function
-    Friend WithEvents DoctorsListView As New System.Windows.Forms.ListView
     Friend Function GetDoctorsListView() As System.Windows.Forms.ListView
-        Return DoctorsListView
+        Return ListView05
     End Function
     Friend WithEvents Document20 As ocxConceptoDocumento
     Friend Function GetDocument20() As ocxConceptoDocumento
@@ -159,56 +157,44 @@ Partial Class ocxConfigFormaPago
     Friend Sub SetDocument41(ByVal value As ocxConceptoDocumento)
         Document41 = value
     End Sub
-    Friend WithEvents DocumentsListView1 As New System.Windows.Forms.ListView
     Friend Function GetDocumentsListView1() As System.Windows.Forms.ListView
-        Return DocumentsListView1
+        Return ListView02
     End Function
-    Friend WithEvents DocumentsListView2 As New System.Windows.Forms.ListView
     Friend Function GetDocumentsListView2() As System.Windows.Forms.ListView
-        Return DocumentsListView2
+        Return ListView04
     End Function
-    Friend WithEvents EditButton As New System.Windows.Forms.Button
     Friend Function GetEditButton() As System.Windows.Forms.Button
-        Return EditButton
+        Return ButtonSlot37
     End Function
-    Friend WithEvents EntryTaxList As New System.Windows.Forms.ListView
     Friend Function GetEntryTaxList() As System.Windows.Forms.ListView
-        Return EntryTaxList
+        Return ListView02
     End Function
-    Friend WithEvents ExitTaxList As New System.Windows.Forms.ListView
     Friend Function GetExitTaxList() As System.Windows.Forms.ListView
-        Return ExitTaxList
+        Return ListView04
     End Function
-    Friend WithEvents FirstListView As New System.Windows.Forms.ListView
     Friend Function GetFirstListView() As System.Windows.Forms.ListView
-        Return FirstListView
+        Return ListView02
     End Function
     Friend Sub SetHeaderColumn(ByVal value As System.Windows.Forms.ColumnHeader)
         headerColumn = value
     End Sub
-    Friend WithEvents IncludePurchasesOption As New System.Windows.Forms.CheckBox
     Friend Function GetIncludePurchasesOption() As System.Windows.Forms.CheckBox
-        Return IncludePurchasesOption
+        Return CheckBoxSlot21
     End Function
-    Friend WithEvents InterestLabel As New System.Windows.Forms.Label
     Friend Function GetInterestLabel() As System.Windows.Forms.Label
-        Return InterestLabel
+        Return LabelSlot26
     End Function
-    Friend WithEvents InterestPanel As New System.Windows.Forms.Panel
     Friend Function GetInterestPanel() As System.Windows.Forms.Panel
-        Return InterestPanel
+        Return PanelSlot24
     End Function
-    Friend WithEvents InterestRadio As New System.Windows.Forms.RadioButton
     Friend Function GetInterestRadio() As System.Windows.Forms.RadioButton
-        Return InterestRadio
+        Return RadioButtonSlot28
     End Function
-    Friend WithEvents InterestThreePanel As New System.Windows.Forms.Panel
     Friend Function GetInterestThreePanel() As System.Windows.Forms.Panel
-        Return InterestThreePanel
+        Return PanelSlot17
     End Function
-    Friend WithEvents InvoiceSourceBox As New System.Windows.Forms.TextBox
     Friend Function GetInvoiceSourceBox() As System.Windows.Forms.TextBox
-        Return InvoiceSourceBox
+        Return TextBox32
     End Function
     Friend WithEvents Label01 As New System.Windows.Forms.Label
     Friend Function GetLabel01() As System.Windows.Forms.Label
@@ -535,7 +521,7 @@ Partial Class ocxConfigFormaPago
     End Sub
     Friend WithEvents ListView01 As System.Windows.Forms.ListView
     Friend Function GetListView01() As System.Windows.Forms.ListView
-        Return ListView01
+        Return ListView05
     End Function
     Friend Sub SetListView01(ByVal value As System.Windows.Forms.ListView)
         ListView01 = value
@@ -793,6 +779,16 @@ Partial Class ocxConfigFormaPago
         PanelSlot38 = value
     End Sub
     Friend WithEvents PrimaryLabel As System.Windows.Forms.Label
+    Friend ReadOnly Property _interestLabelA As System.Windows.Forms.Label
+        Get
+            Return PrimaryLabel
+        End Get
+    End Property
+    Friend ReadOnly Property _interestLabelB As System.Windows.Forms.Label
+        Get
+            Return SecondaryLabel
+        End Get
+    End Property
     Friend Function GetPrimaryLabel() As System.Windows.Forms.Label
         Return PrimaryLabel
     End Function
@@ -841,9 +837,8 @@ Partial Class ocxConfigFormaPago
     Friend Sub SetRadioButtonSlot30(ByVal value As System.Windows.Forms.RadioButton)
         RadioButtonSlot30 = value
     End Sub
-    Friend WithEvents RadioButtonSlot4 As New System.Windows.Forms.RadioButton
     Friend Function GetRadioButtonSlot4() As System.Windows.Forms.RadioButton
-        Return RadioButtonSlot4
+        Return RadioButtonSlot8
     End Function
     Friend WithEvents RadioButtonSlot5 As System.Windows.Forms.RadioButton
     Friend Function GetRadioButtonSlot5() As System.Windows.Forms.RadioButton
@@ -954,9 +949,8 @@ Partial Class ocxConfigFormaPago
     Friend Sub SetTextBoxSlot9(ByVal value As System.Windows.Forms.TextBox)
         TextBoxSlot9 = value
     End Sub
-    Friend WithEvents ThirdListView As New System.Windows.Forms.ListView
     Friend Function GetThirdListView() As System.Windows.Forms.ListView
-        Return ThirdListView
+        Return ListView04
     End Function
     ' The boxes named txtCampo_5 and txtCampo_6 (down-payment percentage and term), under the names 002's payment test reads.
     Public ReadOnly Property txtCampo_5 As System.Windows.Forms.TextBox

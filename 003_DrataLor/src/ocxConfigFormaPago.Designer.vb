@@ -266,7 +266,7 @@ Partial Class ocxConfigFormaPago
         '
         Me.GetButton04().BackColor = System.Drawing.SystemColors.Control
         Me.GetButton04().Location = New System.Drawing.Point(646, 561)
-        Me.GetButton04().Name = "Button10"
+        Me.GetButton04().Name = "Button10_03"
         Me.GetButton04().Size = New System.Drawing.Size(27, 23)
         Me.GetButton04().TabIndex = 10
         Me.GetButton04().Tag = "4"
@@ -296,7 +296,7 @@ Partial Class ocxConfigFormaPago
         '
         Me.GetButton05().BackColor = System.Drawing.SystemColors.Control
         Me.GetButton05().Location = New System.Drawing.Point(646, 539)
-        Me.GetButton05().Name = "Button8"
+        Me.GetButton05().Name = "Button8_03"
         Me.GetButton05().Size = New System.Drawing.Size(27, 23)
         Me.GetButton05().TabIndex = 9
         Me.GetButton05().Tag = "3"
@@ -347,7 +347,7 @@ Partial Class ocxConfigFormaPago
         '
         Me.GetButton01().BackColor = System.Drawing.SystemColors.Control
         Me.GetButton01().Location = New System.Drawing.Point(648, 310)
-        Me.GetButton01().Name = "Button3"
+        Me.GetButton01().Name = "Button3_01"
         Me.GetButton01().Size = New System.Drawing.Size(27, 23)
         Me.GetButton01().TabIndex = 4
         Me.GetButton01().UseVisualStyleBackColor = False
