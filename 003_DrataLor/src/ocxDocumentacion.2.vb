@@ -57,6 +57,7 @@ Partial Public Class ocxDocumentacion
                 AddHandler mControl.MouseDown, AddressOf Documentacion.ValidarSelección
             Next
             AddHandler lblNombre.Click, AddressOf Documentacion.ClicEtiqueta
+            AddHandler chkAutorizado.Click, AddressOf Documentacion.ClicCheck
             Documentacion.MainPanel.Controls.Add(Panel)
             Panel.BringToFront()
         End Sub
