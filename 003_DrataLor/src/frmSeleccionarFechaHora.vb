@@ -118,7 +118,7 @@ Public Class frmSeleccionarFechaHora
 #Region "Manejo de fecha"
     ''' <summary>
     ''' Sets the limits, whether only a day is picked, the index the events hand back and whether
-    ''' the Agenda button shows; the picked date starts at now, kept inside the limits.
+    ''' the Agenda button shows; the date the caller set in Fecha stays as given.
     ''' </summary>
     Public Sub Cargar(ByVal FechaMinima As DateTime, ByVal FechaMaxima As DateTime, ByVal SoloDia As Boolean, ByVal Index As Integer, ByVal SoloFechaHora As Boolean)
         MinFecha = FechaMinima
@@ -126,7 +126,6 @@ Public Class frmSeleccionarFechaHora
         bolSoloDia = SoloDia
         mIndex = Index
         bolSoloFechaHora = SoloFechaHora
-        Fecha = If(Now < MinFecha, MinFecha, If(Now > MaxFecha, MaxFecha, Now))
     End Sub
 
     Public Property Fecha() As DateTime
