@@ -46,7 +46,7 @@ Public Class ocxConceptoDocumento
         End Get
     End Property
 
-    ''' <summary>Zero clears the concept.</summary>
+    ''' <summary>Zero clears the concept; another index loads its code and name.</summary>
     Public Property IndiceConceptoDocumento As Long
         Get
             Return mIndice
@@ -58,6 +58,9 @@ Public Class ocxConceptoDocumento
                 NumeroCuenta = String.Empty
                 RFCCuenta = String.Empty
                 txtConcepto.Text = String.Empty
+            Else
+                Codigo = DataQueries.GetCodeById(mConexion, value)
+                txtConcepto.Text = DataQueries.GetSecondaryValueById(mConexion, value)
             End If
         End Set
     End Property
