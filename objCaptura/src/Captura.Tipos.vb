@@ -6,10 +6,11 @@
 Partial Public Class Captura
 
     ''' <summary>
-    ''' Como se captura una columna o celda: NoEditable (0) se ve sin editar; Siempre (1) se
-    ''' edita en toda la columna; Variable (2) se edita y cada celda puede cambiarlo;
-    ''' EditableConBusqueda (3) se edita y ofrece busqueda (BotonAplicado); ceNoEditable (4) es
-    ''' una columna interna sin captura; Oculta (5) no se muestra.
+    ''' Como se captura una columna o celda: NoEditable (0) se ve sin editar ni buscar, y es como
+    ''' se bloquea una celda ya capturada; Siempre (1) se edita en toda la columna; Variable (2) se
+    ''' edita y cada celda puede cambiarlo; EditableConBusqueda (3) se edita o se lee un codigo;
+    ''' ceNoEditable (4) es una columna interna sin captura; Oculta (5) no se muestra. Toda celda
+    ''' que se edita (1, 2 y 3) ofrece su busqueda (BotonAplicado).
     ''' </summary>
     Public Enum celEditable
         NoEditable = 0
@@ -19,7 +20,6 @@ Partial Public Class Captura
         SoloLectura = 0
         [ReadOnly] = 0
         Lectura = 0
-        CeldaLectura = 0
         CeldaNoEditable = 0
         celNoEditable = 0
         objNoEditable = 0
@@ -35,7 +35,6 @@ Partial Public Class Captura
         captNinguna = 0
         ceNINGUNO = 0
         SoloLecturaBlanco = 0
-        Mostrar = 0
         [Error] = 0
         Combinada = 0
         Traslape = 0
@@ -104,6 +103,8 @@ Partial Public Class Captura
         BuscarDirecto = 3
         ceListaEditable = 3
         PedirAlConsultarForma = 3
+        CeldaLectura = 3
+        Mostrar = 3
 
         ceNoEditable = 4
         Boton = 4

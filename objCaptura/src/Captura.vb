@@ -15,7 +15,7 @@ Public Class Captura
     Public Event QuitarLinea(ByVal sender As Captura, ByVal linea As Integer, ByRef cancelar As Boolean, ByRef quitar As Boolean, ByRef valor As Object)
     Public Event CampoAplicado(ByVal sender As Captura, ByVal columna As String, ByVal linea As Integer, ByVal valor As Object)
     Public Event CampoModificado(ByVal sender As Captura, ByVal columna As String, ByVal linea As Integer)
-    ''' <summary>Busqueda de una columna ConBusqueda: F2 (teclado) o doble clic.</summary>
+    ''' <summary>Busqueda de una celda que se captura: F2 (teclado) o doble clic.</summary>
     Public Event BotonAplicado(ByVal sender As Captura, ByVal columna As String, ByVal linea As Integer, ByVal valor As Object, ByRef cancelar As Boolean, ByRef manejado As Boolean, ByVal teclado As Boolean)
     ''' <summary>Se termino de capturar la linea; cancelar la deja pendiente.</summary>
     Public Event LineaCompleta(ByVal sender As Captura, ByVal linea As Integer, ByRef cancelar As Boolean)
@@ -591,11 +591,11 @@ Public Class Captura
         End If
     End Sub
 
-    ''' <summary>En una columna ConBusqueda avisa BotonAplicado; sin manejarla se captura a mano.</summary>
+    ''' <summary>En una celda que se captura avisa BotonAplicado; sin manejarla se captura a mano.</summary>
     Private Function AplicarBoton(ByVal columna As Integer, ByVal fila As Integer, ByVal teclado As Boolean) As Boolean
         Dim lin As capLinea = mLineas(fila + 1)
         Dim c As capColumna = ColumnaDe(columna)
-        If Not EsEditable(columna, fila) OrElse lin.CeldaEditable(c.Nombre) <> celEditable.EditableConBusqueda Then Return False
+        If Not EsEditable(columna, fila) Then Return False
         Dim cancelar, manejado As Boolean
         RaiseEvent BotonAplicado(Me, c.Nombre, fila + 1, grdCaptura(columna, fila).Value, cancelar, manejado, teclado)
         If Not cancelar AndAlso Not manejado AndAlso lin.Fila.DataGridView Is grdCaptura Then

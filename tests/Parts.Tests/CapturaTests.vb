@@ -35,6 +35,10 @@ Public Class CapturaTests
         Return editando
     End Function
 
+    Private Sub DobleClic(ByVal columna As String, ByVal linea As Integer)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {New DataGridViewCellEventArgs(grid.Columns(columna).Index, linea - 1)})
+    End Sub
+
     Private Sub Capturar(ByVal columna As String, ByVal linea As Integer, ByVal texto As String)
         grid.CurrentCell = grid(columna, linea - 1)
         Assert.True(grid.BeginEdit(True))
@@ -131,6 +135,33 @@ Public Class CapturaTests
         grid.CancelEdit()
         Assert.Equal(celError.ValorNoValido, Assert.Single(errores))
         Assert.Equal(2.5D, cap.Valor("Cantidad", 1))
+    End Sub
+
+    ''' <summary>
+    ''' BotonAplicado comes from every cell the user captures (Si, celManual, Variable and
+    ''' CeldaLectura, the code read with its lookup) and not from a NoEditable or celDeshabilitada
+    ''' cell; turning a CeldaLectura cell into CeldaNoEditable takes its lookup away.
+    ''' </summary>
+    <Fact>
+    Public Sub BotonAplicado_EnLasCeldasQueSeCapturan()
+        cap.AgregarColumna("Producto", "Producto", 80, celTipoCampo.Texto, celEditable.CeldaLectura)
+        cap.AgregarColumna("Almacen", "Almacen", 80, celTipoCampo.Texto, celEditable.celDeshabilitada)
+        cap.AgregarColumna("Ubicacion", "Ubicacion", 80, celTipoCampo.Texto, celEditable.celManual)
+        cap.AgregarLinea()
+        Dim avisos As New List(Of String)
+        AddHandler cap.BotonAplicado, Sub(s As Captura, columna As String, linea As Integer, valor As Object, ByRef cancelar As Boolean, ByRef manejado As Boolean, teclado As Boolean)
+                                          avisos.Add(columna)
+                                          manejado = True
+                                      End Sub
+
+        For Each columna As String In {"Codigo", "Descripcion", "Cantidad", "Producto", "Almacen", "Ubicacion"}
+            DobleClic(columna, 1)
+        Next
+        Assert.Equal({"Codigo", "Cantidad", "Producto", "Ubicacion"}, avisos)
+
+        cap.CeldaEditable("Producto", 1) = celEditable.CeldaNoEditable
+        DobleClic("Producto", 1)
+        Assert.Equal(4, avisos.Count)
     End Sub
 
     ''' <summary>
