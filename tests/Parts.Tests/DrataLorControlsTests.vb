@@ -1,0 +1,57 @@
+Imports DrataLor
+Imports DrataLor.Estructuras
+Imports Xunit
+
+Public Class DrataLorControlsTests
+
+    ''' <summary>
+    ''' AddToolStripItem adds a button to a ToolStrip, even one whose name is shorter than five
+    ''' characters, and a tab to a Fichas control.
+    ''' </summary>
+    <Fact>
+    Public Sub AddToolStripItem_AgregaEnBarraYEnFichas()
+        Dim funciones As New clsFunciones()
+        Dim barra As Control = New ToolStrip With {.Name = "duz"}
+        Dim fichas As Control = New objFichas.Fichas With {.Cargado = True, .Botones = New Collection}
+
+        UiHelpers.AddToolStripItem(String.Empty, barra, "Salir", 7, "Salir", "Salir", 0, Nothing, Nothing, 1, Nothing)
+        UiHelpers.AddToolStripItem(String.Empty, fichas, "b1", 1, String.Empty, "Uno", 10, Nothing, Nothing, 1, Nothing)
+
+        Assert.Equal("Salir", Assert.Single(CType(barra, ToolStrip).Items.Cast(Of ToolStripItem)()).Name)
+        Assert.Equal(1, CType(fichas, objFichas.Fichas).Botones.Count)
+    End Sub
+
+    ''' <summary>
+    ''' More than fifteen rows given to a Ninguno picker go to a list: the rows the loader adds
+    ''' (name and full name only, so no third column) are the rows the list view shows.
+    ''' </summary>
+    <Fact>
+    Public Sub SeleccionGeneral_MuestraLasFilasAgregadas()
+        Dim idiomas As New clsIdiomas()
+        Dim funciones As New clsFunciones()
+        Using picker As New frmSeleccionGeneral
+            For i As Integer = 1 To 16
+                picker.dgwDatos.Items.Add(New celValores(i, "Fila " & i, String.Empty, "dato"))
+            Next
+
+            picker.Cargar(tsgTipoSeleccion.Ninguno, 1, 0, 0)
+
+            Dim filas = picker.GetListView().Items.Cast(Of ListViewItem)()
+            Assert.Equal(16, filas.Count(Function(f) f.SubItems(2).Text.Length = 0))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The date a caller sets before Cargar is the date the picker keeps.
+    ''' </summary>
+    <Fact>
+    Public Sub SeleccionarFechaHora_ConservaLaFechaDada()
+        Using picker As New frmSeleccionarFechaHora
+            picker.Fecha = New Date(2024, 3, 5)
+            picker.Cargar(Date.MinValue, Date.MaxValue, True, 0, False)
+
+            Assert.Equal(New Date(2024, 3, 5), picker.Fecha)
+        End Using
+    End Sub
+
+End Class
