@@ -92,39 +92,40 @@ Namespace Estructuras
         FolioDigital33 = DigitalCFDi33
         AnticipoCliente = 7
         ComprobanteFiscalPago = 8
-        ComplementoPago = ComprobanteFiscalPago
+        ComplementoPago = DigitalCFDi33
         DevolucionCliente = 9
-        Factura = 10
-        Facturas = Factura
-        ftfFactura = Factura
+        Factura = DigitalCFD
+        Facturas = DigitalCFDi32
+        ftfFactura = 10
         NotaCargoCliente = 11
         NotaCreditoCliente = 12
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
         Ninguno = 0
         Remision210 = 13
-        Numerico = 14
-        Fiscal = 15
+        Numerico = DigitalCFDi32
+        Fiscal = DigitalCFDi33
         Externo = 16
         Electronica = 17
-        Ventas = 18
-        Notas = 19
+        Ventas = DigitalCFD
+        Notas = DigitalCFDi33
         folio_ROC = 20
         parcialidad = 21
-        Nota = 22
-        ftfNota = Nota
-        Convencional = 23
-        rpTCFD = 24
-        cmTCP = 25
-        rpTCPDL = 26
+        Nota = DigitalCFDi32
+        ftfNota = 22
+        Convencional = DigitalCFD
+        rpTCFD = DigitalCFD
+        cmTCP = DigitalCFDi32
+        rpTCPDL = DigitalCFDi33
         ftfRecibo = 27
-        FolioDocFiscalRel = 28
-        FolioDocFiscal = 29
-        dcFacturaElectronica = 30
-        CFDIRetenciones = 31
-        FolioSerie = 32
-        FolioSerieAutomatico = 33
-        FolioAutomaticoAsignado = 34
+        FolioDocFiscalRel = DigitalCFDi32
+        FolioDocFiscal = DigitalCFDi33
+        dcFacturaElectronica = DigitalCFDi32
+        CFDIRetenciones = DigitalCFDi32
+        FolioSerie = DigitalCFD
+        FolioSerieAutomatico = DigitalCFDi32
+        FolioAutomaticoAsignado = DigitalCFDi33
     End Enum
 
     Public Enum dcTipoConcepto As Byte
@@ -188,7 +189,8 @@ Namespace Estructuras
         Vencido = 9
         Excedido = 10
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
         Ninguno = 0
         NO_DEF = Ninguno
         Autorizado = 11
@@ -209,7 +211,7 @@ Namespace Estructuras
         Presentado = 24
         Captura = 25
         dcComprometerAdeudo = 26
-        mdvDocumentoBorrador = 27
+        mdvDocumentoBorrador = Borrador
         Bloqueado = 28
         ecImpreso = 29
         ecControlInterno = 30
@@ -1897,10 +1899,11 @@ Namespace Estructuras
         ComercioDigital = 2
         EvreLor = 3
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
-        Quadrum = 4
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
+        Quadrum = ComercioDigital
         Pruebas = 5
-        ECR = 6
+        ECR = Pruebas
     End Enum
 
     ''' <summary>
@@ -2778,9 +2781,10 @@ Namespace Estructuras
         tsgListadoDrataLor = 82
         tsgListadoNumeroGeneral = 83
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
         Etiquetas = 84
-        Almacen = 85
+        Almacen = Almacenes
         tsgAlmacen = Almacen
         Fases = 86
         Clasificacion = 87
@@ -2892,7 +2896,7 @@ Namespace Estructuras
         ListaDePrecios = 192
         tsgTFConMAniol = 193
         tsgTEnum = 194
-        tsgMoneda = 195
+        tsgMoneda = Monedas
         tsgNotaCredito = 196
         tsgListaPrecios = 197
         tsgFPago = 198
@@ -2907,7 +2911,7 @@ Namespace Estructuras
         OrdenCompraVenta = 207
         TiposContacto = 208
         SecundariasCliente = 209
-        tgCliente = 210
+        tgCliente = Clientes
         TipoOperacion = 211
         Ruta = 212
         tscConcepto = 213
@@ -2930,16 +2934,16 @@ Namespace Estructuras
         VariasEnLineaTodoMarcado = 230
         ColumnasTodoMarcado = 231
         Conjunto = 232
-        Usuario = 233
+        Usuario = Usuarios
         tsgCuentaCatastral = 234
         tsgPresentacionTipo = 235
         CuentasEmpresa_Bancos = 236
         Directorio_Timbres = 237
         tsgModelo = 238
-        tsgCliente = 239
+        tsgCliente = Clientes
         TicketAtencion = 240
         VisitaServicio = 241
-        Producto = 242
+        Producto = Productos
         tsgProducto = Producto
         DocumentoConfirmacion = 243
         Presupuesto = 244

@@ -1,0 +1,67 @@
+Imports System.Reflection
+Imports System.Runtime.Serialization
+Imports DrataLor.Estructuras
+Imports Xunit
+
+''' <summary>
+''' The folio states and PAC types that the documents store reach the branches that validate, stamp
+''' and cancel them.
+''' </summary>
+Public Class FolioPacTests
+
+    ' A document's folio state is 2, 4 or 6 (the states DocumentEntryForm validates after saving). The
+    ' documents, the payments, the payment application and the CFDI import each send it to the period
+    ' check, to DocumentStamper or to EmisorComprobante, which issues the CFDI.
+    <Fact>
+    Public Sub StoredFolioStatesReachTheirBranches()
+        Dim ramas()() As dcTipoFolio = {
+            New dcTipoFolio() {dcTipoFolio.Convencional, dcTipoFolio.Numerico, dcTipoFolio.Fiscal},
+            New dcTipoFolio() {dcTipoFolio.rpTCFD, dcTipoFolio.cmTCP, dcTipoFolio.rpTCPDL},
+            New dcTipoFolio() {dcTipoFolio.Factura, dcTipoFolio.Nota, dcTipoFolio.ComplementoPago},
+            New dcTipoFolio() {dcTipoFolio.Ventas, dcTipoFolio.Facturas, dcTipoFolio.Notas}}
+        For Each rama In ramas
+            Assert.Equal(New dcTipoFolio() {CType(2, dcTipoFolio), CType(4, dcTipoFolio), CType(6, dcTipoFolio)}, rama)
+        Next
+    End Sub
+
+    ' CfdiStamper.Stamp picks the PAC by the stored type. With the PAC modules switched off, the first
+    ' two answer 1000 from their own branch; the third's branch sets its service address first, which
+    ' the stand-in decoder gives as a number, so it stops there before any call; a type without a
+    ' branch answers nothing.
+    <Fact>
+    Public Sub EachPacTypeReachesItsStampingBranch()
+        Dim modulos = CType(Fenleza.LicenseManager.ModuleEnabled.Clone(), Boolean())
+        Try
+            Fenleza.LicenseManager.ModuleEnabled(1) = False
+            Fenleza.LicenseManager.ModuleEnabled(2) = False
+            Dim xml = System.Text.Encoding.UTF8.GetBytes("<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3""/>")
+
+            For Each tipo In {dcTipoPAC.SolucionFactible, CType(2, dcTipoPAC)}
+                Dim timbrado = Timbrador(tipo)
+                Assert.False(timbrado.Stamp(xml))
+                Assert.Equal(1000, timbrado._resultStatus)
+            Next
+
+            Assert.Throws(Of UriFormatException)(Function() Timbrador(dcTipoPAC.EvreLor).Stamp(xml))
+
+            Dim ninguno = Timbrador(dcTipoPAC.Ninguno)
+            Assert.False(ninguno.Stamp(xml))
+            Assert.Equal(0, ninguno._resultStatus)
+            Assert.Equal(String.Empty, ninguno._resultMessage)
+        Finally
+            Fenleza.LicenseManager.ModuleEnabled = modulos
+        End Try
+    End Sub
+
+    ' The stamper's constructor reads the credentials from the database; the test sets only its PAC.
+    Private Shared Function Timbrador(ByVal tipo As dcTipoPAC) As Fenleza.CfdiStamper
+        Dim timbrado = CType(FormatterServices.GetUninitializedObject(GetType(Fenleza.CfdiStamper)), Fenleza.CfdiStamper)
+        Dim campos = BindingFlags.Instance Or BindingFlags.NonPublic
+        GetType(Fenleza.CfdiStamper).GetField("tipoPAC", campos).SetValue(timbrado, tipo)
+        For Each nombre In {"usuario", "password", "strCuenta", "strClaveEmpresa", "_resultMessage"}
+            GetType(Fenleza.CfdiStamper).GetField(nombre, campos).SetValue(timbrado, String.Empty)
+        Next
+        Return timbrado
+    End Function
+
+End Class
