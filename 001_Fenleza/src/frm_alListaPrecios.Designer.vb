@@ -115,7 +115,6 @@ Partial Class frm_alListaPrecios
         DataGridViewCellStyle2.Font = New System.Drawing.Font(StringTable.GetString(-943671913), 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.GridMain.RowsDefaultCellStyle = DataGridViewCellStyle2
         Me.GridMain.RowTemplate.Height = 18
-        Me.GridMain.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullColumnSelect
         Me.GridMain.ShowCellToolTips = False
         Me.GridMain.ShowEditingIcon = False
         Me.GridMain.Size = New System.Drawing.Size(343, 46)
@@ -129,6 +128,7 @@ Partial Class frm_alListaPrecios
         Me.ColumnValue.HeaderText = StringTable.GetString(-943666596)
         Me.ColumnValue.Name = StringTable.GetString(-943713624)
         Me.ColumnValue.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.GridMain.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullColumnSelect
         '
         'GridSingleDetail
         '
