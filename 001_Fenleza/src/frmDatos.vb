@@ -119,10 +119,12 @@ Partial Public Class frmDatos
         Fichas.Iniciar(My.Application.Info, AppGlobals.Variables.FuenteSistemaMenuNormal, AppGlobals.Variables.FuenteSistemaMenuNormalNegrita)
         Fichas.PropiedadesColor(Color.Transparent, Color.Black, AppGlobals.ColorPalette.FondoMarco, AppGlobals.ColorPalette.TextoMarco)
         PanelSeleccion.Dock = DockStyle.Right
-        'Ubicamos la barra principal
-        Dim mBarra() As Control = Me.Controls.Find("BarraPrincipal", True)
+        'Ubicamos la barra principal: la que el diseñador nombra así, o si no la barra que la ventana tiene
+        Dim mBarra() As Control = Me.Controls.Find(StringDecoder.GetString(-943681590), True)
         If mBarra.Length > 0 Then
             BarraPrincipal = mBarra(0)
+        Else
+            BarraPrincipal = Me.Controls.OfType(Of ToolStrip)().FirstOrDefault()
         End If
 
         _panelContenidoFicha = New Panel
