@@ -84,21 +84,21 @@ Partial Public NotInheritable Class InventoryMovementControl
             .Columns.Clear()
             ' Call order sets column order. The check box column must stay first, because
             ' GridItems_KeyDown toggles Cells(0).
-            AppGlobals.AddGridColumn(Nombre, GridItems, "aup", 0, 20, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.tvCasilla, 0, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, GridItems, "coe", 0, 20, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.tvCasilla, 0, String.Empty)
             AppGlobals.AddGridColumn(Nombre, GridItems, "eej", 1, 120, DataGridViewContentAlignment.MiddleLeft, Estructuras.tvTipoCampo.tvTexto, 0, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, GridItems, "cla", 12, 150, DataGridViewContentAlignment.MiddleLeft, Estructuras.tvTipoCampo.tvTexto, 0, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, GridItems, "cug", 11, 200, DataGridViewContentAlignment.MiddleLeft, Estructuras.tvTipoCampo.tvTexto, 0, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, GridItems, "cef", 3, 80, DataGridViewContentAlignment.MiddleLeft, Estructuras.tvTipoCampo.tvTexto, 0, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, GridItems, "aks", 8, 70, DataGridViewContentAlignment.MiddleCenter, Estructuras.tvTipoCampo.tvTexto, 0, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, GridItems, "aix", 12, 150, DataGridViewContentAlignment.MiddleLeft, Estructuras.tvTipoCampo.tvTexto, 0, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, GridItems, "ekm", 11, 200, DataGridViewContentAlignment.MiddleLeft, Estructuras.tvTipoCampo.tvTexto, 0, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, GridItems, "cif", 3, 80, DataGridViewContentAlignment.MiddleLeft, Estructuras.tvTipoCampo.tvTexto, 0, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, GridItems, "cuf", 8, 70, DataGridViewContentAlignment.MiddleCenter, Estructuras.tvTipoCampo.tvTexto, 0, String.Empty)
             AppGlobals.AddGridColumn(Nombre, GridItems, "col", 13, 75, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.tvNumeroDecimales, _company.DecimalCantidades, String.Empty)
             AppGlobals.AddGridColumn(Nombre, GridItems, "eeu", 15, 100, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.tvNumeroDecimales, _company.DecimalCantidades, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, GridItems, "enb", 5, 75, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.tvNumeroDecimales, _company.DecimalImportesVenta, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, GridItems, "cun", 9, 75, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.tvNumeroDecimales, _company.DecimalCantidades, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, GridItems, "cuq", 6, 75, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.tvNumeroDecimales, _company.DecimalCantidades, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, GridItems, "cuo", 7, 75, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.tvNumeroDecimales, _company.DecimalCantidades, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, GridItems, "Transito", 4, 125, DataGridViewContentAlignment.MiddleCenter, Estructuras.tvTipoCampo.tvFecha, 0, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, GridItems, "eow", 5, 75, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.tvNumeroDecimales, _company.DecimalImportesVenta, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, GridItems, "eei", 9, 75, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.tvNumeroDecimales, _company.DecimalCantidades, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, GridItems, "exi", 6, 75, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.tvNumeroDecimales, _company.DecimalCantidades, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, GridItems, "apa", 7, 75, DataGridViewContentAlignment.MiddleRight, Estructuras.tvTipoCampo.tvNumeroDecimales, _company.DecimalCantidades, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, GridItems, "eew", 4, 125, DataGridViewContentAlignment.MiddleCenter, Estructuras.tvTipoCampo.tvFecha, 0, String.Empty)
             AppGlobals.AddGridColumn(Nombre, GridItems, "cuh", 20, 80, DataGridViewContentAlignment.MiddleLeft, Estructuras.tvTipoCampo.tvTexto, 0, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, GridItems, "cuj", 21, 200, DataGridViewContentAlignment.MiddleLeft, Estructuras.tvTipoCampo.tvTexto, 0, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, GridItems, "cuu", 21, 200, DataGridViewContentAlignment.MiddleLeft, Estructuras.tvTipoCampo.tvTexto, 0, String.Empty)
             AppGlobals.AddGridColumn(Nombre, GridItems, "ceh", 0, 100, DataGridViewContentAlignment.MiddleCenter, Estructuras.tvTipoCampo.tvBoton, 0, String.Empty)
             .ResumeLayout()
         End With
@@ -127,7 +127,7 @@ Partial Public NotInheritable Class InventoryMovementControl
                     AppGlobals.AddToolStripButton(Nombre, ToolStripActions, "tsc", 8, String.Empty, String.Empty, 0, AddressOf ToolStripItem_Click, "gen", 3)
                 End If
             Else
-                GridItems.Columns("aup").Visible = False
+                GridItems.Columns("coe").Visible = False
                 GridItems.Columns("ceh").Visible = False
             End If
             AppGlobals.AddToolStripButton(Nombre, ToolStripActions, "ejr", 12, "Ver", String.Empty, 0, AddressOf ToolStripItem_Click, String.Empty, 1)
@@ -205,8 +205,8 @@ Partial Public NotInheritable Class InventoryMovementControl
             Case "pjd" 'Codigos
                 AppGlobals.Functions.CopiarListado(GridItems, False, True)
             Case "cue"
-                Dim numericColumns() As String = {"cug"}
-                Dim hiddenColumns() As String = {"aup", "ceh"}
+                Dim numericColumns() As String = {"ekm"}
+                Dim hiddenColumns() As String = {"coe", "ceh"}
                 ' Check box and button columns are left out of the print, and the printer is
                 ' disposed even if printing throws.
                 Dim printer As New GridPrinter(GridItems, "Listado " & AppGlobals.Functions.Formato(Now, Estructuras.tvTipoCampo.tvFechaHora, 0, True, False), _companyId, True, numericColumns, hiddenColumns, False)
@@ -298,11 +298,11 @@ Partial Public NotInheritable Class InventoryMovementControl
         Select Case filterOption
             Case 1
                 GridItems.Columns("ceh").Visible = True
-                GridItems.Columns("cuq").Visible = True
+                GridItems.Columns("exi").Visible = True
                 GridItems.Columns("apa").Visible = True
             Case 2, 3, 4, 5, 6, 7
                 GridItems.Columns("ceh").Visible = False
-                GridItems.Columns("cuq").Visible = False
+                GridItems.Columns("exi").Visible = False
                 GridItems.Columns("apa").Visible = False
         End Select
         ' Each ordering must keep the rows of one group next to each other, because the break test
@@ -379,7 +379,7 @@ Partial Public NotInheritable Class InventoryMovementControl
                     ' cuf is present.
                     If row.IsNull("cuf") = False Then locationText = CStr(row("pce")) & " " & CStr(row("cuf"))
                     With GridItems.Rows(rowIndex).Cells
-                        .Item("cua").Value = row("cua")
+                        .Item("eej").Value = row("cua")
                         .Item("aix").Value = row("aix")
                         ' The grid shows the decoded text, but option 3 groups on the raw stored
                         ' ekm value.
@@ -394,8 +394,8 @@ Partial Public NotInheritable Class InventoryMovementControl
                         .Item("eew").Value = row("eew")
                         .Item("eei").Value = row("ebv")
                         .Item("eeu").Value = row("eeu")
-                        .Item("eju").Value = reference
-                        .Item("eju").Tag = CLng(row("ejl"))
+                        .Item("cuh").Value = reference
+                        .Item("cuh").Tag = CLng(row("ejl"))
                         .Item("cuf").Value = locationText
 
                         Dim percent As Decimal = 0
@@ -418,7 +418,7 @@ Partial Public NotInheritable Class InventoryMovementControl
                         End If
                         ' Data rows never show the reserve button. Only an option-1 subtotal row
                         ' can show it.
-                        CType(.Item("eof"), Estructuras.DataGridViewDisableButtonCell).Mostrado = False
+                        CType(.Item("ceh"), Estructuras.DataGridViewDisableButtonCell).Mostrado = False
                         ' Only data rows get a Tag. Subtotal and spacer rows keep a Nothing Tag,
                         ' and the selection loops, ReserveStock's group search, OpenSelectedItem
                         ' and the double-click guard all rely on that. Arguments are positional,
@@ -497,13 +497,13 @@ Partial Public NotInheritable Class InventoryMovementControl
                             With GridItems.Rows(rowIndex).Cells
                                 .Item("cuu").Value = "Total"
                                 .Item("eow").Value = totalQuantity
-                                .Item("eoq").Value = totalAmount
+                                .Item("col").Value = totalAmount
                                 ' Stock and reserved figures come from the acr and ced of the last
                                 ' line in the group, not from a sum over the group.
                                 .Item("exi").Value = AppGlobals.Connection.VerificarExistencia(CLng(row("acr")), CLng(row("ced")))
                                 .Item("apa").Value = AppGlobals.Connection.VerificarApartados(CLng(row("acr")), CLng(row("ced")))
                                 .Item("eei").Value = totalServed
-                                .Item("eoq").Style = subtotalStyle
+                                .Item("col").Style = subtotalStyle
                                 .Item("cuu").Style = subtotalStyle
                                 .Item("eow").Style = subtotalStyle
                                 .Item("exi").Style = subtotalStyle
@@ -515,9 +515,9 @@ Partial Public NotInheritable Class InventoryMovementControl
                                 ' zero. For example, stock 10 with 10 reserved hides it, while
                                 ' stock 10 with 4 reserved shows it.
                                 If CDec(.Item("exi").Value) - CDec(.Item("apa").Value) <= 0 Then
-                                    CType(.Item("eof"), Estructuras.DataGridViewDisableButtonCell).Mostrado = False
+                                    CType(.Item("ceh"), Estructuras.DataGridViewDisableButtonCell).Mostrado = False
                                 Else
-                                    .Item("eof").Value = AppGlobals.Languages.MensajePantallaReferencia(Nombre, "he", 10, String.Empty)
+                                    .Item("ceh").Value = AppGlobals.Languages.MensajePantallaReferencia(Nombre, "he", 10, String.Empty)
                                 End If
                             End With
                             ' The running totals reset only after an option-1 subtotal row. With
@@ -531,7 +531,7 @@ Partial Public NotInheritable Class InventoryMovementControl
                                 With GridItems.Rows(rowIndex).Cells
                                     .Item("coe").Value = 0
                                     CType(.Item("coe"), Estructuras.DataGridViewDisableCheckBoxCell).Mostrado = False
-                                    CType(.Item("eof"), Estructuras.DataGridViewDisableButtonCell).Mostrado = False
+                                    CType(.Item("ceh"), Estructuras.DataGridViewDisableButtonCell).Mostrado = False
                                 End With
                                 GridItems.Rows(rowIndex).Height = 10
                             End If
@@ -542,7 +542,7 @@ Partial Public NotInheritable Class InventoryMovementControl
                             With GridItems.Rows(rowIndex).Cells
                                 .Item("coe").Value = True
                                 CType(.Item("coe"), Estructuras.DataGridViewDisableCheckBoxCell).Mostrado = False
-                                CType(.Item("eof"), Estructuras.DataGridViewDisableButtonCell).Mostrado = False
+                                CType(.Item("ceh"), Estructuras.DataGridViewDisableButtonCell).Mostrado = False
                             End With
                             GridItems.Rows(rowIndex).Height = 10
                         End If
@@ -984,7 +984,7 @@ Partial Public NotInheritable Class InventoryMovementControl
         With GridItems
             cell = .Rows(e.RowIndex).Cells(e.ColumnIndex)
             Select Case .Columns(e.ColumnIndex).Name
-                Case "aup" 'CheckBox
+                Case "coe" 'CheckBox
                     cell.Value = Not CBool(cell.Value)
                 Case "ceh"
                     ReserveStock(e.RowIndex)
@@ -997,7 +997,7 @@ Partial Public NotInheritable Class InventoryMovementControl
         ' Only data rows set "cif", so double-clicks on subtotal and spacer rows do nothing.
         If GridItems.Rows(e.RowIndex).Cells("cif").Value Is Nothing Then Exit Sub
         Select Case GridItems.Columns(e.ColumnIndex).Name
-            Case "cef"
+            Case "cif"
                 OpenLinkedDocument(Estructuras.dcTipoObjeto.tvPedidos)
             Case "col"
                 OpenLinkedDocument(Estructuras.dcTipoObjeto.tvMovimientosEntradas)

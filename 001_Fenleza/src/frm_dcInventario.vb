@@ -152,7 +152,7 @@ Public Class frm_dcInventario
                         .Item("frescoDescripcion").Value = mDescripcionProducto
                         .Item("frescoCantidad").Value = mCelPartida.CantidadMaxima
 
-                        .Item("frescoApartado").Value = AppGlobals.Connection.VerificarApartadosPartida(mTipoDocumento, mCelPartida.IndicePartida, True)
+                        .Item("frescoEnvase").Value = AppGlobals.Connection.VerificarApartadosPartida(mTipoDocumento, mCelPartida.IndicePartida, True)
                         .Item("frescoAlmacen").Value = AppGlobals.Variables.MostrarCodigoAlmacen(AppGlobals.Connection, mCelPartida.IndiceAlmacen, String.Empty)
 
                         Dim mGrupos As String = String.Empty
@@ -201,7 +201,7 @@ Public Class frm_dcInventario
                                 .Item("frescoDescripcion").Value = mDescripcionProducto
                                 .Item("frescoCantidad").Value = mCelPartida.CantidadMaxima
                                 .Item("frescoAlmacen").Value = AppGlobals.Variables.MostrarCodigoAlmacen(AppGlobals.Connection, mCelPartida.IndiceAlmacen, String.Empty)
-                                If Not mCeldas.IsNull("noenvase") Then .Item("noenvase").Value = CStr(mCeldas("noenvase"))
+                                If Not mCeldas.IsNull("noenvase") Then .Item("frescoUnidad").Value = CStr(mCeldas("noenvase"))
                                 ' The package quantity is shown by default. When the package is
                                 ' smaller than the lot, the lot quantity capped at CantidadMaxima
                                 ' is shown instead. For example, package 5 with lot 20 and maximum
@@ -244,11 +244,11 @@ Public Class frm_dcInventario
 
     Private Sub CargarEncabezadoTabla()
         With dgvPartidas
-            AppGlobals.AddGridColumn(Nombre, dgvPartidas, "idProducto", 1, 250, DataGridViewContentAlignment.BottomLeft, Estructuras.tvTipoCampo.Texto, 0, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, dgvPartidas, "frescoDescripcion", 1, 250, DataGridViewContentAlignment.BottomLeft, Estructuras.tvTipoCampo.Texto, 0, String.Empty)
             AppGlobals.AddGridColumn(Nombre, dgvPartidas, "frescoProducto", 2, 80, DataGridViewContentAlignment.BottomCenter, Estructuras.tvTipoCampo.Texto, 0, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, dgvPartidas, "frescoDescripcion", 3, 100, DataGridViewContentAlignment.BottomRight, Estructuras.tvTipoCampo.DecimalSuperior, mCelEmpresa.DecimalCantidades, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, dgvPartidas, "frescoCantidad", 3, 100, DataGridViewContentAlignment.BottomRight, Estructuras.tvTipoCampo.DecimalSuperior, mCelEmpresa.DecimalCantidades, String.Empty)
             AppGlobals.AddGridColumn(Nombre, dgvPartidas, "frescoEnvase", 6, 100, DataGridViewContentAlignment.BottomRight, Estructuras.tvTipoCampo.DecimalSuperior, mCelEmpresa.DecimalCantidades, String.Empty)
-            AppGlobals.AddGridColumn(Nombre, dgvPartidas, "col", 5, 80, DataGridViewContentAlignment.MiddleCenter, Estructuras.tvTipoCampo.DecimalSuperior, mCelEmpresa.DecimalCantidades, String.Empty)
+            AppGlobals.AddGridColumn(Nombre, dgvPartidas, "frescoAlmacen", 5, 80, DataGridViewContentAlignment.MiddleCenter, Estructuras.tvTipoCampo.DecimalSuperior, mCelEmpresa.DecimalCantidades, String.Empty)
             AppGlobals.AddGridColumn(Nombre, dgvPartidas, "frescoUnidad", 7, 80, DataGridViewContentAlignment.MiddleCenter, Estructuras.tvTipoCampo.DecimalSuperior, mCelEmpresa.DecimalCantidades, String.Empty)
 
             Dim mFiltroTecnico As String = String.Empty

@@ -96,18 +96,18 @@ Partial Public Class frm_dcPagoAplicar
 				Me.Text = AppGlobals.Languages.MensajePantallaReferencia("pnCliente", "pnCliente", tpTipoobjeto, String.Empty) & ":"
 
 				MostrarGuardar(False)
-				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colTipoDocumento", 2, 150, DataGridViewContentAlignment.MiddleLeft, tvTipoCampo.tcEntero, 0, String.Empty)
-				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colReferenciaDoc", 4, 80, DataGridViewContentAlignment.MiddleLeft, tvTipoCampo.tcTexto, 0, String.Empty)
-				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colConceptoDoc", 17, 150, DataGridViewContentAlignment.MiddleLeft, tvTipoCampo.tcTexto, 0, String.Empty)
-				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colMetodoPago", 25, 60, DataGridViewContentAlignment.MiddleLeft, tvTipoCampo.tcTexto, 0, String.Empty)
-				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colMonedaDoc", 23, 50, DataGridViewContentAlignment.MiddleLeft, tvTipoCampo.tcEntero, 0, String.Empty)
-				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colParidad", 24, 50, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tcDecimal, 4, String.Empty)
+				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colTipo", 2, 150, DataGridViewContentAlignment.MiddleLeft, tvTipoCampo.tcEntero, 0, String.Empty)
+				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colReferencia", 4, 80, DataGridViewContentAlignment.MiddleLeft, tvTipoCampo.tcTexto, 0, String.Empty)
+				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colConcepto", 17, 150, DataGridViewContentAlignment.MiddleLeft, tvTipoCampo.tcTexto, 0, String.Empty)
+				AppGlobals.AddGridColumn(Nombre, dgvPagos, "MetodoDePago", 25, 60, DataGridViewContentAlignment.MiddleLeft, tvTipoCampo.tcTexto, 0, String.Empty)
+				AppGlobals.AddGridColumn(Nombre, dgvPagos, "Moneda", 23, 50, DataGridViewContentAlignment.MiddleLeft, tvTipoCampo.tcEntero, 0, String.Empty)
+				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colTipoCambio", 24, 50, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tcDecimal, 4, String.Empty)
 				' These two columns take their decimals from ItDecimalMoneda, so it is set at the
 				' top of this case first.
-				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colSaldoDoc", 6, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tcDecimal, ItDecimalMoneda, String.Empty)
-				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colImporteAplicar", 7, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tcDecimal, ItDecimalMoneda, String.Empty)
-				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colFechaVencimiento", 5, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tcFecha, 0, String.Empty)
-				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colSeleccionar", 20, 40, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.tcBooleano, 0, String.Empty)
+				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colSaldo", 6, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tcDecimal, ItDecimalMoneda, String.Empty)
+				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colAplicar", 7, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tcDecimal, ItDecimalMoneda, String.Empty)
+				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colVencimiento", 5, 80, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tcFecha, 0, String.Empty)
+				AppGlobals.AddGridColumn(Nombre, dgvPagos, "colSeleccion", 20, 40, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.tcBooleano, 0, String.Empty)
 
 				accBoton.Tag = String.Empty
 				OcultarConfig()
@@ -851,8 +851,8 @@ Partial Public Class frm_dcPagoAplicar
 
 		For Each dgvRow As DataGridViewRow In dgvPagos.Rows
 			With dgvRow
-				If CBool(.Cells("colSeleccionar").Value) Then
-					dcTotalAplicado += CDec(.Cells("colImporteAplicar").Value) * CDec(.Cells("colTipoCambio").Value)
+				If CBool(.Cells("colSeleccion").Value) Then
+					dcTotalAplicado += CDec(.Cells("colAplicar").Value) * CDec(.Cells("colTipoCambio").Value)
 				End If
 			End With
 		Next
@@ -897,7 +897,7 @@ Partial Public Class frm_dcPagoAplicar
 		Dim nombreColumna As String = dgvPagos.Columns(e.ColumnIndex).Name
 
 		Select Case nombreColumna
-			Case "colSeleccionar"
+			Case "colSeleccion"
 				dgvPagos.Rows(e.RowIndex).Cells("colSeleccion").Value = Not CBool(dgvPagos.Rows(e.RowIndex).Cells("colSeleccion").Value)
 
 				MostrarTotales()
