@@ -147,7 +147,7 @@ Public NotInheritable Class WorkflowLinesPanel
                 End If
 
                 ' DespuesGuardar is passed so the opened form can step to the neighbouring line.
-                AppGlobals.OpenFormByName("frmDatos", mlIdMov, CLng(LinesGrid.SelectedRows(0).Tag), piTipoObjeto, 0, 0, 0, dcTipoObjeto.tpoNinguno, Nothing, Nothing, Nothing, AddressOf DespuesGuardar, False, 0, 0, 0)
+                AppGlobals.OpenFormByName("frm_alMovimiento", mlIdMov, CLng(LinesGrid.SelectedRows(0).Tag), piTipoObjeto, 0, 0, 0, dcTipoObjeto.tpoNinguno, Nothing, Nothing, Nothing, AddressOf DespuesGuardar, False, 0, 0, 0)
 
 
             Case dcTipoObjeto.tpoDetallesProductoPedimento 'Pedimentos

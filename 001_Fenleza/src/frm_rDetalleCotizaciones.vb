@@ -380,7 +380,7 @@ Public Class frm_rDetalleCotizaciones
 
         If lngcliente = 0 Then Exit Sub
 
-        AppGlobals.OpenFormByName("", Empresa, lngcliente, 30, 0, 0, 0, Estructuras.dcTipoObjeto.SIN_SELECCION, Nothing, Nothing, Nothing, AddressOf ProcesoCrearInformacionClick, False, 0, 0, 0)
+        AppGlobals.OpenFormByName("frmClCliente", Empresa, lngcliente, 30, 0, 0, 0, Estructuras.dcTipoObjeto.SIN_SELECCION, Nothing, Nothing, Nothing, AddressOf ProcesoCrearInformacionClick, False, 0, 0, 0)
 
     End Sub
 
@@ -943,7 +943,7 @@ Public Class frm_rDetalleCotizaciones
         Dim ItemID As Long = AppGlobals.Functions.ItemID(mDataGrid, "C.H.")
         If ItemID = 0 Then Exit Sub
 
-        AppGlobals.OpenFormByName("", Empresa, ItemID, 2, 0, 0, 0, Estructuras.dcTipoObjeto.NINGUNO, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+        AppGlobals.OpenFormByName("frmClCliente", Empresa, ItemID, 2, 0, 0, 0, Estructuras.dcTipoObjeto.NINGUNO, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
 
     ''' <summary>
