@@ -423,7 +423,7 @@ Partial Public NotInheritable Class ActivityDetailControl
 
         Else
             Dim intcco As Fenleza.frm_crMensaje
-            intcco = CType(AppGlobals.OpenFormInstance(Me._clientId, String.Empty, Me._clientId2, 0, -2, Me._clientId, 0, 0, Estructuras.dcTipoObjeto.Cuenta, Nothing, Nothing, New frmDatos.GuardadoHandler(AddressOf SetSelectedEntity), Nothing, True, LicenseManager.CurrentUser.ID, 0, 0), Fenleza.frm_crMensaje)
+            intcco = CType(AppGlobals.OpenFormInstance(Me._clientId, "Oportunidad", Me._clientId2, 0, -2, Me._clientId, 0, 0, Estructuras.dcTipoObjeto.Cuenta, Nothing, Nothing, New frmDatos.GuardadoHandler(AddressOf SetSelectedEntity), Nothing, True, LicenseManager.CurrentUser.ID, 0, 0), Fenleza.frm_crMensaje)
             If Me._objectType = Estructuras.dcTipoObjeto.ProyectoProducto Then
                 intcco(empresa.NombreComercial) = "Has seguimiento a proyecto de producto" & Format(CLng(Me._objectType)) & " " & Me._objectId
             End If

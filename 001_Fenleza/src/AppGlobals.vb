@@ -462,7 +462,6 @@ Friend Module AppGlobals
             Case "frmProductos" : form = New Fenleza.frm_alProducto
             Case "Espere por favor." : form = New Fenleza.frm_alProducto
             Case "producto_lista" : form = New Fenleza.frm_alProducto
-            Case "" : form = New DocumentEntryForm
             Case "CambioTipoDocumento" : form = New DocumentEntryForm
             Case "Pedido" : form = New DocumentEntryForm
             Case "frmPedido" : form = New DocumentEntryForm

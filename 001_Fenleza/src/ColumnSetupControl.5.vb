@@ -312,7 +312,7 @@ Partial Public NotInheritable Class ColumnSetupControl
         Dim lna As New DrataLor.clsLineaFlujoTrabajo(Me._filterId, AppGlobals.Connection)
         ' OnDataChanged is passed as the callback, so saving this order inserts it at the top of
         ' the list.
-        Dim frm As DocumentEntryForm = AppGlobals.OpenFormInstance(0, "", Me._contextId, 0, 201, 0, lna.IndiceCliente, 0, DrataLor.Estructuras.dcTipoObjeto.Pedido, lna, Nothing, AddressOf Me.OnDataChanged, Nothing, False, 0, 0, 0)
+        Dim frm As DocumentEntryForm = AppGlobals.OpenFormInstance(0, "Pedido", Me._contextId, 0, 201, 0, lna.IndiceCliente, 0, DrataLor.Estructuras.dcTipoObjeto.Pedido, lna, Nothing, AddressOf Me.OnDataChanged, Nothing, False, 0, 0, 0)
 
         ' The order grid is put into loading state while lines are added, and set back afterwards.
         frm.SetGridState(True, True)

@@ -907,7 +907,7 @@ Public Class frm_rDetalleCotizaciones
 
         Select Case mTipoObjeto
             Case Estructuras.dcTipoObjeto.RECIBO
-                AppGlobals.OpenFormByName("", Empresa, mItemID, mTipoObjeto, 0, mIndiceCliente, 0, Estructuras.dcTipoObjeto.CLIENTE, Nothing, Nothing, Nothing, AddressOf ProcesoCrearInformacionClick, False, 0, 0, 0)
+                AppGlobals.OpenFormByName("frmVnFacturaVenta", Empresa, mItemID, mTipoObjeto, 0, mIndiceCliente, 0, Estructuras.dcTipoObjeto.CLIENTE, Nothing, Nothing, Nothing, AddressOf ProcesoCrearInformacionClick, False, 0, 0, 0)
         End Select
     End Sub
 

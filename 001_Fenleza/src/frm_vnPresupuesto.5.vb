@@ -244,7 +244,7 @@ Partial Public Class frm_vnPresupuesto : Inherits frmDatos
 
         Select Case mNombre
             ' The customer form is opened first, then this quote closes.
-            Case "Cliente" : Call AppGlobals.OpenFormInstance(GetClientCodeControl().IndiceCliente, "", Me.Empresa, 0, dcTipoObjeto.Presupuesto, Me.IndiceDocumentoModelo, 0, 0, Me.TipoObjetoPropietario, Me.LineaFlujoTrabajo, Nothing, Nothing, Nothing, False, 0, 0, 0) : Me.Close()
+            Case "Cliente" : Call AppGlobals.OpenFormInstance(GetClientCodeControl().IndiceCliente, "frmClCliente", Me.Empresa, 0, dcTipoObjeto.Presupuesto, Me.IndiceDocumentoModelo, 0, 0, Me.TipoObjetoPropietario, Me.LineaFlujoTrabajo, Nothing, Nothing, Nothing, False, 0, 0, 0) : Me.Close()
             Case "ClienteUbicacion" : Call OpenReport()
             Case "Contacto" : Call CancelDocument()
             Case "Nota"

@@ -11,7 +11,7 @@ Public Class FenlezaNamesTests
             {"Compra", GetType(Fenleza.frm_cmCompra)}, {"frm_Compra", GetType(Fenleza.frm_cmCompra)}, {"frm_Solicitud", GetType(Fenleza.frm_cmCompra)},
             {"Ventas", GetType(Fenleza.frm_alProducto)}, {"frm_FichaEntidad40", GetType(Fenleza.frm_alProducto)}, {"frmProductos", GetType(Fenleza.frm_alProducto)},
             {"Espere por favor.", GetType(Fenleza.frm_alProducto)}, {"producto_lista", GetType(Fenleza.frm_alProducto)},
-            {"", GetType(Fenleza.DocumentEntryForm)}, {"CambioTipoDocumento", GetType(Fenleza.DocumentEntryForm)}, {"Pedido", GetType(Fenleza.DocumentEntryForm)},
+            {"CambioTipoDocumento", GetType(Fenleza.DocumentEntryForm)}, {"Pedido", GetType(Fenleza.DocumentEntryForm)},
             {"frmPedido", GetType(Fenleza.DocumentEntryForm)}, {"frmPedidos", GetType(Fenleza.DocumentEntryForm)}, {"frmFichaPedidos", GetType(Fenleza.DocumentEntryForm)},
             {"frm_Pedido", GetType(Fenleza.DocumentEntryForm)}, {"frm_Albaran", GetType(Fenleza.DocumentEntryForm)}, {"frm_Factura", GetType(Fenleza.DocumentEntryForm)},
             {"frm_Devolucion", GetType(Fenleza.DocumentEntryForm)}, {"frm_Abono", GetType(Fenleza.DocumentEntryForm)}, {"frm_FacturaProveedor", GetType(Fenleza.DocumentEntryForm)},
