@@ -531,7 +531,6 @@ Friend Module AppGlobals
             Case "frm_rDetalleCotizaciones" : form = New Fenleza.frm_rDetalleCotizaciones
             Case "frm_rDocumentosProceso" : form = New Fenleza.frm_rDocumentosProceso
             Case "frm_rBitacora" : form = New Fenleza.frm_rBitacora
-            Case "CondicionesBitacora" : form = New Fenleza.frm_rBitacora
             Case "rActividades" : form = New Fenleza.frm_rActividades
             Case "Frm_rAgenda" : form = New Fenleza.frm_rAgenda
             Case "frm_rCoberturaServicio" : form = New Fenleza.frm_rCoberturaServicio

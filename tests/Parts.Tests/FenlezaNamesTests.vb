@@ -41,7 +41,7 @@ Public Class FenlezaNamesTests
             {"frm_rMovimientos", GetType(Fenleza.frm_rMovimientos)}, {"frm_rInventarioResumen", GetType(Fenleza.frm_rInventarioResumen)},
             {"frm_rExistenciaFisica", GetType(Fenleza.frm_rExistenciaFisica)}, {"frm_rDetalleCotizaciones", GetType(Fenleza.frm_rDetalleCotizaciones)},
             {"frm_rDocumentosProceso", GetType(Fenleza.frm_rDocumentosProceso)}, {"frm_rBitacora", GetType(Fenleza.frm_rBitacora)},
-            {"CondicionesBitacora", GetType(Fenleza.frm_rBitacora)}, {"rActividades", GetType(Fenleza.frm_rActividades)}, {"Frm_rAgenda", GetType(Fenleza.frm_rAgenda)},
+            {"rActividades", GetType(Fenleza.frm_rActividades)}, {"Frm_rAgenda", GetType(Fenleza.frm_rAgenda)},
             {"frm_rCoberturaServicio", GetType(Fenleza.frm_rCoberturaServicio)}, {"frm_rEventoServicio", GetType(Fenleza.frm_rEventoServicio)},
             {"SETQUITAPerfil", GetType(Fenleza.frm_rDetallePedidos)}, {"SETQUITAPerfilVencimientos", GetType(Fenleza.frm_rDetallePedidos)},
             {"SETQUITAPerfilPresupuesto", GetType(Fenleza.frm_rDetallePedidos)}, {"Ver_NotaInterna", GetType(Fenleza.frm_rEmbarques)},
