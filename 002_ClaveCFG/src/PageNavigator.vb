@@ -1,8 +1,9 @@
 ''' <summary>
-''' The pages of one menu section, one entry per line. Page n of a section is the language
-''' catalog's text n for the navigator's Name (the section key) on the configuration screen; a
-''' click, or SelectCurrent/SelectNext/SelectPrevious, reports the Name and the page number to the
-''' listeners.
+''' The pages of one menu section, one entry per line. LoadPages takes the section's page group, whose
+''' code MainForm.ProcesarDatosObjetos reads from the first four characters of the key; page n is the
+''' language catalog's text n for that code on the configuration screen. A click, or
+''' SelectCurrent/SelectNext/SelectPrevious, reports the key (the group's code, then the section and
+''' the item as in the section's own key) and the page number to the listeners.
 ''' </summary>
 Public Class PageNavigator
     Inherits System.Windows.Forms.UserControl
@@ -12,6 +13,18 @@ Public Class PageNavigator
     Private mListeners As PageSelectedHandler
     Private ReadOnly mEntries As New List(Of Label)
     Private mCurrent As Integer = -1
+    Private mKey As String = String.Empty
+
+    ''' <summary>
+    ''' The page group of each section, as ProcesarDatosObjetos holds them: 1 is the main navigator's
+    ''' (its pages open with no instance id), then sections 5-16, 20 and 23 in the order of their
+    ''' groups there. The workflow sections (17-19, 22, 24, 25) open their page on the header click
+    ''' and hold no pages.
+    ''' </summary>
+    Private Shared ReadOnly mGroups As New Dictionary(Of Long, Integer) From {
+        {1, -2072614780}, {5, -2072614020}, {6, -2072614013}, {7, -2072614362}, {8, -2072614189},
+        {9, -2072615609}, {10, -2072615863}, {11, -2072615160}, {12, -2072614975}, {13, -2072615321},
+        {14, -2072615226}, {15, -2072616554}, {16, -2072616478}, {20, -2072616939}, {23, -2072616858}}
 
     Public Sub AddSelectionListener(ByVal handler As PageSelectedHandler)
         mListeners = CType([Delegate].Combine(mListeners, handler), PageSelectedHandler)
@@ -21,11 +34,14 @@ Public Class PageNavigator
         mListeners = CType([Delegate].Remove(mListeners, handler), PageSelectedHandler)
     End Sub
 
-    ''' <summary>Builds one entry per catalog text of the section, in page order.</summary>
+    ''' <summary>Builds one entry per catalog text of the section's page group, in page order.</summary>
     Public Sub LoadPages(ByVal itemId As Long, ByVal sectionId As Long)
         DisposeEntries()
+        If Not mGroups.ContainsKey(sectionId) Then Return
+        Dim group As String = StringResolver.Decode(mGroups(sectionId))
+        mKey = group & CStr(sectionId) & "_" & CStr(itemId)
         Dim page As Integer = 1
-        Dim text As String = FormManager.Languages.MensajePantallaReferencia("frmConfiguracion", Me.Name, page, String.Empty)
+        Dim text As String = FormManager.Languages.MensajePantallaReferencia("frmConfiguracion", group, page, String.Empty)
         Do While text <> String.Empty
             Dim entry As New Label With {.Text = StrDup(4, " "c) & text, .Tag = page, .Dock = DockStyle.Top, .Height = 22, .AutoEllipsis = True, .TextAlign = ContentAlignment.MiddleLeft, .Font = FormManager.Variables.FuenteSistemaMenuNormal}
             AddHandler entry.Click, AddressOf Entry_Click
@@ -33,7 +49,7 @@ Public Class PageNavigator
             Controls.Add(entry)
             entry.BringToFront()
             page += 1
-            text = FormManager.Languages.MensajePantallaReferencia("frmConfiguracion", Me.Name, page, String.Empty)
+            text = FormManager.Languages.MensajePantallaReferencia("frmConfiguracion", group, page, String.Empty)
         Loop
     End Sub
 
@@ -70,7 +86,7 @@ Public Class PageNavigator
             mEntries(i).Font = If(i = index, FormManager.Variables.FuenteSistemaMenuNormalNegrita, FormManager.Variables.FuenteSistemaMenuNormal)
         Next
         mCurrent = index
-        If mListeners IsNot Nothing Then mListeners(Me.Name, CLng(mEntries(index).Tag))
+        If mListeners IsNot Nothing Then mListeners(mKey, CLng(mEntries(index).Tag))
     End Sub
 
     Private Sub Entry_Click(ByVal sender As Object, ByVal e As EventArgs)

@@ -1,0 +1,82 @@
+Imports System.Reflection
+Imports ClaveCFG
+Imports Xunit
+
+''' <summary>
+''' ClaveCFG's main window and record windows as the program joins them, without the database: the
+''' session's language catalog, fonts and settings are set up empty, as before a login loads them.
+''' </summary>
+<Collection("ClaveCFG windows")>
+Public Class ClaveCFGWindowsTests
+
+    Public Sub New()
+        FormManager.Languages = New DrataLor.clsIdiomas
+        FormManager.Functions = New DrataLor.clsFunciones
+        ' clsVariables loads the program's font files, which this copy does not hold.
+        FormManager.Variables = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(DrataLor.clsVariables)), DrataLor.clsVariables)
+        FormManager.Variables.FuenteSistemaMenuNormal = SystemFonts.DefaultFont
+        FormManager.Variables.FuenteSistemaMenuNormalNegrita = SystemFonts.DefaultFont
+        FormManager.Variables.FuenteFichasNormal = SystemFonts.DefaultFont
+        FormManager.Variables.FuenteFichasNegrita = SystemFonts.DefaultFont
+    End Sub
+
+    ''' <summary>Adds a text of the language catalog, as the login loads it.</summary>
+    Private Shared Sub AddText(ByVal container As String, ByVal name As String, ByVal index As Integer)
+        DrataLor.AppUtilities.Messages.Add(New DrataLor.Estructuras.celMensaje With {.NombreContenedor = container, .NombreObjeto = name, .IndiceObjeto = index, .Mensaje = name & index}, container & "|" & name & "|" & index)
+    End Sub
+
+    Private Shared Sub Click(ByVal target As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' A click on a section's header shows its pages in the main window; a click on its second page
+    ''' reaches ProcesarDatosObjetos with the code of the section's page group (sales documents,
+    ''' section 9, in MainForm's group order) in front, page 2 and the menu item. A workflow section
+    ''' opens its view on the header click and sends no page after it.
+    ''' </summary>
+    <Fact>
+    Public Sub SectionPageClick_NamesItsPageGroupAndPage()
+        Dim group As String = StringResolver.Decode(-2072615609)
+        AddText("frmConfiguracion", group, 1)
+        AddText("frmConfiguracion", group, 2)
+        Dim sent As New List(Of String)
+        Using home As New MainForm, menu As New SectionListControl
+            FormManager.Home = home
+            menu.SetItem(3, "Empresa", String.Empty)
+            menu.AddSelectionListener(Sub(key, page, item) sent.Add(key & "|" & page & "|" & item))
+
+            Click(menu.MainPanel.Controls(CTES_MENU.TITULO & "9_3").Controls(0))
+            Click(home.TabStripPanel.Controls(0).Controls(0))
+            Assert.Equal({CTES_MENU.TITULO & "9_3|9|3", group & "9_3|1|3", group & "9_3|2|3"}, sent)
+
+            sent.Clear()
+            Click(menu.MainPanel.Controls(CTES_MENU.TITULO & "17_3").Controls(0))
+            Assert.Equal({CTES_MENU.TITULO & "17_3|17|3"}, sent)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A record window's tab panel (frmClasificacion's, under the name its designer gives tab 1) is
+    ''' moved into the window's data panel on Cargar, and choosing chip 1 shows it.
+    ''' </summary>
+    <Fact>
+    Public Sub RecordWindow_ShowsItsTabPanelForTheChip()
+        ' The session's settings table, empty as before any window position is stored; and
+        ' DrataLor's window icon resource, which this copy does not embed, reads Nothing.
+        DrataLor.AppUtilities.ValueTable = New DataTable
+        DrataLor.AppUtilities.ValueTable.Columns.Add("Parámetro")
+        GetType(DrataLor.clsIdiomas).Assembly.GetType("DrataLor.Resources2").GetField("resourceMan", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New Resources.ResourceManager("DrataLor.SplashForm", GetType(DrataLor.clsIdiomas).Assembly))
+        Using ventana As New frmDatos, clasificacion As New frmClasificacion
+            Dim ficha As Panel = clasificacion.RootPanel
+            ventana.Controls.Add(ficha)
+            ventana.Show()
+            ventana.Cargar(0, 0, 0, 0, 0)
+            Assert.False(ficha.Visible)
+            ventana.Opciones.AddItem(1, "General", "General", 1)
+            ventana.Opciones.SelectByNumber(1)
+            Assert.Same(ventana.Panel3.Controls("frmDatosPanel"), ficha.Parent)
+            Assert.True(ficha.Visible)
+        End Using
+    End Sub
+End Class
