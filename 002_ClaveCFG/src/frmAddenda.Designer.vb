@@ -60,7 +60,7 @@ Partial Class frmAddenda
         Me.MainPanel.Controls.Add(Me.ScrollPanel)
         Me.MainPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.MainPanel.Location = New System.Drawing.Point(0, 52)
-        Me.MainPanel.Name = "pnlDatosFija"
+        Me.MainPanel.Name = StringResolver.Decode(-2072616424)
         Me.MainPanel.Size = New System.Drawing.Size(1043, 434)
         Me.MainPanel.TabIndex = 110
         '

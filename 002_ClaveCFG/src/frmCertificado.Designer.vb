@@ -50,7 +50,7 @@ Partial Class frmCertificado
         Me.pnlPrincipal.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlPrincipal.Controls.Add(Me.pnlFichas)
         Me.pnlPrincipal.Location = New System.Drawing.Point(23, 83)
-        Me.pnlPrincipal.Name = "pnlPrincipal"
+        Me.pnlPrincipal.Name = StringResolver.Decode(-2072616424)
         Me.pnlPrincipal.Size = New System.Drawing.Size(587, 252)
         Me.pnlPrincipal.TabIndex = 2
         '

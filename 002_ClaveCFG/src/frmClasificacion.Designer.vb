@@ -81,7 +81,7 @@ Partial Class frmClasificacion
         Me.RootPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.RootPanel.Controls.Add(Me.ContentPanel3)
         Me.RootPanel.Location = New System.Drawing.Point(135, 63)
-        Me.RootPanel.Name = "pnlVentana"
+        Me.RootPanel.Name = StringResolver.Decode(-2072616424)
         Me.RootPanel.Size = New System.Drawing.Size(587, 352)
         Me.RootPanel.TabIndex = 0
         '

@@ -66,7 +66,7 @@ Partial Class frmContacto
         Me.ScrollHost.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.ScrollHost.Controls.Add(Me.FieldsPanel)
         Me.ScrollHost.Location = New System.Drawing.Point(5, 83)
-        Me.ScrollHost.Name = "pnlDatos"
+        Me.ScrollHost.Name = StringResolver.Decode(-2072616424)
         Me.ScrollHost.Size = New System.Drawing.Size(691, 249)
         Me.ScrollHost.TabIndex = 2
         '
@@ -376,7 +376,7 @@ Partial Class frmContacto
         Me.DetailPanel.Controls.Add(Me.AddButton)
         Me.DetailPanel.Controls.Add(Me.GroupLabel)
         Me.DetailPanel.Location = New System.Drawing.Point(95, 219)
-        Me.DetailPanel.Name = "pnlCampos"
+        Me.DetailPanel.Name = StringResolver.Decode(-2072617860)
         Me.DetailPanel.Size = New System.Drawing.Size(632, 224)
         Me.DetailPanel.TabIndex = 3
         '

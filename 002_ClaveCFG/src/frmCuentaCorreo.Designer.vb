@@ -65,7 +65,7 @@ Partial Class frmCuentaCorreo
         Me.MainPanel.Controls.Add(Me.ScrollPanel)
         Me.MainPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.MainPanel.Location = New System.Drawing.Point(0, 52)
-        Me.MainPanel.Name = "MainPanel"
+        Me.MainPanel.Name = StringResolver.Decode(-2072616424)
         Me.MainPanel.Size = New System.Drawing.Size(634, 470)
         Me.MainPanel.TabIndex = 2
         '

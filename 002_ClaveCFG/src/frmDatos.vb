@@ -12,6 +12,8 @@ Public Class frmDatos
     Public Delegate Sub WindowSavedHandler(ByVal p0 As Long)
     Public Event ActualizarLista As ListRefreshHandler
     Public Event VentanaGuardado As WindowSavedHandler
+    ''' <summary>The names that the record windows give the panels of their tabs 1 to 5.</summary>
+    Private Shared ReadOnly NombresFicha As String() = {StringResolver.Decode(-2072616424), StringResolver.Decode(-2072617860), StringResolver.Decode(-2072617476), StringResolver.Decode(-2072639967), StringResolver.Decode(-2072628711)}
     Public Overridable Sub Cargar(ByVal mIndice As Long, ByVal mEmpresa As Long, ByVal Opcion1 As Long, ByVal Opcion2 As Long, ByVal mTipoObjetoPropietario As DrataLor.Estructuras.dcTipoObjeto)
         ' Cargando stops Texto_TextChanged from flagging changes while fields are filled.
         ' SuspendLayout is undone only by TerminarCarga, so a derived Cargar must call it when
@@ -46,7 +48,7 @@ Public Class frmDatos
         I = 0
         Do While I < Me.Controls.Count
             Ctrl = Me.Controls(I)
-            If TypeOf (Ctrl) Is Panel AndAlso Ctrl.Name.Length > 9 AndAlso Ctrl.Name.Substring(0, 8) = "frmDatosPanel" Then
+            If TypeOf (Ctrl) Is Panel AndAlso Array.IndexOf(NombresFicha, Ctrl.Name) >= 0 Then
                 Ctrl.Parent = PanelDatos
                 Ctrl.Dock = DockStyle.Fill
                 Ctrl.Hide()
@@ -85,7 +87,7 @@ Public Class frmDatos
         LeerImagenVentana()
     End Sub
     Protected Overridable Sub FichaClick(ByVal mBoton As String, ByVal IndiceContenido As Long)
-        FormManager.Functions.BloquearVentana(Panel3.Controls.Item("frmDatosPanel").Controls("TabOpcion" & IndiceContenido), Not GuardarVisible)
+        FormManager.Functions.BloquearVentana(Panel3.Controls.Item("frmDatosPanel").Controls(NombresFicha(CInt(IndiceContenido) - 1)), Not GuardarVisible)
     End Sub
     ''' <summary>
     ''' Retorna el nombre del formulario.
@@ -404,7 +406,7 @@ Public Class frmDatos
                                   ByVal mIndiceContenido As Long) Handles Opciones.ChipSelected
         Dim Opcion As Control, I As Control
         Panel3.Controls.Item("frmDatosPanel").Hide()
-        Opcion = Panel3.Controls.Item("frmDatosPanel").Controls("TabOpcion" & mIndiceContenido)
+        Opcion = Panel3.Controls.Item("frmDatosPanel").Controls(NombresFicha(CInt(mIndiceContenido) - 1))
         FichaClick(Titulo, mIndiceContenido)
         ' Every other tab panel is hidden first, so only one tab is ever visible.
         For Each I In Panel3.Controls.Item("frmDatosPanel").Controls

@@ -29,7 +29,7 @@ Partial Class frmFlujoTrabajoAtencionCliente
         Me.PanelContenedor.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.PanelContenedor.Controls.Add(Me.ContenidoPrincipal)
         Me.PanelContenedor.Location = New System.Drawing.Point(280, 10)
-        Me.PanelContenedor.Name = "PanelContenedor"
+        Me.PanelContenedor.Name = StringResolver.Decode(-2072616424)
         Me.PanelContenedor.Size = New System.Drawing.Size(451, 309)
         Me.PanelContenedor.TabIndex = 3
         '

@@ -46,7 +46,7 @@ Partial Class frmFolioDocumento
         Me.Panel_Principal.BackColor = System.Drawing.SystemColors.Window
         Me.Panel_Principal.Controls.Add(Me.Panel_Barra)
         Me.Panel_Principal.Location = New System.Drawing.Point(5, 83)
-        Me.Panel_Principal.Name = "Panel_Principal"
+        Me.Panel_Principal.Name = StringResolver.Decode(-2072616424)
         Me.Panel_Principal.Size = New System.Drawing.Size(573, 202)
         Me.Panel_Principal.TabIndex = 2
         '
@@ -134,7 +134,7 @@ Partial Class frmFolioDocumento
         Me.Panel_Barra1.Controls.Add(Me.ListView1)
         Me.Panel_Barra1.Controls.Add(Me.toolbarControles)
         Me.Panel_Barra1.Location = New System.Drawing.Point(651, 45)
-        Me.Panel_Barra1.Name = "Panel_Barra1"
+        Me.Panel_Barra1.Name = StringResolver.Decode(-2072617860)
         Me.Panel_Barra1.Padding = New System.Windows.Forms.Padding(10)
         Me.Panel_Barra1.Size = New System.Drawing.Size(587, 100)
         Me.Panel_Barra1.TabIndex = 3
@@ -169,7 +169,7 @@ Partial Class frmFolioDocumento
         Me.Panel_Contenedor.Controls.Add(Me.List_Contenedor)
         Me.Panel_Contenedor.Controls.Add(Me.toolbarControles2)
         Me.Panel_Contenedor.Location = New System.Drawing.Point(641, 180)
-        Me.Panel_Contenedor.Name = "Panel_Contenedor"
+        Me.Panel_Contenedor.Name = StringResolver.Decode(-2072617476)
         Me.Panel_Contenedor.Padding = New System.Windows.Forms.Padding(10)
         Me.Panel_Contenedor.Size = New System.Drawing.Size(587, 100)
         Me.Panel_Contenedor.TabIndex = 4

@@ -38,7 +38,7 @@ Partial Class frmFolioMetodoPago
         Me.pnlEnlace.BackColor = System.Drawing.SystemColors.Control
         Me.pnlEnlace.Controls.Add(Me.pnlControles)
         Me.pnlEnlace.Location = New System.Drawing.Point(94, 55)
-        Me.pnlEnlace.Name = "pnlEnlace"
+        Me.pnlEnlace.Name = StringResolver.Decode(-2072616424)
         Me.pnlEnlace.Size = New System.Drawing.Size(499, 56)
         Me.pnlEnlace.TabIndex = 4
         '

@@ -54,7 +54,7 @@ Partial Class frmFormaPago
         Me.RightPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.RightPanel.Controls.Add(Me.ContentPanel5)
         Me.RightPanel.Location = New System.Drawing.Point(622, 98)
-        Me.RightPanel.Name = "PanelMini"
+        Me.RightPanel.Name = StringResolver.Decode(-2072616424)
         Me.RightPanel.Size = New System.Drawing.Size(170, 122)
         Me.RightPanel.TabIndex = 2
         '
@@ -258,7 +258,7 @@ Partial Class frmFormaPago
         Me.EditorPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.EditorPanel.Controls.Add(Me.ConfigEditor)
         Me.EditorPanel.Location = New System.Drawing.Point(12, 114)
-        Me.EditorPanel.Name = "pnlBasicos"
+        Me.EditorPanel.Name = StringResolver.Decode(-2072617860)
         Me.EditorPanel.Size = New System.Drawing.Size(759, 315)
         Me.EditorPanel.TabIndex = 3
         '

@@ -66,7 +66,7 @@ Partial Class frmFormatoImpresion
         Me.PanelOuter.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.PanelOuter.Controls.Add(Me.PanelScroll)
         Me.PanelOuter.Location = New System.Drawing.Point(225, 82)
-        Me.PanelOuter.Name = "pnlPrincipal"
+        Me.PanelOuter.Name = StringResolver.Decode(-2072616424)
         Me.PanelOuter.Size = New System.Drawing.Size(587, 292)
         Me.PanelOuter.TabIndex = 2
         '
@@ -384,7 +384,7 @@ Partial Class frmFormatoImpresion
         Me.PanelPagina.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.PanelPagina.Controls.Add(Me.OcxFormato)
         Me.PanelPagina.Location = New System.Drawing.Point(858, 42)
-        Me.PanelPagina.Name = "pnlLogos"
+        Me.PanelPagina.Name = StringResolver.Decode(-2072617860)
         Me.PanelPagina.Padding = New System.Windows.Forms.Padding(10)
         Me.PanelPagina.Size = New System.Drawing.Size(441, 343)
         Me.PanelPagina.TabIndex = 8
@@ -403,7 +403,7 @@ Partial Class frmFormatoImpresion
         Me.PanelLogos.BackColor = System.Drawing.SystemColors.Window
         Me.PanelLogos.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.PanelLogos.Location = New System.Drawing.Point(12, 248)
-        Me.PanelLogos.Name = "pnlContenidoLogos"
+        Me.PanelLogos.Name = StringResolver.Decode(-2072617476)
         Me.PanelLogos.Size = New System.Drawing.Size(307, 109)
         Me.PanelLogos.TabIndex = 9
         Me.PanelLogos.Visible = False

@@ -48,7 +48,7 @@ Partial Class frmImpuestoRetencion
         Me.pnPrincipal.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnPrincipal.Controls.Add(Me.pnControles)
         Me.pnPrincipal.Location = New System.Drawing.Point(5, 46)
-        Me.pnPrincipal.Name = "pnPrincipal"
+        Me.pnPrincipal.Name = StringResolver.Decode(-2072616424)
         Me.pnPrincipal.Size = New System.Drawing.Size(677, 134)
         Me.pnPrincipal.TabIndex = 1
         '

@@ -52,7 +52,7 @@ Partial Class frmMoneda
         Me.OuterPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.OuterPanel.Controls.Add(Me.InnerPanel)
         Me.OuterPanel.Location = New System.Drawing.Point(95, 74)
-        Me.OuterPanel.Name = "OuterPanel"
+        Me.OuterPanel.Name = StringResolver.Decode(-2072616424)
         Me.OuterPanel.Size = New System.Drawing.Size(587, 395)
         Me.OuterPanel.TabIndex = 1
         '

@@ -56,7 +56,7 @@ Partial Class frmPAC
         Me.pnlDatos.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlDatos.Controls.Add(Me.pnlLienzo)
         Me.pnlDatos.Location = New System.Drawing.Point(66, 83)
-        Me.pnlDatos.Name = "pnlDatos"
+        Me.pnlDatos.Name = StringResolver.Decode(-2072616424)
         Me.pnlDatos.Size = New System.Drawing.Size(587, 244)
         Me.pnlDatos.TabIndex = 108
         '

@@ -37,7 +37,7 @@ Partial Class frmPregunta
         Me.MainPanel.Controls.Add(Me.TitleToolStrip)
         Me.MainPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.MainPanel.Location = New System.Drawing.Point(170, 10)
-        Me.MainPanel.Name = "pnlControles"
+        Me.MainPanel.Name = StringResolver.Decode(-2072616424)
         Me.MainPanel.Size = New System.Drawing.Size(472, 373)
         Me.MainPanel.TabIndex = 4
         '

@@ -34,7 +34,7 @@ Partial Class frmProductoCompetencia
         Me.pnlPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlPanel.Controls.Add(Me.pnlDetalle)
         Me.pnlPanel.Location = New System.Drawing.Point(12, 83)
-        Me.pnlPanel.Name = "pnlPanel"
+        Me.pnlPanel.Name = StringResolver.Decode(-2072616424)
         Me.pnlPanel.Size = New System.Drawing.Size(587, 70)
         Me.pnlPanel.TabIndex = 3
         '

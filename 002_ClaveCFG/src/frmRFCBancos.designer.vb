@@ -48,7 +48,7 @@ Partial Class frmRFCBancos
         Me.HeaderPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.HeaderPanel.Controls.Add(Me.ContentPanel8)
         Me.HeaderPanel.Location = New System.Drawing.Point(90, 62)
-        Me.HeaderPanel.Name = "pnlDatos"
+        Me.HeaderPanel.Name = StringResolver.Decode(-2072616424)
         Me.HeaderPanel.Size = New System.Drawing.Size(596, 178)
         Me.HeaderPanel.TabIndex = 0
         '

@@ -45,7 +45,7 @@ Partial Class frmTipoCobertura
         Me.OuterPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.OuterPanel.Controls.Add(Me.ScrollPanel)
         Me.OuterPanel.Location = New System.Drawing.Point(41, 101)
-        Me.OuterPanel.Name = "pFondoTitulo"
+        Me.OuterPanel.Name = StringResolver.Decode(-2072616424)
         Me.OuterPanel.Size = New System.Drawing.Size(596, 178)
         Me.OuterPanel.TabIndex = 2
         '
@@ -114,7 +114,7 @@ Partial Class frmTipoCobertura
         Me.DetailPanel.Controls.Add(Me.LeftPanel)
         Me.DetailPanel.Controls.Add(Me.Tabs)
         Me.DetailPanel.Location = New System.Drawing.Point(107, 269)
-        Me.DetailPanel.Name = "pContenedorDatosS"
+        Me.DetailPanel.Name = StringResolver.Decode(-2072617860)
         Me.DetailPanel.Size = New System.Drawing.Size(583, 324)
         Me.DetailPanel.TabIndex = 7
         '

@@ -44,7 +44,7 @@ Partial Class frmTipoContador
         Me.FramePanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.FramePanel.Controls.Add(Me.ContentPanel9)
         Me.FramePanel.Location = New System.Drawing.Point(95, 77)
-        Me.FramePanel.Name = "FramePanel"
+        Me.FramePanel.Name = StringResolver.Decode(-2072616424)
         Me.FramePanel.Size = New System.Drawing.Size(587, 238)
         Me.FramePanel.TabIndex = 2
         '

@@ -49,7 +49,7 @@ Partial Class frmTipoDocumentacion
         Me.pnlControles.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlControles.Controls.Add(Me.pnlFicha)
         Me.pnlControles.Location = New System.Drawing.Point(204, 48)
-        Me.pnlControles.Name = "pnlControles"
+        Me.pnlControles.Name = StringResolver.Decode(-2072616424)
         Me.pnlControles.Size = New System.Drawing.Size(587, 318)
         Me.pnlControles.TabIndex = 0
         '

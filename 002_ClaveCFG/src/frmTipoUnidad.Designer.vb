@@ -43,7 +43,7 @@ Partial Class frmTipoUnidad
         Me.OuterPanel.BackColor = System.Drawing.SystemColors.Control
         Me.OuterPanel.Controls.Add(Me.ContentPanel11)
         Me.OuterPanel.Location = New System.Drawing.Point(73, 83)
-        Me.OuterPanel.Name = "Panel1"
+        Me.OuterPanel.Name = StringResolver.Decode(-2072616424)
         Me.OuterPanel.Size = New System.Drawing.Size(587, 157)
         Me.OuterPanel.TabIndex = 1
         '
@@ -163,7 +163,7 @@ Partial Class frmTipoUnidad
         Me.BottomPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.BottomPanel.Controls.Add(Me.DataEditor)
         Me.BottomPanel.Location = New System.Drawing.Point(317, 246)
-        Me.BottomPanel.Name = "Panel4"
+        Me.BottomPanel.Name = StringResolver.Decode(-2072617860)
         Me.BottomPanel.Size = New System.Drawing.Size(200, 100)
         Me.BottomPanel.TabIndex = 4
         '

@@ -39,7 +39,7 @@ Partial Class frmTipoUnidadFactor
         Me.Pnl_Datos.BackColor = System.Drawing.SystemColors.Control
         Me.Pnl_Datos.Controls.Add(Me.PnlContenido)
         Me.Pnl_Datos.Location = New System.Drawing.Point(12, 64)
-        Me.Pnl_Datos.Name = "Pnl_Datos"
+        Me.Pnl_Datos.Name = StringResolver.Decode(-2072616424)
         Me.Pnl_Datos.Size = New System.Drawing.Size(587, 120)
         Me.Pnl_Datos.TabIndex = 0
         '

@@ -50,7 +50,7 @@ Partial Public Class frmUsuario
         Me.panDatos.Controls.Add(Me.panCamposDetalle)
         Me.panDatos.Dock = System.Windows.Forms.DockStyle.Fill
         Me.panDatos.Location = New System.Drawing.Point(0, 52)
-        Me.panDatos.Name = "panDatos"
+        Me.panDatos.Name = StringResolver.Decode(-2072616424)
         Me.panDatos.Size = New System.Drawing.Size(606, 184)
         Me.panDatos.TabIndex = 0
         '
@@ -225,7 +225,7 @@ Partial Public Class frmUsuario
         'panBlancoDatos
         '
         Me.panBlancoDatos.Location = New System.Drawing.Point(379, 334)
-        Me.panBlancoDatos.Name = "panBlancoDatos"
+        Me.panBlancoDatos.Name = StringResolver.Decode(-2072617860)
         Me.panBlancoDatos.Padding = New System.Windows.Forms.Padding(10)
         Me.panBlancoDatos.Size = New System.Drawing.Size(200, 100)
         Me.panBlancoDatos.TabIndex = 2

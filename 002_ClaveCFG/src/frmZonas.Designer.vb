@@ -36,7 +36,7 @@ Partial Class frmZonas
         Me.Panel2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.Panel2.Controls.Add(Me.Panel1)
         Me.Panel2.Location = New System.Drawing.Point(32, 63)
-        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Name = StringResolver.Decode(-2072616424)
         Me.Panel2.Size = New System.Drawing.Size(587, 92)
         Me.Panel2.TabIndex = 3
         '
