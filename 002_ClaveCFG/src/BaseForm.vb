@@ -8,7 +8,8 @@ Imports DrataLor.Estructuras
 Public Class BaseForm
     Inherits System.Windows.Forms.UserControl
 
-    Private mStrip As New ToolStrip With {.Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden}
+    ' Named as the pages' own main toolbars are (ItemListControl, WorkGroupsControl).
+    Private mStrip As New ToolStrip With {.Name = StringResolver.Decode(-2072621807), .Dock = DockStyle.Top, .GripStyle = ToolStripGripStyle.Hidden}
     Protected WithEvents ItemListView As New ListView With {.Dock = DockStyle.Fill, .View = View.Details, .FullRowSelect = True, .HideSelection = False, .MultiSelect = False}
 
     ' Set by Configure: the record the page lists for and the object type passed on to the
@@ -54,17 +55,18 @@ Public Class BaseForm
     End Property
 
     ''' <summary>
-    ''' Loads the page's texts and builds the toolbar once: new, edit, delete and refresh, each
-    ''' named with the command ExecuteCommand receives.
+    ''' Loads the page's texts and builds the toolbar once, one button per command, each named with
+    ''' the command ExecuteCommand receives: the page's own commands, or new, edit, delete and
+    ''' refresh.
     ''' </summary>
-    Protected Sub InitializeList()
+    Protected Sub InitializeList(ByVal ParamArray commands As String())
         FormManager.Languages.CargarOpcionesVentana(Me, 2, ScreenName, False, True, Nothing, True, Nothing)
         If mStrip.Items.Count = 0 Then
             FormManager.AddSeparator(mStrip, StringResolver.Decode(-2072617850))
-            AddCommand(StringResolver.Decode(-2072617754), 1)
-            AddCommand(StringResolver.Decode(-2072617155), 2)
-            AddCommand(StringResolver.Decode(-2072617195), 3)
-            AddCommand(StringResolver.Decode(-2072583286), 4)
+            If commands.Length = 0 Then commands = {StringResolver.Decode(-2072617754), StringResolver.Decode(-2072617155), StringResolver.Decode(-2072617195), StringResolver.Decode(-2072583286)}
+            For i As Integer = 0 To commands.Length - 1
+                AddCommand(commands(i), i + 1)
+            Next
         End If
     End Sub
 
@@ -106,7 +108,7 @@ Public Class BaseForm
     ''' Adds a row keyed by its id, or with update True changes the row of that id (adding it
     ''' when missing). A record window calls it through ListRefreshHandler after saving.
     ''' </summary>
-    Protected Sub AddListItem(ByVal id As Long, ByVal text As String, ByVal text2 As String, ByVal text3 As String, ByVal update As Boolean, ByVal group As String, ByVal toolTip As String, Optional ByVal imageKey As String = "")
+    Protected Function AddListItem(ByVal id As Long, ByVal text As String, ByVal text2 As String, ByVal text3 As String, ByVal update As Boolean, ByVal group As String, ByVal toolTip As String, Optional ByVal imageKey As String = "") As ListViewItem
         Dim item As ListViewItem
         Dim key As String = CStr(id)
         If update AndAlso ItemListView.Items.ContainsKey(key) Then
@@ -123,6 +125,12 @@ Public Class BaseForm
         item.ToolTipText = toolTip
         If imageKey <> String.Empty Then item.ImageKey = imageKey
         If update Then FormManager.Functions.SeleccionarUltimo(ItemListView, item.Index)
+        Return item
+    End Function
+
+    ''' <summary>Adds or changes a row as above, ticked or not (the pages whose rows carry tick boxes).</summary>
+    Protected Sub AddListItem(ByVal id As Long, ByVal text As String, ByVal text2 As String, ByVal text3 As String, ByVal checked As Boolean, ByVal update As Boolean, ByVal group As String)
+        AddListItem(id, text, text2, text3, update, group, String.Empty).Checked = checked
     End Sub
 
     ''' <summary>

@@ -17,7 +17,7 @@ Partial Public NotInheritable Class ConfigForm
 		MyBase.Configure(Activar, ObjetoID, ObjetoPadreID, IDOrigen, ObjetoTipo)
 
 		If (Activar = True Or IsLoaded = False) Then
-			InitializeList()
+			InitializeList(CTES_MENU.ConfiguracionCuentaNueva, CTES_MENU.ConfiguracionModificar, CTES_MENU.ConfiguracionDefecto, CTES_MENU.DatosActualizarLista)
 			Cargar_Datos()
 			IsLoaded = True
 		End If

@@ -20,7 +20,7 @@ Public NotInheritable Class ItemsForm
         ' Rebuilds only on a forced reload or on the first load; later calls keep the current
         ' list.
         If forceReload Or Not Me.IsLoaded Then
-            Me.InitializeList()
+            Me.InitializeList("NumeroTokens", "NumeroUsuarios", "RecuperarServidor", "Colas", "Usuarios")
             Me.LoadItems(False)
             Me.UpdateControls()
             Me.IsLoaded = True

@@ -18,7 +18,7 @@ Partial Public NotInheritable Class RecordListForm
         ' afterwards so later calls skip the reload.
         If Inicializado Or Not IsLoaded Then
             ' Debe de redefinirse en el fomulario de contenidos
-            Call InitializeList()
+            Call InitializeList(OP.Nuevo, OP.Duplicar, OP.Eliminar, OP.Actualizar)
             Call ListaDatos()
             IsLoaded = True
         End If

@@ -77,12 +77,13 @@ Public Class WorkflowView
     End Function
 
     ''' <summary>
-    ''' Saves the capture; False when its checks refuse the record. As a detail view (True) it only
-    ''' saves; the main view (False) first lets its host validate and then reports Saved.
+    ''' Saves the capture under the owner, with the phase and stage as its series and folio; False
+    ''' when its checks refuse the record. As a detail view (True) it only saves; the main view
+    ''' (False) first lets its host validate and then reports Saved.
     ''' </summary>
     Public Function SaveRecord(ByVal asDetail As Boolean) As Boolean
         If Not asDetail AndAlso Not ValidateForm() Then Return False
-        If Not mCapture.SaveCapture(mOwnerId, 0, 0, False) Then Return False
+        If Not mCapture.SaveCapture(mOwnerId, mPhase, mStage, False) Then Return False
         mCapture.SaveRecord()
         _hasChanges = False
         mCapture.SetLocked(True)

@@ -24,7 +24,7 @@ Partial Public NotInheritable Class PlanningFormController
         mTipoReporte = CType(TipoObjeto, dcTipoObjeto)
 
         If NuevoElemento Or Not IsLoaded Then
-            InitializeList()
+            InitializeList(clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Nuevo, clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Modificar, clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Borrar, StringResolver.Decode(-2072582723), clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Refrescar)
             PrepararInterfaz()
             IsLoaded = True
         End If
