@@ -145,14 +145,14 @@ Module FormManager
             Case My.Resources.TXT_CONTADOR : frm = New frmCodigo
             Case My.Resources.TXT_EMPRESA : frm = New frmEmpresa
             Case My.Resources.TXT_PERSONAL : frm = New frmPersonal
-            Case My.Resources.TXT_ALMACEN : frm = New frmAlmacenUbicacion
+            Case My.Resources.TXT_ALMACEN ' frmAlmacen, the warehouse window, is not in this copy
             Case My.Resources.TXT_PROVEEDOR_SERVICIO : frm = New frmProveedorServicio
             Case My.Resources.TXT_MONEDA : frm = New frmMoneda
             Case My.Resources.TXT_IMPUESTO_RETENCION : frm = New frmImpuestoRetencion
             Case My.Resources.TXT_TIPO_UNIDAD : frm = New frmTipoUnidad
             Case My.Resources.TXT_TIPO_UNIDAD_FACTOR : frm = New frmTipoUnidadFactor
             Case My.Resources.TXT_CLASIFICACION : frm = New frmClasificacion
-            Case My.Resources.TXT_ACTIVIDAD : frm = New frmActividad
+            Case My.Resources.TXT_ACTIVIDAD, ptActividad, ptDiseno : frm = New frmActividad
             Case My.Resources.TXT_SECTOR : frm = New frmActividad
             Case My.Resources.TXT_FORMA_PAGO : frm = New frmFormaPago
             Case My.Resources.TXT_CERTIFICADO : frm = New frmCertificado
@@ -490,8 +490,8 @@ Module FormManager
             Else
                 row = visits.Rows(0)
                 ' A value of 1 in this column makes the method save, run the update, show the
-                ' pending-visit dialog modally and return without refreshing the row. The normal
-                ' path below always writes 0 back to the same column.
+                ' close notice (frmAvisoCierre) modally and return without refreshing the row. The
+                ' normal path below always writes 0 back to the same column.
                 If CByte(row.Item(StringResolver.Decode(-2072623077))) = 1 Then
                     Connection.Guardar(StringResolver.Decode(-2072598410), True)
                     Connection.Ejecutar(My.Resources.WHR_ID_LABOR_VENTA & CStr(CLng(row.Item(StringResolver.Decode(-2072614484)))) & StringResolver.Decode(-2072618526), False)

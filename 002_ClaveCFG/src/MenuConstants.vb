@@ -19,6 +19,7 @@ Friend NotInheritable Class clsConstantesGlobales
     Friend Shared ReadOnly ACCION_BARRAHERRAMIENTA_Borrar As String = StringResolver.Decode(-2072617195)
     Friend Shared ReadOnly ACCION_BARRAHERRAMIENTA_Refrescar As String = StringResolver.Decode(-2072583286)
     Friend Const CLAVE_DICCIONARIO_IDIOMAS_TIPOFICHADATO As String = "CLAVE_DICCIONARIO_IDIOMAS_TIPOFICHADATO"
+    Friend Const CLAVE_DICCIONARIO_IDIOMAS_CORREOS_ELECTRONICOS As String = "CLAVE_DICCIONARIO_IDIOMAS_CORREOS_ELECTRONICOS"
 End Class
 
 ''' <summary>Commands of the list pages' toolbars (RecordListForm); duplicate has no button of BaseForm.</summary>

@@ -95,7 +95,7 @@ Public NotInheritable Class ObjectListForm
             If lngID = 0 Then Exit Sub
         End If
 
-        FormManager.OpenOrFocusForm(My.Resources.TXT_CUENTA_CORREO, RecordId, lngID, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, ObjectType, Nothing)
+        FormManager.OpenOrFocusForm(clsConstantesGlobales.CLAVE_DICCIONARIO_IDIOMAS_CORREOS_ELECTRONICOS, RecordId, lngID, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), 0, 0, ObjectType, Nothing)
 
     End Sub
 

@@ -409,7 +409,7 @@ Public NotInheritable Class ThreeColumnListControl
         ' An id of 0 opens the editor for a new record. familyId is set only for a new group and
         ' groupId only for a new subgroup, as the parent of the record being created; otherwise
         ' both stay 0.
-        FormManager.OpenOrFocusForm(My.Resources.TXT_ZONAS, 0, id, AddressOf Me.OnDataChanged, familyId, groupId, objectType, Nothing)
+        FormManager.OpenOrFocusForm("frmDatos", 0, id, AddressOf Me.OnDataChanged, familyId, groupId, objectType, Nothing)
 
     End Sub
     ''' <summary>

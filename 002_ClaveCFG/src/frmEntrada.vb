@@ -135,18 +135,19 @@ Salir:
         End If
 
         If SessionManager.LoadUser(userId) = True Then
-            Dim serverTime As Date = FormManager.Connection.HoraServidor()
-            FormManager.EnsureWorkflowRecord(serverTime)
-
             If FormManager.Home IsNot Nothing Then
                 FormManager.Home.Dispose()
                 FormManager.Home = Nothing
             End If
             If Command().ToLower.Contains(StringResolver.Decode(-2072640491)) And FormManager.Connection.EsServidor = True Then
-                MyModule.Forms.frmBorrarBase.Show()
+                ' The server window (ServerForm) is not in this copy.
             Else
                 FormManager.Home = New MainForm
                 FormManager.Home.Show()
+                ' The session's record is kept once the main window is shown: a request to close
+                ' the session shows frmAvisoCierre over it.
+                Dim serverTime As Date = FormManager.Connection.HoraServidor()
+                FormManager.EnsureWorkflowRecord(serverTime)
             End If
             Me.Close()
         Else

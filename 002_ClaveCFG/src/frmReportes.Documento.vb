@@ -133,7 +133,7 @@ Partial Public NotInheritable Class PlanningFormController
         End If
         ' AddListItem is handed over as the refresh delegate so the opened form can call
         ' back into this list.
-        FormManager.OpenOrFocusForm(My.Resources.TXT_FORMA_PAGO, RecordId, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), mTipoReporte, 0, ObjectType, Nothing)
+        FormManager.OpenOrFocusForm("Reporte de Factura", RecordId, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), mTipoReporte, 0, ObjectType, Nothing)
     End Sub
 
     Public Overrides ReadOnly Property ScreenName() As String
