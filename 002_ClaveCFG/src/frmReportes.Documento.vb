@@ -24,7 +24,7 @@ Partial Public NotInheritable Class PlanningFormController
         mTipoReporte = CType(TipoObjeto, dcTipoObjeto)
 
         If NuevoElemento Or Not IsLoaded Then
-            InitializeList()
+            InitializeList(clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Nuevo, clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Modificar, clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Borrar, StringResolver.Decode(-2072582723), clsConstantesGlobales.ACCION_BARRAHERRAMIENTA_Refrescar)
             PrepararInterfaz()
             IsLoaded = True
         End If
@@ -133,7 +133,7 @@ Partial Public NotInheritable Class PlanningFormController
         End If
         ' AddListItem is handed over as the refresh delegate so the opened form can call
         ' back into this list.
-        FormManager.OpenOrFocusForm(My.Resources.TXT_FORMA_PAGO, RecordId, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), mTipoReporte, 0, ObjectType, Nothing)
+        FormManager.OpenOrFocusForm("Reporte de Factura", RecordId, IdOrigen, New ClaveCFG.frmDatos.ListRefreshHandler(AddressOf AddListItem), mTipoReporte, 0, ObjectType, Nothing)
     End Sub
 
     Public Overrides ReadOnly Property ScreenName() As String
