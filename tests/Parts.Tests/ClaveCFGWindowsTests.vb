@@ -62,11 +62,9 @@ Public Class ClaveCFGWindowsTests
     ''' </summary>
     <Fact>
     Public Sub RecordWindow_ShowsItsTabPanelForTheChip()
-        ' The session's settings table, empty as before any window position is stored; and
-        ' DrataLor's window icon resource, which this copy does not embed, reads Nothing.
+        ' The session's settings table, empty as before any window position is stored.
         DrataLor.AppUtilities.ValueTable = New DataTable
         DrataLor.AppUtilities.ValueTable.Columns.Add("Parámetro")
-        GetType(DrataLor.clsIdiomas).Assembly.GetType("DrataLor.Resources2").GetField("resourceMan", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New Resources.ResourceManager("DrataLor.SplashForm", GetType(DrataLor.clsIdiomas).Assembly))
         Using ventana As New frmDatos, clasificacion As New frmClasificacion
             Dim ficha As Panel = clasificacion.RootPanel
             ventana.Controls.Add(ficha)
