@@ -10,12 +10,13 @@ Namespace Estructuras
         FechaFin = 4
         ClavePublica = 5
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
-        Vigencia = 6
-        FechaVencimiento = 7
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
+        Vigencia = FechaIni
+        FechaVencimiento = FechaFin
         AmbasLlaves = 8
         LLave = 9
-        NoSerie = 10
+        NoSerie = NumeroCertificado
     End Enum
 
 End Namespace

@@ -157,8 +157,9 @@ Namespace Estructuras
         Retenciones = RetencionIVA6
         tcRetencionIVA = RetencionIVA6
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
-        Personalizado = 4
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
+        Personalizado = INE
     End Enum
 
     ''' <summary>
@@ -260,17 +261,18 @@ Namespace Estructuras
         Bloqueado = 3
         Verificar = 4
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
         Correcto = 5
         perdida = 6
         autorizadoPorEl = 7
-        LineaMinima = 8
-        dcDescuentoNoValido = 9
-        dcDescuentoEnRevision = 10
-        dcDescuentoValido = 11
-        dcDescuentoAutorizado = 12
-        Post = 13
-        NoRevisar = 14
+        LineaMinima = perdida
+        dcDescuentoNoValido = perdida
+        dcDescuentoEnRevision = AutorizacionRequerida
+        dcDescuentoValido = Correcto
+        dcDescuentoAutorizado = autorizadoPorEl
+        Post = autorizadoPorEl
+        NoRevisar = Correcto
         AutorizacionRequerida = 15
     End Enum
 

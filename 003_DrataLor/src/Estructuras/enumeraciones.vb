@@ -94,13 +94,14 @@ Namespace Estructuras
         Volumen = 21
         Requerimiento = 22
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
-        Semanas = 23
-        Meses = 24
-        Dias = 25
-        Quincenas = 26
-        QuincenasA_B = 27
-        Días = 28
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
+        Semanas = Semanal
+        Meses = Mensual
+        Dias = Diario
+        Quincenas = Quincenal
+        QuincenasA_B = Quincenal
+        Días = Diario
     End Enum
 
     Public Enum grTipoTiempo As Byte
