@@ -53,6 +53,31 @@ Public Class FolioPacTests
         End Try
     End Sub
 
+    ' The complement screen stores the INE complement it builds under its first item, Personalizado;
+    ' DocumentStamper reads the stored text back and looks for the INE complement to stamp it.
+    <Fact>
+    Public Sub TheComplementScreensFirstItemIsTheIneComplementTheStamperReads()
+        Dim tipos As New clsTipoComplemento
+        tipos.Agregar(dcTipoComplemento.Personalizado)
+        tipos.ObtenerCadenaComplemento(dcTipoComplemento.Personalizado) = "ine"
+
+        Dim figura = clsTipoComplemento.ObtenerObjeto(clsTipoComplemento.ObtenerCadena(tipos))
+        Assert.True(figura.ExisteTipoComplemento(dcTipoComplemento.dcComplementoINE))
+        Assert.Equal("ine", figura.ObtenerCadenaComplemento(dcTipoComplemento.dcComplementoINE))
+        Assert.False(figura.ExisteTipoComplemento(dcTipoComplemento.dcComplementoImpuestoLocal))
+    End Sub
+
+    ' The certificate screen reads a certificate's validity and expiry through
+    ' InformacionCertificado as dates; they are its start and end dates.
+    <Fact>
+    Public Sub TheCertificateScreensValidityAndExpiryAreTheCertificatesDates()
+        Dim certificado = Convert.FromBase64String("MIIBbDCCAROgAwIBAgIUaUPedrCQNT0hH2HcBGC07HeujK0wCgYIKoZIzj0EAwIwDDEKMAgGA1UEAwwBdDAeFw0yNjEyMTQxNzI5MTRaFw0zNjEyMTExNzI5MTRaMAwxCjAIBgNVBAMMAXQwWTATBgcqhkjOPQIBBggqhkjOPQMBBwNCAAQP2FImc3UWTUCcWuGmqp00AeaiipodTLpyWH5anZYXefw+zyNq3zBEHomGR3AMMj5jzyuqlwNfEFHGtdL4UvPPo1MwUTAdBgNVHQ4EFgQUt5xYb3/SmbLa8+5Elb+HzTUCmYYwHwYDVR0jBBgwFoAUt5xYb3/SmbLa8+5Elb+HzTUCmYYwDwYDVR0TAQH/BAUwAwEB/zAKBggqhkjOPQQDAgNHADBEAiB290VZ8vhCCkC4ko4elI9+rOYXGgttHO/h0GOIYuhtqQIgL2CM5IK8RLZ9a83mpjX6qY4i+HjW4NGcCQEZg5jqaz0=")
+        Dim general As New DrataLor.clsGeneral
+        Dim x509 As New System.Security.Cryptography.X509Certificates.X509Certificate2(certificado)
+        Assert.Equal(x509.NotBefore.Date, CDate(general.InformacionCertificado(certificado, ctTipoDato.Vigencia)).Date)
+        Assert.Equal(x509.NotAfter.Date, CDate(general.InformacionCertificado(certificado, ctTipoDato.FechaVencimiento)).Date)
+    End Sub
+
     ' The stamper's constructor reads the credentials from the database; the test sets only its PAC.
     Private Shared Function Timbrador(ByVal tipo As dcTipoPAC) As Fenleza.CfdiStamper
         Dim timbrado = CType(FormatterServices.GetUninitializedObject(GetType(Fenleza.CfdiStamper)), Fenleza.CfdiStamper)

@@ -2901,7 +2901,7 @@ Namespace Estructuras
         tsgMoneda = Monedas
         tsgNotaCredito = 196
         tsgListaPrecios = 197
-        tsgFPago = 198
+        tsgFPago = FormaPago
         Cita = 199
         Factura = 200
         ValoresPlantillaSeleccion = 201
