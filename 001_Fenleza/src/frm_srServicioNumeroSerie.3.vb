@@ -60,6 +60,18 @@ Partial Public Class frm_srServicioNumeroSerie
                 ' change needs a new start.
                 GetCustomerCodeControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, dcTipoObjeto.Cliente, True, LicenseManager.HasPermission(StringDecoder.GetString(-943642999), Empresa))
                 GetAvailableScheduleControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, dcTipoObjeto.Servicio)
+                AddHandler GetCustomerCodeControl().Modificado, AddressOf ConfirmAndSendKey
+                AddHandler GetPersonalControl().Modificado, AddressOf HandleKeyDown
+                AddHandler GetSupervisorControl().Modificado, AddressOf HandleKeyDown
+                AddHandler GetCustomerCodeControl().Enter, AddressOf HideAccessButton
+                AddHandler GetPersonalControl().Enter, AddressOf HideAccessButton
+                AddHandler GetSupervisorControl().Enter, AddressOf HideAccessButton
+                AddHandler GetEnableCheckBox().CheckedChanged, AddressOf MarkModified
+                AddHandler GetItemsGrid().CellClick, AddressOf ToggleGridCheckbox
+                AddHandler GetCaptureControl().CampoAplicado, AddressOf FormatCapturaValue
+                AddHandler GetCaptureControl().CampoModificado, AddressOf MarkModified
+                AddHandler GetCaptureControl().LineaCompleta, AddressOf EnsureOneLine
+                AddHandler GetCaptureControl().QuitarLinea, AddressOf FlagCaptureInvalid
 
                 ' The header panel goes to the back after the tab strip and main panel are brought
                 ' forward.
@@ -317,8 +329,8 @@ Partial Public Class frm_srServicioNumeroSerie
 
                 ' Both main-toolbar buttons follow HasLinkedDocuments on each load. They are
                 ' hidden whenever the query above is skipped or counts zero.
-                AppGlobals.Functions.BotonVisible(GetMainWindow().GetMainToolStrip(), StringDecoder.GetString(-943519998), HasLinkedDocuments, True)
-                AppGlobals.Functions.BotonVisible(GetMainWindow().GetMainToolStrip(), StringDecoder.GetString(-943519934), HasLinkedDocuments, True)
+                AppGlobals.Functions.BotonVisible(GetActionToolStrip(), StringDecoder.GetString(-943519998), HasLinkedDocuments, True)
+                AppGlobals.Functions.BotonVisible(GetActionToolStrip(), StringDecoder.GetString(-943519934), HasLinkedDocuments, True)
 
                 LoadSerialRows()
 

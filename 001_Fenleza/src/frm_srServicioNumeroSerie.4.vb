@@ -185,7 +185,7 @@ Partial Public Class frm_srServicioNumeroSerie
 
                 ' The serial is upper-cased before both the duplicate check and the save, so the
                 ' stored value and the comparison use the same case.
-                numeroSerie = Me.txt_NumeroSerieCaptura.Text.ToUpper
+                numeroSerie = Me.GetInputBox().Text.ToUpper
                 If numeroSerie.Length > 0 Then
                     duplicado = False
                     ' The duplicate check is run again here inside the transaction, using the
@@ -198,7 +198,7 @@ Partial Public Class frm_srServicioNumeroSerie
                         Me.ObtenerFichas().BotonSeleccionado(False, False) = ""
 
                         MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Name, "objEventos.Servicios", 2, String.Empty), MsgBoxStyle.Information, Me.Name)
-                        AppGlobals.Functions.DarFoco(Me.txt_NumeroSerieCaptura, False)
+                        AppGlobals.Functions.DarFoco(Me.GetInputBox(), False)
                         Return False
                     End If
                 Else
@@ -210,7 +210,7 @@ Partial Public Class frm_srServicioNumeroSerie
                     AppGlobals.Connection.CodigoEntidad(60, Me.Empresa, folioGenerado, codigoGenerado)
                     If folioGenerado Then
                         numeroSerie = codigoGenerado
-                        Me.txt_NumeroSerieCaptura.Text = numeroSerie
+                        Me.GetInputBox().Text = numeroSerie
                     End If
                 End If
 

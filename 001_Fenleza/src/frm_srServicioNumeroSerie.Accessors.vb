@@ -213,10 +213,6 @@ Partial Class frm_srServicioNumeroSerie
     Friend Sub SetMainPanel2(ByVal value As System.Windows.Forms.Panel)
         MainPanel2 = value
     End Sub
-    Friend MainWindow As Object
-    Friend Function GetMainWindow() As Object
-        Return MainWindow
-    End Function
     Friend Function GetModelLabel() As System.Windows.Forms.Label
         Return _modelLabel
     End Function
@@ -249,10 +245,6 @@ Partial Class frm_srServicioNumeroSerie
     Friend Sub SetNotesTextBox(ByVal value As System.Windows.Forms.TextBox)
         _notesTextBox = value
     End Sub
-    Friend WithEvents OptionsButton As New System.Windows.Forms.Button
-    Friend Function GetOptionsButton() As System.Windows.Forms.Button
-        Return OptionsButton
-    End Function
     Friend WithEvents PersonalControl As DrataLor.ocxPersonal
     Friend Function GetPersonalControl() As DrataLor.ocxPersonal
         Return PersonalControl
@@ -433,8 +425,8 @@ Partial Class frm_srServicioNumeroSerie
     Friend Sub SetToolbarPanel(ByVal value As System.Windows.Forms.Panel)
         ToolbarPanel = value
     End Sub
-    Friend ToolbarPanel2 As Object
-    Friend Function GetToolbarPanel2() As Object
+    Friend WithEvents ToolbarPanel2 As System.Windows.Forms.Panel
+    Friend Function GetToolbarPanel2() As System.Windows.Forms.Panel
         Return ToolbarPanel2
     End Function
     Friend WithEvents TotalLabel As System.Windows.Forms.Label
@@ -451,9 +443,8 @@ Partial Class frm_srServicioNumeroSerie
     Friend Sub SetValidationBox(ByVal value As System.Windows.Forms.TextBox)
         ValidationBox = value
     End Sub
-    Friend ValidationSource As Object
-    Friend Function GetValidationSource() As Object
-        Return ValidationSource
+    Friend Function GetValidationSource() As CounterView
+        Return SelectionSource
     End Function
     Friend WithEvents ValueSource As ColumnSetupControl
     Friend Function GetValueSource() As ColumnSetupControl

@@ -60,6 +60,7 @@ Partial Public Class frm_srServicioNumeroSerie
         SetFooterPanel(New System.Windows.Forms.Panel())
         SetProfile(New RecordBrowserControl())
         SetToolbarPanel(New System.Windows.Forms.Panel())
+        ToolbarPanel2 = New System.Windows.Forms.Panel()
         SetAvailableScheduleControl(New DrataLor.ocxHorarioHabil())
         SetActionToolStrip(New System.Windows.Forms.ToolStrip())
         SetFilterPanel(New System.Windows.Forms.Panel())
