@@ -208,7 +208,7 @@ Partial Public NotInheritable Class ActivityDetailControl
 
             ' In read-only mode the follow-up control gets the same ids used by the activity query
             ' and fills the control.
-            GetFollowUpControl().InitializeControl(_clientId2, _clientId, _objectId, _objectType)
+            GetFollowUpControl().InitializeWindow(_clientId2, _clientId, _objectId, _objectType)
             GetFollowUpControl().Parent = Me
             GetFollowUpControl().Dock = DockStyle.Fill
             Me.Padding = New Padding(10)
@@ -229,13 +229,13 @@ Partial Public NotInheritable Class ActivityDetailControl
 
     End Sub
 
-    Private Sub OnButtonClick(sender As Object, e As EventArgs)
+    Private Sub OnButtonClick(sender As Object, e As EventArgs) Handles buttonPrimary.Click
         ' This handler uses the button's Tag as the selector key, so Tag must convert to a String;
         ' the next one uses the button's Name.
         OpenSelector(CStr(DirectCast(sender, Button).Tag))
     End Sub
 
-    Private Sub OnNamedButtonClick(sender As Object, e As EventArgs)
+    Private Sub OnNamedButtonClick(sender As Object, e As EventArgs) Handles buttonTertiary.Click, buttonQuaternary.Click, buttonThird.Click
         OpenSelector(DirectCast(sender, Button).Name)
     End Sub
 #End Region

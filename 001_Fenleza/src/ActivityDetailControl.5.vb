@@ -158,7 +158,7 @@ Partial Public NotInheritable Class ActivityDetailControl
         Return True
     End Function
 
-    Private Sub UpdateElapsedLabel(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UpdateElapsedLabel(ByVal sender As Object, ByVal e As System.EventArgs) Handles refreshTimer.Tick
         ' Uses the same elapsed seconds as TiempoAcumuladoCuenta, but without the clamp to 0.
         GetLabelFifteenth().Text = AppGlobals.Functions.MostrarTiempo(DateDiff(DateInterval.Second, Me._creationDate, Now), Estructuras.grTipoTiempo.Minutos)
     End Sub
@@ -247,7 +247,7 @@ Partial Public NotInheritable Class ActivityDetailControl
     End Sub
 
 
-    Private Sub HandleDateButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleDateButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles buttonSecondary.Click, buttonFirst.Click, buttonFourth.Click
         PickDateTime(sender)
     End Sub
 
@@ -352,7 +352,7 @@ Partial Public NotInheritable Class ActivityDetailControl
     End Property
 
 
-    Private Sub HideHelpPanel(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HideHelpPanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles panelFocus.Leave
         GetButtonPrimary().Hide()
     End Sub
 
@@ -387,7 +387,7 @@ Partial Public NotInheritable Class ActivityDetailControl
     End Sub
 
 
-    Private Sub CreateQuotation(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CreateQuotation(ByVal sender As Object, ByVal e As System.EventArgs) Handles buttonAccept.Click
         Using frm As New frm_acSeguimientoProducto
             With frm
                 .Cargar(Me._clientId2, Me._queryId)
@@ -466,7 +466,7 @@ Partial Public NotInheritable Class ActivityDetailControl
         If Not iEscuchar Is Nothing Then iEscuchar(ocupado)
     End Sub
 
-    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles optionOne.Click, optionTwo.Click, optionThree.Click, optionFour.Click, optionFirst.Click, optionSecond.Click, optionThird.Click
         ApplyRadioButtonColors()
     End Sub
 

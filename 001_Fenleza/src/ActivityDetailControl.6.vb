@@ -64,7 +64,7 @@ Partial Public NotInheritable Class ActivityDetailControl
         CType(toolStripMain.Items(StringDecoder.GetString(-943441186)), ToolStripButton).Checked = _detailsVisible
     End Sub
 
-    Private Sub ShowSeguimientoMessage(sender As Object, e As EventArgs)
+    Private Sub ShowSeguimientoMessage(sender As Object, e As EventArgs) Handles labelNinth.Click
         Using dtFichas As DataTable = AppGlobals.Connection.Consultar(" SELECT ID_ficha, cFichaI_FechaRegistro " &
                                                     " FROM tbFicha " &
                                                     " WHERE     (ID_ficha = " & Format(CLng(labelNinth.Tag), StringDecoder.GetString(-943716692)) & ") " &

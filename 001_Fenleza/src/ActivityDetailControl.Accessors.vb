@@ -29,13 +29,11 @@ Partial Class ActivityDetailControl
     Friend Function GetCheckBoxEnabled() As System.Windows.Forms.CheckBox
         Return checkBoxEnabled
     End Function
-    Friend ControlStart As Object
-    Friend Function GetControlStart() As Object
-        Return ControlStart
+    Friend Function GetControlStart() As System.Windows.Forms.Button
+        Return SaveButton
     End Function
-    Friend FollowUpControl As Object
-    Friend Function GetFollowUpControl() As Object
-        Return FollowUpControl
+    Friend Function GetFollowUpControl() As ItemEditorControl
+        Return session
     End Function
     Friend Function GetLabelEleventh() As System.Windows.Forms.Label
         Return labelEleventh
@@ -68,7 +66,7 @@ Partial Class ActivityDetailControl
         Return panelFocus
     End Function
     Friend Function GetPanelFooter() As System.Windows.Forms.Panel
-        Return _panelFooter
+        Return panelFooter2
     End Function
     Friend Function GetPanelMiddle() As System.Windows.Forms.Panel
         Return panelMiddle

@@ -49,6 +49,8 @@ Partial NotInheritable Class ActivityDetailControl
         Me.buttonTertiary = New System.Windows.Forms.Button
         Me.labelFifth2 = New System.Windows.Forms.Label
         Me.panelFourth = New System.Windows.Forms.Panel
+        Me.panelSummary = New System.Windows.Forms.Panel
+        Me.panelExtra = New System.Windows.Forms.Panel
         Me.buttonFourth = New System.Windows.Forms.Button
         Me.labelSixth2 = New System.Windows.Forms.Label
         Me.panelGroup = New System.Windows.Forms.Panel
@@ -190,6 +192,8 @@ Partial NotInheritable Class ActivityDetailControl
         Me.panelLeft2.AutoSize = True
         Me.panelLeft2.Controls.Add(Me.panelDetail)
         Me.panelLeft2.Controls.Add(Me.panelGroup)
+        Me.panelLeft2.Controls.Add(Me.panelSummary)
+        Me.panelLeft2.Controls.Add(Me.panelExtra)
         Me.panelLeft2.Dock = System.Windows.Forms.DockStyle.Top
         Me.panelLeft2.Location = New System.Drawing.Point(10, 113)
         Me.panelLeft2.Name = "pnl_eq"
@@ -590,6 +594,18 @@ Partial NotInheritable Class ActivityDetailControl
         Me.labelSixth2.TabIndex = 1
         Me.labelSixth2.Text = "Ficha Operativa (GEO):"
         Me.labelSixth2.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'panelSummary
+        '
+        Me.panelSummary.Dock = System.Windows.Forms.DockStyle.Top
+        Me.panelSummary.Name = "panelSummary"
+        Me.panelSummary.Size = New System.Drawing.Size(643, 28)
+        '
+        'panelExtra
+        '
+        Me.panelExtra.Dock = System.Windows.Forms.DockStyle.Top
+        Me.panelExtra.Name = "panelExtra"
+        Me.panelExtra.Size = New System.Drawing.Size(643, 28)
         '
         'panelGroup
         '

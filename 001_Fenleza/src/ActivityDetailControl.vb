@@ -66,7 +66,6 @@ Partial Public NotInheritable Class ActivityDetailControl
     Private _labelActions As System.Windows.Forms.Label
     Private _labelFlow As System.Windows.Forms.Label
     Private _labelActivityType As System.Windows.Forms.Label
-    Private _panelFooter As System.Windows.Forms.Panel
     Private _labelFooter As System.Windows.Forms.Label
     Private _radioOptionOne As System.Windows.Forms.RadioButton
     Private _radioOptionTwo As System.Windows.Forms.RadioButton
