@@ -1,7 +1,7 @@
 Partial Class frm_atTicketAtencion
     Inherits Fenleza.frmDatos
 
-    Private Sub ClearButtonEditingAndClose(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ClearButtonEditingAndClose(ByVal sender As Object, ByVal e As System.EventArgs) Handles _refreshTimer.Tick
         GetRefreshTimer().Stop()
         For Each objBoton As objFichas.Fichas.celBotonFicha In ObtenerFichas().Botones
             objBoton.Modificando = False

@@ -29,7 +29,7 @@ Partial Public Class frm_atTicketAtencion
    Public Overrides Sub Cargar(ByVal mIndice As Long, ByVal mEmpresa As Long, ByVal mIndiceCliente As Long, ByVal Opcion2 As Long, ByVal Opcion3 As Long, ByVal Opcion4 As Long, ByVal mTipoObjetoPropietario As DrataLor.Estructuras.dcTipoObjeto, ByVal mLineaFlujoTrabajo As DrataLor.clsLineaFlujoTrabajo)
       MyBase.Cargar(mIndice, mEmpresa, mIndiceCliente, Opcion2, Opcion3, Opcion4, mTipoObjetoPropietario, mLineaFlujoTrabajo)
 
-      MostrarContenido(0)
+      BarraBotones(0)
 
       TerminarCarga(False)
 
@@ -69,7 +69,7 @@ Partial Public Class frm_atTicketAtencion
       ' handler runs.
       Cargando = True
 
-      MostrarContenido(IndiceContenido)
+      BarraBotones(IndiceContenido)
 
       ApplyViewState(IndiceContenido)
 

@@ -127,7 +127,7 @@ Partial Public Class frm_atTicketAtencion
         GetDocumentFolioControl().EstadoPaso(_workflowLine)
     End Sub
 
-    Private Sub HideAccessButton(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HideAccessButton(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CodeClientControl.Enter, ClickableButton.Enter
         accBoton.Hide()
     End Sub
 
@@ -135,7 +135,7 @@ Partial Public Class frm_atTicketAtencion
         GeneralHabilitado(Habilitar)
     End Sub
 
-    Private Sub ClearLinesAndSelectClient(ByVal sender As Object, ByVal e As Boolean)
+    Private Sub ClearLinesAndSelectClient(ByVal sender As Object, ByVal e As Boolean) Handles CodeClientControl.Modificado
         ' The tab is marked modified before the branch, whichever field raised the event.
         ObtenerFichas().BotonModificando(1) = True
         Dim lxNombre As String = CType(sender, Control).Name
@@ -172,7 +172,7 @@ Partial Public Class frm_atTicketAtencion
         ShowSelectionMenu(CStr(CType(sender, Button).Tag))
     End Sub
 
-    Private Sub OnAccessButtonNameClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAccessButtonNameClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClickableButton.Click
         If GuardarVisible = False Or GetClientControl().IndiceCliente = 0 Then Exit Sub
         ShowSelectionMenu(CType(sender, Button).Name)
     End Sub

@@ -77,10 +77,10 @@ Partial Public Class frm_atTicketAtencion
         ' Keys not consumed above get the base form's handling.
         Return MyBase.AplicacionTecla(mControl, keydata)
     End Function
-    Private Sub OnAceptarClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAceptarClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClickButtonSecond.Click
         Me.ConfirmarValor()
     End Sub
-    Private Sub OnCancelarClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnCancelarClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClickButtonFourth.Click, ClickButtonThird.Click
         Me.CerrarPanel(True)
     End Sub
     Private Sub ConfirmarValor()
@@ -114,7 +114,7 @@ Partial Public Class frm_atTicketAtencion
 
         miControl = Nothing
     End Sub
-    Private Sub ProcesarAccion(ByVal miCaptura As objCaptura.Captura, ByVal strNombreColumna As String, ByVal k As Integer, ByVal strValor As Object, ByRef Cancelar As Boolean, ByRef MostrarSeleccion As Boolean, ByVal Texto As Boolean)
+    Private Sub ProcesarAccion(ByVal miCaptura As objCaptura.Captura, ByVal strNombreColumna As String, ByVal k As Integer, ByVal strValor As Object, ByRef Cancelar As Boolean, ByRef MostrarSeleccion As Boolean, ByVal Texto As Boolean) Handles captureControl.BotonAplicado
         Dim lngAccesorios() As Long
         Dim miLinea As objCaptura.Captura.capLinea
         Dim NombreColumnaSeleccionada As String = strNombreColumna
@@ -190,7 +190,7 @@ Partial Public Class frm_atTicketAtencion
 
         End Select
     End Sub
-    Private Sub MarcarBotonModificado(miCaptura As objCaptura.Captura, strNombreColumna As String, k As Integer)
+    Private Sub MarcarBotonModificado(miCaptura As objCaptura.Captura, strNombreColumna As String, k As Integer) Handles captureControl.CampoModificado
         ObtenerFichas().BotonModificando(1I) = True
     End Sub
     ''' <summary>
@@ -339,7 +339,7 @@ Partial Public Class frm_atTicketAtencion
 
         Return True
     End Function
-    Private Sub ValidarSerie(miCaptura As objCaptura.Captura, strNombreColumna As String, k As Integer, ByRef value As Object, ByRef Cancelar As Boolean)
+    Private Sub ValidarSerie(miCaptura As objCaptura.Captura, strNombreColumna As String, k As Integer, ByRef value As Object, ByRef Cancelar As Boolean) Handles captureControl.CampoProcesando
         Dim NumeroSerie As String
         Select Case strNombreColumna
             Case StringTable.GetString(-943692287)
@@ -357,11 +357,11 @@ Partial Public Class frm_atTicketAtencion
                 End If
         End Select
     End Sub
-    Private Sub MostrarErrorYFocus(miCaptura As objCaptura.Captura, strNombreColumna As String, k As Integer, ByRef value As Object, Validado As objCaptura.Captura.celError)
+    Private Sub MostrarErrorYFocus(miCaptura As objCaptura.Captura, strNombreColumna As String, k As Integer, ByRef value As Object, Validado As objCaptura.Captura.celError) Handles captureControl.Errores
         MsgBox(AppGlobals.Variables.MostrarSistema(StringTable.GetString(-943662878), Validado), MsgBoxStyle.Information, StringTable.GetString(-943712925))
         AppGlobals.Functions.DarFoco(Me.GetCaptureControl(), False)
     End Sub
-    Private Sub ValidarYAgregarLinea(miCaptura As objCaptura.Captura, k As Integer, ByRef Cancelar As Boolean)
+    Private Sub ValidarYAgregarLinea(miCaptura As objCaptura.Captura, k As Integer, ByRef Cancelar As Boolean) Handles captureControl.LineaCompleta
         Dim miLinea As objCaptura.Captura
         miLinea = miCaptura
         If miLinea.ValidarLinea(k, True) = objCaptura.Captura.celEstadoLinea.Correcta Then

@@ -13,7 +13,7 @@ Partial Public Class frm_atTicketAtencion
 #Region "Configuracion"
 
 #Region "Gestionar"
-    Private Sub CollectLineIds(ByVal sender As Captura, ByVal index As Integer, ByRef cancel As Boolean, ByRef handled As Boolean, ByRef data As Object)
+    Private Sub CollectLineIds(ByVal sender As Captura, ByVal index As Integer, ByRef cancel As Boolean, ByRef handled As Boolean, ByRef data As Object) Handles captureControl.QuitarLinea
         handled = True
         ObtenerFichas().BotonModificando(1) = True
         Dim lineIds() As Long = New Long() {}
@@ -150,7 +150,7 @@ Partial Public Class frm_atTicketAtencion
         ' a process.
         UpdateLockState()
     End Sub
-    Private Sub OnGridCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+    Private Sub OnGridCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles ItemsGrid.CellClick
         ' Clicks on the header row arrive with RowIndex -1.
         If e.RowIndex < 0 Then Return
         Select Case GetItemsGrid().Columns(e.ColumnIndex).Name
@@ -172,7 +172,7 @@ Partial Public Class frm_atTicketAtencion
         If lineId < 1 Then Exit Sub
         AppGlobals.OpenFormByName("frm_imgFoto", Empresa, lineId, 0, 0, 0, 0, Nothing, Nothing, Nothing, AddressOf CloseIfHidden, Nothing, False, 0, 0, 0)
     End Sub
-    Private Sub OnGridKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub OnGridKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles ItemsGrid.KeyDown
         Select Case e.KeyData
             Case Keys.Enter
                 OpenSelectedRecord(False)
@@ -298,7 +298,7 @@ Partial Public Class frm_atTicketAtencion
     ''' The Object parameter fits the threading callback signature. The TAB goes to whichever
     ''' control has focus.
     ''' </summary>
-    Private Sub TriggerKeyboardInput(ByVal state As Object)
+    Private Sub TriggerKeyboardInput(ByVal state As Object) Handles CodeClientControl.ModificadoSimple
         ObtenerFichas().BotonModificando(1) = True
         SendKeys.Send("{TAB}")
     End Sub

@@ -55,9 +55,8 @@ Partial Class frm_atTicketAtencion
         Return _clientSelector
     End Function
     Friend WithEvents CodeClientControl As DrataLor.ocxCodigoCliente
-    Friend WithEvents CompletionPanel As New System.Windows.Forms.Panel
     Friend Function GetCompletionPanel() As System.Windows.Forms.Panel
-        Return CompletionPanel
+        Return PanelSixteenth
     End Function
     Friend Function GetCustomerControl() As DrataLor.ocxCodigoCliente
         Return CodeClientControl

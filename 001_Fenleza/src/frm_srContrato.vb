@@ -700,7 +700,7 @@ Public Class frm_srContrato
         MyBase.BorrarPrincipal()
 
     End Sub
-    Private Sub accBoton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub accBoton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles accBoton.Click
         Me.accBoton.Hide()
     End Sub
     Public Overrides ReadOnly Property Nombre() As String
