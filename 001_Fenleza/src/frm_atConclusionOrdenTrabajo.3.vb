@@ -69,8 +69,8 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                     If Nuevo Then
                         ' A new record with no mechanic chosen gets focus on the mechanic field.
                         ' Otherwise focus moves across Button01 and the two text boxes in turn.
-                        If txtMecanicoResponsable.IndicePersonal = 0 Then
-                            txtMecanicoResponsable.DarFoco(False)
+                        If GetPersonal().IndicePersonal = 0 Then
+                            GetPersonal().DarFoco(False)
                         Else
                             AppGlobals.Functions.DarFoco(Me.Button01, False)
                             AppGlobals.Functions.DarFoco(Me.TextBox04, False)
@@ -158,7 +158,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
             Me.FolioDocumento.Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, 603)
             LogoTipoObjeto(603, 2)
 
-            Me.txtMecanicoResponsable.Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, dcTipoObjeto.TablasDetalle, True, False)
+            Me.GetPersonal().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, dcTipoObjeto.TablasDetalle, True, False)
             Me.SeleccionarHora03.Cargar()
             Me.SeleccionarHora02.Cargar()
             Me.SeleccionarHora01.Cargar()

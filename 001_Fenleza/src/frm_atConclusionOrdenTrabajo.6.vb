@@ -392,7 +392,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
 
     End Sub
 
-    Private Sub OcultarBoton(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OcultarBoton(ByVal sender As Object, ByVal e As System.EventArgs) Handles Personal.Enter
 
         Me.accBoton.Hide()
 
@@ -406,7 +406,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
 
     End Sub
 
-    Private Sub EjecutarAccionNombre(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EjecutarAccionNombre(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button01.Click, Button02.Click
         ' Name actions need both a visible save button and a new record.
         If Me.GuardarVisible = False Or Me.Nuevo = False Then Exit Sub
 

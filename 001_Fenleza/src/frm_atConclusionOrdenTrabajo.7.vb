@@ -419,12 +419,12 @@ Partial Public Class frm_atConclusionOrdenTrabajo
         End Using
     End Function
 
-    Private Sub RefreshButtonState(ByVal Grid As objCaptura.Captura, ByVal ColumnaHeader As String, ByVal Columna As Integer)
+    Private Sub RefreshButtonState(ByVal Grid As objCaptura.Captura, ByVal ColumnaHeader As String, ByVal Columna As Integer) Handles Captura.CampoModificado
         ' Any grid change only flags the record as modified; the arguments are not used.
         Me.ObtenerFichas().BotonModificando(1) = True
     End Sub
 
-    Private Sub ShowCaptureError(ByVal Grid As objCaptura.Captura, ByVal ColumnaHeader As String, ByVal Columna As Integer, ByRef Dato As Object, ByVal ErrorValor As objCaptura.Captura.celError)
+    Private Sub ShowCaptureError(ByVal Grid As objCaptura.Captura, ByVal ColumnaHeader As String, ByVal Columna As Integer, ByRef Dato As Object, ByVal ErrorValor As objCaptura.Captura.celError) Handles Captura.Errores
         MsgBox(AppGlobals.Variables.MostrarSistema("005115", ErrorValor), MsgBoxStyle.Information, strTituloVariosMsgBox)
     End Sub
     'Control OTI

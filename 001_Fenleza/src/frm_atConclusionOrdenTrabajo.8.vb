@@ -175,12 +175,12 @@ Partial Public Class frm_atConclusionOrdenTrabajo
         Me.GeneralHabilitado(mValor)
     End Sub
 
-    Private Sub ModifyButtonClick(sender As Object, mValor As Boolean)
+    Private Sub ModifyButtonClick(sender As Object, mValor As Boolean) Handles Personal.Modificado
         Me.ObtenerFichas().BotonModificando(1) = True
         SendKeys.Send(StringTable.GetString(-943681823))
     End Sub
 
-    Private Sub OpenDateSelector(sender As Object, e As System.EventArgs)
+    Private Sub OpenDateSelector(sender As Object, e As System.EventArgs) Handles Button03.Click
         Me.SelectDateTime()
     End Sub
 
@@ -249,7 +249,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
     End Sub
 
 
-    Private Sub ValidateLine(mControl As objCaptura.Captura, mLinea As Integer, ByRef mHabilitado As Boolean, ByRef mGenerarVariable As Boolean, ByRef mPuntero As Object)
+    Private Sub ValidateLine(mControl As objCaptura.Captura, mLinea As Integer, ByRef mHabilitado As Boolean, ByRef mGenerarVariable As Boolean, ByRef mPuntero As Object) Handles Captura.QuitarLinea
         ' Every line is left enabled.
         mHabilitado = True
     End Sub
@@ -374,7 +374,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
     ''' Now() is read once per call, so the maximum is the time of the event and does not move
     ''' afterwards.
     ''' </summary>
-    Private Sub SetMaxTimesToNow(sender As Object, e As System.EventArgs)
+    Private Sub SetMaxTimesToNow(sender As Object, e As System.EventArgs) Handles RefreshTimer.Tick
         Me.GetSeleccionarHora03().HoraMaxima = Now()
         Me.GetSeleccionarHora02().HoraMaxima = Now()
         Me.GetSeleccionarHora01().HoraMaxima = Now()

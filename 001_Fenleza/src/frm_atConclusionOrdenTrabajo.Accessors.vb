@@ -68,9 +68,8 @@ Partial Class frm_atConclusionOrdenTrabajo
     Friend Sub SetInfoLabel(ByVal value As System.Windows.Forms.Label)
         InfoLabel = value
     End Sub
-    Friend WithEvents InvoiceFolioTextBox As New System.Windows.Forms.TextBox
     Friend Function GetInvoiceFolioTextBox() As System.Windows.Forms.TextBox
-        Return InvoiceFolioTextBox
+        Return TextBox02
     End Function
     Friend WithEvents Label01 As System.Windows.Forms.Label
     Friend Function GetLabel01() As System.Windows.Forms.Label
@@ -349,9 +348,8 @@ Partial Class frm_atConclusionOrdenTrabajo
     Friend Sub SetSeriesCombo(ByVal value As System.Windows.Forms.ComboBox)
         SeriesCombo = value
     End Sub
-    Friend WithEvents ServiceOriginCombo As New System.Windows.Forms.ComboBox
     Friend Function GetServiceOriginCombo() As System.Windows.Forms.ComboBox
-        Return ServiceOriginCombo
+        Return SeriesCombo
     End Function
     Friend Function GetStatusCombo() As System.Windows.Forms.ComboBox
         Return StatusCombo
@@ -425,8 +423,7 @@ Partial Class frm_atConclusionOrdenTrabajo
     Friend Sub SetTotalsPanel(ByVal value As System.Windows.Forms.Panel)
         TotalsPanel = value
     End Sub
-    Friend WithEvents TypeCombo As New System.Windows.Forms.ComboBox
     Friend Function GetTypeCombo() As System.Windows.Forms.ComboBox
-        Return TypeCombo
+        Return SeriesCombo
     End Function
 End Class
