@@ -332,7 +332,7 @@ Partial Public Class frm_atOrdenTrabajo
         GetPersonalControl().SeleccionarPersonal()
     End Sub
 
-    Private Sub HideActionButton(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HideActionButton(ByVal sender As Object, ByVal e As System.EventArgs) Handles _personalControl.Enter
         accBoton.Hide()
     End Sub
 

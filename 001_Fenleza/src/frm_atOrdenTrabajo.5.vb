@@ -112,7 +112,7 @@ Partial Public Class frm_atOrdenTrabajo
     ''' There is no picker when saving is hidden, or when an existing order is read-only. An
     ''' existing order whose step button Tag is already above zero also gets none.
     ''' </summary>
-    Private Sub OnActionClick(sender As Object, e As EventArgs)
+    Private Sub OnActionClick(sender As Object, e As EventArgs) Handles ConfirmButton02.Click
         If Not GuardarVisible Then Exit Sub
         If (Not Nuevo) And IsReadOnly Then Exit Sub
         If CLng(GetConfirmButton02().Tag) > 0 And Not Nuevo Then Exit Sub
@@ -285,7 +285,7 @@ Partial Public Class frm_atOrdenTrabajo
         GetTextBox06().ReadOnly = _contractIndex > 0 And GuardarVisible
         Return Valor
     End Function
-    Private Sub OnDateClick(sender As Object, e As EventArgs)
+    Private Sub OnDateClick(sender As Object, e As EventArgs) Handles ConfirmButton01.Click
         SelectDateTime()
     End Sub
     ''' <summary>

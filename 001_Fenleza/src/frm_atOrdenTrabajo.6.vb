@@ -496,7 +496,7 @@ Partial Public Class frm_atOrdenTrabajo
 
     End Sub
 
-    Private Sub ActivateModifyMode(ByVal sender As System.Object, ByVal pModificando As Boolean)
+    Private Sub ActivateModifyMode(ByVal sender As System.Object, ByVal pModificando As Boolean) Handles _personalControl.Modificado
         Me.ObtenerFichas().BotonModificando(1) = True
         ' Sends a Tab key to the active window after enabling the modify button.
         SendKeys.Send("{TAB}")

@@ -1,8 +1,7 @@
 ' Control fields of frm_atOrdenTrabajo that its files reach through Get/Set accessors or the designer, with those accessors.
 Partial Class frm_atOrdenTrabajo
-    Friend AcceptanceDateControl As Object
-    Friend Function GetAcceptanceDateControl() As Object
-        Return AcceptanceDateControl
+    Friend Function GetAcceptanceDateControl() As System.Windows.Forms.Button
+        Return ConfirmButton01
     End Function
     Friend Property ActionPanel() As System.Windows.Forms.Panel
         Get
@@ -41,13 +40,11 @@ Partial Class frm_atOrdenTrabajo
     Friend Function GetContentPanel() As System.Windows.Forms.Panel
         Return _contentPanel
     End Function
-    Friend WithEvents ContractTextBox As New System.Windows.Forms.TextBox
     Friend Function GetContractTextBox() As System.Windows.Forms.TextBox
-        Return ContractTextBox
+        Return TextBox06
     End Function
-    Friend WithEvents DateButton As New System.Windows.Forms.Button
     Friend Function GetDateButton() As System.Windows.Forms.Button
-        Return DateButton
+        Return ConfirmButton01
     End Function
     Friend Property DateLabel() As System.Windows.Forms.Label
         Get
@@ -82,9 +79,8 @@ Partial Class frm_atOrdenTrabajo
     Friend Function GetDescriptionLabel() As System.Windows.Forms.Label
         Return _descriptionLabel
     End Function
-    Friend FechaPromesa As Object
-    Friend Function GetFechaPromesa() As Object
-        Return FechaPromesa
+    Friend Function GetFechaPromesa() As System.Windows.Forms.Button
+        Return ConfirmButton01
     End Function
     Friend WithEvents FolioDocumento As DrataLor.ocxFolioDocumento
     Friend Function GetFolioDocumento() As DrataLor.ocxFolioDocumento
@@ -182,13 +178,11 @@ Partial Class frm_atOrdenTrabajo
     Friend Function GetPersonalControl() As DrataLor.ocxPersonal
         Return _personalControl
     End Function
-    Friend WithEvents ProjectPanel As New System.Windows.Forms.Panel
     Friend Function GetProjectPanel() As System.Windows.Forms.Panel
-        Return ProjectPanel
+        Return _actionPanel
     End Function
-    Friend WithEvents ResponsibleBox As New System.Windows.Forms.TextBox
     Friend Function GetResponsibleBox() As System.Windows.Forms.TextBox
-        Return ResponsibleBox
+        Return TextBox07
     End Function
     Friend WithEvents ShipmentPanel As ColumnSetupControl
     Friend WithEvents SignaturePanel As New System.Windows.Forms.Panel
