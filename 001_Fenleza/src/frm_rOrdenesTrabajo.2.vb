@@ -144,7 +144,7 @@ Partial Public Class frm_rOrdenesTrabajo
                     If (TypeOf objObjeto Is Panel AndAlso objObjeto.Name.Contains(cns_ficha)) Then
 
                         objObjeto.BackColor = AppGlobals.ColorPalette.FondoMarco
-                        objObjeto.Parent = Panel02
+                        objObjeto.Parent = GetPanel02()
                         objObjeto.Hide()
                         objObjeto.BringToFront()
                         fxx -= 1
@@ -181,8 +181,8 @@ Partial Public Class frm_rOrdenesTrabajo
 
                 Call GetSearchBox().Cargar(True)
 
-                With CommandBar01
-                    Call .Iniciar(My.Application.Info, Empresa, Nombre, Panel02, tltAyuda)
+                With GetCommandBar01()
+                    Call .Iniciar(My.Application.Info, Empresa, Nombre, GetPanel02(), tltAyuda)
 
                     Call .AgregarComando("Grupo", 7, 100, "")
 
@@ -201,10 +201,10 @@ Partial Public Class frm_rOrdenesTrabajo
                     AddHandler ListaFases.UnSeleccionado, AddressOf SetColumnVisibility
                 End With
 
-                With CommandBar02
+                With GetCommandBar02()
 
 
-                    Call .Iniciar(My.Application.Info, Empresa, Me.Name, Panel02, tltAyuda)
+                    Call .Iniciar(My.Application.Info, Empresa, Me.Name, GetPanel02(), tltAyuda)
                     ListaAcciones = .AgregarComando(AddressOf GeneralHabilitado, "Fecha", 5, CType(55, DrataLor.Estructuras.tsgTipoSeleccion), "", True, _reportProfile, 100, "", False)
                     ListaNotas = .AgregarComando(AddressOf GeneralHabilitado, cns_OtImportanciaTitulo, 9, CType(56, DrataLor.Estructuras.tsgTipoSeleccion), "", True, _reportProfile, 100, "", False)
 
@@ -301,7 +301,7 @@ Partial Public Class frm_rOrdenesTrabajo
                 ' Option 1 hides the staff selector and limits the staff list to the current user
                 ' for this company.
                 If _optionCode = 1 Then
-                    CommandBar01.BotonMostrado(cns_Personal, False)
+                    GetCommandBar01().BotonMostrado(cns_Personal, False)
 
                     ListaPersonal.IniciarCargaManual()
                     ListaPersonal.AgregarElementoManual(LicenseManager.CurrentUser.IndicePersonal(Empresa), LicenseManager.CurrentUser.Nombre, 0)

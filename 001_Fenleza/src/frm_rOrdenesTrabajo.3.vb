@@ -167,7 +167,7 @@ Partial Public Class frm_rOrdenesTrabajo
         ' The base cleanup runs last, after this form's own objects are released.
         MyBase.BorrarPrincipal()
     End Sub
-    Private Sub ShowPanelWithPosition(ByVal pControl As String)
+    Private Sub ShowPanelWithPosition(ByVal pControl As String) Handles OcxComandos1.BotonAplicado
         ' Panel names are a shared prefix plus the command name; HideFilterPanels finds them by
         ' the same prefix. The search covers only direct children of the panel.
         Dim mControles() As Control = GetPanel02().Controls.Find(StringTable.GetString(-943599054) & pControl, False)
@@ -181,7 +181,7 @@ Partial Public Class frm_rOrdenesTrabajo
             mControl.BringToFront()
         End If
     End Sub
-    Private Sub ShowPanelWithLayout(ByVal pControl As String)
+    Private Sub ShowPanelWithLayout(ByVal pControl As String) Handles OcxComandos2.BotonAplicado
         Dim mControles() As Control = GetPanel02().Controls.Find(StringTable.GetString(-943599054) & pControl, False)
         Dim mControl As Control = mControles(0)
         mControl.Select()
@@ -203,7 +203,7 @@ Partial Public Class frm_rOrdenesTrabajo
                 Return MyBase.AplicacionTecla(mControl, keydata)
         End Select
     End Function
-    Private Sub HidePanels()
+    Private Sub HidePanels() Handles OcxComandos1.OcultarTodo, OcxComandos2.OcultarTodo
         ' Hides the panels but keeps the last-shown record on the command bars.
         HideFilterPanels(False)
     End Sub

@@ -64,13 +64,13 @@ Partial Public Class frm_rOrdenesTrabajo
     ''' <summary>
     ''' Both arguments are outputs and are overwritten on every call.
     ''' </summary>
-    Private Sub RefreshGridAndToolbar(ByRef grid As DataGridView, ByRef barra As ToolStrip)
+    Private Sub RefreshGridAndToolbar(ByRef grid As DataGridView, ByRef barra As ToolStrip) Handles OcxBuscar1.Buscar
 
         grid = GetSelectedGrid(False)
         barra = GetToolStrip()
     End Sub
 
-    Private Sub ResetGridView(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ResetGridView(ByVal sender As Object, ByVal e As EventArgs) Handles TabControl1.Click
 
         AppGlobals.Functions.DarFoco(GetTabHost().SelectedTab.Controls(0), False)
         GetSearchBox().Borrar(String.Empty)
@@ -269,7 +269,7 @@ Partial Public Class frm_rOrdenesTrabajo
 
     End Sub
 
-    Private Sub SaveClientIndex(ByVal sender As Object, ByVal valor As Boolean)
+    Private Sub SaveClientIndex(ByVal sender As Object, ByVal valor As Boolean) Handles OcxCodigoCliente1.Modificado
         _reportProfile.GuardarValor(StringTable.GetString(-943586348), Me.GetClientCodeEditor().IndiceCliente)
 
     End Sub

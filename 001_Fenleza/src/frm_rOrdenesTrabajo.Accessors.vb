@@ -11,13 +11,11 @@ Partial Class frm_rOrdenesTrabajo
     Friend Function GetClientCodeEditor() As DrataLor.ocxCodigoCliente
         Return OcxCodigoCliente1
     End Function
-    Friend WithEvents CommandBar01 As New DrataLor.ocxComandos
     Friend Function GetCommandBar01() As DrataLor.ocxComandos
-        Return CommandBar01
+        Return OcxComandos1
     End Function
-    Friend WithEvents CommandBar02 As New DrataLor.ocxComandos
     Friend Function GetCommandBar02() As DrataLor.ocxComandos
-        Return CommandBar02
+        Return OcxComandos2
     End Function
     Friend Function GetDateSelector() As DrataLor.ocxSeleccionFecha
         Return ocxFecha
@@ -32,9 +30,8 @@ Partial Class frm_rOrdenesTrabajo
     Friend WithEvents OcxCodigoCliente1 As DrataLor.ocxCodigoCliente
     Friend WithEvents OcxComandos1 As DrataLor.ocxComandos
     Friend WithEvents OcxComandos2 As DrataLor.ocxComandos
-    Friend WithEvents Panel02 As New System.Windows.Forms.Panel
     Friend Function GetPanel02() As System.Windows.Forms.Panel
-        Return Panel02
+        Return Panel4
     End Function
     Friend WithEvents Panel05 As New System.Windows.Forms.Panel
     Friend Function GetPanel05() As System.Windows.Forms.Panel
