@@ -3,10 +3,8 @@ Partial Public Class frm_rEmbarques
 
 #Region "Controles"
     Friend WithEvents HeaderPanel As System.Windows.Forms.Panel
-    Friend WithEvents FooterPanel As System.Windows.Forms.Panel
     Friend WithEvents ToolbarPanel As System.Windows.Forms.Panel
     Friend WithEvents FilterPanel As System.Windows.Forms.Panel
-    Friend WithEvents CustomerCodeControl As DrataLor.ocxCodigoCliente
     Friend WithEvents DatePanel As System.Windows.Forms.Panel
     Friend WithEvents RadioAll As System.Windows.Forms.RadioButton
     Friend WithEvents RadioPending As System.Windows.Forms.RadioButton
@@ -22,15 +20,12 @@ Partial Public Class frm_rEmbarques
     Friend WithEvents Radio7 As System.Windows.Forms.RadioButton
     Friend WithEvents Radio8 As System.Windows.Forms.RadioButton
     Friend WithEvents StatusLabel As System.Windows.Forms.Label
-    Friend WithEvents ResultsPanel As System.Windows.Forms.Panel
     Friend WithEvents MainTabs As System.Windows.Forms.TabControl
     Friend WithEvents ShipmentsTab As System.Windows.Forms.TabPage
     Friend WithEvents ShipmentsGrid As System.Windows.Forms.DataGridView
     Friend WithEvents SearchControl As DrataLor.ocxBuscar
     Friend WithEvents CommandsControl As DrataLor.ocxComandos
-    Friend WithEvents SecondCommandsControl As DrataLor.ocxComandos
     Friend WithEvents ToolStrip As System.Windows.Forms.ToolStrip
-    Friend WithEvents DateSelectionPanel As System.Windows.Forms.Panel
     Friend WithEvents DateSelectionControl As DrataLor.ocxSeleccionFecha
     Friend WithEvents RadioToday As System.Windows.Forms.RadioButton
     Friend WithEvents RadioWeek As System.Windows.Forms.RadioButton

@@ -57,7 +57,7 @@ Partial Public Class frm_rEmbarques
     ''' Finds the panel named "mvw" plus the group among direct children only, and places it by the
     ''' second command bar using the panel's width.
     ''' </summary>
-    Private Sub ShowPositionedPanel(Grupo As String)
+    Private Sub ShowPositionedPanel(Grupo As String) Handles scmdComandos2.BotonAplicado
         Dim mPanel As Control
         Dim mnew As Point
 
@@ -76,7 +76,7 @@ Partial Public Class frm_rEmbarques
     ''' <summary>
     ''' Same as ShowPositionedPanel, but positioned by the first command bar.
     ''' </summary>
-    Private Sub ShowAlternatePanel(Grupo As String)
+    Private Sub ShowAlternatePanel(Grupo As String) Handles scmdComandos1.BotonAplicado
         Dim mPanel As Control
         Dim mnew As Point
 
@@ -106,7 +106,7 @@ Partial Public Class frm_rEmbarques
         Return MyBase.AplicacionTecla(mControl, keydata)
     End Function
 
-    Private Sub HideControlPanelsQuietly()
+    Private Sub HideControlPanelsQuietly() Handles scmdComandos1.OcultarTodo, scmdComandos2.OcultarTodo
         Me.HideControlPanels(False)
     End Sub
 

@@ -367,7 +367,7 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
         Functions.BotonEnabled(GetToolStrip(), "Embarque", a)
     End Sub
 
-    Private Sub GetActiveControls(ByRef ag As DataGridView, ByRef cr As ToolStrip)
+    Private Sub GetActiveControls(ByRef ag As DataGridView, ByRef cr As ToolStrip) Handles scBuscar.Buscar
         ag = GetActiveGrid(False)
         cr = GetToolStrip()
     End Sub
@@ -376,7 +376,7 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
 
 #Region "Eventos"
 
-    Private Sub OnTabChanged(ByVal a As Object, ByVal e As System.EventArgs)
+    Private Sub OnTabChanged(ByVal a As Object, ByVal e As System.EventArgs) Handles tabConsulta.Click
         Dim ag As DataGridView
 
         Functions.DarFoco(GetTabControl().SelectedTab.Controls(0), False)

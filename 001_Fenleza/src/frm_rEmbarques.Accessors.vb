@@ -1,7 +1,7 @@
 ' Control fields of frm_rEmbarques that its files reach through Get/Set accessors or the designer, with those accessors.
 Partial Class frm_rEmbarques
     Friend Function GetCustomerCodeControl() As DrataLor.ocxCodigoCliente
-        Return CustomerCodeControl
+        Return scodClientes
     End Function
     Friend Function GetDatePanel() As System.Windows.Forms.Panel
         Return DatePanel
@@ -13,7 +13,7 @@ Partial Class frm_rEmbarques
         Return scusFecha
     End Function
     Friend Function GetDateSelectionPanel() As System.Windows.Forms.Panel
-        Return DateSelectionPanel
+        Return pnlImpresion
     End Function
     Friend Function GetDetailPanel() As System.Windows.Forms.Panel
         Return DetailPanel
@@ -21,26 +21,24 @@ Partial Class frm_rEmbarques
     Friend Function GetFilterTabControl() As System.Windows.Forms.TabControl
         Return tabConsulta
     End Function
-    Friend WithEvents FirstCommandsControl As New DrataLor.ocxComandos
     Friend Function GetFirstCommandsControl() As DrataLor.ocxComandos
-        Return FirstCommandsControl
+        Return scmdComandos1
     End Function
     Friend Function GetFooterPanel() As System.Windows.Forms.Panel
-        Return FooterPanel
+        Return pnlMO
     End Function
     Friend Function GetGridSearch() As DrataLor.ocxBuscar
         Return scBuscar
     End Function
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
-    Friend ReportLoaderControl As Object
-    Friend Function GetReportLoaderControl() As Object
-        Return ReportLoaderControl
+    Friend Function GetReportLoaderControl() As DrataLor.ocxBuscar
+        Return scBuscar
     End Function
     Friend Function GetResultsPanel() As System.Windows.Forms.Panel
-        Return ResultsPanel
+        Return pnlTabla
     End Function
     Friend Function GetSecondCommandsControl() As DrataLor.ocxComandos
-        Return SecondCommandsControl
+        Return scmdComandos2
     End Function
     Friend Function GetShipmentsGrid() As System.Windows.Forms.DataGridView
         Return ShipmentsGrid

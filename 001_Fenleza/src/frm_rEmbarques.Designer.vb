@@ -14,10 +14,12 @@ Partial Class frm_rEmbarques
         Me.pnlTH = New System.Windows.Forms.Panel()
         Me.scodClientes = New DrataLor.ocxCodigoCliente()
         Me.pnlDatoEntrada = New System.Windows.Forms.Panel()
+        Me.DatePanel = New System.Windows.Forms.Panel()
         Me.rdbServicioFleteria = New System.Windows.Forms.RadioButton()
         Me.RadioButton2 = New System.Windows.Forms.RadioButton()
         Me.pnlExp = New System.Windows.Forms.Panel()
         Me.pnlContenedor = New System.Windows.Forms.Panel()
+        Me.DetailPanel = New System.Windows.Forms.Panel()
         Me.pnlDatoEnvio = New System.Windows.Forms.Panel()
         Me.rdbT9 = New System.Windows.Forms.RadioButton()
         Me.rdbT8 = New System.Windows.Forms.RadioButton()
@@ -94,6 +96,7 @@ Partial Class frm_rEmbarques
         Me.pnlTH.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlTH.Controls.Add(Me.scodClientes)
         Me.pnlTH.Controls.Add(Me.pnlDatoEntrada)
+        Me.pnlTH.Controls.Add(Me.DatePanel)
         Me.pnlTH.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlTH.Location = New System.Drawing.Point(3, 3)
         Me.pnlTH.Name = "pnlTH"
@@ -126,6 +129,12 @@ Partial Class frm_rEmbarques
         Me.pnlDatoEntrada.Size = New System.Drawing.Size(329, 44)
         Me.pnlDatoEntrada.TabIndex = 0
         Me.pnlDatoEntrada.Tag = ""
+        '
+        'DatePanel
+        '
+        Me.DatePanel.AutoSize = True
+        Me.DatePanel.Dock = System.Windows.Forms.DockStyle.Top
+        Me.DatePanel.Name = "DatePanel"
         '
         'rdbServicioFleteria
         '
@@ -167,12 +176,19 @@ Partial Class frm_rEmbarques
         Me.pnlContenedor.BackColor = System.Drawing.Color.White
         Me.pnlContenedor.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlContenedor.Controls.Add(Me.pnlDatoEnvio)
+        Me.pnlContenedor.Controls.Add(Me.DetailPanel)
         Me.pnlContenedor.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlContenedor.Location = New System.Drawing.Point(3, 3)
         Me.pnlContenedor.Name = "pnlContenedor"
         Me.pnlContenedor.Padding = New System.Windows.Forms.Padding(5, 5, 5, 0)
         Me.pnlContenedor.Size = New System.Drawing.Size(254, 294)
         Me.pnlContenedor.TabIndex = 3
+        '
+        'DetailPanel
+        '
+        Me.DetailPanel.AutoSize = True
+        Me.DetailPanel.Dock = System.Windows.Forms.DockStyle.Top
+        Me.DetailPanel.Name = "DetailPanel"
         '
         'pnlDatoEnvio
         '
