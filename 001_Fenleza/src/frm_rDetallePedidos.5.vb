@@ -54,7 +54,7 @@ Partial Public Class frm_rDetallePedidos
     ''' The panel name is the shared prefix plus mNombre. The secondary command bar positions it
     ''' from the name and the panel's width.
     ''' </summary>
-    Private Sub ShowPanelPrimary(ByVal mNombre As String)
+    Private Sub ShowPanelPrimary(ByVal mNombre As String) Handles CommandsSecondary.BotonAplicado
         Dim mControl As Control = GetPanelPrint().Controls.Find(StringTable.GetString(-943599054) & mNombre, False)(0)
         mControl.Select()
         Dim mPos As Point = GetCommandsSecondary().Posicion(mNombre, mControl.Width)
@@ -69,7 +69,7 @@ Partial Public Class frm_rDetallePedidos
     ''' This is the same as ShowPanelPrimary, except that the main command bar computes the
     ''' position.
     ''' </summary>
-    Private Sub ShowPanelSecondary(ByVal mNombre As String)
+    Private Sub ShowPanelSecondary(ByVal mNombre As String) Handles CommandsControl.BotonAplicado
         Dim mControl As Control = GetPanelPrint().Controls.Find(StringTable.GetString(-943599054) & mNombre, False)(0)
         mControl.Select()
         Dim mPos As Point = GetCommandsControl().Posicion(mNombre, mControl.Width)
@@ -96,7 +96,7 @@ Partial Public Class frm_rDetallePedidos
     ''' <summary>
     ''' This hides the panels but keeps the last-shown names on the command bars.
     ''' </summary>
-    Private Sub HidePanels()
+    Private Sub HidePanels() Handles CommandsControl.OcultarTodo, CommandsSecondary.OcultarTodo
         HideAllPanels(False)
     End Sub
 

@@ -697,13 +697,13 @@ Partial Public Class frm_rDetallePedidos
 
     End Sub
 
-    Private Sub GetGridAndToolbar(ByRef grid As DataGridView, ByRef barra As ToolStrip)
+    Private Sub GetGridAndToolbar(ByRef grid As DataGridView, ByRef barra As ToolStrip) Handles SearchControl.Buscar
         ' GetCurrentGrid(False) returns the grid whatever its Tag holds.
         grid = GetCurrentGrid(False)
         barra = GetToolStripMain()
     End Sub
 
-    Private Sub OnTabChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnTabChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TabMain.Click
         ' The selected tab must hold a grid. An empty tab makes Controls(0) throw here, and
         ' GetCurrentGrid would return Nothing below.
         AppGlobals.Functions.DarFoco(GetTabMain().SelectedTab.Controls(0), False)

@@ -101,7 +101,7 @@ Partial Public Class frm_rDetallePedidos
     End Sub
 
 
-    Private Sub SaveClientIndex(ByVal a As Object, ByVal e As Boolean)
+    Private Sub SaveClientIndex(ByVal a As Object, ByVal e As Boolean) Handles CustomerCodeControl.Modificado
         _reportProfile.GuardarValor(_N_indice_de_cliente, Me.GetClientSelector().IndiceCliente)
 
     End Sub

@@ -32,9 +32,8 @@ Partial Class frm_rDetallePedidos
     Friend Function GetPanelCustomer() As System.Windows.Forms.Panel
         Return PanelCustomer
     End Function
-    Friend WithEvents PanelDates As New System.Windows.Forms.Panel
     Friend Function GetPanelDates() As System.Windows.Forms.Panel
-        Return PanelDates
+        Return PanelOptions
     End Function
     Friend WithEvents PanelFooter As System.Windows.Forms.Panel
     Friend WithEvents PanelHeader As System.Windows.Forms.Panel
@@ -48,18 +47,16 @@ Partial Class frm_rDetallePedidos
     Friend Function GetPanelPrint() As System.Windows.Forms.Panel
         Return PanelPrint
     End Function
-    Friend WithEvents PanelSettings As New System.Windows.Forms.Panel
     Friend Function GetPanelSettings() As System.Windows.Forms.Panel
-        Return PanelSettings
+        Return PanelOptions
     End Function
     Friend WithEvents PanelToolbar As System.Windows.Forms.Panel
     Friend Function GetPanelToolbar() As System.Windows.Forms.Panel
         Return PanelToolbar
     End Function
     Friend WithEvents PanelTotals As System.Windows.Forms.Panel
-    Friend ProfileOptions As Object
-    Friend Function GetProfileOptions() As Object
-        Return ProfileOptions
+    Friend Function GetProfileOptions() As DrataLor.ocxBuscar
+        Return SearchControl
     End Function
     Friend WithEvents RadioDateMonth As System.Windows.Forms.RadioButton
     Friend Function GetRadioDateMonth() As System.Windows.Forms.RadioButton
