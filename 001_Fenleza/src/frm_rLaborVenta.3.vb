@@ -3,7 +3,6 @@ Partial Public Class frm_rLaborVenta
 
 #Region "Declaraciones"
 
-    Private TitulosIniciales As Collection
 
 #End Region
 
@@ -238,7 +237,7 @@ Partial Public Class frm_rLaborVenta
                 ' Must come after the profile is loaded at 134 and after "Orden de fecha" is added
                 ' at 145. The Tipo Alumnos loop writes its caption to that command by name.
                 Call RestoreRadioSelections()
-                TitulosIniciales = New Collection
+                _totalFilters = New Collection
 
                 l = _columnList
                 ' The entries go between IniciarCargaManual and TerminarCargaManual. Keep

@@ -5,7 +5,6 @@ Partial Public Class frm_rLaborVenta
     Inherits frmDatos
 
 #Region "Propiedades"
-    Private _filterTotals As Collection
 #End Region
 
 #Region "Controles"
@@ -73,9 +72,9 @@ Partial Public Class frm_rLaborVenta
                 ' Rows with an empty key lead to no tab.
                 If mClave.Length = 0 Then Exit Sub
 
-                ' The key must exist in _filterTotals, since Collection lookup by a missing key
+                ' The key must exist in _totalFilters, since Collection lookup by a missing key
                 ' throws.
-                Dim mTotal = CType(_filterTotals(mClave), celTotalFiltro)
+                Dim mTotal = CType(_totalFilters(mClave), celTotalFiltro)
                 Me.TabControl.SelectedTab = mTotal.Tab
             End If
         End If
@@ -143,10 +142,10 @@ Partial Public Class frm_rLaborVenta
         MyBase.BorrarPrincipal()
     End Sub
 
-    Private Sub ShowPanelWithPrimaryPosition(ByVal mNombre As String)
+    Private Sub ShowPanelWithPrimaryPosition(ByVal mNombre As String) Handles Commands02.BotonAplicado
         ' Panels are named prefix plus mNombre, and only direct children of pnlFondo are searched.
         ' A match must exist, because index 0 is taken at once.
-        Dim mPanel As Control = Me.pnlFondo.Controls.Find(StringDecoder.GetString(-943599054) & mNombre, False)(0)
+        Dim mPanel As Control = Me.GetListPanel().Controls.Find(StringDecoder.GetString(-943599054) & mNombre, False)(0)
         mPanel.Select()
         Dim mPosicion = GetCommands02().Posicion(mNombre, mPanel.Width)
 
@@ -157,8 +156,8 @@ Partial Public Class frm_rLaborVenta
         End If
     End Sub
 
-    Private Sub ShowPanelWithSecondaryPosition(ByVal mNombre As String)
-        Dim mPanel As Control = Me.pnlFondo.Controls.Find(StringDecoder.GetString(-943599054) & mNombre, False)(0)
+    Private Sub ShowPanelWithSecondaryPosition(ByVal mNombre As String) Handles Commands01.BotonAplicado
+        Dim mPanel As Control = Me.GetListPanel().Controls.Find(StringDecoder.GetString(-943599054) & mNombre, False)(0)
         mPanel.Select()
         ' The secondary position comes from the first command set, while the primary one uses the
         ' second.
@@ -183,7 +182,7 @@ Partial Public Class frm_rLaborVenta
         Return MyBase.AplicacionTecla(mControl, keydata)
     End Function
 
-    Private Sub HidePanelsWithoutReset()
+    Private Sub HidePanelsWithoutReset() Handles Commands01.OcultarTodo, Commands02.OcultarTodo
         ' This keeps UltimoMostrado, unlike Escape.
         HidePanels(False)
     End Sub
@@ -191,7 +190,7 @@ Partial Public Class frm_rLaborVenta
     Private Sub HidePanels(ByVal mReiniciar As Boolean)
         Dim mPanel As System.Windows.Forms.Control
 
-        For Each f As Control In Me.pnlFondo.Controls
+        For Each f As Control In Me.GetListPanel().Controls
             If TypeOf f Is Panel Then
                 mPanel = CType(f, Panel)
 

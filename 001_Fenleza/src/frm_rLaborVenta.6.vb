@@ -284,7 +284,7 @@ Partial Public Class frm_rLaborVenta
     End Select
 
   End Sub
-  Private Sub OnPeriodChanged(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub OnPeriodChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ToggleOption.CheckedChanged, RadioButton04.CheckedChanged, RadioButton05.CheckedChanged, RadioButton06.CheckedChanged
     Dim nIndice As Integer
     Dim nOpcion As Integer = 0
     Dim ctlOpcion As Control
@@ -356,11 +356,11 @@ Partial Public Class frm_rLaborVenta
   Private Sub SetToolbarEnabled(ByVal bEnabled As Boolean)
     AppGlobals.Functions.BotonEnabled(GetToolStrip(), "Imprimir rapida", bEnabled)
   End Sub
-  Private Sub GetGridAndToolbar(ByRef r As DataGridView, ByRef cd As ToolStrip)
+  Private Sub GetGridAndToolbar(ByRef r As DataGridView, ByRef cd As ToolStrip) Handles SearchControl.Buscar
     r = GetCurrentGrid(False)
     cd = GetToolStrip()
   End Sub
-  Private Sub RefreshGrid(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub RefreshGrid(ByVal sender As Object, ByVal e As EventArgs) Handles TabControl.Click
     AppGlobals.Functions.DarFoco(GetTabControl().SelectedTab.Controls(0), False)
     GetSearchControl().Borrar(String.Empty)
     GetSearchControl().MostrarTodo(CType(GetCurrentGrid(False), DataGridView))

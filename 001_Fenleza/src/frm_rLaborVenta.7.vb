@@ -124,7 +124,7 @@ Partial Public Class frm_rLaborVenta
     End Sub
 
 
-    Private Sub SaveClientIndex(ByVal sender As Object, ByVal valor As Boolean)
+    Private Sub SaveClientIndex(ByVal sender As Object, ByVal valor As Boolean) Handles CustomerCode.Modificado
         _reportProfile.GuardarValor(StringTable.GetString(-943586348), GetCustomerCode().IndiceCliente)
     End Sub
 

@@ -34,9 +34,8 @@ Partial Class frm_rLaborVenta
     End Function
     Friend WithEvents Label01 As System.Windows.Forms.Label
     Friend WithEvents Label02 As System.Windows.Forms.Label
-    Friend WithEvents ListPanel As New System.Windows.Forms.Panel
     Friend Function GetListPanel() As System.Windows.Forms.Panel
-        Return ListPanel
+        Return Panel08
     End Function
     Friend Function GetOptionsPanel() As System.Windows.Forms.Panel
         Return OptionsPanel
