@@ -130,7 +130,7 @@ Partial Public Class frm_rFacturacion
         MyBase.BorrarPrincipal()
     End Sub
 
-    Private Sub ShowFilterPanel(ByVal mPanel As String)
+    Private Sub ShowFilterPanel(ByVal mPanel As String) Handles CommandBar.BotonAplicado
         Dim mControl
         ' A panel named "pnl" & mPanel must sit directly in the main panel, because child controls
         ' are not searched.
@@ -145,7 +145,7 @@ Partial Public Class frm_rFacturacion
         End If
     End Sub
 
-    Private Sub ShowFilterPanelWithLayout(ByVal mPanel As String)
+    Private Sub ShowFilterPanelWithLayout(ByVal mPanel As String) Handles FooterCommands.BotonAplicado
         Dim mControl
         mControl = GetMainPanel().Controls.Find("pnl" & mPanel, False)(0)
         mControl.Select()
@@ -174,7 +174,7 @@ Partial Public Class frm_rFacturacion
         Return Resultado
     End Function
 
-    Private Sub HideFilterPanelsSilently()
+    Private Sub HideFilterPanelsSilently() Handles CommandBar.OcultarTodo, FooterCommands.OcultarTodo
 
         ' Hides the panels but keeps UltimoMostrado.
         HideFilterPanels(False)

@@ -27,9 +27,8 @@ Partial Class frm_rFacturacion
     Friend Function GetFooterCommands() As DrataLor.ocxComandos
         Return FooterCommands
     End Function
-    Friend WithEvents LocationPanel As New System.Windows.Forms.Panel
     Friend Function GetLocationPanel() As System.Windows.Forms.Panel
-        Return LocationPanel
+        Return FilterPanel
     End Function
     Friend Function GetMainPanel() As System.Windows.Forms.Panel
         Return MainPanel
@@ -59,9 +58,8 @@ Partial Class frm_rFacturacion
     Friend Sub SetToolBar(ByVal value As System.Windows.Forms.ToolStrip)
         ToolBar = value
     End Sub
-    Friend WithEvents TypePanel As New System.Windows.Forms.Panel
     Friend Function GetTypePanel() As System.Windows.Forms.Panel
-        Return TypePanel
+        Return pnlFiltroServicios
     End Function
     Friend WithEvents pnlFiltroServicios As System.Windows.Forms.Panel
     Friend WithEvents rbnTDoctos_OrdenServicio As System.Windows.Forms.RadioButton
