@@ -180,7 +180,7 @@ Partial Public Class frm_rDetalleVentas
         '
     End Sub
     '
-    Private Sub ShowPanel(ByVal mFiltro As String)
+    Private Sub ShowPanel(ByVal mFiltro As String) Handles ComandosPrincipales.BotonAplicado
         '
         Dim mObjControl As Control = Me.GetPanelBotones().Controls.Find(StringTable.GetString(-943599054) & mFiltro, False)(0)
         mObjControl.Select()
@@ -195,7 +195,7 @@ Partial Public Class frm_rDetalleVentas
         '
     End Sub
     '
-    Private Sub ShowPanelSecondary(ByVal mFiltro As String)
+    Private Sub ShowPanelSecondary(ByVal mFiltro As String) Handles ComandosSecundarios.BotonAplicado
         '
         Dim mObjControl As Control = Me.GetPanelBotones().Controls.Find(StringTable.GetString(-943599054) & mFiltro, False)(0)
         mObjControl.Select()
@@ -226,7 +226,7 @@ Partial Public Class frm_rDetalleVentas
         '
     End Function
     '
-    Private Sub HidePanelsWithoutReset()
+    Private Sub HidePanelsWithoutReset() Handles ComandosPrincipales.OcultarTodo, ComandosSecundarios.OcultarTodo
         '
         Me.HideAllPanels(False)
         '

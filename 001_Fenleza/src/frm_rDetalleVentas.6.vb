@@ -52,12 +52,12 @@ Partial Public Class frm_rDetalleVentas
     AppGlobals.Functions.BotonEnabled(Me.GetBarraHerramientas(), dcNombreBotonesEstado.RestaurarReporte.ToString, vActivar)
   End Sub
 
-  Private Sub ResolveGridAndToolbar(ByRef rCaptura As DataGridView, ByRef rBarraMenús As ToolStrip)
+  Private Sub ResolveGridAndToolbar(ByRef rCaptura As DataGridView, ByRef rBarraMenús As ToolStrip) Handles BuscadorVentas.Buscar
     rCaptura = Me.GetSelectedGrid(False)
     rBarraMenús = Me.GetBarraHerramientas()
   End Sub
 
-  Private Sub RefreshGridView(sender As Object, e As EventArgs)
+  Private Sub RefreshGridView(sender As Object, e As EventArgs) Handles TabsDetalle.Click
 
     Call AppGlobals.Functions.DarFoco(Me.GetTabsDetalle().SelectedTab.Controls(0), False)
 
@@ -201,7 +201,7 @@ Partial Public Class frm_rDetalleVentas
 
   End Sub
 
-  Private Sub SaveClientIndex(sender As Object, vTextoEditado As Boolean)
+  Private Sub SaveClientIndex(sender As Object, vTextoEditado As Boolean) Handles SelectorCliente.Modificado
     'Guarda el último valor introducido por el usuario.
     Me._reportProfile.GuardarValor(damFiltrosSQLServer.AñoReporte.ToString, Me.GetFichaCliente().IndiceCliente)
   End Sub
