@@ -542,7 +542,7 @@ Partial Class frmProveedorServicio
         '
         Me.Button1.BackColor = System.Drawing.SystemColors.Control
         Me.Button1.Location = New System.Drawing.Point(525, 110)
-        Me.Button1.Name = "btnVariosModificar"
+        Me.Button1.Name = "btnVariosModificar01"
         Me.Button1.Size = New System.Drawing.Size(27, 23)
         Me.Button1.TabIndex = 4
         Me.Button1.UseVisualStyleBackColor = False
@@ -551,7 +551,7 @@ Partial Class frmProveedorServicio
         '
         Me.Button2.BackColor = System.Drawing.SystemColors.Control
         Me.Button2.Location = New System.Drawing.Point(525, 88)
-        Me.Button2.Name = "btnVariosEliminar"
+        Me.Button2.Name = "btnVariosEliminar01"
         Me.Button2.Size = New System.Drawing.Size(27, 23)
         Me.Button2.TabIndex = 3
         Me.Button2.UseVisualStyleBackColor = False

@@ -112,7 +112,7 @@ Partial Public Class frmProveedorServicio
                 End If
             End With
 
-            With _photoCapture
+            With GetCapture2()
                 If Not .Cargado Then .Iniciar(My.Application.Info, SessionManager.LicenseLevel, FormManager.Variables.FuenteReporteNormal, FormManager.Variables.FuenteReporteTitulo, 0)
                 If .TotalColumnas() = 0 Then
                     .Dibujar = False
@@ -184,7 +184,7 @@ Partial Public Class frmProveedorServicio
                                     ' Each kind keeps its provider in a different customer picker:
                                     ' 1 for services, 2 for storage, 3 for fuel.
                                     Me.GetCustomerCode1.IndiceCliente = .Item("IndiceProveedor")
-                                    Me.txtRFCServicio.Text = .Item("RFC")
+                                    Me.GetTradeNameTextBox().Text = .Item("RFC")
                                 
                                 Case srTipoProveedorServicio.Membresia
                                     
@@ -209,7 +209,7 @@ Partial Public Class frmProveedorServicio
 
                                     Me.GetTextBox8.Text = .Item("Numero")
                                     Me.GetTextBox9.Text = .Item("Calle")
-                                    Me.txtRFCCombustible.Text = SessionManager.DecodeText(CStr(.Item("RFC")))
+                                    Me.GetAgentNameTextBox().Text = SessionManager.DecodeText(CStr(.Item("RFC")))
                                     Me.GetButton5.Tag = CLng(.Item("IndiceFlujoTrabajo"))
                                     Me.GetButton5.Text = FormManager.Variables.MostrarNombreFlujoTrabajo(FormManager.Connection, CLng(.Item("IndiceFlujoTrabajo")))
                                     Me.GetCustomerCode3.IndiceCliente = .Item("IndiceProveedor")
@@ -279,16 +279,16 @@ Partial Public Class frmProveedorServicio
 
                             End Using
 
-                            Me._photoCapture.BorrarLineas(False)
+                            Me.GetCapture2().BorrarLineas(False)
 
                             Using dtbTabla3 As DataTable = FormManager.Connection.Consultar("Select * From cfgRelacionProveedores Where IndiceTabla = " & Indice & StringResolver.Decode(-2072622810) & ServiceType & _
                                                             StringResolver.Decode(-2072622838) & 16 & StringResolver.Decode(-2072622722) & 56 & StringResolver.Decode(-2072622750), True)
 
-                                Me._photoCapture.Dibujar = False
+                                Me.GetCapture2().Dibujar = False
 
                                 For Each rowLinea As DataRow In dtbTabla3.Rows
 
-                                    With Me._photoCapture.AgregarLinea(CLng(rowLinea.Item("Clave")), False, Nothing, False, 0)
+                                    With Me.GetCapture2().AgregarLinea(CLng(rowLinea.Item("Clave")), False, Nothing, False, 0)
 
                                         ' A negative Clave is not looked up as an activity. Only
                                         ' -1 gets a fixed name; other negative values leave Nombre
@@ -309,7 +309,7 @@ Partial Public Class frmProveedorServicio
 
                                 Next
 
-                                Me._photoCapture.Dibujar = True
+                                Me.GetCapture2().Dibujar = True
 
                             End Using
                             

@@ -148,14 +148,14 @@ Partial Public Class frmProveedorServicio
 #End Region
 
 #Region "Eventos"
-    Private Sub OnSelectButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnSelectButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim Datos As String = CType(sender, Button).Name
         ' The button name must end in two digits that pick the part: a name ending in "03" opens
         ' case 3. Shorter or non-numeric endings make Substring or CInt throw.
         ShowSelectionDialog(CInt(Datos.Substring(Datos.Length - 2)), 0)
     End Sub
 
-    Private Sub OnClearButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnClearButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim Datos As String = CType(sender, Button).Name
         RemoveListItem(CInt(Datos.Substring(Datos.Length - 2)))
     End Sub
@@ -314,13 +314,13 @@ Partial Public Class frmProveedorServicio
 
     End Sub
 
-    Private Sub OnFocusEntered(ByVal sender As System.Object, ByVal Valor As Boolean)
+    Private Sub OnFocusEntered(ByVal sender As System.Object, ByVal Valor As Boolean) Handles CustomerCode3.Modificado
         ' Entering the control counts as a change before focus moves on to the grid.
         Me.GetRecordList().SetFlaggedById(1, True)
         FormManager.Functions.DarFoco(Me.GetGrid1(), False)
     End Sub
 
-    Private Sub OnFocusLeft(ByVal sender As System.Object, ByVal Valor As Boolean)
+    Private Sub OnFocusLeft(ByVal sender As System.Object, ByVal Valor As Boolean) Handles CustomerCode1.Modificado, CustomerCode2.Modificado
         Me.GetRecordList().SetFlaggedById(1, True)
     End Sub
 #End Region

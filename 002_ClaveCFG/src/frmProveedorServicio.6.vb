@@ -108,7 +108,7 @@ Partial Public Class frmProveedorServicio
     ''' Importa los datos del Proveedor de Servicios
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub OpenDocument(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OpenDocument(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim NombreArchivo As String
 
         NombreArchivo = AppGlobals.Functions.AbrirArchivo(StringDecoder.Decode(-2072590361), StringDecoder.Decode(-2072590390), StringDecoder.Decode(-2072590804), StringDecoder.Decode(-2072590824))
@@ -145,14 +145,14 @@ Partial Public Class frmProveedorServicio
     End Sub
 
 
-    Private Sub ApplyStepTwo(sender As Object, e As EventArgs)
+    Private Sub ApplyStepTwo(sender As Object, e As EventArgs) Handles Button4.Click
         ' Selection dialogs open only while saving is available.
         If Me.GuardarVisible = False Then Exit Sub
 
         Me.ShowSelectionDialog(2, 0)
     End Sub
 
-    Private Sub ApplyStepThree(sender As Object, e As EventArgs)
+    Private Sub ApplyStepThree(sender As Object, e As EventArgs) Handles Button5.Click
         ' Same rule as step two: nothing opens unless saving is available.
         If Me.GuardarVisible = False Then Exit Sub
 
@@ -202,7 +202,7 @@ Partial Public Class frmProveedorServicio
     ''' Sincroniza los datos de Servicio_Productos
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub RebuildLines(sender As Object, e As EventArgs)
+    Private Sub RebuildLines(sender As Object, e As EventArgs) Handles btnMigracionTerminar.Click
         Me.ApplyCaptureLines()
     End Sub
 
@@ -331,7 +331,7 @@ Partial Public Class frmProveedorServicio
 
 #End Region
 
-    Private Sub OnCaptureFieldFour(capture As objCaptura.Captura, column As String, row As Integer, value As Object, ByRef cancel As Boolean, ByRef handled As Boolean, isNew As Boolean)
+    Private Sub OnCaptureFieldFour(capture As objCaptura.Captura, column As String, row As Integer, value As Object, ByRef cancel As Boolean, ByRef handled As Boolean, isNew As Boolean) Handles Capture1.BotonAplicado
         Select Case column
             ' Only this column opens selection dialog 4, for the edited row.
             Case StringDecoder.Decode(-2072589798)
@@ -341,7 +341,7 @@ Partial Public Class frmProveedorServicio
     End Sub
 
 
-    Private Sub OnCaptureFieldFive(capture As objCaptura.Captura, column As String, row As Integer, value As Object, ByRef cancel As Boolean, ByRef handled As Boolean, isNew As Boolean)
+    Private Sub OnCaptureFieldFive(capture As objCaptura.Captura, column As String, row As Integer, value As Object, ByRef cancel As Boolean, ByRef handled As Boolean, isNew As Boolean) Handles Capture2.BotonAplicado
         Select Case column
             ' Only this column opens selection dialog 5, for the edited row.
             Case StringDecoder.Decode(-2072589798)
@@ -350,7 +350,7 @@ Partial Public Class frmProveedorServicio
     End Sub
 
 
-    Private Sub RefreshGrid(sender As Object, e As EventArgs)
+    Private Sub RefreshGrid(sender As Object, e As EventArgs) Handles chkVariosActivoPredeterminado.CheckedChanged
         Me.GetRecordList().SetFlaggedById(1, True)
     End Sub
 End Class

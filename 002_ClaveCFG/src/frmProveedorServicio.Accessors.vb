@@ -79,34 +79,27 @@ Partial Class frmProveedorServicio
         Return ToolStrip1
     End Function
     ' Where no control of the designer stands behind an accessor, it holds a control of the type its callers use.
-    Friend _agentNameTextBox As New System.Windows.Forms.TextBox
     Friend Function GetAgentNameTextBox() As System.Windows.Forms.TextBox
-        Return _agentNameTextBox
+        Return TextBox10
     End Function
-    Friend _discountsCapture As New objCaptura.Captura
     Friend Function GetDiscountsCapture() As objCaptura.Captura
-        Return _discountsCapture
+        Return Capture2
     End Function
-    Friend _grid1 As New System.Windows.Forms.DataGridView
-    Friend Function GetGrid1() As System.Windows.Forms.DataGridView
-        Return _grid1
+    Friend Function GetGrid1() As objCaptura.Captura
+        Return Capture1
     End Function
     Friend _listView2 As New System.Windows.Forms.ListView
     Friend Function GetListView2() As System.Windows.Forms.ListView
         Return _listView2
     End Function
     Friend Function GetNameTextBox() As System.Windows.Forms.TextBox
-        Return _nameTextBox
+        Return TextBox3
     End Function
-    Friend _tradeNameTextBox As New System.Windows.Forms.TextBox
     Friend Function GetTradeNameTextBox() As System.Windows.Forms.TextBox
-        Return _tradeNameTextBox
+        Return TextBox1
     End Function
-    Friend _userTextBox As New System.Windows.Forms.TextBox
     Friend Function GetUserTextBox() As System.Windows.Forms.TextBox
-        Return _userTextBox
+        Return TextBox10
     End Function
     Friend txtIdentificador As New System.Windows.Forms.TextBox
-    Friend txtRFCServicio As New System.Windows.Forms.TextBox
-    Friend txtRFCCombustible As New System.Windows.Forms.TextBox
 End Class
