@@ -457,7 +457,7 @@ Partial Public Class frmEmpresa
   End Sub
 
   'OK
-  Private Sub MarkDirtyOnChange(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub MarkDirtyOnChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox33.CheckedChanged, EnabledCheckBox.CheckedChanged, DatePicker.ValueChanged
     ' Change events are ignored until the window has loaded and while it is loading, so filling
     ' the fields in code does not count as an edit.
     If Not Cargado Or Cargando Then Exit Sub
@@ -467,7 +467,7 @@ Partial Public Class frmEmpresa
   End Sub
 
   'OK
-  Private Sub HighlightParentOnChange(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub HighlightParentOnChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton35.CheckedChanged, RadioButton36.CheckedChanged, RadioButton37.CheckedChanged, FirstOptionRadio.CheckedChanged, SecondOptionRadio.CheckedChanged, ThirdOptionRadio.CheckedChanged
     If Not Cargado Or Cargando Then Exit Sub
 
     ' The container of the changed control is recoloured in addition to the change being recorded.

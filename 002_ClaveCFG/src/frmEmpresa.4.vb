@@ -35,7 +35,7 @@ Partial Public Class frmEmpresa
 
     End Sub
 
-    Private Sub HandleLookupKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub HandleLookupKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox15.KeyDown, TextBox13.KeyDown, TextBox12.KeyDown, TextBox10.KeyDown
         If Not (Me.GuardarVisible) Then
             Return
         End If
@@ -68,7 +68,7 @@ Partial Public Class frmEmpresa
 
     End Sub
 
-    Private Sub OnFieldTextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFieldTextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox15.TextChanged, TextBox13.TextChanged, TextBox12.TextChanged, TextBox10.TextChanged
         If Not (Me.GuardarVisible) Then
             Return
         End If
@@ -100,7 +100,7 @@ Partial Public Class frmEmpresa
 
     End Sub
 
-    Private Sub SearchLookup(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SearchLookup(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshTimer2.Tick
         Dim vExpresion As String
         Dim vArray() As String
         Dim vSQL As String
@@ -260,12 +260,12 @@ Partial Public Class frmEmpresa
 
     End Sub
 
-    Private Sub OnApplyClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnApplyClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResultList.DoubleClick
         Me.ApplySelectedItem()
 
     End Sub
 
-    Private Sub OnSelectionKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnSelectionKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ResultList.KeyDown
         Select Case e.KeyData
             Case Keys.Enter
                 Me.ApplySelectedItem()
@@ -274,13 +274,13 @@ Partial Public Class frmEmpresa
 
     End Sub
 
-    Private Sub SetGeneralEnabled(ByVal Valor As Boolean)
+    Private Sub SetGeneralEnabled(ByVal Valor As Boolean) Handles FiscalCatalog.GeneralHabilitado, Documentation47.GeneralHabilitado
 
         Me.GeneralHabilitado(Valor)
 
     End Sub
 
-    Private Sub SetRowFlagState(ByVal Valor As Boolean)
+    Private Sub SetRowFlagState(ByVal Valor As Boolean) Handles HtmlViewer.Modificado
 
         Me.GetRecordList().SetFlaggedById(1, Valor)
 
@@ -482,7 +482,7 @@ Partial Public Class frmEmpresa
         Me.GetRecordList().SetFlaggedById(1, True)
     End Sub
 
-    Private Sub OnCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub OnCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ResultGrid.CellClick
         If e.ColumnIndex < 0 Or e.RowIndex < 0 Then Return
 
         Me.SelectRowById(CLng(Me.GetResultGrid().Rows(e.RowIndex).Tag))
@@ -524,7 +524,7 @@ Partial Public Class frmEmpresa
         Me.GetGridPanel().ResumeLayout()
     End Sub
 
-    Private Sub OnAddClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAddClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveButton.Click
         Dim vControl As RecordEditorControl2
 
         vControl = Me.AddRowControl(FormManager.Languages.MensajePantallaReferencia(Nombre, StringResolver.Decode(-2072638500), 2, String.Empty), 0, 0)

@@ -11,7 +11,7 @@ Partial Public Class frmEmpresa
         Me.GetRecordList().SetFlaggedById(1, True)
 
     End Sub
-    Private Sub SendKeysAfterNavigate(ByVal sender As Object, ByVal valor As Boolean)
+    Private Sub SendKeysAfterNavigate(ByVal sender As Object, ByVal valor As Boolean) Handles FiscalCatalog.Modificado
 
         Me.GetRecordList().SetFlaggedById(1, True)
         ' The key goes to whichever control is active after md has run.

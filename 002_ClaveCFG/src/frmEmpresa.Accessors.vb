@@ -101,25 +101,20 @@ Partial Class frmEmpresa
         ResultGrid = value
     End Sub
     ' Where no control of the designer stands behind an accessor, it holds a control of the type its callers use.
-    Friend _cityTextBox As New System.Windows.Forms.TextBox
     Friend Function GetCityTextBox() As System.Windows.Forms.TextBox
-        Return _cityTextBox
+        Return TextBox15
     End Function
-    Friend _defaultCheckBox As New System.Windows.Forms.CheckBox
     Friend Function GetDefaultCheckBox() As System.Windows.Forms.CheckBox
-        Return _defaultCheckBox
+        Return CheckBox33
     End Function
-    Friend _fourthTextBox As New System.Windows.Forms.TextBox
     Friend Function GetFourthTextBox() As System.Windows.Forms.TextBox
-        Return _fourthTextBox
+        Return TextBox40
     End Function
-    Friend _generalButtons As New System.Windows.Forms.ToolStrip
     Friend Function GetGeneralButtons() As System.Windows.Forms.ToolStrip
-        Return _generalButtons
+        Return ToolStrip
     End Function
-    Friend _regionTextBox As New System.Windows.Forms.TextBox
     Friend Function GetRegionTextBox() As System.Windows.Forms.TextBox
-        Return _regionTextBox
+        Return TextBox13
     End Function
     Friend _startDateControl As New System.Windows.Forms.TextBox
     Friend Function GetStartDateControl() As System.Windows.Forms.TextBox
