@@ -133,6 +133,20 @@ Partial Public Class frmFolioFiscal
         Return True
     End Function
 
+    Public Overrides Sub Cargar(ByVal mIndice As Long, ByVal mEmpresa As Long, ByVal Opcion1 As Long, ByVal Opcion2 As Long, ByVal mTipoObjetoPropietario As DrataLor.Estructuras.dcTipoObjeto)
+        MyBase.Cargar(mIndice, mEmpresa, Opcion1, Opcion2, mTipoObjetoPropietario)
+        InitializeFormState(0)
+        TerminarCarga()
+    End Sub
+
+    Protected Overrides Sub FichaClick(ByVal mBoton As String, ByVal IndiceContenido As Long)
+        Cargando = True
+        InitializeFormState(IndiceContenido)
+        LoadFolio(IndiceContenido)
+        Cargando = False
+        MyBase.FichaClick(mBoton, IndiceContenido)
+    End Sub
+
     Public Overrides Sub Modificar(ByVal IndiceContenido As Long)
         Select Case IndiceContenido
             Case 1
@@ -158,12 +172,12 @@ Partial Public Class frmFolioFiscal
             Return StringResolver.Decode(-2072637310)
         End Get
     End Property
-    Private Sub HandleActivatedEnable(sender As Object, e As System.EventArgs)
+    Private Sub HandleActivatedEnable(sender As Object, e As System.EventArgs) Handles CheckBox1.CheckedChanged, CheckBox2.CheckedChanged, CheckBox3.CheckedChanged, CheckBox4.CheckedChanged, chkRendPlazos.CheckedChanged, chkOtrasCuentas.CheckedChanged, chkOtrasDeudas.CheckedChanged, chkOtrosPasivos.CheckedChanged, chkDividendos.CheckedChanged, chkOtroDeposito.CheckedChanged, chkOtrasInversiones.CheckedChanged
         ' Skipped until the window reports itself as activated.
         If Not Activado Then Exit Sub
         GetRecordList().SetFlaggedById(1, True)
     End Sub
-    Private Sub HandleActivatedLoad(sender As Object, e As System.EventArgs)
+    Private Sub HandleActivatedLoad(sender As Object, e As System.EventArgs) Handles RadioButton3.CheckedChanged, RadioButton4.CheckedChanged, rdb_d_Meses.CheckedChanged, rdb_d_Anuales.CheckedChanged, rdb_d_Quincenal.CheckedChanged
         If Not Activado Then Exit Sub
         UpdateControlVisibility()
     End Sub
@@ -225,10 +239,10 @@ Partial Public Class frmFolioFiscal
             If statusTable IsNot Nothing Then statusTable.Dispose()
         End Try
     End Sub
-    Private Sub HandleChangeRequest(sender As Object, e As System.EventArgs)
+    Private Sub HandleChangeRequest(sender As Object, e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged, ComboNombreBanco.SelectedIndexChanged, cboConceptoDividendo.SelectedIndexChanged, DateTimePicker1.ValueChanged
         GetRecordList().SetFlaggedById(1, True)
     End Sub
-    Private Sub ToggleDatePickerEnabled(sender As Object, e As System.EventArgs)
+    Private Sub ToggleDatePickerEnabled(sender As Object, e As System.EventArgs) Handles TextBox2.TextChanged
         ' Val reads the leading number, e.g. "12abc" enables the picker, while "", "0" or "abc"
         ' disables it.
         If Val(GetTextBox2().Text) > 0 Then GetDateTimePicker1().Enabled = True Else GetDateTimePicker1().Enabled = False
@@ -247,13 +261,13 @@ Partial Public Class frmFolioFiscal
     Private Sub HandleTextChanged(sender As Object, e As System.EventArgs)
         GetRecordList().SetFlaggedById(1, True)
     End Sub
-    Private Sub HandleSelectionButtonClick(sender As Object, e As System.EventArgs)
+    Private Sub HandleSelectionButtonClick(sender As Object, e As System.EventArgs) Handles Button2.Click, Button1.Click, Button4.Click, cmdQuitaSelecHistoria.Click
         ' The last two characters of the button name pick the dialog, e.g. a name ending in "04"
         ' opens case 4; a shorter name or non-digit ending throws.
         Dim buttonName As String = DirectCast(sender, Button).Name
         ShowSelectionDialog(CInt(buttonName.Substring(buttonName.Length - 2)))
     End Sub
-    Private Sub HandleSecondaryButtonClick(sender As Object, e As System.EventArgs)
+    Private Sub HandleSecondaryButtonClick(sender As Object, e As System.EventArgs) Handles Button3.Click, cmdSelecTodosHistoria.Click
         Dim buttonName As String = DirectCast(sender, Button).Name
         RemoveSelectedItem(CInt(buttonName.Substring(buttonName.Length - 2)))
     End Sub

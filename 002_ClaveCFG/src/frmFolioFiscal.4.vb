@@ -64,7 +64,7 @@ Partial Public Class frmFolioFiscal
         End Select
         Me.GetRecordList().SetFlaggedById(1, True)
     End Sub
-    Private Sub RefreshDisplay(ByVal valor As Boolean)
+    Private Sub RefreshDisplay(ByVal valor As Boolean) Handles ocx_HTML_II.Modificado
         Me.GetRecordList().SetFlaggedById(1, valor)
     End Sub
     Protected Overrides Sub MostrarGuardar(ByVal Valor As Boolean)

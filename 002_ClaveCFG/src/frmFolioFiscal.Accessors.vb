@@ -144,9 +144,8 @@ Partial Class frmFolioFiscal
     Friend WithEvents txtActFin As System.Windows.Forms.TextBox
     Friend WithEvents txtUsuarioCFD As System.Windows.Forms.TextBox
     ' Where no control of the designer stands behind an accessor, it holds a control of the type its callers use.
-    Friend _aliasListView As New System.Windows.Forms.ListView
     Friend Function GetAliasListView() As System.Windows.Forms.ListView
-        Return _aliasListView
+        Return lstHistoriaNoobra
     End Function
     Friend _alternateRadioButton As New System.Windows.Forms.RadioButton
     Friend Function GetAlternateRadioButton() As System.Windows.Forms.RadioButton
@@ -172,9 +171,8 @@ Partial Class frmFolioFiscal
     Friend Function GetCbReferencia() As System.Windows.Forms.ComboBox
         Return _cbReferencia
     End Function
-    Friend _cmListView As New System.Windows.Forms.ListView
     Friend Function GetCmListView() As System.Windows.Forms.ListView
-        Return _cmListView
+        Return ListView1
     End Function
     Friend _comboBox2 As New System.Windows.Forms.ComboBox
     Friend Function GetComboBox2() As System.Windows.Forms.ComboBox
@@ -184,17 +182,14 @@ Partial Class frmFolioFiscal
     Friend Function GetComboBox3() As System.Windows.Forms.ComboBox
         Return _comboBox3
     End Function
-    Friend _contentEditor As New DrataLor.ocxHTML
     Friend Function GetContentEditor() As DrataLor.ocxHTML
-        Return _contentEditor
+        Return ocx_HTML_II
     End Function
-    Friend _contentTable As New DrataLor.ocxHTML
     Friend Function GetContentTable() As DrataLor.ocxHTML
-        Return _contentTable
+        Return ocx_HTML_II
     End Function
-    Friend _defaultButtons As New System.Windows.Forms.ToolStrip
     Friend Function GetDefaultButtons() As System.Windows.Forms.ToolStrip
-        Return _defaultButtons
+        Return tlbOpciones
     End Function
     Friend _deniedRadioButton As New System.Windows.Forms.RadioButton
     Friend Function GetDeniedRadioButton() As System.Windows.Forms.RadioButton
@@ -208,21 +203,17 @@ Partial Class frmFolioFiscal
     Friend Function GetExtraPanel() As System.Windows.Forms.Panel
         Return _extraPanel
     End Function
-    Friend _fsDocumentoReferencia As New System.Windows.Forms.ListView
     Friend Function GetFsDocumentoReferencia() As System.Windows.Forms.ListView
-        Return _fsDocumentoReferencia
+        Return ListView1
     End Function
-    Friend _fsDocumentoRelacionado As New System.Windows.Forms.ListView
     Friend Function GetFsDocumentoRelacionado() As System.Windows.Forms.ListView
-        Return _fsDocumentoRelacionado
+        Return lstHistoriaNoobra
     End Function
-    Friend _listView2 As New System.Windows.Forms.ListView
     Friend Function GetListView2() As System.Windows.Forms.ListView
-        Return _listView2
+        Return lstHistoriaNoobra
     End Function
-    Friend _moduleTextBox As New System.Windows.Forms.TextBox
     Friend Function GetModuleTextBox() As System.Windows.Forms.TextBox
-        Return _moduleTextBox
+        Return TextBox7
     End Function
     Friend _newOnlyControl As New System.Windows.Forms.TextBox
     Friend Function GetNewOnlyControl() As System.Windows.Forms.TextBox
@@ -260,28 +251,22 @@ Partial Class frmFolioFiscal
     Friend Function GetStatusLabel() As System.Windows.Forms.Label
         Return _statusLabel
     End Function
-    Friend _tbCerrar As New System.Windows.Forms.ToolStripButton
-    Friend Function GetTbCerrar() As System.Windows.Forms.ToolStripButton
-        Return _tbCerrar
+    Friend Function GetTbCerrar() As System.Windows.Forms.Button
+        Return Button3
     End Function
-    Friend _tbEliminar As New System.Windows.Forms.ToolStripButton
-    Friend Function GetTbEliminar() As System.Windows.Forms.ToolStripButton
-        Return _tbEliminar
+    Friend Function GetTbEliminar() As System.Windows.Forms.Button
+        Return cmdQuitaSelecHistoria
     End Function
-    Friend _tbNuevo As New System.Windows.Forms.ToolStripButton
-    Friend Function GetTbNuevo() As System.Windows.Forms.ToolStripButton
-        Return _tbNuevo
+    Friend Function GetTbNuevo() As System.Windows.Forms.Button
+        Return Button2
     End Function
-    Friend _tbVentana As New System.Windows.Forms.ToolStripButton
-    Friend Function GetTbVentana() As System.Windows.Forms.ToolStripButton
-        Return _tbVentana
+    Friend Function GetTbVentana() As System.Windows.Forms.Button
+        Return cmdSelecTodosHistoria
     End Function
-    Friend _toolbar As New DrataLor.ocxHTML
     Friend Function GetToolbar() As DrataLor.ocxHTML
-        Return _toolbar
+        Return ocx_HTML_II
     End Function
-    Friend _txtMoneda As New System.Windows.Forms.TextBox
     Friend Function GetTxtMoneda() As System.Windows.Forms.TextBox
-        Return _txtMoneda
+        Return TextBox9
     End Function
 End Class

@@ -160,7 +160,7 @@ Partial Class frmFolioFiscal
         '
         Me.Button1.BackColor = System.Drawing.SystemColors.Control
         Me.Button1.Location = New System.Drawing.Point(436, 3)
-        Me.Button1.Name = "cmdDeseleccionarInt"
+        Me.Button1.Name = "cmdDeseleccionarInt02"
         Me.Button1.Size = New System.Drawing.Size(27, 23)
         Me.Button1.TabIndex = 1
         Me.Button1.UseVisualStyleBackColor = False
@@ -256,7 +256,7 @@ Partial Class frmFolioFiscal
         '
         Me.Button2.BackColor = System.Drawing.SystemColors.Control
         Me.Button2.Location = New System.Drawing.Point(436, -1)
-        Me.Button2.Name = "cmdDeseleccionarNumRegIdentFiscal"
+        Me.Button2.Name = "cmdDeseleccionarNumRegIdentFiscal01"
         Me.Button2.Size = New System.Drawing.Size(27, 23)
         Me.Button2.TabIndex = 1
         Me.Button2.UseVisualStyleBackColor = False
@@ -812,7 +812,7 @@ Partial Class frmFolioFiscal
         '
         Me.Button3.BackColor = System.Drawing.SystemColors.Control
         Me.Button3.Location = New System.Drawing.Point(514, 85)
-        Me.Button3.Name = "cmd_Modificar"
+        Me.Button3.Name = "cmd_Modificar03"
         Me.Button3.Size = New System.Drawing.Size(27, 23)
         Me.Button3.TabIndex = 4
         Me.Button3.UseVisualStyleBackColor = False
@@ -821,7 +821,7 @@ Partial Class frmFolioFiscal
         '
         Me.Button4.BackColor = System.Drawing.SystemColors.Control
         Me.Button4.Location = New System.Drawing.Point(514, 63)
-        Me.Button4.Name = "cmd_Cancelar"
+        Me.Button4.Name = "cmd_Cancelar03"
         Me.Button4.Size = New System.Drawing.Size(27, 23)
         Me.Button4.TabIndex = 3
         Me.Button4.UseVisualStyleBackColor = False
@@ -931,7 +931,7 @@ Partial Class frmFolioFiscal
         '
         Me.cmdSelecTodosHistoria.BackColor = System.Drawing.SystemColors.Control
         Me.cmdSelecTodosHistoria.Location = New System.Drawing.Point(603, 31)
-        Me.cmdSelecTodosHistoria.Name = "cmdSelecTodosHistoria"
+        Me.cmdSelecTodosHistoria.Name = "cmdSelecTodosHistoria04"
         Me.cmdSelecTodosHistoria.Size = New System.Drawing.Size(27, 23)
         Me.cmdSelecTodosHistoria.TabIndex = 4
         Me.cmdSelecTodosHistoria.UseVisualStyleBackColor = False
@@ -940,7 +940,7 @@ Partial Class frmFolioFiscal
         '
         Me.cmdQuitaSelecHistoria.BackColor = System.Drawing.SystemColors.Control
         Me.cmdQuitaSelecHistoria.Location = New System.Drawing.Point(603, 9)
-        Me.cmdQuitaSelecHistoria.Name = "cmdQuitaSelecHistoria"
+        Me.cmdQuitaSelecHistoria.Name = "cmdQuitaSelecHistoria04"
         Me.cmdQuitaSelecHistoria.Size = New System.Drawing.Size(27, 23)
         Me.cmdQuitaSelecHistoria.TabIndex = 3
         Me.cmdQuitaSelecHistoria.UseVisualStyleBackColor = False
