@@ -163,9 +163,8 @@ Partial Class frmFolioFiscal
     Friend Function GetBtReferencia() As System.Windows.Forms.Button
         Return _btReferencia
     End Function
-    Friend _cbFechaCertificado As New System.Windows.Forms.ComboBox
     Friend Function GetCbFechaCertificado() As System.Windows.Forms.ComboBox
-        Return _cbFechaCertificado
+        Return ComboNombreBanco
     End Function
     Friend _cbReferencia As New System.Windows.Forms.ComboBox
     Friend Function GetCbReferencia() As System.Windows.Forms.ComboBox
@@ -178,9 +177,8 @@ Partial Class frmFolioFiscal
     Friend Function GetComboBox2() As System.Windows.Forms.ComboBox
         Return _comboBox2
     End Function
-    Friend _comboBox3 As New System.Windows.Forms.ComboBox
     Friend Function GetComboBox3() As System.Windows.Forms.ComboBox
-        Return _comboBox3
+        Return ComboNombreBanco
     End Function
     Friend Function GetContentEditor() As DrataLor.ocxHTML
         Return ocx_HTML_II
