@@ -1393,17 +1393,14 @@ Partial Class CaptureForm
         _valueColumn = value
     End Sub
     ' Where no control of the designer stands behind an accessor, it holds a control of the type its callers use.
-    Friend _acceptCheckBox As New System.Windows.Forms.CheckBox
     Friend Function GetAcceptCheckBox() As System.Windows.Forms.CheckBox
-        Return _acceptCheckBox
+        Return _confirmCheckBox
     End Function
-    Friend _accountBox As New System.Windows.Forms.TextBox
     Friend Function GetAccountBox() As System.Windows.Forms.TextBox
-        Return _accountBox
+        Return _searchTextBox
     End Function
-    Friend _activeCheck As New System.Windows.Forms.CheckBox
     Friend Function GetActiveCheck() As System.Windows.Forms.CheckBox
-        Return _activeCheck
+        Return _group19Check
     End Function
     Friend _activityList As New System.Windows.Forms.ListView
     Friend Function GetActivityList() As System.Windows.Forms.ListView
@@ -1413,9 +1410,8 @@ Partial Class CaptureForm
     Friend Function GetActivityPanel() As System.Windows.Forms.Panel
         Return _activityPanel
     End Function
-    Friend _approvalCapture As New objCaptura.Captura
-    Friend Function GetApprovalCapture() As objCaptura.Captura
-        Return _approvalCapture
+    Friend Function GetApprovalCapture() As System.Windows.Forms.ListView
+        Return _group7List
     End Function
     Friend _assignmentPanel As New System.Windows.Forms.Panel
     Friend Function GetAssignmentPanel() As System.Windows.Forms.Panel
@@ -1429,88 +1425,69 @@ Partial Class CaptureForm
     Friend Function GetBenefitList() As System.Windows.Forms.ListView
         Return _benefitList
     End Function
-    Friend _branchBox As New System.Windows.Forms.TextBox
     Friend Function GetBranchBox() As System.Windows.Forms.TextBox
-        Return _branchBox
+        Return _filterTextBox
     End Function
-    Friend _catalogItem1 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem1() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem1
+    Friend Function GetCatalogItem1() As System.Windows.Forms.Button
+        Return _group16Button2
     End Function
-    Friend _catalogItem10 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem10() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem10
+    Friend Function GetCatalogItem10() As System.Windows.Forms.Button
+        Return _group11Button5
     End Function
-    Friend _catalogItem11 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem11() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem11
+    Friend Function GetCatalogItem11() As System.Windows.Forms.Button
+        Return _group11Button4
     End Function
-    Friend _catalogItem12 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem12() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem12
+    Friend Function GetCatalogItem12() As System.Windows.Forms.Button
+        Return _group7Button1
     End Function
-    Friend _catalogItem13 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem13() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem13
+    Friend Function GetCatalogItem13() As System.Windows.Forms.Button
+        Return _group6Button2
     End Function
-    Friend _catalogItem14 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem14() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem14
+    Friend Function GetCatalogItem14() As System.Windows.Forms.Button
+        Return _group3Button4
     End Function
-    Friend _catalogItem15 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem15() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem15
+    Friend Function GetCatalogItem15() As System.Windows.Forms.Button
+        Return _group5Button1
     End Function
-    Friend _catalogItem16 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem16() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem16
+    Friend Function GetCatalogItem16() As System.Windows.Forms.Button
+        Return _group14Button2
     End Function
-    Friend _catalogItem17 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem17() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem17
+    Friend Function GetCatalogItem17() As System.Windows.Forms.Button
+        Return _previousButton
     End Function
-    Friend _catalogItem2 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem2() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem2
+    Friend Function GetCatalogItem2() As System.Windows.Forms.Button
+        Return _group8Button4
     End Function
-    Friend _catalogItem3 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem3() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem3
+    Friend Function GetCatalogItem3() As System.Windows.Forms.Button
+        Return _group2Button2
     End Function
-    Friend _catalogItem4 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem4() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem4
+    Friend Function GetCatalogItem4() As System.Windows.Forms.Button
+        Return _group1Button2
     End Function
-    Friend _catalogItem5 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem5() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem5
+    Friend Function GetCatalogItem5() As System.Windows.Forms.Button
+        Return _group10Button4
     End Function
-    Friend _catalogItem6 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem6() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem6
+    Friend Function GetCatalogItem6() As System.Windows.Forms.Button
+        Return _group9Button4
     End Function
-    Friend _catalogItem7 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem7() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem7
+    Friend Function GetCatalogItem7() As System.Windows.Forms.Button
+        Return _group4Button4
     End Function
-    Friend _catalogItem8 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem8() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem8
+    Friend Function GetCatalogItem8() As System.Windows.Forms.Button
+        Return _group13Button2
     End Function
-    Friend _catalogItem9 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetCatalogItem9() As System.Windows.Forms.ToolStripButton
-        Return _catalogItem9
+    Friend Function GetCatalogItem9() As System.Windows.Forms.Button
+        Return _group12Button2
     End Function
     Friend Function GetCatalogPanel() As System.Windows.Forms.Panel
-        Return _catalogPanel
+        Return _listPanel
     End Function
     Friend _checkPanel As New System.Windows.Forms.Panel
     Friend Function GetCheckPanel() As System.Windows.Forms.Panel
         Return _checkPanel
     End Function
-    Friend _closingCapture As New objCaptura.Captura
-    Friend Function GetClosingCapture() As objCaptura.Captura
-        Return _closingCapture
+    Friend Function GetClosingCapture() As System.Windows.Forms.ListView
+        Return _group6List
     End Function
     Friend _conceptList As New System.Windows.Forms.ListView
     Friend Function GetConceptList() As System.Windows.Forms.ListView
@@ -1520,41 +1497,32 @@ Partial Class CaptureForm
     Friend Function GetConceptsPanel() As System.Windows.Forms.Panel
         Return _conceptsPanel
     End Function
-    Friend _configItem1 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetConfigItem1() As System.Windows.Forms.ToolStripButton
-        Return _configItem1
+    Friend Function GetConfigItem1() As System.Windows.Forms.Button
+        Return _group16Button4
     End Function
-    Friend _configItem2 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetConfigItem2() As System.Windows.Forms.ToolStripButton
-        Return _configItem2
+    Friend Function GetConfigItem2() As System.Windows.Forms.Button
+        Return _group8Button2
     End Function
-    Friend _configItem3 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetConfigItem3() As System.Windows.Forms.ToolStripButton
-        Return _configItem3
+    Friend Function GetConfigItem3() As System.Windows.Forms.Button
+        Return _group10Button2
     End Function
-    Friend _configItem4 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetConfigItem4() As System.Windows.Forms.ToolStripButton
-        Return _configItem4
+    Friend Function GetConfigItem4() As System.Windows.Forms.Button
+        Return _group9Button2
     End Function
-    Friend _configItem5 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetConfigItem5() As System.Windows.Forms.ToolStripButton
-        Return _configItem5
+    Friend Function GetConfigItem5() As System.Windows.Forms.Button
+        Return _group4Button2
     End Function
-    Friend _configItem6 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetConfigItem6() As System.Windows.Forms.ToolStripButton
-        Return _configItem6
+    Friend Function GetConfigItem6() As System.Windows.Forms.Button
+        Return _group11Button3
     End Function
-    Friend _configItem7 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetConfigItem7() As System.Windows.Forms.ToolStripButton
-        Return _configItem7
+    Friend Function GetConfigItem7() As System.Windows.Forms.Button
+        Return _group6Button4
     End Function
-    Friend _configItem8 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetConfigItem8() As System.Windows.Forms.ToolStripButton
-        Return _configItem8
+    Friend Function GetConfigItem8() As System.Windows.Forms.Button
+        Return _group3Button2
     End Function
-    Friend _configItem9 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetConfigItem9() As System.Windows.Forms.ToolStripButton
-        Return _configItem9
+    Friend Function GetConfigItem9() As System.Windows.Forms.Button
+        Return _cancelButton
     End Function
     Friend _contributionList As New System.Windows.Forms.ListView
     Friend Function GetContributionList() As System.Windows.Forms.ListView
@@ -1564,17 +1532,15 @@ Partial Class CaptureForm
     Friend Function GetDeductionList() As System.Windows.Forms.ListView
         Return _deductionList
     End Function
-    Friend _dependentCheck As New System.Windows.Forms.CheckBox
     Friend Function GetDependentCheck() As System.Windows.Forms.CheckBox
-        Return _dependentCheck
+        Return _headerCheck1
     End Function
     Friend _directPanel As New System.Windows.Forms.Panel
     Friend Function GetDirectPanel() As System.Windows.Forms.Panel
         Return _directPanel
     End Function
-    Friend _documentCapture As New objCaptura.Captura
-    Friend Function GetDocumentCapture() As objCaptura.Captura
-        Return _documentCapture
+    Friend Function GetDocumentCapture() As System.Windows.Forms.ListView
+        Return _group1List
     End Function
     Friend _documentList As New System.Windows.Forms.ListView
     Friend Function GetDocumentList() As System.Windows.Forms.ListView
@@ -1600,21 +1566,18 @@ Partial Class CaptureForm
     Friend Function GetExternalPanel() As System.Windows.Forms.Panel
         Return _externalPanel
     End Function
-    Friend _extraList As New System.Windows.Forms.ListView
     Friend Function GetExtraList() As System.Windows.Forms.ListView
-        Return _extraList
+        Return _group11List
     End Function
-    Friend _fileCapture As New objCaptura.Captura
-    Friend Function GetFileCapture() As objCaptura.Captura
-        Return _fileCapture
+    Friend Function GetFileCapture() As System.Windows.Forms.ListView
+        Return _team2RetreatList
     End Function
     Friend _fileList As New System.Windows.Forms.ListView
     Friend Function GetFileList() As System.Windows.Forms.ListView
         Return _fileList
     End Function
-    Friend _firstDurationField As New System.Windows.Forms.TextBox
     Friend Function GetFirstDurationField() As System.Windows.Forms.TextBox
-        Return _firstDurationField
+        Return _filterTextBox
     End Function
     Friend _functionList As New System.Windows.Forms.ListView
     Friend Function GetFunctionList() As System.Windows.Forms.ListView
@@ -1624,244 +1587,190 @@ Partial Class CaptureForm
     Friend Function GetGeneralPanel() As System.Windows.Forms.Panel
         Return _generalPanel
     End Function
-    Friend _hoursCapture As New objCaptura.Captura
     Friend Function GetHoursCapture() As objCaptura.Captura
-        Return _hoursCapture
+        Return _group2Capture
     End Function
-    Friend _incomingCapture As New objCaptura.Captura
-    Friend Function GetIncomingCapture() As objCaptura.Captura
-        Return _incomingCapture
+    Friend Function GetIncomingCapture() As System.Windows.Forms.ListView
+        Return _group12List
     End Function
-    Friend _invoiceCheck As New System.Windows.Forms.CheckBox
     Friend Function GetInvoiceCheck() As System.Windows.Forms.CheckBox
-        Return _invoiceCheck
+        Return _group19Check
     End Function
-    Friend _labelCapture As New objCaptura.Captura
-    Friend Function GetLabelCapture() As objCaptura.Captura
-        Return _labelCapture
+    Friend Function GetLabelCapture() As System.Windows.Forms.ListView
+        Return _group10List
     End Function
-    Friend _mainCapture As New objCaptura.Captura
     Friend Function GetMainCapture() As objCaptura.Captura
-        Return _mainCapture
+        Return _group2Capture
     End Function
-    Friend _markCapture As New objCaptura.Captura
-    Friend Function GetMarkCapture() As objCaptura.Captura
-        Return _markCapture
+    Friend Function GetMarkCapture() As System.Windows.Forms.ListView
+        Return _group9List
     End Function
-    Friend _noteCapture As New objCaptura.Captura
-    Friend Function GetNoteCapture() As objCaptura.Captura
-        Return _noteCapture
+    Friend Function GetNoteCapture() As System.Windows.Forms.ListView
+        Return _group4List
     End Function
     Friend _notesPanel As New System.Windows.Forms.Panel
     Friend Function GetNotesPanel() As System.Windows.Forms.Panel
         Return _notesPanel
     End Function
-    Friend _operationItem1 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetOperationItem1() As System.Windows.Forms.ToolStripButton
-        Return _operationItem1
+    Friend Function GetOperationItem1() As System.Windows.Forms.Button
+        Return _group16Button3
     End Function
-    Friend _operationItem2 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetOperationItem2() As System.Windows.Forms.ToolStripButton
-        Return _operationItem2
+    Friend Function GetOperationItem2() As System.Windows.Forms.Button
+        Return _group8Button1
     End Function
-    Friend _operationItem3 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetOperationItem3() As System.Windows.Forms.ToolStripButton
-        Return _operationItem3
+    Friend Function GetOperationItem3() As System.Windows.Forms.Button
+        Return _group10Button1
     End Function
-    Friend _operationItem4 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetOperationItem4() As System.Windows.Forms.ToolStripButton
-        Return _operationItem4
+    Friend Function GetOperationItem4() As System.Windows.Forms.Button
+        Return _group9Button1
     End Function
-    Friend _operationItem5 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetOperationItem5() As System.Windows.Forms.ToolStripButton
-        Return _operationItem5
+    Friend Function GetOperationItem5() As System.Windows.Forms.Button
+        Return _group4Button1
     End Function
-    Friend _operationItem6 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetOperationItem6() As System.Windows.Forms.ToolStripButton
-        Return _operationItem6
+    Friend Function GetOperationItem6() As System.Windows.Forms.Button
+        Return _group11Button1
     End Function
-    Friend _operationItem7 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetOperationItem7() As System.Windows.Forms.ToolStripButton
-        Return _operationItem7
+    Friend Function GetOperationItem7() As System.Windows.Forms.Button
+        Return _group6Button1
     End Function
-    Friend _operationItem8 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetOperationItem8() As System.Windows.Forms.ToolStripButton
-        Return _operationItem8
+    Friend Function GetOperationItem8() As System.Windows.Forms.Button
+        Return _group3Button1
     End Function
-    Friend _optionCheck As New System.Windows.Forms.CheckBox
     Friend Function GetOptionCheck() As System.Windows.Forms.CheckBox
-        Return _optionCheck
+        Return _group19Check
     End Function
     Friend Function GetOptionsPanel() As System.Windows.Forms.Panel
-        Return _optionsPanel
+        Return _group15Panel
     End Function
-    Friend _orderList As New System.Windows.Forms.ListView
     Friend Function GetOrderList() As System.Windows.Forms.ListView
-        Return _orderList
+        Return _employeeList
     End Function
-    Friend _outgoingCapture As New objCaptura.Captura
-    Friend Function GetOutgoingCapture() As objCaptura.Captura
-        Return _outgoingCapture
+    Friend Function GetOutgoingCapture() As System.Windows.Forms.ListView
+        Return _group13List
     End Function
     Friend _perceptionList As New System.Windows.Forms.ListView
     Friend Function GetPerceptionList() As System.Windows.Forms.ListView
         Return _perceptionList
     End Function
-    Friend _periodPanel As New System.Windows.Forms.Panel
     Friend Function GetPeriodPanel() As System.Windows.Forms.Panel
-        Return _periodPanel
+        Return _group16Panel
     End Function
-    Friend _personnelBox As New System.Windows.Forms.TextBox
     Friend Function GetPersonnelBox() As System.Windows.Forms.TextBox
-        Return _personnelBox
+        Return _searchTextBox
     End Function
     Friend _personnelPanel As New System.Windows.Forms.Panel
     Friend Function GetPersonnelPanel() As System.Windows.Forms.Panel
         Return _personnelPanel
     End Function
-    Friend _phaseCapture As New objCaptura.Captura
     Friend Function GetPhaseCapture() As objCaptura.Captura
-        Return _phaseCapture
+        Return _group2Capture
     End Function
     Friend _positionPanel As New System.Windows.Forms.Panel
     Friend Function GetPositionPanel() As System.Windows.Forms.Panel
         Return _positionPanel
     End Function
-    Friend _productItem1 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem1() As System.Windows.Forms.ToolStripButton
-        Return _productItem1
+    Friend Function GetProductItem1() As System.Windows.Forms.Button
+        Return _group16Button1
     End Function
-    Friend _productItem10 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem10() As System.Windows.Forms.ToolStripButton
-        Return _productItem10
+    Friend Function GetProductItem10() As System.Windows.Forms.Button
+        Return _group11Button2
     End Function
-    Friend _productItem11 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem11() As System.Windows.Forms.ToolStripButton
-        Return _productItem11
+    Friend Function GetProductItem11() As System.Windows.Forms.Button
+        Return _group7Button2
     End Function
-    Friend _productItem12 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem12() As System.Windows.Forms.ToolStripButton
-        Return _productItem12
+    Friend Function GetProductItem12() As System.Windows.Forms.Button
+        Return _group6Button3
     End Function
-    Friend _productItem13 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem13() As System.Windows.Forms.ToolStripButton
-        Return _productItem13
+    Friend Function GetProductItem13() As System.Windows.Forms.Button
+        Return _group3Button3
     End Function
-    Friend _productItem14 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem14() As System.Windows.Forms.ToolStripButton
-        Return _productItem14
+    Friend Function GetProductItem14() As System.Windows.Forms.Button
+        Return _group5Button2
     End Function
-    Friend _productItem15 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem15() As System.Windows.Forms.ToolStripButton
-        Return _productItem15
+    Friend Function GetProductItem15() As System.Windows.Forms.Button
+        Return _group14Button1
     End Function
-    Friend _productItem2 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem2() As System.Windows.Forms.ToolStripButton
-        Return _productItem2
+    Friend Function GetProductItem2() As System.Windows.Forms.Button
+        Return _group8Button3
     End Function
-    Friend _productItem3 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem3() As System.Windows.Forms.ToolStripButton
-        Return _productItem3
+    Friend Function GetProductItem3() As System.Windows.Forms.Button
+        Return _group2Button1
     End Function
-    Friend _productItem4 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem4() As System.Windows.Forms.ToolStripButton
-        Return _productItem4
+    Friend Function GetProductItem4() As System.Windows.Forms.Button
+        Return _group1Button1
     End Function
-    Friend _productItem5 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem5() As System.Windows.Forms.ToolStripButton
-        Return _productItem5
+    Friend Function GetProductItem5() As System.Windows.Forms.Button
+        Return _group10Button3
     End Function
-    Friend _productItem6 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem6() As System.Windows.Forms.ToolStripButton
-        Return _productItem6
+    Friend Function GetProductItem6() As System.Windows.Forms.Button
+        Return _group9Button3
     End Function
-    Friend _productItem7 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem7() As System.Windows.Forms.ToolStripButton
-        Return _productItem7
+    Friend Function GetProductItem7() As System.Windows.Forms.Button
+        Return _group4Button3
     End Function
-    Friend _productItem8 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem8() As System.Windows.Forms.ToolStripButton
-        Return _productItem8
+    Friend Function GetProductItem8() As System.Windows.Forms.Button
+        Return _group13Button1
     End Function
-    Friend _productItem9 As New System.Windows.Forms.ToolStripButton
-    Friend Function GetProductItem9() As System.Windows.Forms.ToolStripButton
-        Return _productItem9
+    Friend Function GetProductItem9() As System.Windows.Forms.Button
+        Return _group12Button1
     End Function
-    Friend _queryList As New System.Windows.Forms.ListView
     Friend Function GetQueryList() As System.Windows.Forms.ListView
-        Return _queryList
+        Return _group11List
     End Function
-    Friend _relaysList As New System.Windows.Forms.ListView
     Friend Function GetRelaysList() As System.Windows.Forms.ListView
-        Return _relaysList
+        Return _group12List
     End Function
-    Friend _reviewCapture As New objCaptura.Captura
-    Friend Function GetReviewCapture() As objCaptura.Captura
-        Return _reviewCapture
+    Friend Function GetReviewCapture() As System.Windows.Forms.ListView
+        Return _group3List
     End Function
     Friend _salesTypeItem As New System.Windows.Forms.Panel
     Friend Function GetSalesTypeItem() As System.Windows.Forms.Panel
         Return _salesTypeItem
     End Function
-    Friend _scheduleBox As New System.Windows.Forms.TextBox
     Friend Function GetScheduleBox() As System.Windows.Forms.TextBox
-        Return _scheduleBox
+        Return _filterTextBox
     End Function
-    Friend _secondDurationField As New System.Windows.Forms.TextBox
     Friend Function GetSecondDurationField() As System.Windows.Forms.TextBox
-        Return _secondDurationField
+        Return _searchTextBox
     End Function
-    Friend _section16List As New System.Windows.Forms.ListView
     Friend Function GetSection16List() As System.Windows.Forms.ListView
-        Return _section16List
+        Return _functionList
     End Function
-    Friend _section17List As New System.Windows.Forms.ListView
     Friend Function GetSection17List() As System.Windows.Forms.ListView
-        Return _section17List
+        Return _conceptList
     End Function
-    Friend _section20List As New System.Windows.Forms.ListView
     Friend Function GetSection20List() As System.Windows.Forms.ListView
-        Return _section20List
+        Return _perceptionList
     End Function
-    Friend _section21List As New System.Windows.Forms.ListView
     Friend Function GetSection21List() As System.Windows.Forms.ListView
-        Return _section21List
+        Return _benefitList
     End Function
-    Friend _section22List As New System.Windows.Forms.ListView
     Friend Function GetSection22List() As System.Windows.Forms.ListView
-        Return _section22List
+        Return _contributionList
     End Function
-    Friend _section23List As New System.Windows.Forms.ListView
     Friend Function GetSection23List() As System.Windows.Forms.ListView
-        Return _section23List
+        Return _deductionList
     End Function
-    Friend _section25List As New System.Windows.Forms.ListView
     Friend Function GetSection25List() As System.Windows.Forms.ListView
-        Return _section25List
+        Return _documentList
     End Function
-    Friend _section26List As New System.Windows.Forms.ListView
     Friend Function GetSection26List() As System.Windows.Forms.ListView
-        Return _section26List
+        Return _fileList
     End Function
-    Friend _section27List As New System.Windows.Forms.ListView
     Friend Function GetSection27List() As System.Windows.Forms.ListView
-        Return _section27List
+        Return _effectList
     End Function
-    Friend _section29List As New System.Windows.Forms.ListView
     Friend Function GetSection29List() As System.Windows.Forms.ListView
-        Return _section29List
+        Return _templateList
     End Function
-    Friend _section35List As New System.Windows.Forms.ListView
     Friend Function GetSection35List() As System.Windows.Forms.ListView
-        Return _section35List
+        Return _settingList
     End Function
-    Friend _section5List As New System.Windows.Forms.ListView
     Friend Function GetSection5List() As System.Windows.Forms.ListView
-        Return _section5List
+        Return _activityList
     End Function
-    Friend _seriesBox As New System.Windows.Forms.TextBox
     Friend Function GetSeriesBox() As System.Windows.Forms.TextBox
-        Return _seriesBox
+        Return _detailTextBox
     End Function
     Friend _settingList As New System.Windows.Forms.ListView
     Friend Function GetSettingList() As System.Windows.Forms.ListView
@@ -1871,45 +1780,35 @@ Partial Class CaptureForm
     Friend Function GetSettingsPanel() As System.Windows.Forms.Panel
         Return _settingsPanel
     End Function
-    Friend _subDependentCheck As New System.Windows.Forms.CheckBox
     Friend Function GetSubDependentCheck() As System.Windows.Forms.CheckBox
-        Return _subDependentCheck
+        Return _headerCheck3
     End Function
-    Friend _tagCapture As New objCaptura.Captura
-    Friend Function GetTagCapture() As objCaptura.Captura
-        Return _tagCapture
+    Friend Function GetTagCapture() As System.Windows.Forms.ListView
+        Return _group8List
     End Function
-    Friend _tagListCapture As New objCaptura.Captura
-    Friend Function GetTagListCapture() As objCaptura.Captura
-        Return _tagListCapture
+    Friend Function GetTagListCapture() As System.Windows.Forms.ListView
+        Return _team2ProgressionList
     End Function
-    Friend _team1DisciplineList As New System.Windows.Forms.ListView
     Friend Function GetTeam1DisciplineList() As System.Windows.Forms.ListView
-        Return _team1DisciplineList
+        Return _group7List
     End Function
-    Friend _team1MainSitesList As New System.Windows.Forms.ListView
     Friend Function GetTeam1MainSitesList() As System.Windows.Forms.ListView
-        Return _team1MainSitesList
+        Return _group10List
     End Function
-    Friend _team1PossessionList As New System.Windows.Forms.ListView
     Friend Function GetTeam1PossessionList() As System.Windows.Forms.ListView
-        Return _team1PossessionList
+        Return _group6List
     End Function
-    Friend _team1ProgressionList As New System.Windows.Forms.ListView
     Friend Function GetTeam1ProgressionList() As System.Windows.Forms.ListView
-        Return _team1ProgressionList
+        Return _group4List
     End Function
-    Friend _team1RetreatList As New System.Windows.Forms.ListView
     Friend Function GetTeam1RetreatList() As System.Windows.Forms.ListView
-        Return _team1RetreatList
+        Return _group13List
     End Function
-    Friend _team1SitesList As New System.Windows.Forms.ListView
     Friend Function GetTeam1SitesList() As System.Windows.Forms.ListView
-        Return _team1SitesList
+        Return _group8List
     End Function
-    Friend _team1SupportList As New System.Windows.Forms.ListView
     Friend Function GetTeam1SupportList() As System.Windows.Forms.ListView
-        Return _team1SupportList
+        Return _group9List
     End Function
     Friend _team2ProgressionList As New System.Windows.Forms.ListView
     Friend Function GetTeam2ProgressionList() As System.Windows.Forms.ListView
@@ -1919,17 +1818,14 @@ Partial Class CaptureForm
     Friend Function GetTeam2RetreatList() As System.Windows.Forms.ListView
         Return _team2RetreatList
     End Function
-    Friend _team2SitesCapture As New objCaptura.Captura
     Friend Function GetTeam2SitesCapture() As objCaptura.Captura
-        Return _team2SitesCapture
+        Return _group2Capture
     End Function
-    Friend _team2SitesList As New System.Windows.Forms.ListView
     Friend Function GetTeam2SitesList() As System.Windows.Forms.ListView
-        Return _team2SitesList
+        Return _group1List
     End Function
-    Friend _team2SupportList As New System.Windows.Forms.ListView
     Friend Function GetTeam2SupportList() As System.Windows.Forms.ListView
-        Return _team2SupportList
+        Return _group3List
     End Function
     Friend _templateList As New System.Windows.Forms.ListView
     Friend Function GetTemplateList() As System.Windows.Forms.ListView
@@ -1938,10 +1834,6 @@ Partial Class CaptureForm
     Friend _titleItem As New System.Windows.Forms.ToolStripButton
     Friend Function GetTitleItem() As System.Windows.Forms.ToolStripButton
         Return _titleItem
-    End Function
-    Friend _toolBar As New System.Windows.Forms.ToolStrip
-    Friend Function GetToolBar() As System.Windows.Forms.ToolStrip
-        Return _toolBar
     End Function
     Friend _totalsPanel As New System.Windows.Forms.Panel
     Friend Function GetTotalsPanel() As System.Windows.Forms.Panel
@@ -1955,9 +1847,8 @@ Partial Class CaptureForm
     Friend Function GetVerificationPanel() As System.Windows.Forms.Panel
         Return _verificationPanel
     End Function
-    Friend _requiredFields As New System.Windows.Forms.ListView
     Friend Function GetRequiredFields() As System.Windows.Forms.ListView
-        Return _requiredFields
+        Return _group17List
     End Function
     Friend vhElement As New System.Windows.Forms.Control
 End Class
