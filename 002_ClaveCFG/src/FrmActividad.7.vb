@@ -84,7 +84,7 @@ Partial Public Class frmActividad
     ''' <summary>
     ''' These four handlers share the name-suffix scheme for add, remove, move up and move down.
     ''' </summary>
-    Private Sub OnFirstOptionClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnFirstOptionClick(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCampoAniosEscolares.Click, cmdCampoMMTextoAdaptado.Click, cmdGradoResumen1.Click, cmdPropositosCRubroEvaluacion.Click, cmdPropositosCSugerencia2.Click, cmdGrado1.Click, cmdPropositosCEscaladegraduacion.Click, cmdCampoNivelEducativo.Click, cmdActividadEstado.Click, cmdActividad.Click, primaryButton.Click, acceptButton.Click
         Dim tag As String = CType(sender, Button).Name
         ' The last two characters of the button name pick the list, so a name ending in "07" opens
         ' list 7. Every button wired to these handlers needs a name ending in two digits, or CInt
@@ -92,17 +92,17 @@ Partial Public Class frmActividad
         ShowSelectionDialog(CInt(tag.Substring(tag.Length - 2)))
     End Sub
 
-    Private Sub OnSecondOptionClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnSecondOptionClick(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCampoSubCampo.Click, cmdCampoMMAsepto.Click, cmdGradoResumen2.Click, cancelButton.Click, cmdPropositosCSugerencia1.Click, cmdGrado2.Click, cmdPropositosCCriteriosdegraduacion.Click, cancelButton2.Click
         Dim tag As String = CType(sender, Button).Name
         RemoveListItem(CInt(tag.Substring(tag.Length - 2)))
     End Sub
 
-    Private Sub OnThirdOptionClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnThirdOptionClick(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCampoMMMedio.Click, refreshButton.Click, cmdGrado3.Click
         Dim tag As String = CType(sender, Button).Name
         MoveItemUp(CInt(tag.Substring(tag.Length - 2)))
     End Sub
 
-    Private Sub OnFourthOptionClick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnFourthOptionClick(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCampoMMRecurso.Click, deleteButton.Click, cmdGrado4.Click
         Dim tag As String = CType(sender, Button).Name
         MoveItemDown(CInt(tag.Substring(tag.Length - 2)))
     End Sub

@@ -63,34 +63,34 @@ Partial Public Class frmActividad
 
         If Indice = 0 Then
 
-            btn000.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
-            btn001.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
-            btn002.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
-            btn003.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
-            btn004.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
-            btn005.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
-            btn006.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
-            btn007.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
-            btn008.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
-            btn009.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
+            cmdCampoAniosEscolares.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
+            cmdCampoMMTextoAdaptado.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
+            cmdGradoResumen1.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
+            cmdPropositosCRubroEvaluacion.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
+            cmdPropositosCSugerencia2.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
+            cmdGrado1.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
+            cmdPropositosCEscaladegraduacion.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
+            cmdCampoNivelEducativo.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
+            cmdActividadEstado.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
+            cmdActividad.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
             primaryButton.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
             acceptButton.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621277))
-            btnDiseniosPlan.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621295))
-            btn301.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621295))
-            btn302.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621295))
-            btn303.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
-            btn304.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
-            btn305.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
+            cmdCampoMMRecurso.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621295))
+            deleteButton.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621295))
+            cmdGrado4.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621295))
+            cmdCampoSubCampo.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
+            cmdCampoMMAsepto.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
+            cmdGradoResumen2.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
             cancelButton.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
-            btn306.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
-            btn307.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
-            btn308.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
-            buttonClose.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
-            btn401.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621192))
+            cmdPropositosCSugerencia1.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
+            cmdGrado2.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
+            cmdPropositosCCriteriosdegraduacion.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
+            cancelButton2.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621299))
+            cmdCampoMMMedio.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621192))
             refreshButton.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621192))
-            btn402.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621192))
+            cmdGrado3.Image = AppGlobals.Functions.IconosGeneral.Images(StringDecoder.Decode(-2072621192))
 
-            BotonGeneral(_toolStrip)
+            BotonGeneral(toolStrip2)
 
             ' The configuration menu entry is added only while recordList is empty.
             If recordList.GetItemCount() = 0 Then
@@ -108,7 +108,7 @@ Partial Public Class frmActividad
 
             reportViewer.Cargar(DrataLor.Estructuras.dcTipoObjeto.intFicha)
 
-            With listBoxOptions.Items
+            With GetOptionsList().Items
                 ' The list is cleared first, so repeated setup calls replace the eight entries
                 ' instead of appending duplicates.
                 .Clear()

@@ -99,7 +99,7 @@ Partial Public Class frmActividad
         End Get
     End Property
 
-    Private Sub HandleDocumentsClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleDocumentsClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles saveButton.Click
         LoadDocumentation()
     End Sub
 
@@ -162,19 +162,19 @@ Partial Public Class frmActividad
         MyBase.MostrarGuardar(Valor)
     End Sub
 
-    Private Sub RefreshState(ByVal value As Boolean)
+    Private Sub RefreshState(ByVal value As Boolean) Handles reportViewer.Modificado
         GetRecordList().SetFlaggedById(1, True)
     End Sub
 
-    Private Sub MarkSelected(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MarkSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles saveButton.MouseEnter
         FormManager.Functions.MarcarBoton(sender, True)
     End Sub
 
-    Private Sub UnmarkSelected(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UnmarkSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles saveButton.MouseLeave
         FormManager.Functions.MarcarBoton(sender, False)
     End Sub
 
-    Private Sub CopySelectedItem(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CopySelectedItem(ByVal sender As Object, ByVal e As System.EventArgs) Handles clearButton.Click
         If GetOptionsList().SelectedItem Is Nothing Then Exit Sub
 
         ' The clipboard is used to insert the selected option, wrapped in a fixed prefix and

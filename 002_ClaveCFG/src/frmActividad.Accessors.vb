@@ -155,9 +155,8 @@ Partial Class frmActividad
     Friend Function GetAnswerList() As System.Windows.Forms.ListView
         Return _answerList
     End Function
-    Friend _behaviorsList As New System.Windows.Forms.ListView
     Friend Function GetBehaviorsList() As System.Windows.Forms.ListView
-        Return _behaviorsList
+        Return lvwCamposTema
     End Function
     Friend _choiceImageList As New System.Windows.Forms.ListView
     Friend Function GetChoiceImageList() As System.Windows.Forms.ListView
@@ -196,13 +195,11 @@ Partial Class frmActividad
     Friend Function GetDurationTextBox() As System.Windows.Forms.TextBox
         Return durationTextBox
     End Function
-    Friend _elementTypesList As New System.Windows.Forms.ListView
     Friend Function GetElementTypesList() As System.Windows.Forms.ListView
-        Return _elementTypesList
+        Return lvwGradoResumen
     End Function
-    Friend _elementsList As New System.Windows.Forms.ListView
     Friend Function GetElementsList() As System.Windows.Forms.ListView
-        Return _elementsList
+        Return lvwCampoAniosEscolares
     End Function
     Friend _expressionERCheck As New System.Windows.Forms.CheckBox
     Friend Function GetExpressionERCheck() As System.Windows.Forms.CheckBox
@@ -240,9 +237,8 @@ Partial Class frmActividad
     Friend Function GetFlashMessageList() As System.Windows.Forms.ListView
         Return _flashMessageList
     End Function
-    Friend _gridList As New System.Windows.Forms.ListView
     Friend Function GetGridList() As System.Windows.Forms.ListView
-        Return _gridList
+        Return lvwCampoMultimodal
     End Function
     Friend Function GetItemsList() As System.Windows.Forms.ListView
         Return itemsList
@@ -264,9 +260,8 @@ Partial Class frmActividad
     Friend Function GetPrimaryButton() As System.Windows.Forms.Button
         Return primaryButton
     End Function
-    Friend _processesList As New System.Windows.Forms.ListView
     Friend Function GetProcessesList() As System.Windows.Forms.ListView
-        Return _processesList
+        Return lvwPropositosCAlternativas
     End Function
     Friend _puzzleList As New System.Windows.Forms.ListView
     Friend Function GetPuzzleList() As System.Windows.Forms.ListView
@@ -280,9 +275,8 @@ Partial Class frmActividad
     Friend Function GetReadTextCheck() As System.Windows.Forms.CheckBox
         Return _readTextCheck
     End Function
-    Friend _registersList As New System.Windows.Forms.ListView
     Friend Function GetRegistersList() As System.Windows.Forms.ListView
-        Return _registersList
+        Return lvwPropositosCRubroEvaluacion
     End Function
     Friend Function GetReminderList() As System.Windows.Forms.ListView
         Return reminderList
@@ -298,9 +292,8 @@ Partial Class frmActividad
     Friend Function GetShapeSegmentList() As System.Windows.Forms.ListView
         Return _shapeSegmentList
     End Function
-    Friend _statesList As New System.Windows.Forms.ListView
     Friend Function GetStatesList() As System.Windows.Forms.ListView
-        Return _statesList
+        Return lvwPropositosCSugerencia
     End Function
     Friend Function GetSummaryCheck() As System.Windows.Forms.CheckBox
         Return summaryCheck
@@ -329,27 +322,6 @@ Partial Class frmActividad
         Return _typeList
     End Function
     Friend Shadows WithEvents cancelButton As System.Windows.Forms.Button
-    Friend btn000 As New System.Windows.Forms.Button
-    Friend btn001 As New System.Windows.Forms.Button
-    Friend btn002 As New System.Windows.Forms.Button
-    Friend btn003 As New System.Windows.Forms.Button
-    Friend btn004 As New System.Windows.Forms.Button
-    Friend btn005 As New System.Windows.Forms.Button
-    Friend btn006 As New System.Windows.Forms.Button
-    Friend btn007 As New System.Windows.Forms.Button
-    Friend btn008 As New System.Windows.Forms.Button
-    Friend btn009 As New System.Windows.Forms.Button
-    Friend btn301 As New System.Windows.Forms.Button
-    Friend btn302 As New System.Windows.Forms.Button
-    Friend btn303 As New System.Windows.Forms.Button
-    Friend btn304 As New System.Windows.Forms.Button
-    Friend btn305 As New System.Windows.Forms.Button
-    Friend btn306 As New System.Windows.Forms.Button
-    Friend btn307 As New System.Windows.Forms.Button
-    Friend btn308 As New System.Windows.Forms.Button
-    Friend btn401 As New System.Windows.Forms.Button
-    Friend btn402 As New System.Windows.Forms.Button
-    Friend btnDiseniosPlan As New System.Windows.Forms.Button
     Friend picFicha As New System.Windows.Forms.PictureBox
     Friend txtNombre As New System.Windows.Forms.TextBox
     Private _ctrNombre As New System.Windows.Forms.TextBox
@@ -376,44 +348,34 @@ Partial Class frmActividad
     Friend Function ctrSerieEspecial() As System.Windows.Forms.CheckBox
         Return _ctrSerieEspecial
     End Function
-    Private _cmbElemento1 As New System.Windows.Forms.ListView
     Friend Function cmbElemento1() As System.Windows.Forms.ListView
-        Return _cmbElemento1
+        Return lvwCampoAniosEscolares
     End Function
-    Private _cmbElemento2 As New System.Windows.Forms.ListView
     Friend Function cmbElemento2() As System.Windows.Forms.ListView
-        Return _cmbElemento2
+        Return lvwCampoMultimodal
     End Function
-    Private _cmbElemento3 As New System.Windows.Forms.ListView
     Friend Function cmbElemento3() As System.Windows.Forms.ListView
-        Return _cmbElemento3
+        Return lvwGradoResumen
     End Function
-    Private _cmbElemento5 As New System.Windows.Forms.ListView
     Friend Function cmbElemento5() As System.Windows.Forms.ListView
-        Return _cmbElemento5
+        Return lvwPropositosCRubroEvaluacion
     End Function
-    Private _cmbElemento6 As New System.Windows.Forms.ListView
     Friend Function cmbElemento6() As System.Windows.Forms.ListView
-        Return _cmbElemento6
+        Return lvwPropositosCSugerencia
     End Function
-    Private _cmbElemento7 As New System.Windows.Forms.ListView
     Friend Function cmbElemento7() As System.Windows.Forms.ListView
-        Return _cmbElemento7
+        Return lvwPropositosCAlternativas
     End Function
-    Private _cmbElemento8 As New System.Windows.Forms.ListView
     Friend Function cmbElemento8() As System.Windows.Forms.ListView
-        Return _cmbElemento8
+        Return lvwCamposTema
     End Function
-    Private _cmbCuenta11 As New System.Windows.Forms.ListView
     Friend Function cmbCuenta11() As System.Windows.Forms.ListView
-        Return _cmbCuenta11
+        Return lvwActEstado
     End Function
-    Private _cmbCuenta12 As New System.Windows.Forms.ListView
     Friend Function cmbCuenta12() As System.Windows.Forms.ListView
-        Return _cmbCuenta12
+        Return activityList
     End Function
-    Private _cmbValor9 As New System.Windows.Forms.ListView
     Friend Function cmbValor9() As System.Windows.Forms.ListView
-        Return _cmbValor9
+        Return lvwCampoNivelEducativo
     End Function
 End Class
