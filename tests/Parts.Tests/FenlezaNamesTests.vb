@@ -49,6 +49,7 @@ Public Class FenlezaNamesTests
             {"Personas_Clientes_Ocultos", GetType(Fenleza.frm_rDetalleVentas)}, {"Personas_Recepciones_Traslados_Filtros", GetType(Fenleza.frm_rDetalleVentas)}}
         For Each nombre In nombres
             Using ventana = Fenleza.AppGlobals.NewFormForName(nombre.Key)
+                If ventana IsNot Nothing Then FormTimers.StopTimers(ventana)
                 Assert.True(ventana IsNot Nothing AndAlso ventana.GetType() Is nombre.Value, "«" & nombre.Key & "» → " & nombre.Value.Name)
             End Using
         Next
