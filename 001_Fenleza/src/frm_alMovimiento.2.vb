@@ -219,5 +219,22 @@ Partial Class frm_alMovimiento
         AddHandler GetCaptureInput().LineaCompleta, AddressOf ValidateLineAndAppend
         AddHandler GetCaptureInput().QuitarLinea, AddressOf ComputeAllowNewLine
         AddHandler GetCaptureInput().LineaEliminada, AddressOf ResetAfterLineChange
+        AddHandler GetSecondCaptureInput().BotonAplicado, AddressOf ValidateDateColumn
+        AddHandler GetSecondCaptureInput().CampoAplicado, AddressOf FormatEditedValue
+        AddHandler GetSecondCaptureInput().QuitarLinea, AddressOf FillRowNumbers
+        AddHandler GetDocumentConceptInput().Modificado, AddressOf HandleButtonClick
+        AddHandler GetClientCodeInput().Modificado, AddressOf HandleButtonClick
+        AddHandler GetSecondClientCodeInput().Modificado, AddressOf HandleButtonClick
+        AddHandler GetDocumentFolioInput().Modificado, AddressOf HandleButtonClick
+        AddHandler GetCurrencyDisplay().Modificado, AddressOf HandleButtonClick
+        AddHandler GetWarehouseInput().Modificado, AddressOf HandleButtonClick
+        AddHandler FirstActionButton.Click, AddressOf ConfirmTextEdit
+        AddHandler SecondActionButton.Click, AddressOf CancelTextEdit
+        AddHandler ThirdActionButton.Click, AddressOf CancelTextEdit
+        AddHandler ApplyButton.Click, AddressOf ConfirmSerialEdit
+        AddHandler CancelButton.Click, AddressOf CancelSerialEdit
+        AddHandler ConfirmButton.Click, AddressOf CancelSerialEdit
+        AddHandler GetNewButton().Click, AddressOf OnSerieLoteButtonClick
+        AddHandler GetDeleteButton().Click, AddressOf BorrarLineasClick
     End Sub
 End Class

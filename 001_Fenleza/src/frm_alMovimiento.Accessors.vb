@@ -27,9 +27,8 @@ Partial Class frm_alMovimiento
     Friend Function GetEntryTextBox() As System.Windows.Forms.TextBox
         Return EntryTextBox
     End Function
-    Friend WithEvents FirstClientCodeInput As New DrataLor.ocxCodigoCliente
     Friend Function GetFirstClientCodeInput() As DrataLor.ocxCodigoCliente
-        Return FirstClientCodeInput
+        Return ClientCodeInput
     End Function
     Friend Function GetFooterPanel() As System.Windows.Forms.Panel
         Return FooterPanel
@@ -61,17 +60,14 @@ Partial Class frm_alMovimiento
     Friend Function GetSecondClientCodeInput() As DrataLor.ocxCodigoCliente
         Return SecondClientCodeInput
     End Function
-    Friend WithEvents SecondaryPanel As New System.Windows.Forms.Panel
     Friend Function GetSecondaryPanel() As System.Windows.Forms.Panel
-        Return SecondaryPanel
+        Return ActionPanel
     End Function
-    Friend WithEvents SerialLotPanel As New System.Windows.Forms.Panel
     Friend Function GetSerialLotPanel() As System.Windows.Forms.Panel
-        Return SerialLotPanel
+        Return ActionPanel
     End Function
-    Friend WithEvents SerialPanel As New System.Windows.Forms.Panel
     Friend Function GetSerialPanel() As System.Windows.Forms.Panel
-        Return SerialPanel
+        Return ActionPanel
     End Function
     Friend Function GetStatusLabel() As System.Windows.Forms.Label
         Return StatusLabel
@@ -79,8 +75,7 @@ Partial Class frm_alMovimiento
     Friend Function GetSummaryPanel() As System.Windows.Forms.Panel
         Return SummaryPanel
     End Function
-    Friend WarehouseInput As Object
-    Friend Function GetWarehouseInput() As Object
-        Return WarehouseInput
+    Friend Function GetWarehouseInput() As DrataLor.ocxPersonal
+        Return PersonnelInput
     End Function
 End Class
