@@ -25,10 +25,8 @@ Partial Public Class frm_alProducto
     Friend WithEvents NameLabel As System.Windows.Forms.Label
     Friend WithEvents NameTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ActiveCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents SearchActiveCheck As System.Windows.Forms.CheckBox
     Friend WithEvents FilterPanel As System.Windows.Forms.Panel
     Friend WithEvents LineGrid As ButtonListPanel
-    Friend WithEvents FilterCheck As System.Windows.Forms.CheckBox
     Friend WithEvents FilterLabel As System.Windows.Forms.Label
     Friend WithEvents LinesPanel As System.Windows.Forms.Panel
     Friend WithEvents LinesView As System.Windows.Forms.DataGridView
@@ -160,14 +158,14 @@ Partial Public Class frm_alProducto
         GetTextBox11.ReadOnly = True
         ' Search-active can change only when neither checkbox 03 nor Active is checked and saving
         ' is allowed.
-        Me.SearchActiveCheck.Enabled = Not (GetCheckBox03.Checked Or Me.ActiveCheckBox.Checked) And GuardarVisible
+        GetServiceCheckBox.Enabled = Not (GetCheckBox03.Checked Or Me.ActiveCheckBox.Checked) And GuardarVisible
         GetCheckBox03.Enabled = Not BloqueoPorUso And GuardarVisible
 
         GetCheckBox02.Enabled = Not BloqueoPorUso And GuardarVisible
         GetCheckBox01.Enabled = Not BloqueoPorUso And GuardarVisible
         Me.ActiveCheckBox.Enabled = Not BloqueoPorUso And GuardarVisible
         ' The filter option needs checkbox 03 checked as well as permission to save.
-        Me.FilterCheck.Enabled = GuardarVisible And GetCheckBox03.Checked
+        GetStockCheckBox.Enabled = GuardarVisible And GetCheckBox03.Checked
     End Sub
 
 End Class

@@ -114,6 +114,54 @@ Partial Public Class frm_alProducto
             Manejador = AddressOf BarraBotonClick
             AppGlobals.BuildToolbar(GetToolStrip01(), True, False, False, False, True, False, False, True, Manejador, False, False)
 
+            AddHandler GetCaptura().CampoProcesando, AddressOf ValidateLineEntries
+            AddHandler GetSecondaryCaptureControl().CampoProcesando, AddressOf ValidateLineEntries
+            AddHandler GetCaptureControl().CampoProcesando, AddressOf ValidateLineEntries
+            AddHandler GetCaptura().BotonAplicado, AddressOf ApplySelection
+            AddHandler GetSecondaryCaptureControl().BotonAplicado, AddressOf ApplySelection
+            AddHandler GetCaptura().LineaCompleta, AddressOf ValidateCurrentLine
+            AddHandler GetSecondaryCaptureControl().LineaCompleta, AddressOf ValidateCurrentLine
+            AddHandler GetCaptura().CampoModificado, AddressOf UpdateModifyingButtonState
+            AddHandler GetSecondaryCaptureControl().CampoModificado, AddressOf UpdateModifyingButtonState
+            AddHandler GetThirdCaptureControl().CampoModificado, AddressOf UpdateModifyingButtonState
+            AddHandler GetProductCaptureControl().CampoModificado, AddressOf UpdateModifyingButtonState
+            AddHandler GetCaptureControl().CampoModificado, AddressOf UpdateModifyingButtonState
+            AddHandler GetCaptura().Errores, AddressOf ShowErrorMessage
+            AddHandler GetSecondaryCaptureControl().Errores, AddressOf ShowErrorMessage
+            AddHandler GetThirdCaptureControl().Errores, AddressOf ShowErrorMessage
+            AddHandler GetProductCaptureControl().Errores, AddressOf ShowErrorMessage
+            AddHandler GetCaptureControl().Errores, AddressOf ShowErrorMessage
+            AddHandler GetCaptura().QuitarLinea, AddressOf HandleFieldChanged
+            AddHandler GetSecondaryCaptureControl().QuitarLinea, AddressOf HandleFieldChanged
+            AddHandler GetThirdCaptureControl().QuitarLinea, AddressOf HandleFieldChanged
+            AddHandler GetProductCaptureControl().QuitarLinea, AddressOf HandleFieldChanged
+            AddHandler GetCaptureControl().QuitarLinea, AddressOf HandleFieldChanged
+            AddHandler GetCaptureControl().CampoAplicado, AddressOf ResetLines
+            AddHandler GetCaptureControl().LineaClick, AddressOf LoadRowsFromCapture
+            AddHandler GetCaptureControl().LineaDobleClick, AddressOf OpenDetalleFromCapture
+            AddHandler GetMoneyDisplay().Modificado, AddressOf FocusEditControl
+            AddHandler GetCancelButton().Click, AddressOf MoveLineUp
+            AddHandler GetAcceptButton().Click, AddressOf MoveLineDown
+            AddHandler GetButton01().Click, AddressOf OpenPrimarySelection
+            AddHandler GetCheckBox01().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetCheckBox02().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetCheckBox03().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetCheckBox04().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetCheckBox05().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetCheckBox06().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetStockCheckBox().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetActiveCheckBox().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetActiveCheckBox2().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetServiceCheckBox().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetDefaultCheckBox().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetPrimaryCheckBox().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetRadioButton01().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetFirstOptionRadio().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetSecondOptionRadio().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetThirdOptionRadio().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetFourthOptionRadio().CheckedChanged, AddressOf OnControlChanged
+            AddHandler GetFifthOptionRadio().CheckedChanged, AddressOf OnControlChanged
+
         Else
             ' The prepared flag is set before the work runs, so a tab whose preparation fails
             ' partway is not prepared again on a later visit.

@@ -33,13 +33,11 @@ Partial Class frm_alProducto
     Friend Sub SetActiveCheckBox2(ByVal value As System.Windows.Forms.CheckBox)
         ActiveCheckBox2 = value
     End Sub
-    Friend WithEvents AdditionalDefaultCheckBox As New System.Windows.Forms.CheckBox
     Friend Function GetAdditionalDefaultCheckBox() As System.Windows.Forms.CheckBox
-        Return AdditionalDefaultCheckBox
+        Return CheckBox04
     End Function
-    Friend WithEvents AdditionalDescriptionTextBox As New System.Windows.Forms.TextBox
     Friend Function GetAdditionalDescriptionTextBox() As System.Windows.Forms.TextBox
-        Return AdditionalDescriptionTextBox
+        Return TextBox02
     End Function
     Friend Function GetAmountLabel() As System.Windows.Forms.Label
         Return _amountLabel
@@ -273,13 +271,11 @@ Partial Class frm_alProducto
     Friend Function GetHomologTextBox() As System.Windows.Forms.TextBox
         Return HomologTextBox
     End Function
-    Friend WithEvents InvoiceCheckBox As New System.Windows.Forms.CheckBox
     Friend Function GetInvoiceCheckBox() As System.Windows.Forms.CheckBox
-        Return InvoiceCheckBox
+        Return CheckBox04
     End Function
-    Friend WithEvents KeyLabel As New System.Windows.Forms.Label
     Friend Function GetKeyLabel() As System.Windows.Forms.Label
-        Return KeyLabel
+        Return Label07
     End Function
     Friend WithEvents Label01 As System.Windows.Forms.Label
     Friend Function GetLabel01() As System.Windows.Forms.Label
@@ -555,9 +551,8 @@ Partial Class frm_alProducto
     Friend Sub SetRadioButton01(ByVal value As System.Windows.Forms.RadioButton)
         RadioButton01 = value
     End Sub
-    Friend WithEvents ReferenceCheckBox As New System.Windows.Forms.CheckBox
     Friend Function GetReferenceCheckBox() As System.Windows.Forms.CheckBox
-        Return ReferenceCheckBox
+        Return CheckBox04
     End Function
     Friend WithEvents ReferenceLabel As System.Windows.Forms.Label
     Friend Function GetReferenceLabel() As System.Windows.Forms.Label
@@ -573,9 +568,8 @@ Partial Class frm_alProducto
     Friend Sub SetReferencePanel(ByVal value As System.Windows.Forms.Panel)
         ReferencePanel = value
     End Sub
-    Friend WithEvents ReturnAllowedCheckBox As New System.Windows.Forms.CheckBox
     Friend Function GetReturnAllowedCheckBox() As System.Windows.Forms.CheckBox
-        Return ReturnAllowedCheckBox
+        Return PrimaryCheckBox
     End Function
     Friend WithEvents SecondOptionRadio As System.Windows.Forms.RadioButton
     Friend Function GetSecondOptionRadio() As System.Windows.Forms.RadioButton
@@ -764,8 +758,7 @@ Partial Class frm_alProducto
     Friend Sub SetValuePanel(ByVal value As System.Windows.Forms.Panel)
         ValuePanel = value
     End Sub
-    Friend WithEvents WorkflowPanel As New System.Windows.Forms.Panel
     Friend Function GetWorkflowPanel() As System.Windows.Forms.Panel
-        Return WorkflowPanel
+        Return Panel08
     End Function
 End Class
