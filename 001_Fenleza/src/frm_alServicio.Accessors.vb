@@ -6,9 +6,8 @@ Partial Class frm_alServicio
     Friend Function GetActiveCheck() As System.Windows.Forms.CheckBox
         Return ActiveCheck
     End Function
-    Friend WithEvents BrandBox As New System.Windows.Forms.TextBox
     Friend Function GetBrandBox() As System.Windows.Forms.TextBox
-        Return BrandBox
+        Return TextBox6
     End Function
     Friend WithEvents Captura1 As objCaptura.Captura
     Friend Function GetCaptura1() As objCaptura.Captura
@@ -38,13 +37,11 @@ Partial Class frm_alServicio
     Friend Function GetCurrencyDisplay1() As DrataLor.ocxMostrarMoneda
         Return CurrencyDisplay1
     End Function
-    Friend WithEvents DefaultCheck As New System.Windows.Forms.CheckBox
     Friend Function GetDefaultCheck() As System.Windows.Forms.CheckBox
-        Return DefaultCheck
+        Return PrintCheck
     End Function
-    Friend WithEvents DepartmentBox As New System.Windows.Forms.TextBox
     Friend Function GetDepartmentBox() As System.Windows.Forms.TextBox
-        Return DepartmentBox
+        Return TextBox9
     End Function
     Friend Function GetDocumentation() As DrataLor.ocxDocumentacion
         Return Documentation
@@ -77,9 +74,8 @@ Partial Class frm_alServicio
     Friend Function GetNameBox() As System.Windows.Forms.TextBox
         Return NameBox
     End Function
-    Friend WithEvents PackagingBox As New System.Windows.Forms.TextBox
     Friend Function GetPackagingBox() As System.Windows.Forms.TextBox
-        Return PackagingBox
+        Return TextBox9
     End Function
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
@@ -90,9 +86,8 @@ Partial Class frm_alServicio
     Friend Function GetPanel6() As System.Windows.Forms.Panel
         Return Panel6
     End Function
-    Friend WithEvents SalesUnitBox As New System.Windows.Forms.TextBox
     Friend Function GetSalesUnitBox() As System.Windows.Forms.TextBox
-        Return SalesUnitBox
+        Return TextBox6
     End Function
     Friend Function GetSummaryPanel() As System.Windows.Forms.Panel
         Return SummaryPanel

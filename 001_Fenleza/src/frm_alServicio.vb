@@ -132,6 +132,30 @@ Partial Public Class frm_alServicio
             CType(Me.Campos(StringTable.GetString(-943658767)), DrataLor.Estructuras.celCampo).Mensaje.Longitud = 6
             Me.LockCheck.Visible = False
             Call AppGlobals.BuildToolbar(Me.ToolBar, True, False, False, False, True, False, False, True, New EventHandler(AddressOf BarraBotonClick), False, False)
+            AddHandler GetCaptura1().BotonAplicado, AddressOf SelectGeneralOption
+            AddHandler GetCaptura3().BotonAplicado, AddressOf SelectGeneralOption
+            AddHandler GetCaptura1().CampoProcesando, AddressOf ValidateLineDuplicates
+            AddHandler GetCaptura3().CampoProcesando, AddressOf ValidateLineDuplicates
+            AddHandler GetCaptura1().LineaCompleta, AddressOf ValidateCurrentLine
+            AddHandler GetCaptura3().LineaCompleta, AddressOf ValidateCurrentLine
+            AddHandler GetCaptura1().CampoModificado, AddressOf MarkModifiedByControl
+            AddHandler GetCaptura2().CampoModificado, AddressOf MarkModifiedByControl
+            AddHandler GetCaptura3().CampoModificado, AddressOf MarkModifiedByControl
+            AddHandler GetCaptura1().Errores, AddressOf ShowSystemMessage
+            AddHandler GetCaptura2().Errores, AddressOf ShowSystemMessage
+            AddHandler GetCaptura3().Errores, AddressOf ShowSystemMessage
+            AddHandler GetCaptura1().QuitarLinea, AddressOf HandleLineChanged
+            AddHandler GetCaptura2().QuitarLinea, AddressOf HandleLineChanged
+            AddHandler GetCaptura3().QuitarLinea, AddressOf HandleLineChanged
+            AddHandler GetCurrencyDisplay1().Modificado, AddressOf FocusAfterModify
+            AddHandler GetActionButton().Click, AddressOf AlPulsarSeleccion
+            AddHandler GetActiveCheck().CheckedChanged, AddressOf UpdateModifyButtonState
+            AddHandler GetCheckBox1().CheckedChanged, AddressOf UpdateModifyButtonState
+            AddHandler GetCheckBox2().CheckedChanged, AddressOf UpdateModifyButtonState
+            AddHandler CheckBox3.CheckedChanged, AddressOf UpdateModifyButtonState
+            AddHandler SaveCheck.CheckedChanged, AddressOf UpdateModifyButtonState
+            AddHandler GetLockCheck().CheckedChanged, AddressOf UpdateModifyButtonState
+            AddHandler GetDefaultCheck().CheckedChanged, AddressOf UpdateModifyButtonState
 
         Else
             ' The tab is marked as prepared before the work below, so a failure part-way through
