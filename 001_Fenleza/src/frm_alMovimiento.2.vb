@@ -236,5 +236,6 @@ Partial Class frm_alMovimiento
         AddHandler ConfirmButton.Click, AddressOf CancelSerialEdit
         AddHandler GetNewButton().Click, AddressOf OnSerieLoteButtonClick
         AddHandler GetDeleteButton().Click, AddressOf BorrarLineasClick
+        AddHandler Me.Shown, AddressOf HideAccessButtonOnShow
     End Sub
 End Class

@@ -690,7 +690,7 @@ Public Class frm_alPaquete
         MyBase.BorrarPrincipal()
     End Sub
 
-    Private Sub fmMostrar(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub fmMostrar(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Me.accBoton.Hide()
     End Sub
 
@@ -698,7 +698,7 @@ Public Class frm_alPaquete
         Call GeneralHabilitado(mVisible)
     End Sub
 
-    Private Sub chkVenta_Changed(sender As Object, Valor As Boolean)
+    Private Sub chkVenta_Changed(sender As Object, Valor As Boolean) Handles CurrencyDisplay.Modificado
         ObtenerFichas().BotonModificando(1) = True
         Call AppGlobals.Functions.DarFoco(Me.RequiresReviewCheckBox, False)
     End Sub
