@@ -148,6 +148,51 @@ Partial Public Class frm_clCliente
                 AppGlobals.AddToolStripButton("", barra, StringTable.GetString(-943620892), 0, "", StringTable.GetString(-943620876), 0, New EventHandler(AddressOf BarraBotonClick), "", 1)
                 SetToolbar27(barra)
             End If
+            AddHandler GetCaptureControl2().CampoModificado, AddressOf MarkModifiedControl
+            AddHandler PrimaryCapture.CampoModificado, AddressOf MarkModifiedControl
+            AddHandler GetCaptureSource().CampoModificado, AddressOf MarkModifiedControl
+            AddHandler GetCaptureControl().CampoModificado, AddressOf MarkModifiedControl
+            AddHandler FirstAddressCapture.CampoModificado, AddressOf MarkModifiedControl
+            AddHandler SecondAddressCapture.CampoModificado, AddressOf MarkModifiedControl
+            AddHandler GetSecondaryCapture().CampoModificado, AddressOf MarkModifiedControl
+            AddHandler GetCaptureControl2().Errores, AddressOf ShowCaptureError
+            AddHandler PrimaryCapture.Errores, AddressOf ShowCaptureError
+            AddHandler GetCaptureSource().Errores, AddressOf ShowCaptureError
+            AddHandler GetCaptureControl().Errores, AddressOf ShowCaptureError
+            AddHandler FirstAddressCapture.Errores, AddressOf ShowCaptureError
+            AddHandler SecondAddressCapture.Errores, AddressOf ShowCaptureError
+            AddHandler GetSecondaryCapture().Errores, AddressOf ShowCaptureError
+            AddHandler GetCaptureControl2().QuitarLinea, AddressOf MarkLineChanged
+            AddHandler PrimaryCapture.QuitarLinea, AddressOf MarkLineChanged
+            AddHandler GetCaptureSource().QuitarLinea, AddressOf MarkLineChanged
+            AddHandler GetCaptureControl().QuitarLinea, AddressOf MarkLineChanged
+            AddHandler FirstAddressCapture.QuitarLinea, AddressOf MarkLineChanged
+            AddHandler SecondAddressCapture.QuitarLinea, AddressOf MarkLineChanged
+            AddHandler GetSecondaryCapture().QuitarLinea, AddressOf MarkLineChanged
+            AddHandler GetCaptureControl2().BotonAplicado, AddressOf OpenSelection
+            AddHandler GetCaptureControl().BotonAplicado, AddressOf OpenSelection
+            AddHandler GetCaptureControl2().LineaCompleta, AddressOf ProcessLastLine
+            AddHandler GetCaptureControl().LineaCompleta, AddressOf ProcessLastLine
+            AddHandler GetCaptureControl().CampoProcesando, AddressOf ValidateAccountNumber
+            AddHandler GetSecondaryCapture().CampoAplicado, AddressOf ClampPercentage
+            AddHandler FirstOptionList.ItemCheck, AddressOf OnItemCheck
+            AddHandler SecondOptionList.ItemCheck, AddressOf OnItemCheck
+            AddHandler GetRadioOptionOne().CheckedChanged, AddressOf OnOptionCheckedChanged
+            AddHandler GetRadioOptionTwo().CheckedChanged, AddressOf OnOptionCheckedChanged
+            AddHandler GetRefreshTimer39().Tick, AddressOf UpdateSearchIndicators
+            AddHandler Photo38.Click, AddressOf OpenComparison
+            AddHandler GetPhoto37().Click, AddressOf OpenComparison
+            AddHandler GetPhoto36().Click, AddressOf OpenComparison
+            AddHandler GetSaveButton().Click, AddressOf OnSelectionClick
+            AddHandler GetCancelButton2().Click, AddressOf OnRemoveClick
+            AddHandler GetSaveButton().MouseEnter, AddressOf MarkButtonOn
+            AddHandler GetCancelButton2().MouseEnter, AddressOf MarkButtonOn
+            AddHandler GetSaveButton().MouseLeave, AddressOf MarkButtonOff
+            AddHandler GetCancelButton2().MouseLeave, AddressOf MarkButtonOff
+            AddHandler SaveButton2.Click, AddressOf OnAddNewClick
+            AddHandler CancelButton.Click, AddressOf OnEditClick
+            AddHandler GetRecordsGrid().CellDoubleClick, AddressOf OnGridCellDoubleClick
+            AddHandler GetDetailGrid().CellClick, AddressOf OnDetailGridCellClick
         Else
             ' The flag is set before the section is built. A second call for the same section
             ' returns at once, and if building throws, the flag stays set and the build is not

@@ -320,20 +320,20 @@ Partial Public Class frm_clCliente
                 ' Validar que los datos de contacto no estén en blanco.
                 If Not ValidarCeldasCaptura(GetPhoneCapture(), Tab, True) Then
                     ObtenerFichas().BotonSeleccionado(False, False) = 2
-                    GetRequestSource().SelectTab(StringTable.GetString(-943620745), False)
+                    GetRequestSource().SelectByName(StringTable.GetString(-943620745), False)
                     Return False
                 End If
 
                 If Not ValidarCeldasCaptura(GetEmailCapture(), Tab, True) Then
                     ObtenerFichas().BotonSeleccionado(False, False) = 2
-                    GetRequestSource().SelectTab(StringTable.GetString(-943620745), False)
+                    GetRequestSource().SelectByName(StringTable.GetString(-943620745), False)
                     Return False
                 End If
 
                 If Not ValidarCeldasCaptura(GetSecondaryCapture(), Tab, True) Then
                     ObtenerFichas().BotonSeleccionado(False, False) = 2
                     ' The secondary capture lives on a different tab from phone and email.
-                    GetRequestSource().SelectTab(StringTable.GetString(-943658899), False)
+                    GetRequestSource().SelectByName(StringTable.GetString(-943658899), False)
                     Return False
                 End If
 

@@ -8,9 +8,8 @@ Partial Class frm_clCliente
     Friend Function GetActionPanel() As System.Windows.Forms.Panel
         Return ActionPanel
     End Function
-    Friend WithEvents ActionsPanel As New System.Windows.Forms.Panel
     Friend Function GetActionsPanel() As System.Windows.Forms.Panel
-        Return ActionsPanel
+        Return Section28
     End Function
     Friend WithEvents ActiveCheckBox As System.Windows.Forms.CheckBox
     Friend Function GetActiveCheckBox() As System.Windows.Forms.CheckBox
@@ -23,26 +22,23 @@ Partial Class frm_clCliente
     End Function
     Friend WithEvents AddressLabel As System.Windows.Forms.Label
     Friend WithEvents AddressPanel As System.Windows.Forms.Panel
-    Friend AdvanceCapture As Object
     Friend Function GetAdvanceCapture() As Object
-        Return AdvanceCapture
+        Return PrimaryCapture
     End Function
     Friend WithEvents AliasTextBox As New System.Windows.Forms.TextBox
     Friend Function GetAliasTextBox() As System.Windows.Forms.TextBox
         Return AliasTextBox
     End Function
-    Friend WithEvents AlternateCapture As New objCaptura.Captura
     Friend Function GetAlternateCapture() As objCaptura.Captura
-        Return AlternateCapture
+        Return SecondAddressCapture
     End Function
     Friend WithEvents AssociationTextBox As New System.Windows.Forms.TextBox
     Friend Function GetAssociationTextBox() As System.Windows.Forms.TextBox
         Return AssociationTextBox
     End Function
     Friend WithEvents AutoCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents AutoReferenceOption As New System.Windows.Forms.RadioButton
-    Friend Function GetAutoReferenceOption() As System.Windows.Forms.RadioButton
-        Return AutoReferenceOption
+    Friend Function GetAutoReferenceOption() As System.Windows.Forms.CheckBox
+        Return Option06
     End Function
     Friend WithEvents BannerPanel As System.Windows.Forms.Panel
     Friend Function GetBannerPanel() As System.Windows.Forms.Panel
@@ -83,9 +79,8 @@ Partial Class frm_clCliente
     Friend Function GetCaptureControl2() As objCaptura.Captura
         Return CaptureControl2
     End Function
-    Friend WithEvents CapturePanel As New System.Windows.Forms.Panel
     Friend Function GetCapturePanel() As System.Windows.Forms.Panel
-        Return CapturePanel
+        Return HintPanel
     End Function
     Friend WithEvents CaptureSource As objCaptura.Captura
     Friend Function GetCaptureSource() As objCaptura.Captura
@@ -102,9 +97,8 @@ Partial Class frm_clCliente
     Friend WithEvents ChoiceLabel As System.Windows.Forms.Label
     Friend WithEvents CityLabel As System.Windows.Forms.Label
     Friend WithEvents CityTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents ClientCapturePanel As New System.Windows.Forms.Panel
     Friend Function GetClientCapturePanel() As System.Windows.Forms.Panel
-        Return ClientCapturePanel
+        Return Section28
     End Function
     Friend WithEvents ClientColumnHeader As System.Windows.Forms.ColumnHeader
     Friend WithEvents ClientList As System.Windows.Forms.ListView
@@ -113,27 +107,22 @@ Partial Class frm_clCliente
     End Function
     Friend WithEvents CodeLabel As System.Windows.Forms.Label
     Friend WithEvents CodePanel As System.Windows.Forms.Panel
-    Friend WithEvents ConceptsCapture As New objCaptura.Captura
     Friend Function GetConceptsCapture() As objCaptura.Captura
-        Return ConceptsCapture
+        Return PrimaryCapture
     End Function
-    Friend WithEvents ConditionsPanel As New System.Windows.Forms.Panel
     Friend Function GetConditionsPanel() As System.Windows.Forms.Panel
-        Return ConditionsPanel
+        Return ProfilePage
     End Function
-    Friend WithEvents ContactEditor As New ButtonListPanel
     Friend Function GetContactEditor() As ButtonListPanel
-        Return ContactEditor
+        Return PhoneEditor
     End Function
     Friend WithEvents ContactLabel As System.Windows.Forms.Label
     Friend WithEvents ContactPanel As System.Windows.Forms.Panel
-    Friend WithEvents ContactTextBox As New System.Windows.Forms.TextBox
     Friend Function GetContactTextBox() As System.Windows.Forms.TextBox
-        Return ContactTextBox
+        Return PrimaryTextBox
     End Function
-    Friend WithEvents ContactsContainer As New System.Windows.Forms.Panel
     Friend Function GetContactsContainer() As System.Windows.Forms.Panel
-        Return ContactsContainer
+        Return Section28
     End Function
     Friend WithEvents ContentPanel As System.Windows.Forms.Panel
     Friend Function GetContentPanel() As System.Windows.Forms.Panel
@@ -144,9 +133,8 @@ Partial Class frm_clCliente
     Friend Function GetDefaultOption() As System.Windows.Forms.RadioButton
         Return DefaultOption
     End Function
-    Friend WithEvents DetailEditor As New ButtonListPanel
     Friend Function GetDetailEditor() As ButtonListPanel
-        Return DetailEditor
+        Return PhoneEditor
     End Function
     Friend WithEvents DetailGrid As System.Windows.Forms.DataGridView
     Friend Function GetDetailGrid() As System.Windows.Forms.DataGridView
@@ -162,21 +150,17 @@ Partial Class frm_clCliente
     End Function
     Friend WithEvents DetailsPage As System.Windows.Forms.Panel
     Friend WithEvents DetailsPanel As System.Windows.Forms.Panel
-    Friend DiscountEditor As Object
     Friend Function GetDiscountEditor() As Object
-        Return DiscountEditor
+        Return SecondAddressCapture
     End Function
-    Friend WithEvents DocumentsPanel As New System.Windows.Forms.Panel
     Friend Function GetDocumentsPanel() As System.Windows.Forms.Panel
-        Return DocumentsPanel
+        Return OptionsPage
     End Function
-    Friend DueDaysList As Object
     Friend Function GetDueDaysList() As Object
-        Return DueDaysList
+        Return SecondOptionList
     End Function
-    Friend EmailCapture As Object
     Friend Function GetEmailCapture() As Object
-        Return EmailCapture
+        Return SecondAddressCapture
     End Function
     Friend WithEvents EmailTextBox As System.Windows.Forms.TextBox
     Friend Function GetEmailTextBox() As System.Windows.Forms.TextBox
@@ -187,29 +171,25 @@ Partial Class frm_clCliente
         Return EmptyPanel
     End Function
     Friend WithEvents EnabledCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents EntityOption As New System.Windows.Forms.RadioButton
-    Friend Function GetEntityOption() As System.Windows.Forms.RadioButton
-        Return EntityOption
+    Friend Function GetEntityOption() As System.Windows.Forms.CheckBox
+        Return Option08
     End Function
     Friend WithEvents EntryLabel As System.Windows.Forms.Label
     Friend WithEvents EntryPanel As System.Windows.Forms.Panel
     Friend WithEvents EntryTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents EquipmentPanel As New System.Windows.Forms.Panel
     Friend Function GetEquipmentPanel() As System.Windows.Forms.Panel
-        Return EquipmentPanel
+        Return SpacerPanel
     End Function
     Friend WithEvents ErrorLabel As System.Windows.Forms.Label
     Friend WithEvents FaxEditor As ButtonListPanel
     Friend Function GetFaxEditor() As ButtonListPanel
         Return FaxEditor
     End Function
-    Friend WithEvents FieldPanelContainer As New System.Windows.Forms.Panel
     Friend Function GetFieldPanelContainer() As System.Windows.Forms.Panel
-        Return FieldPanelContainer
+        Return Section28
     End Function
-    Friend WithEvents FieldsPanel As New System.Windows.Forms.Panel
     Friend Function GetFieldsPanel() As System.Windows.Forms.Panel
-        Return FieldsPanel
+        Return Section28
     End Function
     Friend WithEvents FilterPanel As System.Windows.Forms.Panel
     Friend Function GetFilterPanel() As System.Windows.Forms.Panel
@@ -218,14 +198,12 @@ Partial Class frm_clCliente
     Friend WithEvents FilterPanel2 As System.Windows.Forms.Panel
     Friend WithEvents FirstAddressCapture As objCaptura.Captura
     Friend WithEvents FirstAddressLabel As System.Windows.Forms.Label
-    Friend WithEvents FirstAssignmentCapture As New objCaptura.Captura
     Friend Function GetFirstAssignmentCapture() As objCaptura.Captura
-        Return FirstAssignmentCapture
+        Return FirstAddressCapture
     End Function
     Friend WithEvents FirstChoiceRadio As System.Windows.Forms.RadioButton
-    Friend FirstDaysList As Object
     Friend Function GetFirstDaysList() As Object
-        Return FirstDaysList
+        Return FirstOptionList
     End Function
     Friend WithEvents FirstLineLabel As System.Windows.Forms.Label
     Friend WithEvents FirstLineTextBox As System.Windows.Forms.TextBox
@@ -247,30 +225,26 @@ Partial Class frm_clCliente
         Return FooterPanel2
     End Function
     Friend WithEvents FourthChoiceRadio As System.Windows.Forms.RadioButton
-    Friend FreeFieldsCapture As Object
     Friend Function GetFreeFieldsCapture() As Object
-        Return FreeFieldsCapture
+        Return PrimaryCapture
     End Function
     Friend WithEvents FrequencyPanel As New System.Windows.Forms.Panel
     Friend Function GetFrequencyPanel() As System.Windows.Forms.Panel
         Return FrequencyPanel
     End Function
-    Friend WithEvents GeneralPanel As New System.Windows.Forms.Panel
     Friend Function GetGeneralPanel() As System.Windows.Forms.Panel
-        Return GeneralPanel
+        Return DetailsPage
     End Function
     Friend WithEvents GeneralSource As New ActivityDetailControl
     Friend Function GetGeneralSource() As ActivityDetailControl
         Return GeneralSource
     End Function
     Friend WithEvents GeneralTab As System.Windows.Forms.Panel
-    Friend WithEvents GeneralTextBox As New System.Windows.Forms.TextBox
     Friend Function GetGeneralTextBox() As System.Windows.Forms.TextBox
-        Return GeneralTextBox
+        Return ThirdLineTextBox
     End Function
-    Friend WithEvents GeneralToolsPanel As New System.Windows.Forms.Panel
     Friend Function GetGeneralToolsPanel() As System.Windows.Forms.Panel
-        Return GeneralToolsPanel
+        Return DetailsPage
     End Function
     Friend WithEvents GridPanel As System.Windows.Forms.Panel
     Friend Function GetGridPanel() As System.Windows.Forms.Panel
@@ -281,13 +255,11 @@ Partial Class frm_clCliente
     Friend WithEvents HeaderPanel2 As System.Windows.Forms.Panel
     Friend WithEvents Hint40 As System.Windows.Forms.ToolTip
     Friend WithEvents HintPanel As System.Windows.Forms.Panel
-    Friend WithEvents HistoryCapture As New objCaptura.Captura
     Friend Function GetHistoryCapture() As objCaptura.Captura
-        Return HistoryCapture
+        Return SecondAddressCapture
     End Function
-    Friend WithEvents HistoryPanel As New System.Windows.Forms.Panel
     Friend Function GetHistoryPanel() As System.Windows.Forms.Panel
-        Return HistoryPanel
+        Return SpacerPanel
     End Function
     Friend WithEvents ImagePanel As System.Windows.Forms.Panel
     Friend Function GetImagePanel() As System.Windows.Forms.Panel
@@ -323,41 +295,34 @@ Partial Class frm_clCliente
     Friend Function GetLegalNameInput() As Object
         Return LegalNameInput
     End Function
-    Friend WithEvents ListsPanel As New System.Windows.Forms.Panel
     Friend Function GetListsPanel() As System.Windows.Forms.Panel
-        Return ListsPanel
+        Return HeaderPanel
     End Function
-    Friend WithEvents LocationPanel As New System.Windows.Forms.Panel
     Friend Function GetLocationPanel() As System.Windows.Forms.Panel
-        Return LocationPanel
+        Return Section28
     End Function
     Friend WithEvents LogoPanel As System.Windows.Forms.Panel
     Friend WithEvents MainPanel As System.Windows.Forms.Panel
     Friend WithEvents MarginPanel As System.Windows.Forms.Panel
-    Friend WithEvents MaternalSurnameBox As New System.Windows.Forms.TextBox
     Friend Function GetMaternalSurnameBox() As System.Windows.Forms.TextBox
-        Return MaternalSurnameBox
+        Return SecondLineTextBox
     End Function
-    Friend MaxWidthControl As Object
     Friend Function GetMaxWidthControl() As Object
-        Return MaxWidthControl
+        Return CaptureControl2
     End Function
     Friend WithEvents MessageLabel As System.Windows.Forms.Label
-    Friend WithEvents MessagesPanel As New System.Windows.Forms.Panel
     Friend Function GetMessagesPanel() As System.Windows.Forms.Panel
-        Return MessagesPanel
+        Return ImagePanel
     End Function
     Friend WithEvents MobileEditor As ButtonListPanel
     Friend Function GetMobileEditor() As ButtonListPanel
         Return MobileEditor
     End Function
-    Friend NameCheckIcon As Object
     Friend Function GetNameCheckIcon() As Object
-        Return NameCheckIcon
+        Return Photo38
     End Function
-    Friend NameInput As Object
     Friend Function GetNameInput() As Object
-        Return NameInput
+        Return PrimaryCapture
     End Function
     Friend WithEvents NameLabel As System.Windows.Forms.Label
     Friend WithEvents NameTextBox As System.Windows.Forms.TextBox
@@ -373,9 +338,8 @@ Partial Class frm_clCliente
     Friend Function GetNextCodeLabel() As System.Windows.Forms.Label
         Return NextCodeLabel
     End Function
-    Friend WithEvents NifTextBox As New System.Windows.Forms.TextBox
     Friend Function GetNifTextBox() As System.Windows.Forms.TextBox
-        Return NifTextBox
+        Return PrimaryTextBox
     End Function
     Friend WithEvents NotesPanel As System.Windows.Forms.Panel
     Friend Function GetNotesPanel() As System.Windows.Forms.Panel
@@ -409,32 +373,26 @@ Partial Class frm_clCliente
     End Function
     Friend WithEvents OptionCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents OptionLabel As System.Windows.Forms.Label
-    Friend OptionTwoDetail As Object
     Friend Function GetOptionTwoDetail() As Object
-        Return OptionTwoDetail
+        Return TypeOptionPanel
     End Function
     Friend WithEvents OptionsCaption As System.Windows.Forms.Label
     Friend WithEvents OptionsPage As System.Windows.Forms.Panel
     Friend WithEvents OptionsPanel As System.Windows.Forms.Panel
-    Friend WithEvents OriginRegionGroup As New System.Windows.Forms.GroupBox
-    Friend Function GetOriginRegionGroup() As System.Windows.Forms.GroupBox
-        Return OriginRegionGroup
+    Friend Function GetOriginRegionGroup() As System.Windows.Forms.Panel
+        Return TypeOptionPanel
     End Function
-    Friend WithEvents OtherDataPanel As New System.Windows.Forms.Panel
     Friend Function GetOtherDataPanel() As System.Windows.Forms.Panel
-        Return OtherDataPanel
+        Return HeaderPanel2
     End Function
-    Friend WithEvents PaternalSurnameBox As New System.Windows.Forms.TextBox
     Friend Function GetPaternalSurnameBox() As System.Windows.Forms.TextBox
-        Return PaternalSurnameBox
+        Return FirstLineTextBox
     End Function
-    Friend PaymentDaysList As Object
     Friend Function GetPaymentDaysList() As Object
-        Return PaymentDaysList
+        Return FirstOptionList
     End Function
-    Friend PhoneCapture As Object
     Friend Function GetPhoneCapture() As Object
-        Return PhoneCapture
+        Return FirstAddressCapture
     End Function
     Friend WithEvents PhoneEditor As ButtonListPanel
     Friend Function GetPhoneEditor() As ButtonListPanel
@@ -443,9 +401,8 @@ Partial Class frm_clCliente
     Friend WithEvents PhoneLabel As System.Windows.Forms.Label
     Friend WithEvents PhonePanel As System.Windows.Forms.Panel
     Friend WithEvents PhoneTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents PhonesPanel As New System.Windows.Forms.Panel
     Friend Function GetPhonesPanel() As System.Windows.Forms.Panel
-        Return PhonesPanel
+        Return FilterPanel2
     End Function
     Friend WithEvents Photo36 As System.Windows.Forms.PictureBox
     Friend Function GetPhoto36() As System.Windows.Forms.PictureBox
@@ -460,17 +417,15 @@ Partial Class frm_clCliente
     Friend Function GetPreviewPanel() As System.Windows.Forms.Panel
         Return PreviewPanel
     End Function
-    Friend PriceEditor As Object
     Friend Function GetPriceEditor() As Object
-        Return PriceEditor
+        Return FirstAddressCapture
     End Function
     Friend WithEvents PrimaryCapture As objCaptura.Captura
     Friend Function GetPrimaryCapture() As objCaptura.Captura
-        Return PrimaryCapture
+        Return FirstAddressCapture
     End Function
-    Friend PrimaryOptions As Object
     Friend Function GetPrimaryOptions() As Object
-        Return PrimaryOptions
+        Return FirstOptionList
     End Function
     Friend WithEvents PrimaryTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ProfilePage As System.Windows.Forms.Panel
@@ -505,9 +460,8 @@ Partial Class frm_clCliente
     Friend Sub SetRecordsGrid(ByVal value As System.Windows.Forms.DataGridView)
         RecordsGrid = value
     End Sub
-    Friend ReferenceCapture As Object
     Friend Function GetReferenceCapture() As Object
-        Return ReferenceCapture
+        Return PrimaryCapture
     End Function
     Friend WithEvents ReferenceCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents ReferenceLabel As System.Windows.Forms.Label
@@ -527,13 +481,11 @@ Partial Class frm_clCliente
     Friend Function GetReportPanel() As System.Windows.Forms.Panel
         Return ReportPanel
     End Function
-    Friend RequestSource As Object
-    Friend Function GetRequestSource() As Object
-        Return RequestSource
+    Friend Function GetRequestSource() As ButtonListPanel
+        Return PhoneEditor
     End Function
-    Friend WithEvents RfcTextBox As New System.Windows.Forms.TextBox
     Friend Function GetRfcTextBox() As System.Windows.Forms.TextBox
-        Return RfcTextBox
+        Return PrimaryTextBox
     End Function
     Friend WithEvents SaveButton As System.Windows.Forms.Button
     Friend Function GetSaveButton() As System.Windows.Forms.Button
@@ -558,14 +510,12 @@ Partial Class frm_clCliente
     End Property
     Friend WithEvents SecondAddressCapture As objCaptura.Captura
     Friend WithEvents SecondAddressLabel As System.Windows.Forms.Label
-    Friend SecondAssignmentCapture As Object
     Friend Function GetSecondAssignmentCapture() As Object
-        Return SecondAssignmentCapture
+        Return SecondAddressCapture
     End Function
     Friend WithEvents SecondChoiceRadio As System.Windows.Forms.RadioButton
-    Friend SecondDaysList As Object
     Friend Function GetSecondDaysList() As Object
-        Return SecondDaysList
+        Return SecondOptionList
     End Function
     Friend WithEvents SecondLineLabel As System.Windows.Forms.Label
     Friend WithEvents SecondLineTextBox As System.Windows.Forms.TextBox
@@ -582,14 +532,12 @@ Partial Class frm_clCliente
     Friend Function GetSecondaryCapture() As objCaptura.Captura
         Return SecondaryCapture
     End Function
-    Friend SecondaryCaptureSource As Object
     Friend Function GetSecondaryCaptureSource() As Object
-        Return SecondaryCaptureSource
+        Return PrimaryCapture
     End Function
     Friend WithEvents SecondaryLabel As System.Windows.Forms.Label
-    Friend SecondaryOptions As Object
     Friend Function GetSecondaryOptions() As Object
-        Return SecondaryOptions
+        Return SecondOptionList
     End Function
     Friend WithEvents SecondaryTextBox As System.Windows.Forms.TextBox
     Friend WithEvents Section03 As System.Windows.Forms.Panel
@@ -651,9 +599,8 @@ Partial Class frm_clCliente
     Friend WithEvents SpacerPanel As System.Windows.Forms.Panel
     Friend WithEvents StatusLabel As System.Windows.Forms.Label
     Friend WithEvents StatusLabel2 As System.Windows.Forms.Label
-    Friend StreetInput As Object
     Friend Function GetStreetInput() As Object
-        Return StreetInput
+        Return PrimaryCapture
     End Function
     Friend WithEvents SummaryCaption As System.Windows.Forms.Label
     Friend WithEvents SummaryPanel As System.Windows.Forms.Panel
@@ -669,17 +616,14 @@ Partial Class frm_clCliente
     Friend Function GetSurname2Input() As Object
         Return Surname2Input
     End Function
-    Friend WithEvents SurnameTextBox As New System.Windows.Forms.TextBox
     Friend Function GetSurnameTextBox() As System.Windows.Forms.TextBox
-        Return SurnameTextBox
+        Return ThirdLineTextBox
     End Function
-    Friend TaskCapture1 As Object
     Friend Function GetTaskCapture1() As Object
-        Return TaskCapture1
+        Return FirstAddressCapture
     End Function
-    Friend TaskCapture2 As Object
     Friend Function GetTaskCapture2() As Object
-        Return TaskCapture2
+        Return SecondAddressCapture
     End Function
     Friend WithEvents TasksPanel As New ButtonListPanel
     Friend Function GetTasksPanel() As ButtonListPanel
@@ -690,17 +634,15 @@ Partial Class frm_clCliente
         Return TaxCheckBox
     End Function
     Friend WithEvents TaxLabel As System.Windows.Forms.Label
-    Friend WithEvents TaxRateTextBox As New System.Windows.Forms.TextBox
     Friend Function GetTaxRateTextBox() As System.Windows.Forms.TextBox
-        Return TaxRateTextBox
+        Return PrimaryTextBox
     End Function
     Friend WithEvents TaxTextBox As System.Windows.Forms.TextBox
     Friend Function GetTaxTextBox() As System.Windows.Forms.TextBox
         Return TaxTextBox
     End Function
-    Friend WithEvents TemplateLabel As New System.Windows.Forms.Label
     Friend Function GetTemplateLabel() As System.Windows.Forms.Label
-        Return TemplateLabel
+        Return CaptionLabel
     End Function
     Friend WithEvents TemplateTextBox As New System.Windows.Forms.TextBox
     Friend Function GetTemplateTextBox() As System.Windows.Forms.TextBox
@@ -711,9 +653,8 @@ Partial Class frm_clCliente
     Friend WithEvents ThirdLineTextBox As System.Windows.Forms.TextBox
     Friend WithEvents TitleLabel As System.Windows.Forms.Label
     Friend WithEvents TitleLabel2 As System.Windows.Forms.Label
-    Friend ToolTipProvider As Object
     Friend Function GetToolTipProvider() As Object
-        Return ToolTipProvider
+        Return Hint40
     End Function
     Friend WithEvents Toolbar27 As System.Windows.Forms.ToolStrip
     Friend Function GetToolbar27() As System.Windows.Forms.ToolStrip
@@ -739,13 +680,11 @@ Partial Class frm_clCliente
         Return TradeNameInput
     End Function
     Friend WithEvents TypeOptionPanel As System.Windows.Forms.Panel
-    Friend WithEvents TypesCapture As New objCaptura.Captura
     Friend Function GetTypesCapture() As objCaptura.Captura
-        Return TypesCapture
+        Return PrimaryCapture
     End Function
-    Friend WithEvents VisitsCapture As New objCaptura.Captura
     Friend Function GetVisitsCapture() As objCaptura.Captura
-        Return VisitsCapture
+        Return FirstAddressCapture
     End Function
     Friend WithEvents ZipLabel As System.Windows.Forms.Label
     Friend WithEvents ZipTextBox As System.Windows.Forms.TextBox
