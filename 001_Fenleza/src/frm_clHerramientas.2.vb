@@ -43,6 +43,14 @@ Partial Public Class frm_clHerramientas
         Call SecondaryHourSelector.Cargar()
         Call PrimaryHourSelector.Cargar()
 
+        AddHandler GetCaptureControl().BotonAplicado, AddressOf SeleccionarLineasCaptura
+        AddHandler GetCaptureControl().Errores, AddressOf MostrarErrorCaptura
+        AddHandler GetCaptureControl().LineaCompleta, AddressOf ValidarYAgregarLinea
+        AddHandler GetCaptureControl().QuitarLinea, AddressOf MarcarHabilitado
+        AddHandler GetSixthDatePicker().ValueChanged, AddressOf UpdateFromDatePickerMinimum
+        AddHandler GetFourthDatePicker().ValueChanged, AddressOf UpdateToDatePickerMinimum
+        AddHandler GetPrimaryGrid().CellClick, AddressOf HandleCellClick
+
         Call AppGlobals.AddToolStripSeparator(tolOpciones, StringTable.GetString(-943682002), String.Empty)
         Call AppGlobals.AddToolStripButton(String.Empty, tolOpciones, StringTable.GetString(-943681577), 24, StringTable.GetString(-943673723), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
         Call AppGlobals.AddToolStripSeparator(tolOpciones, StringTable.GetString(-943671815), String.Empty)

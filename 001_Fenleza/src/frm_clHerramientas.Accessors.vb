@@ -44,9 +44,8 @@ Partial Class frm_clHerramientas
     Friend Function GetCommentTextBox() As System.Windows.Forms.TextBox
         Return CommentTextBox
     End Function
-    Friend WithEvents ContactsPanel As New System.Windows.Forms.Panel
     Friend Function GetContactsPanel() As System.Windows.Forms.Panel
-        Return ContactsPanel
+        Return pnDepuraciones
     End Function
     Friend WithEvents ContentManagerPanel As New System.Windows.Forms.Panel
     Friend Function GetContentManagerPanel() As System.Windows.Forms.Panel
@@ -94,25 +93,21 @@ Partial Class frm_clHerramientas
     Friend Function GetEntryDatePicker() As System.Windows.Forms.DateTimePicker
         Return EntryDatePicker
     End Function
-    Friend EntryExtraFieldsList As Object
-    Friend Function GetEntryExtraFieldsList() As Object
-        Return EntryExtraFieldsList
+    Friend Function GetEntryExtraFieldsList() As System.Windows.Forms.Button
+        Return PreparedByButton
     End Function
-    Friend ExitContentManager As Object
-    Friend Function GetExitContentManager() As Object
-        Return ExitContentManager
+    Friend Function GetExitContentManager() As System.Windows.Forms.Button
+        Return ObjectWorkflowButton
     End Function
     Friend WithEvents ExitHourSelector As New DrataLor.ocxSeleccionarHora
     Friend Function GetExitHourSelector() As DrataLor.ocxSeleccionarHora
         Return ExitHourSelector
     End Function
-    Friend ExitManufactureControl As Object
-    Friend Function GetExitManufactureControl() As Object
-        Return ExitManufactureControl
+    Friend Function GetExitManufactureControl() As System.Windows.Forms.Button
+        Return NotifyObjectButton
     End Function
-    Friend WithEvents ExitPanel As New System.Windows.Forms.Panel
     Friend Function GetExitPanel() As System.Windows.Forms.Panel
-        Return ExitPanel
+        Return pnCapturas
     End Function
     Friend WithEvents ExitSmsRadioButton As New System.Windows.Forms.RadioButton
     Friend Function GetExitSmsRadioButton() As System.Windows.Forms.RadioButton
@@ -205,9 +200,8 @@ Partial Class frm_clHerramientas
     Friend Function GetLogTypeButton() As System.Windows.Forms.Button
         Return LogTypeButton
     End Function
-    Friend WithEvents MainContentPanel As New System.Windows.Forms.Panel
-    Friend Function GetMainContentPanel() As System.Windows.Forms.Panel
-        Return MainContentPanel
+    Friend Function GetMainContentPanel() As System.Windows.Forms.Button
+        Return NotifyWorkflowButton
     End Function
     Friend WithEvents ManualDateRadioButton As New System.Windows.Forms.RadioButton
     Friend Function GetManualDateRadioButton() As System.Windows.Forms.RadioButton
@@ -288,21 +282,17 @@ Partial Class frm_clHerramientas
     Friend Function GetRadioWeekly() As System.Windows.Forms.RadioButton
         Return RadioWeekly
     End Function
-    Friend ReceptionContentManager As Object
-    Friend Function GetReceptionContentManager() As Object
-        Return ReceptionContentManager
+    Friend Function GetReceptionContentManager() As System.Windows.Forms.Button
+        Return ReviewWorkflowButton
     End Function
-    Friend ReceptionExpiryControl As Object
-    Friend Function GetReceptionExpiryControl() As Object
-        Return ReceptionExpiryControl
+    Friend Function GetReceptionExpiryControl() As System.Windows.Forms.Button
+        Return ReviewTypeButton
     End Function
-    Friend ReceptionManufactureControl As Object
-    Friend Function GetReceptionManufactureControl() As Object
-        Return ReceptionManufactureControl
+    Friend Function GetReceptionManufactureControl() As System.Windows.Forms.Button
+        Return ObjectButton
     End Function
-    Friend WithEvents ReceptionPanel As New System.Windows.Forms.Panel
     Friend Function GetReceptionPanel() As System.Windows.Forms.Panel
-        Return ReceptionPanel
+        Return pnImportaciones
     End Function
     Friend WithEvents ReceptionReferencesLabel As New System.Windows.Forms.Label
     Friend Function GetReceptionReferencesLabel() As System.Windows.Forms.Label
@@ -312,9 +302,8 @@ Partial Class frm_clHerramientas
     Friend Function GetRecipientsList() As Object
         Return RecipientsList
     End Function
-    Friend WithEvents RecordToolStrip As New System.Windows.Forms.ToolStrip
     Friend Function GetRecordToolStrip() As System.Windows.Forms.ToolStrip
-        Return RecordToolStrip
+        Return tsBarra
     End Function
     Friend WithEvents ReportListView As New System.Windows.Forms.ListView
     Friend Function GetReportListView() As System.Windows.Forms.ListView
