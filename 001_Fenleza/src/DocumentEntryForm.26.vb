@@ -28,7 +28,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 ObtenerFichas().BotonModificando(1) = True
 
             Case 2
-                GetButton02().Text = oValor.ColN(1)
+                GetBankAccountButton().Text = oValor.ColN(1)
                 ' Indice -1 clears the issuing bank data but leaves Configurado as it was.
                 If oValor.Indice = -1 Then
                     _fiscalComplement.BancoEmisor = String.Empty

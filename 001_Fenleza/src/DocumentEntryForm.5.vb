@@ -43,6 +43,30 @@ Partial Friend NotInheritable Class DocumentEntryForm
         AddHandler GetCapturaControl().LineaCompleta, AddressOf EnsureTrailingLine
         AddHandler GetCapturaControl().QuitarLinea, AddressOf HandleLineRemoval
         AddHandler GetCapturaControl().LineaEliminada, AddressOf RefreshAfterLineChange
+        AddHandler GetSecondCapturaControl().BotonAplicado, AddressOf ValidateDateField
+        AddHandler GetSecondCapturaControl().CampoAplicado, AddressOf FormatUpperField
+        AddHandler GetSecondCapturaControl().QuitarLinea, AddressOf UpdateSerialFlags
+        AddHandler GetSecondCapturaControl().LineaEliminada, AddressOf RenumberLines
+        AddHandler GetCustomerCodeControl().Modificado, AddressOf HandleButtonClick
+        AddHandler GetDocumentFolioControl().Modificado, AddressOf HandleButtonClick
+        AddHandler GetPaymentMethodControl().Modificado, AddressOf HandleButtonClick
+        AddHandler GetSecondPersonalControl().Modificado, AddressOf HandleButtonClick
+        AddHandler GetCurrencyDisplayControl().Modificado, AddressOf HandleButtonClick
+        AddHandler GetConceptDocument().Modificado, AddressOf HandleButtonClick
+        AddHandler GetFirstButton().Click, AddressOf FocusValueColumn_Click
+        AddHandler GetSecondButton().Click, AddressOf FocusValueColumn_Click
+        AddHandler GetThirdButton().Click, AddressOf ApplyValue_Click
+        AddHandler GetCancelButton().Click, AddressOf FocusSerieColumn_Click
+        AddHandler GetDeleteButton().Click, AddressOf FocusSerieColumn_Click
+        AddHandler GetConfirmButton().Click, AddressOf ApplyLines_Click
+        AddHandler GetSaveButton().Click, AddressOf OpenSerieLote_Click
+        AddHandler GetExtraButton().Click, AddressOf ClearSerialLotesClick
+        AddHandler GetButton01().Click, AddressOf OnActionButtonClick
+        AddHandler GetButton05().Click, AddressOf OnActionButtonClick
+        AddHandler GetButton02().Click, AddressOf HandleDateButtonClick
+        AddHandler GetButton03().Click, AddressOf HandleDateButtonClick
+        AddHandler GetPrintButton().Click, AddressOf ProcesarClicPago
+        AddHandler GetButton04().Click, AddressOf EditComplement
 
     End Sub
 

@@ -21,9 +21,8 @@ Partial Class DocumentEntryForm
     Friend Sub SetBalanceLabel(ByVal value As System.Windows.Forms.Label)
         BalanceLabel = value
     End Sub
-    Friend WithEvents BankAccountButton As New System.Windows.Forms.Button
     Friend Function GetBankAccountButton() As System.Windows.Forms.Button
-        Return BankAccountButton
+        Return Button05
     End Function
     Friend WithEvents Button01 As System.Windows.Forms.Button
     Friend Function GetButton01() As System.Windows.Forms.Button
@@ -101,9 +100,8 @@ Partial Class DocumentEntryForm
     Friend Sub SetClientCode(ByVal value As DrataLor.ocxCodigoCliente)
         ClientCode = value
     End Sub
-    Friend ClientNameControl As Object
-    Friend Function GetClientNameControl() As Object
-        Return ClientNameControl
+    Friend Function GetClientNameControl() As System.Windows.Forms.Label
+        Return CustomerLabel
     End Function
     Friend WithEvents CodeLabel As System.Windows.Forms.Label
     Friend Function GetCodeLabel() As System.Windows.Forms.Label
@@ -182,9 +180,8 @@ Partial Class DocumentEntryForm
     Friend Sub SetDeleteButton(ByVal value As System.Windows.Forms.Button)
         DeleteButton = value
     End Sub
-    Friend WithEvents DepositoryDeliveryDateButton As New System.Windows.Forms.Button
     Friend Function GetDepositoryDeliveryDateButton() As System.Windows.Forms.Button
-        Return DepositoryDeliveryDateButton
+        Return Button02
     End Function
     Friend WithEvents DetailPanel As System.Windows.Forms.Panel
     Friend Function GetDetailPanel() As System.Windows.Forms.Panel
@@ -217,13 +214,11 @@ Partial Class DocumentEntryForm
     Friend Function GetExtraButton() As System.Windows.Forms.Button
         Return ExtraButton
     End Function
-    Friend ExtraColumnsControl As Object
-    Friend Function GetExtraColumnsControl() As Object
-        Return ExtraColumnsControl
+    Friend Function GetExtraColumnsControl() As System.Windows.Forms.Panel
+        Return Panel12
     End Function
-    Friend WithEvents ExtrasPanel As New System.Windows.Forms.Panel
     Friend Function GetExtrasPanel() As System.Windows.Forms.Panel
-        Return ExtrasPanel
+        Return OptionsPanel
     End Function
     Friend WithEvents FilterPanel As System.Windows.Forms.Panel
     Friend Function GetFilterPanel() As System.Windows.Forms.Panel
@@ -239,9 +234,8 @@ Partial Class DocumentEntryForm
     Friend Sub SetFirstButton(ByVal value As System.Windows.Forms.Button)
         FirstButton = value
     End Sub
-    Friend WithEvents FirstDateButton As New System.Windows.Forms.Button
     Friend Function GetFirstDateButton() As System.Windows.Forms.Button
-        Return FirstDateButton
+        Return Button03
     End Function
     Friend Function GetFiscalCatalog() As DrataLor.ocxCatalogoFiscal
         Return _fiscalCatalog
@@ -249,9 +243,8 @@ Partial Class DocumentEntryForm
     Friend Sub SetFiscalCatalog(ByVal value As DrataLor.ocxCatalogoFiscal)
         _fiscalCatalog = value
     End Sub
-    Friend WithEvents FiscalComplementButton As New System.Windows.Forms.Button
     Friend Function GetFiscalComplementButton() As System.Windows.Forms.Button
-        Return FiscalComplementButton
+        Return Button05
     End Function
     Friend WithEvents FooterPanel As System.Windows.Forms.Panel
     Friend Function GetFooterPanel() As System.Windows.Forms.Panel
@@ -407,17 +400,14 @@ Partial Class DocumentEntryForm
     Friend Sub SetNotesPanel(ByVal value As System.Windows.Forms.Panel)
         NotesPanel = value
     End Sub
-    Friend WithEvents NotesTextBox As New System.Windows.Forms.TextBox
     Friend Function GetNotesTextBox() As System.Windows.Forms.TextBox
-        Return NotesTextBox
+        Return TextBox02
     End Function
-    Friend ObservationsControl As Object
-    Friend Function GetObservationsControl() As Object
-        Return ObservationsControl
+    Friend Function GetObservationsControl() As System.Windows.Forms.TextBox
+        Return TextBox02
     End Function
-    Friend WithEvents ObservationsTextBox As New System.Windows.Forms.TextBox
     Friend Function GetObservationsTextBox() As System.Windows.Forms.TextBox
-        Return ObservationsTextBox
+        Return TextBox02
     End Function
     Friend WithEvents OptionCheckBox As System.Windows.Forms.CheckBox
     Friend Function GetOptionCheckBox() As System.Windows.Forms.CheckBox
@@ -590,9 +580,8 @@ Partial Class DocumentEntryForm
     Friend Sub SetPrintButton(ByVal value As System.Windows.Forms.Button)
         PrintButton = value
     End Sub
-    Friend WithEvents ProvisionDateButton As New System.Windows.Forms.Button
     Friend Function GetProvisionDateButton() As System.Windows.Forms.Button
-        Return ProvisionDateButton
+        Return Button03
     End Function
     Friend WithEvents RecordSource As ContentHost
     Friend Function GetRecordSource() As ContentHost
@@ -601,9 +590,8 @@ Partial Class DocumentEntryForm
     Friend Sub SetRecordSource(ByVal value As ContentHost)
         RecordSource = value
     End Sub
-    Friend Reference2Control As Object
-    Friend Function GetReference2Control() As Object
-        Return Reference2Control
+    Friend Function GetReference2Control() As System.Windows.Forms.TextBox
+        Return TextBox03
     End Function
     Friend WithEvents ReferenceLabel As System.Windows.Forms.Label
     Friend Function GetReferenceLabel() As System.Windows.Forms.Label
@@ -640,9 +628,8 @@ Partial Class DocumentEntryForm
     Friend Sub SetSecondCapturaControl(ByVal value As objCaptura.Captura)
         SecondCapturaControl = value
     End Sub
-    Friend WithEvents SecondDateButton As New System.Windows.Forms.Button
     Friend Function GetSecondDateButton() As System.Windows.Forms.Button
-        Return SecondDateButton
+        Return Button02
     End Function
     Friend WithEvents SecondPersonalControl As DrataLor.ocxPersonal
     Friend Function GetSecondPersonalControl() As DrataLor.ocxPersonal
@@ -651,13 +638,11 @@ Partial Class DocumentEntryForm
     Friend Sub SetSecondPersonalControl(ByVal value As DrataLor.ocxPersonal)
         SecondPersonalControl = value
     End Sub
-    Friend SeriesFirstTagControl As Object
-    Friend Function GetSeriesFirstTagControl() As Object
-        Return SeriesFirstTagControl
+    Friend Function GetSeriesFirstTagControl() As System.Windows.Forms.Button
+        Return Button03
     End Function
-    Friend SeriesSecondTagControl As Object
-    Friend Function GetSeriesSecondTagControl() As Object
-        Return SeriesSecondTagControl
+    Friend Function GetSeriesSecondTagControl() As System.Windows.Forms.Button
+        Return Button02
     End Function
     Friend WithEvents SidePanel As System.Windows.Forms.Panel
     Friend Function GetSidePanel() As System.Windows.Forms.Panel
@@ -729,9 +714,8 @@ Partial Class DocumentEntryForm
     Friend Sub SetValidationState(ByVal value As DateDisplay)
         ValidationState = value
     End Sub
-    Friend WithEvents VehicleTextBox As New System.Windows.Forms.TextBox
     Friend Function GetVehicleTextBox() As System.Windows.Forms.TextBox
-        Return VehicleTextBox
+        Return TextBox03
     End Function
     Friend WithEvents VisibilityPanel As System.Windows.Forms.Panel
     Friend Function GetVisibilityPanel() As System.Windows.Forms.Panel
@@ -740,8 +724,7 @@ Partial Class DocumentEntryForm
     Friend Sub SetVisibilityPanel(ByVal value As System.Windows.Forms.Panel)
         VisibilityPanel = value
     End Sub
-    Friend WorkGroupControl As Object
-    Friend Function GetWorkGroupControl() As Object
-        Return WorkGroupControl
+    Friend Function GetWorkGroupControl() As DrataLor.ocxFormaPago
+        Return PaymentMethodControl
     End Function
 End Class
