@@ -54,6 +54,23 @@ Partial Public Class frm_cmCompra
         AddHandler GetCaptureControl().LineaCompleta, AddressOf ValidateRowAndAppend
         AddHandler GetCaptureControl().QuitarLinea, AddressOf CheckRowCommission
         AddHandler GetCaptureControl().LineaEliminada, AddressOf OnLineCountChanged
+        AddHandler GetLineCaptureControl().BotonAplicado, AddressOf ValidateDateCell
+        AddHandler GetLineCaptureControl().CampoAplicado, AddressOf HandleCellChanged
+        AddHandler GetLineCaptureControl().QuitarLinea, AddressOf ComputeSerialFlags
+        AddHandler GetLineCaptureControl().LineaEliminada, AddressOf NumberLines
+        AddHandler GetCustomerCodeControl().Modificado, AddressOf HandleToolbarAction
+        AddHandler GetDocumentFolioControl().Modificado, AddressOf HandleToolbarAction
+        AddHandler GetPaymentMethodControl().Modificado, AddressOf HandleToolbarAction
+        AddHandler SaveButton.Click, AddressOf OnShowLayoutClick
+        AddHandler TopCancelButton.Click, AddressOf OnShowLayoutClick
+        AddHandler PrintButton.Click, AddressOf OnActionOneClick
+        AddHandler DeleteButton.Click, AddressOf OnCancelClick
+        AddHandler OkButton.Click, AddressOf OnCancelClick
+        AddHandler CloseButton.Click, AddressOf OnActionTwoClick
+        AddHandler GetNewButton().Click, AddressOf OnSerialLotClick
+        AddHandler GetEditButton().Click, AddressOf OnClearLinesClick
+        AddHandler GetRefreshButton().Click, AddressOf OnDateButtonClick
+        AddHandler GetAcceptButton().Click, AddressOf OnDateButtonClick
     End Sub
 
     ''' <summary>

@@ -25,9 +25,8 @@ Partial Class frm_cmCompra
     Friend Function GetCaptureControl() As objCaptura.Captura
         Return captureControl
     End Function
-    Friend WithEvents CapturePanel As New System.Windows.Forms.Panel
     Friend Function GetCapturePanel() As System.Windows.Forms.Panel
-        Return CapturePanel
+        Return SummaryPanel
     End Function
     Friend Property CodeLabel() As System.Windows.Forms.Label
         Get
@@ -104,7 +103,14 @@ Partial Class frm_cmCompra
             _linesPanel = value
         End Set
     End Property
-    Friend WithEvents MainToolStrip As System.Windows.Forms.ToolStrip
+    Friend Property MainToolStrip() As System.Windows.Forms.ToolStrip
+        Get
+            Return toolBar
+        End Get
+        Set(ByVal value As System.Windows.Forms.ToolStrip)
+            toolBar = value
+        End Set
+    End Property
     Friend Function GetNewButton() As System.Windows.Forms.Button
         Return newButton
     End Function
@@ -113,12 +119,18 @@ Partial Class frm_cmCompra
         Return NoteBox
     End Function
     Friend WithEvents NoteLabel As System.Windows.Forms.Label
-    Friend WithEvents ObservationsTextBox As New System.Windows.Forms.TextBox
     Friend Function GetObservationsTextBox() As System.Windows.Forms.TextBox
-        Return ObservationsTextBox
+        Return CodeBox
     End Function
     Friend WithEvents OkButton As System.Windows.Forms.Button
-    Friend WithEvents PaymentAcceptButton As System.Windows.Forms.Button
+    Friend Property PaymentAcceptButton() As System.Windows.Forms.Button
+        Get
+            Return _acceptButton
+        End Get
+        Set(ByVal value As System.Windows.Forms.Button)
+            _acceptButton = value
+        End Set
+    End Property
     Friend WithEvents PaymentMethodControl As DrataLor.ocxFormaPago
     Friend Function GetPaymentMethodControl() As DrataLor.ocxFormaPago
         Return PaymentMethodControl
@@ -138,9 +150,8 @@ Partial Class frm_cmCompra
     Friend Function GetPaymentSelector() As DateDisplay
         Return PaymentSelector
     End Function
-    Friend PolicyNotesControl As Object
-    Friend Function GetPolicyNotesControl() As Object
-        Return PolicyNotesControl
+    Friend Function GetPolicyNotesControl() As System.Windows.Forms.TextBox
+        Return CodeBox
     End Function
     Friend WithEvents RefreshButton As System.Windows.Forms.Button
     Friend Function GetRefreshButton() As System.Windows.Forms.Button
@@ -164,12 +175,11 @@ Partial Class frm_cmCompra
         End Set
     End Property
     Friend WithEvents TitleLabel As System.Windows.Forms.Label
-    Friend WithEvents ToolStrip As System.Windows.Forms.ToolStrip
     Friend Function GetToolStrip() As System.Windows.Forms.ToolStrip
-        Return ToolStrip
+        Return toolBar
     End Function
     Friend Sub SetToolStrip(ByVal value As System.Windows.Forms.ToolStrip)
-        ToolStrip = value
+        toolBar = value
     End Sub
     Friend WithEvents ToolStripPanel As System.Windows.Forms.Panel
     Friend Function GetToolStripPanel() As System.Windows.Forms.Panel
