@@ -95,6 +95,18 @@ Partial Public Class frm_dcPagoPagar
             End If
 
             Me.accBoton.Tag = String.Empty
+            AddHandler Me.GetLch().Modificado, AddressOf HandleButtonClick
+            AddHandler Me.GetLcd().Modificado, AddressOf HandleButtonClick
+            AddHandler Me.GetLct().Modificado, AddressOf HandleButtonClick
+            AddHandler Me.GetLcf().Modificado, AddressOf HandleButtonClick
+            AddHandler Me.GetLco().Modificado, AddressOf HandleButtonClick
+            AddHandler Me.GetTaxCatalogControl().Modificado, AddressOf HandleButtonClick
+            AddHandler Me.GetSecondTaxCatalogControl().Modificado, AddressOf HandleButtonClick
+            AddHandler Me.GetLdb().Click, AddressOf OnToolbarButtonClick
+            AddHandler Me.GetConfirmButton().Click, AddressOf OnToolbarButtonClick
+            AddHandler Me.GetCancelButton().Click, AddressOf OnToolbarButtonClick
+            AddHandler Me.GetLck().Leave, AddressOf OnAmountLeave
+            AddHandler Me.GetAmountTextBox().Leave, AddressOf OnAmountLeave
 
             Dim mrgHerramientas As ToolStrip
 

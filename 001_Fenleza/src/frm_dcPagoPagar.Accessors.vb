@@ -12,9 +12,8 @@ Partial Class frm_dcPagoPagar
     Friend Sub SetAmountTextBox(ByVal value As System.Windows.Forms.TextBox)
         _amountTextBox = value
     End Sub
-    Friend WithEvents BalanceTextBox As New System.Windows.Forms.TextBox
-    Friend Function GetBalanceTextBox() As System.Windows.Forms.TextBox
-        Return BalanceTextBox
+    Friend Function GetBalanceTextBox() As System.Windows.Forms.Label
+        Return IvaRateLabel
     End Function
     Friend Function GetBankComboBox() As System.Windows.Forms.ComboBox
         Return _bankComboBox
@@ -87,13 +86,11 @@ Partial Class frm_dcPagoPagar
     Friend Sub SetCustomerCodeControl(ByVal value As DrataLor.ocxCodigoCliente)
         CustomerCodeControl = value
     End Sub
-    Friend WithEvents DateButton As New System.Windows.Forms.Button
     Friend Function GetDateButton() As System.Windows.Forms.Button
-        Return DateButton
+        Return Ldb
     End Function
-    Friend DateInput As Object
-    Friend Function GetDateInput() As Object
-        Return DateInput
+    Friend Function GetDateInput() As DrataLor.ocxPersonal
+        Return Lco
     End Function
     Friend Function GetDateLabel() As System.Windows.Forms.Label
         Return _dateLabel
@@ -101,9 +98,8 @@ Partial Class frm_dcPagoPagar
     Friend Sub SetDateLabel(ByVal value As System.Windows.Forms.Label)
         _dateLabel = value
     End Sub
-    Friend DocumentDateControl As Object
-    Friend Function GetDocumentDateControl() As Object
-        Return DocumentDateControl
+    Friend Function GetDocumentDateControl() As System.Windows.Forms.Button
+        Return Ldb
     End Function
     Friend Function GetDueDateLabel() As System.Windows.Forms.Label
         Return _dueDateLabel
@@ -111,17 +107,14 @@ Partial Class frm_dcPagoPagar
     Friend Sub SetDueDateLabel(ByVal value As System.Windows.Forms.Label)
         _dueDateLabel = value
     End Sub
-    Friend ExchangeRateControl As Object
-    Friend Function GetExchangeRateControl() As Object
-        Return ExchangeRateControl
+    Friend Function GetExchangeRateControl() As DrataLor.ocxPersonal
+        Return Lco
     End Function
-    Friend FirstTaxCatalogControl As Object
-    Friend Function GetFirstTaxCatalogControl() As Object
-        Return FirstTaxCatalogControl
+    Friend Function GetFirstTaxCatalogControl() As DrataLor.ocxCatalogoFiscal
+        Return TaxCatalogControl
     End Function
-    Friend WithEvents FiscalCodeSelector As New DrataLor.ocxCatalogoFiscal
     Friend Function GetFiscalCodeSelector() As DrataLor.ocxCatalogoFiscal
-        Return FiscalCodeSelector
+        Return TaxCatalogControl
     End Function
     Friend Function GetHeaderPanel() As System.Windows.Forms.Panel
         Return _headerPanel
@@ -129,9 +122,8 @@ Partial Class frm_dcPagoPagar
     Friend Sub SetHeaderPanel(ByVal value As System.Windows.Forms.Panel)
         _headerPanel = value
     End Sub
-    Friend InvoiceControl As Object
-    Friend Function GetInvoiceControl() As Object
-        Return InvoiceControl
+    Friend Function GetInvoiceControl() As DrataLor.ocxCodigoCliente
+        Return CustomerCodeControl
     End Function
     Friend Function GetIssuerLabel() As System.Windows.Forms.Label
         Return _issuerLabel
@@ -433,9 +425,8 @@ Partial Class frm_dcPagoPagar
     Friend Sub SetLdl(ByVal value As System.Windows.Forms.Panel)
         Ldl = value
     End Sub
-    Friend WithEvents Ldm As New System.Windows.Forms.Panel
     Friend Function GetLdm() As System.Windows.Forms.Panel
-        Return Ldm
+        Return RootPanel
     End Function
     Friend Function GetLeftPanel() As System.Windows.Forms.Panel
         Return _leftPanel
@@ -476,24 +467,20 @@ Partial Class frm_dcPagoPagar
     Friend Sub SetPaymentPanel(ByVal value As System.Windows.Forms.Panel)
         PaymentPanel = value
     End Sub
-    Friend PaymentsControl As Object
-    Friend Function GetPaymentsControl() As Object
-        Return PaymentsControl
+    Friend Function GetPaymentsControl() As System.Windows.Forms.Panel
+        Return Lcw
     End Function
-    Friend PrintConfig As Object
-    Friend Function GetPrintConfig() As Object
-        Return PrintConfig
+    Friend Function GetPrintConfig() As DrataLor.ocxCatalogoFiscal
+        Return TaxCatalogControl
     End Function
     Friend Function GetPromoterSelector() As DrataLor.ocxPersonal
         Return Lco
     End Function
-    Friend RatesGrid As Object
-    Friend Function GetRatesGrid() As Object
-        Return RatesGrid
+    Friend Function GetRatesGrid() As DrataLor.ocxCatalogoFiscal
+        Return SecondTaxCatalogControl
     End Function
-    Friend ReconciliationGrid As Object
-    Friend Function GetReconciliationGrid() As Object
-        Return ReconciliationGrid
+    Friend Function GetReconciliationGrid() As System.Windows.Forms.Label
+        Return IvaRateLabel
     End Function
     Friend WithEvents ReferenceLabel As System.Windows.Forms.Label
     Friend Function GetReferenceLabel() As System.Windows.Forms.Label
@@ -519,9 +506,8 @@ Partial Class frm_dcPagoPagar
     Friend Sub SetRootPanel(ByVal value As System.Windows.Forms.Panel)
         RootPanel = value
     End Sub
-    Friend WithEvents ScheduledDateButton As New System.Windows.Forms.Button
     Friend Function GetScheduledDateButton() As System.Windows.Forms.Button
-        Return ScheduledDateButton
+        Return Ldb
     End Function
     Friend WithEvents SecondTaxCatalogControl As DrataLor.ocxCatalogoFiscal
     Friend Function GetSecondTaxCatalogControl() As DrataLor.ocxCatalogoFiscal

@@ -1,6 +1,15 @@
-' Controls these files use by name that no designer file of this copy creates; each is created here, off the form.
+' Controls these files use by name. The personnel and CFDI-use names are the designer's Lco and
+' TaxCatalogControl; btDatosFiscales, which no designer file of this copy creates, is created here, off the form.
 Partial Class frm_dcPagoPagar
-    Friend WithEvents cbPersonalDestino As New DrataLor.ocxPersonal
-    Friend WithEvents cbUsoCFDI As New DrataLor.ocxCatalogoFiscal
+    Friend ReadOnly Property cbPersonalDestino() As DrataLor.ocxPersonal
+        Get
+            Return Lco
+        End Get
+    End Property
+    Friend ReadOnly Property cbUsoCFDI() As DrataLor.ocxCatalogoFiscal
+        Get
+            Return TaxCatalogControl
+        End Get
+    End Property
     Friend WithEvents btDatosFiscales As New System.Windows.Forms.Button
 End Class
