@@ -168,6 +168,10 @@ Partial Public Class frm_vnPresupuesto
             ' The form starts outside edit mode.
             MostrarGuardar(False)
             accBoton.Tag = String.Empty
+            AddHandler GetClientCodeControl().Modificado, AddressOf SetControlModified
+            AddHandler GetDocumentFolioControl().Modificado, AddressOf SetControlModified
+            AddHandler ctlFormaPago.Modificado, AddressOf ActivarModificacion
+            AddHandler GetCheckBoxAutoNumber().CheckedChanged, AddressOf ShowSaveButton
             LoadTaxes()
             Dim barra As ToolStrip
             Select Case _objectType

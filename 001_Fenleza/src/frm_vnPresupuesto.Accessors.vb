@@ -20,9 +20,8 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetClientCodeControl(ByVal value As DrataLor.ocxCodigoCliente)
         _clientCodeControl = value
     End Sub
-    Friend ClientControl As Object
-    Friend Function GetClientControl() As Object
-        Return ClientControl
+    Friend Function GetClientControl() As DrataLor.ocxCodigoCliente
+        Return _clientCodeControl
     End Function
     Friend Function GetClientTypeControl() As DrataLor.ocxFormaPago
         Return _paymentMethodControl
@@ -51,9 +50,8 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetDocumentTextBox(ByVal value As TextBox)
         _documentTextBox = value
     End Sub
-    Friend WithEvents FolioTextBox As New System.Windows.Forms.TextBox
     Friend Function GetFolioTextBox() As System.Windows.Forms.TextBox
-        Return FolioTextBox
+        Return TextBoxSearch
     End Function
     Friend Function GetHistoryInfo() As ButtonListPanel
         Return _itemsHost
@@ -61,9 +59,8 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetItemsHost(ByVal value As ButtonListPanel)
         _itemsHost = value
     End Sub
-    Friend WithEvents LabelAccount As New System.Windows.Forms.Label
     Friend Function GetLabelAccount() As System.Windows.Forms.Label
-        Return LabelAccount
+        Return LabelExchangeRate
     End Function
     Friend WithEvents LabelAmount As System.Windows.Forms.Label
     Friend Function GetLabelAmount() As System.Windows.Forms.Label
@@ -93,9 +90,8 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetLabelDate(ByVal value As System.Windows.Forms.Label)
         LabelDate = value
     End Sub
-    Friend WithEvents LabelDetails As New System.Windows.Forms.Label
     Friend Function GetLabelDetails() As System.Windows.Forms.Label
-        Return LabelDetails
+        Return SecondaryLabel
     End Function
     Friend WithEvents LabelDiscount As System.Windows.Forms.Label
     Friend Function GetLabelDiscount() As System.Windows.Forms.Label
@@ -111,9 +107,8 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetLabelExchangeRate(ByVal value As System.Windows.Forms.Label)
         LabelExchangeRate = value
     End Sub
-    Friend WithEvents LabelExtra As New System.Windows.Forms.Label
     Friend Function GetLabelExtra() As System.Windows.Forms.Label
-        Return LabelExtra
+        Return LabelSearch
     End Function
     Friend WithEvents LabelHeader As System.Windows.Forms.Label
     Friend Function GetLabelHeader() As System.Windows.Forms.Label
@@ -137,9 +132,8 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetLabelSearch(ByVal value As System.Windows.Forms.Label)
         LabelSearch = value
     End Sub
-    Friend WithEvents LabelStatus As New System.Windows.Forms.Label
     Friend Function GetLabelStatus() As System.Windows.Forms.Label
-        Return LabelStatus
+        Return LabelNumber
     End Function
     Friend WithEvents LabelSubtotal As System.Windows.Forms.Label
     Friend Function GetLabelSubtotal() As System.Windows.Forms.Label
@@ -162,9 +156,8 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetLabelTotal(ByVal value As System.Windows.Forms.Label)
         LabelTotal = value
     End Sub
-    Friend WithEvents ObservationsBox As New System.Windows.Forms.TextBox
     Friend Function GetObservationsBox() As System.Windows.Forms.TextBox
-        Return ObservationsBox
+        Return TextBoxNotes
     End Function
     Friend WithEvents PanelActions As System.Windows.Forms.Panel
     Friend Function GetPanelActions() As System.Windows.Forms.Panel
@@ -201,9 +194,8 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetPanelDocument(ByVal value As System.Windows.Forms.Panel)
         PanelDocument = value
     End Sub
-    Friend WithEvents PanelExtra As New System.Windows.Forms.Panel
     Friend Function GetPanelExtra() As System.Windows.Forms.Panel
-        Return PanelExtra
+        Return PanelSearch
     End Function
     Friend WithEvents PanelFilter As System.Windows.Forms.Panel
     Friend Sub SetPanelFilter(ByVal value As System.Windows.Forms.Panel)
@@ -262,9 +254,8 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetPanelPayment(ByVal value As System.Windows.Forms.Panel)
         PanelPayment = value
     End Sub
-    Friend WithEvents PanelPaymentMethod As New System.Windows.Forms.Panel
     Friend Function GetPanelPaymentMethod() As System.Windows.Forms.Panel
-        Return PanelPaymentMethod
+        Return PanelFilter
     End Function
     Friend WithEvents PanelPeriod As System.Windows.Forms.Panel
     Friend Function GetPanelPeriod() As System.Windows.Forms.Panel
@@ -291,9 +282,8 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetPanelStatus(ByVal value As System.Windows.Forms.Panel)
         PanelStatus = value
     End Sub
-    Friend WithEvents PanelSummary As New System.Windows.Forms.Panel
     Friend Function GetPanelSummary() As System.Windows.Forms.Panel
-        Return PanelSummary
+        Return PanelMain
     End Function
     Friend Function GetPaymentFormControl() As DrataLor.ocxFormaPago
         Return _paymentMethodControl
@@ -304,12 +294,11 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetPaymentMethodControl(ByVal value As DrataLor.ocxFormaPago)
         _paymentMethodControl = value
     End Sub
-    Friend PaymentPanel As PaymentSummaryControl
     Friend Function GetPaymentPanel() As PaymentSummaryControl
-        Return PaymentPanel
+        Return _catalogSearch
     End Function
     Friend Sub SetPaymentPanel(ByVal value As PaymentSummaryControl)
-        PaymentPanel = value
+        _catalogSearch = value
     End Sub
     Friend Function GetPaymentTermsControl() As DrataLor.ocxFormaPago
         Return _paymentMethodControl
@@ -320,9 +309,8 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetPersonalControl(ByVal value As DrataLor.ocxPersonal)
         _personalControl = value
     End Sub
-    Friend PrintFormatControl As Object
-    Friend Function GetPrintFormatControl() As Object
-        Return PrintFormatControl
+    Friend Function GetPrintFormatControl() As System.Windows.Forms.TextBox
+        Return TextBoxSearch
     End Function
     Friend WithEvents ReferenceLabel As System.Windows.Forms.Label
     Friend Function GetReferenceLabel() As System.Windows.Forms.Label
@@ -349,28 +337,23 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetSummaryView(ByVal value As DateDisplay)
         SummaryView = value
     End Sub
-    Friend WithEvents TaxCatalog As DrataLor.ocxCatalogoFiscal
     Friend Function GetTaxCatalog() As DrataLor.ocxCatalogoFiscal
-        Return TaxCatalog
+        Return _fiscalCatalogControl
     End Function
     Friend Sub SetTaxCatalog(ByVal value As DrataLor.ocxCatalogoFiscal)
-        TaxCatalog = value
+        _fiscalCatalogControl = value
     End Sub
-    Friend WithEvents TextBoxCategory As New System.Windows.Forms.TextBox
     Friend Function GetTextBoxCategory() As System.Windows.Forms.TextBox
-        Return TextBoxCategory
+        Return TextBoxSearch
     End Function
-    Friend WithEvents TextBoxClassification As New System.Windows.Forms.TextBox
     Friend Function GetTextBoxClassification() As System.Windows.Forms.TextBox
-        Return TextBoxClassification
+        Return TextBoxReference
     End Function
-    Friend WithEvents TextBoxComments As New System.Windows.Forms.TextBox
     Friend Function GetTextBoxComments() As System.Windows.Forms.TextBox
-        Return TextBoxComments
+        Return TextBoxNotes
     End Function
-    Friend WithEvents TextBoxCurrency As New System.Windows.Forms.TextBox
     Friend Function GetTextBoxCurrency() As System.Windows.Forms.TextBox
-        Return TextBoxCurrency
+        Return TextBoxReference
     End Function
     Friend WithEvents TextBoxDate As System.Windows.Forms.TextBox
     Friend Function GetTextBoxDate() As System.Windows.Forms.TextBox
@@ -379,13 +362,11 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetTextBoxDate(ByVal value As System.Windows.Forms.TextBox)
         TextBoxDate = value
     End Sub
-    Friend WithEvents TextBoxExtra As New System.Windows.Forms.TextBox
     Friend Function GetTextBoxExtra() As System.Windows.Forms.TextBox
-        Return TextBoxExtra
+        Return TextBoxSearch
     End Function
-    Friend WithEvents TextBoxGeneralTotal As New System.Windows.Forms.TextBox
     Friend Function GetTextBoxGeneralTotal() As System.Windows.Forms.TextBox
-        Return TextBoxGeneralTotal
+        Return TextBoxReference
     End Function
     Friend WithEvents TextBoxNotes As System.Windows.Forms.TextBox
     Friend Function GetTextBoxNotes() As System.Windows.Forms.TextBox
@@ -394,9 +375,8 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetTextBoxNotes(ByVal value As System.Windows.Forms.TextBox)
         TextBoxNotes = value
     End Sub
-    Friend WithEvents TextBoxOrder As New System.Windows.Forms.TextBox
     Friend Function GetTextBoxOrder() As System.Windows.Forms.TextBox
-        Return TextBoxOrder
+        Return TextBoxReference
     End Function
     Friend WithEvents TextBoxReference As System.Windows.Forms.TextBox
     Friend Function GetTextBoxReference() As System.Windows.Forms.TextBox
@@ -409,9 +389,8 @@ Partial Class frm_vnPresupuesto
     Friend Sub SetTextBoxSearch(ByVal value As System.Windows.Forms.TextBox)
         TextBoxSearch = value
     End Sub
-    Friend WithEvents TextBoxSeller As New System.Windows.Forms.TextBox
     Friend Function GetTextBoxSeller() As System.Windows.Forms.TextBox
-        Return TextBoxSeller
+        Return TextBoxSearch
     End Function
     Friend WithEvents TextBoxSeries As System.Windows.Forms.TextBox
     Friend Function GetTextBoxSeries() As System.Windows.Forms.TextBox
@@ -440,8 +419,7 @@ Partial Class frm_vnPresupuesto
     Friend Function GetToolbar() As System.Windows.Forms.ToolStrip
         Return ToolStripActions
     End Function
-    Friend ToolbarButtons As Object
-    Friend Function GetToolbarButtons() As Object
-        Return ToolbarButtons
+    Friend Function GetToolbarButtons() As System.Windows.Forms.ToolStrip
+        Return ToolStripActions
     End Function
 End Class

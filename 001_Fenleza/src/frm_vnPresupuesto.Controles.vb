@@ -1,5 +1,13 @@
-' Controls these files use by name that no designer file of this copy creates; each is created here, off the form.
+' Controls these files use by name: the payment form and the required notes box are the designer's.
 Partial Class frm_vnPresupuesto
-    Friend WithEvents ctlFormaPago As New DrataLor.ocxFormaPago
-    Friend WithEvents txtObligatorio As New System.Windows.Forms.TextBox
+    Friend ReadOnly Property ctlFormaPago() As DrataLor.ocxFormaPago
+        Get
+            Return _paymentMethodControl
+        End Get
+    End Property
+    Friend ReadOnly Property txtObligatorio() As System.Windows.Forms.TextBox
+        Get
+            Return TextBoxNotes
+        End Get
+    End Property
 End Class
