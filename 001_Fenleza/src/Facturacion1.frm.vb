@@ -380,7 +380,7 @@ Partial Public Class frm_rFacturacion
         Barra = GetToolBar()
     End Sub
 
-  Private Sub OnTabSelectedReset(sender As Object, e As EventArgs)
+  Private Sub OnTabSelectedReset(sender As Object, e As EventArgs) Handles ReportTabs.SelectedIndexChanged
     Call AppGlobals.Functions.DarFoco(GetReportTabs().SelectedTab.Controls.Item(0), False)
     GetSearchBox().Borrar(String.Empty)
     GetSearchBox().MostrarTodo(GetCurrentGrid(False))

@@ -52,7 +52,7 @@ Partial Public Class frmImportarFactura
 
 #Region "Eventos Cliente"
 
-    Private Sub OnBrowseFileClick(sender As Object, e As EventArgs)
+    Private Sub OnBrowseFileClick(sender As Object, e As EventArgs) Handles AcceptButton.Click
 
         Dim sArchivo As String
 
@@ -307,7 +307,7 @@ Partial Public Class frmImportarFactura
 
     End Sub
 
-    Private Sub UpdateInstallmentsView(ByVal sender As Object, ByVal bAutomatico As Boolean)
+    Private Sub UpdateInstallmentsView(ByVal sender As Object, ByVal bAutomatico As Boolean) Handles PaymentMethodControl.Modificado
 
         GetInstallmentsLabel().Text = GetPaymentMethodControl().TotalParcialidades
 
@@ -367,7 +367,7 @@ Partial Public Class frmImportarFactura
 
 #Region "Eventos Fecha"
 
-    Private Sub OnSelectDateClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnSelectDateClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
 
         Dim bCancelado As Boolean
 

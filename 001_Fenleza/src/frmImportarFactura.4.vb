@@ -237,7 +237,7 @@ Partial Public Class frmImportarFactura
     ''' Clamps the amount to the range 0 to the note total, then recalculates. With a note of
     ''' 500.00, an entry of 650 becomes 500.00 and an entry of -20 becomes 0.00.
     ''' </summary>
-    Private Sub ValidateAmountField(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ValidateAmountField(ByVal sender As Object, ByVal e As System.EventArgs) Handles DescriptionTextBox.Leave
 
         Dim objInformador As TextBox
         Dim objValor As Object
@@ -270,7 +270,7 @@ Partial Public Class frmImportarFactura
     ''' Keeps the installment number within 1 to TotalParcialidades and sets which amount field is
     ''' editable.
     ''' </summary>
-    Private Sub UpdateInstallmentFields(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UpdateInstallmentFields(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReferenceTextBox.Leave
 
         If CInt(Val(GetReferenceTextBox().Text)) = 0 Then
 

@@ -21,7 +21,7 @@ Partial Public Class frmImportarFactura
     ''' 300 becomes 250 and -5 becomes 0. Non-numeric label text gives Val = 0, so any positive
     ''' entry is cut to "0".
     ''' </summary>
-    Private Sub ValidateImportAmounts(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ValidateImportAmounts(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExchangeRateTextBox.Leave
         Dim _CajaTipoCambio As TextBox
         Dim _Valor As Object
         AppGlobals.Functions.FormatoTexto(GetExchangeRateTextBox(), tvTipoCampo.Decimal, Company.DecimalImportesVenta, False)
@@ -529,7 +529,7 @@ Partial Public Class frmImportarFactura
     ''' Retention can be changed only while the active box is checked. The peso conversion is then
     ''' recalculated.
     ''' </summary>
-    Private Sub SyncCheckBoxEnabled(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SyncCheckBoxEnabled(ByVal sender As Object, ByVal e As System.EventArgs) Handles ActiveCheckBox.CheckedChanged
         GetRetentionCheckBox().Enabled = GetActiveCheckBox().Checked
         CalcularIEPS()
 

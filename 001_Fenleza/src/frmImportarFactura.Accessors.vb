@@ -6,13 +6,11 @@ Partial Class frmImportarFactura
     Friend Function GetBrowseButton() As System.Windows.Forms.Button
         Return BrowseButton
     End Function
-    Friend WithEvents CertificateSerialTextBox As New System.Windows.Forms.TextBox
-    Friend Function GetCertificateSerialTextBox() As System.Windows.Forms.TextBox
-        Return CertificateSerialTextBox
+    Friend Function GetCertificateSerialTextBox() As System.Windows.Forms.Label
+        Return CodeLabel
     End Function
-    Friend WithEvents ClientTaxLabel As New System.Windows.Forms.Label
     Friend Function GetClientTaxLabel() As System.Windows.Forms.Label
-        Return ClientTaxLabel
+        Return CodeLabel
     End Function
     Friend Function GetConceptLabel() As System.Windows.Forms.Label
         Return ConceptLabel
@@ -32,9 +30,8 @@ Partial Class frmImportarFactura
     Friend Sub SetExchangeRateTextBox(ByVal value As System.Windows.Forms.TextBox)
         ExchangeRateTextBox = value
     End Sub
-    Friend WithEvents FileTextBox As New System.Windows.Forms.TextBox
-    Friend Function GetFileTextBox() As System.Windows.Forms.TextBox
-        Return FileTextBox
+    Friend Function GetFileTextBox() As System.Windows.Forms.Label
+        Return ClientLabel
     End Function
     Friend Function GetFooterPanel() As System.Windows.Forms.Panel
         Return FooterPanel
@@ -42,13 +39,11 @@ Partial Class frmImportarFactura
     Friend Function GetInfoLabel() As System.Windows.Forms.Label
         Return InfoLabel
     End Function
-    Friend WithEvents InstallmentsLabel As New System.Windows.Forms.Label
     Friend Function GetInstallmentsLabel() As System.Windows.Forms.Label
-        Return InstallmentsLabel
+        Return DueDateLabel
     End Function
-    Friend WithEvents IssuerLabel As New System.Windows.Forms.Label
     Friend Function GetIssuerLabel() As System.Windows.Forms.Label
-        Return IssuerLabel
+        Return CodeLabel
     End Function
     Friend Function GetMainToolStrip() As System.Windows.Forms.ToolStrip
         Return MainToolStrip

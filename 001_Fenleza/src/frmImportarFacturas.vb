@@ -129,7 +129,7 @@ Partial Public Class frmImportarFactura
     End Function
 
 
-    Private Sub BuscarFolio(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub BuscarFolio(ByVal sender As Object, ByVal e As EventArgs) Handles SaveButton.Click
         ' The form is disabled and re-enabled through HabilitarPantalla while the list is open.
         ' The pick arrives in FolioSeleccionado.
         AppGlobals.General.SeleccionGeneral(AddressOf HabilitarPantalla, DrataLor.Estructuras.tsgTipoSeleccion.PorConfirmar, CompanyId, _

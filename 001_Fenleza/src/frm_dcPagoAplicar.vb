@@ -795,7 +795,7 @@ Partial Public Class frm_dcPagoAplicar
 	''' Any change marks the tab as modified. Every control except the currency panel then moves
 	''' focus with a Tab key.
 	''' </summary>
-	Private Sub Control_Modificado(ByVal sender As System.Object, ByVal Cargando As Boolean)
+	Private Sub Control_Modificado(ByVal sender As System.Object, ByVal Cargando As Boolean) Handles ocxMonedaCliente.Modificado
 
 		ObtenerFichas().BotonModificando(1) = True
 

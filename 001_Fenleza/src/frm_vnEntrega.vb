@@ -622,7 +622,7 @@ Public Class frm_vnEntrega
         FolioControl.EstadoPaso(LineaFlujoTrabajo)
     End Sub
 
-    Private Sub Control_Cambio(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Control_Cambio(ByVal sender As Object, ByVal e As EventArgs) Handles NotesTextBox.TextChanged
         ObtenerFichas().BotonModificando(1) = True
     End Sub
 
