@@ -320,7 +320,7 @@ Partial Public NotInheritable Class LineCaptureControl
         v_LineaDetalle = Nothing
     End Sub
 
-    Private Sub RaiseChangedAndTab(ByVal sender As Object, ByVal Marcado As Boolean)
+    Private Sub RaiseChangedAndTab(ByVal sender As Object, ByVal Marcado As Boolean) Handles MoneyDisplay01.Modificado, CurrencyControl.Modificado, PersonControl.Modificado, ContactControl.Modificado, PaymentMethodControl.Modificado, FiscalCatalogControl.Modificado
         If Not _changedHandler Is Nothing Then
             _changedHandler.Invoke(Me, GetTextBox03().Text)
         End If
@@ -348,7 +348,7 @@ Partial Public NotInheritable Class LineCaptureControl
         End If
     End Sub
 
-    Private Sub HandleCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+    Private Sub HandleCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DataGridView01.CellClick
         'Si la linea no es cero
         If e.RowIndex < 0 Then Exit Sub
 
@@ -372,7 +372,7 @@ Partial Public NotInheritable Class LineCaptureControl
 
     End Sub
 
-    Private Sub HandleVisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleVisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
         ' Listeners are told only when the control becomes visible, not when it is hidden.
         If Not Visible Then Exit Sub
 

@@ -59,7 +59,7 @@ Partial Public NotInheritable Class LineCaptureControl
         End Set
     End Property
 
-    Private Sub RaiseClosed(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RaiseClosed(ByVal sender As Object, ByVal e As EventArgs) Handles ActionButton.Click
         ' Copying to a local first means a handler removed between the check and the call is still
         ' not Nothing when invoked.
         Dim handler As ClosedHandler = _closedHandler
@@ -68,12 +68,12 @@ Partial Public NotInheritable Class LineCaptureControl
         End If
     End Sub
 
-    Private Sub ApplyHighlightStyle(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ApplyHighlightStyle(ByVal sender As Object, ByVal e As EventArgs) Handles ActionButton.MouseEnter
         DirectCast(sender, System.Windows.Forms.Button).BackColor = AppGlobals.ColorPalette.FondoMarco
         DirectCast(sender, System.Windows.Forms.Button).ForeColor = AppGlobals.ColorPalette.TextoMarco
     End Sub
 
-    Private Sub ResetButtonStyle(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ResetButtonStyle(ByVal sender As Object, ByVal e As EventArgs) Handles ActionButton.MouseLeave
         DirectCast(sender, System.Windows.Forms.Button).BackColor = System.Drawing.Color.White
         DirectCast(sender, System.Windows.Forms.Button).ForeColor = System.Drawing.Color.Black
     End Sub

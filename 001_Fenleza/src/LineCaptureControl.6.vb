@@ -239,7 +239,7 @@ Partial Public NotInheritable Class LineCaptureControl
         RaiseEvent RecordChanged(Me, GetTextBox03().Text)
     End Sub
 
-    Private Sub OnAutoTrigger(sender As System.Object, e As System.EventArgs)
+    Private Sub OnAutoTrigger(sender As System.Object, e As System.EventArgs) Handles RadioButton01.CheckedChanged, SecondaryRadio.CheckedChanged, TertiaryRadio.CheckedChanged, RadioButton02.CheckedChanged, RadioButton03.CheckedChanged, RadioButton04.CheckedChanged, CheckBox02.CheckedChanged
         ' Runs only when AutoPrint is on and the control is not busy.
         If AutoPrint = False Then Exit Sub
         If _isBusy Then Exit Sub

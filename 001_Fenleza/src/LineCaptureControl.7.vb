@@ -230,7 +230,7 @@ Partial Public Class LineCaptureControl
     End Property
 
 
-    Private Sub HandleButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button03.Click, Button04.Click
         ' Buttons act only in query mode. ExecuteAction receives the control's Name, so renaming a
         ' button changes which action it runs, and DirectCast throws if sender is not a Button.
         If IsQueryMode = False Then Exit Sub

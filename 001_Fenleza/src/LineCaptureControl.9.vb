@@ -145,7 +145,7 @@ Partial Public NotInheritable Class LineCaptureControl
         If Me._changedHandler IsNot Nothing Then Me._changedHandler.Invoke(Me, Me.GetTextBox03().Text)
     End Sub
 
-    Private Sub OnCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub OnCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView01.CellContentClick
         Select Case Me.GetDataGridView01().Columns.Item(e.ColumnIndex).Name
             Case StringDecoder.GetString(-943422697)
                 If CByte(Me.GetDataGridView01().Rows.Item(e.RowIndex).Cells.Item("colTipoPartida").Tag) = 0 And DirectCast(Me.GetDataGridView01().Rows.Item(e.RowIndex).Cells.Item(StringDecoder.GetString(-943422485)), Estructuras.DataGridViewDisableButtonCell).Mostrado Then

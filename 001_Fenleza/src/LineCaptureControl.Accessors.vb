@@ -1,8 +1,7 @@
 ' Control fields of LineCaptureControl that its files reach through Get/Set accessors or the designer, with those accessors.
 Partial Class LineCaptureControl
-    Friend AccountControl As Object
-    Friend Function GetAccountControl() As Object
-        Return AccountControl
+    Friend Function GetAccountControl() As DrataLor.ocxPersonal
+        Return ContactControl
     End Function
     Friend WithEvents AllOption As New System.Windows.Forms.RadioButton
     Friend Function GetAllOption() As System.Windows.Forms.RadioButton
@@ -51,9 +50,8 @@ Partial Class LineCaptureControl
     Friend Sub SetDataGridView01(ByVal value As System.Windows.Forms.DataGridView)
         DataGridView01 = value
     End Sub
-    Friend WithEvents DeliveryPersonControl As New DrataLor.ocxPersonal
     Friend Function GetDeliveryPersonControl() As DrataLor.ocxPersonal
-        Return DeliveryPersonControl
+        Return ContactControl
     End Function
     Friend Function GetDetailPanel() As System.Windows.Forms.Panel
         Return DetailPanel
@@ -61,9 +59,8 @@ Partial Class LineCaptureControl
     Friend Function GetFiscalCatalogControl() As DrataLor.ocxCatalogoFiscal
         Return FiscalCatalogControl
     End Function
-    Friend WithEvents FreeRadio As New System.Windows.Forms.RadioButton
     Friend Function GetFreeRadio() As System.Windows.Forms.RadioButton
-        Return FreeRadio
+        Return RadioButton02
     End Function
     Friend Function GetHeaderPanel() As System.Windows.Forms.Panel
         Return HeaderPanel
@@ -74,9 +71,8 @@ Partial Class LineCaptureControl
     Friend Function GetLabel03() As System.Windows.Forms.Label
         Return Label03
     End Function
-    Friend WithEvents MaxDifferenceTextBox As New System.Windows.Forms.TextBox
     Friend Function GetMaxDifferenceTextBox() As System.Windows.Forms.TextBox
-        Return MaxDifferenceTextBox
+        Return TextBox04
     End Function
     Friend WithEvents MergeOption As New System.Windows.Forms.RadioButton
     Friend Function GetMergeOption() As System.Windows.Forms.RadioButton
@@ -110,9 +106,8 @@ Partial Class LineCaptureControl
     Friend Function GetPanel15() As System.Windows.Forms.Panel
         Return Panel15
     End Function
-    Friend WithEvents PartNumberButton As New System.Windows.Forms.Button
     Friend Function GetPartNumberButton() As System.Windows.Forms.Button
-        Return PartNumberButton
+        Return Button04
     End Function
     Friend Function GetPaymentMethodControl() As DrataLor.ocxFormaPago
         Return PaymentMethodControl
@@ -127,9 +122,8 @@ Partial Class LineCaptureControl
     Friend Function GetProductivityGroup() As System.Windows.Forms.GroupBox
         Return ProductivityGroup
     End Function
-    Friend QuantityField As Object
-    Friend Function GetQuantityField() As Object
-        Return QuantityField
+    Friend Function GetQuantityField() As System.Windows.Forms.TextBox
+        Return SearchTextBox
     End Function
     Friend Function GetRadioButton01() As System.Windows.Forms.RadioButton
         Return RadioButton01
@@ -143,17 +137,15 @@ Partial Class LineCaptureControl
     Friend Function GetRadioButton04() As System.Windows.Forms.RadioButton
         Return RadioButton04
     End Function
-    Friend WithEvents ReceivablesCheckBox As New System.Windows.Forms.CheckBox
-    Friend Function GetReceivablesCheckBox() As System.Windows.Forms.CheckBox
-        Return ReceivablesCheckBox
+    Friend Function GetReceivablesCheckBox() As System.Windows.Forms.RadioButton
+        Return RadioButton02
     End Function
     Friend WithEvents ReviewNotesButton As New System.Windows.Forms.Button
     Friend Function GetReviewNotesButton() As System.Windows.Forms.Button
         Return ReviewNotesButton
     End Function
-    Friend WithEvents SecondPersonControl As New DrataLor.ocxPersonal
     Friend Function GetSecondPersonControl() As DrataLor.ocxPersonal
-        Return SecondPersonControl
+        Return ContactControl
     End Function
     Friend Function GetSecondaryRadio() As System.Windows.Forms.RadioButton
         Return SecondaryRadio
@@ -161,9 +153,8 @@ Partial Class LineCaptureControl
     Friend Function GetSidePanel() As System.Windows.Forms.Panel
         Return SidePanel
     End Function
-    Friend StatusControl As Object
-    Friend Function GetStatusControl() As Object
-        Return StatusControl
+    Friend Function GetStatusControl() As System.Windows.Forms.TextBox
+        Return TextBox04
     End Function
     Friend Function GetTertiaryRadio() As System.Windows.Forms.RadioButton
         Return TertiaryRadio
@@ -190,8 +181,7 @@ Partial Class LineCaptureControl
     Friend Function GetValueTextBox() As System.Windows.Forms.TextBox
         Return ValueTextBox
     End Function
-    Friend WithEvents WarehouseButton As New System.Windows.Forms.Button
     Friend Function GetWarehouseButton() As System.Windows.Forms.Button
-        Return WarehouseButton
+        Return Button06
     End Function
 End Class

@@ -1,9 +1,5 @@
 ' Control fields of ProductLinesControl that its files reach through Get/Set accessors or the designer, with those accessors.
 Partial Class ProductLinesControl
-    Friend WithEvents CostTextBox As New System.Windows.Forms.TextBox
-    Friend Function GetCostTextBox() As System.Windows.Forms.TextBox
-        Return CostTextBox
-    End Function
     Friend Function GetDescriptionBox() As System.Windows.Forms.TextBox
         Return DescriptionBox
     End Function
@@ -18,10 +14,6 @@ Partial Class ProductLinesControl
     End Function
     Friend Function GetNotesBox() As System.Windows.Forms.TextBox
         Return NotesBox
-    End Function
-    Friend WithEvents PercentageBox As New System.Windows.Forms.TextBox
-    Friend Function GetPercentageBox() As System.Windows.Forms.TextBox
-        Return PercentageBox
     End Function
     Friend Function GetShowCustomerCheck() As System.Windows.Forms.CheckBox
         Return ShowCustomerCheck
