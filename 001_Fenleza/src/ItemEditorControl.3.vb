@@ -135,7 +135,7 @@ Partial Public NotInheritable Class ItemEditorControl
 
 #Region "Abrir / Archivos Originales"
 
-    Private Sub OnItemSelected(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnItemSelected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _resultsList.SelectedIndexChanged
         If Me.GetItemListView().SelectedItems.Count = 0 Then Exit Sub
         If Me.GetItemListView().SelectedItems(0).Tag Is Nothing Then Exit Sub
 
@@ -152,7 +152,7 @@ Partial Public NotInheritable Class ItemEditorControl
 
 #Region "Seguimiento a Referencia"
 
-    Private Sub OpenProductTracking(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OpenProductTracking(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _clearButton.Click
         If GetItemListView().SelectedItems.Count = 0 Then Exit Sub
         If GetItemListView().SelectedItems(0).Tag Is Nothing Then Exit Sub
 
@@ -299,7 +299,7 @@ Partial Public NotInheritable Class ItemEditorControl
 
     End Sub
 
-    Private Sub CancelPreviousDocument(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CancelPreviousDocument(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _buttonFilterApply.Click
 
         Dim IndiceLineaFlujoTrabajo As Long = CLng(GetButtonFilterApply().Tag)
         Dim IndiceDocumento As Long = CLng(GetButtonClose().Tag)
@@ -375,7 +375,7 @@ Partial Public NotInheritable Class ItemEditorControl
         End Using
     End Sub
 
-    Private Sub OnSelectionTimerTick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnSelectionTimerTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles _refreshTimer.Tick
 
         Me.GetRefreshTimer().Stop()
         AppGlobals.Functions.DarFoco(Me.GetItemListView(), False)

@@ -4,7 +4,7 @@ Imports DrataLor.Estructuras
 Partial Public NotInheritable Class ItemEditorControl
   Inherits System.Windows.Forms.UserControl
 
-  Private Sub SelectedItemChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub SelectedItemChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _buttonCancel.Click
     ' Only entries whose Tag holds an ItemState react; with no selection or an untagged item,
     ' nothing opens.
     If GetItemListView().SelectedItems.Count = 0 Then Exit Sub

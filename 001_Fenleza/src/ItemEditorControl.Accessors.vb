@@ -74,9 +74,8 @@ Partial Class ItemEditorControl
     Friend Function GetInfoPanel() As System.Windows.Forms.Panel
         Return InfoPanel
     End Function
-    Friend WithEvents ItemListView As New System.Windows.Forms.ListView
     Friend Function GetItemListView() As System.Windows.Forms.ListView
-        Return ItemListView
+        Return _resultsList
     End Function
     Friend WithEvents LabelAmount As New System.Windows.Forms.Label
     Friend Function GetLabelAmount() As System.Windows.Forms.Label
