@@ -8,8 +8,6 @@ Imports System.Text
 Partial Public NotInheritable Class ColumnSetupControl
     Inherits System.Windows.Forms.UserControl
 
-    Private _ownerType As dcTipoObjeto
-
     ''' <summary>
     ''' Builds the listing query from the owner type, document type, filter kind and status option.
     ''' It fills the grid with the matching record ids, and for receivable and payable views it also
@@ -32,11 +30,11 @@ Partial Public NotInheritable Class ColumnSetupControl
             If TypeOf ctrl Is RadioButton Then
                 If CType(ctrl, RadioButton).Checked Then
                     selectedOption = CInt(ctrl.Tag)
-                    Select Case Me._ownerType
+                    Select Case Me._objectType
                         Case dcTipoObjeto.Partida, dcTipoObjeto.PartidaAuxiliar
                             ' For Partida owners, the chosen option is stored under a key built
                             ' from the control name and owner type.
-                            AppGlobals.WriteKeyValue(StringDecoder.GetString(-943587267) & Me.Nombre & Me._ownerType, CInt(ctrl.Tag))
+                            AppGlobals.WriteKeyValue(StringDecoder.GetString(-943587267) & Me.Nombre & Me._objectType, CInt(ctrl.Tag))
                     End Select
                 End If
             End If
@@ -129,7 +127,7 @@ Partial Public NotInheritable Class ColumnSetupControl
 
                         ' Contact owners with more than 2 search characters also join the client
                         ' data and add the client text condition when one was built.
-                        If Me._ownerType = dcTipoObjeto.Contacto And GetSearchBox().CadenaOriginal.Length > 2 Then
+                        If Me._objectType = dcTipoObjeto.Contacto And GetSearchBox().CadenaOriginal.Length > 2 Then
                             clientJoin = StringDecoder.GetString(-943475211)
                             If clientText.Length > 0 Then
                                 folioCondition = String.Concat(folioCondition, StringDecoder.GetString(-943573812), clientText)
@@ -168,7 +166,7 @@ Partial Public NotInheritable Class ColumnSetupControl
         ' status or order clause is appended, and the grid is not cleared first.
         If Me._filterKind <> grTipoFiltro.DocumentoReferencia Then
 
-            Select Case Me._ownerType
+            Select Case Me._objectType
                 Case dcTipoObjeto.Contacto
                     Select Case Me._documentType
                         ' Invoice views also list global invoices, credit notes and payment
@@ -248,7 +246,7 @@ Partial Public NotInheritable Class ColumnSetupControl
 
                     ' EventoAuxiliar narrows the list by the workflow line index loaded from
                     ' _filterId. The line object is disposed as soon as the index is read.
-                    Select Case Me._ownerType
+                    Select Case Me._objectType
                         Case dcTipoObjeto.EventoAuxiliar
                             Dim flowLine As New clsLineaFlujoTrabajo(Me._filterId, AppGlobals.Connection)
                             typeCondition = String.Concat(typeCondition, StringDecoder.GetString(-943477581), flowLine.IndiceLineaFlujoTrabajo)
@@ -274,7 +272,7 @@ Partial Public NotInheritable Class ColumnSetupControl
 
                     End Select
 
-                    Select Case Me._ownerType
+                    Select Case Me._objectType
 
                         Case dcTipoObjeto.DescargaMateriaPrima 'Si se agregaron descarga de materia prima
                             Dim unloadLine As New clsLineaFlujoTrabajo(Me._filterId, AppGlobals.Connection)
@@ -371,7 +369,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                 Dim firstTotal As Decimal = 0@
                 Dim secondTotal As Decimal = 0@
 
-                Dim firstTable As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943478783) & Me._documentNumber & StringDecoder.GetString(-943708889) & Me._ownerType &
+                Dim firstTable As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943478783) & Me._documentNumber & StringDecoder.GetString(-943708889) & Me._objectType &
                                             StringDecoder.GetString(-943591788) & Me._contextId & StringDecoder.GetString(-943593049), True)
                 Try
                     totalRow = firstTable.Rows(0)
@@ -383,7 +381,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                 End Try
 
                 ' This query differs from the first only in its trailing fragment.
-                Dim secondTable As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943478783) & Me._documentNumber & StringDecoder.GetString(-943708889) & Me._ownerType &
+                Dim secondTable As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943478783) & Me._documentNumber & StringDecoder.GetString(-943708889) & Me._objectType &
                                                StringDecoder.GetString(-943591788) & Me._contextId & StringDecoder.GetString(-943591770), True)
                 Try
                     totalRow = secondTable.Rows(0)
@@ -393,7 +391,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                     If Not secondTable Is Nothing Then secondTable.Dispose()
                 End Try
 
-                Dim thirdTable As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943492486) & Me._documentNumber & StringDecoder.GetString(-943669785) & Me._ownerType &
+                Dim thirdTable As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943492486) & Me._documentNumber & StringDecoder.GetString(-943669785) & Me._objectType &
                                                StringDecoder.GetString(-943492426) & Me._contextId, True)
                 Try
                     totalRow = thirdTable.Rows(0)

@@ -2,7 +2,6 @@ Partial Public NotInheritable Class ColumnSetupControl
     Inherits System.Windows.Forms.UserControl
 
 #Region "[Declaraciones]"
-    Private _viewType As DrataLor.Estructuras.dcTipoObjeto
     Private _relatedIdFilter As Long
 #End Region
 
@@ -11,7 +10,7 @@ Partial Public NotInheritable Class ColumnSetupControl
     ''' The timer is stopped first so that one scroll pause causes exactly one refresh of the
     ''' visible rows.
     ''' </summary>
-    Private Sub RefreshTimerTick(sender As Object, e As System.EventArgs)
+    Private Sub RefreshTimerTick(sender As Object, e As System.EventArgs) Handles Timer1.Tick
         ' Nothing is loaded while the application is stopped. The timer is left running in that
         ' case.
         If AppGlobals.Connection.GeneralAplicacionDetenida = True Then Exit Sub
@@ -22,7 +21,7 @@ Partial Public NotInheritable Class ColumnSetupControl
     ''' <summary>
     ''' Restarting the timer on every scroll delays the detail query until scrolling stops.
     ''' </summary>
-    Private Sub OnGridScrolled(sender As Object, e As ScrollEventArgs)
+    Private Sub OnGridScrolled(sender As Object, e As ScrollEventArgs) Handles _resultsGrid.Scroll
         Me.GetRefreshTimer.Stop()
         Me.GetRefreshTimer.Start()
     End Sub
@@ -110,7 +109,7 @@ Partial Public NotInheritable Class ColumnSetupControl
 
                         ' For these view types, the type of each row decides which column gets the
                         ' quantity. For all other views, the panel's document type decides.
-                        Select Case Me._viewType
+                        Select Case Me._objectType
                             Case DrataLor.Estructuras.dcTipoObjeto.Agenda, DrataLor.Estructuras.dcTipoObjeto.OrdenEmbarque, DrataLor.Estructuras.dcTipoObjeto.Pedido, DrataLor.Estructuras.dcTipoObjeto.DevolucionVenta
                                 Select Case CInt(itm(clcDocumento.dcCampoTipoObjeto))
                                     Case DrataLor.Estructuras.dcTipoObjeto.Factura, DrataLor.Estructuras.dcTipoObjeto.NotaCargo, DrataLor.Estructuras.dcTipoObjeto.Venta, _

@@ -10,7 +10,6 @@ Partial Public NotInheritable Class ColumnSetupControl
 #End Region
 
 #Region "Variables"
-    Private _sourceType As dcTipoObjeto
 #End Region
 
 #Region "Constructor"
@@ -26,7 +25,7 @@ Partial Public NotInheritable Class ColumnSetupControl
         ' ignored.
         Select Case _documentType
             Case dcTipoObjeto.tcFacturas
-                Select Case _sourceType
+                Select Case _objectType
                     Case dcTipoObjeto.tcContratos, dcTipoObjeto.tcPagos, dcTipoObjeto.tcPagosDespositos, dcTipoObjeto.tcTesoreria, dcTipoObjeto.tcTelefoniaFijaPago, dcTipoObjeto.tcFacturasContrato
                         LoadRecords(grTipoFiltro.tfFacturaSinPago, String.Empty)
                         Exit Sub
@@ -95,7 +94,7 @@ Partial Public NotInheritable Class ColumnSetupControl
 
     End Sub
 
-    Private Sub OnFilterRadioChecked(sender As Object, e As System.EventArgs)
+    Private Sub OnFilterRadioChecked(sender As Object, e As System.EventArgs) Handles _firstRadio.CheckedChanged, SecondRadio.CheckedChanged, ThirdRadio.CheckedChanged, _fourthRadio.CheckedChanged, _fifthRadio.CheckedChanged, SixthRadio.CheckedChanged, SeventhRadio.CheckedChanged, _eighthRadio.CheckedChanged, _ninthRadio.CheckedChanged
         ' verificamos que se creó el formulario.
         If Not _filterEnabled Then Exit Sub
         ' CheckedChanged fires on both the radio being unchecked and the one being checked, so

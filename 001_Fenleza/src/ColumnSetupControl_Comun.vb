@@ -28,7 +28,7 @@ Partial Public NotInheritable Class ColumnSetupControl
             Case StringDecoder.GetString(-943479903) '=================================================================================================
                 ' Owner types other than PreFactura and PreAbono do nothing here. The same applies
                 ' to the next two items.
-                Select Case _ownerType
+                Select Case _objectType
                     Case dcTipoObjeto.PreFactura
                         OpenObject(True, dcTipoObjeto.FacturaServicio)
                     Case dcTipoObjeto.PreAbono
@@ -36,7 +36,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                 End Select
 
             Case StringDecoder.GetString(-943480214) '===================================================================================================
-                Select Case _ownerType
+                Select Case _objectType
                     Case dcTipoObjeto.PreFactura
                         OpenObject(True, dcTipoObjeto.FacturaServicioDetallada)
                     Case dcTipoObjeto.PreAbono
@@ -44,7 +44,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                 End Select
 
             Case StringDecoder.GetString(-943479826) '======================================================================================================
-                Select Case _ownerType
+                Select Case _objectType
                     Case dcTipoObjeto.PreFactura
                         ' Only a PreFactura owner can create this document type.
                         OpenObject(True, dcTipoObjeto.Documento)
@@ -117,7 +117,7 @@ Partial Public NotInheritable Class ColumnSetupControl
     ''' <summary>
     ''' Header clicks arrive with RowIndex -1 and open nothing.
     ''' </summary>
-    Private Sub OnGridCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+    Private Sub OnGridCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles _resultsGrid.CellDoubleClick
 
         If e.RowIndex >= 0 Then
 
@@ -127,7 +127,7 @@ Partial Public NotInheritable Class ColumnSetupControl
 
     End Sub
 
-    Private Sub OnGridEnterKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub OnGridEnterKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles _resultsGrid.KeyDown
 
         If e.KeyCode = Keys.Enter Then
 
@@ -140,7 +140,7 @@ Partial Public NotInheritable Class ColumnSetupControl
 
     End Sub
 
-    Private Sub OnGridKeyPressSearch(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+    Private Sub OnGridKeyPressSearch(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles _resultsGrid.KeyPress
 
         Dim Codigo As Integer = Asc(e.KeyChar)
 
@@ -252,7 +252,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                 ' A new document created from a workshop service gets the flow index, the filter
                 ' object type and the service context. It gets no row-navigation callback, because
                 ' a new document has no row in this list.
-                If _ownerType = dcTipoObjeto.ServicioTaller And Carga_Doc_Id = 0 Then
+                If _objectType = dcTipoObjeto.ServicioTaller And Carga_Doc_Id = 0 Then
 
                     fvn = CType(AppGlobals.OpenFormByName(StringDecoder.GetString(-943663166),
                                                           _contextId,
@@ -261,7 +261,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                           _flowIndex,
                                                           Carga_Doc_Num,
                                                           _filterObjectType,
-                                                          _ownerType,
+                                                          _objectType,
                                                           Carga_Linea,
                                                           Nothing,
                                                           AddressOf OnDataChanged,
@@ -295,7 +295,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                          0,
                                          Carga_Doc_Num,
                                          0,
-                                         _ownerType,
+                                         _objectType,
                                          Carga_Linea,
                                          Nothing,
                                          AddressOf OnDataChanged,
@@ -313,7 +313,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                 ' Carga_Doc_Id can only be 0 here when OpenObject was called with forzar_carga
                 ' True, because the listing path exits on a zero id. So Carga_Linea is always set
                 ' when this branch reads its start index.
-                If _ownerType = dcTipoObjeto.ServicioTaller And Carga_Doc_Id = 0 Then
+                If _objectType = dcTipoObjeto.ServicioTaller And Carga_Doc_Id = 0 Then
                     ' Llamada usada si estamos generando la lista de tareas a partir de las líneas de modelo que puede tener un servicio de tipo VN
 
                     ' En caso de que el documento de modelo anterior (pto. de trabajo) ya esté generado se avisa y no se abre el documento
@@ -350,7 +350,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                     _flowIndex,
                                                     Carga_Doc_Num,
                                                     _filterObjectType,
-                                                    _ownerType,
+                                                    _objectType,
                                                     Carga_Linea,
                                                     Nothing,
                                                     AddressOf OnDataChanged,
@@ -379,7 +379,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                     0,
                                                     Carga_Doc_Num,
                                                     0,
-                                                    _ownerType,
+                                                    _objectType,
                                                     Carga_Linea,
                                                     Nothing,
                                                     AddressOf OnDataChanged,
@@ -392,7 +392,7 @@ Partial Public NotInheritable Class ColumnSetupControl
 
             Case dcTipoObjeto.OrdenTrabajo
 
-                If _ownerType = dcTipoObjeto.ServicioTaller And Carga_Doc_Id = 0 Then
+                If _objectType = dcTipoObjeto.ServicioTaller And Carga_Doc_Id = 0 Then
 
                     Dim frmOrden As DocumentEntryForm = CType(AppGlobals.OpenFormByName(StringDecoder.GetString(-943717149),
                                                     _contextId,
@@ -401,7 +401,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                     _flowIndex,
                                                     Carga_Doc_Num,
                                                     _filterObjectType,
-                                                    _ownerType,
+                                                    _objectType,
                                                     Carga_Linea,
                                                     Nothing,
                                                     AddressOf OnDataChanged,
@@ -427,7 +427,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                     0,
                                                     Carga_Doc_Num,
                                                     0,
-                                                    _ownerType,
+                                                    _objectType,
                                                     Carga_Linea,
                                                     Nothing,
                                                     AddressOf OnDataChanged,
@@ -448,7 +448,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                         0,
                                                         Carga_Doc_Num,
                                                         0,
-                                                        _ownerType,
+                                                        _objectType,
                                                         Nothing,
                                                         Nothing,
                                                         AddressOf OnDataChanged,
@@ -470,7 +470,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                             0,
                                                             Carga_Doc_Num,
                                                             0,
-                                                            _ownerType,
+                                                            _objectType,
                                                             Nothing,
                                                             Nothing,
                                                             AddressOf OnDataChanged,
@@ -506,7 +506,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                         0,
                                                         Carga_Doc_Num,
                                                         0,
-                                                        _ownerType,
+                                                        _objectType,
                                                         Nothing,
                                                         Nothing,
                                                         AddressOf OnDataChanged,
@@ -525,7 +525,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                         0,
                                                         Carga_Doc_Num,
                                                         0,
-                                                        _ownerType,
+                                                        _objectType,
                                                         Nothing,
                                                         Nothing,
                                                         AddressOf OnDataChanged,
@@ -544,7 +544,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                         0,
                                                         0,
                                                         0,
-                                                        _ownerType,
+                                                        _objectType,
                                                         Nothing,
                                                         Nothing,
                                                         AddressOf OnDataChanged,
@@ -562,7 +562,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                         0,
                                                         0,
                                                         0,
-                                                        _ownerType,
+                                                        _objectType,
                                                         Nothing,
                                                         Nothing,
                                                         AddressOf OnDataChanged,
@@ -603,7 +603,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                             0,
                                                             Carga_Doc_Num,
                                                             0,
-                                                            _ownerType,
+                                                            _objectType,
                                                             Nothing,
                                                             Nothing,
                                                             AddressOf OnDataChanged,
@@ -622,7 +622,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                         0,
                                                         Carga_Doc_Num,
                                                         0,
-                                                        _ownerType,
+                                                        _objectType,
                                                         Nothing,
                                                         Nothing,
                                                         AddressOf OnDataChanged,
@@ -640,7 +640,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                         0,
                                                         Carga_Doc_Num,
                                                         0,
-                                                        _ownerType,
+                                                        _objectType,
                                                         Nothing,
                                                         Nothing,
                                                         AddressOf OnDataChanged,
@@ -658,7 +658,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                         0,
                                                         Carga_Doc_Num,
                                                         0,
-                                                        _ownerType,
+                                                        _objectType,
                                                         Nothing,
                                                         Nothing,
                                                         AddressOf OnDataChanged,
@@ -679,7 +679,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                             0,
                                                             Carga_Doc_Num,
                                                             0,
-                                                            _ownerType,
+                                                            _objectType,
                                                             Nothing,
                                                             Nothing,
                                                             AddressOf OnDataChanged,
@@ -715,7 +715,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                         0,
                                                         Carga_Doc_Num,
                                                         0,
-                                                        _ownerType,
+                                                        _objectType,
                                                         Nothing,
                                                         Nothing,
                                                         AddressOf OnDataChanged,
@@ -753,7 +753,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                             0,
                                                             Carga_Doc_Num,
                                                             0,
-                                                            _ownerType,
+                                                            _objectType,
                                                             Nothing,
                                                             Nothing,
                                                             AddressOf OnDataChanged,
@@ -772,7 +772,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                         0,
                                                         Carga_Doc_Num,
                                                         0,
-                                                        _ownerType,
+                                                        _objectType,
                                                         Nothing,
                                                         Nothing,
                                                         AddressOf OnDataChanged,
@@ -790,7 +790,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                         0,
                                                         Carga_Doc_Num,
                                                         0,
-                                                        _ownerType,
+                                                        _objectType,
                                                         Nothing,
                                                         Nothing,
                                                         AddressOf OnDataChanged,
@@ -809,7 +809,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                         0,
                                                         Carga_Doc_Num,
                                                         0,
-                                                        _ownerType,
+                                                        _objectType,
                                                         Nothing,
                                                         Nothing,
                                                         AddressOf OnDataChanged,
@@ -828,7 +828,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                                                         0,
                                                         Carga_Doc_Num,
                                                         0,
-                                                        _ownerType,
+                                                        _objectType,
                                                         Nothing,
                                                         Nothing,
                                                         AddressOf OnDataChanged,
