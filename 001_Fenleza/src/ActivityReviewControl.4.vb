@@ -56,7 +56,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                     ' If no review area is enabled, the step is reported finished right away with
                     ' silent set to True.
                     If ReviewState = 0 Then
-                        _activityHandler?.Invoke(1, flEstadoPaso.Terminado, serverTime, True)
+                        ReviewChangedEvent?.Invoke(1, flEstadoPaso.Terminado, serverTime, True)
                     End If
 
                 Else
@@ -191,9 +191,9 @@ Partial Public NotInheritable Class ActivityReviewControl
             ' An Inhabilitar state reports the step as Terminado with 1. Any other state reports
             ' it as Inactivo with 0.
             stepState = IIf(ReviewState = acRevisionActividad.Inhabilitar, flEstadoPaso.Terminado, flEstadoPaso.Inactivo)
-            _activityHandler?.Invoke(IIf(ReviewState = acRevisionActividad.Inhabilitar, 1, 0), stepState, serverTime, silent)
+            ReviewChangedEvent?.Invoke(IIf(ReviewState = acRevisionActividad.Inhabilitar, 1, 0), stepState, serverTime, silent)
             If stepState = flEstadoPaso.Bloqueado OrElse stepState = flEstadoPaso.Pendiente OrElse stepState = flEstadoPaso.CerradoEliminar Then
-                _buttonHandler?.Invoke()
+                FlowChangedEvent?.Invoke()
                 Exit Sub
             End If
         End If
@@ -241,7 +241,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         ' The completion callback runs only after the tool strip items are rebuilt. It runs only
         ' when _forceRefresh was set on entry.
         If raiseCompleted Then
-            _reviewCompletedCallback?.Invoke()
+            StatusChangedEvent?.Invoke()
         End If
         raiseCompleted = False
     End Sub
@@ -381,7 +381,7 @@ Partial Public NotInheritable Class ActivityReviewControl
 
         SetEditingEnabled(False)
 
-        _activityChanged?.Invoke(False)
+        ActivityChangedEvent?.Invoke(False)
     End Sub
 
 
@@ -439,7 +439,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         ' The flag is cleared only after both saves complete. If a save throws, it stays set.
         _actionFlags(ReviewState) = False
 
-        _activityChanged?.Invoke(False)
+        ActivityChangedEvent?.Invoke(False)
 
         Return True
 
@@ -505,7 +505,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         If allDone = 1 Then
             CambiarEstadoPaso(acRevisionActividad.Correo, flEstadoPaso.Terminado)
             ResetRevision(True)
-            _activityChanged?.Invoke(False)
+            ActivityChangedEvent?.Invoke(False)
 
         End If
 
@@ -521,7 +521,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         SetEditingEnabled(editing)
         _actionFlags(ReviewState) = editing
 
-        _activityChanged?.Invoke(editing)
+        ActivityChangedEvent?.Invoke(editing)
 
     End Sub
 

@@ -96,7 +96,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         If _workflowLine.Estado = flEstadoPaso.Pendiente Then
             ' The delegate is copied to a local first, so clearing the field between the check and
             ' the call cannot cause a null call.
-            Dim handler As ActivityHandler = _activityHandler
+            Dim handler As ActivityHandler = ReviewChangedEvent
             If handler IsNot Nothing Then handler.Invoke(0, flEstadoPaso.Abierto, hra, act)
         End If
         AppGlobals.Connection.Ejecutar("Call spIUFP_FlujoTrabajoTransaccion()", False)
@@ -190,7 +190,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         ' _actionFlags is indexed by the ReviewState value, so the array must cover the highest
         ' section value.
         _actionFlags(ReviewState) = True
-        Dim changed As ActivityChangedHandler = _activityChanged
+        Dim changed As ActivityChangedHandler = ActivityChangedEvent
         If changed IsNot Nothing Then changed.Invoke(True)
         Dim ocf As celCampo
         ' Tags holding "XmlEtiqueta=" are keys into _cellFields and take their type and length
@@ -324,7 +324,7 @@ Partial Public NotInheritable Class ActivityReviewControl
     Private Sub RaiseVisibilityChanged(ByVal a As Boolean)
         ' The callback is copied to a local before the null check so that it cannot be cleared
         ' between the check and the call.
-        Dim closed As ClosedHandler = _closedCallback
+        Dim closed As ClosedHandler = DataLoadedEvent
         If closed IsNot Nothing Then closed.Invoke(a)
     End Sub
 End Class

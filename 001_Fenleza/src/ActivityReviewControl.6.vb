@@ -44,8 +44,8 @@ Partial Public NotInheritable Class ActivityReviewControl
                 ' Anything other than an approval hands back step 0 as Pendiente. An approval
                 ' marks the authorization step and resets the review with a refresh.
                 If state <> flEstadoPaso.Autorizado Then
-                    If _activityHandler IsNot Nothing Then
-                        _activityHandler.Invoke(0, flEstadoPaso.Pendiente, stateDate, True)
+                    If ReviewChangedEvent IsNot Nothing Then
+                        ReviewChangedEvent.Invoke(0, flEstadoPaso.Pendiente, stateDate, True)
                     End If
                 Else
                     CambiarEstadoPaso(acRevisionActividad.Autorizacion, flEstadoPaso.Autorizado)
@@ -105,15 +105,15 @@ Partial Public NotInheritable Class ActivityReviewControl
                 ResetRevision(finalize)
                 AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943708796), False)
                 ' The change notice always passes False here, even when the step was finalized.
-                If _activityChanged IsNot Nothing Then
-                    _activityChanged.Invoke(False)
+                If ActivityChangedEvent IsNot Nothing Then
+                    ActivityChangedEvent.Invoke(False)
                 End If
         End Select
     End Sub
 
     Private Sub RaiseCompleted(ByVal completed As Boolean)
-        If _activityChanged IsNot Nothing Then
-            _activityChanged.Invoke(completed)
+        If ActivityChangedEvent IsNot Nothing Then
+            ActivityChangedEvent.Invoke(completed)
         End If
     End Sub
 
@@ -149,8 +149,8 @@ Partial Public NotInheritable Class ActivityReviewControl
         If _actionFlags(4) AndAlso Not TryCloseReview() Then Return False
         If Not GetStepEditor().TrySave(False) Then Return False
 
-        If _activityChanged IsNot Nothing Then
-            _activityChanged.Invoke(True)
+        If ActivityChangedEvent IsNot Nothing Then
+            ActivityChangedEvent.Invoke(True)
         End If
         Return True
     End Function
@@ -268,8 +268,8 @@ Partial Public NotInheritable Class ActivityReviewControl
                 ' closed callback gets False on opening and True after the form is gone.
                 .Show(Me.FindForm())
 
-                If _closedCallback IsNot Nothing Then
-                    _closedCallback.Invoke(False)
+                If DataLoadedEvent IsNot Nothing Then
+                    DataLoadedEvent.Invoke(False)
                 End If
 
                 Do While .Abierto
@@ -277,8 +277,8 @@ Partial Public NotInheritable Class ActivityReviewControl
                     Threading.Thread.Sleep(AppGlobals.PollIntervalMs)
                 Loop
 
-                If _closedCallback IsNot Nothing Then
-                    _closedCallback.Invoke(True)
+                If DataLoadedEvent IsNot Nothing Then
+                    DataLoadedEvent.Invoke(True)
                 End If
             End With
         End Using
@@ -296,8 +296,8 @@ Partial Public NotInheritable Class ActivityReviewControl
     End Sub
 
     Private Sub RaiseClosed(ByVal value As Boolean)
-        If _closedCallback IsNot Nothing Then
-            _closedCallback.Invoke(value)
+        If DataLoadedEvent IsNot Nothing Then
+            DataLoadedEvent.Invoke(value)
         End If
     End Sub
 

@@ -12,9 +12,8 @@ Partial Class ActivityReviewControl
     Friend Function GetCodeLabel() As System.Windows.Forms.Label
         Return codeLabel
     End Function
-    Friend WithEvents ContactListPanel As New System.Windows.Forms.Panel
     Friend Function GetContactListPanel() As System.Windows.Forms.Panel
-        Return ContactListPanel
+        Return StepPanel
     End Function
     Friend Function GetDateLabel() As System.Windows.Forms.Label
         Return dateLabel
@@ -25,9 +24,8 @@ Partial Class ActivityReviewControl
     Friend Function GetDetailsPanel() As System.Windows.Forms.Panel
         Return detailsPanel
     End Function
-    Friend WithEvents DocumentTextBox As New System.Windows.Forms.TextBox
     Friend Function GetDocumentTextBox() As System.Windows.Forms.TextBox
-        Return DocumentTextBox
+        Return TitleTextBox
     End Function
     Friend Function GetDocumentationControl() As DrataLor.ocxDocumentacion
         Return documentationControl

@@ -90,7 +90,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                 ' data.
                 CambiarEstadoPaso(ReviewState, ComputeStepState(ReviewState))
                 ResetRevision(True)
-                If Not _flowHandler Is Nothing Then _flowHandler()
+                If Not StepChangedEvent Is Nothing Then StepChangedEvent()
 
                 Connection.Ejecutar(StringDecoder.GetString(-943708796), False)
 
@@ -107,7 +107,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                 If TaskList._buttons.Contains(StringDecoder.GetString(-943668181)) AndAlso _
                     ComputeStepState(acRevisionActividad.Refaccion) <> flEstadoPaso.Revisado Then Exit Sub
 
-                If Not _flowHandler Is Nothing Then _flowHandler()
+                If Not StepChangedEvent Is Nothing Then StepChangedEvent()
 
             Case dcTipoObjeto.Traslado
 
@@ -115,7 +115,7 @@ Partial Public NotInheritable Class ActivityReviewControl
 
                 If ComputeStepState(acRevisionActividad.Refacturacion) <> flEstadoPaso.Revisado Then Exit Sub
 
-                If Not _flowHandler Is Nothing Then _flowHandler()
+                If Not StepChangedEvent Is Nothing Then StepChangedEvent()
 
         End Select
 
@@ -172,7 +172,7 @@ Partial Public NotInheritable Class ActivityReviewControl
 
         ' The handler is copied to a local first, so it is tested and invoked on the same
         ' reference.
-        ca = _activityChanged
+        ca = ActivityChangedEvent
         If Not ca Is Nothing Then ca(False)
         ' The form closes last, after the line is declined and the session is reset.
         FindForm.Close()

@@ -34,17 +34,6 @@ Partial Public NotInheritable Class ActivityReviewControl
     Dim _activityIndex As Integer = 0
     Dim _requiredCount As Integer = 0
     Public ReviewState As DrataLor.Estructuras.acRevisionActividad
-    ''' <summary>
-    ''' These delegate fields stay Nothing until something assigns them, so a caller must check
-    ''' before invoking one.
-    ''' </summary>
-    Private _activityChanged As ActivityReviewControl.ActivityChangedHandler
-    Private _activityHandler As ActivityReviewControl.ActivityHandler
-    Private _reviewCompletedCallback As ActivityReviewControl.CancelHandler
-    Private _flowHandler As ActivityReviewControl.ActionHandler
-    Private _contentHandler As ActivityReviewControl.ContentHandler
-    Private _buttonHandler As ActivityReviewControl.ButtonHandler
-    Private _closedCallback As ActivityReviewControl.ClosedHandler
 
     Public Sub New()
         ' Cargar parámetros para hacer este control UserControl doble-buffer, daría efecto sólo en la actividad actual (Instancia)
