@@ -52,11 +52,11 @@ Partial Public NotInheritable Class CaptureDashboard
         End Try
     End Sub
 
-    Private Sub OnTimerTick(sender As Object, e As EventArgs)
+    Private Sub OnTimerTick(sender As Object, e As EventArgs) Handles refreshTimer.Tick
         ' The timer is stopped first so each start fires the action handler at most once.
         GetRefreshTimer().Stop()
         ' Both button Tags must hold dates here, because CDate throws on anything else.
-        If Me._actionHandler IsNot Nothing Then Me._actionHandler.Invoke(CDate(GetCancelButton().Tag), CDate(GetSaveButton().Tag))
+        If Me.SeriesChangedEvent IsNot Nothing Then Me.SeriesChangedEvent.Invoke(CDate(GetCancelButton().Tag), CDate(GetSaveButton().Tag))
     End Sub
 
     Private Sub OnFieldEntered(sender As Object, e As EventArgs)
@@ -70,7 +70,7 @@ Partial Public NotInheritable Class CaptureDashboard
         If objTexto.Tag Is Nothing Then Exit Sub
         ' Busy is reported for any tagged, writable field before the marker check, even when the
         ' tag has no entry in _cellMap.
-        If Me._busyChanged IsNot Nothing Then Me._busyChanged.Invoke(True)
+        If Me.ContadoresChangedEvent IsNot Nothing Then Me.ContadoresChangedEvent.Invoke(True)
         If CStr(objTexto.Tag).Contains(StringDecoder.GetString(-943681951)) = False Then Exit Sub
         objCampo = CType(Me._cellMap(objTexto.Tag), celCampo)
         Me._isDirty = True
@@ -181,7 +181,7 @@ Partial Public NotInheritable Class CaptureDashboard
                 capTemp = Nothing
         End Select
         ' Every handled selection type reports the control as busy.
-        If Me._busyChanged IsNot Nothing Then Me._busyChanged.Invoke(True)
+        If Me.ContadoresChangedEvent IsNot Nothing Then Me.ContadoresChangedEvent.Invoke(True)
     End Sub
 
     Private Sub HandleDatePicked(selectedDate As Date, cancelled As Boolean, index As Integer)
@@ -204,13 +204,13 @@ Partial Public NotInheritable Class CaptureDashboard
                 GetSaveButton().Text = AppGlobals.Functions.Formato(selectedDate, tvTipoCampo.dtpFecha, 0, True, False)
                 Call AppGlobals.Functions.DarFoco(Me.capSeries, False)
         End Select
-        If Me._busyChanged IsNot Nothing Then Me._busyChanged.Invoke(True)
-        If Me._actionHandler IsNot Nothing Then Me._actionHandler.Invoke(CDate(GetCancelButton().Tag), CDate(GetSaveButton().Tag))
+        If Me.ContadoresChangedEvent IsNot Nothing Then Me.ContadoresChangedEvent.Invoke(True)
+        If Me.SeriesChangedEvent IsNot Nothing Then Me.SeriesChangedEvent.Invoke(CDate(GetCancelButton().Tag), CDate(GetSaveButton().Tag))
         ' The day span is recomputed from the final pair of dates after either date changes.
         GetCodeTextBox().Text = AppGlobals.Functions.MostrarTiempo(CDate(GetCancelButton().Tag), CDate(GetSaveButton().Tag), grTipoTiempo.Dias)
     End Sub
 
-    Private Sub OnSelectorClick(sender As Object, e As EventArgs)
+    Private Sub OnSelectorClick(sender As Object, e As EventArgs) Handles LookupButton.Click
         Me.RunSelectorAction(CStr(CType(sender, Button).Tag))
     End Sub
 
@@ -219,7 +219,7 @@ Partial Public NotInheritable Class CaptureDashboard
         Me.GetEditPanel().BackColor = Color.Transparent
     End Sub
 
-    Private Sub OnActionButtonClick(sender As Object, e As EventArgs)
+    Private Sub OnActionButtonClick(sender As Object, e As EventArgs) Handles NextButton.Click, CancelButton.Click, saveButton.Click
         ' Clicks are ignored while the control is read-only or while a selection is still open.
         If Me.Editable = False Or Me._activeSelections > 0 Then Exit Sub
         Me.RunSelectorAction(CType(sender, Button).Name)
@@ -315,7 +315,7 @@ Partial Public NotInheritable Class CaptureDashboard
     End Sub
 
     Private Sub RaiseBusyChanged(capture As objCaptura.Captura, columnName As String, lineIndex As Integer) Handles capContadores.CampoModificado
-        If Me._busyChanged IsNot Nothing Then Me._busyChanged.Invoke(True)
+        If Me.ContadoresChangedEvent IsNot Nothing Then Me.ContadoresChangedEvent.Invoke(True)
     End Sub
 
     Private Sub ApplySeriesAction(capture As objCaptura.Captura, columnName As String, lineIndex As Integer, value As Object, ByRef cancel As Boolean, ByRef accept As Boolean, typed As Boolean) Handles capSeries.BotonAplicado
@@ -354,7 +354,7 @@ Partial Public NotInheritable Class CaptureDashboard
                         cancel = True
                         Exit Sub
                     End If
-                    If Me._busyChanged IsNot Nothing Then Me._busyChanged.Invoke(True)
+                    If Me.ContadoresChangedEvent IsNot Nothing Then Me.ContadoresChangedEvent.Invoke(True)
                     ' Saving may make this cell non-editable, and in that case the picker is not
                     ' opened.
                     If capSeries.CeldaEditable(StringDecoder.GetString(-943692250), lineIndex) = celEditable.ceNoEditable Then Exit Sub

@@ -141,8 +141,8 @@ Partial Public NotInheritable Class CaptureDashboard
     End Sub
 
     Private Sub NotifyChanged(ByVal sender As objCaptura.Captura, ByVal columna As String, ByVal linea As Integer) Handles capSeries.CampoModificado
-        If _busyChanged IsNot Nothing Then
-            _busyChanged(True)
+        If ContadoresChangedEvent IsNot Nothing Then
+            ContadoresChangedEvent(True)
         End If
     End Sub
 
@@ -158,8 +158,8 @@ Partial Public NotInheritable Class CaptureDashboard
                     Else
                         valor = serie
 
-                        If _busyChanged IsNot Nothing Then
-                            _busyChanged(True)
+                        If ContadoresChangedEvent IsNot Nothing Then
+                            ContadoresChangedEvent(True)
                         End If
 
                         ' The returned serial is formatted, trimmed and uppercased again. A stored
@@ -317,8 +317,8 @@ Partial Public NotInheritable Class CaptureDashboard
 
         quitar = True
 
-        If _busyChanged IsNot Nothing Then
-            _busyChanged(True)
+        If ContadoresChangedEvent IsNot Nothing Then
+            ContadoresChangedEvent(True)
         End If
 
         GetTotalLinesLabel().Text = capSeries.TotalLineas
@@ -414,7 +414,7 @@ Partial Public NotInheritable Class CaptureDashboard
     End Property
 
 
-    Private Sub SelectGeneralItem(ByVal sender As objCaptura.Captura, ByVal columna As String, ByVal linea As Integer, ByVal valor As Object, ByRef cancelar As Boolean, ByRef manejado As Boolean, ByVal teclado As Boolean)
+    Private Sub SelectGeneralItem(ByVal sender As objCaptura.Captura, ByVal columna As String, ByVal linea As Integer, ByVal valor As Object, ByRef cancelar As Boolean, ByRef manejado As Boolean, ByVal teclado As Boolean) Handles Capture.BotonAplicado
         ' Only the product column may be used before the line has a celPartida object. Any other
         ' column is cancelled.
         If columna <> StringDecoder.GetString(-943692747) AndAlso sender.Objeto(linea) Is Nothing Then
@@ -432,23 +432,23 @@ Partial Public NotInheritable Class CaptureDashboard
     End Sub
 
 
-    Private Sub NotifyLineSelected(ByVal sender As objCaptura.Captura, ByVal columna As String, ByVal linea As Integer)
+    Private Sub NotifyLineSelected(ByVal sender As objCaptura.Captura, ByVal columna As String, ByVal linea As Integer) Handles Capture.CampoModificado
         ' Lines without a celPartida object do not raise the busy notification, except on the
         ' product column.
         If columna <> StringDecoder.GetString(-943692747) AndAlso sender.Objeto(linea) Is Nothing Then
             Exit Sub
         Else
-            If _busyChanged IsNot Nothing Then
-                _busyChanged(True)
+            If ContadoresChangedEvent IsNot Nothing Then
+                ContadoresChangedEvent(True)
             End If
         End If
     End Sub
 
-    Private Sub ShowError(ByVal sender As objCaptura.Captura, ByVal columna As String, ByVal linea As Integer, ByRef valor As Object, ByVal errorCaptura As objCaptura.Captura.celError)
+    Private Sub ShowError(ByVal sender As objCaptura.Captura, ByVal columna As String, ByVal linea As Integer, ByRef valor As Object, ByVal errorCaptura As objCaptura.Captura.celError) Handles Capture.Errores
         MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943662878), CInt(errorCaptura)), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
     End Sub
 
-    Private Sub EnsureNewLineExists(ByVal sender As objCaptura.Captura, ByVal linea As Integer, ByRef cancelar As Boolean)
+    Private Sub EnsureNewLineExists(ByVal sender As objCaptura.Captura, ByVal linea As Integer, ByRef cancelar As Boolean) Handles Capture.LineaCompleta
         With sender
             If .ValidarLinea(linea, True) = objCaptura.Captura.celEstadoLinea.Validada Then
                 ' Agrega nueva linea
@@ -459,13 +459,13 @@ Partial Public NotInheritable Class CaptureDashboard
         End With
     End Sub
 
-    Private Sub NotifyChangedAfterEdit(ByVal sender As objCaptura.Captura, ByVal linea As Integer)
-        If _busyChanged IsNot Nothing Then
-            _busyChanged(True)
+    Private Sub NotifyChangedAfterEdit(ByVal sender As objCaptura.Captura, ByVal linea As Integer) Handles Capture.LineaEliminada
+        If ContadoresChangedEvent IsNot Nothing Then
+            ContadoresChangedEvent(True)
         End If
     End Sub
 
-    Private Sub ResetEdit(ByVal sender As objCaptura.Captura, ByVal linea As Integer, ByRef cancelar As Boolean, ByRef quitar As Boolean, ByRef valor As Object)
+    Private Sub ResetEdit(ByVal sender As objCaptura.Captura, ByVal linea As Integer, ByRef cancelar As Boolean, ByRef quitar As Boolean, ByRef valor As Object) Handles Capture.QuitarLinea
         ' Removal is accepted with no confirmation or reference check.
         quitar = True
     End Sub

@@ -193,9 +193,8 @@ Partial Class CaptureDashboard
     Friend Sub SetProgressLabel(ByVal value As System.Windows.Forms.Label)
         ProgressLabel = value
     End Sub
-    Friend WithEvents ReferenceTextBox As New System.Windows.Forms.TextBox
     Friend Function GetReferenceTextBox() As System.Windows.Forms.TextBox
-        Return ReferenceTextBox
+        Return ValueTextBox
     End Function
     Friend Function GetRefreshTimer() As System.Windows.Forms.Timer
         Return refreshTimer
@@ -278,9 +277,8 @@ Partial Class CaptureDashboard
     Friend Sub SetTotalLabel(ByVal value As System.Windows.Forms.Label)
         totalLabel = value
     End Sub
-    Friend WithEvents TotalLinesLabel As New System.Windows.Forms.Label
     Friend Function GetTotalLinesLabel() As System.Windows.Forms.Label
-        Return TotalLinesLabel
+        Return CaptionLabel
     End Function
     Friend WithEvents ValueTextBox As System.Windows.Forms.TextBox
     Friend Function GetValueTextBox() As System.Windows.Forms.TextBox

@@ -30,9 +30,6 @@ Partial Public NotInheritable Class CaptureDashboard
     ''' by itself.
     ''' </summary>
     Public Editable As Boolean = False
-    Private _busyChanged As BusyChangedHandler
-    Private _actionHandler As ActionHandler
-    Private _stateChanged As StateChangedHandler
 
     Public Sub New()
 
