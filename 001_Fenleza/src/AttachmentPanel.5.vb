@@ -12,25 +12,25 @@ Partial Friend NotInheritable Class AttachmentPanel
                     If Not ResultViewStateEvent Is Nothing Then
                         ResultViewStateEvent(True)
                     End If
-                    If Not Handler Is Nothing Then
-                        Handler()
+                    If Not ItemSavedEvent Is Nothing Then
+                        ItemSavedEvent()
                     End If
                 Case "BotonMapas"
-                    If Not Queue Is Nothing Then
+                    If Not ClosedEvent Is Nothing Then
                         ' Each view button passes its own code along with the current record id.
-                        Queue(1, _recordId)
+                        ClosedEvent(1, _recordId)
                     End If
                 Case "BotonDirecciones"
-                    If Not Queue Is Nothing Then
-                        Queue(2, _recordId)
+                    If Not ClosedEvent Is Nothing Then
+                        ClosedEvent(2, _recordId)
                     End If
                 Case "BotonRutas"
-                    If Not Queue Is Nothing Then
-                        Queue(3, _recordId)
+                    If Not ClosedEvent Is Nothing Then
+                        ClosedEvent(3, _recordId)
                     End If
                 Case "BotonFacturar"
-                    If Not Progress Is Nothing Then
-                        Progress()
+                    If Not ProgressChangedEvent Is Nothing Then
+                        ProgressChangedEvent()
                     End If
                 Case "BotonDatosFiscales"
                     OpenDataForm(ParentId, ClientIndex)
@@ -77,10 +77,10 @@ Partial Friend NotInheritable Class AttachmentPanel
         Try
             ' Doubling single quotes keeps ItemTableName from ending the SQL string literal early.
             AppGlobals.Connection.Ejecutar("Update Sistema set Referencia = '" & Replace(ItemTableName, "'", "''") & "' where TipoMapa = 'TheHTML' AND Sistema = " & _recordId, False)
-            ' The timer stops and Saver runs only after the update returns. If Ejecutar throws,
+            ' The timer stops and Cancelled is raised only after the update returns. If Ejecutar throws,
             ' the catch leaves the timer running, so the next tick retries the save.
             Me.TimerMapa.Stop()
-            If Not Me.Saver Is Nothing Then Me.Saver()
+            If Not Me.CancelledEvent Is Nothing Then Me.CancelledEvent()
         Catch ex As Exception
 
         End Try

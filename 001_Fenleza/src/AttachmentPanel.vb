@@ -94,10 +94,6 @@ Partial Friend NotInheritable Class AttachmentPanel
     ''' </summary>
     Friend _fileName As String = String.Empty
     Friend _filePath As String = String.Empty
-    Private Handler As ConfirmHandler
-    Private Saver As ActionCallback
-    Private Queue As ByteIdCallback
-    Private Progress As CompletedCallback
     Private FetchTask As LookupFetcher
 
     ''' <summary>
