@@ -6,7 +6,6 @@ Partial Friend NotInheritable Class AttachmentPanel
     Inherits System.Windows.Forms.UserControl
 
     Friend WithEvents ColumnHeaderFour As System.Windows.Forms.ColumnHeader
-    Friend WithEvents TopPanel As System.Windows.Forms.Panel
     Friend WithEvents MiddlePanel As System.Windows.Forms.Panel
     Friend WithEvents ValueTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ValueLabel As System.Windows.Forms.Label

@@ -368,7 +368,7 @@ Partial Friend NotInheritable Class AttachmentPanel
     End Sub
 
 
-    Private Sub DoBackgroundWork(ByVal a As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub DoBackgroundWork(ByVal a As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles LoadWorker.DoWork
         ' Runs on the worker thread. PopulateItems waits on FetchTask._status, not on this result.
         e.Result = Me.FetchTask.FetchItems()
     End Sub

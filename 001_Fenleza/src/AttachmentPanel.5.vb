@@ -63,14 +63,14 @@ Partial Friend NotInheritable Class AttachmentPanel
     Private Sub OpenLinkedDataForm()
         Dim c As Fenleza.frmDatos = AppGlobals.OpenFormByName(StringDecoder.GetString(-943663171), ParentId, OwnerId, 30, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
-    Private Sub OnBrowserNavigating(a As System.Object, e As System.Windows.Forms.WebBrowserNavigatingEventArgs)
+    Private Sub OnBrowserNavigating(a As System.Object, e As System.Windows.Forms.WebBrowserNavigatingEventArgs) Handles WebBrowser1.Navigating
         ' Navigation is allowed only when IsRenderingHtml was set just before it. The flag is
         ' cleared on every call, so one set lets exactly one navigation through, and any later
         ' one, such as a clicked link, is cancelled.
         If IsRenderingHtml = False Then e.Cancel = True
         IsRenderingHtml = False
     End Sub
-    Private Sub OnAutoSaveTick(a As System.Object, e As System.EventArgs)
+    Private Sub OnAutoSaveTick(a As System.Object, e As System.EventArgs) Handles TimerMapa.Tick
         ' Nothing is written while the application is stopped. The timer is left running in that
         ' case.
         If AppGlobals.Connection.GeneralAplicacionDetenida = True Then Exit Sub
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class AttachmentPanel
         Return True
     End Function
 
-    Private Sub OnRadioCheckedChanged(a As Object, e As System.EventArgs)
+    Private Sub OnRadioCheckedChanged(a As Object, e As System.EventArgs) Handles FilterAllRadio.CheckedChanged, FilterActiveRadio.CheckedChanged, FilterInactiveRadio.CheckedChanged
         With CType(a, System.Windows.Forms.RadioButton)
             If .Checked = True Then
                 .ForeColor = Color.White

@@ -4,29 +4,23 @@ Partial Class AttachmentPanel
     Friend Function GetActiveClientSelector() As DrataLor.ocxCodigoCliente
         Return ActiveClientSelector
     End Function
-    Friend WithEvents AttachButton As New System.Windows.Forms.Button
     Friend Function GetAttachButton() As System.Windows.Forms.Button
-        Return AttachButton
+        Return btn_agregar_archivo
     End Function
-    Friend WithEvents AttachmentList As New System.Windows.Forms.ListView
     Friend Function GetAttachmentList() As System.Windows.Forms.ListView
-        Return AttachmentList
+        Return lvw_archivos
     End Function
-    Friend WithEvents AttachmentPanel As New System.Windows.Forms.Panel
     Friend Function GetAttachmentPanel() As System.Windows.Forms.Panel
-        Return AttachmentPanel
+        Return pnl_datos_archivos
     End Function
-    Friend WithEvents AttachmentsGroup As New System.Windows.Forms.GroupBox
-    Friend Function GetAttachmentsGroup() As System.Windows.Forms.GroupBox
-        Return AttachmentsGroup
+    Friend Function GetAttachmentsGroup() As System.Windows.Forms.Panel
+        Return pnl_datos_archivos
     End Function
-    Friend AttachmentsList As Object
-    Friend Function GetAttachmentsList() As Object
-        Return AttachmentsList
+    Friend Function GetAttachmentsList() As System.Windows.Forms.ListView
+        Return lvw_archivos
     End Function
-    Friend WithEvents BodyBox As New System.Windows.Forms.TextBox
     Friend Function GetBodyBox() As System.Windows.Forms.TextBox
-        Return BodyBox
+        Return txt_texto_mensaje_correo_a_enviar
     End Function
     Friend Function GetBrowser() As System.Windows.Forms.WebBrowser
         Return WebBrowser1
@@ -48,21 +42,17 @@ Partial Class AttachmentPanel
     Friend WithEvents ColumnHeaderArchivo As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeaderCorreo As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeaderDescripcion As System.Windows.Forms.ColumnHeader
-    Friend WithEvents CompanyBox As New System.Windows.Forms.TextBox
-    Friend Function GetCompanyBox() As System.Windows.Forms.TextBox
-        Return CompanyBox
+    Friend Function GetCompanyBox() As System.Windows.Forms.Button
+        Return btn_empresa
     End Function
-    Friend WithEvents CompanyButton As New System.Windows.Forms.Button
     Friend Function GetCompanyButton() As System.Windows.Forms.Button
-        Return CompanyButton
+        Return btn_empresa
     End Function
-    Friend WithEvents CompanyCombo As New System.Windows.Forms.ComboBox
-    Friend Function GetCompanyCombo() As System.Windows.Forms.ComboBox
-        Return CompanyCombo
+    Friend Function GetCompanyCombo() As System.Windows.Forms.Button
+        Return btn_empresa
     End Function
-    Friend WithEvents CompanyLabel As New System.Windows.Forms.Label
     Friend Function GetCompanyLabel() As System.Windows.Forms.Label
-        Return CompanyLabel
+        Return lbl_empresa
     End Function
     Friend WithEvents CompanySelector As New DrataLor.ocxCodigoCliente
     Friend Function GetCompanySelector() As DrataLor.ocxCodigoCliente
@@ -144,9 +134,8 @@ Partial Class AttachmentPanel
     Friend Function GetLoadWorker() As System.ComponentModel.BackgroundWorker
         Return LoadWorker
     End Function
-    Friend LocationsList As Object
-    Friend Function GetLocationsList() As Object
-        Return LocationsList
+    Friend Function GetLocationsList() As System.Windows.Forms.ListView
+        Return lvw_direcciones_envio_correo_email
     End Function
     Friend Function GetMessageEditor() As DrataLor.ocxHTML
         Return txt_html_mensaje_correo_a_enviar
@@ -178,13 +167,11 @@ Partial Class AttachmentPanel
     Friend Function GetReadTimer() As System.Windows.Forms.Timer
         Return ReadTimer
     End Function
-    Friend RecipientList As Object
-    Friend Function GetRecipientList() As Object
-        Return RecipientList
+    Friend Function GetRecipientList() As System.Windows.Forms.ListView
+        Return lvw_direcciones_envio_correo_email
     End Function
-    Friend ReferenceControl As Object
-    Friend Function GetReferenceControl() As Object
-        Return ReferenceControl
+    Friend Function GetReferenceControl() As System.Windows.Forms.Button
+        Return btn_empresa
     End Function
     Friend Function GetRefreshTimer() As System.Windows.Forms.Timer
         Return RefreshTimer
@@ -207,13 +194,11 @@ Partial Class AttachmentPanel
         Return SearchBox
     End Function
     Friend WithEvents StatusPanel As System.Windows.Forms.Panel
-    Friend WithEvents SubjectBox As New System.Windows.Forms.TextBox
     Friend Function GetSubjectBox() As System.Windows.Forms.TextBox
-        Return SubjectBox
+        Return txt_asunto_enviar_correos
     End Function
-    Friend WithEvents TitleBox As New System.Windows.Forms.TextBox
     Friend Function GetTitleBox() As System.Windows.Forms.TextBox
-        Return TitleBox
+        Return txt_asunto_enviar_correos
     End Function
     Friend WithEvents TitleLabel As System.Windows.Forms.Label
     Friend Function GetToolBar() As System.Windows.Forms.ToolStrip

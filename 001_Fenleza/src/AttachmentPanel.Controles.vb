@@ -1,7 +1,6 @@
 ' Controls these files use by name that no designer file of this copy creates; each is created here, off the form.
 Partial Class AttachmentPanel
     Friend WithEvents lstArchivos As New System.Windows.Forms.ListBox
-    Friend WithEvents lvwAdjuntos As New System.Windows.Forms.ListView
     Friend WithEvents lvwReferencias As New System.Windows.Forms.ListView
     Friend WithEvents lvwTags As New System.Windows.Forms.ListView
     Friend WithEvents tmrRetardo As New System.Windows.Forms.Timer
@@ -33,4 +32,15 @@ Partial Class AttachmentPanel
     Friend WithEvents DireccionesConGrupo As New System.Windows.Forms.Panel
     Friend WithEvents GuidEmpresa As New System.Windows.Forms.Panel
     Friend WithEvents DatosGestorClienteEtiqueta As New System.Windows.Forms.Label
+    ' The attachments list and the message panel are the designer's lvw_archivos and pnl_panel_mensaje_enviar.
+    Friend ReadOnly Property lvwAdjuntos As System.Windows.Forms.ListView
+        Get
+            Return lvw_archivos
+        End Get
+    End Property
+    Friend ReadOnly Property TopPanel As System.Windows.Forms.Panel
+        Get
+            Return pnl_panel_mensaje_enviar
+        End Get
+    End Property
 End Class

@@ -116,5 +116,6 @@ Partial Friend NotInheritable Class AttachmentPanel
         ' any child control is added.
         Me.UpdateStyles()
         InitializeComponent()
+        AddHandler RefreshTimer.Tick, AddressOf ExtractEntries
     End Sub
 End Class
