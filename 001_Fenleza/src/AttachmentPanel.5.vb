@@ -12,25 +12,25 @@ Partial Friend NotInheritable Class AttachmentPanel
                     If Not ResultViewStateEvent Is Nothing Then
                         ResultViewStateEvent(True)
                     End If
-                    If Not Handler Is Nothing Then
-                        Handler()
+                    If Not ItemSavedEvent Is Nothing Then
+                        ItemSavedEvent()
                     End If
                 Case "BotonMapas"
-                    If Not Queue Is Nothing Then
+                    If Not ClosedEvent Is Nothing Then
                         ' Each view button passes its own code along with the current record id.
-                        Queue(1, _recordId)
+                        ClosedEvent(1, _recordId)
                     End If
                 Case "BotonDirecciones"
-                    If Not Queue Is Nothing Then
-                        Queue(2, _recordId)
+                    If Not ClosedEvent Is Nothing Then
+                        ClosedEvent(2, _recordId)
                     End If
                 Case "BotonRutas"
-                    If Not Queue Is Nothing Then
-                        Queue(3, _recordId)
+                    If Not ClosedEvent Is Nothing Then
+                        ClosedEvent(3, _recordId)
                     End If
                 Case "BotonFacturar"
-                    If Not Progress Is Nothing Then
-                        Progress()
+                    If Not ProgressChangedEvent Is Nothing Then
+                        ProgressChangedEvent()
                     End If
                 Case "BotonDatosFiscales"
                     OpenDataForm(ParentId, ClientIndex)
@@ -63,24 +63,24 @@ Partial Friend NotInheritable Class AttachmentPanel
     Private Sub OpenLinkedDataForm()
         Dim c As Fenleza.frmDatos = AppGlobals.OpenFormByName(StringDecoder.GetString(-943663171), ParentId, OwnerId, 30, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
-    Private Sub OnBrowserNavigating(a As System.Object, e As System.Windows.Forms.WebBrowserNavigatingEventArgs)
+    Private Sub OnBrowserNavigating(a As System.Object, e As System.Windows.Forms.WebBrowserNavigatingEventArgs) Handles WebBrowser1.Navigating
         ' Navigation is allowed only when IsRenderingHtml was set just before it. The flag is
         ' cleared on every call, so one set lets exactly one navigation through, and any later
         ' one, such as a clicked link, is cancelled.
         If IsRenderingHtml = False Then e.Cancel = True
         IsRenderingHtml = False
     End Sub
-    Private Sub OnAutoSaveTick(a As System.Object, e As System.EventArgs)
+    Private Sub OnAutoSaveTick(a As System.Object, e As System.EventArgs) Handles TimerMapa.Tick
         ' Nothing is written while the application is stopped. The timer is left running in that
         ' case.
         If AppGlobals.Connection.GeneralAplicacionDetenida = True Then Exit Sub
         Try
             ' Doubling single quotes keeps ItemTableName from ending the SQL string literal early.
             AppGlobals.Connection.Ejecutar("Update Sistema set Referencia = '" & Replace(ItemTableName, "'", "''") & "' where TipoMapa = 'TheHTML' AND Sistema = " & _recordId, False)
-            ' The timer stops and Saver runs only after the update returns. If Ejecutar throws,
+            ' The timer stops and Cancelled is raised only after the update returns. If Ejecutar throws,
             ' the catch leaves the timer running, so the next tick retries the save.
             Me.TimerMapa.Stop()
-            If Not Me.Saver Is Nothing Then Me.Saver()
+            If Not Me.CancelledEvent Is Nothing Then Me.CancelledEvent()
         Catch ex As Exception
 
         End Try
@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class AttachmentPanel
         Return True
     End Function
 
-    Private Sub OnRadioCheckedChanged(a As Object, e As System.EventArgs)
+    Private Sub OnRadioCheckedChanged(a As Object, e As System.EventArgs) Handles FilterAllRadio.CheckedChanged, FilterActiveRadio.CheckedChanged, FilterInactiveRadio.CheckedChanged
         With CType(a, System.Windows.Forms.RadioButton)
             If .Checked = True Then
                 .ForeColor = Color.White

@@ -94,10 +94,6 @@ Partial Friend NotInheritable Class AttachmentPanel
     ''' </summary>
     Friend _fileName As String = String.Empty
     Friend _filePath As String = String.Empty
-    Private Handler As ConfirmHandler
-    Private Saver As ActionCallback
-    Private Queue As ByteIdCallback
-    Private Progress As CompletedCallback
     Private FetchTask As LookupFetcher
 
     ''' <summary>
@@ -120,5 +116,6 @@ Partial Friend NotInheritable Class AttachmentPanel
         ' any child control is added.
         Me.UpdateStyles()
         InitializeComponent()
+        AddHandler RefreshTimer.Tick, AddressOf ExtractEntries
     End Sub
 End Class
