@@ -136,7 +136,7 @@ Partial Class frmProveedorServicio
         Me.Panel1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.Panel1.Controls.Add(Me.Panel2)
         Me.Panel1.Location = New System.Drawing.Point(51, 84)
-        Me.Panel1.Name = "pnlListado"
+        Me.Panel1.Name = StringResolver.Decode(-2072616424)
         Me.Panel1.Size = New System.Drawing.Size(696, 240)
         Me.Panel1.TabIndex = 108
         '

@@ -43,7 +43,7 @@ Partial Class frmAlmacenUbicacion
         Me.pnlFichas.BackColor = System.Drawing.SystemColors.Control
         Me.pnlFichas.Controls.Add(Me.pnlComponentes)
         Me.pnlFichas.Location = New System.Drawing.Point(23, 83)
-        Me.pnlFichas.Name = "pnlFichas"
+        Me.pnlFichas.Name = StringResolver.Decode(-2072616424)
         Me.pnlFichas.Size = New System.Drawing.Size(525, 52)
         Me.pnlFichas.TabIndex = 6
         '

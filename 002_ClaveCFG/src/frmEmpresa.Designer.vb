@@ -124,7 +124,7 @@ Partial Class frmEmpresa
         Me.Panel1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.Panel1.Controls.Add(Me.Panel2)
         Me.Panel1.Location = New System.Drawing.Point(22, 63)
-        Me.Panel1.Name = "pnlGeneral"
+        Me.Panel1.Name = StringResolver.Decode(-2072616424)
         Me.Panel1.Size = New System.Drawing.Size(707, 383)
         Me.Panel1.TabIndex = 0
         Me.Panel1.Visible = False
@@ -470,7 +470,7 @@ Partial Class frmEmpresa
         Me.Panel31.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.Panel31.Controls.Add(Me.Panel32)
         Me.Panel31.Location = New System.Drawing.Point(54, 158)
-        Me.Panel31.Name = "pnl2143"
+        Me.Panel31.Name = StringResolver.Decode(-2072617860)
         Me.Panel31.Padding = New System.Windows.Forms.Padding(10)
         Me.Panel31.Size = New System.Drawing.Size(697, 324)
         Me.Panel31.TabIndex = 1
@@ -890,7 +890,7 @@ Partial Class frmEmpresa
         Me.Panel46.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.Panel46.Controls.Add(Me.Documentation47)
         Me.Panel46.Location = New System.Drawing.Point(767, 85)
-        Me.Panel46.Name = "lstRetenciones"
+        Me.Panel46.Name = StringResolver.Decode(-2072617476)
         Me.Panel46.Size = New System.Drawing.Size(743, 100)
         Me.Panel46.TabIndex = 15
         Me.Panel46.Visible = False
@@ -941,7 +941,7 @@ Partial Class frmEmpresa
         Me.FilterPanel.Controls.Add(Me.DetailPanel)
         Me.FilterPanel.Controls.Add(Me.ButtonPanel)
         Me.FilterPanel.Location = New System.Drawing.Point(344, 68)
-        Me.FilterPanel.Name = "pnlLista"
+        Me.FilterPanel.Name = StringResolver.Decode(-2072639967)
         Me.FilterPanel.Padding = New System.Windows.Forms.Padding(10)
         Me.FilterPanel.Size = New System.Drawing.Size(407, 261)
         Me.FilterPanel.TabIndex = 123

@@ -54,7 +54,7 @@ Partial Class frmFolioConcepto
         Me.GetContainerPanel.BackColor = System.Drawing.SystemColors.Control
         Me.GetContainerPanel.Controls.Add(Me.GetScrollPanel)
         Me.GetContainerPanel.Location = New System.Drawing.Point(9, 33)
-        Me.GetContainerPanel.Name = "GetContainerPanel"
+        Me.GetContainerPanel.Name = StringResolver.Decode(-2072616424)
         Me.GetContainerPanel.Size = New System.Drawing.Size(548, 369)
         Me.GetContainerPanel.TabIndex = 3
         '

@@ -117,7 +117,7 @@ Partial Class frmFolioFiscal
         Me.Panel1.Controls.Add(Me.Panel2)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel1.Location = New System.Drawing.Point(0, 52)
-        Me.Panel1.Name = "Panel_Area"
+        Me.Panel1.Name = StringResolver.Decode(-2072616424)
         Me.Panel1.Size = New System.Drawing.Size(700, 620)
         Me.Panel1.TabIndex = 2
         '
@@ -867,7 +867,7 @@ Partial Class frmFolioFiscal
         Me.pnlFichas.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlFichas.Controls.Add(Me.Panel8)
         Me.pnlFichas.Location = New System.Drawing.Point(490, 69)
-        Me.pnlFichas.Name = "Panel7"
+        Me.pnlFichas.Name = StringResolver.Decode(-2072617860)
         Me.pnlFichas.Size = New System.Drawing.Size(413, 109)
         Me.pnlFichas.TabIndex = 5
         '
@@ -890,7 +890,7 @@ Partial Class frmFolioFiscal
         Me.Panel15.Controls.Add(Me.cmdSelecTodosHistoria)
         Me.Panel15.Controls.Add(Me.cmdQuitaSelecHistoria)
         Me.Panel15.Location = New System.Drawing.Point(38, 418)
-        Me.Panel15.Name = "Panel15"
+        Me.Panel15.Name = StringResolver.Decode(-2072617476)
         Me.Panel15.Padding = New System.Windows.Forms.Padding(5)
         Me.Panel15.Size = New System.Drawing.Size(640, 115)
         Me.Panel15.TabIndex = 7
@@ -951,7 +951,7 @@ Partial Class frmFolioFiscal
         Me.Panel17.Controls.Add(Me.ocx_HTML_II)
         Me.Panel17.Controls.Add(Me.pnlUsuarioCFD)
         Me.Panel17.Location = New System.Drawing.Point(517, 249)
-        Me.Panel17.Name = "Panel17"
+        Me.Panel17.Name = StringResolver.Decode(-2072639967)
         Me.Panel17.Padding = New System.Windows.Forms.Padding(10)
         Me.Panel17.Size = New System.Drawing.Size(456, 100)
         Me.Panel17.TabIndex = 8

@@ -57,24 +57,30 @@ Public Class ClaveCFGWindowsTests
     End Sub
 
     ''' <summary>
-    ''' A record window's tab panel (frmClasificacion's, under the name its designer gives tab 1) is
-    ''' moved into the window's data panel on Cargar, and choosing chip 1 shows it.
+    ''' A record window's tab panels (frmClasificacion's tab 1 and frmFolioFiscal's tab 4, under the
+    ''' names their designers give them) are moved into the window's data panel on Cargar, and
+    ''' choosing a chip shows its tab's panel alone.
     ''' </summary>
     <Fact>
     Public Sub RecordWindow_ShowsItsTabPanelForTheChip()
         ' The session's settings table, empty as before any window position is stored.
         DrataLor.AppUtilities.ValueTable = New DataTable
         DrataLor.AppUtilities.ValueTable.Columns.Add("Parámetro")
-        Using ventana As New frmDatos, clasificacion As New frmClasificacion
-            Dim ficha As Panel = clasificacion.RootPanel
+        Using ventana As New frmDatos, clasificacion As New frmClasificacion, folio As New frmFolioFiscal
+            Dim ficha As Panel = clasificacion.RootPanel, notas As Panel = folio.Panel17
             ventana.Controls.Add(ficha)
+            ventana.Controls.Add(notas)
             ventana.Show()
             ventana.Cargar(0, 0, 0, 0, 0)
             Assert.False(ficha.Visible)
             ventana.Opciones.AddItem(1, "General", "General", 1)
+            ventana.Opciones.AddItem(4, "Notas", "Notas", 4)
             ventana.Opciones.SelectByNumber(1)
             Assert.Same(ventana.Panel3.Controls("frmDatosPanel"), ficha.Parent)
             Assert.True(ficha.Visible)
+            ventana.Opciones.SelectByNumber(4)
+            Assert.True(notas.Visible)
+            Assert.False(ficha.Visible)
         End Using
     End Sub
 End Class
