@@ -73,4 +73,9 @@ Friend NotInheritable Partial Class CaptureForm
     Public Function HasUnsavedChanges() As Boolean
         Return _hasChanges
     End Function
+
+    ''' <summary>The id of the record loaded, or of the one the last save inserted.</summary>
+    Friend Function GetRecordId() As Long
+        Return _endTicks
+    End Function
 End Class

@@ -87,6 +87,7 @@ Public Class WorkflowView
         mCapture.SaveRecord()
         _hasChanges = False
         mCapture.SetLocked(True)
+        mRecordId = mCapture.GetRecordId()
         If Not asDetail Then RaiseEvent Saved(mRecordId)
         Return True
     End Function
