@@ -2530,21 +2530,22 @@ Namespace Estructuras
         XPPS = 3
         PortalWeb = 4
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
-        Servicio = 5
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
+        Servicio = Proveedor
         Personal = 6
         VendedorEmpleto = 7
         OtroCliente = 8
-        Combustible = 9
-        Membresia = 10
-        Almacenamiento = 11
+        Combustible = VendedorEmpleto
+        Membresia = OtroCliente
+        Almacenamiento = Personal
         Catalogo = 12
         INET = 13
         Producto = 14
         Telefonia = 15
         TV = 16
-        Subcontratista = 17
-        Obra = 18
+        Subcontratista = Personal
+        Obra = VendedorEmpleto
     End Enum
 
     Public Enum srEstadoServicio As Byte
