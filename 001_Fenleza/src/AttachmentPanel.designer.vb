@@ -33,6 +33,7 @@ Partial Friend NotInheritable Class AttachmentPanel
         Me.pnl_botones_enviar_correo_email = New System.Windows.Forms.Panel()
         Me.Label18 = New System.Windows.Forms.Label()
         Me.Label8 = New System.Windows.Forms.Label()
+        Me.CancelButton = New System.Windows.Forms.Button()
         Me.tmr_aviso_pdf_correo = New System.Windows.Forms.Timer(Me.Components)
         Me.pnl_datos_cfdi_enviar_correo = New System.Windows.Forms.Panel()
         Me.pnl_datos_clientes = New System.Windows.Forms.Panel()
@@ -311,6 +312,7 @@ Partial Friend NotInheritable Class AttachmentPanel
         '
         Me.pnl_botones_enviar_correo_email.Controls.Add(Me.Label18)
         Me.pnl_botones_enviar_correo_email.Controls.Add(Me.Label8)
+        Me.pnl_botones_enviar_correo_email.Controls.Add(Me.CancelButton)
         Me.pnl_botones_enviar_correo_email.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnl_botones_enviar_correo_email.Location = New System.Drawing.Point(0, 25)
         Me.pnl_botones_enviar_correo_email.Name = "pnl_botones_enviar_correo_email"
@@ -336,6 +338,13 @@ Partial Friend NotInheritable Class AttachmentPanel
         Me.Label8.TabIndex = 1
         Me.Label8.Text = "Archivos Soporte:"
         Me.Label8.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'CancelButton
+        '
+        Me.CancelButton.Location = New System.Drawing.Point(712, 3)
+        Me.CancelButton.Name = "CancelButton"
+        Me.CancelButton.Size = New System.Drawing.Size(75, 23)
+        Me.CancelButton.TabIndex = 2
         '
         'tmr_aviso_pdf_correo
         '
