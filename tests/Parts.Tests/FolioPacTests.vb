@@ -78,6 +78,38 @@ Public Class FolioPacTests
         Assert.Equal(x509.NotAfter.Date, CDate(general.InformacionCertificado(certificado, ctTipoDato.FechaVencimiento)).Date)
     End Sub
 
+    ' ocxConfigFormaPago stores a payment form's documents under their numbers (1 the sales charge,
+    ' 2 the sales advance, 5 the purchase charge, 6 the purchase advance) and ocxFormaPago reads each
+    ' row into slot number - 1. The sales, CFDI import and purchase screens create their documents
+    ' and check their series by the names below. The control's host check stays in force in
+    ' Iniciar; the test begins behind it.
+    <Fact>
+    Public Sub TheInstalmentScreensReadTheirPaymentFormsDocuments()
+        Using forma As New DrataLor.ocxFormaPago
+            Dim campos = BindingFlags.Instance Or BindingFlags.NonPublic
+            GetType(DrataLor.ocxFormaPago).GetField("_Valido", campos).SetValue(forma, True)
+            Dim tipos = CType(GetType(DrataLor.ocxFormaPago).GetField("Serie", campos).GetValue(forma), dcTipoObjeto())
+            Dim series = CType(GetType(DrataLor.ocxFormaPago).GetField("Serie2", campos).GetValue(forma), String())
+            Dim conceptos = CType(GetType(DrataLor.ocxFormaPago).GetField("Serie3", campos).GetValue(forma), Long())
+            For numero = 1 To 7
+                tipos(numero - 1) = CType(300 + numero, dcTipoObjeto)
+                series(numero - 1) = "S" & numero
+                conceptos(numero - 1) = numero
+            Next
+
+            Dim documentos = {
+                dcDocumentoAplicadoFormaPago.Anticipo, dcDocumentoAplicadoFormaPago.DocumentoUno, dcDocumentoAplicadoFormaPago.Principal,
+                dcDocumentoAplicadoFormaPago.AnticipoDeParcialidades, dcDocumentoAplicadoFormaPago.DocumentoDos, dcDocumentoAplicadoFormaPago.Secundario,
+                dcDocumentoAplicadoFormaPago.Parcialidades, dcDocumentoAplicadoFormaPago.cfp303, dcDocumentoAplicadoFormaPago.cfp302}
+            Dim numeros = {1, 1, 1, 2, 2, 2, 5, 5, 6}
+            For i = 0 To documentos.Length - 1
+                Assert.Equal(CType(300 + numeros(i), dcTipoObjeto), forma.TipoDocumento(documentos(i)))
+                Assert.Equal("S" & numeros(i), forma.SerieDocumento(documentos(i)))
+                Assert.Equal(CLng(numeros(i)), forma.IndiceConcepto(documentos(i)))
+            Next
+        End Using
+    End Sub
+
     ' The stamper's constructor reads the credentials from the database; the test sets only its PAC.
     Private Shared Function Timbrador(ByVal tipo As dcTipoPAC) As Fenleza.CfdiStamper
         Dim timbrado = CType(FormatterServices.GetUninitializedObject(GetType(Fenleza.CfdiStamper)), Fenleza.CfdiStamper)

@@ -50,27 +50,33 @@ Namespace Estructuras
     End Enum
 
     ''' <summary>
-    ''' Starts at 1, so an unset field (0) names no member.
+    ''' Starts at 1, so an unset field (0) names no member. The number of one of the seven slots of
+    ''' ocxFormaPago (TipoDocumento, SerieDocumento, IndiceConcepto), the document number under
+    ''' which ocxConfigFormaPago stores a payment form's document: 1 and 2 for sales, 5 and 6 for
+    ''' purchases, the second of each only with an advance or commission.
     ''' </summary>
     Public Enum dcDocumentoAplicadoFormaPago As Byte
         CargoCliente = 1
         AnticipoCliente = 2
-        Anticipo = AnticipoCliente
         DescuentoCliente = 3
         InteresCliente = 4
         CargoProveedor = 5
         AnticipoProveedor = 6
         FacturaPeriodo = 7
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
-        Parcialidades = 8
-        Principal = 9
-        AnticipoDeParcialidades = 10
-        Secundario = 11
-        DocumentoUno = 12
-        DocumentoDos = 13
-        cfp303 = 14
-        cfp302 = 15
+        ' Other names the callers in 001 and 002 use: the slot each caller reads. The sales screen
+        ' creates its charge and instalment documents under Anticipo and checks that slot's series
+        ' as DocumentoUno; the purchase screen reads its advance under the same name (the slot it
+        ' checks as cfp302), which this value does not reach.
+        Anticipo = CargoCliente
+        Parcialidades = CargoProveedor
+        Principal = CargoCliente
+        AnticipoDeParcialidades = AnticipoCliente
+        Secundario = AnticipoCliente
+        DocumentoUno = CargoCliente
+        DocumentoDos = AnticipoCliente
+        cfp303 = CargoProveedor
+        cfp302 = AnticipoProveedor
     End Enum
 
     ''' <summary>
