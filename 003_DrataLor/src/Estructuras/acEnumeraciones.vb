@@ -251,15 +251,17 @@ Namespace Estructuras
         Referencias = 4
         Repaso = 5
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above. 001's activity review
+        ' stores its area under these names and reads the stored area back as the codes 1 to 5.
         Ninguna = 0
-        Correo = 6
-        ManualEstado = 7
+        Correo = Referencias
+        ManualEstado = Repaso
         Servicio = 8
         Revision = 9
-        ListaContactos = 10
-        CargarVariosDocumentos = 11
-        CargarDocumento = 12
+        ListaContactos = Seguimiento
+        CargarVariosDocumentos = Documentacion
+        CargarDocumento = DatosCliente
         Refaccion = 13
         JuntaPreviaPrincipal = 14
         Refacturacion = 15

@@ -252,13 +252,15 @@ Namespace Estructuras
         Cancelado = 5
         Clave3 = 6
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
-        Pendiente = 7
-        SinSurtir = 8
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above. A new document's
+        ' state, which the documents read back as 0 to offer its filling.
+        Pendiente = PartidasPendientes
+        SinSurtir = PartidasPendientes
         Facturado = 9
-        No = 10
-        SurtidoNormal = 11
-        Iniciado = 12
+        No = PartidasPendientes
+        SurtidoNormal = PartidasPendientes
+        Iniciado = PartidasPendientes
     End Enum
 
     Public Enum dcDescuentoValido As Byte
@@ -1991,15 +1993,16 @@ Namespace Estructuras
         SiguienteActividad = 4
         PosponerActividad = 5
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
         Pendiente = 6
         BloquearProceso = 7
         AvanzarProcesoBloqueado = 8
         SinPermisos = 9
-        Completado = 10
+        Completado = Terminado
         Avanzo = 11
         ImprimirFormato = 12
-        FinProceso = 13
+        FinProceso = Terminado
         SiguienteFicha = 14
         SiguientePaso = 15
         SubeElNivel = 16
