@@ -2339,26 +2339,29 @@ Namespace Estructuras
         RetencionCliente = 2
         RetencionProveedor = 3
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
-        Ventas = 5
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above. The documents and
+        ' reports load their taxes through CargarImpuestos under these names, as DrataLor's own
+        ' instalment budget does under Impuesto, the class whose query returns the taxes.
+        Ventas = Impuesto
         PuntoVenta = 6
         Pedido = 7
         Factura = 8
-        poliza = 9
-        Tasa = 10
-        IVA_IEPS = 11
-        Todos = 12
+        poliza = Impuesto
+        Tasa = Impuesto
+        IVA_IEPS = Impuesto
+        Todos = Impuesto
         itTodos = Todos
-        imImpuestosVenta = 13
+        imImpuestosVenta = Impuesto
         Ivas = 14
         Retencion = 15
-        TodosMovimientos = 16
+        TodosMovimientos = Impuesto
         IVA = 17
-        impIVA = IVA
-        Cliente = 18
+        impIVA = Impuesto
+        Cliente = Impuesto
         imCliente = Cliente
-        Causado = 19
-        clImpuestosHechos = 20
+        Causado = Impuesto
+        clImpuestosHechos = Impuesto
         ClientesRetenciones = 21
         ProveedoresRetenciones = 22
     End Enum
