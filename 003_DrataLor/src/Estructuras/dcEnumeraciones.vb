@@ -2653,7 +2653,8 @@ Namespace Estructuras
         UsuarioClaveMonitorSinEventos = 57
         CampoTelefono = 58
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
         tsSeccionRecordatorios = 59
         Referencia = 60
         Observaciones = 61
@@ -2686,7 +2687,7 @@ Namespace Estructuras
         Almacen_FusionDeEntrada = 88
         Almacen_Hojalateria = 89
         Reportes = 90
-        AlmacenesPartes = 91
+        AlmacenesPartes = AlmacenPartes
         Almacenes = 92
         FlujoTrabajo = 93
     End Enum
