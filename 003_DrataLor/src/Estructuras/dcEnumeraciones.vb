@@ -767,7 +767,8 @@ Namespace Estructuras
         Impresion = 1005
         MovimientoAlmacen = 1006
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
         Documento = 1007
         ClienteGeneral = 1008
         AlterarContratoServicio = 1009
@@ -1295,7 +1296,7 @@ Namespace Estructuras
         tdImagenRelacionada = 1498
         tdURLRelacionada = 1499
         Mision = 1500
-        ProductoCodigo = 1501
+        ProductoCodigo = Producto
         ObjetoRestringido = 1502
         IncidenciaCliente = 1503
         ContratoLinea = 1504
