@@ -50,27 +50,33 @@ Namespace Estructuras
     End Enum
 
     ''' <summary>
-    ''' Starts at 1, so an unset field (0) names no member.
+    ''' Starts at 1, so an unset field (0) names no member. The number of one of the seven slots of
+    ''' ocxFormaPago (TipoDocumento, SerieDocumento, IndiceConcepto), the document number under
+    ''' which ocxConfigFormaPago stores a payment form's document: 1 and 2 for sales, 5 and 6 for
+    ''' purchases, the second of each only with an advance or commission.
     ''' </summary>
     Public Enum dcDocumentoAplicadoFormaPago As Byte
         CargoCliente = 1
         AnticipoCliente = 2
-        Anticipo = AnticipoCliente
         DescuentoCliente = 3
         InteresCliente = 4
         CargoProveedor = 5
         AnticipoProveedor = 6
         FacturaPeriodo = 7
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
-        Parcialidades = 8
-        Principal = 9
-        AnticipoDeParcialidades = 10
-        Secundario = 11
-        DocumentoUno = 12
-        DocumentoDos = 13
-        cfp303 = 14
-        cfp302 = 15
+        ' Other names the callers in 001 and 002 use: the slot each caller reads. The sales screen
+        ' creates its charge and instalment documents under Anticipo and checks that slot's series
+        ' as DocumentoUno; the purchase screen reads its advance under the same name (the slot it
+        ' checks as cfp302), which this value does not reach.
+        Anticipo = CargoCliente
+        Parcialidades = CargoProveedor
+        Principal = CargoCliente
+        AnticipoDeParcialidades = AnticipoCliente
+        Secundario = AnticipoCliente
+        DocumentoUno = CargoCliente
+        DocumentoDos = AnticipoCliente
+        cfp303 = CargoProveedor
+        cfp302 = AnticipoProveedor
     End Enum
 
     ''' <summary>
@@ -246,13 +252,15 @@ Namespace Estructuras
         Cancelado = 5
         Clave3 = 6
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
-        Pendiente = 7
-        SinSurtir = 8
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above. A new document's
+        ' state, which the documents read back as 0 to offer its filling.
+        Pendiente = PartidasPendientes
+        SinSurtir = PartidasPendientes
         Facturado = 9
-        No = 10
-        SurtidoNormal = 11
-        Iniciado = 12
+        No = PartidasPendientes
+        SurtidoNormal = PartidasPendientes
+        Iniciado = PartidasPendientes
     End Enum
 
     Public Enum dcDescuentoValido As Byte
@@ -759,7 +767,8 @@ Namespace Estructuras
         Impresion = 1005
         MovimientoAlmacen = 1006
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
         Documento = 1007
         ClienteGeneral = 1008
         AlterarContratoServicio = 1009
@@ -1287,7 +1296,7 @@ Namespace Estructuras
         tdImagenRelacionada = 1498
         tdURLRelacionada = 1499
         Mision = 1500
-        ProductoCodigo = 1501
+        ProductoCodigo = Producto
         ObjetoRestringido = 1502
         IncidenciaCliente = 1503
         ContratoLinea = 1504
@@ -1985,15 +1994,16 @@ Namespace Estructuras
         SiguienteActividad = 4
         PosponerActividad = 5
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
         Pendiente = 6
         BloquearProceso = 7
         AvanzarProcesoBloqueado = 8
         SinPermisos = 9
-        Completado = 10
+        Completado = Terminado
         Avanzo = 11
         ImprimirFormato = 12
-        FinProceso = 13
+        FinProceso = Terminado
         SiguienteFicha = 14
         SiguientePaso = 15
         SubeElNivel = 16
@@ -2330,26 +2340,29 @@ Namespace Estructuras
         RetencionCliente = 2
         RetencionProveedor = 3
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
-        Ventas = 5
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above. The documents and
+        ' reports load their taxes through CargarImpuestos under these names, as DrataLor's own
+        ' instalment budget does under Impuesto, the class whose query returns the taxes.
+        Ventas = Impuesto
         PuntoVenta = 6
         Pedido = 7
         Factura = 8
-        poliza = 9
-        Tasa = 10
-        IVA_IEPS = 11
-        Todos = 12
+        poliza = Impuesto
+        Tasa = Impuesto
+        IVA_IEPS = Impuesto
+        Todos = Impuesto
         itTodos = Todos
-        imImpuestosVenta = 13
+        imImpuestosVenta = Impuesto
         Ivas = 14
         Retencion = 15
-        TodosMovimientos = 16
+        TodosMovimientos = Impuesto
         IVA = 17
-        impIVA = IVA
-        Cliente = 18
+        impIVA = Impuesto
+        Cliente = Impuesto
         imCliente = Cliente
-        Causado = 19
-        clImpuestosHechos = 20
+        Causado = Impuesto
+        clImpuestosHechos = Impuesto
         ClientesRetenciones = 21
         ProveedoresRetenciones = 22
     End Enum
@@ -2642,7 +2655,8 @@ Namespace Estructuras
         UsuarioClaveMonitorSinEventos = 57
         CampoTelefono = 58
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above.
         tsSeccionRecordatorios = 59
         Referencia = 60
         Observaciones = 61
@@ -2675,7 +2689,7 @@ Namespace Estructuras
         Almacen_FusionDeEntrada = 88
         Almacen_Hojalateria = 89
         Reportes = 90
-        AlmacenesPartes = 91
+        AlmacenesPartes = AlmacenPartes
         Almacenes = 92
         FlujoTrabajo = 93
     End Enum
