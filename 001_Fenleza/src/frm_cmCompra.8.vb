@@ -185,7 +185,7 @@ Dim interestLine As capLinea
                extraDocuments += 1
                ' Every document receives the same total count, which is installmentCount +
                ' extraDocuments, because the counter is bumped before any document is created.
-               If CreateInstallmentDocument(GetPaymentMethodControl().TipoDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentMethodControl().SerieDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentMethodControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.Anticipo), status, startDate, advanceAmount, documentTaxes, _datosEmpresa.DecimalImportesVenta, installmentCount + extraDocuments) = False Then Return False
+               If CreateInstallmentDocument(GetPaymentMethodControl().TipoDocumento(dcDocumentoAplicadoFormaPago.AnticipoProveedor), GetPaymentMethodControl().SerieDocumento(dcDocumentoAplicadoFormaPago.AnticipoProveedor), GetPaymentMethodControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.AnticipoProveedor), status, startDate, advanceAmount, documentTaxes, _datosEmpresa.DecimalImportesVenta, installmentCount + extraDocuments) = False Then Return False
           End If
           ' Incluyendo Parcialidades
           Call AppGlobals.Functions.IniciarProgreso(1, True, installmentCount, Me)

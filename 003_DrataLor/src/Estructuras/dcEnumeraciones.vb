@@ -66,8 +66,8 @@ Namespace Estructuras
 
         ' Other names the callers in 001 and 002 use: the slot each caller reads. The sales screen
         ' creates its charge and instalment documents under Anticipo and checks that slot's series
-        ' as DocumentoUno; the purchase screen reads its advance under the same name (the slot it
-        ' checks as cfp302), which this value does not reach.
+        ' as DocumentoUno; the purchase screen reads its advance from AnticipoProveedor, the slot
+        ' it checks as cfp302.
         Anticipo = CargoCliente
         Parcialidades = CargoProveedor
         Principal = CargoCliente
