@@ -49,7 +49,23 @@ Partial Public Class frm_clHerramientas
         AddHandler GetCaptureControl().QuitarLinea, AddressOf MarcarHabilitado
         AddHandler GetSixthDatePicker().ValueChanged, AddressOf UpdateFromDatePickerMinimum
         AddHandler GetFourthDatePicker().ValueChanged, AddressOf UpdateToDatePickerMinimum
-        AddHandler GetPrimaryGrid().CellClick, AddressOf HandleCellClick
+        AddHandler DetailGrid.CellClick, AddressOf HandleCellClick
+        AddHandler GetPreparedByButton().Click, AddressOf OnActionButtonClick
+        AddHandler GetFirstButton().Click, AddressOf OnActionButtonClick
+        AddHandler GetNotifyWorkflowButton().Click, AddressOf OnActionButtonClick
+        AddHandler GetReviewWorkflowButton().Click, AddressOf OnActionButtonClick
+        AddHandler GetObjectWorkflowButton().Click, AddressOf OnActionButtonClick
+        AddHandler GetReviewTypeButton().Click, AddressOf OnActionButtonClick
+        AddHandler GetObjectButton().Click, AddressOf OnActionButtonClick
+        AddHandler GetNotifyObjectButton().Click, AddressOf OnActionButtonClick
+        AddHandler GetSecondButton().Click, AddressOf OnActionButtonClick
+        AddHandler btnBDSiguienteEnvio.Click, AddressOf OnActionButtonClick
+        AddHandler Button5.Click, AddressOf OnActionButtonClick
+        AddHandler btnQuitarArchivo.Click, AddressOf OnRemoveButtonClick
+        AddHandler Button4.Click, AddressOf OnRemoveButtonClick
+        AddHandler btnEliminarBD.Click, AddressOf ConfirmAction
+        AddHandler GetInputTextBox().Leave, AddressOf NormalizeTextInput
+        AddHandler GetManualDateRadioButton().CheckedChanged, AddressOf TogglePanelVisibility
 
         Call AppGlobals.AddToolStripSeparator(tolOpciones, StringTable.GetString(-943682002), String.Empty)
         Call AppGlobals.AddToolStripButton(String.Empty, tolOpciones, StringTable.GetString(-943681577), 24, StringTable.GetString(-943673723), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)

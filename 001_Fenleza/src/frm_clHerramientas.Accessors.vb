@@ -1,20 +1,16 @@
 ' Control fields of frm_clHerramientas that its files reach through Get/Set accessors or the designer, with those accessors.
 Partial Class frm_clHerramientas
-    Friend WithEvents ActionButton As New System.Windows.Forms.Button
     Friend Function GetActionButton() As System.Windows.Forms.Button
-        Return ActionButton
+        Return btnBDOrigen
     End Function
-    Friend WithEvents AllItemsRadioButton As New System.Windows.Forms.RadioButton
     Friend Function GetAllItemsRadioButton() As System.Windows.Forms.RadioButton
-        Return AllItemsRadioButton
+        Return SecondRadioButton
     End Function
-    Friend WithEvents AreaButton As New System.Windows.Forms.Button
     Friend Function GetAreaButton() As System.Windows.Forms.Button
-        Return AreaButton
+        Return btnInactivarAuditoria
     End Function
-    Friend WithEvents AssigneeListView As New System.Windows.Forms.ListView
     Friend Function GetAssigneeListView() As System.Windows.Forms.ListView
-        Return AssigneeListView
+        Return lvArchivosImportar
     End Function
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents Button4 As System.Windows.Forms.Button
@@ -25,35 +21,29 @@ Partial Class frm_clHerramientas
     Friend Function GetCaptureControl() As objCaptura.Captura
         Return CaptureControl
     End Function
-    Friend WithEvents CaptureMappingGrid As New System.Windows.Forms.DataGridView
     Friend Function GetCaptureMappingGrid() As System.Windows.Forms.DataGridView
-        Return CaptureMappingGrid
+        Return DetailGrid
     End Function
-    Friend CaptureTypeList As Object
-    Friend Function GetCaptureTypeList() As Object
-        Return CaptureTypeList
+    Friend Function GetCaptureTypeList() As System.Windows.Forms.ListView
+        Return lvBasesDepurar
     End Function
-    Friend WithEvents CheckedReportsListView As New System.Windows.Forms.ListView
     Friend Function GetCheckedReportsListView() As System.Windows.Forms.ListView
-        Return CheckedReportsListView
+        Return ResultListView
     End Function
     Friend WithEvents ColumnHeader As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
-    Friend WithEvents CommentTextBox As New System.Windows.Forms.TextBox
     Friend Function GetCommentTextBox() As System.Windows.Forms.TextBox
-        Return CommentTextBox
+        Return SecondTextBox
     End Function
     Friend Function GetContactsPanel() As System.Windows.Forms.Panel
         Return pnDepuraciones
     End Function
-    Friend WithEvents ContentManagerPanel As New System.Windows.Forms.Panel
     Friend Function GetContentManagerPanel() As System.Windows.Forms.Panel
-        Return ContentManagerPanel
+        Return pnEstadoMigracion
     End Function
-    Friend WithEvents CreatePendingCheck As New System.Windows.Forms.CheckBox
     Friend Function GetCreatePendingCheck() As System.Windows.Forms.CheckBox
-        Return CreatePendingCheck
+        Return EnabledCheck
     End Function
     Friend WithEvents DataCaptionLabel As New System.Windows.Forms.Label
     Friend Function GetDataCaptionLabel() As System.Windows.Forms.Label
@@ -63,17 +53,14 @@ Partial Class frm_clHerramientas
     Friend Function GetDataGrid() As System.Windows.Forms.DataGridView
         Return DataGrid
     End Function
-    Friend WithEvents DatesPanel As New System.Windows.Forms.Panel
     Friend Function GetDatesPanel() As System.Windows.Forms.Panel
-        Return DatesPanel
+        Return pnEstadoBDPrincipal
     End Function
-    Friend WithEvents DescriptionBox As New System.Windows.Forms.TextBox
     Friend Function GetDescriptionBox() As System.Windows.Forms.TextBox
-        Return DescriptionBox
+        Return SecondTextBox
     End Function
-    Friend WithEvents DraftRadioButton As New System.Windows.Forms.RadioButton
-    Friend Function GetDraftRadioButton() As System.Windows.Forms.RadioButton
-        Return DraftRadioButton
+    Friend Function GetDraftRadioButton() As System.Windows.Forms.CheckBox
+        Return EnabledCheck
     End Function
     Friend WithEvents EighthLabel As System.Windows.Forms.Label
     Friend WithEvents EighthRadioButton As System.Windows.Forms.RadioButton
@@ -89,29 +76,26 @@ Partial Class frm_clHerramientas
     Friend Function GetEntityCodeTextBox() As System.Windows.Forms.TextBox
         Return EntityCodeTextBox
     End Function
-    Friend WithEvents EntryDatePicker As New System.Windows.Forms.DateTimePicker
     Friend Function GetEntryDatePicker() As System.Windows.Forms.DateTimePicker
-        Return EntryDatePicker
+        Return dtpFechaImportacion
     End Function
     Friend Function GetEntryExtraFieldsList() As System.Windows.Forms.Button
-        Return PreparedByButton
+        Return btnBDOrigen
     End Function
     Friend Function GetExitContentManager() As System.Windows.Forms.Button
-        Return ObjectWorkflowButton
+        Return btnCapturaDestino
     End Function
-    Friend WithEvents ExitHourSelector As New DrataLor.ocxSeleccionarHora
     Friend Function GetExitHourSelector() As DrataLor.ocxSeleccionarHora
-        Return ExitHourSelector
+        Return PrimaryHourSelector
     End Function
     Friend Function GetExitManufactureControl() As System.Windows.Forms.Button
-        Return NotifyObjectButton
+        Return pnEliminarBD
     End Function
     Friend Function GetExitPanel() As System.Windows.Forms.Panel
         Return pnCapturas
     End Function
-    Friend WithEvents ExitSmsRadioButton As New System.Windows.Forms.RadioButton
     Friend Function GetExitSmsRadioButton() As System.Windows.Forms.RadioButton
-        Return ExitSmsRadioButton
+        Return FourthRadioButton
     End Function
     Friend WithEvents ExtraFieldsGroup As New System.Windows.Forms.GroupBox
     Friend Function GetExtraFieldsGroup() As System.Windows.Forms.GroupBox
@@ -130,9 +114,8 @@ Partial Class frm_clHerramientas
     Friend Function GetFirstButton() As System.Windows.Forms.Button
         Return FirstButton
     End Function
-    Friend WithEvents FirstDatePicker As New System.Windows.Forms.DateTimePicker
     Friend Function GetFirstDatePicker() As System.Windows.Forms.DateTimePicker
-        Return FirstDatePicker
+        Return dtpFechaImportacion
     End Function
     Friend WithEvents FirstLabel As System.Windows.Forms.Label
     Friend WithEvents FirstPanel As System.Windows.Forms.Panel
@@ -143,9 +126,8 @@ Partial Class frm_clHerramientas
     Friend Function GetFirstRadioButton() As System.Windows.Forms.RadioButton
         Return FirstRadioButton
     End Function
-    Friend WithEvents FlowButton As New System.Windows.Forms.Button
     Friend Function GetFlowButton() As System.Windows.Forms.Button
-        Return FlowButton
+        Return btnExportarCodigosPostales
     End Function
     Friend WithEvents FourthDatePicker As System.Windows.Forms.DateTimePicker
     Friend Function GetFourthDatePicker() As System.Windows.Forms.DateTimePicker
@@ -157,21 +139,18 @@ Partial Class frm_clHerramientas
         Return FourthPanel
     End Function
     Friend WithEvents FourthRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents GroupContentGrid As New System.Windows.Forms.DataGridView
     Friend Function GetGroupContentGrid() As System.Windows.Forms.DataGridView
-        Return GroupContentGrid
+        Return DetailGrid
     End Function
     Friend WithEvents InputTextBox As System.Windows.Forms.TextBox
     Friend Function GetInputTextBox() As System.Windows.Forms.TextBox
         Return InputTextBox
     End Function
-    Friend WithEvents InventoryButton As New System.Windows.Forms.Button
     Friend Function GetInventoryButton() As System.Windows.Forms.Button
-        Return InventoryButton
+        Return btnCapturaDestino
     End Function
-    Friend InventoryFileControl As Object
-    Friend Function GetInventoryFileControl() As Object
-        Return InventoryFileControl
+    Friend Function GetInventoryFileControl() As System.Windows.Forms.Button
+        Return btnCapturaExportar
     End Function
     Friend WithEvents ItemListBox As System.Windows.Forms.ListBox
     Friend Function GetItemListBox() As System.Windows.Forms.ListBox
@@ -192,53 +171,43 @@ Partial Class frm_clHerramientas
     Friend Function GetListCountLabel() As System.Windows.Forms.Label
         Return ListCountLabel
     End Function
-    Friend WithEvents LogButton As New System.Windows.Forms.Button
     Friend Function GetLogButton() As System.Windows.Forms.Button
-        Return LogButton
+        Return btnExportarCodigosPostales
     End Function
-    Friend WithEvents LogTypeButton As New System.Windows.Forms.Button
     Friend Function GetLogTypeButton() As System.Windows.Forms.Button
-        Return LogTypeButton
+        Return btnBDOrigen
     End Function
     Friend Function GetMainContentPanel() As System.Windows.Forms.Button
-        Return NotifyWorkflowButton
+        Return btnExportarCodigosPostales
     End Function
-    Friend WithEvents ManualDateRadioButton As New System.Windows.Forms.RadioButton
-    Friend Function GetManualDateRadioButton() As System.Windows.Forms.RadioButton
-        Return ManualDateRadioButton
+    Friend Function GetManualDateRadioButton() As System.Windows.Forms.CheckBox
+        Return cbNoImportarEliminados
     End Function
     Friend WithEvents NinthLabel As System.Windows.Forms.Label
     Friend WithEvents NinthRadioButton As System.Windows.Forms.RadioButton
     Friend Function GetNinthRadioButton() As System.Windows.Forms.RadioButton
         Return NinthRadioButton
     End Function
-    Friend WithEvents NoDelayRadioButton As New System.Windows.Forms.RadioButton
-    Friend Function GetNoDelayRadioButton() As System.Windows.Forms.RadioButton
-        Return NoDelayRadioButton
+    Friend Function GetNoDelayRadioButton() As System.Windows.Forms.CheckBox
+        Return cbNoImportarEliminados
     End Function
-    Friend WithEvents NotificationsGroup As New System.Windows.Forms.GroupBox
-    Friend Function GetNotificationsGroup() As System.Windows.Forms.GroupBox
-        Return NotificationsGroup
+    Friend Function GetNotificationsGroup() As System.Windows.Forms.Label
+        Return lblConsultaSIP
     End Function
-    Friend NotifyList As Object
-    Friend Function GetNotifyList() As Object
-        Return NotifyList
+    Friend Function GetNotifyList() As System.Windows.Forms.ListView
+        Return lvBasesDepurar
     End Function
-    Friend WithEvents NotifyObjectButton As New System.Windows.Forms.Button
     Friend Function GetNotifyObjectButton() As System.Windows.Forms.Button
-        Return NotifyObjectButton
+        Return pnEliminarBD
     End Function
-    Friend WithEvents NotifyWorkflowButton As New System.Windows.Forms.Button
     Friend Function GetNotifyWorkflowButton() As System.Windows.Forms.Button
-        Return NotifyWorkflowButton
+        Return btnExportarCodigosPostales
     End Function
-    Friend WithEvents ObjectButton As New System.Windows.Forms.Button
     Friend Function GetObjectButton() As System.Windows.Forms.Button
-        Return ObjectButton
+        Return btnCapturaExportar
     End Function
-    Friend WithEvents ObjectWorkflowButton As New System.Windows.Forms.Button
     Friend Function GetObjectWorkflowButton() As System.Windows.Forms.Button
-        Return ObjectWorkflowButton
+        Return btnCapturaDestino
     End Function
     Friend WithEvents OptionsCheckBox As New System.Windows.Forms.CheckBox
     Friend Function GetOptionsCheckBox() As System.Windows.Forms.CheckBox
@@ -247,17 +216,14 @@ Partial Class frm_clHerramientas
     Friend Function GetOptionsPanel() As System.Windows.Forms.Panel
         Return OptionsPanel
     End Function
-    Friend PageSizeControl As Object
-    Friend Function GetPageSizeControl() As Object
-        Return PageSizeControl
+    Friend Function GetPageSizeControl() As System.Windows.Forms.Button
+        Return pnEliminarBD
     End Function
-    Friend WithEvents PendingProcessCombo As New System.Windows.Forms.ComboBox
-    Friend Function GetPendingProcessCombo() As System.Windows.Forms.ComboBox
-        Return PendingProcessCombo
+    Friend Function GetPendingProcessCombo() As System.Windows.Forms.Button
+        Return btnInactivarAuditoria
     End Function
-    Friend WithEvents PreparedByButton As New System.Windows.Forms.Button
     Friend Function GetPreparedByButton() As System.Windows.Forms.Button
-        Return PreparedByButton
+        Return btnBDOrigen
     End Function
     Friend Function GetPrimaryGrid() As System.Windows.Forms.DataGridView
         Return PrimaryGrid
@@ -266,9 +232,8 @@ Partial Class frm_clHerramientas
     Friend Function GetPrimaryHourSelector() As DrataLor.ocxSeleccionarHora
         Return PrimaryHourSelector
     End Function
-    Friend WithEvents ProtectionListView As New System.Windows.Forms.ListView
     Friend Function GetProtectionListView() As System.Windows.Forms.ListView
-        Return ProtectionListView
+        Return ResultListView
     End Function
     Friend Function GetRadioDaily() As System.Windows.Forms.RadioButton
         Return RadioDaily
@@ -283,48 +248,41 @@ Partial Class frm_clHerramientas
         Return RadioWeekly
     End Function
     Friend Function GetReceptionContentManager() As System.Windows.Forms.Button
-        Return ReviewWorkflowButton
+        Return Button1
     End Function
     Friend Function GetReceptionExpiryControl() As System.Windows.Forms.Button
-        Return ReviewTypeButton
+        Return btnInactivarAuditoria
     End Function
     Friend Function GetReceptionManufactureControl() As System.Windows.Forms.Button
-        Return ObjectButton
+        Return btnCapturaExportar
     End Function
     Friend Function GetReceptionPanel() As System.Windows.Forms.Panel
         Return pnImportaciones
     End Function
-    Friend WithEvents ReceptionReferencesLabel As New System.Windows.Forms.Label
     Friend Function GetReceptionReferencesLabel() As System.Windows.Forms.Label
-        Return ReceptionReferencesLabel
+        Return lblTablasBorradas
     End Function
-    Friend RecipientsList As Object
-    Friend Function GetRecipientsList() As Object
-        Return RecipientsList
+    Friend Function GetRecipientsList() As System.Windows.Forms.ListView
+        Return lvArchivosImportar
     End Function
     Friend Function GetRecordToolStrip() As System.Windows.Forms.ToolStrip
         Return tsBarra
     End Function
-    Friend WithEvents ReportListView As New System.Windows.Forms.ListView
     Friend Function GetReportListView() As System.Windows.Forms.ListView
-        Return ReportListView
+        Return lvArchivosImportar
     End Function
     Friend WithEvents ResultListView As System.Windows.Forms.ListView
-    Friend WithEvents ReviewTypeButton As New System.Windows.Forms.Button
     Friend Function GetReviewTypeButton() As System.Windows.Forms.Button
-        Return ReviewTypeButton
+        Return btnInactivarAuditoria
     End Function
-    Friend WithEvents ReviewWorkflowButton As New System.Windows.Forms.Button
     Friend Function GetReviewWorkflowButton() As System.Windows.Forms.Button
-        Return ReviewWorkflowButton
+        Return Button1
     End Function
-    Friend WithEvents ScheduleTimeControl As New DrataLor.ocxSeleccionarHora
     Friend Function GetScheduleTimeControl() As DrataLor.ocxSeleccionarHora
-        Return ScheduleTimeControl
+        Return PrimaryHourSelector
     End Function
-    Friend WithEvents SecondAssigneeListView As New System.Windows.Forms.ListView
     Friend Function GetSecondAssigneeListView() As System.Windows.Forms.ListView
-        Return SecondAssigneeListView
+        Return lvBasesDepurar
     End Function
     Friend WithEvents SecondButton As System.Windows.Forms.Button
     Friend Function GetSecondButton() As System.Windows.Forms.Button
@@ -334,16 +292,14 @@ Partial Class frm_clHerramientas
     Friend Function GetSecondDatePicker() As System.Windows.Forms.DateTimePicker
         Return SecondDatePicker
     End Function
-    Friend WithEvents SecondFlowButton As New System.Windows.Forms.Button
     Friend Function GetSecondFlowButton() As System.Windows.Forms.Button
-        Return SecondFlowButton
+        Return Button1
     End Function
     Friend WithEvents SecondLabel As System.Windows.Forms.Label
     Friend WithEvents SecondPanel As System.Windows.Forms.Panel
     Friend WithEvents SecondRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents SecondStepButton As New System.Windows.Forms.Button
     Friend Function GetSecondStepButton() As System.Windows.Forms.Button
-        Return SecondStepButton
+        Return btnInactivarAuditoria
     End Function
     Friend WithEvents SecondTextBox As System.Windows.Forms.TextBox
     Friend Function GetSecondTextBox() As System.Windows.Forms.TextBox
@@ -369,9 +325,8 @@ Partial Class frm_clHerramientas
     Friend Function GetSeventhRadioButton() As System.Windows.Forms.RadioButton
         Return SeventhRadioButton
     End Function
-    Friend WithEvents ShowDatesCheck As New System.Windows.Forms.CheckBox
     Friend Function GetShowDatesCheck() As System.Windows.Forms.CheckBox
-        Return ShowDatesCheck
+        Return EnabledCheck
     End Function
     Friend Function GetShowDetailsCheck() As System.Windows.Forms.CheckBox
         Return ShowDetailsCheck
@@ -397,9 +352,8 @@ Partial Class frm_clHerramientas
     Friend Function GetStartDatePicker() As System.Windows.Forms.DateTimePicker
         Return StartDatePicker
     End Function
-    Friend WithEvents StepButton As New System.Windows.Forms.Button
     Friend Function GetStepButton() As System.Windows.Forms.Button
-        Return StepButton
+        Return pnEliminarBD
     End Function
     Friend WithEvents TenthLabel As System.Windows.Forms.Label
     Friend WithEvents TenthRadioButton As System.Windows.Forms.RadioButton
@@ -410,9 +364,8 @@ Partial Class frm_clHerramientas
     Friend Function GetThirdDatePicker() As System.Windows.Forms.DateTimePicker
         Return ThirdDatePicker
     End Function
-    Friend WithEvents ThirdFlowButton As New System.Windows.Forms.Button
     Friend Function GetThirdFlowButton() As System.Windows.Forms.Button
-        Return ThirdFlowButton
+        Return btnCapturaDestino
     End Function
     Friend WithEvents ThirdLabel As System.Windows.Forms.Label
     Friend WithEvents ThirdPanel As System.Windows.Forms.Panel
@@ -420,36 +373,29 @@ Partial Class frm_clHerramientas
         Return ThirdPanel
     End Function
     Friend WithEvents ThirdRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents ThirdStepButton As New System.Windows.Forms.Button
     Friend Function GetThirdStepButton() As System.Windows.Forms.Button
-        Return ThirdStepButton
+        Return btnCapturaExportar
     End Function
     Friend WithEvents ThirteenthLabel As System.Windows.Forms.Label
-    Friend WithEvents TimeZone As New DrataLor.ocxSeleccionarHora
     Friend Function GetTimeZone() As DrataLor.ocxSeleccionarHora
-        Return TimeZone
+        Return PrimaryHourSelector
     End Function
     Friend WithEvents ToolStrip As System.Windows.Forms.ToolStrip
-    Friend WithEvents ToolsListView As New System.Windows.Forms.ListView
     Friend Function GetToolsListView() As System.Windows.Forms.ListView
-        Return ToolsListView
+        Return ResultListView
     End Function
-    Friend WithEvents TransferButton As New System.Windows.Forms.Button
     Friend Function GetTransferButton() As System.Windows.Forms.Button
-        Return TransferButton
+        Return Button1
     End Function
-    Friend WithEvents TransferCommentTextBox As New System.Windows.Forms.TextBox
     Friend Function GetTransferCommentTextBox() As System.Windows.Forms.TextBox
-        Return TransferCommentTextBox
+        Return EntityCodeTextBox
     End Function
-    Friend WithEvents TransferReportsListView As New System.Windows.Forms.ListView
     Friend Function GetTransferReportsListView() As System.Windows.Forms.ListView
-        Return TransferReportsListView
+        Return lvBasesDepurar
     End Function
     Friend WithEvents TwelfthLabel As System.Windows.Forms.Label
-    Friend WorkflowControl As Object
-    Friend Function GetWorkflowControl() As Object
-        Return WorkflowControl
+    Friend Function GetWorkflowControl() As System.Windows.Forms.Button
+        Return Button1
     End Function
     Friend WithEvents btnBDOrigen As System.Windows.Forms.Button
     Friend WithEvents btnBDSiguienteEnvio As System.Windows.Forms.Button

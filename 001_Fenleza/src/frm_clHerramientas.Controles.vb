@@ -1,7 +1,6 @@
 ' Controls these files use by name that no designer file of this copy creates; each is created here, off the form.
-' The property at the end is the designer's tool strip under the name these files use.
+' The properties at the end are the designer's tool strip and day list under the names these files use.
 Partial Class frm_clHerramientas
-    Friend WithEvents lstDias As New System.Windows.Forms.ListBox
     Friend WithEvents pnlOpcionesInferiores As New System.Windows.Forms.Panel
     Friend WithEvents IconButton1 As New System.Windows.Forms.Button
     Friend WithEvents IconButton2 As New System.Windows.Forms.Button
@@ -11,6 +10,11 @@ Partial Class frm_clHerramientas
     Friend ReadOnly Property tolOpciones As System.Windows.Forms.ToolStrip
         Get
             Return tsBarra
+        End Get
+    End Property
+    Friend ReadOnly Property lstDias As System.Windows.Forms.ListView
+        Get
+            Return ResultListView
         End Get
     End Property
 End Class
