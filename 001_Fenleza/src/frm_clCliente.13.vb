@@ -4,7 +4,7 @@ Partial Public Class frm_clCliente
     Inherits frmDatos
 
     Private Sub ShowFilteredClients(ByVal filterValue As String)
-        GetSectionSelector().SelectSection(StringDecoder.GetString(-943622117), False)
+        GetSectionSelector().SelectByName(StringDecoder.GetString(-943622117), False)
         Dim o As ColumnSetupControl = CType(GetOrAddSectionPanel(GetFooterPanel2(), StringDecoder.GetString(-943622117)), ColumnSetupControl)
         o.LoadRecords(grTipoFiltro.grFiltroIgualA, filterValue)
     End Sub

@@ -575,9 +575,8 @@ Partial Class frm_clCliente
     Friend Function GetSection31() As System.Windows.Forms.Panel
         Return Section31
     End Function
-    Friend SectionSelector As Object
-    Friend Function GetSectionSelector() As Object
-        Return SectionSelector
+    Friend Function GetSectionSelector() As ButtonListPanel
+        Return PhoneEditor
     End Function
     Friend ShortNameInput As Object
     Friend Function GetShortNameInput() As Object
