@@ -193,6 +193,7 @@ Partial Public Class frm_clCliente
             AddHandler CancelButton.Click, AddressOf OnEditClick
             AddHandler GetRecordsGrid().CellDoubleClick, AddressOf OnGridCellDoubleClick
             AddHandler GetDetailGrid().CellClick, AddressOf OnDetailGridCellClick
+            AddHandler GetSectionSelector().ButtonSelected, AddressOf ShowView
         Else
             ' The flag is set before the section is built. A second call for the same section
             ' returns at once, and if building throws, the flag stays set and the build is not
