@@ -334,9 +334,12 @@ Friend Enum dcTipoContenido
     RTF = 0
     HTML = 1
 End Enum
+' The payment form's credit types 2 and 3 (ocxFormaPago.TipoCredito): the purchase screen checks
+' the advance series for both, as the sales screen does, and adds no commission or interest lines
+' for 3, as the sales screen's credit other than 3 does.
 Friend Enum dcTipoCreditoCFD
-    CuentaPorPagar = 0
-    Cheque = 1
+    CuentaPorPagar = 3
+    Cheque = 2
 End Enum
 Friend Enum dcTipoObjetoRelacion
     deSurtidoBI = 0

@@ -105,12 +105,15 @@ Namespace Estructuras
         SinEspecificar = 47
         SinDefinir = SinEspecificar
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above. A screen's note and
+        ' message buttons pass NotaMensajeActividad a note (Notas) and a message (Mensaje), the only
+        ' two kinds it opens; the activity rows the tools write take the types their twin rows take.
         RevisionPeriodoCierre = 48
         TareaFecha_Progreso = 49
         Crucigrama = 50
         ControlRiesgo = 51
-        Actividad = 52
+        Actividad = Mensaje
         acEntrega = 53
         acDiagnostico = 54
         Consulta = 55
@@ -142,7 +145,7 @@ Namespace Estructuras
         Contenidos = 81
         FigurasActividades = 82
         ListadoPyP = 83
-        Llamada = 84
+        Llamada = Notas
         noefectiva = 85
         tatTelefonearUsuario = 86
         tatEntrevistar = 87
@@ -167,10 +170,10 @@ Namespace Estructuras
         Entrada = 106
         Recibido = 107
         tvDocumentoEnlazado = 108
-        NotaAlAutor = 109
+        NotaAlAutor = Notas
         Crear = 110
-        Actividad_Normal = 111
-        Nota_Cliente = 112
+        Actividad_Normal = InicioLaborVenta
+        Nota_Cliente = Seguimiento
         Alta = 113
         Cambio = 114
         NotaDescartarActividad = 115
@@ -182,7 +185,7 @@ Namespace Estructuras
         DemandarAcusePendiente = 121
         EnviarMail = 122
         kDocumentoPorFacturarEnJuego = 123
-        TicketDespachado = 124
+        TicketDespachado = DespachadoTicketAtencion
         Word = 125
         Excel = 126
         aContacto = 127
@@ -201,7 +204,7 @@ Namespace Estructuras
         cierre = 140
         NotificacionAlSistema = 141
         ateEnvioMensaje = 142
-        Correo = 143
+        Correo = Mensaje
         TicketServicio = 144
         Logistica = 145
         acAltaMovimiento = 146
