@@ -315,15 +315,18 @@ Namespace Estructuras
         SoporteNivel1 = 20
         SoporteRedeslegado = 21
 
-        ' Other names the callers in 001 and 002 use, numbered on from the members above.
+        ' Other names the callers in 001 and 002 use: another member's value where the callers show
+        ' the member they stand for, else numbered on from the members above. The invoice's line
+        ' rule (a line with a serial, customs or lot flag is included) is written for subtypes 0
+        ' and 11 in the CFDI issuer and under these names in the stamper and the printed invoice.
         Credito = 22
-        DemosIncobrable = 23
+        DemosIncobrable = VentasServicio
         NotaCreditoDevProveedor = 24
         EventoServicio = 25
         EquipoSoporteTecnico = 26
         TicketSolucion = 27
-        soFacturaSimple = 28
-        soFacturaIL = 29
+        soFacturaSimple = DocumentoNormal
+        soFacturaIL = VentasServicio
         Contado = 30
         ServicioProveedor = 31
         Remision = 32
