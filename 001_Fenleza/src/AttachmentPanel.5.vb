@@ -70,7 +70,7 @@ Partial Friend NotInheritable Class AttachmentPanel
         If IsRenderingHtml = False Then e.Cancel = True
         IsRenderingHtml = False
     End Sub
-    Private Sub OnAutoSaveTick(a As System.Object, e As System.EventArgs) Handles TimerMapa.Tick
+    Private Sub OnAutoSaveTick(a As System.Object, e As System.EventArgs) Handles tmr_aviso_pdf_correo.Tick
         ' Nothing is written while the application is stopped. The timer is left running in that
         ' case.
         If AppGlobals.Connection.GeneralAplicacionDetenida = True Then Exit Sub

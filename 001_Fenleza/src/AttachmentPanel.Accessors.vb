@@ -1,8 +1,7 @@
 ' Control fields of AttachmentPanel that its files reach through Get/Set accessors or the designer, with those accessors.
 Partial Class AttachmentPanel
-    Friend WithEvents ActiveClientSelector As New DrataLor.ocxCodigoCliente
     Friend Function GetActiveClientSelector() As DrataLor.ocxCodigoCliente
-        Return ActiveClientSelector
+        Return ocx_cliente_secundario
     End Function
     Friend Function GetAttachButton() As System.Windows.Forms.Button
         Return btn_agregar_archivo
@@ -31,13 +30,11 @@ Partial Class AttachmentPanel
     Friend Function GetCancelButton() As System.Windows.Forms.Button
         Return CancelButton
     End Function
-    Friend WithEvents ClientCodeBox As New DrataLor.ocxCodigoCliente
     Friend Function GetClientCodeBox() As DrataLor.ocxCodigoCliente
-        Return ClientCodeBox
+        Return ocx_cliente_principal
     End Function
-    Friend WithEvents ClientLabel As New System.Windows.Forms.Label
     Friend Function GetClientLabel() As System.Windows.Forms.Label
-        Return ClientLabel
+        Return NumberLabel
     End Function
     Friend WithEvents ColumnHeaderArchivo As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeaderCorreo As System.Windows.Forms.ColumnHeader
@@ -54,17 +51,14 @@ Partial Class AttachmentPanel
     Friend Function GetCompanyLabel() As System.Windows.Forms.Label
         Return lbl_empresa
     End Function
-    Friend WithEvents CompanySelector As New DrataLor.ocxCodigoCliente
     Friend Function GetCompanySelector() As DrataLor.ocxCodigoCliente
-        Return CompanySelector
+        Return ocx_cliente_secundario
     End Function
-    Friend WithEvents ContactSelector As New DrataLor.ocxCodigoCliente
     Friend Function GetContactSelector() As DrataLor.ocxCodigoCliente
-        Return ContactSelector
+        Return ocx_cliente_principal
     End Function
-    Friend WithEvents ContactsLabel As New System.Windows.Forms.Label
     Friend Function GetContactsLabel() As System.Windows.Forms.Label
-        Return ContactsLabel
+        Return TypeLabel
     End Function
     Friend Function GetContentEditor() As DrataLor.ocxHTML
         Return txt_html_mensaje_correo_a_enviar
@@ -73,7 +67,7 @@ Partial Class AttachmentPanel
     Friend Function GetContentPanel() As System.Windows.Forms.Panel
         Return ContentPanel
     End Function
-    Friend WithEvents CopyBox As New System.Windows.Forms.TextBox
+    Friend WithEvents CopyBox As System.Windows.Forms.TextBox
     Friend Function GetCopyBox() As System.Windows.Forms.TextBox
         Return CopyBox
     End Function
@@ -81,7 +75,7 @@ Partial Class AttachmentPanel
     Friend Function GetCopyButton() As System.Windows.Forms.Button
         Return CopyButton
     End Function
-    Friend WithEvents CopyPanel As New System.Windows.Forms.Panel
+    Friend WithEvents CopyPanel As System.Windows.Forms.Panel
     Friend Function GetCopyPanel() As System.Windows.Forms.Panel
         Return CopyPanel
     End Function
@@ -89,9 +83,8 @@ Partial Class AttachmentPanel
     Friend Function GetDeleteButton() As System.Windows.Forms.Button
         Return DeleteButton
     End Function
-    Friend WithEvents DescriptionBox As New System.Windows.Forms.TextBox
     Friend Function GetDescriptionBox() As System.Windows.Forms.TextBox
-        Return DescriptionBox
+        Return txt_asunto_enviar_correos
     End Function
     Friend WithEvents DetailPanel As System.Windows.Forms.Panel
     Friend Function GetEditor() As DrataLor.ocxHTML
@@ -119,9 +112,8 @@ Partial Class AttachmentPanel
     Friend Function GetForwardButton() As System.Windows.Forms.Button
         Return ForwardButton
     End Function
-    Friend WithEvents InactiveClientSelector As New DrataLor.ocxCodigoCliente
     Friend Function GetInactiveClientSelector() As DrataLor.ocxCodigoCliente
-        Return InactiveClientSelector
+        Return ocx_cliente_principal
     End Function
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents Label18 As System.Windows.Forms.Label
@@ -141,20 +133,18 @@ Partial Class AttachmentPanel
         Return txt_html_mensaje_correo_a_enviar
     End Function
     Friend WithEvents NavigationPanel As System.Windows.Forms.Panel
-    Friend WithEvents NumberLabel As New System.Windows.Forms.Label
+    Friend WithEvents NumberLabel As System.Windows.Forms.Label
     Friend Function GetNumberLabel() As System.Windows.Forms.Label
         Return NumberLabel
     End Function
-    Friend WithEvents OpportunityCodeBox As New DrataLor.ocxCodigoCliente
     Friend Function GetOpportunityCodeBox() As DrataLor.ocxCodigoCliente
-        Return OpportunityCodeBox
+        Return ocx_cliente_secundario
     End Function
-    Friend WithEvents OptionsToolStrip As System.Windows.Forms.ToolStrip
     Friend Function GetOptionsToolStrip() As System.Windows.Forms.ToolStrip
-        Return OptionsToolStrip
+        Return tls_titulo
     End Function
     Friend Sub SetOptionsToolStrip(ByVal value As System.Windows.Forms.ToolStrip)
-        OptionsToolStrip = value
+        tls_titulo = value
     End Sub
     Friend Function GetPlainTextBox() As System.Windows.Forms.TextBox
         Return txt_texto_mensaje_correo_a_enviar
@@ -163,9 +153,8 @@ Partial Class AttachmentPanel
     Friend Function GetPrintButton() As System.Windows.Forms.Button
         Return PrintButton
     End Function
-    Friend WithEvents ReadTimer As New System.Windows.Forms.Timer
     Friend Function GetReadTimer() As System.Windows.Forms.Timer
-        Return ReadTimer
+        Return tmr_aviso_pdf_correo
     End Function
     Friend Function GetRecipientList() As System.Windows.Forms.ListView
         Return lvw_direcciones_envio_correo_email
@@ -205,7 +194,7 @@ Partial Class AttachmentPanel
         Return tls_titulo
     End Function
     Friend WithEvents ToolbarPanel As System.Windows.Forms.Panel
-    Friend WithEvents TypeLabel As New System.Windows.Forms.Label
+    Friend WithEvents TypeLabel As System.Windows.Forms.Label
     Friend Function GetTypeLabel() As System.Windows.Forms.Label
         Return TypeLabel
     End Function

@@ -34,6 +34,10 @@ Partial Friend NotInheritable Class AttachmentPanel
         Me.Label18 = New System.Windows.Forms.Label()
         Me.Label8 = New System.Windows.Forms.Label()
         Me.CancelButton = New System.Windows.Forms.Button()
+        Me.TypeLabel = New System.Windows.Forms.Label()
+        Me.NumberLabel = New System.Windows.Forms.Label()
+        Me.CopyPanel = New System.Windows.Forms.Panel()
+        Me.CopyBox = New System.Windows.Forms.TextBox()
         Me.tmr_aviso_pdf_correo = New System.Windows.Forms.Timer(Me.Components)
         Me.pnl_datos_cfdi_enviar_correo = New System.Windows.Forms.Panel()
         Me.pnl_datos_clientes = New System.Windows.Forms.Panel()
@@ -313,6 +317,8 @@ Partial Friend NotInheritable Class AttachmentPanel
         Me.pnl_botones_enviar_correo_email.Controls.Add(Me.Label18)
         Me.pnl_botones_enviar_correo_email.Controls.Add(Me.Label8)
         Me.pnl_botones_enviar_correo_email.Controls.Add(Me.CancelButton)
+        Me.pnl_botones_enviar_correo_email.Controls.Add(Me.TypeLabel)
+        Me.pnl_botones_enviar_correo_email.Controls.Add(Me.NumberLabel)
         Me.pnl_botones_enviar_correo_email.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnl_botones_enviar_correo_email.Location = New System.Drawing.Point(0, 25)
         Me.pnl_botones_enviar_correo_email.Name = "pnl_botones_enviar_correo_email"
@@ -345,6 +351,37 @@ Partial Friend NotInheritable Class AttachmentPanel
         Me.CancelButton.Name = "CancelButton"
         Me.CancelButton.Size = New System.Drawing.Size(75, 23)
         Me.CancelButton.TabIndex = 2
+        '
+        'TypeLabel
+        '
+        Me.TypeLabel.AutoSize = True
+        Me.TypeLabel.Location = New System.Drawing.Point(250, 8)
+        Me.TypeLabel.Name = "TypeLabel"
+        Me.TypeLabel.TabIndex = 3
+        '
+        'NumberLabel
+        '
+        Me.NumberLabel.AutoSize = True
+        Me.NumberLabel.Location = New System.Drawing.Point(550, 8)
+        Me.NumberLabel.Name = "NumberLabel"
+        Me.NumberLabel.TabIndex = 4
+        '
+        'CopyPanel
+        '
+        Me.CopyPanel.AutoSize = True
+        Me.CopyPanel.Controls.Add(Me.CopyBox)
+        Me.CopyPanel.Dock = System.Windows.Forms.DockStyle.Top
+        Me.CopyPanel.Name = "CopyPanel"
+        Me.CopyPanel.Size = New System.Drawing.Size(918, 26)
+        Me.CopyPanel.TabIndex = 8
+        Me.CopyPanel.Visible = False
+        '
+        'CopyBox
+        '
+        Me.CopyBox.Location = New System.Drawing.Point(164, 3)
+        Me.CopyBox.Name = "CopyBox"
+        Me.CopyBox.Size = New System.Drawing.Size(543, 20)
+        Me.CopyBox.TabIndex = 0
         '
         'tmr_aviso_pdf_correo
         '
@@ -683,6 +720,7 @@ Partial Friend NotInheritable Class AttachmentPanel
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.White
         Me.Controls.Add(Me.pnl_panel_mensaje_enviar)
+        Me.Controls.Add(Me.CopyPanel)
         Me.Controls.Add(Me.pnl_datos_destinatarios)
         Me.Controls.Add(Me.pnl_datos_mensaje_enviar)
         Me.Controls.Add(Me.pnl_etiquetas_menu_enviar_correos)
