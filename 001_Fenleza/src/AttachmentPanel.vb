@@ -117,5 +117,18 @@ Partial Friend NotInheritable Class AttachmentPanel
         Me.UpdateStyles()
         InitializeComponent()
         AddHandler RefreshTimer.Tick, AddressOf ExtractEntries
+        AddHandler tmr_seleccion.Tick, AddressOf RunSelectedAction
+        AddHandler btn_eliminar_direcccion_correo_a_enviar_email.Click, AddressOf HandleButtonClick
+        AddHandler btn_eliminar_archivo.Click, AddressOf HandleButtonClick
+        AddHandler GetAttachButton().Click, AddressOf HandleAttachmentAction
+        AddHandler GetAttachmentList().DoubleClick, AddressOf HandleAttachmentAction
+        AddHandler GetCompanyButton().Click, AddressOf HandleScreenMessage
+        AddHandler btn_agregar_direccion_correo_a_enviar_email.Click, AddressOf HandleScreenMessage
+        AddHandler GetClientCodeBox().Modificado, AddressOf HandleClientChanged
+        AddHandler GetOpportunityCodeBox().Modificado, AddressOf HandleClientChanged
+        AddHandler GetClientCodeBox().GeneralHabilitado, AddressOf RaiseToggle
+        AddHandler GetOpportunityCodeBox().GeneralHabilitado, AddressOf RaiseToggle
+        AddHandler GetSubjectBox().TextChanged, AddressOf HandleTextChanged
+        AddHandler GetMessageEditor().Modificado, AddressOf NotifyReady
     End Sub
 End Class
