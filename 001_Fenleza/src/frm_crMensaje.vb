@@ -282,7 +282,7 @@ Public Class frm_crMensaje
 #Region "BARRA"
 
 
-    Private Sub BarraPrincipal_ActualizarAsunto(ByVal Asunto As String) Handles ucFrmCorreo.SelectionChanged
+    Private Sub BarraPrincipal_ActualizarAsunto(ByVal Asunto As String) Handles ucFrmCorreo.SelectionChanged, ucFrmCorreo.Session
         Me.TituloVentana(Asunto)
     End Sub
 
@@ -302,7 +302,7 @@ Public Class frm_crMensaje
     ''' <summary>
     ''' Every CompanyLoaded event marks tab 1 as edited, whatever PorModificar holds.
     ''' </summary>
-    Private Sub BarraPrincipal_CambiosPendientes(ByVal PorModificar As Boolean) Handles ucFrmCorreo.CompanyLoaded
+    Private Sub BarraPrincipal_CambiosPendientes(ByVal PorModificar As Boolean) Handles ucFrmCorreo.CompanyLoaded, ucFrmCorreo.ResultViewState
         ObtenerFichas().BotonModificando(1) = True
     End Sub
 
@@ -322,7 +322,7 @@ Public Class frm_crMensaje
     ''' The header is rebuilt only when the client differs from the last one. An index of zero or
     ''' below hides it.
     ''' </summary>
-    Private Sub ManejarC(ByVal IndiceCliente As Long) Handles ucFrmCorreo.CompanyChanged
+    Private Sub ManejarC(ByVal IndiceCliente As Long) Handles ucFrmCorreo.CompanyChanged, ucFrmCorreo.IdChangedCallback
 
         If IndiceCliente > 0 Then
             If mIndiceClienteContacto <> IndiceCliente Then
@@ -345,7 +345,7 @@ Public Class frm_crMensaje
 
     End Sub
 
-    Private Sub MandaraCorreoRecepcion(ByVal IndiceCliente As Long, ByVal Fecha As Date, ByVal Texto1 As String, ByVal Texto2 As String, ByVal Texto3 As String) Handles ucFrmCorreo.ErrorOccurred
+    Private Sub MandaraCorreoRecepcion(ByVal IndiceCliente As Long, ByVal Fecha As Date, ByVal Texto1 As String, ByVal Texto2 As String, ByVal Texto3 As String) Handles ucFrmCorreo.ErrorOccurred, ucFrmCorreo.Selection
         ' Stopping before starting restarts the outbox timer's full interval.
         AppGlobals.MainForm.PollTimer.Stop()
         AppGlobals.MainForm.PollTimer.Start()
@@ -393,7 +393,7 @@ Public Class frm_crMensaje
 
 #End Region
 
-    Private Sub ucFrmCorreo_ValueChanged(ByVal Valor As Boolean) Handles ucFrmCorreo.ValueChanged
+    Private Sub ucFrmCorreo_ValueChanged(ByVal Valor As Boolean) Handles ucFrmCorreo.ValueChanged, ucFrmCorreo.Updater
         Me.GeneralHabilitado(Valor)
     End Sub
 
