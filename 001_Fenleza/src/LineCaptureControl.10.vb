@@ -135,9 +135,9 @@ Partial Public NotInheritable Class LineCaptureControl
         If Not Campo = "Producto" AndAlso Captura.Objeto(Linea) Is Nothing Then Exit Sub
 
         'VERIFICA SI SE TIENE ESCUCHANDO ALGUN EVENTO
-        If _changedHandler Is Nothing Then Exit Sub
+        If RecordChangedEvent Is Nothing Then Exit Sub
         ' Listeners get the text of GetTextBox03 on every notification.
-        _changedHandler.Invoke(Me, GetTextBox03().Text)
+        RecordChangedEvent.Invoke(Me, GetTextBox03().Text)
     End Sub
     Private Sub ShowSystemMessage(ByVal Captura As objCaptura.Captura, ByVal Campo As String, ByVal Linea As Integer, ByRef ValorNavegacion As Object, ByVal ErrorCaptura As objCaptura.Captura.celError) Handles capPartidas.Errores
         MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943662878), ErrorCaptura), MsgBoxStyle.OkOnly + MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
@@ -161,8 +161,8 @@ Partial Public NotInheritable Class LineCaptureControl
 
     Private Sub RaiseChanged(ByVal Captura As objCaptura.Captura, ByVal Linea As Integer) Handles capPartidas.LineaEliminada
         'Al quitar una linea del documento, avisar para recalcular
-        If _changedHandler Is Nothing Then Exit Sub
-        _changedHandler.Invoke(Me, GetTextBox03().Text)
+        If RecordChangedEvent Is Nothing Then Exit Sub
+        RecordChangedEvent.Invoke(Me, GetTextBox03().Text)
     End Sub
     ''' <summary>
     ''' Removing a line always asks for confirmation. Cancel is left untouched.
@@ -321,8 +321,8 @@ Partial Public NotInheritable Class LineCaptureControl
     End Sub
 
     Private Sub RaiseChangedAndTab(ByVal sender As Object, ByVal Marcado As Boolean) Handles MoneyDisplay01.Modificado, CurrencyControl.Modificado, PersonControl.Modificado, ContactControl.Modificado, PaymentMethodControl.Modificado, FiscalCatalogControl.Modificado
-        If Not _changedHandler Is Nothing Then
-            _changedHandler.Invoke(Me, GetTextBox03().Text)
+        If Not RecordChangedEvent Is Nothing Then
+            RecordChangedEvent.Invoke(Me, GetTextBox03().Text)
         End If
 
         ' The TAB keystroke goes to the active control, so focus moves on after listeners are
@@ -377,8 +377,8 @@ Partial Public NotInheritable Class LineCaptureControl
         If Not Visible Then Exit Sub
 
         'Disparar evento
-        If _changedHandler Is Nothing Then Exit Sub
-        _changedHandler.Invoke(Me, GetTextBox03().Text)
+        If RecordChangedEvent Is Nothing Then Exit Sub
+        RecordChangedEvent.Invoke(Me, GetTextBox03().Text)
 
     End Sub
 

@@ -62,7 +62,7 @@ Partial Public NotInheritable Class LineCaptureControl
     Private Sub RaiseClosed(ByVal sender As Object, ByVal e As EventArgs) Handles ActionButton.Click
         ' Copying to a local first means a handler removed between the check and the call is still
         ' not Nothing when invoked.
-        Dim handler As ClosedHandler = _closedHandler
+        Dim handler As ClosedHandler = ClosedEvent
         If handler IsNot Nothing Then
             handler.Invoke(Me)
         End If
@@ -180,7 +180,7 @@ Partial Public NotInheritable Class LineCaptureControl
 
     Private Sub OnControlFocusChanged(ByVal sender As Object, ByVal e As Boolean)
         ' Subscribers get the current text before focus moves on.
-        Dim handler As ChangedEventHandler = _changedHandler
+        Dim handler As ChangedEventHandler = RecordChangedEvent
         If handler IsNot Nothing Then
             handler.Invoke(Me, GetTextBox03().Text)
         End If

@@ -204,7 +204,7 @@ Partial Public NotInheritable Class LineCaptureControl
         Dim celCampoIndividual As DrataLor.Estructuras.celCampo
         ' The handler is copied to a local first, so the value that was checked for Nothing is the
         ' one invoked. Listeners receive the event-type caption from GetTextBox03.
-        Dim handler As ChangedEventHandler = _changedHandler
+        Dim handler As ChangedEventHandler = RecordChangedEvent
         If handler IsNot Nothing Then handler.Invoke(Me, GetTextBox03().Text)
         _isDirty = True
 

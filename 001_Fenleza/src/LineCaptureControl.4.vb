@@ -86,14 +86,14 @@ Partial Public NotInheritable Class LineCaptureControl
         Dim vfCampo As ValidacionCampo = AppGlobals.Connection.ValidarCamposVentana(Me, _fieldValues, StringDecoder.GetString(-943422498), False)
         If vfCampo.Valido = False Then
             ' The handler is optional and is raised before the message on most failures.
-            _invalidHandler?.Invoke()
+            StatusChangedEvent?.Invoke()
             MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), vfCampo.MensajeError), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
             AppGlobals.Functions.DarFoco(vfCampo.Objeto, True)
             Return False
         End If
         ' With this option chosen, the text box must hold a nonzero value.
         If GetRadioButton01().Checked AndAlso CInt(GetTextBox01().Text) = 0 Then
-            _invalidHandler?.Invoke()
+            StatusChangedEvent?.Invoke()
             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 13, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
             AppGlobals.Functions.DarFoco(GetTextBox01(), True)
             Return False
@@ -111,22 +111,22 @@ Partial Public NotInheritable Class LineCaptureControl
                 ' A zero Tag means nothing has been chosen on that button. Button03 is checked
                 ' before Button04, so only the first missing one is reported.
                 If CLng(GetButton03().Tag) = 0 Then
-                    _invalidHandler?.Invoke()
+                    StatusChangedEvent?.Invoke()
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 11, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                     Return False
                 ElseIf CLng(GetButton04().Tag) = 0 Then
-                    _invalidHandler?.Invoke()
+                    StatusChangedEvent?.Invoke()
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 12, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                     Return False
                 End If
 
             Case srTipoEvento.PagosSemanales
                 If CLng(GetButton03().Tag) = 0 Then
-                    _invalidHandler?.Invoke()
+                    StatusChangedEvent?.Invoke()
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 11, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                     Return False
                 ElseIf CLng(GetButton04().Tag) = 0 Then
-                    _invalidHandler?.Invoke()
+                    StatusChangedEvent?.Invoke()
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 12, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                     Return False
                 End If
@@ -135,32 +135,32 @@ Partial Public NotInheritable Class LineCaptureControl
             Case srTipoEvento.ServiciosProgramados
                 If GetCheckBox02().Checked Then
                     If CLng(GetButton03().Tag) = 0 Then
-                        _invalidHandler?.Invoke()
+                        StatusChangedEvent?.Invoke()
                         MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 11, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                         Return False
                     ElseIf CLng(GetButton04().Tag) = 0 Then
-                        _invalidHandler?.Invoke()
+                        StatusChangedEvent?.Invoke()
                         MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 12, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                         Return False
                     End If
                 End If
                 ' An index of 0 means no payment method has been chosen.
                 If GetPaymentMethodControl().IndiceFormaPago = 0 Then
-                    _invalidHandler?.Invoke()
+                    StatusChangedEvent?.Invoke()
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 26, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                     Return False
                 End If
             Case srTipoEvento.Servicios
                 If CLng(GetButton03().Tag) = 0 Then
-                    _invalidHandler?.Invoke()
+                    StatusChangedEvent?.Invoke()
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 11, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                     Return False
                 ElseIf CLng(GetButton04().Tag) = 0 Then
-                    _invalidHandler?.Invoke()
+                    StatusChangedEvent?.Invoke()
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 12, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                     Return False
                 ElseIf GetPaymentMethodControl().IndiceFormaPago = 0 Then
-                    _invalidHandler?.Invoke()
+                    StatusChangedEvent?.Invoke()
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 26, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                     Return False
                 End If
@@ -170,7 +170,7 @@ Partial Public NotInheritable Class LineCaptureControl
         ' ValidateLines leaves the capture locked, so it is unlocked here to let the user correct
         ' the lines.
         If Not ValidateLines(capPartidas) Then
-            _invalidHandler?.Invoke()
+            StatusChangedEvent?.Invoke()
             capPartidas.Bloqueado(True) = False
             Return False
         End If

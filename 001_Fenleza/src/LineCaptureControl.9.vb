@@ -99,7 +99,7 @@ Partial Public NotInheritable Class LineCaptureControl
         ' After the refresh, the name box shows the first cell of the last row, if any rows
         ' remain.
         If Me.GetDataGridView01().RowCount > 0 Then Me.GetNameTextBox().Text = CStr(Me.GetDataGridView01().Rows.Item(Me.GetDataGridView01().RowCount - 1).Cells.Item(0).Value)
-        If Me._changedHandler IsNot Nothing Then Me._changedHandler.Invoke(Me, Me.GetTextBox03().Text)
+        If Me.RecordChangedEvent IsNot Nothing Then Me.RecordChangedEvent.Invoke(Me, Me.GetTextBox03().Text)
     End Sub
 
     Private Sub OnButtonClick(ByVal sender As Object, ByVal e As EventArgs)
@@ -142,7 +142,7 @@ Partial Public NotInheritable Class LineCaptureControl
 
         End Select
         ' Listeners are notified for every action name, including ones that match no case.
-        If Me._changedHandler IsNot Nothing Then Me._changedHandler.Invoke(Me, Me.GetTextBox03().Text)
+        If Me.RecordChangedEvent IsNot Nothing Then Me.RecordChangedEvent.Invoke(Me, Me.GetTextBox03().Text)
     End Sub
 
     Private Sub OnCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView01.CellContentClick
@@ -216,13 +216,13 @@ Partial Public NotInheritable Class LineCaptureControl
             Case StringDecoder.GetString(-943422637)
                 ' CBool of Nothing is False, so the first click on an empty flag sets it to True.
                 Me.GetDataGridView01().Rows.Item(e.RowIndex).Cells.Item("colReferenciaFormulaPos").Value = Not CBool(Me.GetDataGridView01().Rows.Item(e.RowIndex).Cells.Item("colReferenciaFormulaPos").Value)
-                If Me._changedHandler IsNot Nothing Then Me._changedHandler.Invoke(Me, Me.GetTextBox03().Text)
+                If Me.RecordChangedEvent IsNot Nothing Then Me.RecordChangedEvent.Invoke(Me, Me.GetTextBox03().Text)
                 ' The control is marked dirty only after listeners have been notified.
                 Me._isDirty = True
 
             Case "colVisitaFormula"
                 Me.GetDataGridView01().Rows.Item(e.RowIndex).Cells.Item("colVisitaFormulaPos").Value = Not CBool(Me.GetDataGridView01().Rows.Item(e.RowIndex).Cells.Item("colVisitaFormulaPos").Value)
-                If Me._changedHandler IsNot Nothing Then Me._changedHandler.Invoke(Me, Me.GetTextBox03().Text)
+                If Me.RecordChangedEvent IsNot Nothing Then Me.RecordChangedEvent.Invoke(Me, Me.GetTextBox03().Text)
                 Me._isDirty = True
 
         End Select

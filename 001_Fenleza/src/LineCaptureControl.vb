@@ -44,10 +44,6 @@ Partial Public NotInheritable Class LineCaptureControl
     ''' </summary>
     Public DisplayText As String = String.Empty
 
-    Private _changedHandler As ChangedEventHandler
-    Private _invalidHandler As InvalidHandler
-    Private _closedHandler As ClosedHandler
-
     ''' <summary>
     ''' Double buffering together with AllPaintingInWmPaint makes the control paint in one pass from
     ''' an off-screen buffer, so it does not flicker while redrawing. AllPaintingInWmPaint only

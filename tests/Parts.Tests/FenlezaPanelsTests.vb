@@ -14,4 +14,16 @@ Public Class FenlezaPanelsTests
         Assert.Equal(New Boolean() {True}, avisos.ToArray())
     End Sub
 
+    ' The event entry's action button tells its schedule through Closed, the event EventScheduler
+    ' connects (AddHandler ctlEvento.Closed) to remove that entry.
+    <Fact>
+    Public Sub EventEntryActionButtonReachesTheSchedulesHandler()
+        Dim avisos As New List(Of Fenleza.LineCaptureControl)
+        Using evento As New Fenleza.LineCaptureControl()
+            AddHandler evento.Closed, Sub(origen As Fenleza.LineCaptureControl) avisos.Add(origen)
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(evento.ActionButton, {EventArgs.Empty})
+            Assert.Same(evento, Assert.Single(avisos))
+        End Using
+    End Sub
+
 End Class
