@@ -807,6 +807,7 @@ Public Class ocxDocumentacion
                 SeleccionarLinea(Documento.Nombre)
 
                 ' Mandar evento de modificación de datos con el puro hecho de haberlo modificado    
+                RaiseEvent Modificado(True)
                 Dim TotalModificado As Byte = 0
                 For Each Doc As celDocumento In Documentos
                     If Doc.Contenido <> 2 Then TotalModificado = 1

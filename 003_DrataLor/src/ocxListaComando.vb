@@ -48,19 +48,22 @@ Public Class ocxListaComando
     ''' <summary>
     ''' Starts the list again with the given filter; with Ninguno it offers the option 0 as well.
     ''' The options are the rows that the general selection loads for the list's selection type and
-    ''' filter; a list of type Ninguno gets its options from AgregarElementoManual.
+    ''' filter; a list of type Ninguno gets its options from AgregarElementoManual. The host is told
+    ''' through GeneralHabilitado to stand disabled while the general selection loads.
     ''' </summary>
     Public Sub Cargar(ByVal Filtro As String, ByVal Ninguno As Boolean, ByVal MostrarInactivos As Boolean)
         mFiltro = Filtro
         IniciarCargaManual()
         If Ninguno Then AgregarElementoManual(0, String.Empty, 0)
         If mTipoSeleccion <> Estructuras.tsgTipoSeleccion.Ninguno Then
+            RaiseEvent GeneralHabilitado(False)
             Using mSeleccion As New frmSeleccionGeneral
                 mSeleccion.Cargar(mTipoSeleccion, mEmpresa, 0, 0, True, 0, Filtro, 0, String.Empty, String.Empty, Nothing, MostrarInactivos)
                 For Each mOpcion As ListViewItem In mSeleccion.GetListView().Items
                     AgregarElementoManual(CType(mOpcion.Tag, Estructuras.celValores).Indice, mOpcion.Text, 0)
                 Next
             End Using
+            RaiseEvent GeneralHabilitado(True)
         End If
         TerminarCargaManual()
     End Sub

@@ -54,4 +54,23 @@ Public Class DrataLorControlsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A command list that reloads its options through the general selection tells its host to
+    ''' stand disabled during the load and enabled after it.
+    ''' </summary>
+    <Fact>
+    Public Sub ListaComando_AvisaGeneralHabilitadoAlCargar()
+        Dim idiomas As New clsIdiomas()
+        Dim funciones As New clsFunciones()
+        Dim avisos As New List(Of Boolean)
+        Using lista As New ocxListaComando
+            lista.Iniciar(Nothing, 1, tsgTipoSeleccion.TipoPago, "Pago", Nothing, String.Empty)
+            AddHandler lista.GeneralHabilitado, Sub(valor) avisos.Add(valor)
+
+            lista.Cargar(String.Empty, False, False)
+
+            Assert.Equal({False, True}, avisos)
+        End Using
+    End Sub
+
 End Class
