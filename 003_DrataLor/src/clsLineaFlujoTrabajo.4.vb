@@ -189,7 +189,7 @@ Partial Public Class clsLineaFlujoTrabajo
 
             Case dcTipoObjeto.Contrato
                 Using dtDatos As DataTable = intConexion.Consultar(ResourceStringDecoder.GetString(1884975099) & IndiceDocumentoModelo, True)
-                    If CByte(dtDatos.Rows(0).Item(ResourceStringDecoder.GetString(1884955010))) = flEstadoPaso.Autorizado Then
+                    If CByte(dtDatos.Rows(0).Item(ResourceStringDecoder.GetString(1884955010))) = dcEstadoDocumento.Autorizado Then
                         objDocumento = dcTipoObjeto.Pedido
                     Else
                         objDocumento = TipoDocumentoModelo
