@@ -2,7 +2,15 @@ Partial Public Class clsLineaFlujoTrabajo
 	Implements IDisposable
 
 #Region "Declaraciones"
-
+	''' <summary>
+	''' The step's model document: the index that the process rows keep in their DocumentoModelo
+	''' column beside TipoDocumentoModelo, and that the step loads as IndiceDocumentoModelo.
+	''' </summary>
+	Public ReadOnly Property DocumentoModelo As Long
+		Get
+			Return IndiceDocumentoModelo
+		End Get
+	End Property
 #End Region
 
 #Region "Actividades"
@@ -34,7 +42,7 @@ Partial Public Class clsLineaFlujoTrabajo
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.TipoObjetoSeguimiento) = Estructuras.dcTipoObjeto.PasoFlujoTrabajo
 			' Mid(..., 1, 500) keeps at most the first 500 characters. A 620-character text is
 			' stored as its first 500, and a shorter text is stored whole.
-			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.Bitacora) = Mid(DataQueries.FormatLongMessage(Me.TipoDocumentoModelo) & " " & Me.EtiquetaAgenda, 1, 500)
+			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.Bitacora) = Mid(DataQueries.FormatLongMessage(Me.TipoDocumentoModelo) & DocumentoModelo & Me.EtiquetaAgenda, 1, 500)
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.TipoObjeto) = CShort(-14)
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.Estado) = Estructuras.flEstadoPaso.Autorizado
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.IndiceObjeto) = SecurityProbe.CurrentUser.ID
@@ -74,7 +82,7 @@ Partial Public Class clsLineaFlujoTrabajo
 			intConexion.ValoresPredeterminados(intTabla, intRenglon)
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo) = Me.IndiceProcesoLineaFlujoTrabajo
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.TipoObjetoSeguimiento) = Estructuras.dcTipoObjeto.PasoFlujoTrabajo
-			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.Bitacora) = Mid(DataQueries.FormatLongMessage(Me.TipoDocumentoModelo) & " " & Me.EtiquetaAgenda & " " & Mensaje, 1, 500)
+			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.Bitacora) = Mid(DataQueries.FormatLongMessage(Me.TipoDocumentoModelo) & DocumentoModelo & Me.EtiquetaAgenda & " " & Mensaje, 1, 500)
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.TipoObjeto) = CShort(-14)
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.Estado) = Estructuras.flEstadoPaso.Autorizado
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.IndiceObjeto) = SecurityProbe.CurrentUser.ID
@@ -128,7 +136,7 @@ Partial Public Class clsLineaFlujoTrabajo
 			intConexion.ValoresPredeterminados(intTabla, intRenglon)
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo) = Me.IndiceProcesoLineaFlujoTrabajo
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.TipoObjetoSeguimiento) = Estructuras.dcTipoObjeto.PasoFlujoTrabajo
-			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.Bitacora) = Mid(DataQueries.FormatLongMessage(Me.TipoDocumentoModelo) & " " & Me.EtiquetaAgenda & vbTab & AppUtilities.FormatDuration(Tiempo, Estructuras.grTipoTiempo.HorasMinutos) & " mayor a " & AppUtilities.FormatDuration(Limite, Estructuras.grTipoTiempo.HorasMinutos), 1, 500)
+			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.Bitacora) = Mid(DataQueries.FormatLongMessage(Me.TipoDocumentoModelo) & DocumentoModelo & Me.EtiquetaAgenda & vbTab & AppUtilities.FormatDuration(Tiempo, Estructuras.grTipoTiempo.HorasMinutos) & " mayor a " & AppUtilities.FormatDuration(Limite, Estructuras.grTipoTiempo.HorasMinutos), 1, 500)
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.TipoObjeto) = mIndiceUsuario
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.Estado) = Estructuras.flEstadoPaso.SinEstado
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.IndiceObjeto) = SecurityProbe.CurrentUser.ID
