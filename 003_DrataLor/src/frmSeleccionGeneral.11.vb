@@ -1,15 +1,19 @@
 Partial Public Class frmSeleccionGeneral
 
     ''' <summary>
-    ''' The rows added by the caller before loading (extra choices such as "none"): the fixed list,
-    ''' which every search shows after its results.
+    ''' The rows the caller adds before loading for the grid: the search list, which FillGrid adds
+    ''' after the grid's loaded rows.
     ''' </summary>
     Friend ReadOnly Property dgwDatos As ListBox
         Get
-            Return GetFixedList()
+            Return GetSearchList()
         End Get
     End Property
 
+    ''' <summary>
+    ''' The extra choices the caller adds before loading (such as "none"): the fixed list, which
+    ''' every search shows after its results.
+    ''' </summary>
     Friend ReadOnly Property lstElementos As ListBox
         Get
             Return GetFixedList()

@@ -14,7 +14,7 @@ Partial Class frmSeleccionGeneral
         Return _filterTimer
     End Function
     Friend Function GetFixedList() As System.Windows.Forms.ListBox
-        Return _rightListBox
+        Return _fixedListBox
     End Function
     Friend Function GetItemsList() As System.Windows.Forms.ListBox
         Return _leftListBox

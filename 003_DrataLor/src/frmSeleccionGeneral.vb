@@ -23,6 +23,7 @@ Partial Public Class frmSeleccionGeneral
     Friend WithEvents _refreshTimer As System.Windows.Forms.Timer
     Friend WithEvents _leftListBox As System.Windows.Forms.ListBox
     Friend WithEvents _rightListBox As System.Windows.Forms.ListBox
+    Friend WithEvents _fixedListBox As System.Windows.Forms.ListBox
     Friend WithEvents _navigationTree As System.Windows.Forms.TreeView
     Friend WithEvents _resultsGrid As System.Windows.Forms.DataGridView
     Friend WithEvents _filterTimer As System.Windows.Forms.Timer
@@ -80,6 +81,7 @@ Partial Public Class frmSeleccionGeneral
         Me._listPanel = New System.Windows.Forms.Panel()
         Me._leftListBox = New System.Windows.Forms.ListBox()
         Me._rightListBox = New System.Windows.Forms.ListBox()
+        Me._fixedListBox = New System.Windows.Forms.ListBox()
         Me._topPanel = New System.Windows.Forms.Panel()
         Me._searchBox = New System.Windows.Forms.TextBox()
         Me._searchLabel = New System.Windows.Forms.Label()
@@ -138,6 +140,7 @@ Partial Public Class frmSeleccionGeneral
         '
         Me._listPanel.Controls.Add(Me._leftListBox)
         Me._listPanel.Controls.Add(Me._rightListBox)
+        Me._listPanel.Controls.Add(Me._fixedListBox)
         Me._listPanel.Controls.Add(Me._listView)
         Me._listPanel.Location = New System.Drawing.Point(12, 112)
         Me._listPanel.Name = ResourceStringDecoder.GetString(1884981433)
@@ -164,6 +167,7 @@ Partial Public Class frmSeleccionGeneral
         Me._rightListBox.Sorted = True
         Me._rightListBox.TabIndex = 2
         Me._rightListBox.Visible = False
+        Me._fixedListBox.Visible = False
         '
         '_topPanel
         '

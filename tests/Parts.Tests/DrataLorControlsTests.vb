@@ -22,8 +22,7 @@ Public Class DrataLorControlsTests
     End Sub
 
     ''' <summary>
-    ''' More than fifteen rows given to a Ninguno picker go to a list: the rows the loader adds
-    ''' (name and full name only, so no third column) are the rows the list view shows.
+    ''' More than fifteen rows given to a Ninguno picker go to a list that shows each of them once.
     ''' </summary>
     <Fact>
     Public Sub SeleccionGeneral_MuestraLasFilasAgregadas()
@@ -36,8 +35,7 @@ Public Class DrataLorControlsTests
 
             picker.Cargar(tsgTipoSeleccion.Ninguno, 1, 0, 0)
 
-            Dim filas = picker.GetListView().Items.Cast(Of ListViewItem)()
-            Assert.Equal(16, filas.Count(Function(f) f.SubItems(2).Text.Length = 0))
+            Assert.Equal(16, picker.GetListView().Items.Count)
         End Using
     End Sub
 
