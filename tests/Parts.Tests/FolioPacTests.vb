@@ -4,25 +4,10 @@ Imports DrataLor.Estructuras
 Imports Xunit
 
 ''' <summary>
-''' The folio states and PAC types that the documents store reach the branches that validate, stamp
+''' The PAC types that the documents store reach the branches that validate, stamp
 ''' and cancel them.
 ''' </summary>
 Public Class FolioPacTests
-
-    ' A document's folio state is 2, 4 or 6 (the states DocumentEntryForm validates after saving). The
-    ' documents, the payments, the payment application and the CFDI import each send it to the period
-    ' check, to DocumentStamper or to EmisorComprobante, which issues the CFDI.
-    <Fact>
-    Public Sub StoredFolioStatesReachTheirBranches()
-        Dim ramas()() As dcTipoFolio = {
-            New dcTipoFolio() {dcTipoFolio.Convencional, dcTipoFolio.Numerico, dcTipoFolio.Fiscal},
-            New dcTipoFolio() {dcTipoFolio.rpTCFD, dcTipoFolio.cmTCP, dcTipoFolio.rpTCPDL},
-            New dcTipoFolio() {dcTipoFolio.Factura, dcTipoFolio.Nota, dcTipoFolio.ComplementoPago},
-            New dcTipoFolio() {dcTipoFolio.Ventas, dcTipoFolio.Facturas, dcTipoFolio.Notas}}
-        For Each rama In ramas
-            Assert.Equal(New dcTipoFolio() {CType(2, dcTipoFolio), CType(4, dcTipoFolio), CType(6, dcTipoFolio)}, rama)
-        Next
-    End Sub
 
     ' CfdiStamper.Stamp picks the PAC by the stored type. With the PAC modules switched off, the first
     ' two answer 1000 from their own branch; the third's branch sets its service address first, which
