@@ -310,10 +310,10 @@ Partial Public Class frm_rOrdenesTrabajo
 
                 ' The profile tracks changes in these panels so it can raise Modificado, which is
                 ' handled by SetButtonsEnabled.
-                _reportProfile.AgregarEventos(Panel06)
-                _reportProfile.AgregarEventos(Panel05)
-                _reportProfile.AgregarEventos(Panel09)
-                _reportProfile.AgregarEventos(Panel10)
+                _reportProfile.AgregarEventos(GetPanel06())
+                _reportProfile.AgregarEventos(GetPanel05())
+                _reportProfile.AgregarEventos(GetPanel09())
+                _reportProfile.AgregarEventos(GetPanel10())
                 ' The save state is reset last, after every list and panel has been wired to the
                 ' profile.
                 _reportProfile.EstadoGuardar(False)

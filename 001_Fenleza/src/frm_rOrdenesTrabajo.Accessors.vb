@@ -1,12 +1,10 @@
 ' Control fields of frm_rOrdenesTrabajo that its files reach through Get/Set accessors or the designer, with those accessors.
 Partial Class frm_rOrdenesTrabajo
-    Friend WithEvents CheckBox01 As New System.Windows.Forms.CheckBox
     Friend Function GetCheckBox01() As System.Windows.Forms.CheckBox
-        Return CheckBox01
+        Return ckSoloActivas
     End Function
-    Friend WithEvents CheckBox02 As New System.Windows.Forms.CheckBox
     Friend Function GetCheckBox02() As System.Windows.Forms.CheckBox
-        Return CheckBox02
+        Return ckPlantaEsp
     End Function
     Friend Function GetClientCodeEditor() As DrataLor.ocxCodigoCliente
         Return OcxCodigoCliente1
@@ -33,22 +31,18 @@ Partial Class frm_rOrdenesTrabajo
     Friend Function GetPanel02() As System.Windows.Forms.Panel
         Return Panel4
     End Function
-    Friend WithEvents Panel05 As New System.Windows.Forms.Panel
     Friend Function GetPanel05() As System.Windows.Forms.Panel
-        Return Panel05
+        Return Panel8
     End Function
-    Friend WithEvents Panel06 As New System.Windows.Forms.Panel
     Friend Function GetPanel06() As System.Windows.Forms.Panel
-        Return Panel06
+        Return meses
     End Function
-    Friend WithEvents Panel09 As New System.Windows.Forms.Panel
     Friend Function GetPanel09() As System.Windows.Forms.Panel
-        Return Panel09
+        Return Panel7
     End Function
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
-    Friend WithEvents Panel10 As New System.Windows.Forms.Panel
     Friend Function GetPanel10() As System.Windows.Forms.Panel
-        Return Panel10
+        Return Panel40
     End Function
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
     Friend WithEvents Panel3 As System.Windows.Forms.Panel

@@ -262,7 +262,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.meses.Padding = New System.Windows.Forms.Padding(0, 0, 0, 10)
         Me.meses.Size = New System.Drawing.Size(225, 349)
         Me.meses.TabIndex = 1
-        Me.meses.Tag = "SinColor"
+        Me.meses.Tag = StringDecoder.GetString(-943585778)
         '
         'opNOV
         '
@@ -273,7 +273,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opNOV.Size = New System.Drawing.Size(225, 17)
         Me.opNOV.TabIndex = 20
         Me.opNOV.TabStop = True
-        Me.opNOV.Tag = "rbxEstado"
+        Me.opNOV.Tag = "21"
         Me.opNOV.Text = "NOVIEMBRE"
         Me.opNOV.UseVisualStyleBackColor = True
         '
@@ -286,7 +286,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opDIC.Size = New System.Drawing.Size(225, 17)
         Me.opDIC.TabIndex = 17
         Me.opDIC.TabStop = True
-        Me.opDIC.Tag = "rbxEstado"
+        Me.opDIC.Tag = "20"
         Me.opDIC.Text = "DICIEMBRE"
         Me.opDIC.UseVisualStyleBackColor = True
         '
@@ -299,7 +299,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opOCT.Size = New System.Drawing.Size(225, 17)
         Me.opOCT.TabIndex = 16
         Me.opOCT.TabStop = True
-        Me.opOCT.Tag = "rbxEstado"
+        Me.opOCT.Tag = "19"
         Me.opOCT.Text = "OCTUBRE"
         Me.opOCT.UseVisualStyleBackColor = True
         '
@@ -312,7 +312,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opSEP.Size = New System.Drawing.Size(225, 17)
         Me.opSEP.TabIndex = 15
         Me.opSEP.TabStop = True
-        Me.opSEP.Tag = "rbxEstado"
+        Me.opSEP.Tag = "18"
         Me.opSEP.Text = "SEPTIEMBRE"
         Me.opSEP.UseVisualStyleBackColor = True
         '
@@ -325,7 +325,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opAGO.Size = New System.Drawing.Size(225, 17)
         Me.opAGO.TabIndex = 14
         Me.opAGO.TabStop = True
-        Me.opAGO.Tag = "rbxEstado"
+        Me.opAGO.Tag = "17"
         Me.opAGO.Text = "AGOSTO"
         Me.opAGO.UseVisualStyleBackColor = True
         '
@@ -338,7 +338,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opJUL.Size = New System.Drawing.Size(225, 17)
         Me.opJUL.TabIndex = 13
         Me.opJUL.TabStop = True
-        Me.opJUL.Tag = "rbxEstado"
+        Me.opJUL.Tag = "15"
         Me.opJUL.Text = "JULIO"
         Me.opJUL.UseVisualStyleBackColor = True
         '
@@ -351,7 +351,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opJUN.Size = New System.Drawing.Size(225, 17)
         Me.opJUN.TabIndex = 12
         Me.opJUN.TabStop = True
-        Me.opJUN.Tag = "rbxEstado"
+        Me.opJUN.Tag = "14"
         Me.opJUN.Text = "JUNIO"
         Me.opJUN.UseVisualStyleBackColor = True
         '
@@ -364,7 +364,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opMAY.Size = New System.Drawing.Size(225, 17)
         Me.opMAY.TabIndex = 11
         Me.opMAY.TabStop = True
-        Me.opMAY.Tag = "rbxEstado"
+        Me.opMAY.Tag = "12"
         Me.opMAY.Text = "MAYO"
         Me.opMAY.UseVisualStyleBackColor = True
         '
@@ -377,7 +377,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opABR.Size = New System.Drawing.Size(225, 17)
         Me.opABR.TabIndex = 10
         Me.opABR.TabStop = True
-        Me.opABR.Tag = "rbxEstado"
+        Me.opABR.Tag = "11"
         Me.opABR.Text = "ABRIL"
         Me.opABR.UseVisualStyleBackColor = True
         '
@@ -390,7 +390,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opMAR.Size = New System.Drawing.Size(225, 17)
         Me.opMAR.TabIndex = 9
         Me.opMAR.TabStop = True
-        Me.opMAR.Tag = "rbxEstado"
+        Me.opMAR.Tag = "10"
         Me.opMAR.Text = "MARZO"
         Me.opMAR.UseVisualStyleBackColor = True
         '
@@ -403,7 +403,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opFEB.Size = New System.Drawing.Size(225, 17)
         Me.opFEB.TabIndex = 8
         Me.opFEB.TabStop = True
-        Me.opFEB.Tag = "rbxEstado"
+        Me.opFEB.Tag = "9"
         Me.opFEB.Text = "FEBRERO"
         Me.opFEB.UseVisualStyleBackColor = True
         '
@@ -416,7 +416,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opENE.Size = New System.Drawing.Size(225, 17)
         Me.opENE.TabIndex = 7
         Me.opENE.TabStop = True
-        Me.opENE.Tag = "rbxEstado"
+        Me.opENE.Tag = "8"
         Me.opENE.Text = "ENERO"
         Me.opENE.UseVisualStyleBackColor = True
         '
@@ -429,7 +429,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.RadioButton08.Size = New System.Drawing.Size(225, 17)
         Me.RadioButton08.TabIndex = 6
         Me.RadioButton08.TabStop = True
-        Me.RadioButton08.Tag = ""
+        Me.RadioButton08.Tag = "7"
         Me.RadioButton08.Text = ""
         Me.RadioButton08.UseVisualStyleBackColor = True
         '
@@ -442,7 +442,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.RadioButton04.Size = New System.Drawing.Size(225, 17)
         Me.RadioButton04.TabIndex = 5
         Me.RadioButton04.TabStop = True
-        Me.RadioButton04.Tag = ""
+        Me.RadioButton04.Tag = "6"
         Me.RadioButton04.Text = ""
         Me.RadioButton04.UseVisualStyleBackColor = True
         '
@@ -455,7 +455,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.RadioButton06.Size = New System.Drawing.Size(225, 17)
         Me.RadioButton06.TabIndex = 4
         Me.RadioButton06.TabStop = True
-        Me.RadioButton06.Tag = ""
+        Me.RadioButton06.Tag = "5"
         Me.RadioButton06.Text = ""
         Me.RadioButton06.UseVisualStyleBackColor = True
         '
@@ -468,7 +468,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.RadioButton07.Size = New System.Drawing.Size(225, 17)
         Me.RadioButton07.TabIndex = 3
         Me.RadioButton07.TabStop = True
-        Me.RadioButton07.Tag = ""
+        Me.RadioButton07.Tag = "4"
         Me.RadioButton07.Text = ""
         Me.RadioButton07.UseVisualStyleBackColor = True
         '
@@ -481,7 +481,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.RadioButton11.Size = New System.Drawing.Size(225, 17)
         Me.RadioButton11.TabIndex = 2
         Me.RadioButton11.TabStop = True
-        Me.RadioButton11.Tag = "rbxEstado"
+        Me.RadioButton11.Tag = "3"
         Me.RadioButton11.Text = ""
         Me.RadioButton11.UseVisualStyleBackColor = True
         '
@@ -494,7 +494,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.RadioButton12.Size = New System.Drawing.Size(225, 17)
         Me.RadioButton12.TabIndex = 1
         Me.RadioButton12.TabStop = True
-        Me.RadioButton12.Tag = "rbxEstado"
+        Me.RadioButton12.Tag = "2"
         Me.RadioButton12.Text = ""
         Me.RadioButton12.UseVisualStyleBackColor = True
         '
@@ -507,7 +507,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.RadioButton13.Size = New System.Drawing.Size(225, 17)
         Me.RadioButton13.TabIndex = 0
         Me.RadioButton13.TabStop = True
-        Me.RadioButton13.Tag = "rbxEstado"
+        Me.RadioButton13.Tag = "1"
         Me.RadioButton13.Text = ""
         Me.RadioButton13.UseVisualStyleBackColor = True
         '
@@ -536,7 +536,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.Panel8.Padding = New System.Windows.Forms.Padding(0, 0, 0, 10)
         Me.Panel8.Size = New System.Drawing.Size(225, 111)
         Me.Panel8.TabIndex = 0
-        Me.Panel8.Tag = "SinColor"
+        Me.Panel8.Tag = StringDecoder.GetString(-943572923)
         '
         'opActivosCentral
         '
@@ -547,7 +547,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opActivosCentral.Size = New System.Drawing.Size(225, 17)
         Me.opActivosCentral.TabIndex = 4
         Me.opActivosCentral.TabStop = True
-        Me.opActivosCentral.Tag = "rbxEstado"
+        Me.opActivosCentral.Tag = "5"
         Me.opActivosCentral.Text = "SERVICIOS DE ALARMA GENERAL"
         Me.opActivosCentral.UseVisualStyleBackColor = True
         '
@@ -560,7 +560,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opActivosPlataformas.Size = New System.Drawing.Size(225, 17)
         Me.opActivosPlataformas.TabIndex = 3
         Me.opActivosPlataformas.TabStop = True
-        Me.opActivosPlataformas.Tag = "rbxEstado"
+        Me.opActivosPlataformas.Tag = "4"
         Me.opActivosPlataformas.Text = "PLATAFORMAS"
         Me.opActivosPlataformas.UseVisualStyleBackColor = True
         '
@@ -573,7 +573,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opActivosRemotas.Size = New System.Drawing.Size(225, 17)
         Me.opActivosRemotas.TabIndex = 2
         Me.opActivosRemotas.TabStop = True
-        Me.opActivosRemotas.Tag = "rbxEstado"
+        Me.opActivosRemotas.Tag = "3"
         Me.opActivosRemotas.Text = "LICENCIAS REMOTA"
         Me.opActivosRemotas.UseVisualStyleBackColor = True
         '
@@ -586,7 +586,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opActivosTerminal.Size = New System.Drawing.Size(225, 17)
         Me.opActivosTerminal.TabIndex = 1
         Me.opActivosTerminal.TabStop = True
-        Me.opActivosTerminal.Tag = "rbxEstado"
+        Me.opActivosTerminal.Tag = "2"
         Me.opActivosTerminal.Text = "LICENCIAS DE TERMINAL WEB"
         Me.opActivosTerminal.UseVisualStyleBackColor = True
         '
@@ -599,7 +599,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opActivosTablets.Size = New System.Drawing.Size(225, 17)
         Me.opActivosTablets.TabIndex = 0
         Me.opActivosTablets.TabStop = True
-        Me.opActivosTablets.Tag = "rbxEstado"
+        Me.opActivosTablets.Tag = "1"
         Me.opActivosTablets.Text = "TABLETS"
         Me.opActivosTablets.UseVisualStyleBackColor = True
         '
@@ -635,7 +635,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.ckPlantaEsp.Name = "ckPlantaEsp"
         Me.ckPlantaEsp.Size = New System.Drawing.Size(225, 17)
         Me.ckPlantaEsp.TabIndex = 1
-        Me.ckPlantaEsp.Tag = "cklFechas"
+        Me.ckPlantaEsp.Tag = StringDecoder.GetString(-943558761)
         Me.ckPlantaEsp.Text = "CON PLANTA ESPECIAL"
         Me.ckPlantaEsp.UseVisualStyleBackColor = True
         '
@@ -647,7 +647,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.ckSoloActivas.Name = "ckSoloActivas"
         Me.ckSoloActivas.Size = New System.Drawing.Size(225, 17)
         Me.ckSoloActivas.TabIndex = 0
-        Me.ckSoloActivas.Tag = "cklFechas"
+        Me.ckSoloActivas.Tag = StringDecoder.GetString(-943559491)
         Me.ckSoloActivas.Text = "SOLO SUCURSALES ACTIVAS"
         Me.ckSoloActivas.UseVisualStyleBackColor = True
         '
@@ -708,7 +708,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.Panel7.Padding = New System.Windows.Forms.Padding(0, 0, 0, 10)
         Me.Panel7.Size = New System.Drawing.Size(329, 44)
         Me.Panel7.TabIndex = 0
-        Me.Panel7.Tag = "sincolor"
+        Me.Panel7.Tag = StringDecoder.GetString(-943585393)
         '
         'RadioButton2
         '
@@ -719,7 +719,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.RadioButton2.Size = New System.Drawing.Size(329, 17)
         Me.RadioButton2.TabIndex = 1
         Me.RadioButton2.TabStop = True
-        Me.RadioButton2.Tag = "rbxEstado"
+        Me.RadioButton2.Tag = "2"
         Me.RadioButton2.Text = "NO MOSTRAR"
         Me.RadioButton2.UseVisualStyleBackColor = True
         '
@@ -732,7 +732,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.RadioButton1.Size = New System.Drawing.Size(329, 17)
         Me.RadioButton1.TabIndex = 0
         Me.RadioButton1.TabStop = True
-        Me.RadioButton1.Tag = "rbxEstado"
+        Me.RadioButton1.Tag = "1"
         Me.RadioButton1.Text = "MOSTRAR CLIENTES"
         Me.RadioButton1.UseVisualStyleBackColor = True
         '
