@@ -147,7 +147,7 @@ Partial Public Class frm_clHerramientas
         GetThirdDatePicker().MinDate = GetFourthDatePicker().Value
     End Sub
 
-    Private Sub ToggleOptionsPanel(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToggleOptionsPanel(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionsCheckBox.CheckedChanged
         If CStr(ObtenerFichas().BotonSeleccionado(False, False)) <> GetString(-943619770) Then
             Exit Sub
         End If

@@ -209,7 +209,7 @@ Partial Class frm_clHerramientas
     Friend Function GetObjectWorkflowButton() As System.Windows.Forms.Button
         Return btnCapturaDestino
     End Function
-    Friend WithEvents OptionsCheckBox As New System.Windows.Forms.CheckBox
+    Friend WithEvents OptionsCheckBox As System.Windows.Forms.CheckBox
     Friend Function GetOptionsCheckBox() As System.Windows.Forms.CheckBox
         Return OptionsCheckBox
     End Function
@@ -288,7 +288,7 @@ Partial Class frm_clHerramientas
     Friend Function GetSecondButton() As System.Windows.Forms.Button
         Return SecondButton
     End Function
-    Friend WithEvents SecondDatePicker As New System.Windows.Forms.DateTimePicker
+    Friend WithEvents SecondDatePicker As System.Windows.Forms.DateTimePicker
     Friend Function GetSecondDatePicker() As System.Windows.Forms.DateTimePicker
         Return SecondDatePicker
     End Function

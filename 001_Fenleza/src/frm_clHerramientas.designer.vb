@@ -71,6 +71,7 @@ Partial Class frm_clHerramientas
         Me.EighthRadioButton = New System.Windows.Forms.RadioButton()
         Me.FifthDatePicker = New System.Windows.Forms.DateTimePicker()
         Me.SixthDatePicker = New System.Windows.Forms.DateTimePicker()
+        Me.SecondDatePicker = New System.Windows.Forms.DateTimePicker()
         Me.EleventhLabel = New System.Windows.Forms.Label()
         Me.NinthLabel = New System.Windows.Forms.Label()
         Me.FirstButton = New System.Windows.Forms.Button()
@@ -118,6 +119,7 @@ Partial Class frm_clHerramientas
         Me.MainPanel = New System.Windows.Forms.Panel()
         Me.TitleLabel = New System.Windows.Forms.Label()
         Me.OptionsPanel = New System.Windows.Forms.Panel()
+        Me.OptionsCheckBox = New System.Windows.Forms.CheckBox()
         Me.RadioNone = New System.Windows.Forms.RadioButton()
         Me.RadioDaily = New System.Windows.Forms.RadioButton()
         Me.RadioWeekly = New System.Windows.Forms.RadioButton()
@@ -731,6 +733,7 @@ Partial Class frm_clHerramientas
         Me.gbArchivosCodigos.Controls.Add(Me.EighthRadioButton)
         Me.gbArchivosCodigos.Controls.Add(Me.FifthDatePicker)
         Me.gbArchivosCodigos.Controls.Add(Me.SixthDatePicker)
+        Me.gbArchivosCodigos.Controls.Add(Me.SecondDatePicker)
         Me.gbArchivosCodigos.Controls.Add(Me.EleventhLabel)
         Me.gbArchivosCodigos.Controls.Add(Me.NinthLabel)
         Me.gbArchivosCodigos.Controls.Add(Me.FirstButton)
@@ -776,6 +779,13 @@ Partial Class frm_clHerramientas
         Me.SixthDatePicker.Size = New System.Drawing.Size(97, 20)
         Me.SixthDatePicker.TabIndex = 4
         Me.SixthDatePicker.Tag = ""
+        '
+        'SecondDatePicker
+        '
+        Me.SecondDatePicker.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.SecondDatePicker.Location = New System.Drawing.Point(369, 5)
+        Me.SecondDatePicker.Name = "SecondDatePicker"
+        Me.SecondDatePicker.Size = New System.Drawing.Size(97, 20)
         '
         'EleventhLabel
         '
@@ -1308,11 +1318,18 @@ Partial Class frm_clHerramientas
         Me.MainPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.MainPanel.Controls.Add(Me.TitleLabel)
         Me.MainPanel.Controls.Add(Me.OptionsPanel)
+        Me.MainPanel.Controls.Add(Me.OptionsCheckBox)
         Me.MainPanel.Dock = System.Windows.Forms.DockStyle.Top
         Me.MainPanel.Location = New System.Drawing.Point(0, 0)
         Me.MainPanel.Name = "pnBD"
         Me.MainPanel.Size = New System.Drawing.Size(653, 92)
         Me.MainPanel.TabIndex = 0
+        '
+        'OptionsCheckBox
+        '
+        Me.OptionsCheckBox.AutoSize = True
+        Me.OptionsCheckBox.Location = New System.Drawing.Point(379, 5)
+        Me.OptionsCheckBox.Name = "OptionsCheckBox"
         '
         'TitleLabel
         '
