@@ -373,9 +373,6 @@ End Enum
 Friend Enum gpTipoSubClaseELDETOR
     CodigoRespuesta = 0
 End Enum
-Friend Enum lisMetodoPago
-    Name = 0
-End Enum
 Friend Module modLc_SolicitudPlantillasCredito
     Friend Const Nombre_Objeto_Usuario As String = "Nombre_Objeto_Usuario"
 End Module

@@ -47,7 +47,7 @@ Partial Public Class frm_dcPagoPagar
 
                 Select Case _objectType
                     Case dcTipoObjeto.dcCncEfectivo, dcTipoObjeto.dcCncCheques, dcTipoObjeto.dcCncBanco
-                        AppGlobals.WriteKeyValue("Select ruta_codigo_fiscal From crm_cte_cliente_sucursal where id_empresa = " & _objectType & " and id_indice_sucursal = " & GetClientSelector().IndiceCliente, cbUsoCFDI.CodigoFiscal)
+                        AppGlobals.WriteKeyValue("UsoCFDI" & _objectType & "-" & GetClientSelector().IndiceCliente, cbUsoCFDI.CodigoFiscal)
                 End Select
 
                 Select Case _objectType
@@ -425,17 +425,17 @@ Partial Public Class frm_dcPagoPagar
         ObtenerFichas().BotonModificando(1) = True
 
         Select Case DirectCast(ctr, Control).Name
-            Case btDatosFiscales.Name
+            Case GetCancelButton().Name
 
-            Case GetReferenceTextBox().Name
+            Case GetLcd().Name
                 ' The panel appears only for invoice-payment debit notes dated on or after
                 ' FechaReforma2012 with CfdiStatus 2.
                 GetContentPanel().Visible = GetLcd().TipoConcepto = dcTipoConcepto.dcCncPagoFactura And _objectType = dcTipoObjeto.dcCncNotaDebito And DocumentDate >= AppGlobals.Variables.FechaReforma2012 And CfdiStatus = 2
                 UpdateControlVisibility()
-            Case GetConfirmButton().Name
+            Case GetLcf().Name
                 LoadDocumentData(False)
 
-            Case lisMetodoPago.Name
+            Case GetLct().Name
                 UpdateControlVisibility()
                 ' Moves focus to the next control after the selection.
                 SendKeys.Send("{TAB}")

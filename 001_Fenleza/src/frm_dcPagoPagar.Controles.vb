@@ -1,5 +1,5 @@
 ' Controls these files use by name. The personnel and CFDI-use names are the designer's Lco and
-' TaxCatalogControl; btDatosFiscales, which no designer file of this copy creates, is created here, off the form.
+' TaxCatalogControl.
 Partial Class frm_dcPagoPagar
     Friend ReadOnly Property cbPersonalDestino() As DrataLor.ocxPersonal
         Get
@@ -11,5 +11,4 @@ Partial Class frm_dcPagoPagar
             Return TaxCatalogControl
         End Get
     End Property
-    Friend WithEvents btDatosFiscales As New System.Windows.Forms.Button
 End Class
