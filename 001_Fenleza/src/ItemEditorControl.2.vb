@@ -88,13 +88,4 @@ proximaFila:
         DisposeListItems()
         LoadItems()
     End Sub
-
-    ''' <summary>
-    ''' Reloads the list; with keepSelection the row that was selected is selected again.
-    ''' </summary>
-    Public Sub RefreshView(ByVal keepSelection As Boolean)
-        Dim selected As Integer = If(GetItemListView().SelectedIndices.Count > 0, GetItemListView().SelectedIndices(0), -1)
-        Reset()
-        If keepSelection AndAlso selected >= 0 AndAlso selected < GetItemListView().Items.Count Then GetItemListView().Items(selected).Selected = True
-    End Sub
 End Class

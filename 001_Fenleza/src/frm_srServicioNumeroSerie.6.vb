@@ -166,7 +166,7 @@ Partial Public Class frm_srServicioNumeroSerie
     ''' </summary>
     Private Sub OnEventRecordClosed(ByVal indiceEvento As Long, ByVal guardado As Boolean)
 
-        GetChildForm().RefreshView(True)
+        GetChildForm().ApplyFilter(True)
     End Sub
     Private Sub ShowSummaryMessage()
         AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943518280), GetReferenceBox().Text & StringDecoder.GetString(-943712876) & GetInputBox().Text, 0)

@@ -32,9 +32,8 @@ Partial Class frm_srServicioNumeroSerie
     Friend Sub SetButtonPanel(ByVal value As System.Windows.Forms.Panel)
         _buttonPanel = value
     End Sub
-    Friend Shadows WithEvents CancelButton As New System.Windows.Forms.Button
-    Friend Function GetCancelButton() As System.Windows.Forms.Button
-        Return CancelButton
+    Friend Function GetCancelButton() As System.Windows.Forms.Panel
+        Return DetailsPanel
     End Function
     Friend WithEvents CaptureControl As objCaptura.Captura
     Friend Function GetCaptureControl() As objCaptura.Captura
@@ -43,9 +42,8 @@ Partial Class frm_srServicioNumeroSerie
     Friend Sub SetCaptureControl(ByVal value As objCaptura.Captura)
         CaptureControl = value
     End Sub
-    Friend WithEvents ChildForm As New ItemEditorControl
-    Friend Function GetChildForm() As ItemEditorControl
-        Return ChildForm
+    Friend Function GetChildForm() As ColumnSetupControl
+        Return ValueSource
     End Function
     Friend Function GetCodeLabel() As System.Windows.Forms.Label
         Return _codeLabel
