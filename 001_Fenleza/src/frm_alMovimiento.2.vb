@@ -222,6 +222,7 @@ Partial Class frm_alMovimiento
         AddHandler GetSecondCaptureInput().BotonAplicado, AddressOf ValidateDateColumn
         AddHandler GetSecondCaptureInput().CampoAplicado, AddressOf FormatEditedValue
         AddHandler GetSecondCaptureInput().QuitarLinea, AddressOf FillRowNumbers
+        AddHandler GetSecondCaptureInput().Errores, AddressOf ShowCaptureError
         AddHandler GetDocumentConceptInput().Modificado, AddressOf HandleButtonClick
         AddHandler GetClientCodeInput().Modificado, AddressOf HandleButtonClick
         AddHandler GetSecondClientCodeInput().Modificado, AddressOf HandleButtonClick

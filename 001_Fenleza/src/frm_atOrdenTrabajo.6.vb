@@ -509,7 +509,7 @@ Partial Public Class frm_atOrdenTrabajo
         Me.Close()
     End Sub
 
-    Private Sub EnableModifyButton(sender As Object, pModificando As Boolean)
+    Private Sub EnableModifyButton(sender As Object, pModificando As Boolean) Handles CodigoClienteControl.Modificado, FolioDocumento.Modificado
         Me.ObtenerFichas().BotonModificando(1) = True
     End Sub
 
