@@ -1,8 +1,9 @@
 ''' <summary>
-''' Row of chips shown under a ReportListControl item while it is selected. Selecting a chip raises
-''' SelectionChanged with the chip's key and report type. LoadSeries builds the series of one report
-''' group: a single chip that carries the owner's key (its Name), the group's type and the group's
-''' title (the text ReportListControl gives the item).
+''' Row of chips shown in the main window's chip panel while a ReportListControl item is selected.
+''' Selecting a chip raises SelectionChanged with the chip's key and page. LoadSeries builds the series
+''' of one report type: one chip per page of the type's page group, keyed like the item (the group's
+''' code, which PrincipalPRIROLIX.OpenPage reads from the key's first four characters, then the type
+''' and the record), titled with the report list's language text n for that code.
 ''' </summary>
 Public NotInheritable Class ChipSelector
     Inherits System.Windows.Forms.UserControl
@@ -21,21 +22,34 @@ Public NotInheritable Class ChipSelector
         Me.Controls.Add(pnlFichas)
     End Sub
 
+    ''' <summary>
+    ''' The page group of each report type and its number of pages, as OpenPage holds them: types 2,
+    ''' 3, 4, 6, 7, 8, 10, 11, 13 and 14 in the order of their groups there. Types 1, 5, 12 and 15 open
+    ''' their own page on the item click (the item's group) and hold no chips.
+    ''' </summary>
+    Private Shared ReadOnly mSeries As New Dictionary(Of Integer, Integer()) From {
+        {2, {-943710680, 2}}, {3, {-943710616, 9}}, {4, {-943711926, 3}}, {6, {-943711852, 3}}, {7, {-943711756, 5}},
+        {8, {-943712119, 3}}, {10, {-943712025, 3}}, {11, {-943711439, 4}}, {13, {-943711303, 2}}, {14, {-943711262, 4}}}
+
     Public Sub LoadSeries(ByVal eCodigo As Long, ByVal eTipo As Integer)
         ClearChips()
-        Dim lFicha As New Label
-        With lFicha
-            .AutoSize = True
-            .Margin = New Padding(2)
-            .Padding = New Padding(4, 2, 4, 2)
-            .Font = AppGlobals.Variables.FuenteFichasNormal
-            .Text = AppGlobals.Languages.MensajePantallaReferencia(StringDecoder.GetString(-943710860), StringDecoder.GetString(-943710285), eTipo, String.Empty)
-            .Name = Me.Name
-            .Tag = CLng(eTipo)
-        End With
-        AddHandler lFicha.Click, AddressOf Ficha_Click
-        colFichas.Add(lFicha)
-        pnlFichas.Controls.Add(lFicha)
+        If Not mSeries.ContainsKey(eTipo) Then Return
+        Dim eGrupo As String = StringDecoder.GetString(mSeries(eTipo)(0))
+        For ePagina As Integer = 1 To mSeries(eTipo)(1)
+            Dim lFicha As New Label
+            With lFicha
+                .AutoSize = True
+                .Margin = New Padding(2)
+                .Padding = New Padding(4, 2, 4, 2)
+                .Font = AppGlobals.Variables.FuenteFichasNormal
+                .Text = AppGlobals.Languages.MensajePantallaReferencia(StringDecoder.GetString(-943710860), eGrupo, ePagina, String.Empty)
+                .Name = eGrupo & CStr(eTipo) & StringDecoder.GetString(-943716936) & CStr(eCodigo)
+                .Tag = CLng(ePagina)
+            End With
+            AddHandler lFicha.Click, AddressOf Ficha_Click
+            colFichas.Add(lFicha)
+            pnlFichas.Controls.Add(lFicha)
+        Next
     End Sub
 
     Public Sub ClearChips()

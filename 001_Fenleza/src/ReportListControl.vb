@@ -316,7 +316,7 @@ Public NotInheritable Class ReportListControl
             ReportType = eTipo
             mPadre = ePadre
             ' One key serves as the collection key and as the Name of the label, panel and
-            ' selector. Seleccionado relies on the selector's Name to find it in the detail panel.
+            ' selector. Seleccionado relies on the selector's Name to find it in the chip panel.
             ItemKey = StringDecoder.GetString(-943710285) & CStr(ReportType) & StringDecoder.GetString(-943716936) & CStr(mPadre.Code)
             ' An empty title is looked up from the language texts using the control name and the
             ' type.
@@ -423,18 +423,18 @@ Public NotInheritable Class ReportListControl
                     lblTitulo.BackColor = AppGlobals.ColorPalette.FondoSeleccionSecundaria
                     lblTitulo.Font = New Font(lblTitulo.Font, FontStyle.Bold)
                     lblTitulo.ForeColor = Color.White
-                    AppGlobals.MainForm.DetailPanel.Controls.Add(Detail)
-                    ' The selector is docked Top, so chips are laid out for the detail panel's
+                    AppGlobals.MainForm.MenuPanel.Controls.Add(Detail)
+                    ' The selector is docked Top, so chips are laid out for the chip panel's
                     ' current width.
-                    Detail.ResizeChipPanel(AppGlobals.MainForm.DetailPanel.Width)
+                    Detail.ResizeChipPanel(AppGlobals.MainForm.MenuPanel.Width)
                 Else
                     lblTitulo.BackColor = Color.White
                     lblTitulo.Font = New Font(lblTitulo.Font, FontStyle.Regular)
                     lblTitulo.ForeColor = Color.Black
                     ' Searches by Name, which equals ItemKey, so Remove runs only while this
                     ' item's selector is shown.
-                    If AppGlobals.MainForm.DetailPanel.Controls.ContainsKey(ItemKey) Then
-                        AppGlobals.MainForm.DetailPanel.Controls.Remove(Detail)
+                    If AppGlobals.MainForm.MenuPanel.Controls.ContainsKey(ItemKey) Then
+                        AppGlobals.MainForm.MenuPanel.Controls.Remove(Detail)
                     End If
                 End If
             End Set
