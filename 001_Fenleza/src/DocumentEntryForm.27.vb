@@ -436,7 +436,12 @@ Partial Class DocumentEntryForm
 
     End Sub
 
-    Private Sub RefreshPanelVisibility(ByVal sender As Object, ByVal e As System.EventArgs)
+    ''' <summary>
+    ''' Panel16 holds the concept row (Panel14), shown or hidden with _hasComplement, and the
+    ''' payment-method row (VisibilityPanel), shown or hidden with PaymentFormChanged, so a change of
+    ''' either row refreshes it.
+    ''' </summary>
+    Private Sub RefreshPanelVisibility(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel14.VisibleChanged, VisibilityPanel.VisibleChanged
         ' The panel is shown when either flag is set.
         GetPanel16().Visible = _hasComplement Or PaymentFormChanged
 
