@@ -24,4 +24,33 @@ Public Class FenlezaTests
         Assert.Equal(original, Fenleza.LicenseManager.XorWithSeededStreamReversed(cifrado, 4711))
     End Sub
 
+    ' A printed document takes its date, rate, amounts in its own currency (rounded to the company's
+    ' decimals) and complements from its row, as DocumentEntryForm reads them.
+    <Fact>
+    Public Sub PrintValuesComeFromTheDocumentRow()
+        Dim nombre = Function(id As Integer) Fenleza.StringDecoder.GetString(id)
+        Dim tipos As New DrataLor.Estructuras.clsTipoComplemento
+        tipos.Agregar(DrataLor.Estructuras.dcTipoComplemento.RetencionesIVA6)
+        tipos(DrataLor.Estructuras.dcTipoComplemento.RetencionesIVA6) = DrataLor.Estructuras.clsComplementoRetencionIVA6.ObtenerCadena(New DrataLor.Estructuras.clsComplementoRetencionIVA6)
+        Using tabla As New System.Data.DataTable
+            For Each id In {-943717819, -943717442, -943714825, -943716328, -943715327, -943714727, -943714704}
+                tabla.Columns.Add(nombre(id), GetType(Object))
+            Next
+            Dim fila = tabla.Rows.Add(#3/15/2024#, 20D, 1000D, 50D, 1333.3D, DrataLor.Estructuras.clsComplementoFiscal.ObtenerCadena(New DrataLor.Estructuras.clsComplementoFiscal With {.CFDIRelacionado = "UUID-1"}), DrataLor.Estructuras.clsTipoComplemento.ObtenerCadena(tipos))
+            Dim fecha As Date, tipoCambio As Decimal, subtotal As String = "", descuento As String = "", total As String = ""
+            Dim complemento As New DrataLor.Estructuras.clsComplementoFiscal
+            Dim retencion As DrataLor.Estructuras.clsComplementoRetencionIVA6 = Nothing
+            Dim locales As DrataLor.Estructuras.clsComplementoImpLocal = Nothing
+            Fenleza.InvoiceRenderer.ReadDocumentValues(fila, 2, fecha, tipoCambio, subtotal, descuento, total, complemento, retencion, locales)
+            Assert.Equal(#3/15/2024#, fecha)
+            Assert.Equal(20D, tipoCambio)
+            Assert.Equal(CStr(50D), subtotal)
+            Assert.Equal(CStr(2.5D), descuento)
+            Assert.Equal(CStr(66.67D), total)
+            Assert.Equal("UUID-1", complemento.CFDIRelacionado)
+            Assert.NotNull(retencion)
+            Assert.Null(locales)
+        End Using
+    End Sub
+
 End Class
