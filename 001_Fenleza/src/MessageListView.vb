@@ -161,7 +161,7 @@ Public NotInheritable Class MessageListView
         If xtsb = "Leido" Then
             Call AccionesGuardarRevision(True, 0, 0)
         ElseIf xtsb = "NoLeido" Then
-            Call AccionesGuardarRevision(False, 0, 0)
+            Call AccionesGuardarRevision(True, 0, 0, False)
         ElseIf xtsb = COL_ITEMID Then
             Call AppGlobals.MainForm.EventoProcesarCorreoServidor(3, True, True)
         ElseIf xtsb = "Eliminar" Then
@@ -655,15 +655,21 @@ Public NotInheritable Class MessageListView
 
     ''' <summary>
     ''' Records the message (xitemID, or the selected row when 0) as read, with xAccion as its reading
-    ''' state when one is given. Unless xSoloMarcar, the message then opens in the message window,
-    ''' whose previous and next buttons move the selection of this list (SeleccionItem).
+    ''' state when one is given, or as unread when xLeido is False (the "NoLeido" item). Unless
+    ''' xSoloMarcar, the message then opens in the message window, whose previous and next buttons
+    ''' move the selection of this list (SeleccionItem).
     ''' </summary>
-    Private Sub AccionesGuardarRevision(ByVal xSoloMarcar As Boolean, ByVal xAccion As Byte, ByVal xitemID As Long)
+    Private Sub AccionesGuardarRevision(ByVal xSoloMarcar As Boolean, ByVal xAccion As Byte, ByVal xitemID As Long, Optional ByVal xLeido As Boolean = True)
         If xitemID = 0 Then xitemID = ElementoSeleccionado
         If xitemID = 0 Then Exit Sub
 
-        AppGlobals.Connection.Ejecutar("UPDATE [" & _folderTag & "] SET `Lectura` = " & CStr(If(xAccion > 0, xAccion, 1)) & " WHERE id = " & CStr(xitemID), False)
-        HighlightRow(xitemID)
+        AppGlobals.Connection.Ejecutar("UPDATE [" & _folderTag & "] SET `Lectura` = " & CStr(If(Not xLeido, 0, If(xAccion > 0, xAccion, 1))) & " WHERE id = " & CStr(xitemID), False)
+        If xLeido Then
+            HighlightRow(xitemID)
+        Else
+            AppGlobals.MainForm.AvisoCorreo()
+            ReindexRowTags()
+        End If
 
         If xSoloMarcar Then Exit Sub
 
