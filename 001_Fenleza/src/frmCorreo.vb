@@ -4,7 +4,11 @@
 Public Class frmCorreo
     Inherits Form
 
-    Private Const CarpetaEntrada As Long = 1
+    ''' <summary>
+    ''' The inbox: the folder whose first load purges the list's notebooks and whose new messages show
+    ''' bold (MessageListView.LoadFolder, InsertTopRow); -2 holds the messages written, -3 the deleted.
+    ''' </summary>
+    Private Const CarpetaEntrada As Long = -1
 
     Private ReadOnly Bandeja As New MessageListView With {.Dock = DockStyle.Fill}
     Private ReadOnly lblEstado As New Label With {.Dock = DockStyle.Bottom, .Height = 18, .Visible = False}
