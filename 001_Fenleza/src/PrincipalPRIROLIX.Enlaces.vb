@@ -130,9 +130,19 @@ Partial Public Class PrincipalPRIROLIX
         found(0).Focus()
     End Sub
 
-    ''' <summary>Checks the mail now: the poll timer's next tick processes the mail server.</summary>
+    ''' <summary>
+    ''' The mail notice, after the start and after each mark or deletion in the message list: its
+    ''' button tells how many messages of the user's mail (the table of MessageListView._folderTag)
+    ''' are unread, outside the written (-2) and deleted (-3) folders. Then the poll timer's next tick
+    ''' processes the mail server.
+    ''' </summary>
     Friend Sub AvisoCorreo()
-        If Me.AccountVerified Then Me.PollTimer.Start()
+        If Not Me.AccountVerified Then Return
+        Using noLeidos As DataTable = AppGlobals.Connection.Consultar("SELECT count(*) FROM [#Carpetas" & CStr(LicenseManager.CurrentUser.ID) & "] WHERE Lectura = 0 AND Carpeta <> -2 AND Carpeta <> -3", True)
+            HelpButton.Text = CStr(noLeidos.Rows(0)(0))
+        End Using
+        MainToolTip.SetToolTip(HelpButton, HelpButton.Text)
+        Me.PollTimer.Start()
     End Sub
 
     Friend Sub ReportMailError(ByVal esError As Boolean, ByVal mensaje As String)
@@ -171,7 +181,7 @@ Partial Public Class PrincipalPRIROLIX
         AppGlobals.HideProgress()
     End Sub
 
-    Private Sub OnOpenMailClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkButton.Click, SaveButton.Click
+    Private Sub OnOpenMailClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkButton.Click, SaveButton.Click, HelpButton.Click
         Me.OpenMail()
     End Sub
 
