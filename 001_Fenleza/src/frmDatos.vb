@@ -68,6 +68,10 @@ Partial Public Class frmDatos
     ''' The open-form registry is keyed by IndiceOrigen together with Name, Empresa and Indice.
     ''' </summary>
     Public IndiceOrigen As Long
+    ''' <summary>
+    ''' The tab panels' names by content index (1 to 10), as the record windows' designers give them.
+    ''' </summary>
+    Private Shared ReadOnly NombresFicha As String() = {StringDecoder.GetString(-943684543), StringDecoder.GetString(-943684102), StringDecoder.GetString(-943684803), StringDecoder.GetString(-943684837), StringDecoder.GetString(-943664085), StringDecoder.GetString(-943664118), StringDecoder.GetString(-943658884), StringDecoder.GetString(-943663819), StringDecoder.GetString(-943658720), StringDecoder.GetString(-943658917)}
 
     Public Overridable Sub Cargar2(mIndice As Long,
                       mEmpresa As Long,
@@ -127,43 +131,7 @@ Partial Public Class frmDatos
             BarraPrincipal = Me.Controls.OfType(Of ToolStrip)().FirstOrDefault()
         End If
 
-        _panelContenidoFicha = New Panel
-        With _panelContenidoFicha
-            .Dock = DockStyle.Fill
-            ' The name "fraGeneral" is looked up by string in ActulizacionVisibleDetener and
-            ' FichaClick, so renaming it breaks those lookups.
-            .Name = "fraGeneral"
-            .Padding = New Padding(10)
-            .TabIndex = 0
-        End With
-        PanelPrincipal.Controls.Add(_panelContenidoFicha)
-
-        'MOVEMOS TODOS LOS PANELES A fraGeneral
-        PanelPrincipal.Dock = DockStyle.Fill
-        Dim index As Integer
-        Dim cnt As Control
-        index = 0
-        ' This uses an index loop instead of For Each because the collection shrinks while it is
-        ' walked.
-        Do While index < Me.Controls.Count
-            cnt = Me.Controls(index)
-            ' Only panels named "Panel_CC" followed by at least two more characters are moved. The
-            ' suffix is the content index that ActulizacionVisibleDetener and FichaClick use to
-            ' find them.
-            If TypeOf cnt Is Panel AndAlso cnt.Name.Length > 9 AndAlso cnt.Name.Substring(0, 8) = "Panel_CC" Then
-                'Lo movemos a fraGeneral
-                cnt.Parent = _panelContenidoFicha 'fraGeneral
-                cnt.Dock = DockStyle.Fill
-                cnt.Hide()
-                ' Setting Parent removes the control from Me.Controls, so the next control moves
-                ' into this slot. Stepping back keeps the increment below from skipping it.
-                index -= 1
-            End If
-            index += 1
-        Loop
-        ' The Fill panel must be frontmost so it docks last and takes only the space left by the
-        ' Top and Left panels.
-        _panelContenidoFicha.BringToFront()
+        ColocarPanelesFicha()
 
         Campos = New Collection
 
@@ -191,6 +159,48 @@ Partial Public Class frmDatos
         CamposConfiguracion.Dibujar = False
 
         Me.DoubleBuffered = True
+    End Sub
+    ''' <summary>
+    ''' Adds the content panel fraGeneral to PanelPrincipal and moves the window's tab panels into it,
+    ''' docked and hidden until their tab is chosen.
+    ''' </summary>
+    Private Sub ColocarPanelesFicha()
+        _panelContenidoFicha = New Panel
+        With _panelContenidoFicha
+            .Dock = DockStyle.Fill
+            ' The name "fraGeneral" is looked up by string in ActulizacionVisibleDetener and
+            ' FichaClick, so renaming it breaks those lookups.
+            .Name = "fraGeneral"
+            .Padding = New Padding(10)
+            .TabIndex = 0
+        End With
+        PanelPrincipal.Controls.Add(_panelContenidoFicha)
+
+        'MOVEMOS TODOS LOS PANELES A fraGeneral
+        PanelPrincipal.Dock = DockStyle.Fill
+        Dim index As Integer
+        Dim cnt As Control
+        index = 0
+        ' This uses an index loop instead of For Each because the collection shrinks while it is
+        ' walked.
+        Do While index < Me.Controls.Count
+            cnt = Me.Controls(index)
+            ' Only the tab panels are moved, under the names the designers give them; their place in
+            ' NombresFicha is the content index that ActulizacionVisibleDetener and FichaClick use.
+            If TypeOf cnt Is Panel AndAlso Array.IndexOf(NombresFicha, cnt.Name) >= 0 Then
+                'Lo movemos a fraGeneral
+                cnt.Parent = _panelContenidoFicha 'fraGeneral
+                cnt.Dock = DockStyle.Fill
+                cnt.Hide()
+                ' Setting Parent removes the control from Me.Controls, so the next control moves
+                ' into this slot. Stepping back keeps the increment below from skipping it.
+                index -= 1
+            End If
+            index += 1
+        Loop
+        ' The Fill panel must be frontmost so it docks last and takes only the space left by the
+        ' Top and Left panels.
+        _panelContenidoFicha.BringToFront()
     End Sub
     Protected Sub TerminarCarga(Optional ByVal SinAyuda As Boolean = False)
         Fichas.Dibujar = True
@@ -255,7 +265,7 @@ Partial Public Class frmDatos
         'Ocultamos todos los paneles excepto el seleccionado
         Dim mResultado As Control
 
-        mResultado = Me.PanelPrincipal.Controls("fraGeneral").Controls("Panel_CC" & IndiceContenido)
+        mResultado = Me.PanelPrincipal.Controls("fraGeneral").Controls(NombresFicha(CInt(IndiceContenido) - 1))
 
         For Each mResultado1 As Control In Me.PanelPrincipal.Controls("fraGeneral").Controls
             ' When no panel matches the index, every child is hidden. Otherwise only the other
@@ -273,7 +283,7 @@ Partial Public Class frmDatos
     End Sub
     Protected Overridable Sub FichaClick(mBoton As String, IndiceContenido As Long, ByRef Cancelar As Boolean)
         ' The panel is locked whenever the form is not in edit mode (GuardarVisible False).
-        AppGlobals.Functions.BloquearVentana(Me.PanelPrincipal.Controls("fraGeneral").Controls("Panel_CC" & IndiceContenido), GuardarVisible = False)
+        AppGlobals.Functions.BloquearVentana(Me.PanelPrincipal.Controls("fraGeneral").Controls(NombresFicha(CInt(IndiceContenido) - 1)), GuardarVisible = False)
     End Sub
 
     Public Overridable ReadOnly Property Nombre() As String

@@ -26,4 +26,44 @@ Public Class FenlezaPanelsTests
         End Using
     End Sub
 
+    ' A record window's tab panels (frm_atOrdenTrabajo's tabs 1 and 2, under the names its designer
+    ' gives them) are moved into frmDatos' content panel as it lays the window out; choosing a tab
+    ' shows that tab's panel alone, locked while the window is not in edit mode. Cargar itself stops
+    ' at Fichas.Iniciar's host check, so the layout step it calls is run on its own.
+    <Fact>
+    Public Sub RecordWindowShowsThePanelOfTheTabItIsGiven()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Using host As New Form, ventana As New Fenleza.frmDatos, orden As New Fenleza.frm_atOrdenTrabajo
+            FormTimers.StopTimers(orden)
+            Dim general As Panel = orden.Panel01, partes As Panel = orden.Panel17
+            ventana.Controls.Add(general)
+            ventana.Controls.Add(partes)
+            GetType(Fenleza.frmDatos).GetMethod("ColocarPanelesFicha", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ventana, Nothing)
+            Assert.Same(ventana.ObtenerPanelPrincipal().Controls("fraGeneral"), general.Parent)
+            Assert.Same(general.Parent, partes.Parent)
+
+            ' The tab strip and the field list as Cargar leaves them past its checks.
+            ventana.ObtenerCampos()._buttons = New Collection
+            Dim fichas = ventana.ObtenerFichas()
+            fichas.Cargado = True
+            fichas.Botones = New Collection
+            fichas.AgregarBoton("General", "General", "", 1)
+            fichas.AgregarBoton("Partes", "Partes", "", 2)
+            ventana.TopLevel = False
+            ventana.Dock = DockStyle.Fill
+            host.ClientSize = New Size(1200, 900)
+            host.Controls.Add(ventana)
+            host.Show()
+            ventana.Show()
+
+            fichas.BotonSeleccionado = 1L
+            Assert.True(general.Visible)
+            Assert.False(partes.Visible)
+            Assert.True(orden.TextBox01.ReadOnly)
+            fichas.BotonSeleccionado = 2L
+            Assert.True(partes.Visible)
+            Assert.False(general.Visible)
+        End Using
+    End Sub
+
 End Class
