@@ -733,8 +733,9 @@ Friend Module AppGlobals
     End Sub
 
     ''' <summary>
-    ''' Builds the left header: a table named TlFicha with filas label lines, and beside it a hidden
-    ''' panel holding the PnLogo color strip. SetPanelValue shows that panel when a color is given.
+    ''' Builds the left header: a table with filas label lines, under the hidden name the windows
+    ''' look it up by, and beside it a hidden panel holding the PnLogo color strip. SetPanelValue
+    ''' shows that panel when a color is given.
     ''' </summary>
     Friend Sub BuildSidebarPanel(ByVal contenedor As System.Windows.Forms.Control, ByVal filas As Integer)
         Dim i As Integer
@@ -753,7 +754,7 @@ Friend Module AppGlobals
                 .RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.AutoSize))
             Next
 
-            .Name = "TlFicha"
+            .Name = StringDecoder.GetString(-943674371)
         End With
 
         AddHeaderLabel(tlFicha, "LBTituloRazonSocial", String.Empty, 12, System.Drawing.Color.White, DockStyle.Left)
@@ -842,7 +843,7 @@ Friend Module AppGlobals
 
     ''' <summary>
     ''' Sets the label "LB" &amp; nombre among contenedor's direct children, if present, and drives
-    ''' the color strip found under contenedor.Parent. contenedor is therefore the TlFicha table,
+    ''' the color strip found under contenedor.Parent. contenedor is therefore that header table,
     ''' and its parent is the control given to BuildSidebarPanel.
     ''' </summary>
     Friend Sub SetPanelValue(ByVal contenedor As System.Windows.Forms.Control, ByVal nombre As String, ByVal texto As String, ByVal colorArgb As Integer)

@@ -80,7 +80,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
         End If
 
-        AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls("fltRetenciones"), _client)
+        AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), _client)
     End Sub
 
     Protected Overrides Sub FichaClick(ByVal mBoton As String, ByVal IndiceContenido As Long, ByRef Cancelar As Boolean)

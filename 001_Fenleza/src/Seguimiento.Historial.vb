@@ -68,7 +68,7 @@ Partial Public Class frm_clSeguimientoHistorial
 
         Call TituloVentana(mCliente.RazonSocial)
 
-        Call AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls("Cliente"), mCliente)
+        Call AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), mCliente)
         Call LogoTipoObjeto(
             dcTipoObjeto.Historial, 2)
     End Sub

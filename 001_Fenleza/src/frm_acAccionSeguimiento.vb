@@ -54,7 +54,7 @@ Public Class frm_acAccionSeguimiento
         Me.ObtenerFichas().Visible = False
 
         AppGlobals.Variables.MostrarDatosCliente(AppGlobals.Connection, Me.DatosCliente, mIndiceCliente, False, Me.Empresa, 0)
-        AppGlobals.FillClientPanel(Me.ObtenerPanelCabecera().Controls("CtlDatosPropietario"), Me.DatosCliente)
+        AppGlobals.FillClientPanel(Me.ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), Me.DatosCliente)
         Me.TituloVentana(Me.DatosCliente.RazonSocial)
         Me.ObtenerFichas().Visible = False
         Me.MostrarDatosSeguimiento()

@@ -57,7 +57,7 @@ Public Class frm_acActividad
         End If
 
         AppGlobals.Variables.MostrarDatosCliente(AppGlobals.Connection, UltimoAgendado, LineaFlujoTrabajo.IndiceCliente, False, Me.Empresa, 0)
-        AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls("pnlCliente"), UltimoAgendado)
+        AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), UltimoAgendado)
         ' The lead button is renamed only for lead clients, and only when the toolbar exists and
         ' holds that key.
         If UltimoAgendado.TipoCliente = dcTipoObjeto.Lead AndAlso Not Me.BarraHerramientasMenu Is Nothing AndAlso Me.BarraHerramientasMenu.Items.ContainsKey("ContactarLead") Then

@@ -84,7 +84,7 @@ Partial Public Class frm_cmCompra
         End If
 
         ' This is reached only when both product-code checks pass.
-        AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls("UltracMoneda"), _customer)
+        AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls(StringTable.GetString(-943674371)), _customer)
 
     End Sub
 

@@ -314,7 +314,7 @@ Public Class frm_crMensaje
 
         AppGlobals.Variables.MostrarDatosCliente(AppGlobals.Connection, mUsuarioCliente, ucFrmCorreo.SeleccionIndiceCliente, False, mIndiceClienteContacto, 0)
 
-        AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls("grid_norefcuenta"), mUsuarioCliente)
+        AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls(StringTable.GetString(-943674371)), mUsuarioCliente)
 
     End Sub
 

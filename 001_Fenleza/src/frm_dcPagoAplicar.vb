@@ -58,7 +58,7 @@ Partial Public Class frm_dcPagoAplicar
 
 		AppGlobals.BuildSidebarPanel(ObtenerPanelCabecera(), 7)
 		AppGlobals.Variables.MostrarDatosCliente(AppGlobals.Connection, celCliPro, ltObjetoFKPagos, True, Empresa, 0)
-		AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls("pnIzuierdo"), celCliPro)
+		AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), celCliPro)
 	End Sub
 
 	''' <summary>

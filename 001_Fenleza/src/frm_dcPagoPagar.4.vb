@@ -198,7 +198,7 @@ Partial Public Class frm_dcPagoPagar
                         AppGlobals.Connection.CargarCamposVentana(Me, Campos, rdrFicha, "Documentos", False)
                         AppGlobals.Variables.MostrarDatosCliente(AppGlobals.Connection, _client, _clientIndex, False, Empresa, 0)
 
-                        AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls("fraDireccion"), _client)
+                        AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), _client)
 
                         Dim barra As ToolStrip
                         If Not (_documentStatus = dcEstadoDocumento.Cancelado) And blnHaySigEtp Then MostrarCancelar(GetLda())

@@ -52,7 +52,7 @@ Public Class frm_flActividadGeneral
 
     Private Sub Consulta_DatosObjeto()
         AppGlobals.Variables.MostrarDatosCliente(AppGlobals.Connection, mCliente, Me.mIndiceCliente, False, Me.Empresa, 0)
-        AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls("empresa"), Me.mCliente)
+        AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), Me.mCliente)
         Me.TituloVentana(mCliente.RazonSocial)
     End Sub
 

@@ -52,7 +52,7 @@ Public Class frm_flFlujoTrabajo
   Private Sub MostrarCliente()
 
     AppGlobals.Variables.MostrarDatosCliente(AppGlobals.Connection, Me.mcEmpresa, Me.mIndiceCliente, False, Me.Empresa, 0)
-    AppGlobals.FillClientPanel(Me.ObtenerPanelCabecera().Controls("FichaCliente1"), Me.mcEmpresa)
+    AppGlobals.FillClientPanel(Me.ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), Me.mcEmpresa)
 
     'Colocar el título de la ventana
     Me.TituloVentana(Me.mcEmpresa.RazonSocial)

@@ -58,7 +58,7 @@ Partial Public Class frm_vnPresupuesto
                         GetHistoryInfo().SelectItem(0, False, False)
                     End If
                 End If
-                AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls("PnlVentas"), _customer)
+                AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls(StringTable.GetString(-943674371)), _customer)
         End Select
 
     End Sub

@@ -99,7 +99,7 @@ Partial Public Class frm_vnPresupuesto : Inherits frmDatos
         Select Case CType(sender, Control).Name
             Case "txtRazonSocial"
                 If ShowClientData() Then
-                    Call AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls("pnlDatosDireccion"), _customer)
+                    Call AppGlobals.FillClientPanel(ObtenerPanelCabecera().Controls(StringTable.GetString(-943674371)), _customer)
                     Call UpdateSaveState()
                     SendKeys.Send(StringTable.GetString(-943681823))
                 Else
@@ -322,7 +322,7 @@ Partial Public Class frm_vnPresupuesto : Inherits frmDatos
                 Valor = Texto.Text
         End Select
         If Campo.Length > 0 Then
-            Call AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls("pnlDatosDireccion"), Campo, Valor, 0)
+            Call AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls(StringTable.GetString(-943674371)), Campo, Valor, 0)
         End If
     End Sub
 

@@ -66,4 +66,18 @@ Public Class FenlezaPanelsTests
         End Using
     End Sub
 
+    ' The client header that BuildSidebarPanel puts in a record window's PanelCabecera is the panel
+    ' the windows hand FillClientPanel, under the hidden name they look it up by.
+    <Fact>
+    Public Sub ClientHeaderIsTheOneTheWindowsFill()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Using ventana As New Fenleza.frmDatos
+            Fenleza.AppGlobals.BuildSidebarPanel(ventana.ObtenerPanelCabecera(), 3)
+            Dim cabecera As Control = ventana.ObtenerPanelCabecera().Controls(Fenleza.StringDecoder.GetString(-943674371))
+            Fenleza.AppGlobals.FillClientPanel(cabecera, New DrataLor.Estructuras.celCliente With {.RazonSocial = "Cliente", .CodigoCliente = "C1", .NombreComercial = "Tienda", .RFC = ""})
+            Assert.Equal("Cliente", cabecera.Controls("LBLBTituloRazonSocial").Text)
+            Assert.Equal("C1 - Tienda", cabecera.Controls("LBLBTituloLinea2").Text)
+        End Using
+    End Sub
+
 End Class
