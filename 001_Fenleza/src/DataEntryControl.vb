@@ -78,6 +78,28 @@ Public NotInheritable Class DataEntryControl
         End Get
     End Property
 
+    ''' <summary>
+    ''' The six field rows in order, as the designer's RowPanel1-6 give them; each holds its value
+    ''' box (RowBox1-6, field type in Tag) and its caption label (RowLabel1-6, required mark in Tag).
+    ''' </summary>
+    Private ReadOnly Property Filas() As Panel()
+        Get
+            Return {RowPanel1, RowPanel2, RowPanel3, RowPanel4, RowPanel5, RowPanel6}
+        End Get
+    End Property
+
+    Private ReadOnly Property Cajas() As TextBox()
+        Get
+            Return {RowBox1, RowBox2, RowBox3, RowBox4, RowBox5, RowBox6}
+        End Get
+    End Property
+
+    Private ReadOnly Property Etiquetas() As Label()
+        Get
+            Return {RowLabel1, RowLabel2, RowLabel3, RowLabel4, RowLabel5, RowLabel6}
+        End Get
+    End Property
+
 #End Region
 
 #Region "Obtener datos"
@@ -99,11 +121,10 @@ Public NotInheritable Class DataEntryControl
             End If
             Return ResultadoVal.Objeto
         End If
-        ' The loop stops at the first failing field, so only one message is shown per call. Each
-        ' of Textbox1-6 and txtTag1-6 must exist, because indexing an empty Find result throws.
+        ' The loop stops at the first failing field, so only one message is shown per call.
         For i = 1 To 6
-            Dim ControlDato As Control = DataPanel.Controls.Find("Textbox" & i.ToString, True)(0)
-            Dim ControlTag As Control = DataPanel.Controls.Find("txtTag" & i.ToString, True)(0)
+            Dim ControlDato As Control = Cajas(i - 1)
+            Dim ControlTag As Control = Etiquetas(i - 1)
             ' `And` evaluates both sides, so CByte runs on the companion's Tag even when text is
             ' present. If the tag is still an empty string because OcultarCamposSinDatos has not
             ' run, CByte throws.
@@ -156,7 +177,7 @@ Public NotInheritable Class DataEntryControl
             dr(StringDecoder.GetString(-943666836)) = 1
 
             For i As Integer = 1 To 6
-                Dim ctlTextBox As Control = DataPanel.Controls.Find("Textbox" & i.ToString, True)(0)
+                Dim ctlTextBox As Control = Cajas(i - 1)
                 ' A slot with type 0 is stored empty. Its type is still written below, so loading
                 ' can tell it is unused.
                 If CByte(ctlTextBox.Tag) = 0 Then
@@ -210,7 +231,7 @@ Public NotInheritable Class DataEntryControl
 
                 Dim ctlFrom As Control
                 For i As Integer = 1 To 6
-                    ctlFrom = DataPanel.Controls.Find("Textbox" & i.ToString, True)(0)
+                    ctlFrom = Cajas(i - 1)
                     ' Tag is set before Text because assigning Text raises the text-changed
                     ' handler, which reads the Tag as the field type.
                     ctlFrom.Tag = CByte(drObservacion("txtTipoDato" & i.ToString))
@@ -339,11 +360,11 @@ Public NotInheritable Class DataEntryControl
 
     Private Sub OcultarCamposSinDatos()
 
-        ' Every panel starts hidden; if the query returns no row, all of them stay hidden.
+        ' Every row panel starts hidden; if the query returns no row, all of them stay hidden.
         For Each _Objetivo As Control In DataPanel.Controls
             With _Objetivo
 
-                If .Name.Contains("pnl") Then
+                If Array.IndexOf(Filas, _Objetivo) >= 0 Then
                     .Hide()
                 End If
 
@@ -360,9 +381,7 @@ Public NotInheritable Class DataEntryControl
                 For i = 1 To 6
 
 
-                    ' If no panel has this name, Controls returns Nothing and the lines below
-                    ' throw.
-                    Dim _ControlX As Control = DataPanel.Controls("pnl" & (i).ToString())
+                    Dim _ControlX As Control = Filas(i - 1)
 
 
                     Select Case DirectCast(dr("txtTipoDato" & (i).ToString), tvTipoCampo)
@@ -379,17 +398,17 @@ Public NotInheritable Class DataEntryControl
                     End Select
 
 
-                    With CType(_ControlX.Controls("Textbox" & (i).ToString), TextBox)
+                    With Cajas(i - 1)
 
 
                         .MaxLength = 255
                     End With
 
-                    _ControlX.Controls("txtTag" & (i).ToString()).Text = CStr(dr("txtValor" & (i).ToString))
+                    Etiquetas(i - 1).Text = CStr(dr("txtValor" & (i).ToString))
 
-                    _ControlX.Controls("txtTag" & (i).ToString()).Tag = CByte(dr(StringDecoder.GetString(-943441417) & i.ToString))
+                    Etiquetas(i - 1).Tag = CByte(dr(StringDecoder.GetString(-943441417) & i.ToString))
 
-                    _ControlX.Controls("Textbox" & (i).ToString()).Tag = CByte(dr("txtTipoDato" & (i).ToString))
+                    Cajas(i - 1).Tag = CByte(dr("txtTipoDato" & (i).ToString))
 
                 Next
 
