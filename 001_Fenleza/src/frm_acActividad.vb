@@ -89,6 +89,14 @@ Public Class frm_acActividad
         Me.LabelTitle.BackColor = AppGlobals.ColorPalette.FondoMarco
         Me.LabelTitle.ForeColor = AppGlobals.ColorPalette.TextoMarco
         Me.LabelTitle.Parent = Me
+        'Barra de herramientas
+        BarraHerramientasMenu = New ToolStrip
+        Me.Controls.Add(BarraHerramientasMenu)
+        'Paneles de las actividades, en el contenido de la ficha
+        For Each mPanel As Panel In {PanelItems, PanelAgenda, PanelTasks, PanelSubtasks, PanelExtra, PanelSpare, PanelObservations, PanelSecondNotes, PanelDocumentacion, PanelDocuments, PanelResults, PanelReport, PanelReview}
+            mPanel.Parent = _panelContenidoFicha
+            mPanel.Dock = DockStyle.Fill
+        Next
 
         'Parte General
         If ObtenerFichas().TotalBotones = 0 Then
@@ -170,12 +178,10 @@ Public Class frm_acActividad
                 Return False
 
             Case Else
-                ' The panel for an activity is named "pnl" plus its type as a byte; for example,
-                ' type 5 looks for "pnl5". CByte raises an OverflowException for a type above 255.
-                ' If there is no such panel, nothing is loaded, yet the method still reaches
-                ' CargarObservaciones and returns True.
-                If _panelContenidoFicha.Controls.ContainsKey("pnl" & CByte(Me.LineaFlujoTrabajo.TipoActividad)) Then
-                    _panelContenidoFicha.Controls("pnl" & CByte(Me.LineaFlujoTrabajo.TipoActividad)).Show()
+                ' PanelActividad gives the panel of the activity's type. If there is none, nothing
+                ' is loaded, yet the method still reaches CargarObservaciones and returns True.
+                If PanelActividad(Me.LineaFlujoTrabajo.TipoActividad) IsNot Nothing Then
+                    PanelActividad(Me.LineaFlujoTrabajo.TipoActividad).Show()
                     Select Case Me.LineaFlujoTrabajo.TipoActividad
 
                         Case acTipoActividad.RevisionPeriodoCierre
@@ -225,7 +231,7 @@ Public Class frm_acActividad
                             ' Documents is also used by the RadioListadoVarios type. For these two
                             ' types it is moved into their own numbered panel so that it shows
                             ' when that panel is shown.
-                            Me.Documents.Parent = _panelContenidoFicha.Controls("pnl" & CByte(Me.LineaFlujoTrabajo.TipoActividad))
+                            Me.Documents.Parent = PanelActividad(Me.LineaFlujoTrabajo.TipoActividad)
                             AppGlobals.Functions.DarFoco(Me.Documents, False)
                             Me.LogoTipoObjeto(dcTipoObjeto.ObjetoLigado, 2)
 
@@ -386,6 +392,42 @@ Public Class frm_acActividad
 #End Region
 
 #Region "Ocultar Paneles"
+
+    ''' <summary>
+    ''' The designer's panel for an activity type, as CargarActividad pairs each type with the
+    ''' control it loads; Nothing for a type without one.
+    ''' </summary>
+    Private Function PanelActividad(ByVal Tipo As acTipoActividad) As Panel
+        Select Case Tipo
+            Case acTipoActividad.RevisionPeriodoCierre
+                Return PanelItems
+            Case acTipoActividad.Informes_Consultas
+                Return PanelAgenda
+            Case acTipoActividad.SeguimientoRevision
+                Return PanelTasks
+            Case acTipoActividad.Tarea
+                Return PanelSubtasks
+            Case acTipoActividad.ResultadosRecepcionEEDO
+                Return PanelExtra
+            Case acTipoActividad.PendientesEntregarRecepcionConFichaCaracteristicas
+                Return PanelSpare
+            Case acTipoActividad.Documentación
+                Return PanelObservations
+            Case acTipoActividad.TareaFecha_Progreso
+                Return PanelSecondNotes
+            Case acTipoActividad.DatosGenerales
+                Return PanelDocumentacion
+            Case acTipoActividad.RadioListadoVarios_Organizacion_Plantillas_Periodos_fecha_MY_QM_QS
+                Return PanelDocuments
+            Case acTipoActividad.VariosDocumentosModelos
+                Return PanelResults
+            Case acTipoActividad.ControlRiesgo
+                Return PanelReport
+            Case acTipoActividad.ProgramarPosponer
+                Return PanelReview
+        End Select
+        Return Nothing
+    End Function
 
     ''' <summary>
     ''' Hides only the direct Panel children of the content panel, then empties the shared controls
