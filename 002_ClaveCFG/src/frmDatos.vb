@@ -180,6 +180,9 @@ Public Class frmDatos
         End Select
     End Sub
     Protected Sub BotonGeneral(ByVal mBarra As ToolStrip)
+        ' The bar each window hands here is its main toolbar, whose Edit, Save and Cancel
+        ' MostrarGuardar toggles.
+        BarraPrincipal = mBarra
         ' Buttons are added only to an empty toolbar, so calling this again leaves an existing bar
         ' unchanged.
         If mBarra.Items.Count > 0 Then Return
