@@ -113,7 +113,7 @@ Partial Public Class frmFolioFiscal
             Me.GetTextBox2().Text = StringResolver.Decode(-2072635768)
         End If
     End Sub
-    Private Sub BrowseImage(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BrowseImage(ByVal sender As Object, ByVal e As System.EventArgs) Handles _btCertificado.Click
         Dim newHeight As Integer
         Dim newWidth As Integer
         Dim archivo As String

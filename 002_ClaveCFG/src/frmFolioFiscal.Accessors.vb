@@ -147,11 +147,10 @@ Partial Class frmFolioFiscal
     Friend Function GetAliasListView() As System.Windows.Forms.ListView
         Return lstHistoriaNoobra
     End Function
-    Friend _alternateRadioButton As New System.Windows.Forms.RadioButton
     Friend Function GetAlternateRadioButton() As System.Windows.Forms.RadioButton
-        Return _alternateRadioButton
+        Return rdb_d_Meses
     End Function
-    Friend _btCertificado As New System.Windows.Forms.Button
+    Friend WithEvents _btCertificado As New System.Windows.Forms.Button
     Friend Function GetBtCertificado() As System.Windows.Forms.Button
         Return _btCertificado
     End Function
@@ -173,9 +172,8 @@ Partial Class frmFolioFiscal
     Friend Function GetCmListView() As System.Windows.Forms.ListView
         Return ListView1
     End Function
-    Friend _comboBox2 As New System.Windows.Forms.ComboBox
     Friend Function GetComboBox2() As System.Windows.Forms.ComboBox
-        Return _comboBox2
+        Return cboConceptoDividendo
     End Function
     Friend Function GetComboBox3() As System.Windows.Forms.ComboBox
         Return ComboNombreBanco
@@ -189,17 +187,14 @@ Partial Class frmFolioFiscal
     Friend Function GetDefaultButtons() As System.Windows.Forms.ToolStrip
         Return tlbOpciones
     End Function
-    Friend _deniedRadioButton As New System.Windows.Forms.RadioButton
     Friend Function GetDeniedRadioButton() As System.Windows.Forms.RadioButton
-        Return _deniedRadioButton
+        Return rdb_d_Quincenal
     End Function
-    Friend _detailPanel As New System.Windows.Forms.Panel
     Friend Function GetDetailPanel() As System.Windows.Forms.Panel
-        Return _detailPanel
+        Return Panel4
     End Function
-    Friend _extraPanel As New System.Windows.Forms.Panel
     Friend Function GetExtraPanel() As System.Windows.Forms.Panel
-        Return _extraPanel
+        Return Panel_Subtitulo
     End Function
     Friend Function GetFsDocumentoReferencia() As System.Windows.Forms.ListView
         Return ListView1
@@ -217,17 +212,15 @@ Partial Class frmFolioFiscal
     Friend Function GetNewOnlyControl() As System.Windows.Forms.TextBox
         Return _newOnlyControl
     End Function
-    Friend _notApplicableRadioButton As New System.Windows.Forms.RadioButton
     Friend Function GetNotApplicableRadioButton() As System.Windows.Forms.RadioButton
-        Return _notApplicableRadioButton
+        Return rdb_d_Anuales
     End Function
     Friend _nuFolio As New System.Windows.Forms.TextBox
     Friend Function GetNuFolio() As System.Windows.Forms.TextBox
         Return _nuFolio
     End Function
-    Friend _radioButton5 As New System.Windows.Forms.RadioButton
     Friend Function GetRadioButton5() As System.Windows.Forms.RadioButton
-        Return _radioButton5
+        Return rdb_d_Meses
     End Function
     Friend _rdSerieSel As New System.Windows.Forms.RadioButton
     Friend Function GetRdSerieSel() As System.Windows.Forms.RadioButton
@@ -241,9 +234,8 @@ Partial Class frmFolioFiscal
     Friend Function GetRdSerieVacia() As System.Windows.Forms.RadioButton
         Return _rdSerieVacia
     End Function
-    Friend _secondaryPanel As New System.Windows.Forms.Panel
     Friend Function GetSecondaryPanel() As System.Windows.Forms.Panel
-        Return _secondaryPanel
+        Return pnlConcepto
     End Function
     Friend _statusLabel As New System.Windows.Forms.Label
     Friend Function GetStatusLabel() As System.Windows.Forms.Label

@@ -357,6 +357,7 @@ Partial Class frmFolioFiscal
         Me.Panel4.AutoSize = True
         Me.Panel4.Controls.Add(Me.ComboBox1)
         Me.Panel4.Controls.Add(Me.Label4)
+        Me.Panel4.Controls.Add(Me._btCuentaContable)
         Me.Panel4.Dock = System.Windows.Forms.DockStyle.Top
         Me.Panel4.Location = New System.Drawing.Point(0, 429)
         Me.Panel4.Name = "Panel8"
@@ -382,6 +383,13 @@ Partial Class frmFolioFiscal
         Me.Label4.TabIndex = 4
         Me.Label4.Text = "Monto:"
         Me.Label4.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        '_btCuentaContable
+        '
+        Me._btCuentaContable.Location = New System.Drawing.Point(464, 2)
+        Me._btCuentaContable.Name = "btCuentaContable"
+        Me._btCuentaContable.Size = New System.Drawing.Size(27, 23)
+        Me._btCuentaContable.TabIndex = 5
         '
         'Panel5
         '
@@ -477,6 +485,13 @@ Partial Class frmFolioFiscal
         Me.Panel7.Controls.Add(Me.TextBox6)
         Me.Panel7.Controls.Add(Me.TextBox2)
         Me.Panel7.Controls.Add(Me.TextBox3)
+        Me.Panel7.Controls.Add(Me._nuFolio)
+        Me.Panel7.Controls.Add(Me._rdSerieVacia)
+        Me.Panel7.Controls.Add(Me._rdSerieSel)
+        Me.Panel7.Controls.Add(Me._rdSerieTim)
+        Me.Panel7.Controls.Add(Me._btCertificado)
+        Me.Panel7.Controls.Add(Me._cbReferencia)
+        Me.Panel7.Controls.Add(Me._btReferencia)
         Me.Panel7.Dock = System.Windows.Forms.DockStyle.Top
         Me.Panel7.Location = New System.Drawing.Point(0, 0)
         Me.Panel7.Name = "Panel6"
@@ -762,6 +777,58 @@ Partial Class frmFolioFiscal
         Me.TextBox3.Size = New System.Drawing.Size(89, 20)
         Me.TextBox3.TabIndex = 4
         Me.TextBox3.Tag = "Total de Pasivos vigentes hasta una Año."
+        '
+        '_nuFolio
+        '
+        Me._nuFolio.Location = New System.Drawing.Point(500, 10)
+        Me._nuFolio.Name = "nuFolio"
+        Me._nuFolio.Size = New System.Drawing.Size(89, 20)
+        Me._nuFolio.TabIndex = 16
+        '
+        '_rdSerieVacia
+        '
+        Me._rdSerieVacia.Location = New System.Drawing.Point(500, 36)
+        Me._rdSerieVacia.Name = "rdSerieVacia"
+        Me._rdSerieVacia.Size = New System.Drawing.Size(150, 17)
+        Me._rdSerieVacia.TabIndex = 17
+        '
+        '_rdSerieSel
+        '
+        Me._rdSerieSel.Location = New System.Drawing.Point(500, 59)
+        Me._rdSerieSel.Name = "rdSerieSel"
+        Me._rdSerieSel.Size = New System.Drawing.Size(150, 17)
+        Me._rdSerieSel.TabIndex = 18
+        '
+        '_rdSerieTim
+        '
+        Me._rdSerieTim.Location = New System.Drawing.Point(500, 82)
+        Me._rdSerieTim.Name = "rdSerieTim"
+        Me._rdSerieTim.Size = New System.Drawing.Size(150, 17)
+        Me._rdSerieTim.TabIndex = 19
+        '
+        '_btCertificado
+        '
+        Me._btCertificado.Location = New System.Drawing.Point(340, 182)
+        Me._btCertificado.Name = "btCertificado"
+        Me._btCertificado.Size = New System.Drawing.Size(157, 23)
+        Me._btCertificado.TabIndex = 20
+        '
+        '_cbReferencia
+        '
+        Me._cbReferencia.Location = New System.Drawing.Point(340, 228)
+        Me._cbReferencia.Name = "cbReferencia"
+        Me._cbReferencia.Size = New System.Drawing.Size(289, 21)
+        Me._cbReferencia.TabIndex = 21
+        '
+        '_btReferencia
+        '
+        ' Hidden as nothing shows it: shown, it would make the reference combo, which no code
+        ' fills, required on every save (frmFolioFiscal.2.vb:212).
+        Me._btReferencia.Location = New System.Drawing.Point(635, 227)
+        Me._btReferencia.Name = "btReferencia"
+        Me._btReferencia.Size = New System.Drawing.Size(27, 23)
+        Me._btReferencia.TabIndex = 22
+        Me._btReferencia.Visible = False
         '
         'Panel8
         '
