@@ -213,6 +213,10 @@ Partial Public Class frmActividad
         Me.pnlSuperiorLinea1.BackColor = System.Drawing.SystemColors.Window
         Me.pnlSuperiorLinea1.Controls.Add(Me.txtIdAlterno)
         Me.pnlSuperiorLinea1.Controls.Add(Me.lblIdAlterno)
+        Me.pnlSuperiorLinea1.Controls.Add(Me._ctrMensualidad)
+        Me.pnlSuperiorLinea1.Controls.Add(Me._ctrMensualizable)
+        Me.pnlSuperiorLinea1.Controls.Add(Me._ctrComercializable)
+        Me.pnlSuperiorLinea1.Controls.Add(Me._ctrReferencia)
         Me.pnlSuperiorLinea1.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlSuperiorLinea1.Location = New System.Drawing.Point(0, 0)
         Me.pnlSuperiorLinea1.Name = StringDecoder.Decode(-2072616437)
@@ -245,17 +249,33 @@ Partial Public Class frmActividad
         Me.lblIdAlterno.Text = StringDecoder.Decode(-2072616263)
         Me.lblIdAlterno.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
+        '_ctrMensualidad, _ctrMensualizable, _ctrComercializable, _ctrReferencia
+        '
+        Me._ctrMensualidad.Location = New System.Drawing.Point(169, 38)
+        Me._ctrMensualidad.TabIndex = 1
+        Me._ctrMensualizable.Location = New System.Drawing.Point(169, 61)
+        Me._ctrMensualizable.TabIndex = 2
+        Me._ctrComercializable.Location = New System.Drawing.Point(169, 84)
+        Me._ctrComercializable.TabIndex = 3
+        Me._ctrReferencia.Location = New System.Drawing.Point(290, 84)
+        Me._ctrReferencia.Size = New System.Drawing.Size(218, 20)
+        Me._ctrReferencia.TabIndex = 4
+        '
         'pnlLibro
         '
+        ' This and the other per-type panels carry the name LoadActivity looks a type's panel up
+        ' by: the same hidden prefix and the type's number.
         Me.pnlLibro.Controls.Add(Me.reportViewer)
         ' reportViewer must stay ahead of reportPanel in this collection. Docking runs from the
         ' last child back, so reportPanel (Dock Top) claims its band first and reportViewer (Fill)
         ' takes the remainder. If the two Add calls are swapped, the viewer is sized to the whole
         ' panel and sits behind reportPanel.
         Me.pnlLibro.Controls.Add(Me.reportPanel)
+        Me.pnlLibro.Controls.Add(Me._lettersList)
+        Me.pnlLibro.Controls.Add(Me._crosswordTextBox)
         Me.pnlLibro.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlLibro.Location = New System.Drawing.Point(0, 52)
-        Me.pnlLibro.Name = StringDecoder.Decode(-2072616268)
+        Me.pnlLibro.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.Crucigrama)
         ' The padding of 10 on the left, right and bottom bounds both docked children. Their width
         ' is 664 - 10 - 10 = 644. The viewer's height is 460 - 333 - 10 = 117, starting at y=333
         ' right under reportPanel.
@@ -790,7 +810,7 @@ Partial Public Class frmActividad
         Me.PnlGrado.Controls.Add(Me.lblPropositosCTipoAlternativa)
         Me.PnlGrado.Dock = System.Windows.Forms.DockStyle.Fill
         Me.PnlGrado.Location = New System.Drawing.Point(0, 27)
-        Me.PnlGrado.Name = StringDecoder.Decode(-2072609916)
+        Me.PnlGrado.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.Opcion_Multiple)
         Me.PnlGrado.Size = New System.Drawing.Size(664, 485)
         Me.PnlGrado.TabIndex = 3
         Me.PnlGrado.Visible = False
@@ -1302,7 +1322,7 @@ Partial Public Class frmActividad
         Me.pnlActividadFiltro.Controls.Add(Me.titleLabel)
         Me.pnlActividadFiltro.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlActividadFiltro.Location = New System.Drawing.Point(0, 52)
-        Me.pnlActividadFiltro.Name = StringDecoder.Decode(-2072612474)
+        Me.pnlActividadFiltro.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.Comprensión)
         Me.pnlActividadFiltro.Size = New System.Drawing.Size(664, 460)
         Me.pnlActividadFiltro.TabIndex = 130
         Me.pnlActividadFiltro.Tag = ""
@@ -1451,7 +1471,7 @@ Partial Public Class frmActividad
         Me.headerPanel.Controls.Add(Me.detailLabel)
         Me.headerPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.headerPanel.Location = New System.Drawing.Point(0, 52)
-        Me.headerPanel.Name = StringDecoder.Decode(-2072611976)
+        Me.headerPanel.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.LaPalabraEscondida)
         Me.headerPanel.Size = New System.Drawing.Size(664, 460)
         Me.headerPanel.TabIndex = 130
         Me.headerPanel.Tag = ""
@@ -1560,7 +1580,7 @@ Partial Public Class frmActividad
         Me.detailPanel.Controls.Add(Me.statusLabel)
         Me.detailPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.detailPanel.Location = New System.Drawing.Point(0, 52)
-        Me.detailPanel.Name = StringDecoder.Decode(-2072612252)
+        Me.detailPanel.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.Autoevaluación)
         Me.detailPanel.Size = New System.Drawing.Size(664, 460)
         Me.detailPanel.TabIndex = 133
         Me.detailPanel.Visible = False
@@ -1681,7 +1701,7 @@ Partial Public Class frmActividad
         Me.searchPanel.Controls.Add(Me.toolbarPanel)
         Me.searchPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.searchPanel.Location = New System.Drawing.Point(0, 52)
-        Me.searchPanel.Name = StringDecoder.Decode(-2072621574)
+        Me.searchPanel.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.SoleMath)
         ' The same 10-pixel padding as pnlLibro gives toolbarPanel a width of 644. There is no
         ' Fill child here, so the 460 - 319 - 10 = 131 pixels below it show only this panel.
         Me.searchPanel.Padding = New System.Windows.Forms.Padding(10, 0, 10, 10)
@@ -1810,6 +1830,125 @@ Partial Public Class frmActividad
         '
         Me.columnHeader.Width = 300
         '
+        '_crosswordTextBox, _lettersList
+        '
+        Me._crosswordTextBox.Dock = System.Windows.Forms.DockStyle.Top
+        Me._lettersList.Dock = System.Windows.Forms.DockStyle.Right
+        Me._lettersList.Width = 150
+        '
+        '_panelVestido
+        '
+        ' In each plain type panel the first control added fills the panel and the others stack
+        ' above it.
+        '
+        Me._panelVestido.Controls.Add(Me._layerList)
+        Me._panelVestido.Controls.Add(Me._templateList)
+        Me._layerList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._templateList.Dock = System.Windows.Forms.DockStyle.Top
+        Me._panelVestido.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelVestido.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.Vestido)
+        Me._panelVestido.Visible = False
+        '
+        '_panelElejirAcertado
+        '
+        Me._panelElejirAcertado.Controls.Add(Me._answerList)
+        Me._panelElejirAcertado.Controls.Add(Me._choiceLayerList)
+        Me._answerList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._choiceLayerList.Dock = System.Windows.Forms.DockStyle.Top
+        Me._panelElejirAcertado.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelElejirAcertado.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.ElejirAcertado)
+        Me._panelElejirAcertado.Visible = False
+        '
+        '_panelVerdaderoFalso
+        '
+        Me._panelVerdaderoFalso.Controls.Add(Me._trueFalseList)
+        Me._trueFalseList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelVerdaderoFalso.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelVerdaderoFalso.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.VerdaderoFalso)
+        Me._panelVerdaderoFalso.Visible = False
+        '
+        '_panelPuzzleLetras
+        '
+        Me._panelPuzzleLetras.Controls.Add(Me._puzzleList)
+        Me._puzzleList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelPuzzleLetras.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelPuzzleLetras.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.PuzzleLetras)
+        Me._panelPuzzleLetras.Visible = False
+        '
+        '_panelOrdenar
+        '
+        Me._panelOrdenar.Controls.Add(Me._directionList)
+        Me._directionList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelOrdenar.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelOrdenar.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.Ordenar)
+        Me._panelOrdenar.Visible = False
+        '
+        '_panelEleccionMultiple
+        '
+        Me._panelEleccionMultiple.Controls.Add(Me._choiceImageList)
+        Me._panelEleccionMultiple.Controls.Add(Me._choiceObjectList)
+        Me._choiceImageList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._choiceObjectList.Dock = System.Windows.Forms.DockStyle.Top
+        Me._panelEleccionMultiple.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelEleccionMultiple.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.EleccionMultiple)
+        Me._panelEleccionMultiple.Visible = False
+        '
+        '_panelPalabrasCaidas
+        '
+        Me._panelPalabrasCaidas.Controls.Add(Me._fallingWordsImageList)
+        Me._panelPalabrasCaidas.Controls.Add(Me._fallingWordsList)
+        Me._fallingWordsImageList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._fallingWordsList.Dock = System.Windows.Forms.DockStyle.Top
+        Me._panelPalabrasCaidas.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelPalabrasCaidas.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.PalabrasCaidas)
+        Me._panelPalabrasCaidas.Visible = False
+        '
+        '_panelContenidos
+        '
+        Me._panelContenidos.Controls.Add(Me._flashMessageList)
+        Me._panelContenidos.Controls.Add(Me._announcementImageList)
+        Me._panelContenidos.Controls.Add(Me._readTextBox)
+        Me._panelContenidos.Controls.Add(Me._readTextCheck)
+        Me._flashMessageList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._announcementImageList.Dock = System.Windows.Forms.DockStyle.Top
+        Me._readTextBox.Dock = System.Windows.Forms.DockStyle.Top
+        Me._readTextCheck.Dock = System.Windows.Forms.DockStyle.Top
+        Me._panelContenidos.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelContenidos.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.Contenidos)
+        Me._panelContenidos.Visible = False
+        '
+        '_panelArmarSecuencia
+        '
+        Me._panelArmarSecuencia.Controls.Add(Me._sequenceObjectList)
+        Me._sequenceObjectList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelArmarSecuencia.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelArmarSecuencia.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.ArmarSecuencia)
+        Me._panelArmarSecuencia.Visible = False
+        '
+        '_panelFigurasGeometricas
+        '
+        Me._panelFigurasGeometricas.Controls.Add(Me._shapeSegmentList)
+        Me._shapeSegmentList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelFigurasGeometricas.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelFigurasGeometricas.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.FigurasGeometricas)
+        Me._panelFigurasGeometricas.Visible = False
+        '
+        '_panelComponerAnimacion
+        '
+        Me._panelComponerAnimacion.Controls.Add(Me._animationList)
+        Me._animationList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelComponerAnimacion.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelComponerAnimacion.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.ComponerAnimacion)
+        Me._panelComponerAnimacion.Visible = False
+        '
+        '_panelFigurasActividades
+        '
+        Me._panelFigurasActividades.Controls.Add(Me._figureTypeList)
+        Me._figureTypeList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelFigurasActividades.Dock = System.Windows.Forms.DockStyle.Fill
+        Me._panelFigurasActividades.Name = StringResolver.Decode(-2072621476) & CByte(acTipoActividad.FigurasActividades)
+        Me._panelFigurasActividades.Visible = False
+        '
         'frmActividad
         '
         Me.ClientSize = New System.Drawing.Size(664, 512)
@@ -1833,6 +1972,18 @@ Partial Public Class frmActividad
         Me.Controls.Add(Me.PnlGrado)
         Me.Controls.Add(Me.footerPanel)
         Me.Controls.Add(Me.pnlAmbitos)
+        Me.Controls.Add(Me._panelVestido)
+        Me.Controls.Add(Me._panelElejirAcertado)
+        Me.Controls.Add(Me._panelVerdaderoFalso)
+        Me.Controls.Add(Me._panelPuzzleLetras)
+        Me.Controls.Add(Me._panelOrdenar)
+        Me.Controls.Add(Me._panelEleccionMultiple)
+        Me.Controls.Add(Me._panelPalabrasCaidas)
+        Me.Controls.Add(Me._panelContenidos)
+        Me.Controls.Add(Me._panelArmarSecuencia)
+        Me.Controls.Add(Me._panelFigurasGeometricas)
+        Me.Controls.Add(Me._panelComponerAnimacion)
+        Me.Controls.Add(Me._panelFigurasActividades)
         ' The form's own Name is decoded at run time like those of its controls.
         Me.Name = StringDecoder.Decode(-2072621250)
         ' Each SetChildIndex(…, 0) moves that control to the front. After this run the order is

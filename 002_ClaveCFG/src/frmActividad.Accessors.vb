@@ -170,9 +170,8 @@ Partial Class frmActividad
     Friend Function GetChoiceObjectList() As System.Windows.Forms.ListView
         Return _choiceObjectList
     End Function
-    Friend _contentPanel As New System.Windows.Forms.Panel
     Friend Function GetContentPanel() As System.Windows.Forms.Panel
-        Return _contentPanel
+        Return pnlSuperior
     End Function
     Friend _crosswordTextBox As New System.Windows.Forms.TextBox
     Friend Function GetCrosswordTextBox() As System.Windows.Forms.TextBox
@@ -201,21 +200,17 @@ Partial Class frmActividad
     Friend Function GetElementsList() As System.Windows.Forms.ListView
         Return lvwCampoAniosEscolares
     End Function
-    Friend _expressionERCheck As New System.Windows.Forms.CheckBox
     Friend Function GetExpressionERCheck() As System.Windows.Forms.CheckBox
-        Return _expressionERCheck
+        Return chkGrado1
     End Function
-    Friend _expressionESCheck As New System.Windows.Forms.CheckBox
     Friend Function GetExpressionESCheck() As System.Windows.Forms.CheckBox
-        Return _expressionESCheck
+        Return chkGrado2
     End Function
-    Friend _expressionSCheck As New System.Windows.Forms.CheckBox
     Friend Function GetExpressionSCheck() As System.Windows.Forms.CheckBox
-        Return _expressionSCheck
+        Return chkGrado3
     End Function
-    Friend _expressionSSCheck As New System.Windows.Forms.CheckBox
     Friend Function GetExpressionSSCheck() As System.Windows.Forms.CheckBox
-        Return _expressionSSCheck
+        Return chkGrado4
     End Function
     Friend _fallingWordsImageList As New System.Windows.Forms.ListView
     Friend Function GetFallingWordsImageList() As System.Windows.Forms.ListView
@@ -305,28 +300,39 @@ Partial Class frmActividad
     Friend Function GetTemplateList() As System.Windows.Forms.ListView
         Return _templateList
     End Function
-    Friend _titleTextBox As New System.Windows.Forms.TextBox
     Friend Function GetTitleTextBox() As System.Windows.Forms.TextBox
-        Return _titleTextBox
+        Return txtIdAlterno
     End Function
-    Friend _toolbar As New DrataLor.ocxHTML
     Friend Function GetToolbar() As DrataLor.ocxHTML
-        Return _toolbar
+        Return reportViewer
     End Function
     Friend _trueFalseList As New System.Windows.Forms.ListView
     Friend Function GetTrueFalseList() As System.Windows.Forms.ListView
         Return _trueFalseList
     End Function
-    Friend _typeList As New System.Windows.Forms.ListView
     Friend Function GetTypeList() As System.Windows.Forms.ListView
-        Return _typeList
+        Return activityList
     End Function
     Friend Shadows WithEvents cancelButton As System.Windows.Forms.Button
+    ' Plain panels of the activity types whose controls no panel of the layout holds.
+    Friend _panelVestido As New System.Windows.Forms.Panel
+    Friend _panelElejirAcertado As New System.Windows.Forms.Panel
+    Friend _panelVerdaderoFalso As New System.Windows.Forms.Panel
+    Friend _panelPuzzleLetras As New System.Windows.Forms.Panel
+    Friend _panelOrdenar As New System.Windows.Forms.Panel
+    Friend _panelEleccionMultiple As New System.Windows.Forms.Panel
+    Friend _panelPalabrasCaidas As New System.Windows.Forms.Panel
+    Friend _panelContenidos As New System.Windows.Forms.Panel
+    Friend _panelArmarSecuencia As New System.Windows.Forms.Panel
+    Friend _panelFigurasGeometricas As New System.Windows.Forms.Panel
+    Friend _panelComponerAnimacion As New System.Windows.Forms.Panel
+    Friend _panelFigurasActividades As New System.Windows.Forms.Panel
     Friend picFicha As New System.Windows.Forms.PictureBox
-    Friend txtNombre As New System.Windows.Forms.TextBox
-    Private _ctrNombre As New System.Windows.Forms.TextBox
+    Friend Function txtNombre() As System.Windows.Forms.TextBox
+        Return txtIdAlterno
+    End Function
     Friend Function ctrNombre() As System.Windows.Forms.TextBox
-        Return _ctrNombre
+        Return txtIdAlterno
     End Function
     Private _ctrReferencia As New System.Windows.Forms.TextBox
     Friend Function ctrReferencia() As System.Windows.Forms.TextBox
@@ -344,9 +350,8 @@ Partial Class frmActividad
     Friend Function ctrComercializable() As System.Windows.Forms.CheckBox
         Return _ctrComercializable
     End Function
-    Private _ctrSerieEspecial As New System.Windows.Forms.CheckBox
     Friend Function ctrSerieEspecial() As System.Windows.Forms.CheckBox
-        Return _ctrSerieEspecial
+        Return summaryCheck
     End Function
     Friend Function cmbElemento1() As System.Windows.Forms.ListView
         Return lvwCampoAniosEscolares

@@ -59,7 +59,9 @@ Public Class ClaveCFGWindowsTests
     ''' <summary>
     ''' A record window's tab panels (frmClasificacion's tab 1 and frmFolioFiscal's tab 4, under the
     ''' names their designers give them) are moved into the window's data panel on Cargar, and
-    ''' choosing a chip shows its tab's panel alone.
+    ''' choosing a chip shows its tab's panel alone. frmActividad's content panel is its tab 1, and
+    ''' the panel LoadActivity looks up for a hidden-word activity is the one holding the detail list
+    ''' that load fills and save reads.
     ''' </summary>
     <Fact>
     Public Sub RecordWindow_ShowsItsTabPanelForTheChip()
@@ -81,6 +83,11 @@ Public Class ClaveCFGWindowsTests
             ventana.Opciones.SelectByNumber(4)
             Assert.True(notas.Visible)
             Assert.False(ficha.Visible)
+        End Using
+        Using actividad As New frmActividad
+            Dim tipo As Control = actividad.Controls(StringResolver.Decode(-2072621476) & CByte(DrataLor.Estructuras.acTipoActividad.LaPalabraEscondida))
+            Assert.Same(actividad.GetDetailList().Parent, tipo)
+            Assert.Equal(StringResolver.Decode(-2072616424), actividad.GetContentPanel().Name)
         End Using
     End Sub
 End Class
