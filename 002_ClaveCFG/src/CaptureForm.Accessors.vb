@@ -1542,13 +1542,11 @@ Partial Class CaptureForm
     Friend Function GetDocumentCapture() As System.Windows.Forms.ListView
         Return _group1List
     End Function
-    Friend _documentList As New System.Windows.Forms.ListView
     Friend Function GetDocumentList() As System.Windows.Forms.ListView
-        Return _documentList
+        Return _group1List
     End Function
-    Friend _documentsPanel As New System.Windows.Forms.Panel
     Friend Function GetDocumentsPanel() As System.Windows.Forms.Panel
-        Return _documentsPanel
+        Return _group1Panel
     End Function
     Friend _effectList As New System.Windows.Forms.ListView
     Friend Function GetEffectList() As System.Windows.Forms.ListView
@@ -1562,9 +1560,8 @@ Partial Class CaptureForm
     Friend Function GetEmployeeList() As System.Windows.Forms.ListView
         Return _employeeList
     End Function
-    Friend _externalPanel As New System.Windows.Forms.Panel
     Friend Function GetExternalPanel() As System.Windows.Forms.Panel
-        Return _externalPanel
+        Return _group19Panel
     End Function
     Friend Function GetExtraList() As System.Windows.Forms.ListView
         Return _group11List
@@ -1583,9 +1580,8 @@ Partial Class CaptureForm
     Friend Function GetFunctionList() As System.Windows.Forms.ListView
         Return _functionList
     End Function
-    Friend _generalPanel As New System.Windows.Forms.Panel
     Friend Function GetGeneralPanel() As System.Windows.Forms.Panel
-        Return _generalPanel
+        Return _hostPanel
     End Function
     Friend Function GetHoursCapture() As objCaptura.Captura
         Return _group2Capture
@@ -1608,9 +1604,8 @@ Partial Class CaptureForm
     Friend Function GetNoteCapture() As System.Windows.Forms.ListView
         Return _group4List
     End Function
-    Friend _notesPanel As New System.Windows.Forms.Panel
     Friend Function GetNotesPanel() As System.Windows.Forms.Panel
-        Return _notesPanel
+        Return _group4Panel
     End Function
     Friend Function GetOperationItem1() As System.Windows.Forms.Button
         Return _group16Button3
@@ -1752,7 +1747,7 @@ Partial Class CaptureForm
         Return _deductionList
     End Function
     Friend Function GetSection25List() As System.Windows.Forms.ListView
-        Return _documentList
+        Return _group1List
     End Function
     Friend Function GetSection26List() As System.Windows.Forms.ListView
         Return _fileList
@@ -1776,9 +1771,8 @@ Partial Class CaptureForm
     Friend Function GetSettingList() As System.Windows.Forms.ListView
         Return _settingList
     End Function
-    Friend _settingsPanel As New System.Windows.Forms.Panel
     Friend Function GetSettingsPanel() As System.Windows.Forms.Panel
-        Return _settingsPanel
+        Return _group17Panel
     End Function
     Friend Function GetSubDependentCheck() As System.Windows.Forms.CheckBox
         Return _headerCheck3
