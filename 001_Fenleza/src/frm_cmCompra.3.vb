@@ -109,7 +109,7 @@ Partial Public Class frm_cmCompra
                 ' For other types the list keeps whatever visibility it already had.
                 Select Case _objectType
                     Case DrataLor.Estructuras.dcTipoObjeto.Cliente, DrataLor.Estructuras.dcTipoObjeto.QCompra, DrataLor.Estructuras.dcTipoObjeto.QTarjeta
-                        ObtenerPanelPrincipal().Controls(StringTable.GetString(-943684137)).Visible = True
+                        accLista.Visible = True
                 End Select
                 barra = GetToolStrip()
                 AppGlobals.AddToolStripButton(Nombre, barra, StringTable.GetString(-943657877), 13, StringTable.GetString(-943671854), String.Empty, 0, AddressOf BarraBotonClick)

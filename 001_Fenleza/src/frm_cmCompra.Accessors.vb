@@ -1,5 +1,12 @@
 ' Control fields of frm_cmCompra that its files reach through Get/Set accessors or the designer, with those accessors.
 Partial Class frm_cmCompra
+    ' The panel that holds the tab panels, which frmDatos.Cargar adds to the main panel
+    ' (frm_crContacto looks the same role up in its main panel).
+    Friend ReadOnly Property accLista() As System.Windows.Forms.Panel
+        Get
+            Return _panelContenidoFicha
+        End Get
+    End Property
     Friend Function GetAcceptButton() As System.Windows.Forms.Button
         Return _acceptButton
     End Function
