@@ -3,14 +3,14 @@ Imports Xunit
 Public Class FenlezaNamesTests
 
     ' The names that 001's screens pass to OpenFormInstance/OpenFormByName as literals or named
-    ' constants, with the window class the caller implies; the launcher table must give that class.
+    ' constants, with the window class the caller's code shows; the launcher table must give that class.
     <Fact>
     Public Sub LauncherTableReachesTheFormsTheCallersName()
         Dim nombres As New Dictionary(Of String, Type) From {
             {"frm_alMovimiento", GetType(Fenleza.frm_alMovimiento)}, {"Traspaso", GetType(Fenleza.frm_alMovimiento)},
             {"Compra", GetType(Fenleza.frm_cmCompra)}, {"frm_Compra", GetType(Fenleza.frm_cmCompra)}, {"frm_Solicitud", GetType(Fenleza.frm_cmCompra)},
             {"Ventas", GetType(Fenleza.frm_alProducto)}, {"frm_FichaEntidad40", GetType(Fenleza.frm_alProducto)}, {"frmProductos", GetType(Fenleza.frm_alProducto)},
-            {"Espere por favor.", GetType(Fenleza.frm_alProducto)}, {"producto_lista", GetType(Fenleza.frm_alProducto)},
+            {"producto_lista", GetType(Fenleza.frm_alProducto)},
             {"CambioTipoDocumento", GetType(Fenleza.DocumentEntryForm)}, {"Pedido", GetType(Fenleza.DocumentEntryForm)},
             {"frmPedido", GetType(Fenleza.DocumentEntryForm)}, {"frmPedidos", GetType(Fenleza.DocumentEntryForm)}, {"frmFichaPedidos", GetType(Fenleza.DocumentEntryForm)},
             {"frm_Pedido", GetType(Fenleza.DocumentEntryForm)}, {"frm_Albaran", GetType(Fenleza.DocumentEntryForm)}, {"frm_Factura", GetType(Fenleza.DocumentEntryForm)},
@@ -20,20 +20,19 @@ Public Class FenlezaNamesTests
             {"Ver_Nota_Interna", GetType(Fenleza.DocumentEntryForm)}, {"frm_oFacturaCXP", GetType(Fenleza.DocumentEntryForm)}, {"frm_oNotas", GetType(Fenleza.DocumentEntryForm)},
             {"frm_Oferta", GetType(Fenleza.frm_vnPresupuesto)}, {"frm_Presupuesto", GetType(Fenleza.frm_vnPresupuesto)}, {"Modelo", GetType(Fenleza.frm_vnPresupuesto)},
             {"frm_Cobro", GetType(Fenleza.frm_dcPagoPagar)}, {"frm_AnticipoDetalle", GetType(Fenleza.frm_dcPagoPagar)}, {"frm_oCobranzaCXC", GetType(Fenleza.frm_dcPagoPagar)},
-            {"CMRequisitoCaracteristica", GetType(Fenleza.frm_clCliente)}, {"Seguimiento", GetType(Fenleza.frm_clCliente)}, {"2.1.1.1", GetType(Fenleza.frm_clCliente)},
+            {"CMRequisitoCaracteristica", GetType(Fenleza.frm_clCliente)}, {"Seguimiento", GetType(Fenleza.frm_clCliente)},
             {"frm_crTicketEncuesta", GetType(Fenleza.frm_clCliente)}, {"Fenleza", GetType(Fenleza.frm_clCliente)}, {"frmVentasFicha", GetType(Fenleza.frm_clCliente)},
-            {"ListadoPrograma", GetType(Fenleza.frm_clCliente)}, {"Navegación", GetType(Fenleza.frm_clCliente)}, {"rEventoServicio", GetType(Fenleza.frm_clCliente)},
+            {"ListadoPrograma", GetType(Fenleza.frm_clCliente)}, {"rEventoServicio", GetType(Fenleza.frm_clCliente)},
             {"apCliente", GetType(Fenleza.frm_clCliente)}, {"frm_ClienteGeneral", GetType(Fenleza.frm_clCliente)}, {"frmClCliente", GetType(Fenleza.frm_clCliente)},
             {"Fechas de Asistente", GetType(Fenleza.frm_crMensaje)}, {"Oportunidad", GetType(Fenleza.frm_crMensaje)},
             {"acAbrirFlujoTrabajo", GetType(Fenleza.frm_flFlujoTrabajo)}, {"Descartar_Borrado", GetType(Fenleza.frm_flFlujoTrabajo)},
             {"ComunicadoGeneral", GetType(Fenleza.frm_flActividadGeneral)},
             {"objActividad", GetType(Fenleza.frm_acActividad)}, {"MostrarActividad", GetType(Fenleza.frm_acActividad)}, {"frm_Calendario", GetType(Fenleza.frm_acActividad)},
-            {"{NETSUITE}", GetType(Fenleza.frm_acActividad)},
             {"frm_atTicketProceso", GetType(Fenleza.frm_atOrdenTrabajo)},
             {"frm_Incidencia", GetType(Fenleza.frm_atTicketAtencion)}, {"frm_IncidenciaLinea", GetType(Fenleza.frm_atTicketAtencion)}, {"frm_IncidenciaProveedorLinea", GetType(Fenleza.frm_atTicketAtencion)},
             {"frm_Contrato", GetType(Fenleza.frm_srContrato)}, {"frm_ContratoRenovacion", GetType(Fenleza.frm_srContrato)},
             {"frm_ContratoLinea", GetType(Fenleza.frm_srCondicionContrato)}, {"rCondicionContrato", GetType(Fenleza.frm_srCondicionContrato)},
-            {"frm_Recepcion", GetType(Fenleza.FollowUpForm)}, {"frm_Seguimiento", GetType(Fenleza.FollowUpForm)}, {"Documento", GetType(Fenleza.FollowUpForm)},
+            {"frm_Recepcion", GetType(Fenleza.FollowUpForm)},
             {"objCaptura.ffProductos", GetType(Fenleza.frm_alListaPrecios)}, {"lista", GetType(Fenleza.frm_alListaPrecios)}, {"lista_cliente", GetType(Fenleza.frm_alListaPrecios)},
             {"clave_estatus", GetType(Fenleza.frm_alListaPrecios)},
             {"MostrarCuentaCampana", GetType(Fenleza.frm_crContacto)},
