@@ -98,15 +98,19 @@ Partial Friend NotInheritable Class FollowUpForm
     ''' the tab prepared the first time; later calls return at once.
     ''' </summary>
     ''' <summary>
-    ''' Adds to the main toolbar, once, the actions BotonClick handles; the workflow one uses the
-    ''' workflow image the other windows use.
+    ''' Adds to the main toolbar, once, the actions BotonClick handles. As in the other workflow
+    ''' windows, the workflow button is always added with the workflow image, and the actions on the
+    ''' record only with a permission: here the one for this line's workflow type that
+    ''' frm_clFlujoTrabajo checks.
     ''' </summary>
     Private Sub MostrarMenuBotonFicha(ByVal Boton As Long)
         If BarraPrincipal.Items.ContainsKey("FlujoTrabajo") Then Exit Sub
-        AppGlobals.AddToolStripSeparator(BarraPrincipal, "sepAcciones", String.Empty)
-        For Each accion As String In New String() {"Historial", "Asistente", "Reasignar", "Baja_Cliente"}
-            AppGlobals.AddToolStripButton(Me.Nombre, BarraPrincipal, accion, 0, accion, String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
-        Next
+        If LicenseManager.HasPermission(StringDecoder.GetString(-943627833) & CStr(Me.LineaFlujoTrabajo.FlujoTrabajo), Me.Empresa) Then
+            AppGlobals.AddToolStripSeparator(BarraPrincipal, "sepAcciones", String.Empty)
+            For Each accion As String In New String() {"Historial", "Asistente", "Reasignar", "Baja_Cliente"}
+                AppGlobals.AddToolStripButton(Me.Nombre, BarraPrincipal, accion, 0, accion, String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
+            Next
+        End If
         AppGlobals.AddToolStripButton(String.Empty, BarraPrincipal, "FlujoTrabajo", 17, "FlujoTrabajo", String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
     End Sub
 

@@ -24,4 +24,29 @@ Public Class FenlezaTests
         Assert.Equal(original, Fenleza.LicenseManager.XorWithSeededStreamReversed(cifrado, 4711))
     End Sub
 
+    ' The follow-up window's menu (FollowUpForm.MostrarMenuBotonFicha, built on its first tab click)
+    ' offers the client actions only with the permission for its line's workflow type; the workflow
+    ' button always.
+    <Fact>
+    Public Sub FollowUpMenuOffersTheClientActionsOnlyWithTheWorkflowPermission()
+        If Fenleza.AppGlobals.Languages Is Nothing Then Fenleza.AppGlobals.Languages = New DrataLor.clsIdiomas()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim llave = Fenleza.StringDecoder.GetString(-943627833) & "0" & Fenleza.StringDecoder.GetString(-943716936) & "0"
+        Dim permisos = Fenleza.LicenseManager.Permissions
+        For Each permitido In {False, True}
+            Fenleza.LicenseManager.Permissions = New Collection
+            Fenleza.LicenseManager.Permissions.Add(New DrataLor.Estructuras.celPermiso With {.Llave = llave, .Permiso = permitido}, llave)
+            Using ventana As New Fenleza.FollowUpForm, barra As New System.Windows.Forms.ToolStrip
+                FormTimers.StopTimers(ventana)
+                GetType(Fenleza.frmDatos).GetField("BarraPrincipal", miembros).SetValue(ventana, barra)
+                ventana.LineaFlujoTrabajo = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(DrataLor.clsLineaFlujoTrabajo)), DrataLor.clsLineaFlujoTrabajo)
+                GetType(Fenleza.FollowUpForm).GetMethod("MostrarMenuBotonFicha", miembros).Invoke(ventana, {1L})
+                Assert.True(barra.Items.ContainsKey("FlujoTrabajo"))
+                Assert.Equal(permitido, barra.Items.ContainsKey("Reasignar"))
+            End Using
+        Next
+        Fenleza.LicenseManager.Permissions = permisos
+    End Sub
+
 End Class
