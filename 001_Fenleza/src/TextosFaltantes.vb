@@ -399,6 +399,11 @@ End Enum
 Friend Enum tvTipoAltaBaja
     Periodo = 0
 End Enum
+' The location types of UB.tipo that TotalsReportControl's branch query reads. No code of this
+' copy writes that column, so the member holds 0, as the other missing members here do.
+Friend Enum ubTipoUbicación
+    Sucursal = 0
+End Enum
 Friend Module Tablas
     Friend NotInheritable Class TiposContacto
         Friend Const CampoEstaBorrado As String = "CampoEstaBorrado"
