@@ -25,9 +25,8 @@ Partial Class frm_clCliente
     Friend Function GetAdvanceCapture() As Object
         Return PrimaryCapture
     End Function
-    Friend WithEvents AliasTextBox As New System.Windows.Forms.TextBox
     Friend Function GetAliasTextBox() As System.Windows.Forms.TextBox
-        Return AliasTextBox
+        Return FirstLineTextBox
     End Function
     Friend Function GetAlternateCapture() As objCaptura.Captura
         Return SecondAddressCapture
@@ -207,9 +206,8 @@ Partial Class frm_clCliente
     End Function
     Friend WithEvents FirstLineLabel As System.Windows.Forms.Label
     Friend WithEvents FirstLineTextBox As System.Windows.Forms.TextBox
-    Friend FirstNameInput As Object
     Friend Function GetFirstNameInput() As Object
-        Return FirstNameInput
+        Return SecondLineTextBox
     End Function
     Friend WithEvents FirstNoteLabel As System.Windows.Forms.Label
     Friend WithEvents FirstOptionColumn As System.Windows.Forms.ColumnHeader
@@ -287,13 +285,11 @@ Partial Class frm_clCliente
     Friend WithEvents Input22 As System.Windows.Forms.TextBox
     Friend WithEvents Input43 As System.Windows.Forms.TextBox
     Friend WithEvents LeftPanel As System.Windows.Forms.Panel
-    Friend WithEvents LegalEntityCheck As New System.Windows.Forms.CheckBox
-    Friend Function GetLegalEntityCheck() As System.Windows.Forms.CheckBox
-        Return LegalEntityCheck
+    Friend Function GetLegalEntityCheck() As System.Windows.Forms.RadioButton
+        Return RadioOptionTwo
     End Function
-    Friend LegalNameInput As Object
     Friend Function GetLegalNameInput() As Object
-        Return LegalNameInput
+        Return FirstLineTextBox
     End Function
     Friend Function GetListsPanel() As System.Windows.Forms.Panel
         Return HeaderPanel
@@ -429,13 +425,11 @@ Partial Class frm_clCliente
     End Function
     Friend WithEvents PrimaryTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ProfilePage As System.Windows.Forms.Panel
-    Friend WithEvents PurchaseCommentTextBox As New System.Windows.Forms.TextBox
     Friend Function GetPurchaseCommentTextBox() As System.Windows.Forms.TextBox
-        Return PurchaseCommentTextBox
+        Return ZipTextBox
     End Function
-    Friend WithEvents RadioOptionAlternate As New System.Windows.Forms.RadioButton
     Friend Function GetRadioOptionAlternate() As System.Windows.Forms.RadioButton
-        Return RadioOptionAlternate
+        Return RadioOptionTwo
     End Function
     Friend WithEvents RadioOptionOne As System.Windows.Forms.RadioButton
     Friend Function GetRadioOptionOne() As System.Windows.Forms.RadioButton
@@ -471,7 +465,7 @@ Partial Class frm_clCliente
     End Function
     Friend WithEvents ReferenceTextBox As System.Windows.Forms.TextBox
     Friend Function GetReferenceTextBox() As System.Windows.Forms.TextBox
-        Return ReferenceTextBox
+        Return FirstLineTextBox
     End Function
     Friend WithEvents RefreshTimer39 As System.Windows.Forms.Timer
     Friend Function GetRefreshTimer39() As System.Windows.Forms.Timer
@@ -520,9 +514,8 @@ Partial Class frm_clCliente
     Friend WithEvents SecondLineLabel As System.Windows.Forms.Label
     Friend WithEvents SecondLineTextBox As System.Windows.Forms.TextBox
     Friend WithEvents SecondNoteLabel As System.Windows.Forms.Label
-    Friend WithEvents SecondNotesTextBox As New System.Windows.Forms.TextBox
     Friend Function GetSecondNotesTextBox() As System.Windows.Forms.TextBox
-        Return SecondNotesTextBox
+        Return ZipTextBox
     End Function
     Friend WithEvents SecondOptionColumn As System.Windows.Forms.ColumnHeader
     Friend WithEvents SecondOptionLabel As System.Windows.Forms.Label
@@ -578,13 +571,11 @@ Partial Class frm_clCliente
     Friend Function GetSectionSelector() As ButtonListPanel
         Return PhoneEditor
     End Function
-    Friend ShortNameInput As Object
     Friend Function GetShortNameInput() As Object
-        Return ShortNameInput
+        Return FirstLineTextBox
     End Function
-    Friend ShortSurnameInput As Object
     Friend Function GetShortSurnameInput() As Object
-        Return ShortSurnameInput
+        Return SecondLineTextBox
     End Function
     Friend WithEvents ShortTextBox As System.Windows.Forms.TextBox
     Friend WithEvents SidePanel As System.Windows.Forms.Panel
@@ -607,11 +598,11 @@ Partial Class frm_clCliente
         Return SummaryPanel
     End Function
     Friend WithEvents SummaryPanel2 As System.Windows.Forms.Panel
-    Friend Surname1Input As Object
+    Friend WithEvents Surname1Input As System.Windows.Forms.TextBox
     Friend Function GetSurname1Input() As Object
         Return Surname1Input
     End Function
-    Friend Surname2Input As Object
+    Friend WithEvents Surname2Input As System.Windows.Forms.TextBox
     Friend Function GetSurname2Input() As Object
         Return Surname2Input
     End Function
@@ -628,9 +619,8 @@ Partial Class frm_clCliente
     Friend Function GetTasksPanel() As ButtonListPanel
         Return TasksPanel
     End Function
-    Friend WithEvents TaxCheckBox As New System.Windows.Forms.CheckBox
-    Friend Function GetTaxCheckBox() As System.Windows.Forms.CheckBox
-        Return TaxCheckBox
+    Friend Function GetTaxCheckBox() As System.Windows.Forms.RadioButton
+        Return RadioOptionTwo
     End Function
     Friend WithEvents TaxLabel As System.Windows.Forms.Label
     Friend Function GetTaxRateTextBox() As System.Windows.Forms.TextBox
@@ -674,9 +664,8 @@ Partial Class frm_clCliente
     Friend Function GetTopPanel() As System.Windows.Forms.Panel
         Return TopPanel
     End Function
-    Friend TradeNameInput As Object
     Friend Function GetTradeNameInput() As Object
-        Return TradeNameInput
+        Return ThirdLineTextBox
     End Function
     Friend WithEvents TypeOptionPanel As System.Windows.Forms.Panel
     Friend Function GetTypesCapture() As objCaptura.Captura

@@ -52,6 +52,8 @@ Partial Class frm_clCliente
         Me.SecondLineTextBox = New System.Windows.Forms.TextBox()
         Me.ThirdLineTextBox = New System.Windows.Forms.TextBox()
         Me.ThirdLineLabel = New System.Windows.Forms.Label()
+        Me.Surname1Input = New System.Windows.Forms.TextBox()
+        Me.Surname2Input = New System.Windows.Forms.TextBox()
         Me.OptionsPage = New System.Windows.Forms.Panel()
         Me.CaptureSource = New objCaptura.Captura()
         Me.PrimaryCapture = New objCaptura.Captura()
@@ -565,6 +567,8 @@ Partial Class frm_clCliente
         Me.LeftPanel.Controls.Add(Me.SecondLineTextBox)
         Me.LeftPanel.Controls.Add(Me.ThirdLineTextBox)
         Me.LeftPanel.Controls.Add(Me.ThirdLineLabel)
+        Me.LeftPanel.Controls.Add(Me.Surname1Input)
+        Me.LeftPanel.Controls.Add(Me.Surname2Input)
         Me.LeftPanel.Dock = System.Windows.Forms.DockStyle.Top
         Me.LeftPanel.Location = New System.Drawing.Point(0, 0)
         Me.LeftPanel.MinimumSize = New System.Drawing.Size(0, 87)
@@ -672,6 +676,20 @@ Partial Class frm_clCliente
         Me.ThirdLineLabel.TabIndex = 0
         Me.ThirdLineLabel.Text = StringDecoder.GetString(-943633062)
         Me.ThirdLineLabel.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Surname1Input
+        '
+        Me.Surname1Input.Location = New System.Drawing.Point(169, 90)
+        Me.Surname1Input.Name = "Surname1Input"
+        Me.Surname1Input.Size = New System.Drawing.Size(237, 20)
+        Me.Surname1Input.TabIndex = 4
+        '
+        'Surname2Input
+        '
+        Me.Surname2Input.Location = New System.Drawing.Point(414, 90)
+        Me.Surname2Input.Name = "Surname2Input"
+        Me.Surname2Input.Size = New System.Drawing.Size(237, 20)
+        Me.Surname2Input.TabIndex = 5
         '
         'OptionsPage
         '
