@@ -63,6 +63,8 @@ Public Class FenlezaPanelsTests
             fichas.BotonSeleccionado = 2L
             Assert.True(partes.Visible)
             Assert.False(general.Visible)
+            ' Showing the panels lays out their grids, which starts their timers again.
+            FormTimers.StopTimers(orden)
         End Using
     End Sub
 
