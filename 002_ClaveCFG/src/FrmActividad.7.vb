@@ -39,7 +39,7 @@ Partial Public Class frmActividad
         End If
     End Sub
 
-    Private Sub InitializeIfReady(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub InitializeIfReady(ByVal sender As Object, ByVal e As System.EventArgs) Handles summaryCheck.CheckedChanged, _ctrMensualidad.CheckedChanged, _ctrMensualizable.CheckedChanged, _ctrComercializable.CheckedChanged
         ' Or evaluates every operand. The method returns until the form is loaded and activated,
         ' and it also returns while a load is in progress.
         If Not Cargado Or Not Activado Or Cargando Then Return

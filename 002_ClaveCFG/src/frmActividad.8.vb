@@ -126,7 +126,7 @@ Partial Public Class frmActividad
         If _documentation Is Nothing = False Then _documentation.Dispose()
     End Sub
 
-    Private Sub OnItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs)
+    Private Sub OnItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles reminderList.ItemCheck
         ' Checks raised while the form is loading, not yet loaded or inactive are ignored, so
         ' filling the list does not count as an edit.
         If Not Cargado Or Cargando Or Not Activado Then Exit Sub
@@ -193,7 +193,7 @@ Partial Public Class frmActividad
     End Sub
 
 
-    Private Sub RefreshForm(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshForm(ByVal sender As Object, ByVal e As System.EventArgs) Handles archiveCheck.CheckedChanged, reminderCheck.CheckedChanged, chkCampoMultiModalRecurso.CheckedChanged, chkCampoMultiModalMedio.CheckedChanged, chkGrado1.CheckedChanged, chkGrado2.CheckedChanged, chkGrado3.CheckedChanged, chkGrado4.CheckedChanged
         GetRecordList().SetFlaggedById(1, True)
     End Sub
 

@@ -338,15 +338,15 @@ Partial Class frmActividad
     Friend Function ctrReferencia() As System.Windows.Forms.TextBox
         Return _ctrReferencia
     End Function
-    Private _ctrMensualidad As New System.Windows.Forms.CheckBox
+    Private WithEvents _ctrMensualidad As New System.Windows.Forms.CheckBox
     Friend Function ctrMensualidad() As System.Windows.Forms.CheckBox
         Return _ctrMensualidad
     End Function
-    Private _ctrMensualizable As New System.Windows.Forms.CheckBox
+    Private WithEvents _ctrMensualizable As New System.Windows.Forms.CheckBox
     Friend Function ctrMensualizable() As System.Windows.Forms.CheckBox
         Return _ctrMensualizable
     End Function
-    Private _ctrComercializable As New System.Windows.Forms.CheckBox
+    Private WithEvents _ctrComercializable As New System.Windows.Forms.CheckBox
     Friend Function ctrComercializable() As System.Windows.Forms.CheckBox
         Return _ctrComercializable
     End Function

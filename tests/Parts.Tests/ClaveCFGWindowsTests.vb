@@ -90,4 +90,30 @@ Public Class ClaveCFGWindowsTests
             Assert.Equal(StringResolver.Decode(-2072616424), actividad.GetContentPanel().Name)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' frmActividad once loaded and active (the end of its load reads the database, so the test sets
+    ''' the two states that the load and the first activation set): a changed field check marks tab 1
+    ''' as modified, which Guardar needs to save it; the monthly check also locks the other monthly
+    ''' option, and the marketable check shows the reference box.
+    ''' </summary>
+    <Fact>
+    Public Sub Activity_CheckChangesMarkTabOneForTheSave()
+        Using actividad As New frmActividad
+            actividad.Opciones.StartSession(0)
+            actividad.Opciones.AddItem(1, "General", "General", 1)
+            For Each estado As String In {"Cargado", "Activado"}
+                GetType(frmDatos).GetField(estado, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(actividad, True)
+            Next
+            actividad.Show()
+            actividad.GetExpressionERCheck().Checked = True
+            Assert.True(actividad.Opciones.IsFlaggedById(1))
+            actividad.Opciones.SetFlaggedById(1, False)
+            actividad.ctrMensualidad().Checked = True
+            Assert.True(actividad.Opciones.IsFlaggedById(1))
+            Assert.False(actividad.ctrMensualizable().Enabled)
+            actividad.ctrComercializable().Checked = True
+            Assert.True(actividad.ctrReferencia().Visible)
+        End Using
+    End Sub
 End Class
