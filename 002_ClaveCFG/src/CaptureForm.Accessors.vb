@@ -1556,9 +1556,8 @@ Partial Class CaptureForm
     Friend Function GetEffectsPanel() As System.Windows.Forms.Panel
         Return _effectsPanel
     End Function
-    Friend _employeeList As New System.Windows.Forms.ListView
     Friend Function GetEmployeeList() As System.Windows.Forms.ListView
-        Return _employeeList
+        Return _group11List
     End Function
     Friend Function GetExternalPanel() As System.Windows.Forms.Panel
         Return _group19Panel
@@ -1638,7 +1637,7 @@ Partial Class CaptureForm
         Return _group15Panel
     End Function
     Friend Function GetOrderList() As System.Windows.Forms.ListView
-        Return _employeeList
+        Return _group11List
     End Function
     Friend Function GetOutgoingCapture() As System.Windows.Forms.ListView
         Return _group13List
