@@ -751,7 +751,7 @@ Friend Module AppGlobals
             .Name = StringDecoder.GetString(-943674371)
         End With
 
-        AddHeaderLabel(tlFicha, "LBTituloRazonSocial", String.Empty, 12, System.Drawing.Color.White, DockStyle.Left)
+        AddHeaderLabel(tlFicha, StringDecoder.GetString(-943628425), String.Empty, 12, System.Drawing.Color.White, DockStyle.Left)
         For i = 2 To filas
             AddHeaderLabel(tlFicha, "LBTituloLinea" & CStr(i), String.Empty, 8, System.Drawing.Color.White, DockStyle.Left)
         Next
@@ -852,7 +852,7 @@ Friend Module AppGlobals
                 ctr(0).BackColor = System.Drawing.Color.FromArgb(colorArgb)
                 ctr(0).Parent.Visible = True
             End If
-        ElseIf nombre = "LBTituloRazonSocial" Then
+        ElseIf nombre = StringDecoder.GetString(-943628425) Then
             Dim ctr() As System.Windows.Forms.Control = contenedor.Parent.Controls.Find("PnLogo", True)
             If ctr.Length > 0 Then
                 ctr(0).BackColor = System.Drawing.Color.Transparent
@@ -865,7 +865,7 @@ Friend Module AppGlobals
     ''' Fills the header built by BuildSidebarPanel; lines whose labels do not exist are skipped.
     ''' </summary>
     Friend Sub FillClientPanel(ByVal contenedor As System.Windows.Forms.Control, ByVal celCliente As DrataLor.Estructuras.celCliente)
-        SetPanelValue(contenedor, "LBTituloRazonSocial", celCliente.RazonSocial, celCliente.ColorClasificacion)
+        SetPanelValue(contenedor, StringDecoder.GetString(-943628425), celCliente.RazonSocial, celCliente.ColorClasificacion)
         SetPanelValue(contenedor, "LBTituloLinea2", celCliente.CodigoCliente & " - " & celCliente.NombreComercial, 0)
         SetPanelValue(contenedor, "LBTituloLinea3", Functions.Formato(celCliente.RFC, DrataLor.Estructuras.tvTipoCampo.RFC, 0, True, False), 0)
         ' Exterior and interior numbers are appended only when present. For example, street "Calle

@@ -105,16 +105,16 @@ Partial Public Class frm_bsProductoServicio
         Dim lTitulo As String = String.Empty
         Dim lTexto As String = String.Empty
         Select Case Texto.Name
-            Case "Nombre"
-                lTitulo = "Codigos_Alternos"
+            Case StringDecoder.GetString(-943665597)
+                lTitulo = StringDecoder.GetString(-943628425)
                 lTexto = Texto.Text
-            Case "Descripcion"
-                lTitulo = "Tipos_Unidades"
+            Case StringDecoder.GetString(-943669537)
+                lTitulo = "LBTituloLinea2"
                 lTexto = Texto.Text
         End Select
-        ' Only the Nombre and Descripcion boxes change the header. The header panel must hold a
-        ' control named Captura.
-        If lTitulo.Length > 0 Then AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls("Captura"), lTitulo, lTexto, 0)
+        ' Only the name and description boxes change the header, on the title and second lines
+        ' that BuildSidebarPanel gives.
+        If lTitulo.Length > 0 Then AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), lTitulo, lTexto, 0)
     End Sub
 
     Private Sub CargarImpuestosUnidades(ByVal Objeto As objCaptura.Captura, ByVal Elemento As DrataLor.Estructuras.imImpuestos)

@@ -42,7 +42,7 @@ Partial Public Class frm_rActividades
         ObtenerPanelCabecera().Height = 65
         AppGlobals.BuildSidebarPanel(ObtenerPanelCabecera(), 1)
         'Configurar ocx PerfilReporte
-        AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls(gbControlListaExpresion), gbGrupoCampo, frmPerfil.NombreReporte, 0)
+        AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), frmPerfil.NombreReporte, 0)
     End Sub
     Public Overrides ReadOnly Property Nombre() As String
         Get
@@ -978,7 +978,7 @@ Partial Public Class frm_rActividades
     ''' </summary>
     Private Sub CambioNombreReporte(ByVal Avanzar As Boolean, ByVal Indice As Int64)
         If Avanzar = False Then
-            AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls(gbControlListaExpresion), gbGrupoCampo, frmPerfil.NombreReporte, 0)
+            AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), frmPerfil.NombreReporte, 0)
             CargarValoresCondiciones()
             If Not frmPerfil.NombreReporte = String.Empty Then CargarFiltros()
         Else

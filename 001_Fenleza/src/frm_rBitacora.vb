@@ -25,7 +25,7 @@ Partial Public Class frm_rBitacora
         Me.TerminarCarga(False)
         Me.ObtenerPanelCabecera().Height = 65
         AppGlobals.BuildSidebarPanel(Me.ObtenerPanelCabecera(), 1)
-        AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls.Item("lblTitulo"), "txt_NombreArchivo", Me.mPerfilReporte.NombreReporte, 0)
+        AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls.Item(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), Me.mPerfilReporte.NombreReporte, 0)
         Me.OcultarConfig()
     End Sub
 
@@ -782,7 +782,7 @@ Partial Public Class frm_rBitacora
         ' window is opened with the report ID made negative; its Cargar passes -1 * Indice back to
         ' CargarReporte, so report 25 opens as index -25 and loads 25 again.
         If Not HayReporte Then
-            AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls.Item("lblTitulo"), "txt_NombreArchivo", Me.mPerfilReporte.NombreReporte, 0)
+            AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls.Item(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), Me.mPerfilReporte.NombreReporte, 0)
             Me.RecargarListas()
             ' A query runs only when the profile carries a report name.
             If Me.mPerfilReporte.NombreReporte <> String.Empty Then

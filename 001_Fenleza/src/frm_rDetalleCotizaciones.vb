@@ -51,7 +51,7 @@ Public Class frm_rDetalleCotizaciones
         ObtenerPanelCabecera().Height = 65
         AppGlobals.BuildSidebarPanel(ObtenerPanelCabecera(), 1)
         ' mfrmPerfilReporte only exists after mPreparar(0), so this must stay after that call.
-        AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls("ocxClientes"), "ConfiguraciónSelección", mfrmPerfilReporte.NombreReporte, 0)
+        AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), mfrmPerfilReporte.NombreReporte, 0)
 
         OcultarConfig()
     End Sub
@@ -1169,7 +1169,7 @@ Public Class frm_rDetalleCotizaciones
     ''' </summary>
     Private Sub CambiarReporte(ByVal mNuevo As Boolean, ByVal mIndice As Long)
         If Not mNuevo Then
-            AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls("ocxClientes"), "ConfiguraciónSelección", mfrmPerfilReporte.NombreReporte, 0)
+            AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), mfrmPerfilReporte.NombreReporte, 0)
             RecargarListados()
             If mfrmPerfilReporte.NombreReporte <> String.Empty Then
                 obuFiltro_Aplicar()

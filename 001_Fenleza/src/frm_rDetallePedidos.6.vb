@@ -665,7 +665,7 @@ Partial Public Class frm_rDetallePedidos
 '------------------------------------------------------------------------------------------
         If Not quitar Then
 
-            AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls("cmbPerfilReporte"), Empresa, _reportProfile.NombreReporte, 0)
+            AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls(StringTable.GetString(-943674371)), StringTable.GetString(-943628425), _reportProfile.NombreReporte, 0)
 
             RefreshAll()
 

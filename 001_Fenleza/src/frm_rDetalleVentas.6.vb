@@ -28,7 +28,7 @@ Partial Public Class frm_rDetalleVentas
 
     If Not vCancelar Then
       'Cancela la línea del reporte -> Restaura el reporte.
-      AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls(dcNombreBotonesEstado.Estado.ToString), dcNombreBotonesEstado.RestaurarReporte.ToString, _reportProfile.NombreReporte, 0)
+      AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls(StringTable.GetString(-943674371)), StringTable.GetString(-943628425), _reportProfile.NombreReporte, 0)
       Call RefreshCommands()
 
       If _reportProfile.NombreReporte <> String.Empty Then

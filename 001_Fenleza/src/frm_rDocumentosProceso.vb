@@ -49,7 +49,7 @@ Partial Public Class frm_rDocumentosProceso
         AppGlobals.BuildSidebarPanel(Me.ObtenerPanelCabecera(), 1)
 
         ' mPerfil is created inside FiltrosSql, so this label can only be set after that call.
-        AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls("PanelReporte"), "EtiquetaReporte", mPerfil.NombreReporte, 0)
+        AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), mPerfil.NombreReporte, 0)
 
     End Sub
 
@@ -1478,7 +1478,7 @@ Partial Public Class frm_rDocumentosProceso
     ''' </summary>
     Private Sub Perfil_CambiarReporte(ByVal mBorrar As Boolean, ByVal mIndice As Long)
         If mBorrar = False Then
-            AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls("PanelReporte"), "EtiquetaReporte", mPerfil.NombreReporte, 0)
+            AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), mPerfil.NombreReporte, 0)
             Call RecargarComandos()
 
             If mPerfil.NombreReporte <> String.Empty Then

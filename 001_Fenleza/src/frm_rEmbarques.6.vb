@@ -352,7 +352,7 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
 
     Private Sub HandleReportResult(ByVal a As Boolean, ByVal e As Long)
         If a = False Then
-            SetPanelValue(ObtenerPanelCabecera().Controls("rpf_PerfilReporte~"), "rpf_Nombre", _reportProfile.NombreReporte, 0)
+            SetPanelValue(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), _reportProfile.NombreReporte, 0)
             RefreshLists()
             ' The shipments grid is reloaded only once a profile name is set.
             If _reportProfile.NombreReporte <> String.Empty Then

@@ -31,7 +31,7 @@ Public Class frm_rEventoServicio
         TerminarCarga(False)
         ObtenerPanelCabecera().Height = 65
         BuildSidebarPanel(ObtenerPanelCabecera(), 1)
-        SetPanelValue(ObtenerPanelCabecera().Controls.Item("rtvNombre"), "rtvTexto", PerfilReporte.NombreReporte, 0)
+        SetPanelValue(ObtenerPanelCabecera().Controls.Item(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), PerfilReporte.NombreReporte, 0)
         OcultarConfig()
     End Sub
 
@@ -788,7 +788,7 @@ Public Class frm_rEventoServicio
     ''' </summary>
     Private Sub CambiarReporte(ByVal Nuevo As Boolean, ByVal IndiceReporte As Long)
         If Not Nuevo Then
-            SetPanelValue(ObtenerPanelCabecera().Controls.Item("rtvNombre"), "rtvTexto", PerfilReporte.NombreReporte, 0)
+            SetPanelValue(ObtenerPanelCabecera().Controls.Item(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), PerfilReporte.NombreReporte, 0)
             Recargar()
             If PerfilReporte.NombreReporte <> String.Empty Then
                 Filtro()

@@ -44,7 +44,7 @@ Public Class frm_rInventarioResumen
 
         AppGlobals.BuildSidebarPanel(ObtenerPanelCabecera(), 1)
 
-        AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls.Item("ActividadActual"), "Text", frmConf.NombreReporte, 0)
+        AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls.Item(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), frmConf.NombreReporte, 0)
 
         OcultarConfig()
 
@@ -1232,7 +1232,7 @@ Public Class frm_rInventarioResumen
 
         If Not NuevaVentana Then
 
-            AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls.Item("ActividadActual"), "Text", frmConf.NombreReporte, 0)
+            AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls.Item(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), frmConf.NombreReporte, 0)
 
             RecargarListas()
 

@@ -340,7 +340,7 @@ Partial Public Class frm_rLaborVenta
   End Sub
   Private Sub ExportReport(ByVal bAccionTipo As Boolean, ByVal nReporte As Long)
     If bAccionTipo = False Then
-      AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls.Item("cmbMostrar"), Nombre, _reportProfile.NombreReporte, 0)
+      AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls.Item(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), _reportProfile.NombreReporte, 0)
 
       ' generar
       RefreshCommands()

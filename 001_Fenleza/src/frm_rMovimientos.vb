@@ -41,11 +41,11 @@ Public Class frm_rMovimientos
         MyBase.Cargar(mIndice, mEmpresa, Opcion1, Opcion2, Opcion3, Opcion4, mTipoObjetoPropietario, mLineaFlujoTrabajo)
         Call CargarControles(0)
         Call TerminarCarga(False)
-        ' The header panel is sized before BuildSidebarPanel fills it, and the "Reporte" item
+        ' The header panel is sized before BuildSidebarPanel fills it, and its title line
         ' needs Perfil, which CargarControles creates.
         Me.ObtenerPanelCabecera().Height = 65
         Call AppGlobals.BuildSidebarPanel(Me.ObtenerPanelCabecera(), 1)
-        Call AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls.Item("Reporte"), "Tag", Me.Perfil.NombreReporte, 0)
+        Call AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls.Item(StringTable.GetString(-943674371)), StringTable.GetString(-943628425), Me.Perfil.NombreReporte, 0)
         Me.ObtenerFichas().Hide()
     End Sub
 
@@ -959,7 +959,7 @@ Public Class frm_rMovimientos
     ''' </summary>
     Private Sub Perfil_CambiarReporte(ByVal Asig As Boolean, ByVal nuevo As Long)
         If Not Asig Then
-            Call AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls.Item("Reporte"), "Tag", Me.Perfil.NombreReporte, 0)
+            Call AppGlobals.SetPanelValue(Me.ObtenerPanelCabecera().Controls.Item(StringTable.GetString(-943674371)), StringTable.GetString(-943628425), Me.Perfil.NombreReporte, 0)
 
             Call Me.ActualizarControles()
             If Me.Perfil.NombreReporte <> "" Then

@@ -37,7 +37,7 @@ Partial Public Class frm_rOrdenesTrabajo
 
         Call AppGlobals.BuildSidebarPanel(ObtenerPanelCabecera(), 1)
 
-        Call AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls(cns_pnBarra), cns_btrPerfil, _reportProfile.NombreReporte, 0)
+        Call AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls(StringTable.GetString(-943674371)), StringTable.GetString(-943628425), _reportProfile.NombreReporte, 0)
 
         Call OcultarConfig()
 

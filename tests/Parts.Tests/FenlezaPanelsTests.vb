@@ -77,7 +77,7 @@ Public Class FenlezaPanelsTests
             Fenleza.AppGlobals.BuildSidebarPanel(ventana.ObtenerPanelCabecera(), 3)
             Dim cabecera As Control = ventana.ObtenerPanelCabecera().Controls(Fenleza.StringDecoder.GetString(-943674371))
             Fenleza.AppGlobals.FillClientPanel(cabecera, New DrataLor.Estructuras.celCliente With {.RazonSocial = "Cliente", .CodigoCliente = "C1", .NombreComercial = "Tienda", .RFC = ""})
-            Assert.Equal("Cliente", cabecera.Controls("LBLBTituloRazonSocial").Text)
+            Assert.Equal("Cliente", cabecera.Controls("LB" & Fenleza.StringDecoder.GetString(-943628425)).Text)
             Assert.Equal("C1 - Tienda", cabecera.Controls("LBLBTituloLinea2").Text)
         End Using
     End Sub
