@@ -82,4 +82,24 @@ Public Class FenlezaPanelsTests
         End Using
     End Sub
 
+    ' A product window's name and code boxes (frm_alPaquete's, under the names its designer gives)
+    ' reach the title and second lines of the header its Cargar builds, through
+    ' frm_bsProductoServicio.CambiarTitulo, as the report windows' titles reach the title line.
+    <Fact>
+    Public Sub ProductWindowTitleReachesItsHeaderLines()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Using paquete As New Fenleza.frm_alPaquete
+            FormTimers.StopTimers(paquete)
+            Fenleza.AppGlobals.BuildSidebarPanel(paquete.ObtenerPanelCabecera(), 2)
+            paquete.DescriptionTextBox.Text = "Paquete de prueba"
+            paquete.CodeTextBox.Text = "PQ1"
+            Dim cambiarTitulo = GetType(Fenleza.frm_bsProductoServicio).GetMethod("CambiarTitulo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            cambiarTitulo.Invoke(paquete, {paquete.DescriptionTextBox})
+            cambiarTitulo.Invoke(paquete, {paquete.CodeTextBox})
+            Dim cabecera As Control = paquete.ObtenerPanelCabecera().Controls(Fenleza.StringDecoder.GetString(-943674371))
+            Assert.Equal("Paquete de prueba", cabecera.Controls("LB" & Fenleza.StringDecoder.GetString(-943628425)).Text)
+            Assert.Equal("PQ1", cabecera.Controls("LBLBTituloLinea2").Text)
+        End Using
+    End Sub
+
 End Class
