@@ -59,7 +59,7 @@ Partial Class FollowUpForm
         Me.FollowUpHost.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.FollowUpHost.Controls.Add(Me.FollowUpControl)
         Me.FollowUpHost.Location = New System.Drawing.Point(35, 162)
-        Me.FollowUpHost.Name = "flpDatosLaborVenta"
+        Me.FollowUpHost.Name = StringDecoder.GetString(-943684543)
         Me.FollowUpHost.Size = New System.Drawing.Size(209, 133)
         Me.FollowUpHost.TabIndex = 8
         '
@@ -68,7 +68,7 @@ Partial Class FollowUpForm
         Me.DetailPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.DetailPanel.Controls.Add(Me.ItemPanelOne)
         Me.DetailPanel.Location = New System.Drawing.Point(325, 75)
-        Me.DetailPanel.Name = "psVisita"
+        Me.DetailPanel.Name = StringDecoder.GetString(-943684102)
         Me.DetailPanel.Size = New System.Drawing.Size(200, 220)
         Me.DetailPanel.TabIndex = 9
         '
@@ -139,7 +139,7 @@ Partial Class FollowUpForm
         Me.ListPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.ListPanel.Controls.Add(Me.ItemPanelTwo)
         Me.ListPanel.Location = New System.Drawing.Point(475, 300)
-        Me.ListPanel.Name = "pnlPaso2"
+        Me.ListPanel.Name = StringDecoder.GetString(-943684803)
         Me.ListPanel.Size = New System.Drawing.Size(200, 176)
         Me.ListPanel.TabIndex = 18
         '
@@ -157,7 +157,7 @@ Partial Class FollowUpForm
         Me.FooterPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.FooterPanel.Controls.Add(Me.TaskPanel)
         Me.FooterPanel.Location = New System.Drawing.Point(282, 326)
-        Me.FooterPanel.Name = "pnlFechaVisita"
+        Me.FooterPanel.Name = StringDecoder.GetString(-943684837)
         Me.FooterPanel.Size = New System.Drawing.Size(200, 194)
         Me.FooterPanel.TabIndex = 19
         '

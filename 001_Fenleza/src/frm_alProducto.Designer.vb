@@ -148,7 +148,7 @@ Partial Class frm_alProducto
         Me.GetContentPanel().Controls.Add(Me.GetHeaderPanel())
         Me.GetContentPanel().Controls.Add(Me.GetActionToolStrip())
         Me.GetContentPanel().Location = New System.Drawing.Point(52, 115)
-        Me.GetContentPanel().Name = "pnlAlta"
+        Me.GetContentPanel().Name = StringDecoder.GetString(-943664085)
         Me.GetContentPanel().Size = New System.Drawing.Size(675, 421)
         Me.GetContentPanel().TabIndex = 11
         '
@@ -270,7 +270,7 @@ Partial Class frm_alProducto
         Me.GetFooterPanel().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.GetFooterPanel().Controls.Add(Me.GetSidePanel())
         Me.GetFooterPanel().Location = New System.Drawing.Point(214, 61)
-        Me.GetFooterPanel().Name = "Panel7"
+        Me.GetFooterPanel().Name = StringDecoder.GetString(-943684102)
         Me.GetFooterPanel().Size = New System.Drawing.Size(505, 306)
         Me.GetFooterPanel().TabIndex = 8
         '
@@ -462,7 +462,7 @@ Partial Class frm_alProducto
         Me.GetPricePanel().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.GetPricePanel().Controls.Add(Me.GetTaxPanel())
         Me.GetPricePanel().Location = New System.Drawing.Point(17, 152)
-        Me.GetPricePanel().Name = "Panel9"
+        Me.GetPricePanel().Name = StringDecoder.GetString(-943684803)
         Me.GetPricePanel().Size = New System.Drawing.Size(582, 523)
         Me.GetPricePanel().TabIndex = 9
         '
@@ -711,7 +711,7 @@ Partial Class frm_alProducto
         Me.GetReferencePanel().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.GetReferencePanel().Controls.Add(Me.GetActionPanel())
         Me.GetReferencePanel().Location = New System.Drawing.Point(15, 171)
-        Me.GetReferencePanel().Name = "Panel11"
+        Me.GetReferencePanel().Name = StringDecoder.GetString(-943684837)
         Me.GetReferencePanel().Size = New System.Drawing.Size(745, 254)
         Me.GetReferencePanel().TabIndex = 10
         '
@@ -760,7 +760,7 @@ Partial Class frm_alProducto
         Me.GetPanel01().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.GetPanel01().Controls.Add(Me.GetPanel02())
         Me.GetPanel01().Location = New System.Drawing.Point(80, 41)
-        Me.GetPanel01().Name = "pnlAyuda"
+        Me.GetPanel01().Name = StringDecoder.GetString(-943684543)
         Me.GetPanel01().Size = New System.Drawing.Size(706, 491)
         Me.GetPanel01().TabIndex = 7
         Me.GetPanel01().Visible = False
@@ -1133,7 +1133,7 @@ Partial Class frm_alProducto
         Me.GetPanel03().Controls.Add(Me.GetFilterPanel())
         Me.GetPanel03().Controls.Add(Me.GetPanel05())
         Me.GetPanel03().Location = New System.Drawing.Point(74, 367)
-        Me.GetPanel03().Name = "Panel14"
+        Me.GetPanel03().Name = StringDecoder.GetString(-943658884)
         Me.GetPanel03().Size = New System.Drawing.Size(689, 103)
         Me.GetPanel03().TabIndex = 14
         '
@@ -1211,7 +1211,7 @@ Partial Class frm_alProducto
         Me.GetPanel04().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.GetPanel04().Controls.Add(Me.GetDocumentation01())
         Me.GetPanel04().Location = New System.Drawing.Point(224, 65)
-        Me.GetPanel04().Name = "Panel16"
+        Me.GetPanel04().Name = StringDecoder.GetString(-943664118)
         Me.GetPanel04().Size = New System.Drawing.Size(494, 250)
         Me.GetPanel04().TabIndex = 23
         '

@@ -96,7 +96,7 @@ Partial Class frm_alServicio
         Me.Panel1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.Panel1.Controls.Add(Me.Panel2)
         Me.Panel1.Location = New System.Drawing.Point(155, 67)
-        Me.Panel1.Name = "pnlGeneral"
+        Me.Panel1.Name = StringDecoder.GetString(-943684543)
         Me.Panel1.Size = New System.Drawing.Size(734, 382)
         Me.Panel1.TabIndex = 8
         Me.Panel1.Visible = False
@@ -420,7 +420,7 @@ Partial Class frm_alServicio
         Me.Panel3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.Panel3.Controls.Add(Me.Panel6)
         Me.Panel3.Location = New System.Drawing.Point(39, 56)
-        Me.Panel3.Name = "Label18"
+        Me.Panel3.Name = StringDecoder.GetString(-943684102)
         Me.Panel3.Size = New System.Drawing.Size(759, 384)
         Me.Panel3.TabIndex = 9
         '
@@ -592,7 +592,7 @@ Partial Class frm_alServicio
         Me.Panel4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.Panel4.Controls.Add(Me.Panel5)
         Me.Panel4.Location = New System.Drawing.Point(35, 87)
-        Me.Panel4.Name = "Label22"
+        Me.Panel4.Name = StringDecoder.GetString(-943684837)
         Me.Panel4.Size = New System.Drawing.Size(745, 251)
         Me.Panel4.TabIndex = 11
         '
@@ -650,7 +650,7 @@ Partial Class frm_alServicio
         Me.HeaderPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.HeaderPanel.Controls.Add(Me.Documentation)
         Me.HeaderPanel.Location = New System.Drawing.Point(270, 465)
-        Me.HeaderPanel.Name = "Panel4"
+        Me.HeaderPanel.Name = StringDecoder.GetString(-943664118)
         Me.HeaderPanel.Size = New System.Drawing.Size(200, 100)
         Me.HeaderPanel.TabIndex = 24
         '
@@ -777,7 +777,7 @@ Partial Class frm_alServicio
         Me.FilterPanel.Controls.Add(Me.DetailPanel)
         Me.FilterPanel.Controls.Add(Me.ButtonPanel)
         Me.FilterPanel.Location = New System.Drawing.Point(59, 350)
-        Me.FilterPanel.Name = "GroupBox2"
+        Me.FilterPanel.Name = StringDecoder.GetString(-943658884)
         Me.FilterPanel.Size = New System.Drawing.Size(689, 103)
         Me.FilterPanel.TabIndex = 26
         '

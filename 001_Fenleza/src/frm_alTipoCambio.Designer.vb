@@ -40,7 +40,7 @@ Partial Class frm_alTipoCambio
         Me.PnlContenedor.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.PnlContenedor.Controls.Add(Me.PnlDetalle)
         Me.PnlContenedor.Location = New System.Drawing.Point(27, 65)
-        Me.PnlContenedor.Name = "Lp_Cargando"
+        Me.PnlContenedor.Name = StringDecoder.GetString(-943684543)
         Me.PnlContenedor.Size = New System.Drawing.Size(578, 151)
         Me.PnlContenedor.TabIndex = 8
         Me.PnlContenedor.Visible = False

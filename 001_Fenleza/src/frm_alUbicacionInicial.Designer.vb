@@ -35,7 +35,7 @@ Partial Class frm_alUbicacionInicial
         Me.grpDatosFicha.Controls.Add(Me.Captura)
         Me.grpDatosFicha.Controls.Add(Me.Panel1)
         Me.grpDatosFicha.Location = New System.Drawing.Point(185, 117)
-        Me.grpDatosFicha.Name = "grpDatosFicha"
+        Me.grpDatosFicha.Name = StringDecoder.GetString(-943684543)
         Me.grpDatosFicha.Padding = New System.Windows.Forms.Padding(10)
         Me.grpDatosFicha.Size = New System.Drawing.Size(429, 231)
         Me.grpDatosFicha.TabIndex = 9

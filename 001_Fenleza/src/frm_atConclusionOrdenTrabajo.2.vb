@@ -103,7 +103,7 @@ Partial Class frm_atConclusionOrdenTrabajo
         Me.GetPanel01().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.GetPanel01().Controls.Add(Me.GetPanel02())
         Me.GetPanel01().Location = New System.Drawing.Point(54, 70)
-        Me.GetPanel01().Name = "obxPanelEncabezado"
+        Me.GetPanel01().Name = StringDecoder.GetString(-943684543)
         Me.GetPanel01().Padding = New System.Windows.Forms.Padding(10)
         ' The single border uses 1 pixel per side and the padding 10 per side. The filled child
         ' therefore gets 696 - 2 - 20 = 674 by 539 - 2 - 20 = 517, which is the size given to
@@ -730,7 +730,7 @@ Partial Class frm_atConclusionOrdenTrabajo
         Me.GetSecondaryPanel().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.GetSecondaryPanel().Controls.Add(Me.GetPrimaryDetailGrid())
         Me.GetSecondaryPanel().Location = New System.Drawing.Point(779, 81)
-        Me.GetSecondaryPanel().Name = "obxPanel_Firma_JefeServicio"
+        Me.GetSecondaryPanel().Name = StringDecoder.GetString(-943684837)
         Me.GetSecondaryPanel().Size = New System.Drawing.Size(200, 100)
         Me.GetSecondaryPanel().TabIndex = 27
         '
@@ -748,7 +748,7 @@ Partial Class frm_atConclusionOrdenTrabajo
         Me.GetDetailPanel().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.GetDetailPanel().Controls.Add(Me.GetSecondaryDetailGrid())
         Me.GetDetailPanel().Location = New System.Drawing.Point(769, 352)
-        Me.GetDetailPanel().Name = "obxPanel_Firma_Analista"
+        Me.GetDetailPanel().Name = StringDecoder.GetString(-943684803)
         Me.GetDetailPanel().Size = New System.Drawing.Size(200, 100)
         Me.GetDetailPanel().TabIndex = 25
         '
@@ -766,7 +766,7 @@ Partial Class frm_atConclusionOrdenTrabajo
         Me.GetFooterPanel().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.GetFooterPanel().Controls.Add(Me.GetTertiaryDetailGrid())
         Me.GetFooterPanel().Location = New System.Drawing.Point(756, 215)
-        Me.GetFooterPanel().Name = "obxPanel_Firma_Orden_Trabajo"
+        Me.GetFooterPanel().Name = StringDecoder.GetString(-943684102)
         Me.GetFooterPanel().Size = New System.Drawing.Size(200, 100)
         Me.GetFooterPanel().TabIndex = 26
         '

@@ -105,7 +105,7 @@ Partial Class frm_atTicketAtencion
         Me.pnPartidas.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnPartidas.Controls.Add(Me.PanelSecond)
         Me.pnPartidas.Location = New System.Drawing.Point(12, 87)
-        Me.pnPartidas.Name = "pnPartidas"
+        Me.pnPartidas.Name = StringDecoder.GetString(-943684543)
         Me.pnPartidas.Padding = New System.Windows.Forms.Padding(10)
         Me.pnPartidas.Size = New System.Drawing.Size(1078, 474)
         Me.pnPartidas.TabIndex = 0
@@ -765,7 +765,7 @@ Partial Class frm_atTicketAtencion
         Me.TopPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TopPanel.Controls.Add(Me.TopObjectPanel)
         Me.TopPanel.Location = New System.Drawing.Point(25, 107)
-        Me.TopPanel.Name = "pnContenedorControles_A_A"
+        Me.TopPanel.Name = StringDecoder.GetString(-943664085)
         Me.TopPanel.Size = New System.Drawing.Size(489, 46)
         Me.TopPanel.TabIndex = 27
         '
@@ -783,7 +783,7 @@ Partial Class frm_atTicketAtencion
         Me.MiddlePanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.MiddlePanel.Controls.Add(Me.MiddleObjectPanel)
         Me.MiddlePanel.Location = New System.Drawing.Point(25, 283)
-        Me.MiddlePanel.Name = "pnContenedorControles_B_A"
+        Me.MiddlePanel.Name = StringDecoder.GetString(-943658884)
         Me.MiddlePanel.Size = New System.Drawing.Size(489, 57)
         Me.MiddlePanel.TabIndex = 27
         '
@@ -801,7 +801,7 @@ Partial Class frm_atTicketAtencion
         Me.BottomPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.BottomPanel.Controls.Add(Me.BottomObjectPanel)
         Me.BottomPanel.Location = New System.Drawing.Point(26, 178)
-        Me.BottomPanel.Name = "pnContenedorControles_A_2"
+        Me.BottomPanel.Name = StringDecoder.GetString(-943664118)
         Me.BottomPanel.Size = New System.Drawing.Size(489, 46)
         Me.BottomPanel.TabIndex = 27
         '

@@ -170,7 +170,7 @@ Partial Class frm_clHerramientas
         Me.pnImportaciones.Controls.Add(Me.ThirdPanel)
         Me.pnImportaciones.Controls.Add(Me.lblTablasBorradas)
         Me.pnImportaciones.Location = New System.Drawing.Point(777, 87)
-        Me.pnImportaciones.Name = "pnImportaciones"
+        Me.pnImportaciones.Name = StringDecoder.GetString(-943684102)
         Me.pnImportaciones.Size = New System.Drawing.Size(203, 178)
         Me.pnImportaciones.TabIndex = 10
         '
@@ -723,7 +723,7 @@ Partial Class frm_clHerramientas
         Me.pnCapturas.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnCapturas.Controls.Add(Me.gbArchivosCodigos)
         Me.pnCapturas.Location = New System.Drawing.Point(237, 466)
-        Me.pnCapturas.Name = "pnCapturas"
+        Me.pnCapturas.Name = StringDecoder.GetString(-943684837)
         Me.pnCapturas.Size = New System.Drawing.Size(217, 45)
         Me.pnCapturas.TabIndex = 11
         '
@@ -920,7 +920,7 @@ Partial Class frm_clHerramientas
         Me.pnDepuraciones.Controls.Add(Me.pnDatosDepuracion)
         Me.pnDepuraciones.Controls.Add(Me.lblConsultaSIP)
         Me.pnDepuraciones.Location = New System.Drawing.Point(749, 473)
-        Me.pnDepuraciones.Name = "pnDepuraciones"
+        Me.pnDepuraciones.Name = StringDecoder.GetString(-943684803)
         Me.pnDepuraciones.Size = New System.Drawing.Size(172, 113)
         Me.pnDepuraciones.TabIndex = 11
         '
@@ -1059,7 +1059,7 @@ Partial Class frm_clHerramientas
         Me.SecondPanel.Controls.Add(Me.DataGrid)
         Me.SecondPanel.Controls.Add(Me.ToolStrip)
         Me.SecondPanel.Location = New System.Drawing.Point(807, 240)
-        Me.SecondPanel.Name = "lblEspacioLibreHDD"
+        Me.SecondPanel.Name = StringDecoder.GetString(-943684543)
         Me.SecondPanel.Size = New System.Drawing.Size(98, 59)
         Me.SecondPanel.TabIndex = 11
         '
@@ -1112,7 +1112,7 @@ Partial Class frm_clHerramientas
         '
         Me.FourthPanel.Controls.Add(Me.pnDepuracionInicial)
         Me.FourthPanel.Location = New System.Drawing.Point(788, 354)
-        Me.FourthPanel.Name = "pnImportaciones1"
+        Me.FourthPanel.Name = StringDecoder.GetString(-943664085)
         Me.FourthPanel.Size = New System.Drawing.Size(222, 62)
         Me.FourthPanel.TabIndex = 19
         '
@@ -1152,7 +1152,7 @@ Partial Class frm_clHerramientas
         Me.SeventhPanel.Controls.Add(Me.FooterPanel)
         Me.SeventhPanel.Controls.Add(Me.MainPanel)
         Me.SeventhPanel.Location = New System.Drawing.Point(10, 87)
-        Me.SeventhPanel.Name = "pnDatosEliminacionNOFIs"
+        Me.SeventhPanel.Name = StringDecoder.GetString(-943664118)
         Me.SeventhPanel.Size = New System.Drawing.Size(670, 340)
         Me.SeventhPanel.TabIndex = 20
         Me.SeventhPanel.Visible = False

@@ -42,7 +42,7 @@ Partial Class frm_clProductoCompetencia
         '
         Me.Panel1.Controls.Add(Me.pnlContainer)
         Me.Panel1.Location = New System.Drawing.Point(25, 51)
-        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Name = StringDecoder.GetString(-943684543)
         Me.Panel1.Size = New System.Drawing.Size(651, 256)
         Me.Panel1.TabIndex = 8
         '

@@ -67,7 +67,7 @@ Partial Class frm_crContacto
         Me.MainPanel.Controls.Add(Me.ContentPanel)
         Me.MainPanel.Controls.Add(Me.HeaderPanel)
         Me.MainPanel.Location = New System.Drawing.Point(52, 64)
-        Me.MainPanel.Name = "MainPanel"
+        Me.MainPanel.Name = StringDecoder.GetString(-943684543)
         Me.MainPanel.Size = New System.Drawing.Size(713, 376)
         Me.MainPanel.TabIndex = 8
         '

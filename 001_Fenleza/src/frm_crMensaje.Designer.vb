@@ -29,7 +29,7 @@ Partial Class frm_crMensaje
         Me.PN_Fondo.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.PN_Fondo.Controls.Add(Me.ucFrmCorreo)
         Me.PN_Fondo.Location = New System.Drawing.Point(160, 195)
-        Me.PN_Fondo.Name = "PN_Fondo"
+        Me.PN_Fondo.Name = StringDecoder.GetString(-943684543)
         Me.PN_Fondo.Size = New System.Drawing.Size(478, 203)
         Me.PN_Fondo.TabIndex = 7
         '

@@ -61,7 +61,7 @@ Partial Class frm_dcPagoAplicar
         Me.pnCambiarFecha.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnCambiarFecha.Controls.Add(Me.pnCliente)
         Me.pnCambiarFecha.Location = New System.Drawing.Point(210, 29)
-        Me.pnCambiarFecha.Name = "pnCambiarFecha"
+        Me.pnCambiarFecha.Name = StringDecoder.GetString(-943684543)
         Me.pnCambiarFecha.Size = New System.Drawing.Size(662, 387)
         Me.pnCambiarFecha.TabIndex = 17
         Me.pnCambiarFecha.Visible = False

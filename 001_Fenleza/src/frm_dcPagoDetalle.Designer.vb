@@ -36,7 +36,7 @@ Partial Class frm_dcPagoDetalle
         Me.Pnl_AutomaticoContenedor.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.Pnl_AutomaticoContenedor.Controls.Add(Me.Pnl_Automatico)
         Me.Pnl_AutomaticoContenedor.Location = New System.Drawing.Point(228, 44)
-        Me.Pnl_AutomaticoContenedor.Name = "Pnl_AutomaticoContenedor"
+        Me.Pnl_AutomaticoContenedor.Name = StringDecoder.GetString(-943684543)
         Me.Pnl_AutomaticoContenedor.Size = New System.Drawing.Size(511, 275)
         Me.Pnl_AutomaticoContenedor.TabIndex = 8
         '

@@ -42,7 +42,7 @@ Partial Class frm_srCondicionContrato
         Me.pnlDatos.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlDatos.Controls.Add(Me.pnlContenido)
         Me.pnlDatos.Location = New System.Drawing.Point(493, 56)
-        Me.pnlDatos.Name = "pnlDatos"
+        Me.pnlDatos.Name = StringDecoder.GetString(-943684543)
         Me.pnlDatos.Size = New System.Drawing.Size(718, 411)
         Me.pnlDatos.TabIndex = 8
         '
@@ -71,7 +71,7 @@ Partial Class frm_srCondicionContrato
         Me.pnlCondiciones.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlCondiciones.Controls.Add(Me.pnlSeries)
         Me.pnlCondiciones.Location = New System.Drawing.Point(25, 158)
-        Me.pnlCondiciones.Name = "pnlCondiciones"
+        Me.pnlCondiciones.Name = StringDecoder.GetString(-943684102)
         Me.pnlCondiciones.Size = New System.Drawing.Size(529, 100)
         Me.pnlCondiciones.TabIndex = 9
         '
@@ -100,7 +100,7 @@ Partial Class frm_srCondicionContrato
         Me.pnlBoton.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlBoton.Controls.Add(Me.btnProductosSeries1)
         Me.pnlBoton.Location = New System.Drawing.Point(201, 340)
-        Me.pnlBoton.Name = "pnlBoton"
+        Me.pnlBoton.Name = StringDecoder.GetString(-943684803)
         Me.pnlBoton.Size = New System.Drawing.Size(200, 100)
         Me.pnlBoton.TabIndex = 23
         '
@@ -124,7 +124,7 @@ Partial Class frm_srCondicionContrato
         '
         Me.pnlMedio.Controls.Add(Me.capCliente)
         Me.pnlMedio.Location = New System.Drawing.Point(69, 302)
-        Me.pnlMedio.Name = "pnlMedio"
+        Me.pnlMedio.Name = StringDecoder.GetString(-943664085)
         Me.pnlMedio.Size = New System.Drawing.Size(200, 100)
         Me.pnlMedio.TabIndex = 25
         '

@@ -89,7 +89,7 @@ Partial Class frm_srContrato
         Me.pnlGeneral.Controls.Add(Me.pnlOpcionesIconos)
         Me.pnlGeneral.Controls.Add(Me.pnlPrincipal)
         Me.pnlGeneral.Location = New System.Drawing.Point(61, 113)
-        Me.pnlGeneral.Name = "pnlGeneral"
+        Me.pnlGeneral.Name = StringDecoder.GetString(-943684543)
         Me.pnlGeneral.Padding = New System.Windows.Forms.Padding(10)
         Me.pnlGeneral.Size = New System.Drawing.Size(713, 397)
         Me.pnlGeneral.TabIndex = 7
@@ -339,7 +339,7 @@ Partial Class frm_srContrato
         Me.pnlDetalle.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlDetalle.Controls.Add(Me.ocxFichasDetalleVentana)
         Me.pnlDetalle.Location = New System.Drawing.Point(217, 48)
-        Me.pnlDetalle.Name = "pnlDetalle"
+        Me.pnlDetalle.Name = StringDecoder.GetString(-943684803)
         Me.pnlDetalle.Size = New System.Drawing.Size(200, 100)
         Me.pnlDetalle.TabIndex = 23
         '

@@ -100,7 +100,7 @@ Partial Public Class frm_srServicioNumeroSerie
         GetMainPanel2().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         GetMainPanel2().Controls.Add(GetSecondaryPanel())
         GetMainPanel2().Location = New System.Drawing.Point(56, 95)
-        GetMainPanel2().Name = "pnlDatos"
+        GetMainPanel2().Name = StringDecoder.GetString(-943684543)
         GetMainPanel2().Size = New System.Drawing.Size(839, 419)
         GetMainPanel2().TabIndex = 7
         '
@@ -623,7 +623,7 @@ Partial Public Class frm_srServicioNumeroSerie
         GetFooterPanel().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         GetFooterPanel().Controls.Add(GetProfile())
         GetFooterPanel().Location = New System.Drawing.Point(720, 283)
-        GetFooterPanel().Name = "pnlCliente"
+        GetFooterPanel().Name = StringDecoder.GetString(-943684102)
         GetFooterPanel().Size = New System.Drawing.Size(200, 100)
         GetFooterPanel().TabIndex = 8
         '
@@ -641,7 +641,7 @@ Partial Public Class frm_srServicioNumeroSerie
         GetToolbarPanel2().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         GetToolbarPanel2().Controls.Add(GetAvailableScheduleControl())
         GetToolbarPanel2().Location = New System.Drawing.Point(446, 269)
-        GetToolbarPanel2().Name = "pnlPersonal"
+        GetToolbarPanel2().Name = StringDecoder.GetString(-943684803)
         GetToolbarPanel2().Size = New System.Drawing.Size(200, 100)
         GetToolbarPanel2().TabIndex = 9
         '
@@ -670,7 +670,7 @@ Partial Public Class frm_srServicioNumeroSerie
         GetFilterPanel().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         GetFilterPanel().Controls.Add(GetInfoProvider())
         GetFilterPanel().Location = New System.Drawing.Point(805, 108)
-        GetFilterPanel().Name = "pnlEstado"
+        GetFilterPanel().Name = StringDecoder.GetString(-943684837)
         GetFilterPanel().Size = New System.Drawing.Size(200, 100)
         GetFilterPanel().TabIndex = 23
         '
@@ -688,7 +688,7 @@ Partial Public Class frm_srServicioNumeroSerie
         GetContainerPanel().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         GetContainerPanel().Controls.Add(GetDetailGrid())
         GetContainerPanel().Location = New System.Drawing.Point(62, 232)
-        GetContainerPanel().Name = "lblMotivo"
+        GetContainerPanel().Name = StringDecoder.GetString(-943664085)
         GetContainerPanel().Size = New System.Drawing.Size(304, 86)
         GetContainerPanel().TabIndex = 24
         '
@@ -734,7 +734,7 @@ Partial Public Class frm_srServicioNumeroSerie
         GetSidePanel().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         GetSidePanel().Controls.Add(GetDataSource())
         GetSidePanel().Location = New System.Drawing.Point(251, 46)
-        GetSidePanel().Name = "pnlGenerales"
+        GetSidePanel().Name = StringDecoder.GetString(-943664118)
         GetSidePanel().Size = New System.Drawing.Size(510, 168)
         GetSidePanel().TabIndex = 25
         '
@@ -753,7 +753,7 @@ Partial Public Class frm_srServicioNumeroSerie
         GetBottomPanel().Controls.Add(GetValueSource())
         GetBottomPanel().Controls.Add(GetMainPanel())
         GetBottomPanel().Location = New System.Drawing.Point(670, 41)
-        GetBottomPanel().Name = "pnlTipo"
+        GetBottomPanel().Name = StringDecoder.GetString(-943658884)
         GetBottomPanel().Size = New System.Drawing.Size(200, 282)
         GetBottomPanel().TabIndex = 26
         '
@@ -823,7 +823,7 @@ Partial Public Class frm_srServicioNumeroSerie
         '
         GetSupervisorPanel().Controls.Add(GetValidationSource())
         GetSupervisorPanel().Location = New System.Drawing.Point(829, 2)
-        GetSupervisorPanel().Name = "pnlBuscador"
+        GetSupervisorPanel().Name = StringDecoder.GetString(-943663819)
         GetSupervisorPanel().Size = New System.Drawing.Size(200, 100)
         GetSupervisorPanel().TabIndex = 27
         '

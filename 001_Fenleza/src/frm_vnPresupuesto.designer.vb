@@ -85,7 +85,7 @@ Partial Class frm_vnPresupuesto
         Me.GetPanelHeader().Controls.Add(Me.GetPanelDetail())
         Me.GetPanelHeader().Controls.Add(Me.GetPanelGrid())
         Me.GetPanelHeader().Location = New System.Drawing.Point(684, 106)
-        Me.GetPanelHeader().Name = "pnEncabezado"
+        Me.GetPanelHeader().Name = StringDecoder.GetString(-943684102)
         Me.GetPanelHeader().Size = New System.Drawing.Size(523, 147)
         Me.GetPanelHeader().TabIndex = 8
         '
@@ -517,7 +517,7 @@ Partial Class frm_vnPresupuesto
         Me.GetPanelCapture().Controls.Add(Me.GetPanelPeriod())
         Me.GetPanelCapture().Controls.Add(Me.GetPanelSummary())
         Me.GetPanelCapture().Location = New System.Drawing.Point(0, 104)
-        Me.GetPanelCapture().Name = "pnDetallesIzquierda"
+        Me.GetPanelCapture().Name = StringDecoder.GetString(-943684543)
         Me.GetPanelCapture().Padding = New System.Windows.Forms.Padding(10)
         Me.GetPanelCapture().Size = New System.Drawing.Size(801, 430)
         Me.GetPanelCapture().TabIndex = 7
@@ -601,7 +601,7 @@ Partial Class frm_vnPresupuesto
         Me.GetDetailPanel().BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.GetDetailPanel().Controls.Add(Me.GetPaymentPanel())
         Me.GetDetailPanel().Location = New System.Drawing.Point(242, 161)
-        Me.GetDetailPanel().Name = "pnMensajes"
+        Me.GetDetailPanel().Name = StringDecoder.GetString(-943684803)
         Me.GetDetailPanel().Size = New System.Drawing.Size(374, 202)
         Me.GetDetailPanel().TabIndex = 23
         Me.GetDetailPanel().Visible = False
