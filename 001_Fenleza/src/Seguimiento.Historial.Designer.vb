@@ -28,7 +28,7 @@ Partial Class frm_clSeguimientoHistorial
         Me.pnlArticulos.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlArticulos.Controls.Add(Me.ctlHistorial)
         Me.pnlArticulos.Location = New System.Drawing.Point(256, 219)
-        Me.pnlArticulos.Name = "pnlArticulos"
+        Me.pnlArticulos.Name = StringDecoder.GetString(-943684543)
         Me.pnlArticulos.Size = New System.Drawing.Size(522, 213)
         Me.pnlArticulos.TabIndex = 7
         '

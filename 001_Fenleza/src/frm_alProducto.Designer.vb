@@ -1234,7 +1234,7 @@ Partial Class frm_alProducto
         Me.GetHeaderPanel2().Controls.Add(Me.GetValuePanel())
         Me.GetHeaderPanel2().Controls.Add(Me.GetCodePanel())
         Me.GetHeaderPanel2().Location = New System.Drawing.Point(10, 88)
-        Me.GetHeaderPanel2().Name = "pnlIdentificadores"
+        Me.GetHeaderPanel2().Name = StringDecoder.GetString(-943658720)
         Me.GetHeaderPanel2().Padding = New System.Windows.Forms.Padding(0, 5, 0, 0)
         Me.GetHeaderPanel2().Size = New System.Drawing.Size(460, 263)
         Me.GetHeaderPanel2().TabIndex = 24

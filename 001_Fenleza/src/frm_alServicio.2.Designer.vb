@@ -673,7 +673,7 @@ Partial Class frm_alServicio
         Me.LeftPanel.Controls.Add(Me.FooterPanel)
         Me.LeftPanel.Controls.Add(Me.GridPanel)
         Me.LeftPanel.Location = New System.Drawing.Point(418, 79)
-        Me.LeftPanel.Name = "Panel3"
+        Me.LeftPanel.Name = StringDecoder.GetString(-943658720)
         Me.LeftPanel.Padding = New System.Windows.Forms.Padding(10)
         Me.LeftPanel.Size = New System.Drawing.Size(273, 111)
         Me.LeftPanel.TabIndex = 25

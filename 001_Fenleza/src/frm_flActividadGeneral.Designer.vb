@@ -23,7 +23,7 @@ Partial Class frm_flActividadGeneral
         Me.pnl_principal.BackColor = System.Drawing.Color.White
         Me.pnl_principal.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnl_principal.Location = New System.Drawing.Point(0, 13)
-        Me.pnl_principal.Name = "pnl_principal"
+        Me.pnl_principal.Name = StringDecoder.GetString(-943684543)
         Me.pnl_principal.Padding = New System.Windows.Forms.Padding(10)
         Me.pnl_principal.Size = New System.Drawing.Size(798, 452)
         Me.pnl_principal.TabIndex = 7

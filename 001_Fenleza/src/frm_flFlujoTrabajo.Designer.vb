@@ -78,7 +78,7 @@ Partial Class frm_flFlujoTrabajo
       Me.PanelContent.Controls.Add(Me.PanelDivider)
       Me.PanelContent.Dock = System.Windows.Forms.DockStyle.Fill
       Me.PanelContent.Location = New System.Drawing.Point(0, 38)
-      Me.PanelContent.Name = "PanelContent"
+      Me.PanelContent.Name = StringDecoder.GetString(-943684543)
       Me.PanelContent.Size = New System.Drawing.Size(798, 427)
       Me.PanelContent.TabIndex = 7
       '
