@@ -759,7 +759,7 @@ Partial Class frm_atOrdenTrabajo
         Me.ClientPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.ClientPanel.Controls.Add(Me.ShipmentPanel)
         Me.ClientPanel.Location = New System.Drawing.Point(28, 129)
-        Me.ClientPanel.Name = StringDecoder.GetString(-943664118)
+        Me.ClientPanel.Name = StringDecoder.GetString(-943658884)
         Me.ClientPanel.Size = New System.Drawing.Size(200, 172)
         Me.ClientPanel.TabIndex = 24
         '
@@ -777,7 +777,7 @@ Partial Class frm_atOrdenTrabajo
         Me.FooterPanel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.FooterPanel.Controls.Add(Me.InvoicePanel)
         Me.FooterPanel.Location = New System.Drawing.Point(29, 308)
-        Me.FooterPanel.Name = StringDecoder.GetString(-943658884)
+        Me.FooterPanel.Name = StringDecoder.GetString(-943664118)
         Me.FooterPanel.Size = New System.Drawing.Size(200, 172)
         Me.FooterPanel.TabIndex = 24
         '
