@@ -691,7 +691,7 @@ Public Class frm_acActividad
                     AppGlobals.OpenFormByName("frm_Compra", Empresa, LineaFlujoTrabajo.IndiceDocumentoModelo, LineaFlujoTrabajo.TipoDocumentoModelo, 0, 0, 0, dcTipoObjeto.ClienteGeneral, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
 
                 Case dcTipoObjeto.Recepcion
-                    AppGlobals.OpenFormByName("frm_Recepcion", Empresa, LineaFlujoTrabajo.IndiceDocumentoModelo, LineaFlujoTrabajo.TipoDocumentoModelo, 0, 0, 0, dcTipoObjeto.ClienteGeneral, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName("frm_Recepcion", Empresa, LineaFlujoTrabajo.IndiceDocumentoModelo, LineaFlujoTrabajo.TipoDocumentoModelo, 0, 0, 0, dcTipoObjeto.ClienteGeneral, LineaFlujoTrabajo, Nothing, Nothing, Nothing, False, 0, 0, 0)
 
                 Case dcTipoObjeto.FacturaProveedor
                     AppGlobals.OpenFormByName("frm_FacturaProveedor", Empresa, LineaFlujoTrabajo.IndiceDocumentoModelo, LineaFlujoTrabajo.TipoDocumentoModelo, 0, 0, 0, dcTipoObjeto.ClienteGeneral, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
