@@ -72,7 +72,7 @@ Partial Friend NotInheritable Class FollowUpForm
         MostrarBotonesFicha(Boton)
         MostrarMenuBotonFicha(Boton)
 
-        Dim c As Control = ObtenerPanelPrincipal().Controls("flpDatosLaborVenta")
+        Dim c As Control = ObtenerPanelPrincipal().Controls(StringDecoder.GetString(-943684137))
 
         ' Tabs: 1 is the follow-up control, 2 is sales, 3 is visits, 4 is agenda history. Filters
         ' and records are reloaded on every click.
@@ -134,7 +134,7 @@ Partial Friend NotInheritable Class FollowUpForm
             Me.MostrarGuardar(False)
             Me.accBoton.Tag = String.Empty
             ObtenerFichas().BringToFront()
-            ObtenerPanelPrincipal().Controls("flpDatosLaborVenta").BringToFront()
+            ObtenerPanelPrincipal().Controls(StringDecoder.GetString(-943684137)).BringToFront()
             ' These two labels move from HeaderPanel to the form itself; NotificationLabel stays
             ' in HeaderPanel.
             Me.TitleLabel.Parent = Me

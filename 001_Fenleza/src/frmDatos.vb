@@ -168,9 +168,9 @@ Partial Public Class frmDatos
         _panelContenidoFicha = New Panel
         With _panelContenidoFicha
             .Dock = DockStyle.Fill
-            ' The name "fraGeneral" is looked up by string in ActulizacionVisibleDetener and
-            ' FichaClick, so renaming it breaks those lookups.
-            .Name = "fraGeneral"
+            ' ActulizacionVisibleDetener, FichaClick and the record windows look it up under this
+            ' name, so renaming it breaks those lookups.
+            .Name = StringDecoder.GetString(-943684137)
             .Padding = New Padding(10)
             .TabIndex = 0
         End With
@@ -265,9 +265,9 @@ Partial Public Class frmDatos
         'Ocultamos todos los paneles excepto el seleccionado
         Dim mResultado As Control
 
-        mResultado = Me.PanelPrincipal.Controls("fraGeneral").Controls(NombresFicha(CInt(IndiceContenido) - 1))
+        mResultado = Me.PanelPrincipal.Controls(StringDecoder.GetString(-943684137)).Controls(NombresFicha(CInt(IndiceContenido) - 1))
 
-        For Each mResultado1 As Control In Me.PanelPrincipal.Controls("fraGeneral").Controls
+        For Each mResultado1 As Control In Me.PanelPrincipal.Controls(StringDecoder.GetString(-943684137)).Controls
             ' When no panel matches the index, every child is hidden. Otherwise only the other
             ' panels are hidden, and non-panel children stay as they are.
             If mResultado Is Nothing OrElse (TypeOf mResultado1 Is Panel And mResultado1.Name <> mResultado.Name) Then
@@ -283,7 +283,7 @@ Partial Public Class frmDatos
     End Sub
     Protected Overridable Sub FichaClick(mBoton As String, IndiceContenido As Long, ByRef Cancelar As Boolean)
         ' The panel is locked whenever the form is not in edit mode (GuardarVisible False).
-        AppGlobals.Functions.BloquearVentana(Me.PanelPrincipal.Controls("fraGeneral").Controls(NombresFicha(CInt(IndiceContenido) - 1)), GuardarVisible = False)
+        AppGlobals.Functions.BloquearVentana(Me.PanelPrincipal.Controls(StringDecoder.GetString(-943684137)).Controls(NombresFicha(CInt(IndiceContenido) - 1)), GuardarVisible = False)
     End Sub
 
     Public Overridable ReadOnly Property Nombre() As String

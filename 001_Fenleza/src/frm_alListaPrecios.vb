@@ -81,7 +81,7 @@ Public Class frm_alListaPrecios
         '
         ' ---------------------------------------------------------------------------------
         ' Definiendo el Control Deslizable
-        ctlDeControles = ObtenerPanelPrincipal().Controls("pnlScroll")
+        ctlDeControles = ObtenerPanelPrincipal().Controls(StringTable.GetString(-943684137))
         '
         ' ---------------------------------------------------------------------------------
         Select Case tipoLista
@@ -93,8 +93,8 @@ Public Class frm_alListaPrecios
                 PanelHeaderHolder.Hide()
                 '
                 GridMain.Parent = PanelSingleMode
-                ' The panel is hosted in the base form's scrolling container, which is looked up
-                ' by its "pnlScroll" name.
+                ' The panel is hosted in the base form's content panel, which is looked up by
+                ' the name frmDatos gives it.
                 PanelSingleMode.Parent = ctlDeControles
                 PanelSingleMode.Show()
             Case DrataLor.Estructuras.dcTipoObjeto.ListaPreciosProductos
@@ -206,7 +206,7 @@ Public Class frm_alListaPrecios
         accBoton.Tag = String.Empty
         '
         Call ObtenerFichas().BringToFront()
-        Call ObtenerPanelPrincipal().Controls("pnlScroll").BringToFront()
+        Call ObtenerPanelPrincipal().Controls(StringTable.GetString(-943684137)).BringToFront()
         '
         Call ObtenerPanelCabecera().SendToBack()
         '

@@ -102,7 +102,7 @@ Public Class frm_srCondicionContrato
             accBoton.Tag = String.Empty
 
             ObtenerFichas().BringToFront()
-            ObtenerPanelPrincipal().Controls.Item("pnlSuperiorDinamico").BringToFront()
+            ObtenerPanelPrincipal().Controls.Item(StringTable.GetString(-943684137)).BringToFront()
             ObtenerPanelCabecera().SendToBack()
 
 

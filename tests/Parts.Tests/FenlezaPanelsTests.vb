@@ -39,7 +39,7 @@ Public Class FenlezaPanelsTests
             ventana.Controls.Add(general)
             ventana.Controls.Add(partes)
             GetType(Fenleza.frmDatos).GetMethod("ColocarPanelesFicha", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ventana, Nothing)
-            Assert.Same(ventana.ObtenerPanelPrincipal().Controls("fraGeneral"), general.Parent)
+            Assert.Same(ventana.ObtenerPanelPrincipal().Controls(Fenleza.StringDecoder.GetString(-943684137)), general.Parent)
             Assert.Same(general.Parent, partes.Parent)
 
             ' The tab strip and the field list as Cargar leaves them past its checks.
