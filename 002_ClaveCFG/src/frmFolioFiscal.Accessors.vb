@@ -101,6 +101,10 @@ Partial Class frmFolioFiscal
     Friend WithEvents Label_Subtitulo As System.Windows.Forms.Label
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Panel15 As System.Windows.Forms.Panel
+    ' The designer's Panel_Todos and rdbsBonos: their own fields, so that InitializeComponent leaves
+    ' frmDatos' tab strip panel and data panel host (its Panel2 and Panel3) to frmDatos.
+    Friend Shadows WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend Shadows WithEvents Panel3 As System.Windows.Forms.Panel
     Friend WithEvents Panel17 As System.Windows.Forms.Panel
     Friend WithEvents Panel4 As System.Windows.Forms.Panel
     Friend WithEvents Panel6 As System.Windows.Forms.Panel
@@ -165,9 +169,8 @@ Partial Class frmFolioFiscal
     Friend Function GetCbFechaCertificado() As System.Windows.Forms.ComboBox
         Return ComboNombreBanco
     End Function
-    Friend _cbReferencia As New System.Windows.Forms.ComboBox
     Friend Function GetCbReferencia() As System.Windows.Forms.ComboBox
-        Return _cbReferencia
+        Return cboConceptoDividendo
     End Function
     Friend Function GetCmListView() As System.Windows.Forms.ListView
         Return ListView1

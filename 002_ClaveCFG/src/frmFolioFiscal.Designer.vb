@@ -326,6 +326,7 @@ Partial Class frmFolioFiscal
         Me.pnlConcepto.AutoSize = True
         Me.pnlConcepto.Controls.Add(Me.cboConceptoDividendo)
         Me.pnlConcepto.Controls.Add(Me.lblConceptoDividendoNombre)
+        Me.pnlConcepto.Controls.Add(Me._btReferencia)
         Me.pnlConcepto.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlConcepto.Location = New System.Drawing.Point(0, 456)
         Me.pnlConcepto.Name = "Panel3"
@@ -390,6 +391,13 @@ Partial Class frmFolioFiscal
         Me._btCuentaContable.Name = "btCuentaContable"
         Me._btCuentaContable.Size = New System.Drawing.Size(27, 23)
         Me._btCuentaContable.TabIndex = 5
+        '
+        '_btReferencia
+        '
+        Me._btReferencia.Location = New System.Drawing.Point(464, 2)
+        Me._btReferencia.Name = "btReferencia"
+        Me._btReferencia.Size = New System.Drawing.Size(27, 23)
+        Me._btReferencia.TabIndex = 5
         '
         'Panel5
         '
@@ -490,8 +498,6 @@ Partial Class frmFolioFiscal
         Me.Panel7.Controls.Add(Me._rdSerieSel)
         Me.Panel7.Controls.Add(Me._rdSerieTim)
         Me.Panel7.Controls.Add(Me._btCertificado)
-        Me.Panel7.Controls.Add(Me._cbReferencia)
-        Me.Panel7.Controls.Add(Me._btReferencia)
         Me.Panel7.Dock = System.Windows.Forms.DockStyle.Top
         Me.Panel7.Location = New System.Drawing.Point(0, 0)
         Me.Panel7.Name = "Panel6"
@@ -812,23 +818,6 @@ Partial Class frmFolioFiscal
         Me._btCertificado.Name = "btCertificado"
         Me._btCertificado.Size = New System.Drawing.Size(157, 23)
         Me._btCertificado.TabIndex = 20
-        '
-        '_cbReferencia
-        '
-        Me._cbReferencia.Location = New System.Drawing.Point(340, 228)
-        Me._cbReferencia.Name = "cbReferencia"
-        Me._cbReferencia.Size = New System.Drawing.Size(289, 21)
-        Me._cbReferencia.TabIndex = 21
-        '
-        '_btReferencia
-        '
-        ' Hidden as nothing shows it: shown, it would make the reference combo, which no code
-        ' fills, required on every save (frmFolioFiscal.2.vb:212).
-        Me._btReferencia.Location = New System.Drawing.Point(635, 227)
-        Me._btReferencia.Name = "btReferencia"
-        Me._btReferencia.Size = New System.Drawing.Size(27, 23)
-        Me._btReferencia.TabIndex = 22
-        Me._btReferencia.Visible = False
         '
         'Panel8
         '

@@ -25,6 +25,17 @@ Public Class ClaveCFGWindowsTests
         DrataLor.AppUtilities.Messages.Add(New DrataLor.Estructuras.celMensaje With {.NombreContenedor = container, .NombreObjeto = name, .IndiceObjeto = index, .Mensaje = name & index}, container & "|" & name & "|" & index)
     End Sub
 
+    ''' <summary>Whether a control is among its own ancestors, looking no further up than a window could nest.</summary>
+    Private Shared Function InsideItself(ByVal target As Control) As Boolean
+        Dim ancestro As Control = target.Parent
+        For nivel As Integer = 1 To 100
+            If ancestro Is Nothing Then Return False
+            If ancestro Is target Then Return True
+            ancestro = ancestro.Parent
+        Next
+        Return True
+    End Function
+
     Private Shared Sub Click(ByVal target As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {EventArgs.Empty})
     End Sub
@@ -59,9 +70,13 @@ Public Class ClaveCFGWindowsTests
     ''' <summary>
     ''' A record window's tab panels (frmClasificacion's tab 1 and frmFolioFiscal's tab 4, under the
     ''' names their designers give them) are moved into the window's data panel on Cargar, and
-    ''' choosing a chip shows its tab's panel alone. frmActividad's content panel is its tab 1, and
-    ''' the panel LoadActivity looks up for a hidden-word activity is the one holding the detail list
-    ''' that load fills and save reads.
+    ''' choosing a chip shows its tab's panel alone. frmFolioFiscal's own Cargar runs frmDatos' load
+    ''' steps up to TerminarCarga's chip selection, which reads the stored tab through the connection
+    ''' that the host check stands before: its four tab panels lie in frmDatos' data panel, none inside
+    ''' itself, and the window lays out; the bar it hands to BotonGeneral shows Edit, not Save, after
+    ''' its load and Save, not Edit, once Modificar calls MostrarGuardar. frmActividad's content panel
+    ''' is its tab 1, and the panel LoadActivity looks up for a hidden-word activity is the one holding
+    ''' the detail list that load fills and save reads.
     ''' </summary>
     <Fact>
     Public Sub RecordWindow_ShowsItsTabPanelForTheChip()
@@ -83,6 +98,25 @@ Public Class ClaveCFGWindowsTests
             ventana.Opciones.SelectByNumber(4)
             Assert.True(notas.Visible)
             Assert.False(ficha.Visible)
+        End Using
+        Using folio As New frmFolioFiscal
+            Dim parada As Exception = Record.Exception(Sub() folio.Cargar(0, 0, 0, 0, 0))
+            Dim datos As Control = DirectCast(folio, frmDatos).Panel3.Controls("frmDatosPanel")
+            For Each ficha As Panel In {folio.Panel1, folio.pnlFichas, folio.Panel15, folio.Panel17}
+                Assert.False(InsideItself(ficha), ficha.Name & " lies inside itself")
+                Assert.Same(datos, ficha.Parent)
+            Next
+            Assert.IsType(Of NullReferenceException)(parada)
+            Assert.Null(FormManager.Connection)
+            folio.Show()
+            folio.PerformLayout()
+            Assert.True(datos.Visible)
+            Dim barra As ToolStrip = folio.GetDefaultButtons()
+            Assert.True(barra.Items("Editar").Available)
+            Assert.False(barra.Items("Guardar").Available)
+            folio.Modificar(1)
+            Assert.False(barra.Items("Editar").Available)
+            Assert.True(barra.Items("Guardar").Available)
         End Using
         Using actividad As New frmActividad
             Dim tipo As Control = actividad.Controls(StringResolver.Decode(-2072621476) & CByte(DrataLor.Estructuras.acTipoActividad.LaPalabraEscondida))
