@@ -1,8 +1,8 @@
 Partial Public Class frmSeleccionGeneral
 
     ''' <summary>
-    ''' The rows the caller adds before loading for the grid: the search list, which FillGrid adds
-    ''' after the grid's loaded rows.
+    ''' The rows the caller adds before loading: the search list, which FillGrid adds after the
+    ''' grid's loaded rows and a list shows after each search's results.
     ''' </summary>
     Friend ReadOnly Property dgwDatos As ListBox
         Get

@@ -226,8 +226,11 @@ Partial Public Class frmSeleccionGeneral
         AddMatchingItems(words)
 
         ' Fixed-list items are added after the matching results without checking the search words,
-        ' so they show for every search.
-        For Each value In GetFixedList().Items
+        ' so they show for every search. So are the caller's rows (the search list) while the grid
+        ' is empty; a grid that FillGrid filled holds them, and its rows are the matching results.
+        Dim fixedRows As New ArrayList(GetFixedList().Items)
+        If GetResultsGrid().RowCount = 0 Then fixedRows.AddRange(GetSearchList().Items)
+        For Each value In fixedRows
             Dim newItem As New ListViewItem()
             item = newItem
             item.Text = value(1)

@@ -239,6 +239,8 @@ Partial Public Class frmSeleccionGeneral
             Case tsgTipoSeleccion.Clientes
                 Call FillListView(c)
             Case tsgTipoSeleccion.Ninguno
+                ' The grid holds only the caller's rows, which FillGrid adds again from row 0.
+                GetResultsGrid().RowCount = 0
                 Call FillGrid(c)
             Case tsgTipoSeleccion.Usuarios
                 Call BuscarTicketUsuarios(c, False)

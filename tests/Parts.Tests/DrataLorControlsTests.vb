@@ -22,20 +22,38 @@ Public Class DrataLorControlsTests
     End Sub
 
     ''' <summary>
-    ''' More than fifteen rows given to a Ninguno picker go to a list that shows each of them once.
+    ''' The rows a caller adds show once: more than fifteen in a Ninguno picker, before and after a
+    ''' search, and one extra row after the rows of a list picker (the ticket states).
     ''' </summary>
     <Fact>
     Public Sub SeleccionGeneral_MuestraLasFilasAgregadas()
         Dim idiomas As New clsIdiomas()
         Dim funciones As New clsFunciones()
+        Dim conexion As clsConexion = AppUtilities.Connection
+        AppUtilities.Connection = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(clsConexion)), clsConexion)
+        Try
+            Using picker As New frmSeleccionGeneral
+                For i As Integer = 1 To 16
+                    picker.dgwDatos.Items.Add(New celValores(i, "Fila " & i, String.Empty, "dato"))
+                Next
+
+                picker.Cargar(tsgTipoSeleccion.Ninguno, 1, 0, 0)
+                Assert.Equal(16, picker.GetListView().Items.Count)
+
+                picker.GetSearchBox().Text = "Fila 1"
+                GetType(Timer).GetMethod("OnTick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(picker.GetRefreshTimer(), {EventArgs.Empty})
+                Assert.Equal(8, picker.GetListView().Items.Count)
+            End Using
+        Finally
+            AppUtilities.Connection = conexion
+        End Try
         Using picker As New frmSeleccionGeneral
-            For i As Integer = 1 To 16
-                picker.dgwDatos.Items.Add(New celValores(i, "Fila " & i, String.Empty, "dato"))
-            Next
+            picker.dgwDatos.Items.Add(New celValores(-1, "Ninguno"))
 
-            picker.Cargar(tsgTipoSeleccion.Ninguno, 1, 0, 0)
+            picker.Cargar(tsgTipoSeleccion.EstadoTicket, 1, 0, 0)
 
-            Assert.Equal(16, picker.GetListView().Items.Count)
+            Assert.Equal(5, picker.GetListView().Items.Count)
+            Assert.Equal(-1, CType(picker.GetListView().Items(4).Tag, celValores).Indice)
         End Using
     End Sub
 
