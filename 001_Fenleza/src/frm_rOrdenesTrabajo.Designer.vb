@@ -273,7 +273,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opNOV.Size = New System.Drawing.Size(225, 17)
         Me.opNOV.TabIndex = 20
         Me.opNOV.TabStop = True
-        Me.opNOV.Tag = "21"
+        Me.opNOV.Tag = "22"
         Me.opNOV.Text = "NOVIEMBRE"
         Me.opNOV.UseVisualStyleBackColor = True
         '
@@ -286,7 +286,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opDIC.Size = New System.Drawing.Size(225, 17)
         Me.opDIC.TabIndex = 17
         Me.opDIC.TabStop = True
-        Me.opDIC.Tag = "20"
+        Me.opDIC.Tag = "21"
         Me.opDIC.Text = "DICIEMBRE"
         Me.opDIC.UseVisualStyleBackColor = True
         '
@@ -299,7 +299,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opOCT.Size = New System.Drawing.Size(225, 17)
         Me.opOCT.TabIndex = 16
         Me.opOCT.TabStop = True
-        Me.opOCT.Tag = "19"
+        Me.opOCT.Tag = "20"
         Me.opOCT.Text = "OCTUBRE"
         Me.opOCT.UseVisualStyleBackColor = True
         '
@@ -312,7 +312,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opSEP.Size = New System.Drawing.Size(225, 17)
         Me.opSEP.TabIndex = 15
         Me.opSEP.TabStop = True
-        Me.opSEP.Tag = "18"
+        Me.opSEP.Tag = "19"
         Me.opSEP.Text = "SEPTIEMBRE"
         Me.opSEP.UseVisualStyleBackColor = True
         '
@@ -325,7 +325,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opAGO.Size = New System.Drawing.Size(225, 17)
         Me.opAGO.TabIndex = 14
         Me.opAGO.TabStop = True
-        Me.opAGO.Tag = "17"
+        Me.opAGO.Tag = "18"
         Me.opAGO.Text = "AGOSTO"
         Me.opAGO.UseVisualStyleBackColor = True
         '
@@ -338,7 +338,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opJUL.Size = New System.Drawing.Size(225, 17)
         Me.opJUL.TabIndex = 13
         Me.opJUL.TabStop = True
-        Me.opJUL.Tag = "15"
+        Me.opJUL.Tag = "17"
         Me.opJUL.Text = "JULIO"
         Me.opJUL.UseVisualStyleBackColor = True
         '
@@ -351,7 +351,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opJUN.Size = New System.Drawing.Size(225, 17)
         Me.opJUN.TabIndex = 12
         Me.opJUN.TabStop = True
-        Me.opJUN.Tag = "14"
+        Me.opJUN.Tag = "16"
         Me.opJUN.Text = "JUNIO"
         Me.opJUN.UseVisualStyleBackColor = True
         '
@@ -364,7 +364,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opMAY.Size = New System.Drawing.Size(225, 17)
         Me.opMAY.TabIndex = 11
         Me.opMAY.TabStop = True
-        Me.opMAY.Tag = "12"
+        Me.opMAY.Tag = "14"
         Me.opMAY.Text = "MAYO"
         Me.opMAY.UseVisualStyleBackColor = True
         '
@@ -377,7 +377,7 @@ Partial Class frm_rOrdenesTrabajo
         Me.opABR.Size = New System.Drawing.Size(225, 17)
         Me.opABR.TabIndex = 10
         Me.opABR.TabStop = True
-        Me.opABR.Tag = "11"
+        Me.opABR.Tag = "12"
         Me.opABR.Text = "ABRIL"
         Me.opABR.UseVisualStyleBackColor = True
         '
