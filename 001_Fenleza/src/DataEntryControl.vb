@@ -295,7 +295,7 @@ Public NotInheritable Class DataEntryControl
         Dim ctl As Control = CType(sender, Control)
         If ctl.Tag Is Nothing Then Exit Sub
         Try
-            If Not ctl.Name.Contains("Textbox") Then
+            If Not ctl.Name.Contains("TextBox") Then
                 Exit Sub
             End If
 
@@ -306,7 +306,7 @@ Public NotInheritable Class DataEntryControl
             ctl.BackColor = Color.White
 
             ' A companion control whose Tag is 1 marks the field as required.
-            If ctl.Text.Length = 0 AndAlso CByte(ctl.Parent.Controls.Find(ctl.Name.Replace("Textbox", StringDecoder.GetString(-943441506)), True)(0).Tag) = 1 Then
+            If ctl.Text.Length = 0 AndAlso CByte(Etiquetas(Array.IndexOf(Cajas, ctl)).Tag) = 1 Then
                 ctl.BackColor = AppGlobals.ColorPalette.CampoRequerido(False)
             End If
 
@@ -319,7 +319,7 @@ Public NotInheritable Class DataEntryControl
         Dim ctl As TextBox = CType(sender, TextBox)
         If _CargandoOpciones Or ctl.ReadOnly Or _PrimerCarga Or Not _Entrando Or ctl.Tag Is Nothing Then Exit Sub
         _CargandoDatos = True
-        If Not ctl.Name.Contains("Textbox") Then
+        If Not ctl.Name.Contains("TextBox") Then
             Exit Sub
         End If
         If CStr(ctl.Tag) = String.Empty Then

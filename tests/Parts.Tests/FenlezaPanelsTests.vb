@@ -102,4 +102,18 @@ Public Class FenlezaPanelsTests
         End Using
     End Sub
 
+    ' A required row left empty is marked as Campo_Validar, bound to the observation rows' boxes by
+    ' OpenWorkflow, checks it: the third row's box (the designer's "TextBox3") against its own label's
+    ' required mark (RowLabel3, named "Label2"), not the next row's "Label3".
+    <Fact>
+    Public Sub EmptyRequiredObservationRowIsMarked()
+        Using captura As New Fenleza.DataEntryControl
+            captura.RowBox3.Tag = CByte(1)
+            captura.RowLabel3.Tag = CByte(1)
+            captura.RowLabel4.Tag = CByte(0)
+            GetType(Fenleza.DataEntryControl).GetMethod("Campo_Validar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(captura, {captura.RowBox3, EventArgs.Empty})
+            Assert.Equal(Fenleza.AppGlobals.ColorPalette.CampoRequerido(False), captura.RowBox3.BackColor)
+        End Using
+    End Sub
+
 End Class
