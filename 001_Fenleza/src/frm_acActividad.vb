@@ -676,13 +676,13 @@ Public Class frm_acActividad
                     AppGlobals.OpenFormByName("frm_acControlAcceso", Empresa, LineaFlujoTrabajo.IndiceDocumentoModelo, LineaFlujoTrabajo.TipoDocumentoModelo, 0, 0, 0, TipoApertura, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
 
                 Case dcTipoObjeto.SeguimientoPresupuesto
-                    AppGlobals.OpenFormByName("frm_Seguimiento", Empresa, LineaFlujoTrabajo.IndiceDocumentoModelo, LineaFlujoTrabajo.IndiceCliente, 0, dcTipoObjeto.Presupuesto, 0, dcTipoObjeto.ClienteGeneral, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName("frm_Seguimiento", Empresa, LineaFlujoTrabajo.IndiceDocumentoModelo, LineaFlujoTrabajo.IndiceCliente, 0, dcTipoObjeto.Presupuesto, 0, dcTipoObjeto.ClienteGeneral, LineaFlujoTrabajo, Nothing, Nothing, Nothing, False, 0, 0, 0)
 
                 Case dcTipoObjeto.Solicitud
                     Ventana = AppGlobals.OpenFormByName("frm_Solicitud", Empresa, LineaFlujoTrabajo.IndiceDocumentoModelo, LineaFlujoTrabajo.IndiceCliente, 0, 0, 0, dcTipoObjeto.ClienteGeneral, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
 
                 Case dcTipoObjeto.SeguimientoContrato
-                    AppGlobals.OpenFormByName("frm_Seguimiento", Empresa, LineaFlujoTrabajo.IndiceDocumentoModelo, LineaFlujoTrabajo.IndiceCliente, 0, dcTipoObjeto.Contrato, 0, dcTipoObjeto.ClienteGeneral, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName("frm_Seguimiento", Empresa, LineaFlujoTrabajo.IndiceDocumentoModelo, LineaFlujoTrabajo.IndiceCliente, 0, dcTipoObjeto.Contrato, 0, dcTipoObjeto.ClienteGeneral, LineaFlujoTrabajo, Nothing, Nothing, Nothing, False, 0, 0, 0)
 
                 Case dcTipoObjeto.ContratoRenovacion
                     AppGlobals.OpenFormByName("frm_ContratoRenovacion", Empresa, LineaFlujoTrabajo.IndiceDocumentoModelo, LineaFlujoTrabajo.IndiceCliente, 0, 0, 0, dcTipoObjeto.ClienteGeneral, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
