@@ -364,8 +364,11 @@ Friend Module AppGlobals
         Dim form As Fenleza.frmDatos = Nothing
 
         ' Several names map to the same class, and the form tells them apart through form.Name,
-        ' set by CreateOrShowForm. A name with no case leaves form as Nothing, and the With block
-        ' there then fails on .Form.IndiceOrigen. Every name passed in therefore needs a case here.
+        ' set by CreateOrShowForm. A name opens the window whose own load (Cargar) reads the id and
+        ' the values its callers pass: the kind of record, the type or option arguments it checks,
+        ' the workflow line it reads. A name with no case leaves form as Nothing, and the With block
+        ' there then fails on .Form.IndiceOrigen; the names callers pass that no window here fits
+        ' are listed, with their callers, in the README.
         Select Case NombreVentana
 
             Case "frmClCliente" : form = New Fenleza.frm_clCliente
@@ -460,6 +463,7 @@ Friend Module AppGlobals
             Case "Ventas" : form = New Fenleza.frm_alProducto
             Case "frm_FichaEntidad40" : form = New Fenleza.frm_alProducto
             Case "frmProductos" : form = New Fenleza.frm_alProducto
+            Case "Espere por favor." : form = New Fenleza.frm_alProducto
             Case "producto_lista" : form = New Fenleza.frm_alProducto
             Case "CambioTipoDocumento" : form = New DocumentEntryForm
             Case "Pedido" : form = New DocumentEntryForm
@@ -489,10 +493,12 @@ Friend Module AppGlobals
             Case "frm_oCobranzaCXC" : form = New Fenleza.frm_dcPagoPagar
             Case "CMRequisitoCaracteristica" : form = New Fenleza.frm_clCliente
             Case "Seguimiento" : form = New Fenleza.frm_clCliente
+            Case "2.1.1.1" : form = New Fenleza.frm_clCliente
             Case "frm_crTicketEncuesta" : form = New Fenleza.frm_clCliente
             Case "Fenleza" : form = New Fenleza.frm_clCliente
             Case "frmVentasFicha" : form = New Fenleza.frm_clCliente
             Case "ListadoPrograma" : form = New Fenleza.frm_clCliente
+            Case "Navegación" : form = New Fenleza.frm_clCliente
             Case "rEventoServicio" : form = New Fenleza.frm_clCliente
             Case "apCliente" : form = New Fenleza.frm_clCliente
             Case "frm_ClienteGeneral" : form = New Fenleza.frm_clCliente
@@ -504,6 +510,7 @@ Friend Module AppGlobals
             Case "objActividad" : form = New Fenleza.frm_acActividad
             Case "MostrarActividad" : form = New Fenleza.frm_acActividad
             Case "frm_Calendario" : form = New Fenleza.frm_acActividad
+            Case "{NETSUITE}" : form = New Fenleza.frm_clSeguimientoHistorial
             Case "frm_atTicketProceso" : form = New Fenleza.frm_atOrdenTrabajo
             Case "frm_Incidencia" : form = New Fenleza.frm_atTicketAtencion
             Case "frm_IncidenciaLinea" : form = New Fenleza.frm_atTicketAtencion
@@ -513,6 +520,7 @@ Friend Module AppGlobals
             Case "frm_ContratoLinea" : form = New Fenleza.frm_srCondicionContrato
             Case "rCondicionContrato" : form = New Fenleza.frm_srCondicionContrato
             Case "frm_Recepcion" : form = New FollowUpForm
+            Case "frm_Seguimiento" : form = New FollowUpForm
             Case "objCaptura.ffProductos" : form = New Fenleza.frm_alListaPrecios
             Case "lista" : form = New Fenleza.frm_alListaPrecios
             Case "lista_cliente" : form = New Fenleza.frm_alListaPrecios

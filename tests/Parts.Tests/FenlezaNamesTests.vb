@@ -2,15 +2,17 @@ Imports Xunit
 
 Public Class FenlezaNamesTests
 
-    ' The names that 001's screens pass to OpenFormInstance/OpenFormByName as literals or named
-    ' constants, with the window class the caller's code shows; the launcher table must give that class.
+    ' The plain names that 001's screens pass to OpenFormInstance/OpenFormByName (literals, named
+    ' constants, a literal held in a variable), each with the window whose own load reads what its
+    ' callers pass; the launcher table must give that class. Nothing marks a name that no window here
+    ' fits: the README lists it with its caller, and the table holds no case for it.
     <Fact>
     Public Sub LauncherTableReachesTheFormsTheCallersName()
         Dim nombres As New Dictionary(Of String, Type) From {
             {"frm_alMovimiento", GetType(Fenleza.frm_alMovimiento)}, {"Traspaso", GetType(Fenleza.frm_alMovimiento)},
             {"Compra", GetType(Fenleza.frm_cmCompra)}, {"frm_Compra", GetType(Fenleza.frm_cmCompra)}, {"frm_Solicitud", GetType(Fenleza.frm_cmCompra)},
             {"Ventas", GetType(Fenleza.frm_alProducto)}, {"frm_FichaEntidad40", GetType(Fenleza.frm_alProducto)}, {"frmProductos", GetType(Fenleza.frm_alProducto)},
-            {"producto_lista", GetType(Fenleza.frm_alProducto)},
+            {"Espere por favor.", GetType(Fenleza.frm_alProducto)}, {"producto_lista", GetType(Fenleza.frm_alProducto)},
             {"CambioTipoDocumento", GetType(Fenleza.DocumentEntryForm)}, {"Pedido", GetType(Fenleza.DocumentEntryForm)},
             {"frmPedido", GetType(Fenleza.DocumentEntryForm)}, {"frmPedidos", GetType(Fenleza.DocumentEntryForm)}, {"frmFichaPedidos", GetType(Fenleza.DocumentEntryForm)},
             {"frm_Pedido", GetType(Fenleza.DocumentEntryForm)}, {"frm_Albaran", GetType(Fenleza.DocumentEntryForm)}, {"frm_Factura", GetType(Fenleza.DocumentEntryForm)},
@@ -20,19 +22,20 @@ Public Class FenlezaNamesTests
             {"Ver_Nota_Interna", GetType(Fenleza.DocumentEntryForm)}, {"frm_oFacturaCXP", GetType(Fenleza.DocumentEntryForm)}, {"frm_oNotas", GetType(Fenleza.DocumentEntryForm)},
             {"frm_Oferta", GetType(Fenleza.frm_vnPresupuesto)}, {"frm_Presupuesto", GetType(Fenleza.frm_vnPresupuesto)}, {"Modelo", GetType(Fenleza.frm_vnPresupuesto)},
             {"frm_Cobro", GetType(Fenleza.frm_dcPagoPagar)}, {"frm_AnticipoDetalle", GetType(Fenleza.frm_dcPagoPagar)}, {"frm_oCobranzaCXC", GetType(Fenleza.frm_dcPagoPagar)},
-            {"CMRequisitoCaracteristica", GetType(Fenleza.frm_clCliente)}, {"Seguimiento", GetType(Fenleza.frm_clCliente)},
+            {"CMRequisitoCaracteristica", GetType(Fenleza.frm_clCliente)}, {"Seguimiento", GetType(Fenleza.frm_clCliente)}, {"2.1.1.1", GetType(Fenleza.frm_clCliente)},
             {"frm_crTicketEncuesta", GetType(Fenleza.frm_clCliente)}, {"Fenleza", GetType(Fenleza.frm_clCliente)}, {"frmVentasFicha", GetType(Fenleza.frm_clCliente)},
-            {"ListadoPrograma", GetType(Fenleza.frm_clCliente)}, {"rEventoServicio", GetType(Fenleza.frm_clCliente)},
+            {"ListadoPrograma", GetType(Fenleza.frm_clCliente)}, {"Navegación", GetType(Fenleza.frm_clCliente)}, {"rEventoServicio", GetType(Fenleza.frm_clCliente)},
             {"apCliente", GetType(Fenleza.frm_clCliente)}, {"frm_ClienteGeneral", GetType(Fenleza.frm_clCliente)}, {"frmClCliente", GetType(Fenleza.frm_clCliente)},
             {"Fechas de Asistente", GetType(Fenleza.frm_crMensaje)}, {"Oportunidad", GetType(Fenleza.frm_crMensaje)},
             {"acAbrirFlujoTrabajo", GetType(Fenleza.frm_flFlujoTrabajo)}, {"Descartar_Borrado", GetType(Fenleza.frm_flFlujoTrabajo)},
             {"ComunicadoGeneral", GetType(Fenleza.frm_flActividadGeneral)},
             {"objActividad", GetType(Fenleza.frm_acActividad)}, {"MostrarActividad", GetType(Fenleza.frm_acActividad)}, {"frm_Calendario", GetType(Fenleza.frm_acActividad)},
+            {"{NETSUITE}", GetType(Fenleza.frm_clSeguimientoHistorial)},
             {"frm_atTicketProceso", GetType(Fenleza.frm_atOrdenTrabajo)},
             {"frm_Incidencia", GetType(Fenleza.frm_atTicketAtencion)}, {"frm_IncidenciaLinea", GetType(Fenleza.frm_atTicketAtencion)}, {"frm_IncidenciaProveedorLinea", GetType(Fenleza.frm_atTicketAtencion)},
             {"frm_Contrato", GetType(Fenleza.frm_srContrato)}, {"frm_ContratoRenovacion", GetType(Fenleza.frm_srContrato)},
             {"frm_ContratoLinea", GetType(Fenleza.frm_srCondicionContrato)}, {"rCondicionContrato", GetType(Fenleza.frm_srCondicionContrato)},
-            {"frm_Recepcion", GetType(Fenleza.FollowUpForm)},
+            {"frm_Recepcion", GetType(Fenleza.FollowUpForm)}, {"frm_Seguimiento", GetType(Fenleza.FollowUpForm)},
             {"objCaptura.ffProductos", GetType(Fenleza.frm_alListaPrecios)}, {"lista", GetType(Fenleza.frm_alListaPrecios)}, {"lista_cliente", GetType(Fenleza.frm_alListaPrecios)},
             {"clave_estatus", GetType(Fenleza.frm_alListaPrecios)},
             {"MostrarCuentaCampana", GetType(Fenleza.frm_crContacto)},
@@ -45,11 +48,24 @@ Public Class FenlezaNamesTests
             {"SETQUITAPerfil", GetType(Fenleza.frm_rDetallePedidos)}, {"SETQUITAPerfilVencimientos", GetType(Fenleza.frm_rDetallePedidos)},
             {"SETQUITAPerfilPresupuesto", GetType(Fenleza.frm_rDetallePedidos)}, {"Ver_NotaInterna", GetType(Fenleza.frm_rEmbarques)},
             {"Contenidos", GetType(Fenleza.frm_rLaborVenta)},
-            {"Personas_Clientes_Ocultos", GetType(Fenleza.frm_rDetalleVentas)}, {"Personas_Recepciones_Traslados_Filtros", GetType(Fenleza.frm_rDetalleVentas)}}
+            {"Personas_Clientes_Ocultos", GetType(Fenleza.frm_rDetalleVentas)}, {"Personas_Recepciones_Traslados_Filtros", GetType(Fenleza.frm_rDetalleVentas)},
+            {"frmVnFacturaVenta", GetType(Fenleza.DocumentEntryForm)}, {"frmCrMensaje", GetType(Fenleza.frm_crMensaje)},
+            {"", Nothing}, {"Documento", Nothing}, {"clGuardarHistorial", Nothing}, {"CondicionesBitacora", Nothing}, {"frm_ContratosAtencion", Nothing},
+            {"ItemOP_CapturaConsumible", Nothing}, {"ItemOP_CapturaCuestionario", Nothing}, {"BuscadorDatosMultiples", Nothing}, {"gqDatos", Nothing}, {"frmDatos", Nothing},
+            {"frmSeries", Nothing}, {"frmSerieLote", Nothing}, {"frmFichaIncidencias", Nothing}, {"frmFichaObservaciones", Nothing},
+            {"frmDesarrolloFichaServicio", Nothing}, {"frmDesarrolloFichasALL", Nothing},
+            {"frmAsientosPreMov", Nothing}, {"frmAsientosPreProv", Nothing}, {"frmAsientosPreN37", Nothing}, {"frmAsientosPreIva210", Nothing},
+            {"frmFacturasCli", Nothing}, {"frmFacturasProv", Nothing}, {"frmFacturasN65", Nothing}, {"frmNotasCli", Nothing}, {"frmNotasProv", Nothing},
+            {"frm_ubMapa", Nothing}, {"frm_ubImagen", Nothing}, {"frm_ubDocumento", Nothing}, {"frm_ubURL", Nothing}, {"frm_imgFoto", Nothing},
+            {"idCorreccionErrores", Nothing}, {"idCorreccionErroresciudad", Nothing}, {"idCorreccionErrorestema", Nothing}, {"frm_vPoliza", Nothing},
+            {"frm_acControlAcceso", Nothing}, {"frm_ObjetosRestringidos", Nothing},
+            {"MostrarOperador", Nothing}, {"MostrarContacto", Nothing}, {"MostrarGrupo", Nothing}, {"MostrarLista", Nothing}, {"MostrarCampana", Nothing},
+            {"MostrarSubCampana", Nothing}, {"MostrarDispositivoMovil", Nothing}}
         For Each nombre In nombres
             Using ventana = Fenleza.AppGlobals.NewFormForName(nombre.Key)
                 If ventana IsNot Nothing Then FormTimers.StopTimers(ventana)
-                Assert.True(ventana IsNot Nothing AndAlso ventana.GetType() Is nombre.Value, "«" & nombre.Key & "» → " & nombre.Value.Name)
+                Dim esperado = If(nombre.Value Is Nothing, "nothing (the README lists it)", nombre.Value.Name)
+                Assert.True(If(ventana Is Nothing, Nothing, ventana.GetType()) Is nombre.Value, "«" & nombre.Key & "» → " & esperado)
             End Using
         Next
     End Sub

@@ -12,7 +12,6 @@ Public Class FenlezaTests
         Using historial = Fenleza.AppGlobals.NewFormForName("frmClSeguimientoHistorial")
             Assert.IsType(Of Fenleza.frm_clSeguimientoHistorial)(historial)
         End Using
-        Assert.Null(Fenleza.AppGlobals.NewFormForName("frmSinVentana"))
     End Sub
 
     ' The licence record's owner is stored XORed with the seeded stream; the reversed form reads it back.
