@@ -500,6 +500,7 @@ Friend Module AppGlobals
             Case "ListadoPrograma" : form = New Fenleza.frm_clCliente
             Case "Navegación" : form = New Fenleza.frm_clCliente
             Case "rEventoServicio" : form = New Fenleza.frm_clCliente
+            Case "clGuardarHistorial" : form = New Fenleza.frm_clCliente
             Case "apCliente" : form = New Fenleza.frm_clCliente
             Case "frm_ClienteGeneral" : form = New Fenleza.frm_clCliente
             Case "Fechas de Asistente" : form = New Fenleza.frm_crMensaje

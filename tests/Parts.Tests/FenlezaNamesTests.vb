@@ -24,7 +24,7 @@ Public Class FenlezaNamesTests
             {"frm_Cobro", GetType(Fenleza.frm_dcPagoPagar)}, {"frm_AnticipoDetalle", GetType(Fenleza.frm_dcPagoPagar)}, {"frm_oCobranzaCXC", GetType(Fenleza.frm_dcPagoPagar)},
             {"CMRequisitoCaracteristica", GetType(Fenleza.frm_clCliente)}, {"Seguimiento", GetType(Fenleza.frm_clCliente)}, {"2.1.1.1", GetType(Fenleza.frm_clCliente)},
             {"frm_crTicketEncuesta", GetType(Fenleza.frm_clCliente)}, {"Fenleza", GetType(Fenleza.frm_clCliente)}, {"frmVentasFicha", GetType(Fenleza.frm_clCliente)},
-            {"ListadoPrograma", GetType(Fenleza.frm_clCliente)}, {"Navegación", GetType(Fenleza.frm_clCliente)}, {"rEventoServicio", GetType(Fenleza.frm_clCliente)},
+            {"ListadoPrograma", GetType(Fenleza.frm_clCliente)}, {"Navegación", GetType(Fenleza.frm_clCliente)}, {"rEventoServicio", GetType(Fenleza.frm_clCliente)}, {"clGuardarHistorial", GetType(Fenleza.frm_clCliente)},
             {"apCliente", GetType(Fenleza.frm_clCliente)}, {"frm_ClienteGeneral", GetType(Fenleza.frm_clCliente)}, {"frmClCliente", GetType(Fenleza.frm_clCliente)},
             {"Fechas de Asistente", GetType(Fenleza.frm_crMensaje)}, {"Oportunidad", GetType(Fenleza.frm_crMensaje)},
             {"acAbrirFlujoTrabajo", GetType(Fenleza.frm_flFlujoTrabajo)}, {"Descartar_Borrado", GetType(Fenleza.frm_flFlujoTrabajo)},
@@ -50,7 +50,7 @@ Public Class FenlezaNamesTests
             {"Contenidos", GetType(Fenleza.frm_rLaborVenta)},
             {"Personas_Clientes_Ocultos", GetType(Fenleza.frm_rDetalleVentas)}, {"Personas_Recepciones_Traslados_Filtros", GetType(Fenleza.frm_rDetalleVentas)},
             {"frmVnFacturaVenta", GetType(Fenleza.DocumentEntryForm)}, {"frmCrMensaje", GetType(Fenleza.frm_crMensaje)},
-            {"", Nothing}, {"Documento", Nothing}, {"clGuardarHistorial", Nothing}, {"CondicionesBitacora", Nothing}, {"frm_ContratosAtencion", Nothing},
+            {"", Nothing}, {"Documento", Nothing}, {"CondicionesBitacora", Nothing}, {"frm_ContratosAtencion", Nothing},
             {"ItemOP_CapturaConsumible", Nothing}, {"ItemOP_CapturaCuestionario", Nothing}, {"BuscadorDatosMultiples", Nothing}, {"gqDatos", Nothing}, {"frmDatos", Nothing},
             {"frmSeries", Nothing}, {"frmSerieLote", Nothing}, {"frmFichaIncidencias", Nothing}, {"frmFichaObservaciones", Nothing},
             {"frmDesarrolloFichaServicio", Nothing}, {"frmDesarrolloFichasALL", Nothing},
@@ -61,7 +61,9 @@ Public Class FenlezaNamesTests
             {"frm_acControlAcceso", Nothing}, {"frm_ObjetosRestringidos", Nothing},
             {"MostrarOperador", Nothing}, {"MostrarContacto", Nothing}, {"MostrarGrupo", Nothing}, {"MostrarLista", Nothing}, {"MostrarCampana", Nothing},
             {"MostrarSubCampana", Nothing}, {"MostrarDispositivoMovil", Nothing}}
+        Dim readme As String = IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "README.md"))
         For Each nombre In nombres
+            If nombre.Value Is Nothing Then Assert.Contains(If(nombre.Key = "", "an empty name", "`" & nombre.Key & "`"), readme)
             Using ventana = Fenleza.AppGlobals.NewFormForName(nombre.Key)
                 If ventana IsNot Nothing Then FormTimers.StopTimers(ventana)
                 Dim esperado = If(nombre.Value Is Nothing, "nothing (the README lists it)", nombre.Value.Name)
