@@ -132,7 +132,7 @@ Public NotInheritable Class ActivityControl
                     Case 4
                         ' Type 4 opens only when at least one workflow line names this activity as
                         ' its previous line.
-                        dt = AppGlobals.Connection.Consultar("SELECT COUNT(1) FROM tblLineaFlujoTrabajo WHERE IndiceLineaFlujoTrabajoAnterior=" & ActivityId & " AND EmpresaFlujo=9", True)
+                        dt = AppGlobals.Connection.Consultar("SELECT COUNT(1) FROM tblLineaFlujoTrabajo WHERE IndiceLineaFlujoTrabajoAnterior=" & ActivityId & " AND EmpresaFlujo=" & _parentForm.EmpresaFlujo, True)
                         Try
                             If CLng(dt.Rows(0)(0)) = 0 Then
                                 by = 0
