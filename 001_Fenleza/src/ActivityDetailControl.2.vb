@@ -50,6 +50,12 @@ Partial Public NotInheritable Class ActivityDetailControl
             Me.SuspendLayout()
             ' A fresh Collection on every rebuild. CargarOpcionesVentana fills it, and validation
             ' later looks fields up in it by control Tag.
+            If FieldCollection IsNot Nothing Then
+                Do While FieldCollection.Count > 0
+                    CType(FieldCollection(FieldCollection.Count), celCampo).Dispose()
+                    FieldCollection.Remove(FieldCollection.Count)
+                Loop
+            End If
             FieldCollection = New Collection
             AppGlobals.Languages.CargarOpcionesVentana(Me, 2, Nombre, False, True, FieldCollection, True, Nothing)
             AppGlobals.Functions.LimpiarVentana(Me)
