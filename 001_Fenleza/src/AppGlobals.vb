@@ -1368,7 +1368,7 @@ Friend Module AppGlobals
 
                 End If
 
-                Using TbDocumentoListaNombre As DataTable = Connection.Consultar("Select * From TbDocumentoListaNombre Where IdDocumentoListaNombre = " & CStr(idRegistro), True)
+                Using TbDocumentoListaNombre As DataTable = Connection.Consultar("Select Count(*) NumeroCambios From TbDocumentoListaNombre Where IdDocumentoListaNombre = " & CStr(idRegistro), True)
 
                     If CType(TbDocumentoListaNombre.Rows.Item(0).Item("NumeroCambios"), Long) > 0 Then
 
@@ -1810,7 +1810,7 @@ Friend Module AppGlobals
     Friend Sub AddReportMenuItems(ByVal tc As System.Windows.Forms.ToolStrip, ByVal eventoClick As System.EventHandler, ByVal nombrePadre As String)
         If tc Is Nothing Then Exit Sub
 
-        If Not tc.Items.ContainsKey("BTListaAsocicada") Then
+        If Not tc.Items.ContainsKey("BTListaAsocicada" & nombrePadre) Then
 
             AddToolStripButton(String.Empty, tc, "BTListaAsocicada" & nombrePadre, 19, "BTListaAsocicada", String.Empty, 0, CType(eventoClick, EventHandler), String.Empty, 4)
             AddToolStripButton(String.Empty, tc, "MNAsociarDocumentoLista" & nombrePadre, 49, String.Empty, String.Empty, 0, CType(eventoClick, EventHandler), "BTListaAsocicada" & nombrePadre, 5)
