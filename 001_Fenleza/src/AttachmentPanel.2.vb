@@ -146,9 +146,8 @@ Partial Friend NotInheritable Class AttachmentPanel
 
         'Cargamos el Control:
         uxcotLicite.Iniciar(AppGlobals.Connection, My.Application.Info, ParentId, DrataLor.Estructuras.dcTipoObjeto.IdEmpresa, False, False)
-        ' The photo is loaded for the same company id but as a document object type, not a
-        ' company.
-        uxcFotoEmpresa.Iniciar(AppGlobals.Connection, My.Application.Info, ParentId, DrataLor.Estructuras.dcTipoObjeto.IdDoc, False, False)
+        ' The photo is loaded for the same company id, as a company object type.
+        uxcFotoEmpresa.Iniciar(AppGlobals.Connection, My.Application.Info, ParentId, DrataLor.Estructuras.dcTipoObjeto.IdEmpresa, False, False)
 
         ' Reset the client index and type list before raising the event, so listeners never see
         ' the previous company's state.
