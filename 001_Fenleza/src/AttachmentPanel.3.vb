@@ -316,10 +316,10 @@ Partial Friend NotInheritable Class AttachmentPanel
             ReDim tmpContactos(0)
             tmpContactos(0) = strContacto
         End If
-        For Each contacto As String In tmpContactos
-            contacto = contacto.Trim
+        For i As Integer = 0 To tmpContactos.Length - 1
+            Dim contacto As String = tmpContactos(i).Trim
             If contacto.Contains(StringDecoder.GetString(-943695562)) Then
-                tmpContactos(tmpContactos.Length - 1) = contacto.Substring(contacto.IndexOf(StringDecoder.GetString(-943695562)) + 1, contacto.IndexOf(StringDecoder.GetString(-943695538)) - contacto.IndexOf(StringDecoder.GetString(-943695562)) - 1)
+                tmpContactos(i) = contacto.Substring(contacto.IndexOf(StringDecoder.GetString(-943695562)) + 1, contacto.IndexOf(StringDecoder.GetString(-943695538)) - contacto.IndexOf(StringDecoder.GetString(-943695562)) - 1)
             End If
         Next
         If tmpContactos.Length > 0 Then
