@@ -37,6 +37,7 @@ Partial Friend NotInheritable Class AttachmentPanel
     Dim cambioSeleccion As SelectionChangedEventHandler
 
     Do
+      If lngIdEmpaquetado > 0 Then GetAttachmentList().Items.Clear()
       lngIdEmpaquetado = 0
       Using dtbAdjuntos
         dtbAdjuntos = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943437376) & AttachmentTableName & StringDecoder.GetString(-943695675) & CStr(IdItem), True)
@@ -275,8 +276,10 @@ Partial Friend NotInheritable Class AttachmentPanel
               If strParte.Contains(StringDecoder.GetString(-943695562)) Then
                 If strParte.IndexOf(StringDecoder.GetString(-943695562)) - 1 > 1 Then
                   lviDest.Text = strParte.Substring(0, strParte.IndexOf(StringDecoder.GetString(-943695562)) - 1)
-                Else
+                ElseIf strParte.Contains(StringDecoder.GetString(-943695538)) Then
                   lviDest.Text = strParte.Substring(strParte.IndexOf(StringDecoder.GetString(-943695562)) + 1, strParte.IndexOf(StringDecoder.GetString(-943695538)) - strParte.IndexOf(StringDecoder.GetString(-943695562)) - 1)
+                Else
+                  lviDest.Text = strParte.Substring(strParte.IndexOf(StringDecoder.GetString(-943695562)) + 1)
                 End If
                 If lviDest.SubItems(1).Text.Length > 0 Then
                   lviDest.SubItems(1).Text &= StringDecoder.GetString(-943678449)
