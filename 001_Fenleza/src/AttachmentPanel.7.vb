@@ -127,10 +127,10 @@ Partial Friend NotInheritable Class AttachmentPanel
 
                 Dim NombreArchivo As String = GetAttachmentList().SelectedItems(0).Text
                 Dim Extension As String = StringDecoder.GetString(-943624781)
-                ' The extension runs from the first match to the end of the name. With no match,
+                ' The extension runs from the last match to the end of the name. With no match,
                 ' it is the search string itself.
                 If NombreArchivo.Contains(StringDecoder.GetString(-943624781)) Then
-                    Extension = NombreArchivo.Substring(NombreArchivo.IndexOf(StringDecoder.GetString(-943624781)))
+                    Extension = NombreArchivo.Substring(NombreArchivo.LastIndexOf(StringDecoder.GetString(-943624781)))
                 End If
 
                 Dim IndiceAdjunto As Long = CLng(GetAttachmentList().SelectedItems(0).Tag)
@@ -322,9 +322,9 @@ Partial Friend NotInheritable Class AttachmentPanel
         Next
 
         Dim Asunto As String = String.Empty
-        ' _fileName must not be Nothing, or Length throws. When it has text, the subject gets the
-        ' path and file name in front of it.
-        If _fileName.Length > 0 AndAlso Not Asunto.Contains(_fileName) Then
+        ' _fileName must not be Nothing, or Length throws. When it has text that the subject box
+        ' does not already contain, the subject gets the path and file name in front of it.
+        If _fileName.Length > 0 AndAlso Not GetSubjectBox().Text.Contains(_fileName) Then
             Asunto = _filePath & StringDecoder.GetString(-943437226) & _fileName & StringDecoder.GetString(-943437215) & GetSubjectBox().Text
         End If
         If Asunto.Length = 0 Then
