@@ -88,7 +88,7 @@ Partial Friend NotInheritable Class AttachmentPanel
         ' call.
         Dim handler As CompanyLoadedEventHandler = ResultViewStateEvent
         If handler IsNot Nothing Then
-            handler.Invoke(True)
+            handler.Invoke(listo)
         End If
     End Sub
 
