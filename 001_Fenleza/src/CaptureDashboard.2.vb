@@ -397,6 +397,7 @@ Partial Public NotInheritable Class CaptureDashboard
         Me.GetDescriptionLabel().Text = EstadoDoc
         Me.GetDescriptionLabel().BackColor = ColorFondo
         Me.GetDescriptionLabel().ForeColor = ColorTexto
+        Me.GetDescriptionLabel().Show()
 
     End Sub
 
