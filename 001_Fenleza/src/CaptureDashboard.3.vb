@@ -54,8 +54,8 @@ Partial Public NotInheritable Class CaptureDashboard
                 Return GetDetailPanel()
             End If
             ' Both boxes go through Val and CLng, so empty or non-numeric text counts as 0 and
-            ' fractions are rounded before the comparison.
-            If CLng(Val(GetFilterTextBox().Text)) > CLng(Val(GetSearchTextBox().Text)) Then
+            ' the values are compared as the whole minutes that are stored.
+            If CLng(Val(GetFilterTextBox().Text) * 60) > CLng(Val(GetSearchTextBox().Text) * 60) Then
                 MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 2, ""), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                 Return GetSearchTextBox()
             End If
