@@ -21,9 +21,9 @@ Partial Public NotInheritable Class CaptureDashboard
                 'Si los dias pagados es mayor a cero mostramos la fehca de baja
                 If intDias > 0 Then
                     ' The end date is the start date in the cancel button's Tag, plus intDias
-                    ' months, minus one day. For example, a start of 15 Jan with intDias 2 gives
-                    ' 15 Mar, then 14 Mar.
-                    GetSaveButton().Tag = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Month, intDias, CDate(GetCancelButton().Tag).Date))
+                    ' days, minus one day. For example, a start of 15 Jan with intDias 2 gives
+                    ' 17 Jan, then 16 Jan.
+                    GetSaveButton().Tag = DateAdd(DateInterval.Day, -1, DateAdd(DateInterval.Day, intDias, CDate(GetCancelButton().Tag).Date))
                     GetSaveButton().Text = AppGlobals.Functions.Formato(GetSaveButton().Tag, tvTipoCampo.dtpFecha, 0, True, False)
                     GetCodeTextBox().Text = AppGlobals.Functions.MostrarTiempo(CDate(GetCancelButton().Tag), CDate(GetSaveButton().Tag), grTipoTiempo.Dias)
                     ' Stopping and restarting the timer resets its interval, so quick repeated
