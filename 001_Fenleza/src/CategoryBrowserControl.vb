@@ -262,6 +262,7 @@ LIMPIAR:
         Call AppGlobals.Functions.LimpiarMemoria()
 
     End Sub
+    Private mblnOrdenDescendente As Boolean = False
     Private Sub ItemsListView_ColumnClick(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ColumnClickEventArgs) Handles ItemsListView.ColumnClick
 
         ' Alterno orden de columna
@@ -269,13 +270,14 @@ LIMPIAR:
         ' Columna anteriormente ordenada
         Dim lintUltimaColumna As Integer = CInt(Me.ItemsListView.Tag)
 
-        ' Tag starts as Nothing and CInt(Nothing) is 0, so the first click on column 0 already
-        ' sorts descending. Clicking the same column again always gives descending and never
-        ' returns to ascending.
-        If lintUltimaColumna = eventArgs.Column Then
+        ' Tag starts as Nothing, so the first click on any column sorts ascending. Clicking the
+        ' same column again alternates between ascending and descending.
+        If Me.ItemsListView.Tag IsNot Nothing AndAlso lintUltimaColumna = eventArgs.Column AndAlso Not mblnOrdenDescendente Then
             ' Ya estaba ordenada por esta columna. Invierto el orden
             Me.ItemsListView.ListViewItemSorter = New DrataLor.clsFunciones.clsOrdenarLista(eventArgs.Column, DrataLor.clsFunciones.clsOrdenarLista.enumOrden.Descendente)
+            mblnOrdenDescendente = True
         Else
+            mblnOrdenDescendente = False
             ' Nueva columna de ordenación. Inicio ordenado ascendentemente por la columna elegida
             Me.ItemsListView.ListViewItemSorter = New DrataLor.clsFunciones.clsOrdenarLista(eventArgs.Column, DrataLor.clsFunciones.clsOrdenarLista.enumOrden.Ascendente)
         End If
