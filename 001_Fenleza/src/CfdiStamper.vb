@@ -234,7 +234,7 @@ Public NotInheritable Class CfdiStamper
 
         Dim intPos As Integer
         Dim strCertificado, strPassword, strLlave As String
-        Dim ws As New Fenleza.solucionfactible.Timbrado()
+        Using ws As New Fenleza.solucionfactible.Timbrado()
         ws.Url = strUrl
         strCertificado = String.Empty
         strLlave = String.Empty
@@ -298,6 +298,7 @@ Public NotInheritable Class CfdiStamper
         End If
 
         Return True
+        End Using
     End Function
 
     Private Function InsertCertificate(ByVal bytXml() As Byte) As Byte()
@@ -523,7 +524,10 @@ Public NotInheritable Class CfdiStamper
         strRespuesta = System.Text.Encoding.UTF8.GetString(Me._receiptBytes)
         If strAcuse = String.Empty Then
             intPos = strRespuesta.IndexOf(StringDecoder.GetString(-943697484))
-            strCodigo = strRespuesta.Substring(intPos + 13, strRespuesta.IndexOf(StringDecoder.GetString(-943697448)) - intPos - 13)
+            Dim intFin As Integer = strRespuesta.IndexOf(StringDecoder.GetString(-943697448))
+            If intPos >= 0 AndAlso intFin >= intPos + 13 Then
+                strCodigo = strRespuesta.Substring(intPos + 13, intFin - intPos - 13)
+            End If
         End If
 
         If Not (CInt(Val(strCodigo)) = 201) And Not (CInt(Val(strCodigo)) = 200) And Not (CInt(Val(strCodigo)) = 202) Then
