@@ -324,9 +324,8 @@ Partial Public NotInheritable Class ColumnSetupControl
 
         Call AppGlobals.SetFormCursor(Me.FindForm(), True)
 
-        table = AppGlobals.Connection.Consultar(query, True)
-
         Try
+            table = AppGlobals.Connection.Consultar(query, True)
 
             GetTitleLabel().Text = AppGlobals.Functions.Formato(table.Rows.Count, tvTipoCampo.tvNumerico, 0, True, False)
             ' RowCount must be set before the loops so that Rows(rowIndex) exists. Only the record
@@ -354,6 +353,10 @@ Partial Public NotInheritable Class ColumnSetupControl
                     Next
 
             End Select
+        Catch
+            Call AppGlobals.SetFormCursor(Me.FindForm(), False)
+            GetRefreshTimer().Start()
+            Throw
         Finally
             If Not table Is Nothing Then table.Dispose()
         End Try
