@@ -75,8 +75,8 @@ Partial Public NotInheritable Class ColumnSetupControl
             Me.FindForm.Enabled = False
         End If
 
-        dts = AppGlobals.Connection.Consultar("SELECT * FROM Documento_View WHERE Indice IN " & ids, True)
         Try
+            dts = AppGlobals.Connection.Consultar("SELECT * FROM Documento_View WHERE Indice IN " & ids, True)
             cfs = 0
             For Each itm In dts.Rows
                 cfs += 1
@@ -276,15 +276,15 @@ Partial Public NotInheritable Class ColumnSetupControl
             Next
         Finally
             If dts IsNot Nothing Then dts.Dispose()
-        End Try
 
-        ' Restoring the cursor, progress and form is needed only for a full load.
-        If todos = True Then
-            Me.UseWaitCursor = False
-            AppGlobals.Functions.TerminarProgreso()
-            Me.FindForm.Enabled = True
-            Me.FindForm.Activate()
-        End If
+            ' Restoring the cursor, progress and form is needed only for a full load.
+            If todos = True Then
+                Me.UseWaitCursor = False
+                AppGlobals.Functions.TerminarProgreso()
+                Me.FindForm.Enabled = True
+                Me.FindForm.Activate()
+            End If
+        End Try
     End Sub
     ''' <summary>
     ''' A new row is inserted only when the opened document was saved. Closing without saving
