@@ -330,6 +330,7 @@ Partial Public NotInheritable Class ColumnSetupControl
 
                                 If CByte(.Item(StringDecoder.GetString(-943704759))) = 1 Then
                                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943717423), 1, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
+                                    Dcto_modelo_anterior.Dispose()
                                     Exit Sub
                                 End If
 
@@ -850,9 +851,7 @@ Partial Public NotInheritable Class ColumnSetupControl
         If GetDocumentGrid().SelectedRows.Count = 0 Then Exit Sub
 
         Dim fila As Integer = GetDocumentGrid().SelectedRows(0).Index
-        ' The current row is deselected before the bounds check. At either end of the list the
-        ' grid is left with no selected row, and cancelar stays True.
-        GetDocumentGrid().SelectedRows(0).Selected = False
+        ' At either end of the list the row stays selected, and cancelar stays True.
 
         Select Case direccion
             Case 1
@@ -865,6 +864,7 @@ Partial Public NotInheritable Class ColumnSetupControl
                 fila += 1
         End Select
 
+        GetDocumentGrid().SelectedRows(0).Selected = False
         GetDocumentGrid().Rows(fila).Selected = True
 
         ' The view scrolls to the row's first visible cell. Exceptions from setting
