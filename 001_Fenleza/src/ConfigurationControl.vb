@@ -86,6 +86,7 @@ Public NotInheritable Class ConfigurationControl
     End Sub
 
     Private Sub CancelarHerramienta()
+        Call Cargar_Parametros()
         Call LoadForm()
     End Sub
 
@@ -174,19 +175,19 @@ Public NotInheritable Class ConfigurationControl
 
         Dim lvValor As Object
         lvValor = AppGlobals.Functions.FormatoValor(txtDiasVigencia, tvTipoCampo.Numerico, 0)
-        If CByte(lvValor) < 0 Then
+        If CInt(lvValor) < 0 Then
             txtDiasVigencia.Text = "Contraseña no capturada"
             Return False
         End If
 
         lvValor = AppGlobals.Functions.FormatoValor(txtDiasVigencia, tvTipoCampo.Numerico, 0)
-        If CByte(lvValor) > 30 Then
+        If CInt(lvValor) > 30 Then
             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, C_MSG_VALIDACION, 8, String.Empty), MsgBoxStyle.Information, C_TITULO_MENSAJE)
             Return False
         End If
 
         lvValor = AppGlobals.Functions.FormatoValor(txtLineasSello, tvTipoCampo.Numerico, 0)
-        If CByte(lvValor) < 10 Then
+        If CInt(lvValor) < 10 OrElse CInt(lvValor) > Byte.MaxValue Then
             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, C_MSG_VALIDACION, 1, String.Empty), MsgBoxStyle.Information, C_TITULO_MENSAJE)
             Return False
         End If
