@@ -29,19 +29,18 @@ Public NotInheritable Class CounterView
         lMovimientoID = iMovimiento
         lAgenteID = iAgenteID
 
-        ' Controls and the report setup are built only on the first call. Later calls only update
-        ' the ids and reload the list.
+        ' Controls are built only on the first call. Every call redefines the report setup for
+        ' the current ids and reloads the list.
         If Not bMostrado Then
             InicializandoControles()
 
             ' Ya ha sido cargado el formulario con su configuración
             bMostrado = True
-            ' ***
-            ' *** Código de Carga para el reporte
-            ' ***
-            DefinirConsulta()
-
         End If
+        ' ***
+        ' *** Código de Carga para el reporte
+        ' ***
+        DefinirConsulta()
         ' This runs on every call, so changing the context always refreshes the counters list.
         MostrarReporte()
 
@@ -168,12 +167,16 @@ Public NotInheritable Class CounterView
     Private Sub DefinirConsulta()
 
         ButtonBar.SelectByName(StringDecoder.GetString(-943640882), True)
+        lSupervisorID = 0
+        HistoryGrid.Columns(StringDecoder.GetString(-943482764)).Visible = True
         Using dts_Reportes As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943410256) & lMovimientoID & StringDecoder.GetString(-943703643) & lReporteID, True)
             If dts_Reportes.Rows.Count > 0 Then
 
-                ButtonBar.Dibujar = False
-                ButtonBar.AddButtonFromMessage(Nombre, StringDecoder.GetString(-943621922), 3)
-                ButtonBar.Dibujar = True
+                If ButtonBar.TotalBotones < 3 Then
+                    ButtonBar.Dibujar = False
+                    ButtonBar.AddButtonFromMessage(Nombre, StringDecoder.GetString(-943621922), 3)
+                    ButtonBar.Dibujar = True
+                End If
 
                 With dts_Reportes.Rows(0)
                     ' When this flag is 0, one history column is hidden. A null value here would
