@@ -327,6 +327,7 @@ Public NotInheritable Class DataEntryControl
         End If
         _CargandoOpciones = True
         AppGlobals.Functions.FormatoTexto(ctl, CType(CByte(ctl.Tag), tvTipoCampo), 0, False)
+        _CargandoOpciones = False
     End Sub
 
 #End Region
@@ -372,7 +373,7 @@ Public NotInheritable Class DataEntryControl
         Next
 
 
-        Using dt As DataTable = AppGlobals.Connection.Consultar("NombreTabla = '" & RecordId, True)
+        Using dt As DataTable = AppGlobals.Connection.Consultar("NombreTabla = '" & RecordId & "'", True)
 
 
             If dt.Rows.Count > 0 Then
