@@ -208,6 +208,8 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
         Dim ImpuestosVenta As New clsImpuestosDocumento(AppGlobals.Connection, Indice)
 
+        Try
+
         ' And binds tighter than Or, so credit type 1 always enters. Type 3 enters only with
         ' FacturaPorPago or a Unidad, InventarioNegociable or Servicio subtype.
         If (GetPaymentFormControl().TipoCredito = 1 Or GetPaymentFormControl().TipoCredito = 3 And (GetPaymentFormControl().FacturaPorPago Or _objectSubType = dcSubTipoObjeto.Unidad Or _objectSubType = dcSubTipoObjeto.InventarioNegociable Or _objectSubType = dcSubTipoObjeto.Servicio)) Then
@@ -302,11 +304,13 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     If IndiceParcialidad = 1 Then
 
                         If Not CreateDocumentRecord(GetPaymentFormControl().TipoDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentFormControl().SerieDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentFormControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.Anticipo), IndiceConsecutivo, VencimientoParcialidades, MontoTotalDocumento, ImpuestosVenta, 6, TotalDocumentos + IndiceAlmacen) Then
+                            If Not DocumentoEnlace Then AppGlobals.Functions.TerminarProgreso()
                             Return False
                         End If
 
                     Else
                         If Not CreateDocumentRecord(GetPaymentFormControl().TipoDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentFormControl().SerieDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentFormControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.Anticipo), IndiceConsecutivo, VencimientoParcialidades, ValorParcialidad, ImpuestosVenta, 6, TotalDocumentos + IndiceAlmacen) Then
+                            If Not DocumentoEnlace Then AppGlobals.Functions.TerminarProgreso()
                             Return False
                         End If
 
@@ -333,12 +337,14 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     If IndiceParcialidad = 1 Then
 
                         If Not CreateDocumentRecord(GetPaymentFormControl().TipoDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentFormControl().SerieDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentFormControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.Anticipo), IndiceConsecutivo, VencimientoParcialidades, MontoTotalDocumento, ImpuestosVenta, 6, TotalDocumentos + IndiceAlmacen) Then
+                            If Not DocumentoEnlace Then AppGlobals.Functions.TerminarProgreso()
                             Return False
                         End If
 
                     Else
 
                         If Not CreateDocumentRecord(GetPaymentFormControl().TipoDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentFormControl().SerieDocumento(dcDocumentoAplicadoFormaPago.Anticipo), GetPaymentFormControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.Anticipo), IndiceConsecutivo, VencimientoParcialidades, ValorParcialidad, ImpuestosVenta, 6, TotalDocumentos + IndiceAlmacen) Then
+                            If Not DocumentoEnlace Then AppGlobals.Functions.TerminarProgreso()
                             Return False
                         End If
 
@@ -355,7 +361,9 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
         End If
 
-        ImpuestosVenta.Dispose()
+        Finally
+            ImpuestosVenta.Dispose()
+        End Try
 
         Return True
 
@@ -384,6 +392,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     For Each lin As capLinea In GetCapturaControl().Lineas
 
                         CapturaLinea = lin
+                        If CapturaLinea.Objeto Is Nothing Then Continue For
                         sbj = CapturaLinea.Objeto
 
                         If sbj.TipoProducto = dcTipoObjeto.InventarioNegociable Then
