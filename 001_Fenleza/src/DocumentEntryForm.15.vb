@@ -123,7 +123,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             ' stops there.
                             If .ValidarLinea(linea, True) = Captura.celEstadoLinea.err Then
                                 AppGlobals.Functions.DarFoco(Me.GetSecondCapturaControl(), False)
-                                Exit For
+                                Exit Sub
                             End If
                         Next
                     End With

@@ -320,12 +320,11 @@ Partial Public Class frm_cmCompra
                         .AplicarUltimoValor()
                         Dim capLineaO As capLinea
                         For Each capLineaO In .Lineas
-                            ' Focus goes to the side grid at the first line with errors. Exit For
-                            ' only ends this loop, and the method continues to
-                            ' ValidateSerialLotes.
+                            ' Focus goes to the side grid at the first line with errors, and
+                            ' the panel stays open.
                             If .ValidarLinea(capLineaO, True) = celEstadoLinea.ConError Then
                                 AppGlobals.Functions.DarFoco(GetLineCaptureControl(), False)
-                                Exit For
+                                Exit Sub
                             End If
                         Next
                     End With
