@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 by.Adicional(StringDecoder.GetString(-943669230)) = -1
                 Select Case _objectType
                     Case dcTipoObjeto.CotizacionPreciosUnitarios, dcTipoObjeto.OrdenVentaPreciosUnitarios
-                        by.Valor(StringDecoder.GetString(-943681066)) = partida.CostoActual
+                        by.Valor(StringDecoder.GetString(-943681066)) = partida.CostoActual / GetCurrencyDisplayControl().TipoCambio
                 End Select
             End If
             ' The serie from the product row wins. If it is empty, the warehouse lookup's serie is
