@@ -206,6 +206,11 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                         CLng(objValorBusquedaLinea.ColN(3)), False, linea.Index + 1)
                 End If
 
+                If prmNuevaPartida Is Nothing Then
+                    GetCapturaControl().Dibujar = True
+                    Exit Sub
+                End If
+
                 With CType(prmNuevaPartida.Objeto, celPartida)
 
                     ' Origin, contract, event, service and ticket links are carried over so the
