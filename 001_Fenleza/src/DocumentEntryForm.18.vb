@@ -85,7 +85,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 LoadSerialLines(capFila)
             Case StringDecoder.GetString(-943640565)
                 ' The list opens unless a value was typed in an additional action.
-                If capAdicional = False Or CStr(capValor).Length = 0 Then
+                If capAdicional = False Or String.IsNullOrEmpty(CStr(capValor)) Then
                     ' The serial-number list needs the spare-part serial column of the same row to
                     ' be filled first.
                     If capObjeto.Valor(StringDecoder.GetString(-943512647), capFila) Is Nothing Then
@@ -106,7 +106,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.ProductoRefaccion, Empresa, capFila, 0, AddressOf ApplyLineAction, True, 6, CStr(objPartida.IndiceGrupoCompatible), Nothing, 0, False, String.Empty, String.Empty, Me, l_lngIndice, False)
             Case StringDecoder.GetString(-943512647)
                 If IsSpecialSeries() Then
-                    If capAdicional = False Or CStr(capValor).Length = 0 Then
+                    If capAdicional = False Or String.IsNullOrEmpty(CStr(capValor)) Then
                         ' Gathers the IDs above zero from the second grid, growing the array by
                         ' one each time. It stays empty when no line has an ID.
                         Dim l_lngIndice() As Long = New Long() {}

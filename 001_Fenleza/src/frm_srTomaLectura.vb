@@ -766,7 +766,7 @@ Public Class frm_srTomaLectura
                 ' Typing a name goes straight into the cell and marks the contact as typed with
                 ' -1. The picker opens on a click or on an empty value, and only if the client has
                 ' contacts.
-                If porTeclado = False Or CStr(valor).Length = 0 Then
+                If porTeclado = False Or String.IsNullOrEmpty(CStr(valor)) Then
                     AppGlobals.Variables.MostrarContactosCliente(AppGlobals.Connection, contactos, idCliente, dcTipoObjeto.Cliente)
                     If contactos.Count > 0 Then
                         AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, CType(0, tsgTipoSeleccion), Empresa, 0, 0, AddressOf SeleccionRealizada, True, 3, String.Empty, contactos, 0, False, String.Empty, AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943661079), 0, String.Empty), Me, Nothing, False)
