@@ -20,15 +20,16 @@ Friend NotInheritable Partial Class DocumentEntryForm
         With Me.GetSecondCapturaControl()
             .Show()
             ' Drawing stays off while lines are rebuilt and is turned back on after the loop. An
-            ' early exit leaves it off.
+            ' early exit turns it back on first.
             .Dibujar = False
             .BorrarLineas(False)
             Select Case Me._objectType
                 Case Estructuras.dcTipoObjeto.Salida, Estructuras.dcTipoObjeto.TrasladoSalida
                     'Aquí corto y agrego según los datos contenidos en la coleccion iventario series
-                    If CInt(Me.GetCapturaControl().Valor(StringDecoder.GetString(-943707827), Linea)) = 0 Then
-                        ' A zero quantity leaves here with the panel shown, drawing still off and
-                        ' the main grid still enabled.
+                    If CDec(Me.GetCapturaControl().Valor(StringDecoder.GetString(-943707827), Linea)) = 0 Then
+                        ' A zero quantity leaves here with the panel shown and the main grid
+                        ' still enabled; drawing is turned back on first.
+                        .Dibujar = True
                         Exit Sub
                     End If
                     'Evalua si el artículo maneja numero último de serie.

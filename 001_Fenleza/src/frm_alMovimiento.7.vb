@@ -183,8 +183,9 @@ Partial Public Class frm_alMovimiento
 
       If Me._objectType = dcTipoObjeto.AlmEntrada Then
         ' A zero quantity returns here with the panel shown and the second grid cleared. Dibujar
-        ' stays False and the main grid stays enabled.
-        If CInt(GetCaptureInput().Valor(StringDecoder.GetString(-943707827), linea)) = 0 Then
+        ' is turned back on and the main grid stays enabled.
+        If CDec(GetCaptureInput().Valor(StringDecoder.GetString(-943707827), linea)) = 0 Then
+          .Dibujar = True
           Exit Sub
         ElseIf partida.ManejaNumeroSerie = 1 Then
           partida.SerieLotePedimento(CInt(GetCaptureInput().Valor(StringDecoder.GetString(-943707827), linea)), partida.ManejaNumeroSerie, partida.ManejaLote, partida.ManejaPedimento, 1)

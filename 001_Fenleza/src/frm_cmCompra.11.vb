@@ -94,7 +94,8 @@ Partial Public Class frm_cmCompra
             .BorrarLineas(False)
             If _objectType = dcTipoObjeto.tdoDevolucionCompraJefeVentas Then
                 'Si es devolucion se importa una coleccion exacta
-                If CInt(GetCaptureControl().Valor(StringTable.GetString(-943707827), Linea)) = 0 Then
+                If CDec(GetCaptureControl().Valor(StringTable.GetString(-943707827), Linea)) = 0 Then
+                    .Dibujar = True
                     Exit Sub
                 End If
                 If partida.ManejaNumeroSerie = 1 Then
