@@ -38,7 +38,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         Case 210
 
                             If ObjectSubType = 202 Then
-                                Dim DatosObjeto As DataTable = Connection.Consultar("SELECT top 1 ObjetoBloqueo FROM clTasaToletancia WHERE (Referencia = " & AgreedPriceId, True)
+                                Dim DatosObjeto As DataTable = Connection.Consultar("SELECT top 1 ObjetoBloqueo FROM clTasaToletancia WHERE (Referencia = " & AgreedPriceId & ")", True)
 
                                 Try
 
@@ -442,7 +442,7 @@ ContinuarLinea:
     ''' </summary>
     Private Function ValidateAndSaveDocument(ByVal Habilitar As Boolean, ByVal DocumentoId As Long) As Boolean
         Dim DatosLocalizacionObjeto As Long = 0
-        Using DTDoc As DataTable = Connection.Consultar("SELECT Folio FROM nvMovimientoEntrada WHERE Indice = " & DocumentoId, True)
+        Using DTDoc As DataTable = Connection.Consultar("SELECT Folio, Estado FROM nvMovimientoEntrada WHERE Indice = " & DocumentoId, True)
 
 
             If DTDoc.Rows.Count > 0 Then
