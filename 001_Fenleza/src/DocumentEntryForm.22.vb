@@ -316,6 +316,7 @@ SinConfirmacionAlta:
                         End With
                     End Using
                     udtResultadoEnlace = 0
+                    Exit Sub
                 End If
 
                 udtResultadoEnlace = 1
@@ -330,6 +331,7 @@ SinConfirmacionAlta:
                 ' The second check validates the HuecoTarima data against the step of a new
                 ' transactional workflow line.
                 strMensaje = AppGlobals.Connection.ValidarCamposRequeridosProceso(Empresa, dcTipoObjeto.HuecoTarima, objLineaHueco.IndicePasoFlujoTrabajo, GetCustomerCodeControl().IndiceCliente, GetCustomerCodeControl().IndiceDireccion)
+                objLineaHueco.Dispose()
 
                 ' The missing-field form is skipped when DocumentoEnlace is set.
                 If strMensaje.Length > 0 And Not DocumentoEnlace Then
