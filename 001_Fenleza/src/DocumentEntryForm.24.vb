@@ -125,7 +125,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         ' Visible other than 0 also clears the consignment flag.
                         For Each Partida In GetCapturaControl().Lineas
                             ep = Partida.Objeto
-                            If ep.TienePendientes = 1 Then
+                            If ep IsNot Nothing AndAlso ep.TienePendientes = 1 Then
                                 TienePendientes = True
                                 If ep.TipoProducto = DrataLor.Estructuras.dcTipoObjeto.ProductoVendible Then
                                     If ep.Visible = 1 Then
@@ -251,6 +251,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
             If CByte(FilaGuardar(StringDecoder.GetString(-943561381))) > 0 Then
                 AppGlobals.Connection.Guardar(StringDecoder.GetString(-943681577), True)
                 AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943712770), False)
+                AppGlobals.SetFormBusy(Me, False, Estado, String.Empty)
                 Exit Sub
             End If
             FilaGuardar(StringDecoder.GetString(-943561381)) = 1
