@@ -54,10 +54,10 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 Me._amount = decPagoCaptura / Me.GetCurrencyDisplayControl().TipoCambio
                 'Modificamos el importe guardado
                 If Me.GetCompanySettings().TipoFormaPago = 2 Then
-                    AppGlobals.Connection.Ejecutar("UPDATE Recibo SET PagoDolares=" & decPagoCaptura & _
+                    AppGlobals.Connection.Ejecutar("UPDATE Recibo SET PagoDolares=" & Me._amount & _
                                        " WHERE Indice=" & Me.Indice & "", False)
                 Else
-                    AppGlobals.Connection.Ejecutar("UPDATE Recibo SET PagoDolares=" & decPagoCaptura & _
+                    AppGlobals.Connection.Ejecutar("UPDATE Recibo SET PagoDolares=" & Me._amount & _
                                        " WHERE Indice=" & Me.Indice & "", False)
                 End If
             End If
@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
     ''' </summary>
     Private Sub RecordMissingCustomer()
         Dim lngCliente As Long = CLng(Me.GetButton01().Tag)
-        If lngCliente = 0 Then AppGlobals.Connection.Ejecutar("UPDATE Recibo SET Cliente=" & CStr(lngCliente) & " WHERE Indice=" & Me.Indice, False)
+        If lngCliente <> 0 Then AppGlobals.Connection.Ejecutar("UPDATE Recibo SET Cliente=" & CStr(lngCliente) & " WHERE Indice=" & Me.Indice, False)
     End Sub
 
 End Class
