@@ -77,13 +77,10 @@ Partial Friend NotInheritable Class DocumentEntryForm
         Dim limp As Integer
 
         ' Row count must match the AddLabelPair calls below and use the same customer/supplier and
-        ' amount test as the conditional row. Example: 3 taxes, a supplier movement with amount 50
-        ' and a non-main currency gives 2 + 3 + 1 + 1 = 7.
-        limp = 2 + _impuestos.Count
+        ' amount test as the conditional row. Example: 3 taxes and a supplier movement with amount 50
+        ' gives 2 + 3 + 1 + 1 = 7.
+        limp = 3 + _impuestos.Count
         If (_objectType = dcTipoObjeto.MovimientosClientes Or _objectType = dcTipoObjeto.MovimientosProveedores) And _amount > 0 Then
-            limp = limp + 1
-        End If
-        If Not GetCurrencyDisplayControl().MonedaPrincipal Then
             limp = limp + 1
         End If
 

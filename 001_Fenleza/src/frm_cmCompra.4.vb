@@ -81,9 +81,9 @@ Partial Public Class frm_cmCompra
         '-----------------------------------------------------
         ' Definir las columnas de captura
         '-----------------------------------------------------
-        Dim anColumnasCaptura As Integer = 2 + _taxes.Count
+        Dim anColumnasCaptura As Integer = 3 + _taxes.Count
         ' The commission column counts only for the service purchase and service invoice types,
-        ' and only with a positive extra charge; with no taxes the count is two, or three with
+        ' and only with a positive extra charge; with no taxes the count is three, or four with
         ' commission.
         Select Case _objectType
             Case dcTipoObjeto.tboCompraServicio, dcTipoObjeto.tboFacturServicio
