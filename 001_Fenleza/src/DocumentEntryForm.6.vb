@@ -271,6 +271,8 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                         End If
                                     End Using
                                 End If
+
+                                xProcSinCaptura.Dispose()
                         End Select
 
                         ' Only the local row reference is cleared. xRs is still open inside the
