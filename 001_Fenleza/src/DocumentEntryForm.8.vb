@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
       ' check runs only once.
       If PendingCount > 0 Then
 
-         Using tablaConsulta As DataTable = AppGlobals.Connection.Consultar("select i971_bandprocxt, i961_orden from en971movctos where i971_idffactubase=" & PendingCount, True)
+         Using tablaConsulta As DataTable = AppGlobals.Connection.Consultar("select i971_bandprocxt, i961_orden, i961_tipo_objeto from en971movctos where i971_idffactubase=" & PendingCount, True)
             Dim flFlujoConsulta As New DrataLor.clsLineaFlujoTrabajo(Me.LineaFlujoTrabajo.IndiceLineaFlujoTrabajo, PendingCount, DrataLor.Estructuras.dcTipoObjeto.Pedido, AppGlobals.Connection)
             If Not flFlujoConsulta.SinProceso And CByte(tablaConsulta.Rows(0).Item("i961_orden")) <> 1 Then
                'Desmarca el documento base, porque ya esta definida la factura
@@ -29,6 +29,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                   ' If the base document is not unmarked, unlock the capture and stop without
                   ' saving.
                   GetCapturaControl().Bloqueado(True) = False
+                  flFlujoConsulta.Dispose()
                   Return False
                End If
             End If
@@ -279,7 +280,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
                Dim codAlmacen As Long
 
-               Dim Propiedad As String = "0"
+               Dim Propiedad As String = "(0"
 
                For Each lin As objCaptura.Captura.capLinea In GetCapturaControl().Lineas
                   codAlmacen = CType(lin.Objeto, DrataLor.Estructuras.celPartida).IndiceAlmacen
