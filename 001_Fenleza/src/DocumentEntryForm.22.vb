@@ -243,7 +243,7 @@ SinConfirmarAltaCliente:
                         ' This blocks when the customer's positive credit days are shorter than
                         ' the payment term. For example, DiasCredito 30 against TiempoDePago 45 is
                         ' refused, while DiasCredito 0 skips the check.
-                        If (GetPaymentMethodControl().TipoFormaPago = 2 And GetPaymentMethodControl().TipoCredito = 1 And (_objectSubType = dcSubTipoObjeto.Ninguno Or Not (_objectSubType = dcSubTipoObjeto.Credito))) AndAlso (_client.DiasCredito > 0 And _client.DiasCredito < GetPaymentMethodControl().TiempoDePago And GetPaymentMethodControl().TipoTiempoUnPago = 1) Then
+                        If (GetPaymentMethodControl().TipoFormaPago = 2 And GetPaymentMethodControl().TipoCredito = 1 And (_objectSubType = dcSubTipoObjeto.Ninguno Or _objectSubType = dcSubTipoObjeto.Credito)) AndAlso (_client.DiasCredito > 0 And _client.DiasCredito < GetPaymentMethodControl().TiempoDePago And GetPaymentMethodControl().TipoTiempoUnPago = 1) Then
                             If DocumentoEnlace Then
                                 Exit Sub
                             Else

@@ -134,7 +134,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 				' to 0. This runs after the concept checks above, so a -2 index passes them as if
 				' a concept had been chosen.
 				If GetConceptDocument().IndiceConceptoDocumento = -2 Then
-					_fiscalComplement.CuentaEmisor = String.Empty
+					If _fiscalComplement IsNot Nothing Then _fiscalComplement.CuentaEmisor = String.Empty
 					GetConceptDocument().IndiceConceptoDocumento = 0
 				End If
 
@@ -363,7 +363,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 							mensaje = Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943681577), 8, "")
 							If Not DocumentoEnlace Then MsgBox(mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
 
-							Functions.DarFoco(valido.Objeto, True)
+							Functions.DarFoco(GetDocumentConceptControl(), True)
 
 							Return dcTipoErrorDocumento.ErrorConceptoDocumentoVacio
 
@@ -483,7 +483,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
 						' A customer with credit days set cannot be given a longer payment time
 						' than those days.
-						If GetPaymentFormControl().TipoFormaPago = 2 And GetPaymentFormControl().TipoCredito = 1 And (_objectSubType = dcSubTipoObjeto.Normal Or Not _objectSubType = dcSubTipoObjeto.Credito) AndAlso (_client.DiasCredito > 0 And _client.DiasCredito < GetPaymentFormControl().TiempoDePago And GetPaymentFormControl().TipoTiempoUnPago = 1) Then
+						If GetPaymentFormControl().TipoFormaPago = 2 And GetPaymentFormControl().TipoCredito = 1 And (_objectSubType = dcSubTipoObjeto.Normal Or _objectSubType = dcSubTipoObjeto.Credito) AndAlso (_client.DiasCredito > 0 And _client.DiasCredito < GetPaymentFormControl().TiempoDePago And GetPaymentFormControl().TipoTiempoUnPago = 1) Then
 
 							mensaje = Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 15, "")
 							If Not DocumentoEnlace Then MsgBox(mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
