@@ -10,6 +10,7 @@ Partial Class DocumentLinesPanel
     Private gEmpresa As Estructuras.celEmpresa
     Private gMenu As String
     Private gTipoNumero As Estructuras.dcTipoObjeto
+    Private gFuenteNegrita As Font
 
     Friend Sub LoadDocument(ByVal UsuarioID As Long, _
                             ByVal EmpresaID As Long, _
@@ -191,7 +192,7 @@ Partial Class DocumentLinesPanel
 
         If gCodigoEjercicio > 0 Then
             If wTD.Length = 0 Then
-                wTD = " WHERE "
+                wTD = " AND "
                 wTn = "TSPrp"
             Else
                 wTD &= " AND "
@@ -201,7 +202,7 @@ Partial Class DocumentLinesPanel
 
         If gMenuID > 0 Then
             If wTD.Length = 0 Then
-                wTD = " WHERE "
+                wTD = " AND "
                 wTn = "TSPrp"
             Else
                 wTD &= " AND "
@@ -368,13 +369,14 @@ Partial Class DocumentLinesPanel
                     .Item(gcCampoNumero).Value = CStr(drFicha.Item(gcCampoFecha)) & _
                                                  CStr(drFicha.Item(gcCampoHora)) & _
                                                  CStr(IIf(CByte(drFicha.Item(gcCampoSeguimiento)) = 1, PrefijoSeguimiento, String.Empty))
-                    ' Besides sorting, this Tag is the record ID that ControlHorasIncidencia
-                    ' opens.
+                    ' This Tag is used for sorting; the record ID that ControlHorasIncidencia
+                    ' opens is kept in the Tag of the subtype cell.
                     .Item(gcCampoNumero).Tag = CLng(drFicha.Item(gcCampoHoraFecha)) 'para ordenacion 
                     .Item(gcCampoCodigoSubTipoObjeto).Value = drFicha.Item(gcCampoCodigoSubTipoObjeto)
+                    .Item(gcCampoCodigoSubTipoObjeto).Tag = CLng(drFicha.Item("FichaID"))
                     .Item(gcCampoTercero).Value = drFicha.Item(gcCampoTercero)
                     .Item(gcCampoCodigoArticulo).Value = WNomArticulo
-                    .Item(gcCampoFechaIdentificador).Value = drFicha.Item(gcCampoCodigoEmpresa)
+                    .Item(gcCampoFechaIdentificador).Value = drFicha.Item(gcCampoFechaIdentificador)
                     .Item("ImporteDiferencias").Value = CDec(drFicha.Item("ImporteDiferencias"))
                     .Item("ImporteDiferencias").Tag = 1
                     .Item(gcCampoTipoObjeto).Value = WSubTipo
@@ -452,7 +454,8 @@ Partial Class DocumentLinesPanel
             Dim WStyle As New DataGridViewCellStyle
 
             WStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            WStyle.Font = New Font(LinesGrid.DefaultCellStyle.Font, FontStyle.Bold)
+            If gFuenteNegrita Is Nothing Then gFuenteNegrita = New Font(LinesGrid.DefaultCellStyle.Font, FontStyle.Bold)
+            WStyle.Font = gFuenteNegrita
             WStyle.Format = "N0"
 
             WFilaLinea.Cells.Item(gcCampoStockFisico).Style = WStyle
@@ -470,7 +473,7 @@ Partial Class DocumentLinesPanel
 
         If LinesGrid.SelectedRows.Count = 0 Then Exit Sub
         ' A zero Tag means the row has no record, and nothing opens.
-        Dim WFicha As Long = CLng(LinesGrid.SelectedRows(0).Cells.Item(gcCampoNumero).Tag)
+        Dim WFicha As Long = CLng(LinesGrid.SelectedRows(0).Cells.Item(gcCampoCodigoSubTipoObjeto).Tag)
         If WFicha = 0 Then Exit Sub
 
         Dim WTipoFicha As Estructuras.dcTipoObjeto
