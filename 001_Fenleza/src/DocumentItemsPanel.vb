@@ -457,7 +457,6 @@ Public NotInheritable Class DocumentItemsPanel
         If dgElementos.SelectedRows.Count = 0 Then Exit Sub
 
         Dim RowIndex As Integer = dgElementos.SelectedRows(0).Index
-        dgElementos.SelectedRows(0).Selected = False
 
         Select Case Index
             Case 1
@@ -469,6 +468,7 @@ Public NotInheritable Class DocumentItemsPanel
             Case Else
         End Select
 
+        dgElementos.SelectedRows(0).Selected = False
         dgElementos.Rows(RowIndex).Selected = True
 
         For Each Column As DataGridViewCell In dgElementos.Rows(RowIndex).Cells

@@ -194,7 +194,6 @@ Partial Public NotInheritable Class DocumentListControl
 
 
         Dim indice As Integer = dgLista.SelectedRows(0).Index
-        dgLista.SelectedRows(0).Selected = False
         Select Case direccion
             Case 1
                 If indice - 1 < 0 Then
@@ -210,6 +209,7 @@ Partial Public NotInheritable Class DocumentListControl
                 End If
         End Select
 
+        dgLista.SelectedRows(0).Selected = False
         dgLista.Rows(indice).Selected = True
         ' Scrolls to the first visible cell of the row. Assigning a cell that cannot be displayed
         ' throws, and the loop then stops without scrolling.

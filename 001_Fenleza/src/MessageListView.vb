@@ -202,7 +202,6 @@ Public NotInheritable Class MessageListView
         xCancelar = True
         If MessageGrid.SelectedRows.Count = 0 Then Exit Sub
         xfilaIndice = MessageGrid.SelectedRows(0).Index
-        MessageGrid.SelectedRows(0).Selected = False
 
         Select Case xDireccion
             Case 1
@@ -213,6 +212,7 @@ Public NotInheritable Class MessageListView
                 xfilaIndice += 1
         End Select
 
+        MessageGrid.SelectedRows(0).Selected = False
         MessageGrid.Rows(xfilaIndice).Selected = True
 
         For Each refObjfcell As DataGridViewCell In MessageGrid.Rows(xfilaIndice).Cells

@@ -206,7 +206,6 @@ Public NotInheritable Class RecordGridControl
         vCancelarEvento = True
         If Me.Grilla.SelectedRows.Count = 0 Then Exit Sub
         mIndexActual = Me.Grilla.SelectedRows(0).Index
-        Me.Grilla.SelectedRows(0).Selected = False
 
         Select Case vTecla
             Case 2
@@ -229,6 +228,7 @@ Public NotInheritable Class RecordGridControl
 
         End Select
 
+        Me.Grilla.SelectedRows(0).Selected = False
         Me.Grilla.Rows(mIndexActual).Selected = True
         Call AbrirFicha(False)
 

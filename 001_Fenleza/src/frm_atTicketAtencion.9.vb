@@ -211,9 +211,6 @@ Partial Public Class frm_atTicketAtencion
         ' going down, with row 4 tagged 0 and row 5 tagged 12, the loop stops on row 5.
         Do
             rowIndex = GetItemsGrid().SelectedRows(0).Index
-            ' The current row is deselected before the edge check. At the first or last row the
-            ' grid is therefore left with no selection, and cancel stays True.
-            GetItemsGrid().SelectedRows(0).Selected = False
             Select Case direction
                 Case 1
                     If rowIndex - 1 < 0 Then Exit Sub
@@ -222,6 +219,7 @@ Partial Public Class frm_atTicketAtencion
                     If rowIndex + 1 > GetItemsGrid().RowCount - 1 Then Exit Sub
                     rowIndex += 1
             End Select
+            GetItemsGrid().SelectedRows(0).Selected = False
             GetItemsGrid().Rows(rowIndex).Selected = True
         Loop While CLng(GetItemsGrid().Rows(rowIndex).Tag) = 0
         OpenSelectedRecord(False)

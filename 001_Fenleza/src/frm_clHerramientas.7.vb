@@ -100,7 +100,6 @@ Partial Public Class frm_clHerramientas
         If GetDataGrid().SelectedRows.Count = 0 Then Exit Sub
 
         Dim Fila As Integer = GetDataGrid().SelectedRows(0).Index
-        GetDataGrid().SelectedRows(0).Selected = False
 
         Select Case Direccion
             Case 1
@@ -111,6 +110,7 @@ Partial Public Class frm_clHerramientas
                 Fila = Fila + 1
         End Select
 
+        GetDataGrid().SelectedRows(0).Selected = False
         GetDataGrid().Rows(Fila).Selected = True
         OpenSelectedItem()
         Cancelar = False

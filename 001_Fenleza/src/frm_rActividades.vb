@@ -722,8 +722,7 @@ Partial Public Class frm_rActividades
     End Sub
     ''' <summary>
     ''' Retorno stays True when there is no selection or the move would go past either end. It
-    ''' becomes False only after the row has moved and been shown. The current row is deselected
-    ''' before the bounds check.
+    ''' becomes False only after the row has moved and been shown.
     ''' </summary>
     Private Sub MoverSeleccion(ByVal Direccion As Byte, ByRef Retorno As Boolean)
         'Direccion 1 hacia arriba; 2 hacia abajo
@@ -731,7 +730,6 @@ Partial Public Class frm_rActividades
         If VerLista(True) Is Nothing Then Return
         If VerLista(True).SelectedRows.Count = 0 Then Return
         Dim Fila As Int32 = VerLista(True).SelectedRows(0).Index
-        VerLista(True).SelectedRows(0).Selected = False
         Select Case Direccion
             Case 1
                 If Fila - 1 < 0 Then Return
@@ -740,6 +738,7 @@ Partial Public Class frm_rActividades
                 If Fila + 1 > VerLista(True).RowCount - 1 Then Return
                 Fila += 1
         End Select
+        VerLista(True).SelectedRows(0).Selected = False
         VerLista(True).Rows(Fila).Selected = True
         MostrarHistorial(VerLista(True))
         Retorno = False

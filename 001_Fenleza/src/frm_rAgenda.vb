@@ -710,11 +710,8 @@ Public Class frm_rAgenda
 
         Dim Plazo As Integer = TotalFiltro(True).SelectedRows(0).Index
 
-        'Quitar cualquier seleccion previa
-        TotalFiltro(True).SelectedRows(0).Selected = False
-        ' opcion 1 moves up one row and 2 moves down one row. The selection is cleared before the
-        ' bounds check, so at the first or last row no row is left selected and canceled stays
-        ' True.
+        ' opcion 1 moves up one row and 2 moves down one row. At the first or last row the
+        ' selection stays and canceled stays True.
         Select Case opcion
             Case 1
                 'Obtener el indice un renglon hacia arriba
@@ -731,6 +728,8 @@ Public Class frm_rAgenda
 
         End Select
 
+        'Quitar cualquier seleccion previa
+        TotalFiltro(True).SelectedRows(0).Selected = False
         'Seleccionar el renglon anterior o siguiente
         TotalFiltro(True).Rows.Item(Plazo).Selected = True
 

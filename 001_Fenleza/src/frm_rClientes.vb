@@ -637,9 +637,6 @@ Public Class frm_rClientes
         Dim mRenglon As Integer
         mRenglon = Me.DataGridDetail(True).SelectedRows(0).Index
 
-        'MOVER
-        Me.DataGridDetail(True).SelectedRows(0).Selected = False
-
         'BUSCAR RENGLON
         Select Case Valor
             Case 1
@@ -650,6 +647,8 @@ Public Class frm_rClientes
                 mRenglon = mRenglon + 1
         End Select
 
+        'MOVER
+        Me.DataGridDetail(True).SelectedRows(0).Selected = False
         Me.DataGridDetail(True).Rows(mRenglon).Selected = True
 
         Me.abrirFichaTabla(Me.DataGridDetail(True))

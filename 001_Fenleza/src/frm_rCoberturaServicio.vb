@@ -622,7 +622,6 @@ Public Class frm_rCoberturaServicio
         If ObtenerGridActivo(True) Is Nothing Then Return
         If ObtenerGridActivo(True).SelectedRows.Count = 0 Then Return
         Dim mFila As Integer = ObtenerGridActivo(True).SelectedRows(0).Index
-        ObtenerGridActivo(True).SelectedRows(0).Selected = False
         Select Case mDireccion
             Case 1
                 If mFila - 1 < 0 Then Return
@@ -631,6 +630,7 @@ Public Class frm_rCoberturaServicio
                 If mFila + 1 > ObtenerGridActivo(True).RowCount - 1 Then Return
                 mFila += 1
         End Select
+        ObtenerGridActivo(True).SelectedRows(0).Selected = False
         ObtenerGridActivo(True).Rows(mFila).Selected = True
         AbrirDocumento(ObtenerGridActivo(True))
         mCancelar = False

@@ -922,7 +922,6 @@ Public Class frm_rDetalleCotizaciones
         If rejillaActiva(True).SelectedRows.Count = 0 Then Exit Sub
 
         Dim intFila As Integer = rejillaActiva(True).SelectedRows(0).Index
-        rejillaActiva(True).SelectedRows(0).Selected = False
         Select Case mDireccion
             Case 1
                 If intFila - 1 < 0 Then Exit Sub
@@ -931,6 +930,7 @@ Public Class frm_rDetalleCotizaciones
                 If intFila + 1 > rejillaActiva(True).RowCount - 1 Then Exit Sub
                 intFila += 1
         End Select
+        rejillaActiva(True).SelectedRows(0).Selected = False
         rejillaActiva(True).Rows(intFila).Selected = True
         IrCliente(rejillaActiva(True))
         mCancelar = False

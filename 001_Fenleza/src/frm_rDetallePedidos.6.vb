@@ -116,7 +116,6 @@ Partial Public Class frm_rDetallePedidos
         End If
 
         fila = grid.SelectedRows(0).Index
-        grid.SelectedRows(0).Selected = False
 
         ' 1 moves back and 2 moves forward. Any other value reselects and reopens the same row.
         Select Case direccion
@@ -135,6 +134,7 @@ Partial Public Class frm_rDetallePedidos
 
         End Select
 
+        grid.SelectedRows(0).Selected = False
         grid.Rows(fila).Selected = True
         OpenSelectedDocument(grid)
         cancelado = False

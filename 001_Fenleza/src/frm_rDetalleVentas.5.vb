@@ -53,7 +53,6 @@ Partial Public Class frm_rDetalleVentas
         If GetSelectedGrid(True).SelectedRows.Count = 0 Then Exit Sub
 
         cx = GetSelectedGrid(True).SelectedRows(0).Index
-        GetSelectedGrid(True).SelectedRows(0).Selected = False
         ' Direction 1 moves up one row and 2 moves down one. Any other value reselects and reopens
         ' the same row.
         Select Case direccion
@@ -66,6 +65,7 @@ Partial Public Class frm_rDetalleVentas
                 cx = cx + 1
 
         End Select
+        GetSelectedGrid(True).SelectedRows(0).Selected = False
         GetSelectedGrid(True).Rows(cx).Selected = True
         OpenDetail(GetSelectedGrid(True))
         cancelar = False

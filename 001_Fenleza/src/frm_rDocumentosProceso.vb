@@ -1163,7 +1163,6 @@ Partial Public Class frm_rDocumentosProceso
         Dim mIndiceManejadoras As Integer
 
         mIndiceManejadoras = Me.FiltroActual(True).SelectedRows.Item(0).Index
-        Me.FiltroActual(True).SelectedRows(0).Selected = False
 
         Select Case mIr
             Case 1
@@ -1176,6 +1175,7 @@ Partial Public Class frm_rDocumentosProceso
 
         End Select
 
+        Me.FiltroActual(True).SelectedRows(0).Selected = False
         Me.FiltroActual(True).Rows(mIndiceManejadoras).Selected = True
 
         Me.AbrirSeleccionado(Me.FiltroActual(True))

@@ -76,7 +76,6 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
         End If
         Dim x As Integer
         x = GetActiveGrid(True).SelectedRows(0).Index
-        GetActiveGrid(True).SelectedRows(0).Selected = False
         Select Case a
             Case 1
                 If x - 1 < 0 Then
@@ -90,6 +89,7 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
                 End If
                 x += 1
         End Select
+        GetActiveGrid(True).SelectedRows(0).Selected = False
         GetActiveGrid(True).Rows(x).Selected = True
         OpenItemByType(GetActiveGrid(True))
         e = False

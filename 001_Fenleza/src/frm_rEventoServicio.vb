@@ -592,7 +592,6 @@ Public Class frm_rEventoServicio
 
         'Avanzamos a la siguiente linea.
         Dim IndiceLinea As Integer = GrillaSeleccionada(True).SelectedRows(0).Index
-        GrillaSeleccionada(True).SelectedRows(0).Selected = False
         Select Case Opcion
             Case 1 'Upp
                 If IndiceLinea - 1 < 0 Then Exit Sub
@@ -601,6 +600,7 @@ Public Class frm_rEventoServicio
                 If IndiceLinea + 1 > GrillaSeleccionada(True).RowCount - 1 Then Exit Sub
                 IndiceLinea = IndiceLinea + 1
         End Select
+        GrillaSeleccionada(True).SelectedRows(0).Selected = False
         GrillaSeleccionada(True).Rows.Item(IndiceLinea).Selected = True
         Ir_Campo(GrillaSeleccionada(True))
         Cancelar = False

@@ -709,8 +709,6 @@ Public Class frm_rExistenciaFisica
 
         Dim mIndice As Integer = dtgActivo(True).SelectedRows(0).Index
 
-        dtgActivo(True).SelectedRows(0).Selected = False
-
         Select Case mTipoConsultar
             Case 1 'anterior
                 If mIndice - 1 < 0 Then Exit Sub
@@ -719,6 +717,7 @@ Public Class frm_rExistenciaFisica
                 If mIndice + 1 > dtgActivo(True).RowCount - 1 Then Exit Sub
                 mIndice += 1
         End Select
+        dtgActivo(True).SelectedRows(0).Selected = False
         dtgActivo(True).Rows(mIndice).Selected = True
         AbrirDetalle(dtgActivo(True))
         mCancelar = False

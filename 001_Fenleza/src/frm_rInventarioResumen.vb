@@ -889,8 +889,6 @@ Public Class frm_rInventarioResumen
 
         Dim linea As Integer = ListadoSeleccionado(True).SelectedRows(0).Index
 
-        ListadoSeleccionado(True).SelectedRows(0).Selected = False
-
         Select Case Opcion
             Case 1
                 If linea - 1 < 0 Then
@@ -906,6 +904,7 @@ Public Class frm_rInventarioResumen
                 End If
         End Select
 
+        ListadoSeleccionado(True).SelectedRows(0).Selected = False
         ListadoSeleccionado(True).Rows(linea).Selected = True
 
         CrearListadoDetallado(ListadoSeleccionado(True))

@@ -25,8 +25,6 @@ Partial Public Class frm_rLaborVenta
     If GetCurrentGrid(True).SelectedRows.Count = 0 Then Exit Sub
     Dim nRegistro As Integer = GetCurrentGrid(True).SelectedRows(0).Index
 
-    GetCurrentGrid(True).SelectedRows(0).Selected = False
-
     ' 2 moves forward and 1 moves back. Any other value reopens the same row.
     Select Case nDireccion
       Case 2
@@ -38,6 +36,7 @@ Partial Public Class frm_rLaborVenta
         nRegistro -= 1
     End Select
 
+    GetCurrentGrid(True).SelectedRows(0).Selected = False
     GetCurrentGrid(True).Rows(nRegistro).Selected = True
     OpenItemDetail(GetCurrentGrid(True))
     bFin = False

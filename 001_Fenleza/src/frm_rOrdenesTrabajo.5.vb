@@ -84,7 +84,6 @@ Partial Public Class frm_rOrdenesTrabajo
         If GetSelectedGrid(True) Is Nothing Then Exit Sub
         If GetSelectedGrid(True).SelectedRows.Count = 0 Then Exit Sub
         Dim Z As Integer = GetSelectedGrid(True).SelectedRows(0).Index
-        GetSelectedGrid(True).SelectedRows(0).Selected = False
         Select Case Direccion
             Case 1
                 If Z - 1 < 0 Then Exit Sub
@@ -93,6 +92,7 @@ Partial Public Class frm_rOrdenesTrabajo
                 If Z + 1 > GetSelectedGrid(True).RowCount - 1 Then Exit Sub
                 Z = Z + 1
         End Select
+        GetSelectedGrid(True).SelectedRows(0).Selected = False
         GetSelectedGrid(True).Rows(Z).Selected = True
         OpenItemDetails(GetSelectedGrid(True))
         Cancelar = False

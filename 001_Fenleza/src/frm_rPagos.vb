@@ -916,7 +916,6 @@ Public Class frm_rPagos
         If tcfLista(True) Is Nothing Then Exit Sub
         If tcfLista(True).SelectedRows.Count = 0 Then Exit Sub
         Dim mSelected As Integer = tcfLista(True).SelectedRows(0).Index
-        tcfLista(True).SelectedRows(0).Selected = False
         Select Case a
             Case 1
                 If mSelected - 1 < 0 Then Exit Sub
@@ -925,6 +924,7 @@ Public Class frm_rPagos
                 If mSelected + 1 > tcfLista(True).RowCount - 1 Then Exit Sub
                 mSelected = mSelected + 1
         End Select
+        tcfLista(True).SelectedRows(0).Selected = False
         tcfLista(True).Rows(mSelected).Selected = True
         DetallesCXC(tcfLista(True))
         e = False

@@ -376,7 +376,6 @@ Public Class frm_rPronosticoPartes
             Exit Sub
         End If
         Dim intRenglon As Integer = AreaDatos(True).SelectedRows(0).Index
-        AreaDatos(True).SelectedRows(0).Selected = False
         Select Case Direccion
             Case 1
                 If intRenglon - 1 < 0 Then
@@ -389,6 +388,7 @@ Public Class frm_rPronosticoPartes
                 End If
                 intRenglon += 1
         End Select
+        AreaDatos(True).SelectedRows(0).Selected = False
         AreaDatos(True).Rows(intRenglon).Selected = True
         ClicAbrir(AreaDatos(True))
         Cancelar = False

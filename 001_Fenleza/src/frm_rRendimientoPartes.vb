@@ -1001,7 +1001,7 @@ Partial Public Class frm_rRendimientoPartes
 
     ''' <summary>
     ''' Cancelar is set True first, so every early exit cancels. Direction 1 moves up and 2 moves
-    ''' down. The selection is cleared before the bounds check, and any other direction reselects
+    ''' down. The selection is cleared after the bounds check, and any other direction reselects
     ''' the same row and opens it again.
     ''' </summary>
     Private Sub NavegarRegistro(ByVal mDireccion As Byte, ByRef Cancelar As Boolean)
@@ -1010,7 +1010,6 @@ Partial Public Class frm_rRendimientoPartes
         If Me.FiltroActivo(True).SelectedRows.Count = 0 Then Exit Sub
 
         Dim mFila As Integer = Me.FiltroActivo(True).SelectedRows(0).Index
-        Me.FiltroActivo(True).SelectedRows(0).Selected = False
         Select Case mDireccion
             Case 1
                 If mFila - 1 < 0 Then Exit Sub
@@ -1019,6 +1018,7 @@ Partial Public Class frm_rRendimientoPartes
                 If mFila + 1 > Me.FiltroActivo(True).RowCount - 1 Then Exit Sub
                 mFila += 1
         End Select
+        Me.FiltroActivo(True).SelectedRows(0).Selected = False
         Me.FiltroActivo(True).Rows(mFila).Selected = True
         mAccPrincipal(Me.FiltroActivo(True))
         Cancelar = False

@@ -977,7 +977,6 @@ Public Class frm_rServicioNumeroSerie
         If bonTotalFiltro(True).SelectedRows.Count = 0 Then Exit Sub
 
         Dim mFila As Integer = bonTotalFiltro(True).SelectedRows(0).Index
-        bonTotalFiltro(True).SelectedRows(0).Selected = False
 
         Select Case mDireccion
             Case 1
@@ -988,6 +987,7 @@ Public Class frm_rServicioNumeroSerie
                 mFila = mFila + 1
         End Select
 
+        bonTotalFiltro(True).SelectedRows(0).Selected = False
         bonTotalFiltro(True).Rows(mFila).Selected = True
         bonEditar(bonTotalFiltro(True))
         Cancelar = False
