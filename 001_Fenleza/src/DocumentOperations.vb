@@ -98,7 +98,7 @@ Module DocumentOperations
                     ' The serial total is compared with the same line value that later becomes
                     ' RequestedQuantity. The check only applies when the product manages serial
                     ' numbers.
-                    If celLineaProducto.ManejaNumeroSerie = 1 And decCantidadNumerosSerieActual > CInt(objLineaAux.Valor(StringDecoder.GetString(-943707827))) Then
+                    If celLineaProducto.ManejaNumeroSerie = 1 And decCantidadNumerosSerieActual > CDec(objLineaAux.Valor(StringDecoder.GetString(-943707827))) Then
                         strPropiedadAsignable = AppGlobals.Variables.MostrarCodigoProducto( _
                                 AppGlobals.Connection, celLineaProductoAux.IndiceProducto)
                         Return 6
@@ -832,7 +832,7 @@ Module DocumentOperations
     End Function
 
     ''' <summary>
-    ''' The folio is taken once and not retried. The exchange rate is fixed at 1, so the amounts are
+    ''' The folio is read again until GuardarCodigoEntidad reserves it. The exchange rate is fixed at 1, so the amounts are
     ''' stored unconverted and rounded to 6 decimals. Every date field uses server time minus five
     ''' minutes.
     ''' </summary>
@@ -847,9 +847,10 @@ Module DocumentOperations
         Dim dtmFecha As DateTime = dtmFechaServidor.AddMinutes(-5)
         Dim lngFolio As Long
 
-        lngFolio = AppGlobals.Connection.CodigoEntidad(tdTipoDocumento, lngCodigoEmpresa, False, String.Empty, String.Empty, _
-            lngFolioActual, Nothing, 0) + 1
-        AppGlobals.Connection.GuardarCodigoEntidad(tdTipoDocumento, lngCodigoEmpresa, String.Empty, lngFolio)
+        Do
+            lngFolio = AppGlobals.Connection.CodigoEntidad(tdTipoDocumento, lngCodigoEmpresa, False, String.Empty, String.Empty, _
+                lngFolioActual, Nothing, 0) + 1
+        Loop Until AppGlobals.Connection.GuardarCodigoEntidad(tdTipoDocumento, lngCodigoEmpresa, String.Empty, lngFolio)
 
         Using objImpuestosDocumento As New clsImpuestosDocumento(AppGlobals.Connection, 0)
             objImpuestos.CalcularImpuestosSubDocumento(objImpuestosDocumento, decImporte, decImpuestos, False)

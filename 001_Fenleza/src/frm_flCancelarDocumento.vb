@@ -1195,9 +1195,11 @@ Public Class frm_flCancelarDocumento
     Private Sub GenerarPagoCancelacion(ByVal TipoDocumento As Estructuras.dcTipoObjeto, ByVal Documento As DataRow, ByVal Capturando As Byte)
         Dim lIDNCXC As Long
 
-        Dim Indice As Long = AppGlobals.Connection.CodigoEntidad(TipoDocumento, _indiceEmpresa, False, String.Empty, String.Empty, 0, CType(0, Estructuras.dcTipoFolio), 0) + 1
-        'Actualizamos el código de entidad.
-        AppGlobals.Connection.GuardarCodigoEntidad(TipoDocumento, _indiceEmpresa, String.Empty, Indice)
+        Dim Indice As Long
+        Do
+            Indice = AppGlobals.Connection.CodigoEntidad(TipoDocumento, _indiceEmpresa, False, String.Empty, String.Empty, 0, CType(0, Estructuras.dcTipoFolio), 0) + 1
+            'Actualizamos el código de entidad.
+        Loop Until AppGlobals.Connection.GuardarCodigoEntidad(TipoDocumento, _indiceEmpresa, String.Empty, Indice)
 
         Using oImpuestosOrigen As New Estructuras.clsImpuestosDocumento(AppGlobals.Connection, CLng(Documento.Item(StringTable.GetString(-943717056))))
             Using oImpuestos As New Estructuras.clsImpuestosDocumento(AppGlobals.Connection, 0)
@@ -1291,9 +1293,11 @@ Public Class frm_flCancelarDocumento
     Private Sub GenerarCargoCancelacion(ByVal TipoDocumento As Estructuras.dcTipoObjeto, ByVal Documento As DataRow)
         Dim lIDNCXC As Long
 
-        Dim Indice As Long = AppGlobals.Connection.CodigoEntidad(TipoDocumento, _indiceEmpresa, False, String.Empty, String.Empty, 0, CType(0, Estructuras.dcTipoFolio), 0) + 1
-        'Actualizamos el código de entidad.
-        AppGlobals.Connection.GuardarCodigoEntidad(TipoDocumento, _indiceEmpresa, String.Empty, Indice)
+        Dim Indice As Long
+        Do
+            Indice = AppGlobals.Connection.CodigoEntidad(TipoDocumento, _indiceEmpresa, False, String.Empty, String.Empty, 0, CType(0, Estructuras.dcTipoFolio), 0) + 1
+            'Actualizamos el código de entidad.
+        Loop Until AppGlobals.Connection.GuardarCodigoEntidad(TipoDocumento, _indiceEmpresa, String.Empty, Indice)
 
         Using oImpuestosOrigen As New Estructuras.clsImpuestosDocumento(AppGlobals.Connection, CLng(Documento.Item(StringTable.GetString(-943717056))))
             Using oImpuestos As New Estructuras.clsImpuestosDocumento(AppGlobals.Connection, 0)
