@@ -21,9 +21,9 @@ Public NotInheritable Class DocumentSender
    End Sub
 
    Private Sub bgwEnvio_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwEnvio.RunWorkerCompleted
-      ' Reading e.Result rethrows any exception raised in DoWork, so the logging and disposal
-      ' below run only when SendDocument returned normally.
-      If CBool(e.Result) Then
+      ' An exception raised in DoWork is reported in e.Error and treated as a failure, so the
+      ' disposal below still runs.
+      If e.Error Is Nothing AndAlso CBool(e.Result) Then
          If Not Me.clsLineaFT Is Nothing AndAlso Not Me.clsLineaFT.SinProceso Then
             Me.clsLineaFT.GenerarActividadCorreoCFD(Me.sCorreosAlternos, Me.sCorreosDestino)
          End If
@@ -43,6 +43,7 @@ Public NotInheritable Class DocumentSender
       ' This line was built in QueueSend from the caller's process index, so disposing it here
       ' leaves the caller's own line untouched.
       If Not Me.clsLineaFT Is Nothing Then Me.clsLineaFT.Dispose()
+      Me.clsLineaFT = Nothing
 
       Me.objTrabajo.Dispose()
 
@@ -58,20 +59,22 @@ Public NotInheritable Class DocumentSender
                         ByVal nProcesoDescargaManualArchivos As Long, _
                         ByVal clsSubLineaFTUsuario As DrataLor.clsLineaFlujoTrabajo)
 
-      If Not clsSubLineaFTUsuario Is Nothing Then
-         ' Creates a separate workflow line on the shared connection, so the activity or warning
-         ' is recorded against the same process without depending on the caller's object after the
-         ' send.
-         Me.clsLineaFT = New DrataLor.clsLineaFlujoTrabajo(clsSubLineaFTUsuario.IndiceProcesoLineaFlujoTrabajo, _
-                                                           AppGlobals.Connection)
-      End If
-
       Me.bMostrarAvisos = nMostrarAvisos
 
       ' Blocks the calling thread, checking once a second until the worker is idle, so each
       ' instance runs one job at a time and objTrabajo always refers to the running job.
       Do
          If Not Me.bgwEnvio.IsBusy Then
+            Me.sMensajeError = String.Empty
+
+            If Not clsSubLineaFTUsuario Is Nothing Then
+               ' Creates a separate workflow line on the shared connection, so the activity or warning
+               ' is recorded against the same process without depending on the caller's object after the
+               ' send.
+               Me.clsLineaFT = New DrataLor.clsLineaFlujoTrabajo(clsSubLineaFTUsuario.IndiceProcesoLineaFlujoTrabajo, _
+                                                                 AppGlobals.Connection)
+            End If
+
             Me.objTrabajo = New SendJob(nIndice, dcTipoObjeto, bDescargaManualArchivos, Me, nProcesoDescargaManualArchivos)
             Me.bgwEnvio.RunWorkerAsync(Me.objTrabajo)
             Exit Do
@@ -309,6 +312,7 @@ Public NotInheritable Class DocumentSender
 
                      Dim sArchivo As String = ObjetoELDETOR
 
+                     sArchivo &= StringDecoder.GetString(-943694319) & nConsecutivo
                      sArchivo &= StringDecoder.GetString(-943694332)
 
                      ' Cancelled output is not attached, but the loops still run to the end; the
@@ -344,6 +348,7 @@ Public NotInheritable Class DocumentSender
 
                If objRender._cancelled Then
                   Me.objEnvio.sMensajeError = AppGlobals.Variables.MostrarSistema("Descargar archivos", 19)
+                  LiberarAdjuntos(colAdjuntos)
                   Return False
                End If
             End Using
@@ -385,10 +390,12 @@ Public NotInheritable Class DocumentSender
                   If AppGlobals.Functions.EnviarCorreoUnico(nIndiceEmpresa, nIndiceCuentaCorreo, sDestinatarios, sDestinatariosAlternos, _
                                                             sAsunto, sMensajeTexto, sMensajeHTML, Me.objELDETOR, True, False, _
                                                             bFormatoHTML, colAdjuntos, False, String.Empty) <> "OK" Then
+                     LiberarAdjuntos(colAdjuntos)
                      Return False
                   End If
                Else
                   Me.objEnvio.sMensajeError = AppGlobals.Variables.MostrarSistema("Descargar archivos", 38)
+                  LiberarAdjuntos(colAdjuntos)
                   Return False
                End If
             End With
@@ -405,6 +412,13 @@ Public NotInheritable Class DocumentSender
 
          Return True
       End Function
+
+      Private Shared Sub LiberarAdjuntos(ByVal colAdjuntos As Collection)
+         Do While colAdjuntos.Count > 0
+            CType(colAdjuntos(colAdjuntos.Count), DrataLor.Estructuras.celArchivoAdjunto).Dispose()
+            colAdjuntos.Remove(colAdjuntos.Count)
+         Loop
+      End Sub
 
       Protected Sub ReleaseResources(ByVal disposing As Boolean)
 
