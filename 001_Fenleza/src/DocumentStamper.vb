@@ -44,9 +44,8 @@ Public NotInheritable Class DocumentStamper
     ''' state, build the chain, sign it, build the XML with the signature, stamp, then save.
     ''' </summary>
     Public Function TryStamp(ByVal documentId As Long, ByVal regenerate As Boolean, ByVal stampOptions As String, ByVal status As DrataLor.Estructuras.dcEstadoDocumento, ByVal owner As Form) As Boolean
-        regenerate = False
-        ' Any existing row ends the method with True. With regenerate cleared above, the second
-        ' check inside always succeeds once a row exists.
+        ' An existing row ends the method with True unless regenerate is set and the row is marked
+        ' as failed.
         Using existing As DataTable = _connection.Consultar(StringDecoder.GetString(-943717507) & CStr(documentId), True)
             If existing.Rows.Count > 0 Then
                 With existing.Rows(0)
@@ -739,6 +738,7 @@ Public NotInheritable Class DocumentStamper
             File.WriteAllBytes(contentFile, payload)
             File.WriteAllBytes(certificateFile, certificate)
             Dim signer As New Process
+            Try
             With signer.StartInfo
                 .FileName = AppGlobals.UserMessageText & StringDecoder.GetString(-943705053)
                 .Arguments = StringDecoder.GetString(-943705035) & outputFile & StringDecoder.GetString(-943704995) & certificateFile & StringDecoder.GetString(-943704979) & contentFile & StringDecoder.GetString(-943715399)
@@ -759,6 +759,8 @@ Public NotInheritable Class DocumentStamper
             ' empty output file gives an empty signature.
             Dim signatureText As String = Convert.ToBase64String(File.ReadAllBytes(outputFile))
             signature = System.Text.Encoding.UTF8.GetBytes(signatureText)
+            Finally
+            signer.Dispose()
 
             ' An upper bound of 1000 gives 1001 zero bytes. Each file is overwritten with them and
             ' then deleted.
@@ -769,6 +771,7 @@ Public NotInheritable Class DocumentStamper
             Kill(contentFile)
             File.WriteAllBytes(certificateFile, blank)
             Kill(certificateFile)
+            End Try
         End If
     End Sub
 
