@@ -172,6 +172,7 @@ Public NotInheritable Class EmisorComprobante
                 ' Only the call that began the transaction commits it. When the caller already has
                 ' one open, this method leaves the commit to the caller.
                 Dim TransaccionIniciada As Boolean = False
+                Try
                 Using dtComprobante As DataTable = oConexion.Consultar(StringDecoder.GetString(-943714944) & CStr(IDDocumento), StringDecoder.GetString(-943714868), True, True)
                     Dim drComprobante As DataRow
                     If dtComprobante.Rows.Count = 0 Then
@@ -316,6 +317,7 @@ Public NotInheritable Class EmisorComprobante
                             If dtCargos.Rows.Count = 0 Then
                                 AppGlobals.Connection.AgregarPago(IDDocumentoOrigen, IDDocumento, CType(204, dcTipoObjeto), ImporteAplicado, FechaServidor, CType(220, dcTipoObjeto), FechaServidor, IDEmpresa, False)
                                 AppGlobals.Connection.AgregarCargo(IDDocumento, IDDocumentoOrigen, CType(220, dcTipoObjeto), ImporteAplicado, FechaServidor, CType(204, dcTipoObjeto), FechaServidor, IDEmpresa, False)
+                                ImporteRestante = 0
                             Else
                                 ' Charges are paid in the order the query returns them, each
                                 ' capped by what is left. Example: applied 1,000.00 against
@@ -343,11 +345,10 @@ Public NotInheritable Class EmisorComprobante
                             End If
                         End Using
 
-                        ' This test is strictly below 0.1, so a remainder of exactly 0.1 ends the
-                        ' loop above without marking the advance. In the branch without charges
-                        ' ImporteRestante is never reduced, so there this runs only when
-                        ' ImporteAplicado itself is below 0.1.
-                        If ImporteRestante < 0.1 Then
+                        ' This test matches the one that ends the loop above, so a remainder of
+                        ' 0.1 or less marks the advance. The branch without charges applies the
+                        ' whole amount and leaves nothing remaining.
+                        If ImporteRestante <= 0.1 Then
                             AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943708838) & CStr(IDDocumentoAnticipo), False)
                         End If
 
@@ -359,6 +360,7 @@ Public NotInheritable Class EmisorComprobante
                     ' application and blPedirOrigen = True are already in place.
                     If TransaccionIniciada Then
                         AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943708796), False)
+                        TransaccionIniciada = False
                     End If
 
                     If IDNuevoDocumento > 0 Then
@@ -379,6 +381,10 @@ Public NotInheritable Class EmisorComprobante
 
                     Return True
                 End If
+                Catch ex As Exception When TransaccionIniciada
+                    AppGlobals.Connection.Ejecutar("ROLLBACK", False)
+                    Throw
+                End Try
 
                 msgError = Timbrado._resultMessage
                 Return False
@@ -462,6 +468,7 @@ Public NotInheritable Class EmisorComprobante
             File.WriteAllBytes(ArchivoLlaveTmp, ArchivoLlave)
 
             Dim Proceso As New Process()
+            Try
             With Proceso.StartInfo
                 .FileName = AppGlobals.UserMessageText & StringDecoder.GetString(-943705053)
                 .Arguments = StringDecoder.GetString(-943708781) & ArchivoSalida & StringDecoder.GetString(-943704995) & ArchivoLlaveTmp & StringDecoder.GetString(-943704979) & ArchivoCadena & StringDecoder.GetString(-943715399)
@@ -481,6 +488,8 @@ Public NotInheritable Class EmisorComprobante
             ' mode 1.
             Dim strSignature As String = Convert.ToBase64String(File.ReadAllBytes(ArchivoSalida))
             SelloDigital = Encoding.UTF8.GetBytes(strSignature)
+            Finally
+            Proceso.Dispose()
 
             ' New Byte(1000) has 1001 elements. WriteAllBytes replaces each file's contents with
             ' those zero bytes before Kill deletes it.
@@ -491,6 +500,7 @@ Public NotInheritable Class EmisorComprobante
             Kill(ArchivoCadena)
             File.WriteAllBytes(ArchivoLlaveTmp, Vacio)
             Kill(ArchivoLlaveTmp)
+            End Try
         End If
     End Sub
 
@@ -1166,7 +1176,7 @@ Public NotInheritable Class EmisorComprobante
                                     AgregarCampo(CadenaOriginal, StringDecoder.GetString(-943707064), False)
                                     ' A fixed rate of 0.06, whatever the complement holds.
                                     AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(0.06, CType(6, tvTipoCampo), 6, True, False), False)
-                                    AgregarCampo(CadenaOriginal, AppGlobals.Functions.DecimalSinCero(CDec(CDec(BaseTraslado) * 0.06 / TipoCambio)), False)
+                                    AgregarCampo(CadenaOriginal, AppGlobals.Functions.DecimalSinCero(CDec(CDec(BaseTraslado) * 0.06)), False)
                                 End If
                             End If
                         End If
@@ -1639,7 +1649,7 @@ Public NotInheritable Class EmisorComprobante
                                             AgregarAtributo(Escritor, StringDecoder.GetString(-943707745), StringDecoder.GetString(-943706355), False, False)
                                             AgregarAtributo(Escritor, StringDecoder.GetString(-943707732), StringDecoder.GetString(-943707064), False, False)
                                             AgregarAtributo(Escritor, StringDecoder.GetString(-943707713), AppGlobals.Functions.Formato(0.06, CType(6, tvTipoCampo), 6, True, False), False, False)
-                                            AgregarAtributo(Escritor, StringDecoder.GetString(-943702302), AppGlobals.Functions.DecimalSinCero(CDec(CDec(BaseTraslado) * 0.06 / TipoCambio)), False, False)
+                                            AgregarAtributo(Escritor, StringDecoder.GetString(-943702302), AppGlobals.Functions.DecimalSinCero(CDec(CDec(BaseTraslado) * 0.06)), False, False)
                                             .WriteEndElement()
                                             .WriteEndElement()
                                         End If
