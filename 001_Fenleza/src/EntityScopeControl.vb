@@ -131,9 +131,9 @@ Partial Public NotInheritable Class EntityScopeControl
 
     Private Sub AgregarComite(ByVal sender As Object, ByVal e As EventArgs) Handles AddButton.Click
         If Me.CodeTextBox.Enabled = True Then
-            ' And binds before Or: the value must be at least 1 and have five digits for process
-            ' type 1, six for any other. MaxLength caps entry at six.
-            If CLng(Val(Me.CodeTextBox.Text)) < 1 Or Me.CodeTextBox.Text.Length < 5 And Me._ComplementoINE.TipoProceso = clsComplementoINE.TipoProceso(1) Or Me.CodeTextBox.Text.Length < 6 And Me._ComplementoINE.TipoProceso <> clsComplementoINE.TipoProceso(1) Then
+            ' And binds before Or: the value must be digits only, at least 1 and have five digits
+            ' for process type 1, six for any other. MaxLength caps entry at six.
+            If CLng(Val(Me.CodeTextBox.Text)) < 1 Or Me.CodeTextBox.Text Like "*[!0-9]*" Or Me.CodeTextBox.Text.Length < 5 And Me._ComplementoINE.TipoProceso = clsComplementoINE.TipoProceso(1) Or Me.CodeTextBox.Text.Length < 6 And Me._ComplementoINE.TipoProceso <> clsComplementoINE.TipoProceso(1) Then
                 MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "296", 4, String.Empty), MsgBoxStyle.Information, "Aviso")
                 Exit Sub
             End If
