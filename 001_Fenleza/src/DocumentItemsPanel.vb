@@ -200,9 +200,8 @@ Public NotInheritable Class DocumentItemsPanel
 
         dgElementos.Rows.Clear()
         AppGlobals.SetFormCursor(FindForm, True)
-        dtConsulta = AppGlobals.Connection.Consultar(strConsulta, True)
-
         Try
+            dtConsulta = AppGlobals.Connection.Consultar(strConsulta, True)
             ' Setting RowCount creates empty rows at once. Only each row's ID is stored here, and
             ' the visible text is filled later by consultar_info_adicional through the timer.
             dgElementos.RowCount = dtConsulta.Rows.Count
@@ -216,9 +215,8 @@ Public NotInheritable Class DocumentItemsPanel
             Next
         Finally
             If Not dtConsulta Is Nothing Then dtConsulta.Dispose()
+            AppGlobals.SetFormCursor(FindForm, False)
         End Try
-
-        AppGlobals.SetFormCursor(FindForm, False)
 
         ' Starting the timer defers the detail query until after the grid has been laid out and
         ' its visible rows are known.

@@ -358,9 +358,8 @@ inicio:
         Finally
             ' The table is disposed even if filling the grid throws.
             If Not tabla Is Nothing Then tabla.Dispose()
+            AppGlobals.SetFormCursor(FindForm, False)
         End Try
-
-        AppGlobals.SetFormCursor(FindForm, False)
 
         tmrCarga.Start()
 

@@ -280,8 +280,8 @@ TodosLosRegistros:
 
         Me.ResultsGrid.Rows.Clear()
 
-        cl = AppGlobals.Connection.Consultar(Select_Equipo, True)
         Try
+            cl = AppGlobals.Connection.Consultar(Select_Equipo, True)
             Me.CountLabel.Text = AppGlobals.Functions.Formato(cl.Rows.Count, Estructuras.tvTipoCampo.Numero, 0, True, False)
             ' Setting RowCount creates all the rows at once with blank cells. The loop then gives
             ' the n-th row the id of the n-th result row.
@@ -297,9 +297,8 @@ TodosLosRegistros:
         Finally
             ' The table is disposed even if filling the grid throws.
             If Not IsNothing(cl) Then cl.Dispose()
+            AppGlobals.SetFormCursor(Me.FindForm, False)
         End Try
-
-        AppGlobals.SetFormCursor(Me.FindForm, False)
 
         ' The first timer tick loads the details of the rows on screen.
         Me.RefreshTimer.Start()
@@ -478,7 +477,7 @@ TodosLosRegistros:
         If actdd = 0 Then Exit Sub
 
         ' DefaultButton2 makes No the default answer, so pressing Enter does not delete.
-        If MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943717423), 2, String.Empty), MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.Question Or MsgBoxStyle.Critical, StringDecoder.GetString(-943712925)) = MsgBoxResult.No Then Exit Sub
+        If MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943717423), 2, String.Empty), MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.Question, StringDecoder.GetString(-943712925)) = MsgBoxResult.No Then Exit Sub
 
         ' The record is deleted first, then its keys, then the list is queried again.
         AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943487717) & CStr(actdd), False)

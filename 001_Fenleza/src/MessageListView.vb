@@ -266,9 +266,8 @@ Public NotInheritable Class MessageListView
 
         Dim objIconoLeido As Image = AppGlobals.Functions.IconosEstado.Images(IMAGEN_CORREOLEIDO)
 
-        objData = AppGlobals.Connection.Consultar("SELECT * FROM [" & _folderTag & "] WHERE Carpeta = " & CStr(_folderId) & String.Empty & xObjDatosOrden & " order by FechaCreacion DESC", True)
-
         Try
+            objData = AppGlobals.Connection.Consultar("SELECT * FROM [" & _folderTag & "] WHERE Carpeta = " & CStr(_folderId) & String.Empty & xObjDatosOrden & " order by FechaCreacion DESC", True)
 
             MessageGrid.RowCount = objData.Rows.Count
 
@@ -288,10 +287,9 @@ Public NotInheritable Class MessageListView
         Finally
 
             If Not (objData Is Nothing) Then objData.Dispose()
+            AppGlobals.SetFormCursor(FindForm(), False)
 
         End Try
-
-        AppGlobals.SetFormCursor(FindForm(), False)
 
         RefreshTimer.Start()
 

@@ -469,9 +469,8 @@ PowerGoTo:
             Next
         Finally
             If Tabla IsNot Nothing Then Tabla.Dispose()
+            AppGlobals.SetFormCursor(Me.FindForm, False)
         End Try
-
-        AppGlobals.SetFormCursor(Me.FindForm, False)
         RefreshTimer.Start()
         RecordGrid.ResumeLayout()
         AppGlobals.Functions.LimpiarMemoria()

@@ -202,9 +202,8 @@ Partial Public Class SignatureListControl
 
         Finally
             If Not adoRegistroTmp Is Nothing Then adoRegistroTmp.Dispose()
+            AppGlobals.SetFormCursor(Me.FindForm, False)
         End Try
-
-        AppGlobals.SetFormCursor(Me.FindForm, False)
         timEjecutar.Start()
         ItemsGrid.ResumeLayout()
 

@@ -149,9 +149,8 @@ Public NotInheritable Class WorkflowLinePanel
             Next
         Finally
             If Not dTablaDatos Is Nothing Then dTablaDatos.Dispose()
+            AppGlobals.SetFormCursor(Me.FindForm, False)
         End Try
-
-        AppGlobals.SetFormCursor(Me.FindForm, False)
 
         ' Starting the timer loads the details of the first visible rows once the list is filled.
         Me.__tmrProcesarDatosEmpresa.Start()
