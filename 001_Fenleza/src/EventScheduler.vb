@@ -280,8 +280,8 @@ Public NotInheritable Class EventScheduler
                     Connection.Ejecutar("UPDATE DatosUbicaciones SET FechaUltimaModificacion=0 WHERE idubicacion=" & CStr(re.Item("FechaUltimaModificacion")) & "", False)
                     Using dtUbi As DataTable = Connection.Consultar("SELECT IdTipoAccion,IdObjeto,IdTipoObjeto FROM DatosEventos WHERE IdUbicacion=" & CLng(re.Item("FechaUltimaModificacion")), True)
                         For Each rw As DataRow In dtUbi.Rows
-                            If CByte(rw.Item("IdUbicacion")) = 0 Then
-                                Connection.BorrarAgenda(CLng(rw.Item("FechaUltimaModificacion")), CType(CInt(rw.Item("IdTipoEvento")), dcTipoObjeto))
+                            If CByte(rw.Item("IdTipoAccion")) = 0 Then
+                                Connection.BorrarAgenda(CLng(rw.Item("IdObjeto")), CType(CInt(rw.Item("IdTipoObjeto")), dcTipoObjeto))
                             End If
                         Next
                     End Using
