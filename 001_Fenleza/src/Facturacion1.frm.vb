@@ -91,7 +91,6 @@ Partial Public Class frm_rFacturacion
 
         fila = GetCurrentGrid(True).SelectedRows(0).Index
 
-        GetCurrentGrid(True).SelectedRows(0).Selected = False
         ' Cambio 1 steps back and 2 steps forward. Any other value reselects the same row and
         ' opens it again.
         Select Case Cambio
@@ -107,6 +106,7 @@ Partial Public Class frm_rFacturacion
                 End If
                 fila += 1
         End Select
+        GetCurrentGrid(True).SelectedRows(0).Selected = False
         GetCurrentGrid(True).Rows(fila).Selected = True
         ShowDocumentReport(GetCurrentGrid(True))
         Cancel = False

@@ -612,7 +612,6 @@ Public Class frm_rTicketAtencion
         If Filtro(True) Is Nothing Then Exit Sub
         If Me.Filtro(True).SelectedRows.Count = 0 Then Exit Sub
         Dim mIndice As Integer = Me.Filtro(True).SelectedRows.Item(0).Index
-        Me.Filtro(True).SelectedRows.Item(0).Selected = False 'V2.3030
         Select Case mDirección
             Case 1
                 If mIndice - 1 < 0 Then Exit Sub
@@ -621,6 +620,7 @@ Public Class frm_rTicketAtencion
                 If mIndice + 1 > Me.Filtro(True).RowCount - 1 Then Exit Sub            'V2.3030
                 mIndice = mIndice + 1
         End Select
+        Me.Filtro(True).SelectedRows.Item(0).Selected = False 'V2.3030
         Me.Filtro(True).Rows(mIndice).Selected = True
         Ir(Me.Filtro(True))
         Cancelar = False
