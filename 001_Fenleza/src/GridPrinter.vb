@@ -132,7 +132,7 @@ Public NotInheritable Class GridPrinter
 		'PRIMERO PREGUNTO GRILLA SIN CODIGO PORQUE EL TAMAÑO DE IMPRESION ES MAS GRANDE
 		'ENTONCES SI EL FACTOR CALULADO ES INFERIOR A 60% LO EVALUO PARA HORIZONTAL,
 		'PREGUNTANDO TB SI NO GOLPIA EL ANCHO MAXIMO DEL DOCUMENTO
-		If scaleX < 0.6 And Not forzar_apaisado Then
+		If scaleX < 0.6 Or forzar_apaisado Then
 			'cambiar a apaisado grid sin columnas de codigos
 			pd.DefaultPageSettings.Landscape = True
 			' PaperSize keeps portrait dimensions, so width and height are swapped by hand.
@@ -226,8 +226,12 @@ Public NotInheritable Class GridPrinter
 						objColGrid.Width = CInt(Int(scaleX * col.Width)) - 1
 						' A grouped column goes on a second line, indented 20 scaled units from
 						' the column added just before it. Index - 1 is that column's 1-based
-						' position in the Collection.
-						objColGrid.X = CType(total_columnas.Item(objColGrid.Index - 1), ColumnLayout).X + CInt(Int(scaleX * 20))
+						' position in the Collection. The first column is indented from the left edge.
+						If objColGrid.Index > 1 Then
+							objColGrid.X = CType(total_columnas.Item(objColGrid.Index - 1), ColumnLayout).X + CInt(Int(scaleX * 20))
+						Else
+							objColGrid.X = 20 + CInt(Int(scaleX * 20))
+						End If
 					End If
 				End If
 			End If
@@ -336,6 +340,12 @@ Public NotInheritable Class GridPrinter
 				RemoveHandler pd.PrintPage, AddressOf Print_PrintPage
 				RemoveHandler pd.BeginPrint, AddressOf EventoAlImprimir
 				pd.Dispose()
+			End If
+			If f9 IsNot Nothing Then
+				f9.Dispose()
+			End If
+			If f10 IsNot Nothing Then
+				f10.Dispose()
 			End If
 		End If
 		disposed = True
@@ -452,11 +462,13 @@ Public NotInheritable Class GridPrinter
 			If posY + alto + 1 > alto_pagina - 30 + offsetY Then
 				current_row += 1
 				continua_impresion = True
+				lapiz.Dispose()
 				Return True
 			End If
 		Next
 
 		continua_impresion = False
+		lapiz.Dispose()
 	End Function
 
 	''' <summary>
@@ -499,6 +511,10 @@ Public NotInheritable Class GridPrinter
 			rect = New Rectangle(CInt(x + offsetX), CInt(y + offsetY), ancho, CInt(medida.Height))
 			.DrawString(texto, fuente, Brushes.Black, rect, formato)
 			alto = CInt(medida.Height)
+			formato.Dispose()
+			If tamanio <> 8 Then
+				fuente.Dispose()
+			End If
 		End With
 	End Sub
 
