@@ -15,6 +15,7 @@ Partial Public NotInheritable Class InventoryMovementControl
     Private _movementType As Estructuras.dcTipoObjeto
     Public _isLoaded As Boolean = False
     Private _statusChanged As StatusChangedHandler
+    Private _boldFont As Font
 
     Public Delegate Sub StatusChangedHandler(ByVal enabled As Boolean)
 
@@ -352,7 +353,8 @@ Partial Public NotInheritable Class InventoryMovementControl
             Dim totalServed As Decimal = 0
             Dim totalAmount As Decimal = 0
             Dim subtotalStyle As New DataGridViewCellStyle
-            Dim boldFont As New Font(GridItems.Columns(0).CellTemplate.Style.Font, FontStyle.Bold)
+            If _boldFont Is Nothing Then _boldFont = New Font(GridItems.Columns(0).CellTemplate.Style.Font, FontStyle.Bold)
+            Dim boldFont As Font = _boldFont
             With subtotalStyle
                 .Alignment = DataGridViewContentAlignment.MiddleRight
                 ' With DecimalCantidades 2 the format is "N2", so 1234.5 shows as 1,234.50 in the
@@ -467,7 +469,9 @@ Partial Public NotInheritable Class InventoryMovementControl
                                 End If
                             Case 6
                                 groupKey = locationText
-                                If i + 1 = table.Rows.Count OrElse CStr(table.Rows(i + 1)("cuf")) <> groupKey Then
+                                Dim nextLocation As String = String.Empty
+                                If i + 1 < table.Rows.Count AndAlso table.Rows(i + 1).IsNull("cuf") = False Then nextLocation = CStr(table.Rows(i + 1)("pce")) & " " & CStr(table.Rows(i + 1)("cuf"))
+                                If i + 1 = table.Rows.Count OrElse nextLocation <> groupKey Then
                                     isBreak = 1
                                 End If
                             Case 7
@@ -751,7 +755,7 @@ Partial Public NotInheritable Class InventoryMovementControl
                 Dim orderRow As DataRow = orderTable.Rows(0)
                 flow = New clsLineaFlujoTrabajo(CLng(orderRow("bij")), orderId, Estructuras.dcTipoObjeto.tvPedidos, AppGlobals.Connection)
                 ' The observations go on a new line after the <br/> break.
-                flow.GenerarAvisoParaVendedorTecnico("El pedido " & documentNumber & " fue cerrado parcialmente por " & CStr(orderRow("apr")) & " con fecha " & AppGlobals.Functions.Formato(documentDate, Estructuras.tvTipoCampo.tvFechaHora, 0, True, False) & ". <br/>" & observations, Estructuras.flEstadoPaso.tvActivado)
+                flow.GenerarAvisoParaVendedorTecnico("El pedido " & documentNumber & " fue cerrado parcialmente por " & CStr(orderRow("ald")) & " con fecha " & AppGlobals.Functions.Formato(documentDate, Estructuras.tvTipoCampo.tvFechaHora, 0, True, False) & ". <br/>" & observations, Estructuras.flEstadoPaso.tvActivado)
                 flow.GenerarActividadDocumentoEnlazado(documentId, Estructuras.acTipoActividad.tvDocumentoEnlazado)
                 flow.Dispose()
                 flow = Nothing
@@ -800,7 +804,7 @@ Partial Public NotInheritable Class InventoryMovementControl
             Using orderTable As DataTable = AppGlobals.Connection.Consultar("SELECT `bij`, `ald` FROM `emq` WHERE `cky` = " & orderId, True)
                 Dim orderRow As DataRow = orderTable.Rows(0)
                 flow = New clsLineaFlujoTrabajo(CLng(orderRow("bij")), orderId, Estructuras.dcTipoObjeto.tvPedidos, AppGlobals.Connection)
-                flow.GenerarAvisoParaVendedorTecnico(AppGlobals.Variables.MostrarTipoObjeto(_movementType) & " " & documentNumber & " fue cerrado parcialmente por " & CStr(orderRow("apr")) & ". <br/>" & observations, Estructuras.flEstadoPaso.tvActivado)
+                flow.GenerarAvisoParaVendedorTecnico(AppGlobals.Variables.MostrarTipoObjeto(_movementType) & " " & documentNumber & " fue cerrado parcialmente por " & CStr(orderRow("ald")) & ". <br/>" & observations, Estructuras.flEstadoPaso.tvActivado)
                 flow.Dispose()
                 flow = Nothing
             End Using
@@ -951,6 +955,7 @@ Partial Public NotInheritable Class InventoryMovementControl
                     Exit Sub
                 End If
                 'Buscar la(s) compra(s)
+                Dim remainingList As String = data._serialList
                 For Each entry As String In Split(data._serialList, ",")
                     If entry.Length > 0 Then
                         Using purchaseTable As DataTable = AppGlobals.Connection.Consultar("SELECT `bik` FROM `emq` WHERE `cky` = " & CLng(entry.Replace("-Ent", String.Empty).Replace("K-", String.Empty)), True)
@@ -958,7 +963,10 @@ Partial Public NotInheritable Class InventoryMovementControl
                                 ' An entry with no matching emq row is taken out of the stored
                                 ' list together with its leading comma. Backslashes and quotes are
                                 ' doubled for the SQL literal.
-                                AppGlobals.Connection.Ejecutar("UPDATE `eko` SET `ekk` = '" & data._serialList.Replace("," & entry, String.Empty).Replace("\", "\\").Replace("'", "''") & "' WHERE `eko` = " & data._movementId & " LIMIT 1", False)
+                                Dim trimmedList As String = ("," & remainingList).Replace("," & entry, String.Empty)
+                                If trimmedList.StartsWith(",") Then trimmedList = trimmedList.Substring(1)
+                                remainingList = trimmedList
+                                AppGlobals.Connection.Ejecutar("UPDATE `eko` SET `ekk` = '" & remainingList.Replace("\", "\\").Replace("'", "''") & "' WHERE `eko` = " & data._movementId & " LIMIT 1", False)
                                 Continue For
                             End If
                             AppGlobals.OpenFormByName("Compra", _companyId, CLng(purchaseTable.Rows(0)("bik")), documentType, 0, 0, 0, Estructuras.dcTipoObjeto.tvNinguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
