@@ -480,10 +480,10 @@ Partial Public NotInheritable Class InvoiceRenderer
                                         If warehouseColumns > 0 Then
                                             ' Warehouse ids are shown through MostrarCodigoAlmacen
                                             ' rather than as raw numbers.
-                                            If Not DrawTextCell(layout, AppGlobals.Variables.MostrarCodigoAlmacen(_connection, CLng(row(StringDecoder.GetString(-943714588))), String.Empty), 2, False, warehouseX + 1, posY, unitWidth - 1, 100, canvas, False, False, False, 0, True) Then overflow = True
+                                            If Not DrawTextCell(layout, AppGlobals.Variables.MostrarCodigoAlmacen(_connection, CLng(row(StringDecoder.GetString(-943714588))), String.Empty), 2, False, warehouseX + 1, posY, warehouseWidth - 1, 100, canvas, False, False, False, 0, True) Then overflow = True
                                         End If
                                         If warehouseColumns = 2 Then
-                                            If Not DrawTextCell(layout, AppGlobals.Variables.MostrarCodigoAlmacen(_connection, CLng(row(StringDecoder.GetString(-943699599))), String.Empty), 2, False, targetWarehouseX + 1, posY, unitWidth - 1, 100, canvas, False, False, False, 0, True) Then overflow = True
+                                            If Not DrawTextCell(layout, AppGlobals.Variables.MostrarCodigoAlmacen(_connection, CLng(row(StringDecoder.GetString(-943699599))), String.Empty), 2, False, targetWarehouseX + 1, posY, targetWarehouseWidth - 1, 100, canvas, False, False, False, 0, True) Then overflow = True
                                         End If
 
                                         Select Case subType
@@ -595,10 +595,10 @@ Partial Public NotInheritable Class InvoiceRenderer
                                             If retention IsNot Nothing Then
                                                 retentionItem = retention.BuscarPartida(_lastCode, CStr(row(StringDecoder.GetString(-943706937))))
                                                 If retentionItem IsNot Nothing Then
-                                                    ' The withheld line shows 6% of netAmount divided by
-                                                    ' exchangeRate. For a net of 1000 at rate 1, it
-                                                    ' shows 60.
-                                                    taxLine = StringDecoder.GetString(-943680791) & AppGlobals.Functions.DecimalSinCero(CDec(netAmount)) & StringDecoder.GetString(-943680779) & AppGlobals.Functions.DecimalSinCero(CDec(CDec(netAmount) * 0.06 / exchangeRate))
+                                                    ' The withheld line shows 6% of netAmount, which is
+                                                    ' already divided by exchangeRate. For a net of
+                                                    ' 1000, it shows 60.
+                                                    taxLine = StringDecoder.GetString(-943680791) & AppGlobals.Functions.DecimalSinCero(CDec(netAmount)) & StringDecoder.GetString(-943680779) & AppGlobals.Functions.DecimalSinCero(CDec(CDec(netAmount) * 0.06))
                                                     cellHeight = 300
                                                     If Not DrawTextCell(layout, taxLine, 0, False, codeX + 1, nextY - 2, _imageWidth, cellHeight, canvas, True, False, True, layout.TamañoLetra - 1, False) Then overflow = True
                                                     nextY = nextY + cellHeight
@@ -692,10 +692,14 @@ Partial Public NotInheritable Class InvoiceRenderer
                                             ' characters that fit into _columnIndex. The LineLimit
                                             ' flag makes it count only whole lines inside the box.
                                             ' The line count goes to a discarded temporary.
-                                            canvas.MeasureString(extraText.Substring(textStart), CreateCellFont(layout, False, False, 0), New SizeF(layout.Ancho - priceWidth, cellHeight), New StringFormat(StringFormatFlags.LineLimit), _columnIndex, 0)
+                                            Using measureFont As Font = CreateCellFont(layout, False, False, 0), measureFormat As New StringFormat(StringFormatFlags.LineLimit)
+                                                canvas.MeasureString(extraText.Substring(textStart), measureFont, New SizeF(layout.Ancho - priceWidth, cellHeight), measureFormat, _columnIndex, 0)
+                                            End Using
                                             If _columnIndex > 0 Then DrawTextCell(layout, extraText.Substring(textStart, _columnIndex), 0, False, layout.X + 100, nextY, layout.Ancho - priceWidth, cellHeight, canvas, True, False, True, 0, True)
                                         Else
-                                            canvas.MeasureString(extraText.Substring(textStart), CreateCellFont(layout, False, False, 0), New SizeF(descriptionWidth - 1, cellHeight), New StringFormat(StringFormatFlags.LineLimit), _columnIndex, 0)
+                                            Using measureFont As Font = CreateCellFont(layout, False, False, 0), measureFormat As New StringFormat(StringFormatFlags.LineLimit)
+                                                canvas.MeasureString(extraText.Substring(textStart), measureFont, New SizeF(descriptionWidth - 1, cellHeight), measureFormat, _columnIndex, 0)
+                                            End Using
                                             If _columnIndex > 0 Then DrawTextCell(layout, extraText.Substring(textStart, _columnIndex), 0, False, descriptionX + 1, nextY, descriptionWidth - 1, cellHeight, canvas, True, False, True, 0, True)
                                         End If
                                         ' Nothing fit in the remaining space: flag the note to
@@ -762,7 +766,9 @@ Partial Public NotInheritable Class InvoiceRenderer
                                         End If
                                         ' charactersFitted goes into _rowIndex. Only whole lines
                                         ' that fit in the remaining height are counted.
-                                        canvas.MeasureString(extraText.Substring(lotStart), CreateCellFont(layout, False, False, 0), New SizeF(layout.Ancho - priceWidth - amountWidth, cellHeight), New StringFormat(StringFormatFlags.LineLimit), _rowIndex, 0)
+                                        Using measureFont As Font = CreateCellFont(layout, False, False, 0), measureFormat As New StringFormat(StringFormatFlags.LineLimit)
+                                            canvas.MeasureString(extraText.Substring(lotStart), measureFont, New SizeF(layout.Ancho - priceWidth - amountWidth, cellHeight), measureFormat, _rowIndex, 0)
+                                        End Using
                                         If _rowIndex > 0 Then DrawTextCell(layout, extraText.Substring(lotStart, _rowIndex), 0, False, layout.X + 100, nextY, layout.Ancho - priceWidth - amountWidth, cellHeight, canvas, True, False, True, 0, True)
                                         ' No lot text fit at all: flag the lot text to restart
                                         ' from character 0 on the next page.
@@ -797,7 +803,7 @@ Partial Public NotInheritable Class InvoiceRenderer
                                             End If
                                             cellHeight = 500
                                             If Not DrawTextCell(layout, extraInfo, 0, False, extraX + 1, posY, extraWidth - 1, cellHeight, canvas, True, False, True, 0, False) Then overflow = True
-                                            If nextY + cellHeight > nextY Then nextY = nextY + cellHeight
+                                            If posY + cellHeight > nextY Then nextY = posY + cellHeight
                                     End Select
                                 End If
                                 ' The next row starts 2 units below the lowest point this row
@@ -939,7 +945,7 @@ SkipLine:
                         DrawTextCell(layout, StringDecoder.GetString(-943677492), 0, True, layout.X, posY, quarterWidth, 100, canvas, False, False, False, smallFont, False)
                         DrawTextCell(layout, fiscalComplement.Serie & fiscalComplement.Folio, 0, False, paymentColumn2X, posY, quarterWidth, cellHeight, canvas, False, False, False, smallFont, False)
                         DrawTextCell(layout, StringDecoder.GetString(-943677488), 0, True, paymentColumn3X, posY, quarterWidth, 100, canvas, False, False, False, smallFont, False)
-                        currencyText = clsIdiomas.MostrarCatalogoFiscal(AppGlobals.Connection, StringDecoder.GetString(-943677445), CStr(paymentRow(StringDecoder.GetString(-943708481))), String.Empty, True)
+                        currencyText = clsIdiomas.MostrarCatalogoFiscal(AppGlobals.Connection, StringDecoder.GetString(-943677445), paymentCurrency, String.Empty, True)
                         ' The rate is appended only when the payment currency differs from the
                         ' document currency.
                         If paymentCurrency <> documentCurrency Then currencyText = currencyText & StringDecoder.GetString(-943687241) & exchangeText
@@ -996,9 +1002,9 @@ SkipLine:
                     ' draw on this page.
                     For paymentIndex = CInt(_blockOffset) To fiscalComplement.CFDIPagados.Count - 1
                         paidDocument = fiscalComplement.CFDIPagados(paymentIndex)
-                        ' Each paid document block reserves 44 + 2 units. If that would pass the
+                        ' Each paid document block reserves five cell heights plus 4 units. If that would pass the
                         ' bottom of the layout, the current index is saved for the next page.
-                        If posY + 44 + 2 > layout.Alto + layout.Y Then
+                        If posY + 5 * cellHeight + 4 > layout.Alto + layout.Y Then
                             _blockOffset = paymentIndex
                             ' Clearing _footerPending stops the next page from drawing the
                             ' subtotal and total labels of this path a second time.
@@ -1054,12 +1060,23 @@ SkipLine:
                 End If
                 _footerPending = False
             ElseIf _footerPending Then
-                ' Footer line count is subtotal plus total (2), one line for a discount, and one
-                ' line per document tax. Example: a discount and 2 taxes give 5 lines, which
+                ' Footer line count is subtotal plus total (2), one line for a discount, one
+                ' line per document tax (two in detailed mode), and the retention and local tax
+                ' lines. Example: a discount and 2 taxes give 5 lines, which
                 ' reserve 5 × 102 + 4 = 514 units.
                 totalLines = 2
                 If discountText.Length > 0 Then totalLines = totalLines + 1
                 totalLines = totalLines + documentTaxes.Impuestos.Count
+                If _pendingFlags = 1 Then totalLines = totalLines + documentTaxes.Impuestos.Count
+                If retention IsNot Nothing Then
+                    totalLines = totalLines + 1
+                    If _pendingFlags = 1 Then totalLines = totalLines + 1
+                End If
+                If localTaxes IsNot Nothing Then
+                    For Each transferredTax In localTaxes.Impuestos
+                        If transferredTax.TipoImpuesto = 1 Or transferredTax.TipoImpuesto = 2 Then totalLines = totalLines + 1
+                    Next
+                End If
 
                 folioHeight = 0
                 If _pageNumber = 0 And _bodyPending AndAlso folioMode = 1 Then
@@ -1179,13 +1196,13 @@ SkipLine:
                 End If
                 _bodyPending = False
             End If
-            blackPen.Dispose()
-            grayPen.Dispose()
 
         Finally
             ' The document tax list is released on every exit from the page body, including early
             ' returns.
             documentTaxes.Dispose()
+            blackPen.Dispose()
+            grayPen.Dispose()
         End Try
 
         ' Every section is complete. The Res label returns the 2 that was set before each jump.
