@@ -64,10 +64,12 @@ Partial Public NotInheritable Class InvoiceRenderer
                 Dim SizAnchoMaximo As SizeF = New Size(e.Ancho, 1000)
                 AltoEncabezado = 0
 
-                AltoEncabezado = AltoEncabezado + CInt(g.MeasureString(StringDecoder.GetString(-943690459), CreateCellFont(e, True, False, 0), SizAnchoMaximo, FormatoImpresion, intCaracteres, intLineas).Height)
-                AltoEncabezado = AltoEncabezado + CInt(g.MeasureString(System.Text.Encoding.UTF8.GetString(abTitulo), CreateCellFont(e, False, True, 7), SizAnchoMaximo, FormatoImpresion, intCaracteres, intLineas).Height)
-                AltoEncabezado = AltoEncabezado + CInt(g.MeasureString(StringDecoder.GetString(-943679033), CreateCellFont(e, True, False, 0), SizAnchoMaximo, FormatoImpresion, intCaracteres, intLineas).Height)
-                AltoEncabezado = AltoEncabezado + CInt(g.MeasureString(System.Text.Encoding.UTF8.GetString(abFolioLocal), CreateCellFont(e, False, True, 7), SizAnchoMaximo, FormatoImpresion, intCaracteres, intLineas).Height)
+                Using fTitulo As Font = CreateCellFont(e, True, False, 0), fDato As Font = CreateCellFont(e, False, True, 7)
+                    AltoEncabezado = AltoEncabezado + CInt(g.MeasureString(StringDecoder.GetString(-943690459), fTitulo, SizAnchoMaximo, FormatoImpresion, intCaracteres, intLineas).Height)
+                    AltoEncabezado = AltoEncabezado + CInt(g.MeasureString(System.Text.Encoding.UTF8.GetString(abTitulo), fDato, SizAnchoMaximo, FormatoImpresion, intCaracteres, intLineas).Height)
+                    AltoEncabezado = AltoEncabezado + CInt(g.MeasureString(StringDecoder.GetString(-943679033), fTitulo, SizAnchoMaximo, FormatoImpresion, intCaracteres, intLineas).Height)
+                    AltoEncabezado = AltoEncabezado + CInt(g.MeasureString(System.Text.Encoding.UTF8.GetString(abFolioLocal), fDato, SizAnchoMaximo, FormatoImpresion, intCaracteres, intLineas).Height)
+                End Using
 
                 AltoEncabezado = AltoEncabezado + 4
 
@@ -355,6 +357,7 @@ Partial Public NotInheritable Class InvoiceRenderer
             End If
         End If
 
+        FormatoLetra.Dispose()
         GrafoAuxiliar = Nothing
 
         Return Resultado
@@ -370,7 +373,8 @@ Partial Public NotInheritable Class InvoiceRenderer
         Dim imgQR As Image = AppGlobals.Functions.BytesImagen(abByte)
         ' Height keeps the aspect ratio. A 400x300 image at width 135 gets CInt(101.25) = 101.
         Dim intAlto As Integer = CInt(imgQR.Height * pAncho / imgQR.Width)
-        g.DrawImage(AppGlobals.Functions.BytesImagen(abByte), x + _offsetX, Y + _offsetY, pAncho, intAlto)
+        g.DrawImage(imgQR, x + _offsetX, Y + _offsetY, pAncho, intAlto)
+        imgQR.Dispose()
     End Sub
 
     Private Sub DrawFixedImage(ByVal abByte() As Byte, ByVal g As Graphics)
@@ -441,6 +445,7 @@ Partial Public NotInheritable Class InvoiceRenderer
 
         If Y + altoNecesario > FormatoTexto.Y + FormatoTexto.Alto Then
             If FormatoTexto.Nombre = StringDecoder.GetString(-943681190) And _headerPending Then
+                mLetra.Dispose()
                 Return False
 
             End If
@@ -489,6 +494,7 @@ Partial Public NotInheritable Class InvoiceRenderer
 
         End If
 
+        mLetra.Dispose()
         Return True
 
     End Function
