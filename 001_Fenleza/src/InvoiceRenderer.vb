@@ -161,7 +161,7 @@ Partial Public NotInheritable Class InvoiceRenderer
         ' negative hard margin moves it back to the paper edge. Preview already draws from the
         ' page corner, so no shift is applied there.
         If e.PrintAction = Drawing.Printing.PrintAction.PrintToPrinter Then
-            Me._offsetX = -Me._printDocument.DefaultPageSettings.HardMarginY
+            Me._offsetX = -Me._printDocument.DefaultPageSettings.HardMarginX
             Me._offsetY = -Me._printDocument.DefaultPageSettings.HardMarginY
         Else
             Me._offsetX = 0
@@ -270,6 +270,7 @@ Partial Public NotInheritable Class InvoiceRenderer
         ' page of an item is kept too. Code 100 aborts the whole render, 1 ends the item and
         ' resets the layout state, 2 starts another page, and any other value leaves the item
         ' without resetting anything.
+        Try
         For Each objgr As InvoiceRenderer.ObjectRange In Me._printItems
             'Mientras las condiciones sean satisfactorias, continuar relizando el proceso de creación.
             While True
@@ -287,12 +288,15 @@ Partial Public NotInheritable Class InvoiceRenderer
 
                 ' A new Bitmap starts fully transparent, so it is painted white first to keep PNG
                 ' and PDF pages from having a transparent background.
-                grphs.FillRegion(Drawing.Brushes.White, New Drawing.Region(New Drawing.Rectangle(0, 0, bmap.Width, bmap.Height)))
+                Using bgRegion As New Drawing.Region(New Drawing.Rectangle(0, 0, bmap.Width, bmap.Height))
+                    grphs.FillRegion(Drawing.Brushes.White, bgRegion)
+                End Using
 
                 grphs.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
                 grphs.SmoothingMode = Drawing.Drawing2D.SmoothingMode.HighQuality
 
                 Dim Mtmp As Byte = Me.DrawPage(grphs, objgr)
+                grphs.Dispose()
 
                 'Si hubo inconveniente al construir el pdf, salir de la impresión
                 If Mtmp = 100 Then
@@ -398,6 +402,11 @@ Partial Public NotInheritable Class InvoiceRenderer
             Case Else
                 Return Nothing
         End Select
+        Finally
+            For Each pageBitmap As Drawing.Bitmap In lienteros
+                pageBitmap.Dispose()
+            Next
+        End Try
 
     End Function
 
@@ -528,6 +537,11 @@ Partial Public NotInheritable Class InvoiceRenderer
             Me._blockOffset = 0
             Me._pageNumber = 0
             Me._blockRemainder = 0
+            Me._currentY = 0
+            Me._headerPending = True
+            Me._footerPending = True
+            Me._bodyPending = True
+            Me._pageOverflowed = False
             Me._currentItemIndex += 1
 
             'Indica que la impresión ha terminado y que no hay más que imprimir.
@@ -547,11 +561,13 @@ Partial Public NotInheritable Class InvoiceRenderer
                 ' The line goes 1 unit below _currentY when content ran past the separator box,
                 ' otherwise at the box bottom. With Y = 100 and Alto = 20 it is drawn at 120
                 ' unless _currentY exceeds 120.
+                Using separatorPen As New System.Drawing.Pen(Color.Black, 1)
                 If Me._currentY > (Me._separatorFormat.Y + Me._separatorFormat.Alto) Then
-                    Me.DrawRuledLine(e.Graphics, New System.Drawing.Pen(Color.Black, 1), Me._separatorFormat.X, Me._currentY + 1, Me._separatorFormat.X + Me._separatorFormat.Ancho, Me._currentY + 1)
+                    Me.DrawRuledLine(e.Graphics, separatorPen, Me._separatorFormat.X, Me._currentY + 1, Me._separatorFormat.X + Me._separatorFormat.Ancho, Me._currentY + 1)
                 Else
-                    Me.DrawRuledLine(e.Graphics, New System.Drawing.Pen(Color.Black, 1), Me._separatorFormat.X, Me._separatorFormat.Y + Me._separatorFormat.Alto, Me._separatorFormat.X + Me._separatorFormat.Ancho, Me._separatorFormat.Y + Me._separatorFormat.Alto)
+                    Me.DrawRuledLine(e.Graphics, separatorPen, Me._separatorFormat.X, Me._separatorFormat.Y + Me._separatorFormat.Alto, Me._separatorFormat.X + Me._separatorFormat.Ancho, Me._separatorFormat.Y + Me._separatorFormat.Alto)
                 End If
+                End Using
             End If
 
             e.HasMorePages = True
