@@ -155,6 +155,7 @@ Partial Public NotInheritable Class ItemEditorControl
     Private Sub OpenProductTracking(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _clearButton.Click
         If GetItemListView().SelectedItems.Count = 0 Then Exit Sub
         If GetItemListView().SelectedItems(0).Tag Is Nothing Then Exit Sub
+        If Not TypeOf GetItemListView().SelectedItems(0).Tag Is ItemState Then Exit Sub
 
         Using f As New frm_acSeguimientoProducto
             With f

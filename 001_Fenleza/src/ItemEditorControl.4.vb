@@ -9,7 +9,8 @@ Partial Public NotInheritable Class ItemEditorControl
     ' nothing opens.
     If GetItemListView().SelectedItems.Count = 0 Then Exit Sub
     If GetItemListView().SelectedItems(0).Tag Is Nothing Then Exit Sub
-    Dim li As ItemState = CType(GetItemListView().SelectedItems(0).Tag, ItemState)
+    Dim li As ItemState = TryCast(GetItemListView().SelectedItems(0).Tag, ItemState)
+    If li Is Nothing Then Exit Sub
     Dim lf As clsLineaFlujoTrabajo
     Select Case li.ObjectKind
       Case dcTipoObjeto.lineaflujotrabajo
