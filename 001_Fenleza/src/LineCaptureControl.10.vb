@@ -79,7 +79,7 @@ Partial Public NotInheritable Class LineCaptureControl
 
             Case "Numero"
                 'SI ES EL NUMERO, MOSTRAR LAS SERIES CON ESE NUMERO Y ALMACEN PARA SELECCIONAR DE QUIEN SE AFECTARA
-                If Not CambiosPorSeries Or CStr(ValorNavegacion).Length = 0 Then
+                If Not CambiosPorSeries OrElse String.IsNullOrEmpty(CStr(ValorNavegacion)) Then
                     If Captura.Valor("Serie", Linea) Is Nothing Then Cancel = True : Exit Sub
 
                     'Mostrar las series disponibles de ese producto que coincidan con el numero seleccionado
@@ -209,15 +209,13 @@ Partial Public NotInheritable Class LineCaptureControl
                     Select Case v_Forma.ExisteSerieProducto(CStr(LineaPedido.Valor("Serie")), LineaPedido.Adicional("Numero"), CLng(.Item("icProducto_Input")), v_GrupoID)
                         Case 1
                             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 16, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
-                            MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 16, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                             Return Nothing
                         Case 2
-                            MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 30, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 30, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                             Return Nothing
                     End Select
                 Catch
-                    Stop
+                    Throw
                 End Try
 
                 v_Partida.IndiceProducto_FactorUnidad = .Item(StringDecoder.GetString(-943662401))
