@@ -92,7 +92,7 @@ Partial Public NotInheritable Class LineCaptureControl
             Return False
         End If
         ' With this option chosen, the text box must hold a nonzero value.
-        If GetRadioButton01().Checked AndAlso CInt(GetTextBox01().Text) = 0 Then
+        If GetRadioButton01().Checked AndAlso Val(GetTextBox01().Text) = 0 Then
             StatusChangedEvent?.Invoke()
             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 13, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
             AppGlobals.Functions.DarFoco(GetTextBox01(), True)
