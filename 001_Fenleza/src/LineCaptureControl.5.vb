@@ -116,9 +116,8 @@ Partial Public NotInheritable Class LineCaptureControl
         End Try
 
         orderTextBox = GetCodeTextBox()
-        ' CByte throws for a value outside 0 to 255. From there the number increases by one for
-        ' each grid row.
-        lineNumber = CByte(AppGlobals.Functions.FormatoValor(orderTextBox, tvTipoCampo.Numerico_Decimales, 0))
+        ' The number starts at the code box value and increases by one for each grid row.
+        lineNumber = CInt(AppGlobals.Functions.FormatoValor(orderTextBox, tvTipoCampo.Numerico_Decimales, 0))
         SetCodeTextBox(orderTextBox)
 
         detailTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943513865) & TotalValue, StringDecoder.GetString(-943681577), True, True)
@@ -287,8 +286,6 @@ Partial Public NotInheritable Class LineCaptureControl
                     End If
                 Next
 
-                orderWorkflow.Dispose()
-                sellerWorkflow.Dispose()
 
 
                 ' This detail row no longer has a grid line. Its reminders are removed and the
@@ -310,6 +307,8 @@ Partial Public NotInheritable Class LineCaptureControl
                 End If
 
             Next
+            orderWorkflow.Dispose()
+            sellerWorkflow.Dispose()
             AppGlobals.Functions.TerminarProgreso()
 
         Finally
