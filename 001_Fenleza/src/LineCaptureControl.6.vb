@@ -189,17 +189,17 @@ Partial Public NotInheritable Class LineCaptureControl
             fila += 1
             Try
                 GetDataGridView01().Rows.Insert(fila, 1)
-                'recalculamos las cantidades para que coincidan con el nuevo numero de filas
-                For Each Pa As objCaptura.Captura.capLinea In capPartidas.Lineas
-                    ' Total quantity is the row count times the per-row quantity, for example 4
-                    ' rows times 2.5 gives 10. It is recomputed after every insert.
-                    Pa.Valor(StringDecoder.GetString(-943706520)) = GetDataGridView01().RowCount * CDec(Pa.Valor(StringDecoder.GetString(-943707827)))
-                Next
             Catch
-                ' Any failure in the insert or the recalculation falls back to inserting at row 0.
+                ' Any failure in the insert falls back to inserting at row 0.
                 GetDataGridView01().Rows.Insert(0, 1)
                 fila = 0
             End Try
+            'recalculamos las cantidades para que coincidan con el nuevo numero de filas
+            For Each Pa As objCaptura.Captura.capLinea In capPartidas.Lineas
+                ' Total quantity is the row count times the per-row quantity, for example 4
+                ' rows times 2.5 gives 10. It is recomputed after every insert.
+                Pa.Valor(StringDecoder.GetString(-943706520)) = GetDataGridView01().RowCount * CDec(Pa.Valor(StringDecoder.GetString(-943707827)))
+            Next
         Else
             ' Edit mode overwrites the selected row and needs one to be selected.
             fila = GetDataGridView01().SelectedRows(0).Index
@@ -225,8 +225,8 @@ Partial Public NotInheritable Class LineCaptureControl
         Dim codeBox As TextBox = GetCodeTextBox()
         Dim formatted As Object = AppGlobals.Functions.FormatoValor(codeBox, DrataLor.Estructuras.tvTipoCampo.Entero, 0)
         SetCodeTextBox(codeBox)
-        ' CByte throws OverflowException outside 0 to 255, so the offset must stay in that range.
-        apces = CByte(formatted)
+        ' The offset is read as a whole Integer, so values outside 0 to 255 are accepted.
+        apces = CInt(formatted)
         For Each Fs As DataGridViewRow In GetDataGridView01().Rows
             If CByte(Fs.Cells(StringDecoder.GetString(-943422469)).Tag) = 0 Then
                 ' Number is the row index plus the offset, for example index 3 with offset 1 gives

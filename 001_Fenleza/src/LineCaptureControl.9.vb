@@ -129,9 +129,7 @@ Partial Public NotInheritable Class LineCaptureControl
                 ' is used.
                 Dim formatted As Object = AppGlobals.Functions.FormatoValor(codeBox, Estructuras.tvTipoCampo.Numero, 0)
                 Me.SetCodeTextBox(codeBox)
-                ' The offset must lie in 0–255, because CByte throws OverflowException outside
-                ' that range.
-                offset = CByte(formatted)
+                offset = CInt(formatted)
 
                 Dim row As DataGridViewRow
                 For Each row In Me.GetDataGridView01().Rows
