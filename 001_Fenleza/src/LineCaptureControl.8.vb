@@ -91,8 +91,8 @@ Partial Public NotInheritable Class LineCaptureControl
         Dim txtSesiones As TextBox = GetCodeTextBox()
         Dim Sesiones As Object = AppGlobals.Functions.FormatoValor(txtSesiones, tvTipoCampo.Numerico, 0)
         SetCodeTextBox(txtSesiones)
-        ' CByte throws OverflowException when the formatted value is outside 0 to 255.
-        NumSesion = CByte(Sesiones)
+        ' CInt throws OverflowException when the formatted value is outside the Integer range.
+        NumSesion = CInt(Sesiones)
         Lts = False
         Ltp = False
         Cnl = False
@@ -305,6 +305,7 @@ Partial Public NotInheritable Class LineCaptureControl
                         AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943493580) & CLng(xDR.Item(StringDecoder.GetString(-943717056))) & StringDecoder.GetString(-943703518), False)
                     End If
                 Next
+                GetDataGridView01().RowCount = r
                 AppGlobals.Functions.TerminarProgreso()
 
             Finally
