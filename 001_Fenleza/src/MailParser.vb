@@ -35,9 +35,9 @@ Module MailParser
         'Obtenemos el tamaño del mensaje original:
         If parts(0).Length > 5 And parts(0).Contains(StringDecoder.GetString(-943502340)) Then
             correo._Tamano = CLng(Val(parts(0).Substring(4)))
-        ElseIf parts(1).Length > 5 And parts(1).Contains(StringDecoder.GetString(-943502340)) Then
+        ElseIf parts.Length > 1 AndAlso parts(1).Length > 5 AndAlso parts(1).Contains(StringDecoder.GetString(-943502340)) Then
             correo._Tamano = CLng(Val(parts(1).Substring(4)))
-        ElseIf parts(2).Length > 5 And parts(2).Contains(StringDecoder.GetString(-943502340)) Then
+        ElseIf parts.Length > 2 AndAlso parts(2).Length > 5 AndAlso parts(2).Contains(StringDecoder.GetString(-943502340)) Then
             correo._Tamano = CLng(Val(parts(2).Substring(4)))
         End If
         '**************************
@@ -94,18 +94,18 @@ Module MailParser
                 Case StringDecoder.GetString(-943502346)
                     If correo._To.Length = 0 Then
                         ' Up to three following lines are appended when they lack the -943684236
-                        ' separator. Each is tested on its own, so line indice+3 can be appended
-                        ' even when indice+2 was not. The loop still visits the appended lines as
-                        ' lines with an empty key.
+                        ' separator. A line is appended only when every line before it was, so
+                        ' appending stops at the first line that has it. The loop still visits the
+                        ' appended lines as lines with an empty key.
                         If (indice + 1) < parts.Length AndAlso Not parts(indice + 1).Contains(StringDecoder.GetString(-943684236)) Then
                             'Parece que es una extensión de la linea
                             valor &= parts(indice + 1)
                         End If
-                        If (indice + 2) < parts.Length AndAlso Not parts(indice + 2).Contains(StringDecoder.GetString(-943684236)) Then
+                        If (indice + 2) < parts.Length AndAlso Not parts(indice + 1).Contains(StringDecoder.GetString(-943684236)) AndAlso Not parts(indice + 2).Contains(StringDecoder.GetString(-943684236)) Then
                             'Parece que es una extensión de la linea
                             valor &= parts(indice + 2)
                         End If
-                        If (indice + 3) < parts.Length AndAlso Not parts(indice + 3).Contains(StringDecoder.GetString(-943684236)) Then
+                        If (indice + 3) < parts.Length AndAlso Not parts(indice + 1).Contains(StringDecoder.GetString(-943684236)) AndAlso Not parts(indice + 2).Contains(StringDecoder.GetString(-943684236)) AndAlso Not parts(indice + 3).Contains(StringDecoder.GetString(-943684236)) Then
                             'Parece que es una extensión de la linea
                             valor &= parts(indice + 3)
                         End If
@@ -167,8 +167,8 @@ Module MailParser
                 Case StringDecoder.GetString(-943502598)
                     correo._Codificado = valor
                 Case StringDecoder.GetString(-943491814)
-                    ' MsgBox blocks parsing until the user closes it.
-                    If valor <> StringDecoder.GetString(-943702428) Then MsgBox(StringDecoder.GetString(-943491793))
+                    ' An unexpected value is reported through Trace and parsing continues.
+                    If valor <> StringDecoder.GetString(-943702428) Then System.Diagnostics.Trace.TraceWarning(StringDecoder.GetString(-943491793))
             End Select
         Next indice
 
@@ -364,10 +364,10 @@ Module MailParser
                                         ' cgTCBinario.
                                         correo.Adjuntos.Add(New DrataLor.Estructuras.celArchivoAdjunto(objActual.FileName, Convert.FromBase64String(_body), DrataLor.Estructuras.grTipoContenido.cgTCBinario, String.Empty))
                                     Case StringDecoder.GetString(-943492005)
-                                        ' Encoding.ASCII.GetBytes turns each character above 127
-                                        ' into '?', so non-ASCII text in these attachments is not
-                                        ' kept.
-                                        correo.Adjuntos.Add(New DrataLor.Estructuras.celArchivoAdjunto(objActual.FileName, System.Text.Encoding.ASCII.GetBytes(DecodeContent(_body, objActual.Charset, objActual.TransferEncoding)), DrataLor.Estructuras.grTipoContenido.cgTCCaracter, String.Empty))
+                                        ' The escapes are turned straight into bytes, so the
+                                        ' attachment keeps its original bytes, non-ASCII text
+                                        ' included.
+                                        correo.Adjuntos.Add(New DrataLor.Estructuras.celArchivoAdjunto(objActual.FileName, Byte_ArrayDecode(_body), DrataLor.Estructuras.grTipoContenido.cgTCCaracter, String.Empty))
                                     Case StringDecoder.GetString(-943492000)
                                         correo.Adjuntos.Add(New DrataLor.Estructuras.celArchivoAdjunto(objActual.FileName, System.Text.Encoding.UTF8.GetBytes(_body), DrataLor.Estructuras.grTipoContenido.cgTCCaracter, String.Empty))
                                     Case Else   'Aquellos que son plain
@@ -448,9 +448,10 @@ Module MailParser
             Dim MensajeHTML As String = correo._MensajeHTML
             Dim conx As Integer, CursorIniciaTag As Integer, CursorTerminaTag As Integer
             Dim fnom As String, fnom2 As String, celA As DrataLor.Estructuras.celArchivoAdjunto
-            ' The upper bound is the length before any replacement and is not recomputed as
-            ' embedding lengthens the text.
-            For conx = 1 To MensajeHTML.Length
+            ' The bound is read again on every pass, so it follows the text as embedding
+            ' lengthens it.
+            conx = 1
+            Do While conx <= MensajeHTML.Length
                 ' InStr is 1-based and case-insensitive here. It returns 0 when no more markers
                 ' exist, which ends the scan.
                 CursorIniciaTag = InStr(conx, MensajeHTML, StringDecoder.GetString(-943491865), CompareMethod.Text)
@@ -474,11 +475,12 @@ Module MailParser
                             End If
                         Next
                     End If
-                    ' The For adds one, so the next search starts one character past this marker.
+                    ' The loop adds one, so the next search starts one character past this marker.
                     conx = CursorIniciaTag
                 End If
-                If CursorIniciaTag = 0 Then Exit For
-            Next
+                If CursorIniciaTag = 0 Then Exit Do
+                conx += 1
+            Loop
             correo._MensajeHTML = MensajeHTML
         End If
         'Eso es todo
@@ -491,7 +493,7 @@ Module MailParser
     ''' </summary>
     Private Function DecodeHeaderValue(ByVal texto As String) As String
         Dim Encoding As String = String.Empty, TEncodingo As String = String.Empty, Pos As Integer
-        Dim BufInt As String, lastEncoding As Integer
+        Dim BufInt As String, lastEncoding As Integer, decodificado As Boolean
         For i As Integer = 1 To texto.Length
             'Buscamos Codificación IOS
             Pos = InStr(i, texto.ToLower, StringDecoder.GetString(-943491294), CompareMethod.Text)
@@ -560,15 +562,16 @@ Module MailParser
                     If finPos > 0 Then
                         BufInt = DecodeContent(bufChunk, Encoding, TEncodingo)
                         texto = texto.Substring(0, Pos - (lastEncoding + 1)) & BufInt & texto.Substring(finPos + 1)
+                        decodificado = True
                     End If
                     ' The For adds one, so scanning restarts at 2. If no closing text follows a
                     ' marker, nothing changes and i just advances.
                     i = 1
                 End If
             Else
-                ' Reached once no marker is left. Text that held encoded words therefore passes
-                ' through DecodeContent a second time, after they were decoded.
-                texto = DecodeContent(texto, String.Empty, String.Empty)
+                ' Reached once no marker is left. Text that held encoded words is returned as
+                ' decoded; other text passes through DecodeContent once.
+                If Not decodificado Then texto = DecodeContent(texto, String.Empty, String.Empty)
                 Exit For
             End If
         Next
@@ -659,21 +662,19 @@ Module MailParser
                 Case StringDecoder.GetString(-943492000)
                     Select Case toEncoding.ToLower
                         Case StringDecoder.GetString(-943502365)
-                            ' The UTF-8 bytes are converted to the system ANSI code page, so
-                            ' characters that code page lacks do not survive.
-                            Return System.Text.Encoding.Default.GetString(System.Text.Encoding.Convert(System.Text.Encoding.UTF8, System.Text.Encoding.Default, Byte_ArrayDecode(texto)))
+                            ' The UTF-8 bytes are decoded directly, so every character is kept.
+                            Return System.Text.Encoding.UTF8.GetString(Byte_ArrayDecode(texto))
                         Case StringDecoder.GetString(-943492005)
-                            Return System.Text.Encoding.Default.GetString(System.Text.Encoding.Convert(System.Text.Encoding.UTF8, System.Text.Encoding.Default, Byte_ArrayDecode(texto)))
+                            Return System.Text.Encoding.UTF8.GetString(Byte_ArrayDecode(texto))
                         Case StringDecoder.GetString(-943492020)
-                            Return System.Text.Encoding.Default.GetString(System.Text.Encoding.Convert(System.Text.Encoding.UTF8, System.Text.Encoding.Default, System.Convert.FromBase64String(texto.Replace(StringDecoder.GetString(-943712813), String.Empty).Replace(StringDecoder.GetString(-943624781), String.Empty).Trim)))
+                            Return System.Text.Encoding.UTF8.GetString(System.Convert.FromBase64String(texto.Replace(StringDecoder.GetString(-943712813), String.Empty).Replace(StringDecoder.GetString(-943624781), String.Empty).Trim))
                     End Select
                 Case StringDecoder.GetString(-943491126)
                     Select Case toEncoding.ToLower
                         Case StringDecoder.GetString(-943502365)
-                            ' ASCII decoding turns bytes above 127 into '?' before the conversion.
-                            Return System.Text.Encoding.Default.GetString(System.Text.Encoding.Convert(System.Text.Encoding.ASCII, System.Text.Encoding.Default, Byte_ArrayDecode(texto)))
+                            Return System.Text.Encoding.Default.GetString(Byte_ArrayDecode(texto))
                         Case StringDecoder.GetString(-943492005)
-                            Return System.Text.Encoding.Default.GetString(System.Text.Encoding.Convert(System.Text.Encoding.ASCII, System.Text.Encoding.Default, Byte_ArrayDecode(texto)))
+                            Return System.Text.Encoding.Default.GetString(Byte_ArrayDecode(texto))
                         Case StringDecoder.GetString(-943492020)
                             Return System.Text.Encoding.Default.GetString(System.Convert.FromBase64String(texto.Replace(StringDecoder.GetString(-943712813), String.Empty).Replace(StringDecoder.GetString(-943624781), String.Empty).Trim))
                     End Select
@@ -689,9 +690,9 @@ Module MailParser
                 Case Else
                     Select Case toEncoding.ToLower
                         Case StringDecoder.GetString(-943502365)
-                            Return System.Text.Encoding.Default.GetString(System.Text.Encoding.Convert(System.Text.Encoding.ASCII, System.Text.Encoding.Default, Byte_ArrayDecode(texto)))
+                            Return System.Text.Encoding.Default.GetString(Byte_ArrayDecode(texto))
                         Case StringDecoder.GetString(-943492005)
-                            Return System.Text.Encoding.Default.GetString(System.Text.Encoding.Convert(System.Text.Encoding.ASCII, System.Text.Encoding.Default, Byte_ArrayDecode(texto)))
+                            Return System.Text.Encoding.Default.GetString(Byte_ArrayDecode(texto))
                         Case StringDecoder.GetString(-943492020)
                             Return System.Text.Encoding.Default.GetString(System.Convert.FromBase64String(texto.Replace(StringDecoder.GetString(-943712813), String.Empty).Replace(StringDecoder.GetString(-943624781), String.Empty).Trim))
                     End Select
@@ -703,8 +704,8 @@ Module MailParser
     End Function
     ''' <summary>
     ''' Turns escape sequences introduced by the -943491076 character into bytes and copies all
-    ''' other characters with Asc. The output is never longer than the input, and the array is
-    ''' trimmed at the end.
+    ''' other characters as their system code page bytes. The array grows when a character takes
+    ''' more than one byte, and is trimmed at the end.
     ''' </summary>
     Private Function Byte_ArrayDecode(ByVal texto As String) As Byte()
         Dim bufarr(texto.Length) As Byte
@@ -751,7 +752,10 @@ Module MailParser
                     j = j - 1
                 End If
             Else
-                bufarr(j) = Asc(arr(i))
+                Dim bytesCar As Byte() = System.Text.Encoding.Default.GetBytes(arr(i).ToString)
+                If j + bytesCar.Length > bufarr.Length Then ReDim Preserve bufarr(j + bytesCar.Length + arr.Length - i)
+                bytesCar.CopyTo(bufarr, j)
+                j = j + bytesCar.Length - 1
             End If
             j = j + 1
         Next
@@ -779,10 +783,10 @@ Module MailParser
                 ' characters.
                 If (infoF.IndexOf(StringDecoder.GetString(-943695562)) - 1) > 1 Then
                     lstclew(lstclew.Length - 1) = infoF.Substring(0, infoF.IndexOf(StringDecoder.GetString(-943695562)) - 1)
-                Else
-                    ' Here -943695538 must follow -943695562, or Substring gets a negative length
-                    ' and throws.
+                ElseIf infoF.Contains(StringDecoder.GetString(-943695538)) Then
                     lstclew(lstclew.Length - 1) = infoF.Substring(infoF.IndexOf(StringDecoder.GetString(-943695562)) + 1, infoF.IndexOf(StringDecoder.GetString(-943695538)) - infoF.IndexOf(StringDecoder.GetString(-943695562)) - 1)
+                Else
+                    lstclew(lstclew.Length - 1) = infoF.Substring(infoF.IndexOf(StringDecoder.GetString(-943695562)) + 1)
                 End If
                 If infoF.Contains(StringDecoder.GetString(-943695562)) And infoF.Contains(StringDecoder.GetString(-943695538)) Then
                     lstvisu(lstvisu.Length - 1) = infoF.Substring(infoF.IndexOf(StringDecoder.GetString(-943695562)) + 1, infoF.IndexOf(StringDecoder.GetString(-943695538)) - infoF.IndexOf(StringDecoder.GetString(-943695562)) - 1)
