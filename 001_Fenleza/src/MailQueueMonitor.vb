@@ -44,6 +44,12 @@ Partial Public NotInheritable Class MailQueueMonitor
     Private idleTicks As Integer = 0
 
     ''' <summary>
+    '''   Clave del Mensaje en Envío
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private sendingKey As String
+
+    ''' <summary>
     '''   Inicializa una Instancia
     ''' </summary>
     ''' <remarks></remarks>
@@ -177,7 +183,9 @@ Partial Public NotInheritable Class MailQueueMonitor
         ' Controlamos que hayan elementos en Cola
         If mailQueue.Count > 0 And Not sendWorker.IsBusy Then
             ' Iniciamos un Nuevo Envío
-            sendWorker.RunWorkerAsync(New MailQueueWorker(Me, DirectCast(mailQueue(mailQueue.Count), MailQueueItem)))
+            Dim nextItem As MailQueueItem = DirectCast(mailQueue(mailQueue.Count), MailQueueItem)
+            sendingKey = CStr(nextItem.MailKey)
+            sendWorker.RunWorkerAsync(New MailQueueWorker(Me, nextItem))
         Else
             ' Verificamos si hubo correos que se envió
             If mailQueue.Count = 0 Then
@@ -361,12 +369,15 @@ Partial Public NotInheritable Class MailQueueMonitor
     End Sub
 
     Private Sub SendWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
-        ' This runs on a thread-pool thread. Send uses dbConnection and removes its item from
-        ' mailQueue from here.
+        ' This runs on a thread-pool thread. Send uses dbConnection from here; its item is
+        ' removed from mailQueue when the work completes.
         e.Result = DirectCast(e.Argument, MailQueueWorker).Send()
     End Sub
 
     Private Sub SendWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        ' Ya lo Procesamos (o falló), borramos de la cola
+        If sendingKey IsNot Nothing AndAlso mailQueue.Contains(sendingKey) Then mailQueue.Remove(sendingKey)
+        sendingKey = Nothing
     End Sub
 
 #Region " IDisposable Support "
@@ -381,6 +392,9 @@ Partial Public NotInheritable Class MailQueueMonitor
             ' Detenemos los timers
             checkTimer.Stop()
             checkTimer.Dispose() : checkTimer = Nothing
+            RemoveHandler sendTimer.Tick, AddressOf SendTimer_Tick
+            sendTimer.Stop()
+            sendTimer.Dispose() : sendTimer = Nothing
 
             ' Detenemos el hilo
             sendWorker.CancelAsync()
@@ -530,9 +544,6 @@ Partial Public NotInheritable Class MailQueueMonitor
                 ' A message with no addresses gets its own status update and is never sent.
                 Me.Motor.dbConnection.Ejecutar(StringDecoder.GetString(-943701424) & Me.Mensaje.MailKey & StringDecoder.GetString(-943703518), False)
             End If
-
-            ' Ya lo Procesamos, borramos de la cola
-            Me.Motor.mailQueue.Remove(CStr(Me.Mensaje.MailKey))
 
             Return result
         End Function
