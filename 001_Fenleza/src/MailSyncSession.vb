@@ -192,6 +192,9 @@ Friend NotInheritable Class MailSyncSession
                     ' back. ProcessNext's increment then lands on the same item, so one send item
                     ' runs once per queued message.
                     _queueIndex = _queueIndex - 1
+                Else
+                    _totalCount = 0
+                    _processedCount = 0
                 End If
             End If
             ProcessNext()
@@ -400,7 +403,7 @@ Friend NotInheritable Class MailSyncSession
 
                         Using dtMarcadores = pxy.Consultar("SELECT * FROM " & Me._infoTable & " WHERE CorreoID=" & CStr(CLng(pdr("ID"))), True)
                             For Each dr As DataRow In dtMarcadores.Rows
-                                pxy.Ejecutar("DELETE FROM " & Me._attachmentTable & " WHERE ID=" & CStr(CLng(dr("ID"))), False)
+                                pxy.Ejecutar("DELETE FROM " & Me._attachmentTable & " WHERE CorreoID=" & CStr(CLng(dr("ID"))), False)
                                 pxy.Ejecutar("DELETE FROM " & Me._infoTable & " WHERE ID=" & CStr(CLng(dr("ID"))), False)
                             Next
                         End Using
@@ -498,12 +501,12 @@ Friend NotInheritable Class MailSyncSession
                             If pt.Contains("<") Then
                                 ' For a token like "Name <user@...>", paEMail gets the text before
                                 ' the space that precedes "<", with quotes removed. paTo gets the
-                                ' part between "<" and "@". When "<" is at position 0 or 1, the
+                                ' part after "<", without the closing ">". When "<" is at position 0 or 1, the
                                 ' whole token goes to both arrays.
                                 If pt.IndexOf("<") - 1 > 0 Then
                                     paEMail(pi) = pt.Substring(0, pt.IndexOf("<") - 1).Replace(Chr(34), String.Empty)
                                     If pt.IndexOf("@") > -1 Then
-                                        paTo(pi) = pt.Substring(pt.IndexOf("<") + 1, pt.IndexOf("@") - pt.IndexOf("<") - 1)
+                                        paTo(pi) = pt.Substring(pt.IndexOf("<") + 1).TrimEnd(">"c)
                                     Else
                                         paTo(pi) = pt.Substring(pt.IndexOf("<") + 1)
                                     End If
@@ -569,7 +572,7 @@ Friend NotInheritable Class MailSyncSession
                     Next
 
                     ' Enviamos el correo
-                    Dim psErr As String = AppGlobals.Functions.EnviarCorreoUnico(plCorreoID, _item._requestId, paTo, paEMail, dr("Subject"), dr("MensajePlano"), pHTML, _session._connection, True, True, True, pcColecc, False, String.Empty)
+                    Dim psErr As String = AppGlobals.Functions.EnviarCorreoUnico(plCorreoID, _item._requestId, paTo, paEMail, dr("Subject"), pTexto, pHTML, _session._connection, True, True, True, pcColecc, False, String.Empty)
                     _session._currentMessageId = 0
                     ' Any result other than "OK" counts as a failure. FechaHoraEnvio is cleared,
                     ' the error is shown and the send returns False.
@@ -592,7 +595,7 @@ Friend NotInheritable Class MailSyncSession
                             If adj.Nombre.StartsWith("?") Then
                                 Using dtArchivoAdjuntoX As DataTable = _session._connection.Consultar("SELECT * FROM " & _session._infoTable & " WHERE CorreoID=" & CStr(CLng(dr("ID"))) & " AND Nombre='" & adj.Nombre.Replace("'", "''") & "'", True)
                                     For Each drAdjunto As DataRow In dtArchivoAdjuntoX.Rows
-                                        _session._connection.Ejecutar("DELETE FROM " & _session._attachmentTable & " WHERE ID=" & CStr(CLng(drAdjunto("ID"))), False)
+                                        _session._connection.Ejecutar("DELETE FROM " & _session._attachmentTable & " WHERE CorreoID=" & CStr(CLng(drAdjunto("ID"))), False)
                                     Next
 
                                     If dtArchivoAdjuntoX.Rows.Count > 0 Then
@@ -779,6 +782,7 @@ Friend NotInheritable Class MailSyncSession
         Private _totalBytes As Integer
 
         Private _downloadedBytes As Integer
+        Private _retrieveFailed As Boolean
 
         Public Function Execute() As Boolean
 
@@ -821,6 +825,10 @@ Friend NotInheritable Class MailSyncSession
                     _item.ShowStatus(GetJobMessage(2) & vbCrLf & pml.LastLineRead)
                     _session._hasErrors = True
                     _item.NotifyError(True, _item._label & vbCrLf & pml.LastLineRead)
+                    Try
+                        pml.Disconnect()
+                    Catch
+                    End Try
                     Return False
                 End Try
 
@@ -847,7 +855,7 @@ Friend NotInheritable Class MailSyncSession
                         'Quitarle la primera coma
                         sNextIds = sNextIds.Substring(1)
                         'Ver que mensajes YA se descargaron del servidor
-                        Using psita As DataTable = _session._connection.Consultar("SELECT Descargado, ID FROM " & _session._controlTable & " WHERE ID IN (" & sNextIds & ")", True)
+                        Using psita As DataTable = _session._connection.Consultar("SELECT Descargado, Borrar, ID FROM " & _session._controlTable & " WHERE ID IN (" & sNextIds & ")", True)
                             Dim drFila() As DataRow
                             'Los mensajes ya descargados
                             Dim pmsg As DrataLor.POP3Message
@@ -925,10 +933,10 @@ Friend NotInheritable Class MailSyncSession
                                     Dim pRawID As String = _session.HashMessage(msg.Message)
                                     Dim pNewRawMsg As DrataLor.POP3Message = DownloadMessage(i, pRawID, pml, msg)
 
-                                    ' Nothing together with _hasErrors means the retrieval failed.
+                                    ' Nothing together with _retrieveFailed means the retrieval failed.
                                     ' The whole account stops here with a False result, and the
                                     ' remaining messages are not tried.
-                                    If pNewRawMsg Is Nothing And _session._hasErrors Then
+                                    If pNewRawMsg Is Nothing And _retrieveFailed Then
                                         pbResultado = False
                                         Exit While
                                     End If
@@ -1037,6 +1045,7 @@ Friend NotInheritable Class MailSyncSession
         Private Function DownloadMessage(ByVal index As Integer, ByVal rawId As String, ByVal pop As clsPop3, ByRef message As POP3Message) As POP3Message
 
             AddHandler pop.Descargados, AddressOf OnDownloadProgress
+            _retrieveFailed = False
 
             Try
 
@@ -1064,7 +1073,7 @@ Friend NotInheritable Class MailSyncSession
 
                             ' For a known message that is not marked for deletion, only CheckSum
                             ' and ByteCount are refreshed from the current server entry.
-                            AppGlobals.Connection.Ejecutar("UPDATE " & _session._controlTable & " SET CheckSum='" & message.ID.Replace("'", "''") & "', ByteCount=" & CStr(message.ByteCount) & " WHERE ID=" & CStr(CLng(drEstado("ID"))), False)
+                            _session._connection.Ejecutar("UPDATE " & _session._controlTable & " SET CheckSum='" & message.ID.Replace("'", "''") & "', ByteCount=" & CStr(message.ByteCount) & " WHERE ID=" & CStr(CLng(drEstado("ID"))), False)
 
                         End If
 
@@ -1080,6 +1089,7 @@ Friend NotInheritable Class MailSyncSession
 
                 If message Is Nothing Then
                     _session._hasErrors = True
+                    _retrieveFailed = True
                     _item.NotifyError(True, _item._label & vbCrLf & "RETR")
                     Return Nothing
                 Else
@@ -1095,9 +1105,12 @@ Friend NotInheritable Class MailSyncSession
 
                 _item.ShowStatus(GetJobMessage(4) & vbCrLf & Err.ToString())
                 _session._hasErrors = True
+                _retrieveFailed = True
                 _item.NotifyError(True, _item._label & vbCrLf & ex.Message)
                 Return Nothing
 
+            Finally
+                RemoveHandler pop.Descargados, AddressOf OnDownloadProgress
             End Try
 
         End Function
@@ -1237,7 +1250,7 @@ Friend NotInheritable Class MailSyncSession
                             ' one.
                             If _session._connection.Guardar("CORREO_CONTENIDO", True) Then
                             Else
-                                dtAjunto.Rows.Clear()
+                                dtAdjuntoBinario.Rows.Clear()
                                 _session._connection.Guardar("CORREO_CONTENIDO", True)
                                 Return False
                             End If
