@@ -62,6 +62,8 @@ Partial Public NotInheritable Class ObjectBrowser
 
         AppGlobals.AddGridColumn(Nombre, Grid, "Tipo", 3, 90, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.Fecha_y_hora_local, 0, String.Empty)
 
+        AppGlobals.AddGridColumn(Nombre, Grid, "objIDPed", 5, 80, DataGridViewContentAlignment.NotSet, tvTipoCampo.Entero64, 0, String.Empty)
+
         Grid.ResumeLayout()
         Grid.Refresh()
 
@@ -125,9 +127,9 @@ Partial Public NotInheritable Class ObjectBrowser
             Case "Buscar"
                 PropiedadesActualizadas_VB()
             Case "Hoy"
-                SoloMostrarDatosDeActividad(DrataLor.Estructuras.grTipoFiltro.Todo)
+                SoloMostrarDatosDeActividad(DrataLor.Estructuras.grTipoFiltro.Hoy)
             Case "Todo"
-                SoloMostrarDatosDeActividad(DrataLor.Estructuras.grTipoFiltro.Rango)
+                SoloMostrarDatosDeActividad(DrataLor.Estructuras.grTipoFiltro.Todo)
             Case "Primeros x resultados"
                 ApplyRowSelection(True)
         End Select
@@ -163,7 +165,6 @@ Partial Public NotInheritable Class ObjectBrowser
         Dim CurrentRow As Integer
 
         CurrentRow = Grid.SelectedRows(0).Index
-        Grid.SelectedRows(0).Selected = False
 
         Select Case objValor
             Case 1
@@ -174,6 +175,7 @@ Partial Public NotInheritable Class ObjectBrowser
                 CurrentRow += 1
         End Select
 
+        Grid.SelectedRows(0).Selected = False
         Grid.Rows.Item(CurrentRow).Selected = True
 
         For Each dgvCell As DataGridViewCell In Grid.Rows.Item(CurrentRow).Cells
@@ -259,7 +261,7 @@ Partial Public NotInheritable Class ObjectBrowser
                             End If
                         End If
 
-                        strCondicional = ") AND " & strCondicional & ")"
+                        strCondicional = " AND (" & strCondicional & ")"
                         strLimite = " LIMIT 50"
                         Exit Do
                     End If
@@ -279,9 +281,9 @@ Partial Public NotInheritable Class ObjectBrowser
         Select Case mTipoObjGeneraActividad
             Case DrataLor.Estructuras.dcTipoObjeto.Cliente
                 objSQL = "SELECT objAct.* FROM tblact objAct  " & strJoinBusCliente & _
-             " AND objAct.objIDPed=" & mIDFicha & " AND objAct.TipoCon=" & mTipoCon & strAdicional & strCondicional
+             " WHERE objAct.objIDPed=" & mIDFicha & " AND objAct.TipoCon=" & mTipoCon & strAdicional & strCondicional
             Case DrataLor.Estructuras.dcTipoObjeto.Actividad, DrataLor.Estructuras.dcTipoObjeto.FichaObservacion, 30
-                objSQL = "SELECT objAct.* FROM tblact objAct  AND objAct.objIDPar=" & mObjIDGeneraActividad & _
+                objSQL = "SELECT objAct.* FROM tblact objAct  WHERE objAct.objIDPar=" & mObjIDGeneraActividad & _
              " AND objAct.objTiPar = " & mTipoObjPadre & " AND objAct.TipoCon=" & mTipoCon & strAdicional & _
              " AND objAct.objIDPed=" & mIDFicha & " " & strCondicional
         End Select
