@@ -337,9 +337,6 @@ Public NotInheritable Class ObjectBrowserControl
 
             Dim filanum As Integer = .SelectedRows(0).Index
 
-            ' The old row is deselected first so SelectedRows(0) in ActualizarItem returns the new
-            ' row.
-            .SelectedRows(0).Selected = False
             ' 1 moves up and 2 moves down; any other value reselects the same row and opens it
             ' again.
             Select Case direccion
@@ -351,6 +348,9 @@ Public NotInheritable Class ObjectBrowserControl
                     filanum += 1
             End Select
 
+            ' The old row is deselected first so SelectedRows(0) in ActualizarItem returns the new
+            ' row.
+            .SelectedRows(0).Selected = False
             .Rows.Item(filanum).Selected = True
 
             ' Actualizar
@@ -397,10 +397,6 @@ Public NotInheritable Class ObjectBrowserControl
 
         ' Vaciar Lista
         dtgListado.Rows.Clear()
-
-        For Each rb As RadioButton In Me.pnlOcultable.Controls
-            RemoveHandler rb.CheckedChanged, AddressOf rbNuevo_CheckedChanged
-        Next
 
     End Sub
 
