@@ -427,9 +427,8 @@ Partial Public NotInheritable Class ObjectBrowserControl2
         If Me.Grid_Activo.SelectedRows.Count = 0 Then Exit Sub
 
         Dim ln_fila As Integer = Me.Grid_Activo.SelectedRows(0).Index
-        ' The current row is deselected before the bounds check, so at the first or last row the
-        ' grid is left with no selection.
-        Me.Grid_Activo.SelectedRows(0).Selected = False
+        ' The current row is deselected only after the bounds check, so at the first or last row
+        ' the selection is kept.
 
         Select Case f_ln_direccion
             Case 1
@@ -440,6 +439,7 @@ Partial Public NotInheritable Class ObjectBrowserControl2
                 ln_fila = ln_fila + 1
         End Select
 
+        Me.Grid_Activo.SelectedRows(0).Selected = False
         Me.Grid_Activo.Rows(ln_fila).Selected = True
         ' FirstDisplayedCell only accepts a visible cell, so the first visible one is used; any
         ' exception ends the search without scrolling.
@@ -503,7 +503,7 @@ Partial Public NotInheritable Class ObjectBrowserControl2
     '----------------------------------------------------------------------------------------
     '   Al hacer uso de la barra de navegación provocamos que haya grandes desfases entre
     '   la información mostrada y la recuperada del cursor...
-    Private Sub dgGrid_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles dgTipoLista.Scroll
+    Private Sub dgGrid_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles dgTipoLista.Scroll, dgTabla.Scroll
 
         ' Restarting the timer on every scroll event delays loading until scrolling pauses for one
         ' interval, so intermediate positions are never queried.
