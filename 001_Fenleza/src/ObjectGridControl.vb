@@ -296,7 +296,6 @@ Partial Public NotInheritable Class ObjectGridControl
         With RecordGrid
             If .SelectedRows.Count = 0 Then Exit Sub
             MActual = .SelectedRows(0).Index
-            .SelectedRows(0).Selected = False
             Select Case sender
                 Case 1
                     If MActual - 1 < 0 Then Exit Sub
@@ -306,6 +305,7 @@ Partial Public NotInheritable Class ObjectGridControl
                     MActual = MActual + 1
             End Select
 
+            .SelectedRows(0).Selected = False
             .Rows(MActual).Selected = True
 
             For Each MColumnaVisible As DataGridViewCell In .Rows(MActual).Cells
@@ -349,7 +349,7 @@ Partial Public NotInheritable Class ObjectGridControl
 
         Dim finalSQL As String = "select Consecutivo from listas"
         If objetoPadre > 0 Then
-            finalSQL &= vbCrLf & "left join Listas_Empresa on listas.consecutivo = listas_empresa.lista and listas_empresa.Empresa = " & CInt(objetoPadre)
+            finalSQL &= vbCrLf & "left join Listas_Empresa on listas.consecutivo = listas_empresa.lista and listas_empresa.Empresa = " & consecutivoActual
 
         End If
         finalSQL = finalSQL.Replace("select Consecutivo from listas", String.Empty) & StringDecoder.GetString(-943695351)
@@ -395,8 +395,10 @@ Partial Public NotInheritable Class ObjectGridControl
 
         Dim MDatos As String = String.Empty
         Dim MConsulta As String = "select Consecutivo from listas"
+        Dim MUnion As String = String.Empty
         If objetoPadre > 0 Then
-            MConsulta &= vbCrLf & "left join Listas_Empresa on listas.consecutivo = listas_empresa.lista and listas_empresa.Empresa = " & CInt(objetoPadre)
+            MUnion = vbCrLf & "left join Listas_Empresa on listas.consecutivo = listas_empresa.lista and listas_empresa.Empresa = " & consecutivoActual
+            MConsulta &= MUnion
         End If
 
         MConsulta = MConsulta.Replace("select Consecutivo from listas", String.Empty) & StringDecoder.GetString(-943695351)
@@ -432,9 +434,9 @@ PowerGoTo:
 
                     Dim Localizaanteriorf As String = SearchBox.CadenaOriginal
 
-                    If MLocaliza.Length = 0 Then Exit Sub
+                    If MLocaliza.Length = 0 Then RecordGrid.ResumeLayout() : Exit Sub
 
-                    MDatos = "Select Consecutivo from listas where ITEM_TIPO = " & consecutivoActual & " and (" & MLocaliza & ") and CADENA_BUSCAR like '%" & Localizaanteriorf.ToUpper.Trim.Replace("\", "\\").Replace("'", "''") & "%'" & MConsulta & StringDecoder.GetString(-943466022)
+                    MDatos = "Select Consecutivo from listas" & MUnion & " where ITEM_TIPO = " & consecutivoActual & " and (" & MLocaliza & ") and CADENA_BUSCAR like '%" & Localizaanteriorf.ToUpper.Trim.Replace("\", "\\").Replace("'", "''") & "%'" & StringDecoder.GetString(-943695351) & StringDecoder.GetString(-943466022)
 
                 End If
 
@@ -448,6 +450,8 @@ PowerGoTo:
                 SearchBox.Borrar(String.Empty)
 
                 CargarVacio()
+
+                RecordGrid.ResumeLayout()
 
                 Exit Sub
 
@@ -533,12 +537,12 @@ PowerGoTo:
         Dim lista_empresa_columna() As String = {}
 
         If objetoPadre = dcTipoObjeto.Empresa Then
-            Using MTablaListaEmpresa As DataTable = AppGlobals.Connection.Consultar("Select Lista, lista.CLAVE_EXTRA_LISTA as ListaCveExtra,concat('Cliente', lista.CLAVE_EXTRA_LISTA) as Columna from listas_empresa inner join listas on listas_empresa.lista = listas.consecutivo where Empresa = " & consecutivoActual & " and ITEM_TIPO = 1 ", True)
+            Using MTablaListaEmpresa As DataTable = AppGlobals.Connection.Consultar("Select Lista, listas.CLAVE_EXTRA_LISTA as ListaCveExtra,concat('Cliente', listas.CLAVE_EXTRA_LISTA) as Columna from listas_empresa inner join listas on listas_empresa.lista = listas.consecutivo where Empresa = " & consecutivoActual & " and ITEM_TIPO = 1 ", True)
                 For Each MRegistroLista In MTablaListaEmpresa.Rows
-                    If RecordGrid.Columns.Contains("Columna" & CStr(MRegistroLista(StringDecoder.GetString(-943717056)))) Then
+                    If RecordGrid.Columns.Contains("Cliente" & CStr(MRegistroLista(StringDecoder.GetString(-943717056)))) Then
                         Dim MAliasOrigen As String = StringDecoder.GetString(-943467350) & CStr(MRegistroLista(StringDecoder.GetString(-943717056)))
                         Dim MAliasDestino As String = StringDecoder.GetString(-943467355) & CStr(MRegistroLista(StringDecoder.GetString(-943717056)))
-                        Dim MColumnaLista As String = "Columna" & CStr(MRegistroLista(StringDecoder.GetString(-943717056)))
+                        Dim MColumnaLista As String = "Cliente" & CStr(MRegistroLista(StringDecoder.GetString(-943717056)))
                         Dim MColumnaDestino As String = StringDecoder.GetString(-943678895) & CStr(MRegistroLista(StringDecoder.GetString(-943717056)))
                         lista_empresa = lista_empresa & StringDecoder.GetString(-943467332) & MAliasOrigen & StringDecoder.GetString(-943467327) & MAliasOrigen & StringDecoder.GetString(-943467285) & MAliasOrigen & StringDecoder.GetString(-943466383) & MAliasOrigen & StringDecoder.GetString(-943466732) & CStr(MRegistroLista(StringDecoder.GetString(-943717056))) & StringDecoder.GetString(-943466718) & MColumnaLista & StringDecoder.GetString(-943466690) & MAliasDestino & StringDecoder.GetString(-943466683) & MAliasDestino & StringDecoder.GetString(-943466641) & MAliasDestino & StringDecoder.GetString(-943466362) & MAliasDestino & StringDecoder.GetString(-943466732) & CStr(MRegistroLista(StringDecoder.GetString(-943717056))) & StringDecoder.GetString(-943466718) & MColumnaDestino & StringDecoder.GetString(-943707007)
                         ReDim Preserve lista_empresa_consulta(lista_empresa_consulta.Length)
@@ -551,7 +555,7 @@ PowerGoTo:
 
         End If
 
-        Using Tabla As DataTable = AppGlobals.Connection.Consultar("Select Producto, " & lista_empresa & " Costo, origen, Porcentaje_interes from Listas_registros where lista = " & MCadenaColumnaObjetos, True)
+        Using Tabla As DataTable = AppGlobals.Connection.Consultar("Select Producto, " & lista_empresa & " Costo, origen, Porcentaje_interes, Porcentaje_Descuento from Listas_registros where lista = " & MCadenaColumnaObjetos, True)
             Dim MCuenta As Integer = 0
             For Each MRegistro In Tabla.Rows
                 MCuenta = MCuenta + 1
