@@ -152,7 +152,7 @@ Partial Public NotInheritable Class ObjectListControl2
         End If
 
         Select Case vgTipoObjetoControlado
-            Case DrataLor.Estructuras.dcTipoObjeto.Ninguno, DrataLor.Estructuras.dcTipoObjeto.Usuarios
+            Case DrataLor.Estructuras.dcTipoObjeto.Ninguno
                 AppGlobals.Functions.BotonVisible(ts, StringDecoder.GetString(-943642693), False, True)
 
             Case DrataLor.Estructuras.dcTipoObjeto.Contratos
@@ -267,13 +267,12 @@ Partial Public NotInheritable Class ObjectListControl2
         If dgvResultado.SelectedRows.Count = 0 Then Exit Sub
 
         vlIndex = dgvResultado.SelectedRows(0).Index
-        dgvResultado.SelectedRows(0).Selected = False
 
         Select Case Borrado
             Case 1  'Para saber que ha bajado elemento seleccionado 
                 ' Borrado 1 moves the selection to the previous row and 2 to the next. At either
-                ' end the method stops with no row selected and NavegarElemento left True. Any
-                ' other value reselects the same row.
+                ' end the method stops with its row still selected and NavegarElemento left True.
+                ' Any other value reselects the same row.
                 If (vlIndex - 1) < 0 Then Exit Sub
                 vlIndex -= 1
 
@@ -281,6 +280,7 @@ Partial Public NotInheritable Class ObjectListControl2
                 If (vlIndex + 1) > dgvResultado.RowCount - 1 Then Exit Sub
                 vlIndex += 1
         End Select
+        dgvResultado.SelectedRows(0).Selected = False
         dgvResultado.Rows(vlIndex).Selected = True
 
         Dim vlCell As DataGridViewCell
@@ -412,7 +412,6 @@ Partial Public NotInheritable Class ObjectListControl2
                 If ocxBuscar.CadenaOriginal.Length = 0 Then
                     If dgvResultado.Tag IsNot Nothing AndAlso CByte(dgvResultado.Tag) <> 4 Then
                         vgTipoListadoActual = CType(CByte(dgvResultado.Tag), DrataLor.Estructuras.grTipoFiltro)
-                        Continue Do
                     End If
                     dgvResultado.ResumeLayout()
                     Exit Sub
