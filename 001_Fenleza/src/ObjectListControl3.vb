@@ -278,6 +278,7 @@ Public NotInheritable Class ObjectListControl3
             Case 1
                 'Index minimo
                 If (intLinea - 1) < 0 Then
+                    tabMain.Rows(intLinea).Selected = True
                     Exit Sub
                 Else
                     intLinea -= 1
@@ -285,6 +286,7 @@ Public NotInheritable Class ObjectListControl3
             Case 2
                 'Index MAXimo del array
                 If intLinea + 1 > (tabMain.RowCount - 1) Then
+                    tabMain.Rows(intLinea).Selected = True
                     Exit Sub
                 Else
                     intLinea += 1
@@ -395,6 +397,7 @@ Public NotInheritable Class ObjectListControl3
                         'Es para filtrarlos...
                         ocxBuscar.Borrar(String.Empty)
                         IncorporarBusquedaInteligente()
+                        tabMain.ResumeLayout()
                         Exit Sub
 
                     Case DrataLor.Estructuras.grTipoFiltro.Datos_Movimiento_Folio
@@ -433,7 +436,8 @@ Public NotInheritable Class ObjectListControl3
                 If ocxBuscar.CadenaOriginal.Length = 0 Or CadenaBusq.Length = 0 Then
                     If Not tabMain.Tag Is Nothing AndAlso CByte(tabMain.Tag) <> DrataLor.Estructuras.grTipoFiltro.Texto_Buscar Then
                         TipoFiltroPago = CType(CByte(tabMain.Tag), DrataLor.Estructuras.grTipoFiltro)
-                        Continue Do
+                        tabMain.ResumeLayout()
+                        Exit Sub
                     Else
                         tabMain.ResumeLayout()
 
