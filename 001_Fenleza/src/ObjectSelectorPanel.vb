@@ -1,3 +1,4 @@
+Imports System.Collections.Generic
 Imports DrataLor
 Imports DrataLor.Estructuras
 
@@ -269,6 +270,7 @@ Public NotInheritable Class ObjectSelectorPanel
 #Region "DESTRUCTOR DEL CONTROL"
     Public Sub ClearItems()
         Dim CTL0 As Control
+        Dim Fuentes As New List(Of Font)
 
         Me.SuspendLayout()
         GetInnerPanel.Hide()
@@ -289,9 +291,13 @@ Public NotInheritable Class ObjectSelectorPanel
             RemoveHandler CTL0.Controls("PIC_" & CTL0.Name).MouseLeave, AddressOf Objeto_MouseLeave
             RemoveHandler CTL0.Controls("DSC_" & CTL0.Name).MouseLeave, AddressOf Objeto_MouseLeave
             DirectCast(CTL0.Controls("LBI_" & CTL0.Name).Tag, ToolTip).Dispose()
+            Fuentes.Add(CTL0.Controls("DSC_" & CTL0.Name).Font)
         Next
 
         AppGlobals.Functions.DescargarObjetos(GetInnerPanel)
+        For Each F As Font In Fuentes
+            F.Dispose()
+        Next
         Me.ResumeLayout()
         GetInnerPanel.Show()
     End Sub
