@@ -421,6 +421,7 @@ Partial Public Class PrincipalPRIROLIX
 
 
         If Forzar OrElse Me.BackupForm Is Nothing OrElse Me.BackupForm._finished OrElse Me.BackupForm._startDate.AddMinutes(5) < Date.Now OrElse Me.BackupForm._hasErrors Then
+            If Me.BackupForm IsNot Nothing Then Me.BackupForm.Dispose()
             Me.BackupForm = New MailSyncSession(Date.Now)
             Me.BackupForm.Start(Me._mailForm, Todo, Me._isFirstRun)
             Me._isFirstRun = False
