@@ -81,6 +81,7 @@ Partial Public NotInheritable Class ProductLinesControl
       'eventos para los controles
       AppGlobals.Functions.EnlazarEventosVentana(Me, AddressOf EnterControl, AddressOf LeaveControl, AddressOf ModificarControl, Nothing)
     End If
+    pblnIniciando = False
   End Sub
 
   Private Sub CargarCamposDesglose()
@@ -609,6 +610,7 @@ Partial Public NotInheritable Class ProductLinesControl
     lin = CType(LineGrid.Lineas(CInt(Indice)), Captura.capLinea)
     Select Case Tipo
       Case 1
+        Dim celAnterior As celPartida = CType(lin.Objeto, celPartida)
         lin.Objeto = New celPartida
         celPrec = CType(lin.Objeto, celPartida)
         Using dtProducto As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943411660) & CStr(116) & StringDecoder.GetString(-943660751) & CStr(celVal.Indice), True)
@@ -636,6 +638,7 @@ Partial Public NotInheritable Class ProductLinesControl
               .IndiceGrupoCompatible = CLng(row(StringDecoder.GetString(-943660715)))
             Else
               MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 6, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
+              lin.Objeto = celAnterior
               Cancelar = True
               Return
             End If
@@ -647,6 +650,7 @@ Partial Public NotInheritable Class ProductLinesControl
             Case dcTipoObjeto.FacturasGlobales, dcTipoObjeto.Contratos
               For Each linOtra In LineGrid.Lineas
                 If linOtra.Index <> lin.Index AndAlso CLng(row(StringDecoder.GetString(-943667967))) = CType(linOtra.Objeto, celPartida).IndiceProducto Then
+                  lin.Objeto = celAnterior
                   Cancelar = True
                   Return
                 End If
@@ -762,8 +766,8 @@ Partial Public NotInheritable Class ProductLinesControl
           lin.Valor(StringDecoder.GetString(-943707827)) = 0D
           Select Case pdcOrigen
             Case dcTipoObjeto.Facturas, dcTipoObjeto.Empresas, dcTipoObjeto.Contratos, dcTipoObjeto.CuentasPorCobrar
-              ' This uses CantidadUnidades before it is replaced below by the new unit's value.
-              lin.Valor(StringDecoder.GetString(-943681066)) = celSel.CostoActual * celSel.CantidadUnidades
+              ' This uses the new unit's CantidadUnidades, read from the unit row before it is stored below.
+              lin.Valor(StringDecoder.GetString(-943681066)) = celSel.CostoActual * CDec(rowSel(StringDecoder.GetString(-943662943)))
               lin.Valor(StringDecoder.GetString(-943605289)) = 0D
           End Select
           lin.Adicional(StringDecoder.GetString(-943661138)) = celVal.Indice
@@ -835,17 +839,17 @@ Partial Public NotInheritable Class ProductLinesControl
     If Columna <> StringDecoder.GetString(-943692747) AndAlso sender.Objeto(Linea) Is Nothing Then Exit Sub
 
     Dim celPrec As celPartida = CType(sender.Objeto(Linea), celPartida)
-    Select Case Columna
-      Case StringDecoder.GetString(-943707827), StringDecoder.GetString(-943681066), StringDecoder.GetString(-943706536)
-        RecalculateLineCost(Linea)
-        CalcularSubTotal()
-    End Select
-
     If Columna = StringDecoder.GetString(-943707827) AndAlso celPrec.UnidadEntera = 1 Then
       ' For whole-unit products the quantity is converted with CInt, which rounds half to even:
       ' 2.5 becomes 2 and 3.5 becomes 4.
       sender.Valor(StringDecoder.GetString(-943707827), Linea) = CInt(sender.Valor(StringDecoder.GetString(-943707827), Linea))
     End If
+
+    Select Case Columna
+      Case StringDecoder.GetString(-943707827), StringDecoder.GetString(-943681066), StringDecoder.GetString(-943706536)
+        RecalculateLineCost(Linea)
+        CalcularSubTotal()
+    End Select
   End Sub
 
   Private Sub LineGrid_CampoModificado(ByVal sender As Captura, ByVal Columna As String, ByVal Linea As Integer) Handles LineGrid.CampoModificado
