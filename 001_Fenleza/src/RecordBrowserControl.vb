@@ -445,7 +445,6 @@ Public NotInheritable Class RecordBrowserControl
         If dtgElementos.SelectedRows.Count = 0 Then Exit Sub
 
         intFila = dtgElementos.SelectedRows(0).Index
-        dtgElementos.SelectedRows(0).Selected = False
 
         Select Case bytDireccion
             Case 1
@@ -456,6 +455,7 @@ Public NotInheritable Class RecordBrowserControl
                 intFila = intFila + 1
         End Select
 
+        dtgElementos.SelectedRows(0).Selected = False
         dtgElementos.Rows(intFila).Selected = True
 
         For Each celCelda As DataGridViewCell In dtgElementos.Rows(intFila).Cells
