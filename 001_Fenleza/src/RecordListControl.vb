@@ -383,7 +383,6 @@ Public Class RecordListControl
         End If
 
         Dim fila As Integer = Me.Grid.SelectedRows(0).Index
-        Me.Grid.SelectedRows(0).Selected = False
 
         Select Case direccion
             Case 1
@@ -398,6 +397,7 @@ Public Class RecordListControl
                 fila = fila + 1
         End Select
 
+        Me.Grid.SelectedRows(0).Selected = False
         Me.Grid.Rows(fila).Selected = True
 
         For Each celda As DataGridViewCell In Me.Grid.Rows(fila).Cells
