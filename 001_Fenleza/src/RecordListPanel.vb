@@ -105,9 +105,8 @@ Public Class RecordListPanel
             For Each dtmRow As DataRow In tblDatos.Rows
 
                 With Me.DataGrid.Rows(lngIndex).Cells
-                    ' CStr throws if either surname is DBNull. The two surnames are joined with no
-                    ' separator.
-                    .Item("Column1").Value = CStr(dtmRow.Item("fchApellidoPaterno")) & CStr(dtmRow.Item("fchApellidoMaterno"))
+                    ' A DBNull surname is taken as empty. The two surnames are joined with a space.
+                    .Item("Column1").Value = (dtmRow.Item("fchApellidoPaterno").ToString() & " " & dtmRow.Item("fchApellidoMaterno").ToString()).Trim()
                     .Item("Column3").Value = dtmRow.Item("fchNumeroAfiliacion")
                     .Item("Label1").Value = dtmRow.Item("TipoID")
                 End With
@@ -161,7 +160,7 @@ Public Class RecordListPanel
             For Each dtmRow As DataRow In tblDatos.Rows
 
                 With Me.DataGrid.Rows(lngIndex).Cells
-                    .Item("Column1").Value = CStr(dtmRow.Item("fchApellidoPaterno")) & CStr(dtmRow.Item("fchApellidoMaterno"))
+                    .Item("Column1").Value = (dtmRow.Item("fchApellidoPaterno").ToString() & " " & dtmRow.Item("fchApellidoMaterno").ToString()).Trim()
                     ' In this mode the Label1 (ID type) cell is never filled and stays empty.
                     .Item("Column3").Value = dtmRow.Item("fchNumeroAfiliacion")
                 End With
