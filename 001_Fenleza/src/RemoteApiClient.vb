@@ -61,6 +61,7 @@ Public NotInheritable Class RemoteApiClient
             aSolicitudRequestWS.Headers.Add(StringDecoder.GetString(-943697694), pRFC)
             aSolicitudRequestWS.Headers.Add(StringDecoder.GetString(-943697666), pFecha)
             aSolicitudRequestWS.Headers.Add("Accept-Encoding", "gzip, deflate")
+            aSolicitudRequestWS.AutomaticDecompression = DecompressionMethods.GZip Or DecompressionMethods.Deflate
             newStream = aSolicitudRequestWS.GetRequestStream()
             newStream.Write(postData, 0, postData.Length)
             newStream.Close()
@@ -111,9 +112,13 @@ Public NotInheritable Class RemoteApiClient
                 Return False
             End If
         Catch ex As Exception
+            Dim aWebEx As WebException = TryCast(ex, WebException)
+            If aWebEx IsNot Nothing AndAlso aWebEx.Response IsNot Nothing Then aWebEx.Response.Close()
             pCodigoRespuesta = "HC200"
             pMensajeAdicional = Convert.ToString("Error al llamar al webservice de recuperación de documentos electrónicos ") & aURL & " " & ex.Message
             Return False
+        Finally
+            If aResponse IsNot Nothing Then aResponse.Close()
         End Try
 
     End Function
@@ -169,9 +174,9 @@ Public NotInheritable Class RemoteApiClient
         Dim aPDF_Base64 As String = Convert.ToBase64String(pPDF)
         ' The body is built by joining fixed fragments and the values in this order.
         Dim aCadenaForsedi As String = StringDecoder.GetString(-943697366) & pRFC & StringDecoder.GetString(-943697370) & pFecha &
-            StringDecoder.GetString(-943697355) & pPassword & StringDecoder.GetString(-943697344) & pLlave_SelloPDF &
-            StringDecoder.GetString(-943697313) & pSerieCertificado & StringDecoder.GetString(-943697302) & aXML_Base64 &
-            StringDecoder.GetString(-943697287) & aPDF_Base64 & StringDecoder.GetString(-943697292) & pLeyenda &
+            StringDecoder.GetString(-943697355) & System.Web.HttpUtility.JavaScriptStringEncode(pPassword) & StringDecoder.GetString(-943697344) & pLlave_SelloPDF &
+            StringDecoder.GetString(-943697313) & System.Web.HttpUtility.JavaScriptStringEncode(pSerieCertificado) & StringDecoder.GetString(-943697302) & aXML_Base64 &
+            StringDecoder.GetString(-943697287) & aPDF_Base64 & StringDecoder.GetString(-943697292) & System.Web.HttpUtility.JavaScriptStringEncode(pLeyenda) &
             StringDecoder.GetString(-943697277)
         Try
             postData = Encoding.UTF8.GetBytes(aCadenaForsedi)
@@ -263,6 +268,8 @@ Public NotInheritable Class RemoteApiClient
         Catch ex As Exception
             ' Catches WebException for error statuses, XmlException from parsing, and any other
             ' failure after the request is built.
+            Dim aWebEx As WebException = TryCast(ex, WebException)
+            If aWebEx IsNot Nothing AndAlso aWebEx.Response IsNot Nothing Then aWebEx.Response.Close()
             pCodigoRespuesta = "HC070"
             pMensajeAdicional = Convert.ToString("Error al llamar al webservice de timbrado ") & aURL & " " & ex.Message
             Return False
