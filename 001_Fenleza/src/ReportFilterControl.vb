@@ -539,7 +539,7 @@ Public NotInheritable Class ReportFilterControl
         ' they reflect whatever the profile hooks on each panel last stored.
         Dim dateOption As Integer = CInt(_report.LeerValor(StringDecoder.GetString(-943572923), 1))
         Dim groupOption As Integer = CInt(_report.LeerValor(StringDecoder.GetString(-943585778), 1))
-        Dim typeOption As Integer = CInt(_report.LeerValor(StringDecoder.GetString(-943587267), 1))
+        Dim typeOption As Integer = CInt(_report.LeerValor(StringDecoder.GetString(-943587267), 3))
         Dim customerOption As Integer = CInt(_report.LeerValor(StringDecoder.GetString(-943585393), 1))
 
         Me.ResultGrid.Columns.Item(StringDecoder.GetString(-943711212)).Visible = True
@@ -1139,7 +1139,6 @@ Public NotInheritable Class ReportFilterControl
         End If
 
         Dim c As Integer = GetActiveGrid(True).SelectedRows.Item(0).Index
-        GetActiveGrid(True).SelectedRows.Item(0).Selected = False
 
         Select Case a
             Case 1
@@ -1156,6 +1155,7 @@ Public NotInheritable Class ReportFilterControl
                 c = c + 1
         End Select
 
+        GetActiveGrid(True).SelectedRows.Item(0).Selected = False
         GetActiveGrid(True).Rows.Item(c).Selected = True
 
         OpenDocument(GetActiveGrid(True))

@@ -600,9 +600,6 @@ Partial Public Class frm_rBitacora
         If Me.ListaActual(True) Is Nothing Then Return
         If Me.ListaActual(True).SelectedRows.Count = 0 Then Return
         Dim mIndice As Integer = Me.ListaActual(True).SelectedRows(0).Index
-        ' The current row is deselected first, so only the new row is selected when MostrarObjeto
-        ' reads the selection.
-        Me.ListaActual(True).SelectedRows.Item(0).Selected = False
         Select Case mDireccion
             Case 1
                 If mIndice - 1 < 0 Then Return
@@ -611,6 +608,9 @@ Partial Public Class frm_rBitacora
                 If mIndice + 1 > Me.ListaActual(True).RowCount - 1 Then Return
                 mIndice += 1
         End Select
+        ' The current row is deselected first, so only the new row is selected when MostrarObjeto
+        ' reads the selection.
+        Me.ListaActual(True).SelectedRows.Item(0).Selected = False
         Me.ListaActual(True).Rows.Item(mIndice).Selected = True
         Me.MostrarObjeto(Me.ListaActual(True))
         mCancelar = False

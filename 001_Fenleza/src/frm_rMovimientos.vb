@@ -755,7 +755,6 @@ Public Class frm_rMovimientos
 
         Dim Fila As Integer
         Fila = dgc.SelectedRows.Item(0).Index()
-        dgc.SelectedRows.Item(0).Selected = False
         Select Case pBoton
             Case 1
                 If Fila - 1 < 0 Then Exit Sub
@@ -764,6 +763,7 @@ Public Class frm_rMovimientos
                 If Fila + 1 > dgc.RowCount - 1 Then Exit Sub
                 Fila = Fila + 1
         End Select
+        dgc.SelectedRows.Item(0).Selected = False
         dgc.Rows.Item(Fila).Selected = True
         Call Me.AbrirIdentificador(dgc)
 
