@@ -421,7 +421,7 @@ Public NotInheritable Class ReportListControl
                 mSeleccionado = value
                 If value Then
                     lblTitulo.BackColor = AppGlobals.ColorPalette.FondoSeleccionSecundaria
-                    lblTitulo.Font = New Font(lblTitulo.Font, FontStyle.Bold)
+                    lblTitulo.Font = AppGlobals.Variables.FuenteSistemaMenuNormalNegrita
                     lblTitulo.ForeColor = Color.White
                     AppGlobals.MainForm.MenuPanel.Controls.Add(Detail)
                     ' The selector is docked Top, so chips are laid out for the chip panel's
@@ -429,7 +429,7 @@ Public NotInheritable Class ReportListControl
                     Detail.ResizeChipPanel(AppGlobals.MainForm.MenuPanel.Width)
                 Else
                     lblTitulo.BackColor = Color.White
-                    lblTitulo.Font = New Font(lblTitulo.Font, FontStyle.Regular)
+                    lblTitulo.Font = AppGlobals.Variables.FuenteSistemaMenuNormal
                     lblTitulo.ForeColor = Color.Black
                     ' Searches by Name, which equals ItemKey, so Remove runs only while this
                     ' item's selector is shown.

@@ -287,7 +287,7 @@ Partial Public NotInheritable Class SectionListControl
 			Active = intActive
 			If (intActive) Then
 				lblItem.BackColor = FormManager.Colors.FondoSeleccionSecundaria
-				lblItem.Font = New Font(lblItem.Font, FontStyle.Bold)
+				lblItem.Font = FormManager.Variables.FuenteSistemaMenuNormalNegrita
 				lblItem.ForeColor = Color.White
 				If (FormManager.Home.TabStripPanel.Controls.Count > 0) Then
 					FormManager.Home.TabStripPanel.Controls.Remove(FormManager.Home.TabStripPanel.Controls(0))
@@ -296,7 +296,7 @@ Partial Public NotInheritable Class SectionListControl
 				_content.SetWidth(FormManager.Home.TabStripPanel.Width)
 			Else
 				lblItem.BackColor = Color.White
-				lblItem.Font = New Font(lblItem.Font, FontStyle.Regular)
+				lblItem.Font = FormManager.Variables.FuenteSistemaMenuNormal
 				lblItem.ForeColor = Color.Black
 				If (FormManager.Home.TabStripPanel.Controls.ContainsKey(Key)) Then
 					FormManager.Home.TabStripPanel.Controls.Remove(_content)
