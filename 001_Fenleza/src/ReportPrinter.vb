@@ -162,6 +162,12 @@ Public NotInheritable Class ReportPrinter
     End Sub
 
     Protected Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso Not _disposed Then
+            If _largeFont IsNot Nothing AndAlso _largeFont IsNot _boldFont Then _largeFont.Dispose()
+            If _boldFont IsNot Nothing Then _boldFont.Dispose()
+            If _regularFont IsNot Nothing Then _regularFont.Dispose()
+            If _document IsNot Nothing Then _document.Dispose()
+        End If
         _disposed = True
     End Sub
 
@@ -234,6 +240,7 @@ Public NotInheritable Class ReportPrinter
 
         _graphics.DrawLine(pncb, _leftMargin, altolinea, _pageWidth - _leftMargin, altolinea)
         altolinea += 4
+        pncb.Dispose()
 
         ' Rows are printed up to RowCount - 2, so the last grid row is never printed.
         For _rowIndex = _rowIndex To (Me._grid.RowCount - 2)
@@ -244,6 +251,7 @@ Public NotInheritable Class ReportPrinter
             altot = 0
             With row
 
+                Dim rowTop As Integer = altolinea
                 altolinea += 5
 
                 lineheight = 100
@@ -270,7 +278,11 @@ Public NotInheritable Class ReportPrinter
 
                 lineheight = 100
                 DrawText(encabezados2(0) & StringDecoder.GetString(-943680817) & row.Cells(StringDecoder.GetString(-943678879)).FormattedValue.ToString, colCols3(0), altolinea, lineheight, False, 8, , anchos3(0), False)
+                If lineheight > altot Then altot = lineheight
+                lineheight = 100
                 DrawText(encabezados2(1) & StringDecoder.GetString(-943680817) & row.Cells(StringDecoder.GetString(-943678864)).FormattedValue.ToString, colCols3(1), altolinea, lineheight, False, 8, , anchos3(1), False)
+                If lineheight > altot Then altot = lineheight
+                lineheight = 100
                 DrawText(encabezados2(2) & StringDecoder.GetString(-943680817) & row.Cells(StringDecoder.GetString(-943678833)).FormattedValue.ToString, colCols3(2), altolinea, lineheight, False, 8, , anchos3(2), False)
 
                 If lineheight > altot Then altot = lineheight
@@ -290,7 +302,7 @@ Public NotInheritable Class ReportPrinter
                 ' The test runs after the row is drawn, so every page gets at least one row. It
                 ' decides whether another row of the same height still fits above the bottom
                 ' margin.
-                If altolinea + altot + 2 > (_pageHeight - _bottomMargin) Then
+                If altolinea + (altolinea - rowTop) + 2 > (_pageHeight - _bottomMargin) Then
                     ' Return skips the loop's Next, so the index is advanced by hand to begin the
                     ' next page at the following row.
                     _rowIndex += 1
@@ -346,6 +358,8 @@ Public NotInheritable Class ReportPrinter
             .DrawString(text, f, Brushes.Black, rect, SF)
 
             lh = CInt(Math.Round(sza.Height))
+            SF.Dispose()
+            If sz <> 8.0F Then f.Dispose()
 
         End With
     End Sub
@@ -379,6 +393,7 @@ Public NotInheritable Class ReportPrinter
 
             lh = CInt(Math.Round(sza.Height))
             eth = CInt(Math.Round(sza.Width))
+            SF.Dispose()
 
         End With
     End Sub
