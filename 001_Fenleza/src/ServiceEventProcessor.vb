@@ -174,6 +174,7 @@ Module ServiceEventProcessor
                             If automatic Then
                                 .Dispose()
                             End If
+                            currencyControl.Dispose()
                             Return False
                         End If
 
@@ -231,6 +232,7 @@ Module ServiceEventProcessor
                     ' when empty.
                     If document.GetCapturaControl().TotalLineas() = 0 And automatic Then
                         .Dispose()
+                        currencyControl.Dispose()
                         Return False
                     End If
 
@@ -895,14 +897,17 @@ LimpiarDocumentos:
         End If
 
         ' This statement is matched by the one run after the applied event is saved. Each Exit Sub
-        ' below returns without running that closing statement.
+        ' below runs that closing statement before returning.
         connection.Ejecutar(StringDecoder.GetString(-943703920), False)
 
         ' The candidate code is one more than the value CodigoEntidad returns. A returned -2
         ' arrives here as -1 and ends the procedure.
         documentCode = connection.CodigoEntidad(dcTipoObjeto.TicketServicio, companyIndex, False, String.Empty, String.Empty, folioIndex, Nothing, 0) + 1
 
-        If documentCode = -1 Then Exit Sub
+        If documentCode = -1 Then
+            connection.Ejecutar(StringDecoder.GetString(-943708796), False)
+            Exit Sub
+        End If
 
         ' GuardarCodigoEntidad is retried with the next code until it accepts one. For example, if
         ' 42 is refused, 43 is tried, and so on.
@@ -961,7 +966,10 @@ LimpiarDocumentos:
 
                 serialCode = connection.CodigoEntidad(dcTipoObjeto.LecturaContador, companyIndex, False, String.Empty, String.Empty, serialFolioIndex, Nothing, 0) + 1
 
-                If serialCode < 0 Then Exit Sub
+                If serialCode < 0 Then
+                    connection.Ejecutar(StringDecoder.GetString(-943708796), False)
+                    Exit Sub
+                End If
 
                 While Not connection.GuardarCodigoEntidad(dcTipoObjeto.LecturaContador, companyIndex, String.Empty, serialCode)
                     serialCode += 1
@@ -1514,16 +1522,20 @@ LimpiarDocumentos:
                                 Using counters As DataTable = connection.Consultar(StringDecoder.GetString(-943481766), StringDecoder.GetString(-943481744), True, True)
 
                                     For Each counterType As DataRow In counterTypes.Rows
-                                        Dim counter As DataRow
+                                        Dim counter As DataRow = Nothing
 
-                                        If counters.Rows.Count = 0 Then
+                                        For Each existing As DataRow In counters.Rows
+                                            If CLng(existing.Item(StringDecoder.GetString(-943700982))) = CLng(counterType.Item(StringDecoder.GetString(-943717056))) Then
+                                                counter = existing
+                                            End If
+                                        Next
+
+                                        If counter Is Nothing Then
                                             counter = counters.NewRow
                                             counters.Rows.Add(counter)
                                             counter.Item(StringDecoder.GetString(-943717296)) = contractIndex
                                             counter.Item(StringDecoder.GetString(-943716875)) = serviceIndex
                                             counter.Item(StringDecoder.GetString(-943700982)) = CLng(counterType.Item(StringDecoder.GetString(-943717056)))
-                                        Else
-                                            counter = counters.Rows(0)
                                         End If
 
                                         counter.Item(StringDecoder.GetString(-943717850)) = Decimal.Zero
@@ -1655,7 +1667,7 @@ LimpiarDocumentos:
         ''' </summary>
         Default Public ReadOnly Property Volumen(ByVal serialIndex As Long) As Decimal
             Get
-                Return CLng(_volumes(CStr(serialIndex)))
+                Return CDec(_volumes(CStr(serialIndex)))
             End Get
         End Property
 
