@@ -107,15 +107,14 @@ Public NotInheritable Class ShippingClient
                         ' Only included entries whose type matches this value become tariff
                         ' options. Entries of any other type are skipped.
                         For i As Integer = 0 To numCotizaciones - 1
-                            If ser.included(i).type = StringDecoder.GetString(-943678508) Then
+                            If ser.included(i).type = StringDecoder.GetString(-943678508) AndAlso ser.included(i).attributes.days.HasValue Then
                                 Dim objTarifa As New TariffOption
                                 With (objTarifa)
                                     .id = ser.included(i).id
                                     .provider = ser.included(i).attributes.provider
                                     .service_level_name = ser.included(i).attributes.service_level_name
-                                    ' days is nullable in the response model. An entry without
-                                    ' days makes CInt throw, the generic handler reports it, and
-                                    ' no tariffs are returned.
+                                    ' days is nullable in the response model. Entries without
+                                    ' days are skipped by the condition above.
                                     .days = CInt(ser.included(i).attributes.days)
                                     .total_pricing = ser.included(i).attributes.total_pricing
                                 End With
@@ -221,7 +220,7 @@ Public NotInheritable Class ShippingClient
         Dim request As WebRequest = WebRequest.Create(url)
         request.Method = StringDecoder.GetString(-943678946)
         request.Timeout = 120000
-        Dim response As WebResponse = request.GetResponse()
+        Using response As WebResponse = request.GetResponse()
         Using output As New MemoryStream()
             Dim buffersize As Integer = 40960
             Dim responseStream As Stream = response.GetResponseStream()
@@ -237,6 +236,7 @@ Public NotInheritable Class ShippingClient
             End While
             ' ToArray returns only the bytes written, not the buffer's spare capacity.
             Return output.ToArray()
+        End Using
         End Using
     End Function
 
