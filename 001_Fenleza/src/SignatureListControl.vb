@@ -37,8 +37,8 @@ Partial Public Class SignatureListControl
         ItemsGrid.SuspendLayout()
         ' ListadoElementos looks cells up as Clave_40 and lngPuntos, so these columns must carry
         ' those names.
-        AppGlobals.AddGridColumn(Nombre, ItemsGrid, "Clave", 1, 350, DataGridViewContentAlignment.BottomLeft, tvTipoCampo.asCadena, 0, String.Empty)
-        AppGlobals.AddGridColumn(Nombre, ItemsGrid, "Punto", 2, 150, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.asDouble, 0, String.Empty)
+        AppGlobals.AddGridColumn(Nombre, ItemsGrid, "Clave_40", 1, 350, DataGridViewContentAlignment.BottomLeft, tvTipoCampo.asCadena, 0, String.Empty)
+        AppGlobals.AddGridColumn(Nombre, ItemsGrid, "lngPuntos", 2, 150, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.asDouble, 0, String.Empty)
         ItemsGrid.ResumeLayout()
         ItemsGrid.Refresh()
 
@@ -113,7 +113,6 @@ Partial Public Class SignatureListControl
         If ItemsGrid.SelectedRows.Count = 0 Then Exit Sub
         Dim intLin As Integer
         intLin = ItemsGrid.SelectedRows(0).Index
-        ItemsGrid.SelectedRows(0).Selected = False
 
         Select Case intDir
             Case 1
@@ -125,6 +124,7 @@ Partial Public Class SignatureListControl
                 If intLin + 1 > ItemsGrid.RowCount - 1 Then Exit Sub
                 intLin = intLin + 1
         End Select
+        ItemsGrid.SelectedRows(0).Selected = False
         ItemsGrid.Rows(intLin).Selected = True
         AbrirFicha(False)
         bolCancela = False
