@@ -245,7 +245,7 @@ Public NotInheritable Class SummaryGridControl
                             .Item("Sus piezas").Value = CDec(.Item("Sus piezas").Value) _
                                                     + CDec(dr.Item(scUnidades))
                         Case dcTipoObjeto.doPedidoVenta, dcTipoObjeto.doDemanda
-                            .Item(dofUnidades).Value = CDec(.Item(doPrevisionStock).Value) _
+                            .Item(dofUnidades).Value = CDec(.Item(dofUnidades).Value) _
                                                         + CDec(dr.Item(scUnidades))
                         Case dcTipoObjeto.doNotaEntrega
                             .Item("Stock pzs.").Value = CDec(.Item("Stock pzs.").Value) _
