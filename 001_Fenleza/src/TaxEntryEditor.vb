@@ -1,6 +1,7 @@
 Imports DrataLor.clsConstantes
 Imports DrataLor.clsCuentas
 Imports System.Runtime.CompilerServices
+Imports System.Globalization
 
 Partial Public NotInheritable Class TaxEntryEditor
     Inherits UserControl
@@ -65,7 +66,15 @@ Partial Public NotInheritable Class TaxEntryEditor
     End Sub
 
     Friend Function GetMaximum() As Decimal
-        Return CDec(Val(MaximumTextBox.Text))
+        Return ParseAmount(MaximumTextBox.Text)
+    End Function
+
+    Private Function ParseAmount(ByVal text As String) As Decimal
+        Dim result As Decimal
+        If Decimal.TryParse(text, NumberStyles.Number, CultureInfo.CurrentCulture, result) Then
+            Return result
+        End If
+        Return 0
     End Function
 
     Friend Sub SetMaximum(ByVal value As Decimal)
@@ -73,7 +82,7 @@ Partial Public NotInheritable Class TaxEntryEditor
     End Sub
 
     Friend Function GetMinimum() As Decimal
-        Return CDec(Val(MinimumTextBox.Text))
+        Return ParseAmount(MinimumTextBox.Text)
     End Function
 
     Friend Sub SetMinimum(ByVal value As Decimal)
@@ -95,10 +104,10 @@ Partial Public NotInheritable Class TaxEntryEditor
         If TypeComboBox.SelectedItem Is Nothing Then
             Return False
         End If
-        If CDec(Val(MinimumTextBox.Text)) <= 0 Then
+        If ParseAmount(MinimumTextBox.Text) <= 0 Then
             Return False
         End If
-        If CDec(Val(MaximumTextBox.Text)) <= 0 Then
+        If ParseAmount(MaximumTextBox.Text) <= 0 Then
             Return False
         End If
         If NameTextBox.Text.Trim().Length = 0 Then
