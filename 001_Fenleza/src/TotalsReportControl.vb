@@ -114,7 +114,7 @@ Public NotInheritable Class TotalsReportControl
         SuspenderVisualizarFiltros(1)
 
         With AppGlobals.Connection
-            tablaU = .Consultar("Select distinct UB.clave, C.nombre from visualizar_lugares_historial_c V inner join _cdh_ubicaciones UB on UB.clave = V.clave_lugar inner join _cdh_clientes as C on UB.clave_Cliente = C.clave where V.clave_cliente = " & claveUsuario & " AND UB.tipo = " & ubTipoUbicación.Sucursal & " and V.clave_usuario = " & CByte(2) & " and V.clave_usuario = " & CByte(8) & ";", True)
+            tablaU = .Consultar("Select distinct UB.clave, C.nombre from visualizar_lugares_historial_c V inner join _cdh_ubicaciones UB on UB.clave = V.clave_lugar inner join _cdh_clientes as C on UB.clave_Cliente = C.clave where V.clave_cliente = " & claveCliente & " AND UB.tipo = " & ubTipoUbicación.Sucursal & " and V.clave_usuario = " & CByte(2) & " and V.clave_usuario = " & CByte(8) & ";", True)
         End With
 
         Using tablaU
@@ -201,7 +201,7 @@ Public NotInheritable Class TotalsReportControl
                                         ' When clave_objetos is null, the quantity comes from the
                                         ' first matching history row, or 0 if there is none;
                                         ' fechaact and hist_c then stay at MinValue and 0.
-                                        Using tablainc As DataTable = AppGlobals.Connection.Consultar("select existencia, fecha from historial_c where clave_objeto = " & claveUsuario & " and clave_captura = " & CStr(fila_("clave_captura_obj")) & " and fecha_movimiento <= " & CStr(fila_("clave_lugar")), True)
+                                        Using tablainc As DataTable = AppGlobals.Connection.Consultar("select existencia, fecha from historial_c where clave_objeto = " & CLng(fila_("clave_objeto")) & " and clave_captura = " & CStr(fila_("clave_captura_obj")) & " and fecha_movimiento <= " & AppGlobals.Functions.FechaHoraMySQL(CDate(fila_("fecha_movimiento")), True), True)
                                             If tablainc.Rows.Count > 0 Then
                                                 cantidad_act = tablainc.Rows(0)("existencia")
                                             Else
@@ -232,13 +232,13 @@ Public NotInheritable Class TotalsReportControl
                                     If hist_c > 0 And periodo > 0 Then
                                         With AppGlobals.Connection
                                             Using tablaV As DataTable = .Consultar("Select sum(alta) as totalentradas, sum(baja) as totalsalidas from historial_c " &
-                                                                             "where clave_movimiento = " & CLng(fila_("clave_objeto")) & " and clave_objeto = " & lugar_ & " and clave_tipo_alta_baja = " & tvTipoAltaBaja.Periodo & " " &
+                                                                             "where clave_movimiento = " & hist_c & " and clave_objeto = " & CLng(fila_("clave_objeto")) & " and clave_tipo_alta_baja = " & tvTipoAltaBaja.Periodo & " " &
                                                                              "and fecha_movimiento BETWEEN " & AppGlobals.Functions.FechaHoraMySQL(fecha_inicial, True) & " and " & AppGlobals.Functions.FechaHoraMySQL(fecha_final, True) & ";", True)
 
                                                 For Each filaT As DataRow In tablaV.Rows
                                                     ' If no history rows match, the sums come back as
-                                                    ' DBNull and CDec throws.
-                                                    resultado = resultado + (CDec(filaT("totalentradas")) - CDec(filaT("totalsalidas")))
+                                                    ' DBNull and count as 0.
+                                                    resultado = resultado + (If(filaT.IsNull("totalentradas"), 0D, CDec(filaT("totalentradas"))) - If(filaT.IsNull("totalsalidas"), 0D, CDec(filaT("totalsalidas"))))
                                                 Next
                                             End Using
                                         End With
@@ -386,7 +386,7 @@ Public NotInheritable Class TotalsReportControl
     ''' </summary>
     Private Function DGVSeleccionado() As DataGridView
         Dim dgv As DataGridView
-        If Me.PestañasFichas.SelectedTab.Controls.Count = 0 Then
+        If Me.PestañasFichas.TabCount = 0 OrElse Me.PestañasFichas.SelectedTab.Controls.Count = 0 Then
             Return Nothing
         End If
 
