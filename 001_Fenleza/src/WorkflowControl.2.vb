@@ -197,10 +197,14 @@ Partial Public NotInheritable Class WorkflowControl
                             ' With a custom action, the tracking form opens in Seguimiento mode
                             ' instead of the event being processed.
                             Using aTabla As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943453544) + CType(objectId, String), True)
-                                With aTabla.Rows(0)
-                                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943574408), workflowId, .Item(StringDecoder.GetString(-943717056)), .Item(StringDecoder.GetString(-943616018)), .Item(StringDecoder.GetString(-943496660)), 0, 0, _
-                                                              Estructuras.dcTipoObjeto.Seguimiento, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
-                                End With
+                                If aTabla.Rows.Count > 0 Then
+                                    With aTabla.Rows(0)
+                                        AppGlobals.OpenFormByName(StringDecoder.GetString(-943574408), workflowId, .Item(StringDecoder.GetString(-943717056)), .Item(StringDecoder.GetString(-943616018)), .Item(StringDecoder.GetString(-943496660)), 0, 0, _
+                                                                  Estructuras.dcTipoObjeto.Seguimiento, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+                                    End With
+                                Else
+                                    blArchivoBorrado = True
+                                End If
                             End Using
                         End If
                     Case Estructuras.dcTipoObjeto.SolicitudFlujoTrabajo
@@ -218,10 +222,14 @@ Partial Public NotInheritable Class WorkflowControl
                             ServiceEventProcessor.CreateWorkflowDocument(workflowId, objectId, Nothing, False, True, AppGlobals.Connection)
                         Else
                             Using aTabla As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943453544) + CType(objectId, String), True)
-                                With aTabla.Rows(0)
-                                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943574408), workflowId, .Item(StringDecoder.GetString(-943717056)), .Item(StringDecoder.GetString(-943616018)), .Item(StringDecoder.GetString(-943496660)), 0, 0, _
-                                                              Estructuras.dcTipoObjeto.Seguimiento, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
-                                End With
+                                If aTabla.Rows.Count > 0 Then
+                                    With aTabla.Rows(0)
+                                        AppGlobals.OpenFormByName(StringDecoder.GetString(-943574408), workflowId, .Item(StringDecoder.GetString(-943717056)), .Item(StringDecoder.GetString(-943616018)), .Item(StringDecoder.GetString(-943496660)), 0, 0, _
+                                                                  Estructuras.dcTipoObjeto.Seguimiento, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+                                    End With
+                                Else
+                                    blArchivoBorrado = True
+                                End If
                             End Using
                         End If
                     Case DrataLor.Estructuras.dcTipoObjeto.CambioAccionPersonalizada
