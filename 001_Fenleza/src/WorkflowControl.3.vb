@@ -143,6 +143,7 @@ Partial Public NotInheritable Class WorkflowControl
                     If Not bAvanzamosProceso Then
                         Dim olProceso As New DrataLor.clsLineaFlujoTrabajo(_currentLine.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo, AppGlobals.Connection)
                         olProceso.DesactivarProcesosAnteriores(DrataLor.Estructuras.flEstadoPaso.Cancelado)
+                        olProceso.Dispose()
                         CloseCurrentItem(True, bPrenotaCancelada)
                     Else
                         'Confirmar actividad
@@ -283,6 +284,8 @@ Partial Public NotInheritable Class WorkflowControl
                     ' RunWorkerAsync throws while the worker is still busy, so wait for any
                     ' earlier job first.
                     Do
+                        Application.DoEvents()
+                        Thread.Sleep(AppGlobals.PollIntervalMs)
                     Loop While GetPrintWorker().IsBusy
                     Me._layoutState = New PrintJob(olFlujo, CStr(dtImpresora.Rows(0)(StringDecoder.GetString(-943717029))), olFlujo.CopiasImpresora(LicenseManager.CurrentUser.ID))
                     GetPrintWorker().RunWorkerAsync(_layoutState)
@@ -561,6 +564,7 @@ Partial Public NotInheritable Class WorkflowControl
                     If GenerateLinkedDocument(poFlujo, olFlujo) Then
                         Select Case poFlujo.TipoDocumentoModelo
                             Case DrataLor.Estructuras.dcTipoObjeto.FolioAsignacionEmbarque, DrataLor.Estructuras.dcTipoObjeto.FolioEntrada, DrataLor.Estructuras.dcTipoObjeto.RegistroChecador, DrataLor.Estructuras.dcTipoObjeto.Workorder, DrataLor.Estructuras.dcTipoObjeto.FolioCargaSuministro
+                                olFlujo.Dispose()
                                 CloseCurrentItem(True, True)
                                 Exit Sub
                         End Select
@@ -569,6 +573,7 @@ Partial Public NotInheritable Class WorkflowControl
         End If
         ' Reached on every path that did not close with status 5, and the request goes back to
         ' status 1.
+        olFlujo.Dispose()
         CloseCurrentItem(True, False)
     End Sub
 
