@@ -124,6 +124,8 @@ Partial Public NotInheritable Class WorkflowControl
                     Dim objLinea As New DrataLor.clsLineaFlujoTrabajo(indiceOrigen, DrataLor.Estructuras.flFlujoTrabajo.Objetivos, DrataLor.Estructuras.flFase.Selección, _
                         DrataLor.Estructuras.flEtapa.Esperando_selección, DrataLor.Estructuras.dcTipoObjeto.OrdenProduccion, 0, AppGlobals.Connection)
                     ServiceEventProcessor.ProcessEventDocument(indiceOrigen, indicePendiente, Nothing, True, Nothing, True, Nothing, 0, Nothing, AppGlobals.Connection, String.Empty, String.Empty, 0, 0, String.Empty)
+                    objLinea.Dispose()
+                    objLinea = Nothing
                 End With
                 CloseCurrentItem(True, False)
             Else
