@@ -294,9 +294,9 @@ Partial Public NotInheritable Class WorkflowControl
             For Each tempDR In tempDT.Rows
 
                 Using tempDTV As DataTable = conn.Consultar(StringDecoder.GetString(-943440762) & CLng(tempDR(StringDecoder.GetString(-943717056))) & StringDecoder.GetString(-943657515) & LicenseManager.CurrentUser.ID & StringDecoder.GetString(-943440004), True)
-                    ' tempFecha is set once per batch. If tempSL returns no rows, the step is
-                    ' saved with this time or with the value left by an earlier schedule row.
-                    tempFecha = conn.HoraServidor()
+                    ' The batch time is read once per batch. If tempSL returns no rows, the step
+                    ' is saved with this time.
+                    Dim tempBatchTime As DateTime = conn.HoraServidor()
                     For Each tempSchedRow In tempDTV.Rows
                         ' This is checked per row, so the opening statement runs only when
                         ' conn.ProcesoTransaccion is not already set. The closing statement runs
@@ -316,6 +316,7 @@ Partial Public NotInheritable Class WorkflowControl
                                 End With
                             End Using
 
+                            tempFecha = tempBatchTime
                             Using tempSL As DataTable = conn.Consultar(StringDecoder.GetString(-943616106) & CLng(tempDR(StringDecoder.GetString(-943717056))) & StringDecoder.GetString(-943703643) & CLng(tempSchedRow(StringDecoder.GetString(-943616018))) & StringDecoder.GetString(-943644780) & CLng(tempSchedRow(StringDecoder.GetString(-943616251))) & StringDecoder.GetString(-943708889) & 30 & StringDecoder.GetString(-943616014), True)
                                 ' The last row returned wins, so the query's ordering decides
                                 ' which date is used.
