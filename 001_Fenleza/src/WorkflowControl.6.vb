@@ -54,6 +54,8 @@ Partial Public NotInheritable Class WorkflowControl
                     End If
                 End If
             Next
+        End If
+        If _alertWorker IsNot Nothing Then
             _alertWorker.Dispose()
         End If
         ' Always cleared, even when nothing was processed, so the guard above lets the next sync
@@ -63,6 +65,8 @@ Partial Public NotInheritable Class WorkflowControl
 #End Region
 
 #Region "Hilos de Conexion"
+    Private ReadOnly _busyLock As New Object()
+
     Private Sub StartFirstConnectionThread()
         ' This is a foreground thread, so the process waits for it to finish before it can exit.
         Dim hilo As New Thread(AddressOf RunFirstConnectionTask)
@@ -72,10 +76,12 @@ Partial Public NotInheritable Class WorkflowControl
     Private Sub RunFirstConnectionTask()
         ' All eight Run*Task methods share _isBusy, so starting one while another is running does
         ' nothing.
-        If _isBusy Then
-            Return
-        End If
-        _isBusy = True
+        SyncLock _busyLock
+            If _isBusy Then
+                Return
+            End If
+            _isBusy = True
+        End SyncLock
         Try
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
@@ -99,10 +105,12 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
 
     Private Sub RunSecondConnectionTask()
-        If _isBusy Then
-            Return
-        End If
-        _isBusy = True
+        SyncLock _busyLock
+            If _isBusy Then
+                Return
+            End If
+            _isBusy = True
+        End SyncLock
         Try
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
@@ -127,10 +135,12 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
 
     Private Sub RunThirdConnectionTask()
-        If _isBusy Then
-            Return
-        End If
-        _isBusy = True
+        SyncLock _busyLock
+            If _isBusy Then
+                Return
+            End If
+            _isBusy = True
+        End SyncLock
         Try
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
@@ -155,10 +165,12 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
 
     Private Sub RunFourthConnectionTask()
-        If _isBusy Then
-            Return
-        End If
-        _isBusy = True
+        SyncLock _busyLock
+            If _isBusy Then
+                Return
+            End If
+            _isBusy = True
+        End SyncLock
         Try
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
@@ -179,10 +191,12 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
 
     Private Sub RunFifthConnectionTask()
-        If _isBusy Then
-            Return
-        End If
-        _isBusy = True
+        SyncLock _busyLock
+            If _isBusy Then
+                Return
+            End If
+            _isBusy = True
+        End SyncLock
         Try
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
@@ -202,10 +216,12 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
 
     Private Sub RunSixthConnectionTask()
-        If _isBusy Then
-            Return
-        End If
-        _isBusy = True
+        SyncLock _busyLock
+            If _isBusy Then
+                Return
+            End If
+            _isBusy = True
+        End SyncLock
         Try
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
@@ -225,10 +241,12 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
 
     Private Sub RunSeventhConnectionTask()
-        If _isBusy Then
-            Return
-        End If
-        _isBusy = True
+        SyncLock _busyLock
+            If _isBusy Then
+                Return
+            End If
+            _isBusy = True
+        End SyncLock
         Try
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
@@ -248,10 +266,12 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
 
     Private Sub RunEighthConnectionTask()
-        If _isBusy Then
-            Return
-        End If
-        _isBusy = True
+        SyncLock _busyLock
+            If _isBusy Then
+                Return
+            End If
+            _isBusy = True
+        End SyncLock
         Try
             Using conexion As New clsConexion(My.Application.Info, False, AppGlobals.UserMessageText, AppGlobals.ProcessMessageText, AppGlobals.ReportTitleText)
                 conexion.Iniciar(StringDecoder.GetString(-943712852), StringDecoder.GetString(-943712925))
@@ -476,6 +496,9 @@ Partial Public NotInheritable Class WorkflowControl
         End Function
 
         Protected Sub DisposeCore(disposing As Boolean)
+            If disposing AndAlso _operations IsNot Nothing Then
+                _operations.Dispose()
+            End If
             _isDisposed = True
         End Sub
 
