@@ -309,14 +309,15 @@ Partial Public NotInheritable Class WorkflowControl
                             End If
                         End Using
                     Catch ex As Exception
+                        Return False
                     End Try
 
                 End If
 
             End Using
 
-            ' False is returned only when the renderer is cancelled before printing; every other
-            ' path returns True.
+            ' False is returned when the renderer is cancelled before printing or when creating
+            ' the renderer or printing fails; every other path returns True.
             Return True
 
         End Function
