@@ -69,7 +69,7 @@ Partial Public NotInheritable Class WorkflowControl
                                                 If userId = LicenseManager.CurrentUser.ID Then
                                                     isMine = 1
                                                     For j As Integer = i - 1 To 0 Step -1
-                                                        If _form.ActiveKeys.Contains(StringDecoder.GetString(-943694192) & userId) Then
+                                                        If _form.ActiveKeys.Contains(StringDecoder.GetString(-943694192) & CLng(Val(parts(j).Substring(1, InStr(parts(j), StringDecoder.GetString(-943491936)) - 1)))) Then
                                                             isMine = 0
                                                             Exit For
                                                         End If
@@ -79,6 +79,7 @@ Partial Public NotInheritable Class WorkflowControl
                                         End If
                                         If isMine = 1 Then
                                             Dim line As New clsLineaFlujoTrabajo(CLng(row(StringDecoder.GetString(-943717558))), cn)
+                                            Try
                                             If Not line.SinProceso Then
                                                 Dim lastDate As Date
                                                 Dim startDate As Date
@@ -145,8 +146,10 @@ Partial Public NotInheritable Class WorkflowControl
                                                     RunWorkflowStep(cn, line.Empresa, rotation, line, documentId, levelRegistry)
                                                 End If
                                             End If
+                                            Finally
                                             line.Dispose()
                                             line = Nothing
+                                            End Try
                                         End If
                                     End If
                                 Next
