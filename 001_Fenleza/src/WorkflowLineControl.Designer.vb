@@ -50,8 +50,8 @@ Partial Class WorkflowLineControl
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.White
-        Me.Controls.Add(Me.grOpcionesVentana)
         Me.Controls.Add(Me.ItemListView)
+        Me.Controls.Add(Me.grOpcionesVentana)
         Me.Name = "WorkflowLineControl"
         Me.Size = New System.Drawing.Size(642, 429)
         Me.ResumeLayout(False)
