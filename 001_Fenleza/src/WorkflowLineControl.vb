@@ -378,8 +378,9 @@ Public NotInheritable Class WorkflowLineControl
                         loItem.SubItems.Add(Join(loContacts.ToArray(), StringDecoder.GetString(-943695554)))
                         loItem.SubItems.Add(Join(loPhones.ToArray(), StringDecoder.GetString(-943695554)))
                         loItem.SubItems.Add(lsComment)
-                        ' The header status is fixed at 1, so the header is sent on every run.
-                        loItem.SubItems(1).Tag = 1
+                        ' The header status is 2 when its step is already stored as correct, so it
+                        ' is not sent again, and 1 otherwise.
+                        loItem.SubItems(1).Tag = If(Not loRow.IsNull(StringDecoder.GetString(-943585024)) AndAlso DirectCast(loRow(StringDecoder.GetString(-943585024)), flEstadoPaso) = flEstadoPaso.faCorrecto, 2, 1)
                         loItem.SubItems(2).Tag = lsValues
                         loItem = Nothing
 
@@ -876,9 +877,9 @@ Public NotInheritable Class WorkflowLineControl
             For Each ln As ListViewItem In Me.ItemListView.Items
 
                 ' Only status 1 is sent. Rows built for a follow-up line never set this tag, and
-                ' CByte of Nothing is 0, so those rows are never sent. The status is not changed
-                ' after a send. A run started from the RECUPERAR button therefore sends again to
-                ' every status-1 item, including ones that succeeded.
+                ' CByte of Nothing is 0, so those rows are never sent. A successful send sets the
+                ' status to 2, so a run started from the RECUPERAR button sends only items not
+                ' yet sent.
                 If CByte(ln.SubItems(1).Tag) = 1 Then
 
                     ' Refresh paints the in-progress icon now. Otherwise it would appear only once
@@ -951,12 +952,12 @@ Public NotInheritable Class WorkflowLineControl
 
                         loFila.Item(StringDecoder.GetString(-943717850)) = flEstadoPaso.faCorrecto
                         ln.ImageKey = StringDecoder.GetString(-943561842)
+                        ln.SubItems(1).Tag = 2
                     Else
 
                         loFila.Item(StringDecoder.GetString(-943717850)) = flEstadoPaso.faError
                         ln.ImageKey = StringDecoder.GetString(-943572164)
                         Me._allSent = False
-                        AppGlobals.Functions.BotonVisible(Me.grOpcionesVentana, "RECUPERAR", True, False)
 
                     End If
 
@@ -983,6 +984,10 @@ Public NotInheritable Class WorkflowLineControl
             Next
 
         End Using
+
+        If Not Me._allSent Then
+            AppGlobals.Functions.BotonVisible(Me.grOpcionesVentana, "RECUPERAR", True, False)
+        End If
 
         ' The order matters: save the batch, raise ProcessFinished, then turn implicit
         ' transactions back on.
@@ -1102,7 +1107,9 @@ Public NotInheritable Class WorkflowLineControl
 
                         Dim byteData() As Byte = System.Text.Encoding.UTF8.GetBytes(JsonHelper2.ToJson(objTextMsg))
 
-                        webRequest.GetRequestStream().Write(byteData, 0, byteData.Length)
+                        Using reqStream As System.IO.Stream = webRequest.GetRequestStream()
+                            reqStream.Write(byteData, 0, byteData.Length)
+                        End Using
 
                         ' HttpWebRequest throws WebException for error status codes, so a non-200
                         ' status here is another success code. Both paths end in the Catch and
@@ -1136,7 +1143,10 @@ Public NotInheritable Class WorkflowLineControl
                 Next
 
                 ' Numbers that fail the format checks are skipped without notice. An array with no
-                ' valid number still returns the bare success prefix and counts as sent.
+                ' valid number ends in an error and does not count as sent.
+                If lsTx.Count = 0 Then
+                    Throw New Exception("Error: no phone number has a valid format.")
+                End If
                 ls = StringDecoder.GetString(-943694203) & Join(lsTx.ToArray, " *** ")
 
             Catch objEx As System.Exception
