@@ -196,7 +196,7 @@ Public NotInheritable Class WorkflowLinePanel
 
         ' The "-1" seed is dropped once an ID follows it, so "-1,5,7" becomes "5,7". Only positive
         ' IDs are added, so no other "-1," can occur.
-        sIDs = sIDs.Replace("-1,", "") & " AND Borrado = 0"
+        sIDs = sIDs.Replace("-1,", "") & ") AND Borrado = 0"
 
         If sIDs = "1=0" Then Exit Sub
 
