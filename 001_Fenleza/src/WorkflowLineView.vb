@@ -104,9 +104,9 @@ Partial Public NotInheritable Class WorkflowLineView
                 Call Me.p05CrearProcedimientoLineaFlujoTrabajo(False)
             Case "DetenerProceso"
                 Call Me.p05CrearProcedimientoLineaFlujoTrabajo(True)
-                ' After a stop, Completed is raised here as well as inside the run when
-                ' vSoloLecturaModuloPlantilla is set, so one click can raise it twice.
-                RaiseEvent Completed()
+                ' After a stop, Completed is raised here unless the run already raised it, which it
+                ' does for a single document model when vSoloLecturaModuloPlantilla is set.
+                If Me.vIndiceDocumentoModelo = 0 OrElse Not vSoloLecturaModuloPlantilla Then RaiseEvent Completed()
         End Select
     End Sub
 
@@ -136,7 +136,7 @@ Partial Public NotInheritable Class WorkflowLineView
                 Using vDt As DataTable = AppGlobals.Connection.Consultar("Select * from flc_LFTDM_Iniciar where ID_LFT=" & _workflowLine.IndiceProcesoLineaFlujoTrabajo & " and SLFT=" & Estructuras.dcTipoObjeto.LineaFlujoTrabajoDocumentoModelo & " and ID_LFTDM=" & _workflowLine.IndiceActividad & " and TLFT=" & Estructuras.dcTipoObjeto.LineaFlujoTrabajo & " and TDOC=" & Estructuras.dcTipoObjeto.DocumentoModelo & " and EST=" & CByte(36) & " and ACT=1", True)
                     For Each dr As DataRow In vDt.Rows
                         If dr.IsNull("AUX") Then Continue For
-                        If CByte(dr("AUX")) = 1 And CByte(dr("STS")) = 1 Then
+                        If (CStr(dr("AUX")) = "1" OrElse InStr(CStr(dr("AUX")), "_") > 0) And CByte(dr("STS")) = 1 Then
                             Dim vLista_Item As New ListViewItem
                             Dim vSplit() As String = New String() {}
                             Dim vSector As Integer = 0
