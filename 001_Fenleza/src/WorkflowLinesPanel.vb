@@ -237,8 +237,6 @@ Public NotInheritable Class WorkflowLinesPanel
 
         iIndice = LinesGrid.SelectedRows(0).Index
 
-        LinesGrid.SelectedRows(0).Selected = False
-
         Select Case t
             Case 1
                 If iIndice - 1 < 0 Then Exit Sub
@@ -249,9 +247,10 @@ Public NotInheritable Class WorkflowLinesPanel
                 iIndice = iIndice + 1
         End Select
 
+        LinesGrid.SelectedRows(0).Selected = False
         LinesGrid.Rows(iIndice).Selected = True
 
-        EditarFila(dcTipoObjeto.tpoMovimientos)
+        EditarFila(dcTipoObjeto.tpoDesFolLinMovimientos)
 
         bCancelar = False
 
@@ -667,6 +666,11 @@ Public NotInheritable Class WorkflowLinesPanel
         Dim cFlujo As DrataLor.clsLineaFlujoTrabajo
 
         Using dtFolio As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM adtdesfolaux INNER JOIN adcopefol ON adcopefol.idfolio = adtdesfolaux.IDFOLIOCompleto WHERE adtdesfolaux.COLUMNAIDLOTE=" & lId, True)
+
+            If dtFolio.Rows.Count = 0 Then
+                AppGlobals.SetFormCursor(Me.FindForm(), False)
+                Exit Sub
+            End If
 
             cFlujo = New DrataLor.clsLineaFlujoTrabajo(CLng(dtFolio.Rows(0).Item("folio")), lId, dcTipoObjeto.tpoDesFolLinMovimientos, AppGlobals.Connection)
             'Al reabastecer el pedido por su cantidad pedida, eliminar cualquier monto de orden de tipología
