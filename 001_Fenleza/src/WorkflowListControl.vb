@@ -223,10 +223,11 @@ Public NotInheritable Class WorkflowListControl
 ' jumping back rebuilds them from scratch instead of appending a second time.
 inicio:
         Dim lvCadenaCampos As String = String.Empty
-        ' These start empty and grow by one per warehouse column. Index n of both arrays belongs
+        ' These start empty and grow by one per warehouse column. Index n of each array belongs
         ' to the same warehouse.
         Dim larCamposAlmacen(-1) As String
         Dim larValoresAlmacen(-1) As String
+        Dim larColumnasAlmacen(-1) As Integer
 
         '---recorrer los campos a incluir en la consulta
         Dim lclCampo As DataGridViewColumn
@@ -249,6 +250,8 @@ inicio:
                 larCamposAlmacen(larCamposAlmacen.Length - 1) = lcAliasCampoEntradaAlmacen
                 ReDim Preserve larValoresAlmacen(larValoresAlmacen.Length)
                 larValoresAlmacen(larValoresAlmacen.Length - 1) = lcAliasCampoSalidaAlmacen
+                ReDim Preserve larColumnasAlmacen(larColumnasAlmacen.Length)
+                larColumnasAlmacen(larColumnasAlmacen.Length - 1) = lclCampo.Index
             End If
         Next
         Select Case _filterType
@@ -353,8 +356,8 @@ inicio:
                         '---sumar las columnas
                         lcValor = AppGlobals.Functions.Formato(CDec(ldEntrada - ldSalida), Estructuras.tvTipoCampo.[Decimal], _company.DecimalCantidades, True, False)
 
-                        ' The balance goes into the cell named after the entry alias.
-                        dgRenglon(lcTituloCampoEntrada).Value = lcValor
+                        ' The balance goes into the cell of that warehouse's column.
+                        dgRenglon(larColumnasAlmacen(lnIndice)).Value = lcValor
                     Next
                 End If
                 dgRenglon = Nothing
