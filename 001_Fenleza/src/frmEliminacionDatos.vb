@@ -116,7 +116,7 @@ Public Class frmEliminacionDatos
                     For Each odr As DataRow In rsCriterios.Rows
                         Me.dgvListadoDatos.RowCount += 1
                         With Me.dgvListadoDatos.Rows(Me.dgvListadoDatos.RowCount - 1)
-                            objTipoObjeto = CType(odr("Tipoobjeto"), dcTipoObjeto)
+                            objTipoObjeto = CType(odr("dcTIPO_OBJETO"), dcTipoObjeto)
                             With .Cells
 
                                 ' The Value of columnaitemtipo is overwritten several times and
@@ -259,7 +259,7 @@ Public Class frmEliminacionDatos
                 ' is also stamped.
                 AppGlobals.Connection.Ejecutar("update objetos set dcCalculadoTitulo=getdate() where ccd_Objeto" & _
                     " in(select dcclave_1 from relacion(nolock) " & _
-                    "where ccd_objeto=" & CStr(lngCodigo) & "and ccd_tipoobjeto=" & 116, False)
+                    "where ccd_objeto=" & CStr(lngCodigo) & " and ccd_tipoobjeto=" & 116 & ")", False)
         End Select
         AppGlobals.Connection.Ejecutar(StringTable.GetString(-943673143) & CStr(LicenseManager.CurrentUser.ID) & " where dccLAVE_OBJETO=" & CStr(lnClaveValorMeta) & StringTable.GetString(-943703518), False)
         AppGlobals.Connection.Ejecutar(StringTable.GetString(-943708796), False)
