@@ -100,8 +100,8 @@ Partial Public Class frmImportarFactura
         ' CLng throws when Folio is empty or not numeric.
         lgNumeroFactura = CLng(xmlComprobante.GetAttribute("Folio"))
         ' Val returns 0 for a missing attribute and reads only the leading number with '.' as
-        ' separator. TipoCambio 1 and Descuento 0 leave dcCantidad at 1.
-        dcCantidad = Val(xmlComprobante.GetAttribute("TipoCambio"))
+        ' separator. SubTotal 1000 and Descuento 0 leave dcCantidad at 1000.
+        dcCantidad = Val(xmlComprobante.GetAttribute("SubTotal"))
         dcPermisoAduana = Val(xmlComprobante.GetAttribute("Descuento"))
         dcCantidad -= dcPermisoAduana
         dcImporte = Val(xmlComprobante.GetAttribute("Total"))
@@ -148,7 +148,7 @@ Partial Public Class frmImportarFactura
         Dim celIVA As celImpuesto
         If colImpuestos.Contains(PREFIJO_LLAVE_IMPUESTO & "1") Then
             ' Highlighting stays on only when an IVA entry exists and its rate is not 16.
-            celIVA = DirectCast(colImpuestos(1), celImpuesto)
+            celIVA = DirectCast(colImpuestos(PREFIJO_LLAVE_IMPUESTO & "1"), celImpuesto)
             If celIVA.Porcentaje = 16 Then blnDestacarIVA = False
         Else
             blnDestacarIVA = False
