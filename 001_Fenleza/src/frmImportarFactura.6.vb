@@ -105,7 +105,7 @@ Partial Public Class frmImportarFactura
                 _FechaPago = DateAdd(DateInterval.Day, GetPaymentMethodControl().TiempoPagoRenta, _FechaPago)
             End If
             If Not SaveDocumentRecord(GetPaymentMethodControl().TipoDocumento(dcDocumentoAplicadoFormaPago.Principal), GetPaymentMethodControl().SerieDocumento(dcDocumentoAplicadoFormaPago.Principal),
-                GetPaymentMethodControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.Principal), 1, _FechaPago, _TotalPoliza, _TotalConImpuestos, _ImportesImpuestos, tvTipoCampo.Decimal,
+                GetPaymentMethodControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.Principal), 1, _FechaPago, _TotalPoliza, _TotalConImpuestos, _ImportesImpuestos, Company.DecimalImportesVenta,
                 1, _IndicePoliza, _Impuestos) Then
                 Return False
             End If
@@ -117,8 +117,8 @@ Partial Public Class frmImportarFactura
 
         If GetPaymentMethodControl().TipoCredito = 2 Then
             _NumeroParcialidades = GetPaymentMethodControl().TotalParcialidades 'Número de parcialidades-
-            ' Instalments numbered below this are not created. Val of empty text gives 0.
-            _ParcialidadInicial = CInt(Val(GetReferenceTextBox().Text))  'Parcialidad de la poliza-
+            ' Instalments numbered below this are not created. Empty text counts as 1.
+            _ParcialidadInicial = Math.Max(CInt(Val(GetReferenceTextBox().Text)), 1)  'Parcialidad de la poliza-
             '
             'Obtiene el total de la poliza de movimientos-
             _TotalPesos = _TipoCambio * _TotalPoliza / _TotalConImpuestos
@@ -183,7 +183,7 @@ Partial Public Class frmImportarFactura
                     '
                     'Ya pasó el anticipo, entonces a partir del numero de poliza ingresado, genera los documentos FVTAS-
                     If Not SaveDocumentRecord(GetPaymentMethodControl().TipoDocumento(dcDocumentoAplicadoFormaPago.Principal), GetPaymentMethodControl().SerieDocumento(dcDocumentoAplicadoFormaPago.Principal),
-                        GetPaymentMethodControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.Principal), _NumeroDocumento, _FechaParcialidad, _TotalDocumentoPesos, _TotalDocumento, _ImpuestosParcialidad, tvTipoCampo.Decimal,
+                        GetPaymentMethodControl().IndiceConcepto(dcDocumentoAplicadoFormaPago.Principal), _NumeroDocumento, _FechaParcialidad, _TotalDocumentoPesos, _TotalDocumento, _ImpuestosParcialidad, Company.DecimalImportesVenta,
                         _NumeroParcialidades + _DocumentosExtra, _IndicePoliza, _Impuestos) Then
                         Return False
                     End If
