@@ -126,6 +126,7 @@ Partial Public Class frmImportarFactura
             Dr = Nothing
             AppGlobals.Connection.Guardar(StringDecoder.GetString(-943681577), True)
         End Using
+        Return True
     End Function
 
 
