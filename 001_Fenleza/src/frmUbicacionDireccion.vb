@@ -104,7 +104,7 @@ Public Class frmUbicacionDireccion
         sr = New BinaryReader(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("Fenleza.Editar.htm"), System.Text.Encoding.UTF8)
 
         Try
-            ln = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("Fenleza.Editar.htm").Length
+            ln = sr.BaseStream.Length
             ReDim dataAssembly(CInt(ln) - 1)
             sr.Read(dataAssembly, 0, dataAssembly.Length)
             strCadena = System.Text.Encoding.UTF8.GetString(dataAssembly)
@@ -140,7 +140,7 @@ Public Class frmUbicacionDireccion
         Me.Timer1.Stop()
 
         If Me._latitude <> 0 Or Me._longitude <> 0 Then
-            InvocarScript("Cargapuntos:dire:" & Me._latitude & "/" & Me._longitude & ":validar:no")
+            InvocarScript("Cargapuntos:dire:" & Me._latitude.ToString(System.Globalization.CultureInfo.InvariantCulture) & "/" & Me._longitude.ToString(System.Globalization.CultureInfo.InvariantCulture) & ":validar:no")
         Else
             InvocarScript("PedirCambioDir:dire:" + Me.NombreCortoUsuario + ":valida:no")
         End If
@@ -171,8 +171,8 @@ Public Class frmUbicacionDireccion
         Cad = Split(Ubicacion, "/")
 
         If Cad.Length > 1 Then
-            _latitude = Cad(0)
-            _longitude = Cad(1)
+            _latitude = Double.Parse(Cad(0), System.Globalization.CultureInfo.InvariantCulture)
+            _longitude = Double.Parse(Cad(1), System.Globalization.CultureInfo.InvariantCulture)
         End If
 
     End Sub
