@@ -21,7 +21,7 @@ Public Class frm_acAccionSeguimiento
     ''' </summary>
     Public Overrides Sub Cargar(ByVal mIndice As Long, ByVal mEmpresa As Long, ByVal mTipoActividad As Long, ByVal mIndiceCliente As Long, ByVal Opcion3 As Long, ByVal Opcion4 As Long, ByVal mTipoObjetoPropietario As DrataLor.Estructuras.dcTipoObjeto, ByVal mLineaFlujoTrabajo As DrataLor.clsLineaFlujoTrabajo)
 
-        MyBase.Cargar(mIndice, mEmpresa, Me.TipoActividadSeguimiento, mIndiceCliente, Opcion3, Opcion4, mTipoObjetoPropietario, mLineaFlujoTrabajo)
+        MyBase.Cargar(mIndice, mEmpresa, mTipoActividad, mIndiceCliente, Opcion3, Opcion4, mTipoObjetoPropietario, mLineaFlujoTrabajo)
         ' The panel's tool strip is reparented to the form before it becomes the main bar.
         Me.RecordCard.GetToolStripMain().Parent = Me
         Me.BarraPrincipal = Me.RecordCard.GetToolStripMain()
