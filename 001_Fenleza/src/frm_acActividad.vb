@@ -30,7 +30,7 @@ Public Class frm_acActividad
                                 ByVal mModoLectura As Long, _
                                 ByVal mTipoObjetoPropietario As dcTipoObjeto, _
                                 ByVal mLineaFlujoTrabajo As clsLineaFlujoTrabajo)
-        MyBase.Cargar(mIndice, mEmpresa, mIndiceRevision, mSubIndiceRevision, mProcesoAutomatico, mModoLectura, mTipoObjetoPropietario, LineaFlujoTrabajo)
+        MyBase.Cargar(mIndice, mEmpresa, mIndiceRevision, mSubIndiceRevision, mProcesoAutomatico, mModoLectura, mTipoObjetoPropietario, mLineaFlujoTrabajo)
 
         Me.mIndiceRevision = mIndiceRevision
         Me.mSubIndiceRevision = mSubIndiceRevision
@@ -867,6 +867,7 @@ Public Class frm_acActividad
                 PasoAuxiliar.Dispose()
                 Exit Sub
         End Select
+        PasoAuxiliar.Dispose()
 
         UsuarioDestino = 0
         ProgramarDestino = False
@@ -1015,6 +1016,7 @@ Public Class frm_acActividad
             If PasoAnterior.BuscarTipoDocumentoModeloAnterior(dcTipoObjeto.Presupuesto, True) Then
                 AppGlobals.OpenFormByName("frm_Presupuesto", Empresa, PasoAnterior.IndiceDocumentoModelo, PasoAnterior.TipoDocumentoModelo, 0, 0, 0, dcTipoObjeto.ClienteGeneral, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
             End If
+            PasoAnterior.Dispose()
         End If
     End Sub
 
