@@ -91,7 +91,7 @@ Public Class frm_acAviso
         Dim mDatos As DataTable
         Select Case Me.mTipoObjetoEntidad
             Case dcTipoObjeto.ClienteWF
-                mDatos = AppGlobals.Connection.Consultar("SELECT cClienteWF.IdClienteWF, cClienteWF.AvisoCerrado FROM cClienteWF WHERE cClienteWF.IdClienteWF = " & CStr(Me.Indice), "cClienteWF", True, True)
+                mDatos = AppGlobals.Connection.Consultar("SELECT cClienteWF.IdClienteWF, cClienteWF.AvisoCerrado, cClienteWF.CerradoFechaHora, cClienteWF.CerradoFecha, cClienteWF.CerradoHora FROM cClienteWF WHERE cClienteWF.IdClienteWF = " & CStr(Me.Indice), "cClienteWF", True, True)
                 Try
                     With mDatos.Rows(0)
                         .Item("AvisoCerrado") = 1
