@@ -15,7 +15,7 @@ Public Class frm_acDocumentacion
     End Sub
 
     Public Overrides Sub Cargar(ByVal mIndice As Long, ByVal mEmpresa As Long, ByVal mTipoObjetoEntidad As Long, ByVal mIndiceRevision As Long, ByVal Opcion3 As Long, ByVal Opcion4 As Long, ByVal mTipoObjetoPropietario As dcTipoObjeto, ByVal mLineaFlujoTrabajo As clsLineaFlujoTrabajo)
-        MyBase.Cargar(mIndice, mEmpresa, mTipoObjetoEntidad, mIndiceRevision, Opcion3, Opcion4, mTipoObjetoPropietario, Me.LineaFlujoTrabajo)
+        MyBase.Cargar(mIndice, mEmpresa, mTipoObjetoEntidad, mIndiceRevision, Opcion3, Opcion4, mTipoObjetoPropietario, mLineaFlujoTrabajo)
 
         ocxDocumentacion.BarraBotones.Parent = Me
         BarraPrincipal = ocxDocumentacion.BarraBotones
@@ -127,14 +127,14 @@ Public Class frm_acDocumentacion
                 AppGlobals.Connection.Guardar("FasesPaso", True)
             End Using
             AppGlobals.ResetMainSession()
-            Using dtActualizacion As DataTable = AppGlobals.Connection.Consultar("SELECT Estado, Apertura, Ultima_Actualizacion, Clasificacion FROM FasesPaso WHERE Indice = " & Me.Indice, "FasesPaso", True, True)
+            Using dtActualizacion As DataTable = AppGlobals.Connection.Consultar("SELECT Estado, Apertura, Ultima_Actualizacion, Clasificacion, Contador_Actualizaciones FROM FasesPaso WHERE Indice = " & Me.Indice, "FasesPaso", True, True)
                 With dtActualizacion.Rows(0)
                     .Item("Contador_Actualizaciones") = 1
                     .Item("Apertura") = Fecha
                     ' Only the date part is kept here. Apertura keeps the full time, so a close at
                     ' 14:35 gives midnight of that day in this column.
                     .Item("Ultima_Actualizacion") = Fecha.Date
-                    .Item("Estado") = AppGlobals.FormatDateText(Fecha)
+                    .Item("Estado") = flEstadoPaso.Programado
                 End With
                 AppGlobals.Connection.Guardar("FasesPaso", True)
             End Using
