@@ -110,7 +110,7 @@ Public Class frm_acSeguimientoProducto
             Me.fraPartidas.BorrarLineas(False)
 
             Using dtDatos As DataTable = AppGlobals.Connection.Consultar("select sps.* from seguimientos_productos sps " & _
-             "where sps.sps_indice = " & mIndiceSeguimiento, True)
+             "where sps.sps_numero = " & mIndiceSeguimiento, True)
                 For Each objProducto As DataRow In dtDatos.Rows
                     Dim Linea As objCaptura.Captura.capLinea
 
@@ -220,7 +220,7 @@ Public Class frm_acSeguimientoProducto
         Dim dr As DataRow
 
         Using dtDatos As DataTable = AppGlobals.Connection.Consultar("select * from seguimientos_productos " & _
-                 "where sps_indice = " & Me.mIndiceSeguimiento, "seguimientos_productos", True, True)
+                 "where sps_numero = " & Me.mIndiceSeguimiento, "seguimientos_productos", True, True)
             For Each objLinea As objCaptura.Captura.capLinea In fraPartidas.Lineas
                 ' Lines whose ID matches an existing row are updated; new lines carry ID 0 and get
                 ' a new row.
@@ -340,7 +340,7 @@ Public Class frm_acSeguimientoProducto
 
                     Partida.IndiceProducto_FactorUnidad = Seleccion.Indice
                     Partida.CantidadUnidades = CDec(Fila("pro_unidades"))
-                    Partida.IndiceFactorUnidad = CLng(Fila("pro_idtipo"))
+                    Partida.IndiceFactorUnidad = CLng(Fila("uni_indice"))
 
                     objLinea.Valor("mccConcepto") = Fila("producto")
                     objLinea.Valor("mccUnidad") = Seleccion.ColN(1)
@@ -508,7 +508,7 @@ Public Class frm_acSeguimientoProducto
                 Next pLinea
             Else
                 For Each objLinea As objCaptura.Captura.capLinea In fraPartidas.Lineas
-                    If CType(objLinea.Objeto, DrataLor.Estructuras.celPartida).TipoProducto = DrataLor.Estructuras.dcTipoObjeto.Heramienta Then
+                    If objLinea.Objeto IsNot Nothing AndAlso CType(objLinea.Objeto, DrataLor.Estructuras.celPartida).TipoProducto = DrataLor.Estructuras.dcTipoObjeto.Heramienta Then
                         objLinea.Valor("ID") = 0
                     End If
                 Next objLinea
