@@ -116,4 +116,23 @@ Public Class FenlezaPanelsTests
         End Using
     End Sub
 
+    ' The category browser's item list sorts ascending on a column's first click and turns the
+    ' order over on each further click of the same column.
+    <Fact>
+    Public Sub RepeatedColumnClicksTurnTheItemOrderOver()
+        Using categorias As New Fenleza.CategoryBrowserControl
+            Dim lista = categorias.ItemsListView
+            categorias.CreateControl()
+            lista.Columns.Add("Nombre")
+            lista.Items.Add("b")
+            lista.Items.Add("a")
+            lista.Items.Add("c")
+            Dim clic = GetType(Fenleza.CategoryBrowserControl).GetMethod("ItemsListView_ColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            For Each esperado In {"a", "c", "a"}
+                clic.Invoke(categorias, {lista, New ColumnClickEventArgs(0)})
+                Assert.Equal(esperado, lista.Items(0).Text)
+            Next
+        End Using
+    End Sub
+
 End Class
