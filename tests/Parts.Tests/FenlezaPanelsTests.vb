@@ -135,4 +135,22 @@ Public Class FenlezaPanelsTests
         End Using
     End Sub
 
+    ' Every edit of a field is formatted by its type through Campo_TextModificado, the handler
+    ' OpenWorkflow binds, not only the first one.
+    <Fact>
+    Public Sub EveryFieldEditIsFormatted()
+        If Fenleza.AppGlobals.Languages Is Nothing Then Fenleza.AppGlobals.Languages = New DrataLor.clsIdiomas()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Using captura As New Fenleza.DataEntryControl
+            captura.OpenWorkflow(Nothing, 1, DrataLor.Estructuras.dcTipoObjeto.Servicio, Nothing)
+            captura.RowBox3.Tag = CByte(DrataLor.Estructuras.tvTipoCampo.NumeroEnteroLargo)
+            Dim modificado = GetType(Fenleza.DataEntryControl).GetMethod("Campo_TextModificado", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            For Each cantidad In {1234L, 56789L}
+                captura.RowBox3.Text = CStr(cantidad)
+                modificado.Invoke(captura, {captura.RowBox3, EventArgs.Empty})
+                Assert.Equal(Format(cantidad, "#,##0"), captura.RowBox3.Text)
+            Next
+        End Using
+    End Sub
+
 End Class

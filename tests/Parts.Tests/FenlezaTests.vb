@@ -77,4 +77,26 @@ Public Class FenlezaTests
         Fenleza.LicenseManager.Permissions = permisos
     End Sub
 
+    ' Applying a document line's serial/lot grid (DocumentEntryForm.ApplyEdit, option 2) while one
+    ' of its rows fails validation keeps the grid open and stores none of its rows on the line.
+    <Fact>
+    Public Sub SerialLotGridWithAnIncompleteRowIsNotApplied()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Using documento As New Fenleza.DocumentEntryForm
+            FormTimers.StopTimers(documento)
+            GetType(Fenleza.frmDatos).GetField("GuardarVisible", miembros).SetValue(documento, True)
+            Dim partida As New DrataLor.Estructuras.celPartida
+            Dim serie = Fenleza.StringDecoder.GetString(-943692287)
+            Dim lineas = documento.GetCapturaControl(), series = documento.GetSecondCapturaControl()
+            For Each rejilla In {lineas, series}
+                rejilla.AgregarColumna(serie, "Serie", 80, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.Editable, 0, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.No)
+            Next
+            lineas.AgregarLinea(1, True, partida)
+            series.AgregarLinea(7)
+            GetType(Fenleza.DocumentEntryForm).GetMethod("ApplyEdit", miembros).Invoke(documento, {2})
+            Assert.Equal(0, partida.ColeccionSerieLotePedimento.Count)
+        End Using
+    End Sub
+
 End Class
