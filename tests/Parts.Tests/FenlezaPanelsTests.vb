@@ -153,4 +153,24 @@ Public Class FenlezaPanelsTests
         End Using
     End Sub
 
+    ' A record window opened from the branch list steps through its rows (Navegar, handed to
+    ' OpenFormInstance). A step up from the first row is refused and leaves that row selected, so
+    ' later steps still find a selected row.
+    <Fact>
+    Public Sub ListStepPastTheFirstRowKeepsTheRowSelected()
+        Using host As New Form, lista As New Fenleza.DocumentListControl
+            host.Controls.Add(lista)
+            host.Show()
+            FormTimers.StopTimers(lista)
+            lista.dgLista.Rows.Add(3)
+            lista.dgLista.ClearSelection()
+            lista.dgLista.Rows(0).Selected = True
+            Dim argumentos As Object() = {CByte(1), False}
+            GetType(Fenleza.DocumentListControl).GetMethod("Navegar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lista, argumentos)
+            FormTimers.StopTimers(lista)
+            Assert.True(CBool(argumentos(1)))
+            Assert.Equal(0, Assert.Single(lista.dgLista.SelectedRows.Cast(Of DataGridViewRow)()).Index)
+        End Using
+    End Sub
+
 End Class

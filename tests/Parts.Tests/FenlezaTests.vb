@@ -99,4 +99,21 @@ Public Class FenlezaTests
         End Using
     End Sub
 
+    ' A mail send whose worker failed (SendDocument threw) still releases its job's workflow line
+    ' when the worker completes, instead of throwing again from the completion handler.
+    <Fact>
+    Public Sub FailedMailSendStillReleasesItsWorkflowLine()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim envio As New Fenleza.DocumentSender
+        Dim linea = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(DrataLor.clsLineaFlujoTrabajo)), DrataLor.clsLineaFlujoTrabajo)
+        GetType(Fenleza.DocumentSender).GetField("clsLineaFT", miembros).SetValue(envio, linea)
+        Dim tipoTrabajo = GetType(Fenleza.DocumentSender).GetNestedType("SendJob", miembros)
+        Dim trabajo = Runtime.Serialization.FormatterServices.GetUninitializedObject(tipoTrabajo)
+        tipoTrabajo.GetField("bLiberado", miembros).SetValue(trabajo, True)
+        GetType(Fenleza.DocumentSender).GetField("objTrabajo", miembros).SetValue(envio, trabajo)
+        Dim fin As New System.ComponentModel.RunWorkerCompletedEventArgs(Nothing, New InvalidOperationException(), False)
+        GetType(Fenleza.DocumentSender).GetMethod("bgwEnvio_RunWorkerCompleted", miembros).Invoke(envio, {Nothing, fin})
+        Assert.True(CBool(GetType(DrataLor.clsLineaFlujoTrabajo).GetField("_isDisposed", miembros).GetValue(linea)))
+    End Sub
+
 End Class
