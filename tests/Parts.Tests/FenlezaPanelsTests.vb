@@ -173,4 +173,42 @@ Public Class FenlezaPanelsTests
         End Using
     End Sub
 
+    ' The capture's button on a Numero cell that holds no value yet, pressed with the mouse, comes to
+    ' ApplySelection (capPartidas.BotonAplicado) with no navigation value; with no series on the line
+    ' it cancels, as it does for a typed empty value.
+    <Fact>
+    Public Sub NumberButtonOnAnEmptyCellCancels()
+        Using captura As New Fenleza.LineCaptureControl()
+            captura.capPartidas.AgregarColumna("Serie", "Serie", 100, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.Si)
+            captura.capPartidas.AgregarColumna("Numero", "Numero", 100, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.Si)
+            captura.capPartidas.AgregarLinea()
+            Dim argumentos As Object() = {captura.capPartidas, "Numero", 1, Nothing, False, False, False}
+            GetType(Fenleza.LineCaptureControl).GetMethod("ApplySelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(captura, argumentos)
+            Assert.True(CBool(argumentos(4)))
+        End Using
+    End Sub
+
+    ' A document opened from the billing report steps through the report's rows through
+    ' MoveSelectedRow, the callback the report hands OpenFormByName. Asking for the row before the
+    ' first one cancels and leaves the first row selected, so the next step starts from it.
+    <Fact>
+    Public Sub ReportStepBeforeTheFirstRowKeepsItSelected()
+        Using reporte As New Fenleza.frm_rFacturacion
+            FormTimers.StopTimers(reporte)
+            Dim rejilla As New DataGridView With {.Tag = CByte(1), .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .AllowUserToAddRows = False}
+            rejilla.Columns.Add("Documento", "Documento")
+            rejilla.Rows.Add(3)
+            Dim pagina As New TabPage
+            pagina.Controls.Add(rejilla)
+            reporte.GetReportTabs().TabPages.Add(pagina)
+            reporte.GetReportTabs().SelectedTab = pagina
+            rejilla.ClearSelection()
+            rejilla.Rows(0).Selected = True
+            Dim argumentos As Object() = {CByte(1), False}
+            GetType(Fenleza.frm_rFacturacion).GetMethod("MoveSelectedRow", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(reporte, argumentos)
+            Assert.True(CBool(argumentos(1)))
+            Assert.True(rejilla.Rows(0).Selected)
+        End Using
+    End Sub
+
 End Class
