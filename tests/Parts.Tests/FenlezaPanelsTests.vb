@@ -211,4 +211,52 @@ Public Class FenlezaPanelsTests
         End Using
     End Sub
 
+    ' The object list's Unload, after a load, empties the list; the hidden panel's children are
+    ' not read as filter options, which keep their handlers for the next LoadObjects.
+    <Fact>
+    Public Sub ObjectListUnloadsAfterALoad()
+        Using lista As New Fenleza.ObjectBrowserControl()
+            GetType(Fenleza.ObjectBrowserControl).GetField("_Cargar_Ventana", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(lista, True)
+            lista.Unload()
+            FormTimers.StopTimers(lista)
+        End Using
+    End Sub
+
+    ' The activity list of an activity (ObjectBrowser.CrearControles, run by LoadView) hides the
+    ' order column that CargarDatosVisibles fills. The call goes on to start the command bar, whose
+    ' host check stops a test host, so the bar is taken away and the call ends there.
+    <Fact>
+    Public Sub ActivityListHasTheOrderColumnItHides()
+        If Fenleza.AppGlobals.Languages Is Nothing Then Fenleza.AppGlobals.Languages = New DrataLor.clsIdiomas()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim miembros = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Using lista As New Fenleza.ObjectBrowser()
+            GetType(Fenleza.ObjectBrowser).GetField("mTipoObjGeneraActividad", miembros).SetValue(lista, DrataLor.Estructuras.dcTipoObjeto.Actividad)
+            lista.CommandBar = Nothing
+            Assert.ThrowsAny(Of Exception)(Sub() GetType(Fenleza.ObjectBrowser).GetMethod("CrearControles", miembros).Invoke(lista, Nothing))
+            FormTimers.StopTimers(lista)
+            Assert.True(lista.Grid.Columns.Contains("objIDPed"))
+            Assert.False(lista.Grid.Columns("objIDPed").Visible)
+        End Using
+    End Sub
+
+    ' The object list's navigation handler, which the opened record window calls for its previous
+    ' and next buttons, keeps the row selected when there is no row to move to, so the next move
+    ' still starts from it.
+    <Fact>
+    Public Sub ObjectListKeepsItsRowAtTheFirstRow()
+        Using lista As New Fenleza.ObjectBrowserControl()
+            lista.dtgListado.Columns.Add("Nombre", "Nombre")
+            lista.dtgListado.RowCount = 2
+            lista.dtgListado.Rows(1).Selected = False
+            lista.dtgListado.Rows(0).Selected = True
+            Dim cancelar As Boolean = False
+            Dim argumentos As Object() = {CByte(1), cancelar}
+            GetType(Fenleza.ObjectBrowserControl).GetMethod("frmDatos_Navegacion_ActualizarRegistro", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lista, argumentos)
+            FormTimers.StopTimers(lista)
+            Assert.True(CBool(argumentos(1)))
+            Assert.True(lista.dtgListado.Rows(0).Selected)
+        End Using
+    End Sub
+
 End Class

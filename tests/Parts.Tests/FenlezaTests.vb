@@ -116,4 +116,15 @@ Public Class FenlezaTests
         Assert.True(CBool(GetType(DrataLor.clsLineaFlujoTrabajo).GetField("_isDisposed", miembros).GetValue(linea)))
     End Sub
 
+    ' A downloaded message whose header block is a single line without the size line is still
+    ' parsed (MailParser.ParseMessage, which MailSyncSession calls for each new message): its
+    ' header is read, not cut short by looking past the last header line.
+    <Fact>
+    Public Sub MessageWithOneHeaderLineIsParsed()
+        Dim texto = Function(id As Integer) Fenleza.StringDecoder.GetString(id)
+        Dim correo = Fenleza.MailParser.ParseMessage(texto(-943502788) & texto(-943684236) & "Hola" & texto(-943712826) & "Cuerpo")
+        Assert.NotNull(correo)
+        Assert.EndsWith("Hola", correo._Subject)
+    End Sub
+
 End Class
