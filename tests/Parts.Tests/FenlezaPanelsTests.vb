@@ -259,4 +259,72 @@ Public Class FenlezaPanelsTests
         End Using
     End Sub
 
+    ' Asking a record list for the record before its first row (the record window's "previous" on
+    ' the first record) leaves that row selected, so the window's next move still finds it: the
+    ' navigation handlers RecordBrowserControl, RecordListControl and ReportFilterControl hand
+    ' their record windows.
+    <Fact>
+    Public Sub PreviousRecordFromTheFirstRowKeepsItSelected()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Using explorador As New Fenleza.RecordBrowserControl, lista As New Fenleza.RecordListControl, informe As New Fenleza.ReportFilterControl
+            informe.ResultGrid.Tag = CByte(1)
+            For Each caso In {Tuple.Create(CType(explorador, Control), explorador.dtgElementos, "NavegarRegistro"), Tuple.Create(CType(lista, Control), lista.Grid, "Navegar"), Tuple.Create(CType(informe, Control), informe.ResultGrid, "NavigateDocument")}
+                Dim rejilla = caso.Item2
+                If rejilla.ColumnCount = 0 Then rejilla.Columns.Add("c", "c")
+                rejilla.Rows.Add(2)
+                rejilla.Rows(0).Selected = True
+                Dim argumentos As Object() = {CByte(1), False}
+                caso.Item1.GetType().GetMethod(caso.Item3, miembros).Invoke(caso.Item1, argumentos)
+                ' Adding rows scrolls the grid, which starts the list's detail timer.
+                FormTimers.StopTimers(caso.Item1)
+                Assert.True(CBool(argumentos(1)))
+                Assert.True(rejilla.Rows(0).Selected, caso.Item3)
+            Next
+        End Using
+    End Sub
+
+    ' A fractional quantity typed on a whole-unit product line is rounded before the line amount is
+    ' worked out, so the amount (and the subtotal CalcularSubTotal sums from it) is value times the
+    ' quantity the line shows: ProductLinesControl's handler of its grid's CampoAplicado.
+    <Fact>
+    Public Sub WholeUnitLineAmountUsesTheRoundedQuantity()
+        Dim nombre = Function(id As Integer) Fenleza.StringDecoder.GetString(id)
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Using lineas As New Fenleza.ProductLinesControl
+            FormTimers.StopTimers(lineas)
+            ' The origin, company and subtotal label as LoadWindow and CargarOpcionesOrigen leave them.
+            GetType(Fenleza.ProductLinesControl).GetField("pdcOrigen", miembros).SetValue(lineas, DrataLor.Estructuras.dcTipoObjeto.CuentasPorCobrar)
+            GetType(Fenleza.ProductLinesControl).GetField("pcelEmpresa", miembros).SetValue(lineas, New DrataLor.Estructuras.celEmpresa)
+            Dim datos As New Panel With {.Name = "TlDatos"}
+            datos.Controls.Add(New Label With {.Name = nombre(-943493049) & nombre(-943706549)})
+            lineas.TotalsPanel.Controls.Add(datos)
+            For Each id In {-943707827, -943706536, -943605289}
+                lineas.LineGrid.AgregarColumna(nombre(id), String.Empty, 80, objCaptura.Captura.celTipoCampo.Numero, objCaptura.Captura.celEditable.CeldaNoEditable)
+            Next
+            Dim linea = lineas.LineGrid.AgregarLinea(1, False, New DrataLor.Estructuras.celPartida With {.UnidadEntera = 1})
+            linea.Valor(nombre(-943706536)) = 10D
+            linea.Valor(nombre(-943707827)) = 2.5D
+            GetType(Fenleza.ProductLinesControl).GetMethod("LineGrid_CampoAplicado", miembros).Invoke(lineas, {lineas.LineGrid, nombre(-943707827), linea.Index, 2.5D})
+            Assert.Equal(10D * CDec(linea.Valor(nombre(-943707827))), CDec(linea.Valor(nombre(-943605289))))
+        End Using
+    End Sub
+
+    ' A product window that reloads calls its lines panel's LoadWindow again (frm_alPaquete does on
+    ' each reload); typing in the panel afterwards still reaches the window through TextChanged,
+    ' which marks the window modified.
+    <Fact>
+    Public Sub LinesPanelReportsTypingAfterItsWindowReloads()
+        Dim avisos As New List(Of String)
+        Using lineas As New Fenleza.ProductLinesControl
+            FormTimers.StopTimers(lineas)
+            ' The first LoadWindow's set-up, which runs past the grid's and the texts' checks.
+            lineas.IsInitialized = True
+            lineas.LoadWindow(1, New DrataLor.Estructuras.celEmpresa, Nothing, False, 0, 0, DrataLor.Estructuras.dcTipoObjeto.CostoPrecio)
+            AddHandler lineas.TextChanged, Sub(origen As Fenleza.ProductLinesControl, texto As String) avisos.Add(texto)
+            lineas.NotesBox.Text = "Nota"
+            GetType(Fenleza.ProductLinesControl).GetMethod("ModificarControl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lineas, {lineas.NotesBox, EventArgs.Empty})
+        End Using
+        Assert.Single(avisos)
+    End Sub
+
 End Class
