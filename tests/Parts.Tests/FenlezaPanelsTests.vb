@@ -327,4 +327,42 @@ Public Class FenlezaPanelsTests
         Assert.Single(avisos)
     End Sub
 
+    ' A local tax line's amounts are written with group separators (SetMaximum/SetMinimum, as
+    ' frm_vnComplemento fills them) and read back whole by GetMaximum/GetMinimum for Accept.
+    <Fact>
+    Public Sub LocalTaxAmountsOfAThousandReadBackWhole()
+        Using impuesto As New Fenleza.TaxEntryEditor()
+            impuesto.SetMaximum(1234.5D)
+            impuesto.SetMinimum(2500D)
+            Assert.Equal(1234.5D, impuesto.GetMaximum())
+            Assert.Equal(2500D, impuesto.GetMinimum())
+        End Using
+    End Sub
+
+    ' The totals report's Copy button with no branch tab yet finds no grid and does nothing.
+    <Fact>
+    Public Sub TotalsReportCopyWithoutABranchTabDoesNothing()
+        Using reporte As New Fenleza.TotalsReportControl(), boton As New ToolStripButton With {.Name = "Copiar"}
+            GetType(Fenleza.TotalsReportControl).GetMethod("Acciones", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(reporte, {boton, EventArgs.Empty})
+            Assert.Equal(0, reporte.PestañasFichas.TabCount)
+        End Using
+    End Sub
+
+    ' The SMS list of a workflow line sits below its tool strip, so its headers and first row show.
+    <Fact>
+    Public Sub WorkflowSmsListSitsBelowItsToolStrip()
+        Using linea As New Fenleza.WorkflowLineControl()
+            linea.PerformLayout()
+            Assert.Equal(linea.grOpcionesVentana.Bottom, linea.ItemListView.Top)
+        End Using
+    End Sub
+
+    ' An SMS item whose numbers all fail the format check (here with spaces) is not reported as
+    ' sent: the result lacks the success prefix that SendPendingMessages marks as correct.
+    <Fact>
+    Public Sub SmsWithNoValidNumberIsNotReportedSent()
+        Dim resultado = Fenleza.WorkflowLineControl.SmsSender.PostSmsToRecipients({"55 1234 5678"}, "Aviso")
+        Assert.False(resultado.StartsWith(Fenleza.StringDecoder.GetString(-943694203)))
+    End Sub
+
 End Class
