@@ -127,4 +127,40 @@ Public Class FenlezaTests
         Assert.EndsWith("Hola", correo._Subject)
     End Sub
 
+    ' The location page hands back "lat/long" with a dot as decimal separator
+    ' (frmUbicacionDireccion.ObtenerUbicacion); a Spanish regional setting must not read the dot as
+    ' a group separator.
+    <Fact>
+    Public Sub LocationFromThePageKeepsItsDecimalsUnderASpanishSetting()
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+            Using ventana As New Fenleza.frmUbicacionDireccion
+                ventana.ObtenerUbicacion("19.4326/-99.1332")
+                Assert.Equal(19.4326, ventana._latitude)
+                Assert.Equal(-99.1332, ventana._longitude)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
+    End Sub
+
+    ' Checking the ID of a non-tool line in the product follow-up (frm_acSeguimientoProducto's
+    ' EliminarPartidas) clears the IDs of the tool lines, while the trailing blank line, which has
+    ' no object yet, is passed over.
+    <Fact>
+    Public Sub CheckingALineIdPassesOverTheBlankLine()
+        Using ventana As New Fenleza.frm_acSeguimientoProducto
+            Dim partidas = ventana.fraPartidas
+            partidas.AgregarColumna("ID", String.Empty, 0, objCaptura.Captura.celTipoCampo.Identificador, objCaptura.Captura.celEditable.BloqueadoPorLinea, 0, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.Total, 0)
+            Dim producto = partidas.AgregarLinea(5, False, New DrataLor.Estructuras.celPartida With {.TipoProducto = DrataLor.Estructuras.dcTipoObjeto.Producto}, False, 0)
+            Dim herramienta = partidas.AgregarLinea(6, False, New DrataLor.Estructuras.celPartida With {.TipoProducto = DrataLor.Estructuras.dcTipoObjeto.Heramienta}, False, 0)
+            partidas.AgregarLinea(0, True, Nothing, False, 0)
+            producto.Valor("ID") = 1
+            herramienta.Valor("ID") = 1
+            GetType(Fenleza.frm_acSeguimientoProducto).GetMethod("EliminarPartidas", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ventana, {producto.Index})
+            Assert.Equal(0, CInt(herramienta.Valor("ID")))
+        End Using
+    End Sub
+
 End Class
