@@ -152,27 +152,6 @@ Public Class FenlezaPanelsTests
             Next
         End Using
     End Sub
-
-    ' A record window opened from the branch list steps through its rows (Navegar, handed to
-    ' OpenFormInstance). A step up from the first row is refused and leaves that row selected, so
-    ' later steps still find a selected row.
-    <Fact>
-    Public Sub ListStepPastTheFirstRowKeepsTheRowSelected()
-        Using host As New Form, lista As New Fenleza.DocumentListControl
-            host.Controls.Add(lista)
-            host.Show()
-            FormTimers.StopTimers(lista)
-            lista.dgLista.Rows.Add(3)
-            lista.dgLista.ClearSelection()
-            lista.dgLista.Rows(0).Selected = True
-            Dim argumentos As Object() = {CByte(1), False}
-            GetType(Fenleza.DocumentListControl).GetMethod("Navegar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lista, argumentos)
-            FormTimers.StopTimers(lista)
-            Assert.True(CBool(argumentos(1)))
-            Assert.Equal(0, Assert.Single(lista.dgLista.SelectedRows.Cast(Of DataGridViewRow)()).Index)
-        End Using
-    End Sub
-
     ' The capture's button on a Numero cell that holds no value yet, pressed with the mouse, comes to
     ' ApplySelection (capPartidas.BotonAplicado) with no navigation value; with no series on the line
     ' it cancels, as it does for a typed empty value.
@@ -187,30 +166,6 @@ Public Class FenlezaPanelsTests
             Assert.True(CBool(argumentos(4)))
         End Using
     End Sub
-
-    ' A document opened from the billing report steps through the report's rows through
-    ' MoveSelectedRow, the callback the report hands OpenFormByName. Asking for the row before the
-    ' first one cancels and leaves the first row selected, so the next step starts from it.
-    <Fact>
-    Public Sub ReportStepBeforeTheFirstRowKeepsItSelected()
-        Using reporte As New Fenleza.frm_rFacturacion
-            FormTimers.StopTimers(reporte)
-            Dim rejilla As New DataGridView With {.Tag = CByte(1), .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .AllowUserToAddRows = False}
-            rejilla.Columns.Add("Documento", "Documento")
-            rejilla.Rows.Add(3)
-            Dim pagina As New TabPage
-            pagina.Controls.Add(rejilla)
-            reporte.GetReportTabs().TabPages.Add(pagina)
-            reporte.GetReportTabs().SelectedTab = pagina
-            rejilla.ClearSelection()
-            rejilla.Rows(0).Selected = True
-            Dim argumentos As Object() = {CByte(1), False}
-            GetType(Fenleza.frm_rFacturacion).GetMethod("MoveSelectedRow", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(reporte, argumentos)
-            Assert.True(CBool(argumentos(1)))
-            Assert.True(rejilla.Rows(0).Selected)
-        End Using
-    End Sub
-
     ' The object list's Unload, after a load, empties the list; the hidden panel's children are
     ' not read as filter options, which keep their handlers for the next LoadObjects.
     <Fact>
@@ -239,46 +194,34 @@ Public Class FenlezaPanelsTests
             Assert.False(lista.Grid.Columns("objIDPed").Visible)
         End Using
     End Sub
-
-    ' The object list's navigation handler, which the opened record window calls for its previous
-    ' and next buttons, keeps the row selected when there is no row to move to, so the next move
-    ' still starts from it.
-    <Fact>
-    Public Sub ObjectListKeepsItsRowAtTheFirstRow()
-        Using lista As New Fenleza.ObjectBrowserControl()
-            lista.dtgListado.Columns.Add("Nombre", "Nombre")
-            lista.dtgListado.RowCount = 2
-            lista.dtgListado.Rows(1).Selected = False
-            lista.dtgListado.Rows(0).Selected = True
-            Dim cancelar As Boolean = False
-            Dim argumentos As Object() = {CByte(1), cancelar}
-            GetType(Fenleza.ObjectBrowserControl).GetMethod("frmDatos_Navegacion_ActualizarRegistro", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lista, argumentos)
-            FormTimers.StopTimers(lista)
-            Assert.True(CBool(argumentos(1)))
-            Assert.True(lista.dtgListado.Rows(0).Selected)
-        End Using
-    End Sub
-
     ' Asking a record list for the record before its first row (the record window's "previous" on
     ' the first record) leaves that row selected, so the window's next move still finds it: the
-    ' navigation handlers RecordBrowserControl, RecordListControl and ReportFilterControl hand
-    ' their record windows.
+    ' navigation handlers that RecordBrowserControl, RecordListControl, ReportFilterControl,
+    ' DocumentListControl, ObjectBrowserControl and the billing report hand their record windows.
     <Fact>
     Public Sub PreviousRecordFromTheFirstRowKeepsItSelected()
         Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-        Using explorador As New Fenleza.RecordBrowserControl, lista As New Fenleza.RecordListControl, informe As New Fenleza.ReportFilterControl
+        Using explorador As New Fenleza.RecordBrowserControl, lista As New Fenleza.RecordListControl, informe As New Fenleza.ReportFilterControl,
+              documentos As New Fenleza.DocumentListControl, objetos As New Fenleza.ObjectBrowserControl, facturacion As New Fenleza.frm_rFacturacion
             informe.ResultGrid.Tag = CByte(1)
-            For Each caso In {Tuple.Create(CType(explorador, Control), explorador.dtgElementos, "NavegarRegistro"), Tuple.Create(CType(lista, Control), lista.Grid, "Navegar"), Tuple.Create(CType(informe, Control), informe.ResultGrid, "NavigateDocument")}
+            Dim reporte As New DataGridView With {.Tag = CByte(1), .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .AllowUserToAddRows = False}
+            Dim pagina As New TabPage
+            pagina.Controls.Add(reporte)
+            facturacion.GetReportTabs().TabPages.Add(pagina)
+            facturacion.GetReportTabs().SelectedTab = pagina
+            For Each caso In {Tuple.Create(CType(explorador, Control), explorador.dtgElementos, "NavegarRegistro"), Tuple.Create(CType(lista, Control), lista.Grid, "Navegar"), Tuple.Create(CType(informe, Control), informe.ResultGrid, "NavigateDocument"),
+                              Tuple.Create(CType(documentos, Control), documentos.dgLista, "Navegar"), Tuple.Create(CType(objetos, Control), objetos.dtgListado, "frmDatos_Navegacion_ActualizarRegistro"), Tuple.Create(CType(facturacion, Control), reporte, "MoveSelectedRow")}
                 Dim rejilla = caso.Item2
                 If rejilla.ColumnCount = 0 Then rejilla.Columns.Add("c", "c")
                 rejilla.Rows.Add(2)
+                rejilla.ClearSelection()
                 rejilla.Rows(0).Selected = True
                 Dim argumentos As Object() = {CByte(1), False}
                 caso.Item1.GetType().GetMethod(caso.Item3, miembros).Invoke(caso.Item1, argumentos)
                 ' Adding rows scrolls the grid, which starts the list's detail timer.
                 FormTimers.StopTimers(caso.Item1)
                 Assert.True(CBool(argumentos(1)))
-                Assert.True(rejilla.Rows(0).Selected, caso.Item3)
+                Assert.True(rejilla.Rows(0).Selected, caso.Item1.GetType().Name)
             Next
         End Using
     End Sub
