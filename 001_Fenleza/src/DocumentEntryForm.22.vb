@@ -243,7 +243,7 @@ SinConfirmarAltaCliente:
                         ' This blocks when the customer's positive credit days are shorter than
                         ' the payment term. For example, DiasCredito 30 against TiempoDePago 45 is
                         ' refused, while DiasCredito 0 skips the check.
-                        If (GetPaymentMethodControl().TipoFormaPago = 2 And GetPaymentMethodControl().TipoCredito = 1 And (_objectSubType = dcSubTipoObjeto.Ninguno Or Not (_objectSubType = dcSubTipoObjeto.Credito))) AndAlso (_client.DiasCredito > 0 And _client.DiasCredito < GetPaymentMethodControl().TiempoDePago And GetPaymentMethodControl().TipoTiempoUnPago = 1) Then
+                        If (GetPaymentMethodControl().TipoFormaPago = 2 And GetPaymentMethodControl().TipoCredito = 1 And (_objectSubType = dcSubTipoObjeto.Ninguno Or _objectSubType = dcSubTipoObjeto.Credito)) AndAlso (_client.DiasCredito > 0 And _client.DiasCredito < GetPaymentMethodControl().TiempoDePago And GetPaymentMethodControl().TipoTiempoUnPago = 1) Then
                             If DocumentoEnlace Then
                                 Exit Sub
                             Else
@@ -316,6 +316,7 @@ SinConfirmacionAlta:
                         End With
                     End Using
                     udtResultadoEnlace = 0
+                    Exit Sub
                 End If
 
                 udtResultadoEnlace = 1
@@ -330,6 +331,7 @@ SinConfirmacionAlta:
                 ' The second check validates the HuecoTarima data against the step of a new
                 ' transactional workflow line.
                 strMensaje = AppGlobals.Connection.ValidarCamposRequeridosProceso(Empresa, dcTipoObjeto.HuecoTarima, objLineaHueco.IndicePasoFlujoTrabajo, GetCustomerCodeControl().IndiceCliente, GetCustomerCodeControl().IndiceDireccion)
+                objLineaHueco.Dispose()
 
                 ' The missing-field form is skipped when DocumentoEnlace is set.
                 If strMensaje.Length > 0 And Not DocumentoEnlace Then

@@ -149,9 +149,8 @@ Public NotInheritable Class WorkflowLinePanel
             Next
         Finally
             If Not dTablaDatos Is Nothing Then dTablaDatos.Dispose()
+            AppGlobals.SetFormCursor(Me.FindForm, False)
         End Try
-
-        AppGlobals.SetFormCursor(Me.FindForm, False)
 
         ' Starting the timer loads the details of the first visible rows once the list is filled.
         Me.__tmrProcesarDatosEmpresa.Start()
@@ -197,7 +196,7 @@ Public NotInheritable Class WorkflowLinePanel
 
         ' The "-1" seed is dropped once an ID follows it, so "-1,5,7" becomes "5,7". Only positive
         ' IDs are added, so no other "-1," can occur.
-        sIDs = sIDs.Replace("-1,", "") & " AND Borrado = 0"
+        sIDs = sIDs.Replace("-1,", "") & ") AND Borrado = 0"
 
         If sIDs = "1=0" Then Exit Sub
 

@@ -116,4 +116,196 @@ Public Class FenlezaPanelsTests
         End Using
     End Sub
 
+    ' The category browser's item list sorts ascending on a column's first click and turns the
+    ' order over on each further click of the same column.
+    <Fact>
+    Public Sub RepeatedColumnClicksTurnTheItemOrderOver()
+        Using categorias As New Fenleza.CategoryBrowserControl
+            Dim lista = categorias.ItemsListView
+            categorias.CreateControl()
+            lista.Columns.Add("Nombre")
+            lista.Items.Add("b")
+            lista.Items.Add("a")
+            lista.Items.Add("c")
+            Dim clic = GetType(Fenleza.CategoryBrowserControl).GetMethod("ItemsListView_ColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            For Each esperado In {"a", "c", "a"}
+                clic.Invoke(categorias, {lista, New ColumnClickEventArgs(0)})
+                Assert.Equal(esperado, lista.Items(0).Text)
+            Next
+        End Using
+    End Sub
+
+    ' Every edit of a field is formatted by its type through Campo_TextModificado, the handler
+    ' OpenWorkflow binds, not only the first one.
+    <Fact>
+    Public Sub EveryFieldEditIsFormatted()
+        If Fenleza.AppGlobals.Languages Is Nothing Then Fenleza.AppGlobals.Languages = New DrataLor.clsIdiomas()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Using captura As New Fenleza.DataEntryControl
+            captura.OpenWorkflow(Nothing, 1, DrataLor.Estructuras.dcTipoObjeto.Servicio, Nothing)
+            captura.RowBox3.Tag = CByte(DrataLor.Estructuras.tvTipoCampo.NumeroEnteroLargo)
+            Dim modificado = GetType(Fenleza.DataEntryControl).GetMethod("Campo_TextModificado", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            For Each cantidad In {1234L, 56789L}
+                captura.RowBox3.Text = CStr(cantidad)
+                modificado.Invoke(captura, {captura.RowBox3, EventArgs.Empty})
+                Assert.Equal(Format(cantidad, "#,##0"), captura.RowBox3.Text)
+            Next
+        End Using
+    End Sub
+    ' The capture's button on a Numero cell that holds no value yet, pressed with the mouse, comes to
+    ' ApplySelection (capPartidas.BotonAplicado) with no navigation value; with no series on the line
+    ' it cancels, as it does for a typed empty value.
+    <Fact>
+    Public Sub NumberButtonOnAnEmptyCellCancels()
+        Using captura As New Fenleza.LineCaptureControl()
+            captura.capPartidas.AgregarColumna("Serie", "Serie", 100, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.Si)
+            captura.capPartidas.AgregarColumna("Numero", "Numero", 100, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.Si)
+            captura.capPartidas.AgregarLinea()
+            Dim argumentos As Object() = {captura.capPartidas, "Numero", 1, Nothing, False, False, False}
+            GetType(Fenleza.LineCaptureControl).GetMethod("ApplySelection", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(captura, argumentos)
+            Assert.True(CBool(argumentos(4)))
+        End Using
+    End Sub
+    ' The object list's Unload, after a load, empties the list; the hidden panel's children are
+    ' not read as filter options, which keep their handlers for the next LoadObjects.
+    <Fact>
+    Public Sub ObjectListUnloadsAfterALoad()
+        Using lista As New Fenleza.ObjectBrowserControl()
+            GetType(Fenleza.ObjectBrowserControl).GetField("_Cargar_Ventana", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(lista, True)
+            lista.Unload()
+            FormTimers.StopTimers(lista)
+        End Using
+    End Sub
+
+    ' The activity list of an activity (ObjectBrowser.CrearControles, run by LoadView) hides the
+    ' order column that CargarDatosVisibles fills. The call goes on to start the command bar, whose
+    ' host check stops a test host, so the bar is taken away and the call ends there.
+    <Fact>
+    Public Sub ActivityListHasTheOrderColumnItHides()
+        If Fenleza.AppGlobals.Languages Is Nothing Then Fenleza.AppGlobals.Languages = New DrataLor.clsIdiomas()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim miembros = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Using lista As New Fenleza.ObjectBrowser()
+            GetType(Fenleza.ObjectBrowser).GetField("mTipoObjGeneraActividad", miembros).SetValue(lista, DrataLor.Estructuras.dcTipoObjeto.Actividad)
+            lista.CommandBar = Nothing
+            Assert.ThrowsAny(Of Exception)(Sub() GetType(Fenleza.ObjectBrowser).GetMethod("CrearControles", miembros).Invoke(lista, Nothing))
+            FormTimers.StopTimers(lista)
+            Assert.True(lista.Grid.Columns.Contains("objIDPed"))
+            Assert.False(lista.Grid.Columns("objIDPed").Visible)
+        End Using
+    End Sub
+    ' Asking a record list for the record before its first row (the record window's "previous" on
+    ' the first record) leaves that row selected, so the window's next move still finds it: the
+    ' navigation handlers that RecordBrowserControl, RecordListControl, ReportFilterControl,
+    ' DocumentListControl, ObjectBrowserControl and the billing report hand their record windows.
+    <Fact>
+    Public Sub PreviousRecordFromTheFirstRowKeepsItSelected()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Using explorador As New Fenleza.RecordBrowserControl, lista As New Fenleza.RecordListControl, informe As New Fenleza.ReportFilterControl,
+              documentos As New Fenleza.DocumentListControl, objetos As New Fenleza.ObjectBrowserControl, facturacion As New Fenleza.frm_rFacturacion
+            informe.ResultGrid.Tag = CByte(1)
+            Dim reporte As New DataGridView With {.Tag = CByte(1), .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .AllowUserToAddRows = False}
+            Dim pagina As New TabPage
+            pagina.Controls.Add(reporte)
+            facturacion.GetReportTabs().TabPages.Add(pagina)
+            facturacion.GetReportTabs().SelectedTab = pagina
+            For Each caso In {Tuple.Create(CType(explorador, Control), explorador.dtgElementos, "NavegarRegistro"), Tuple.Create(CType(lista, Control), lista.Grid, "Navegar"), Tuple.Create(CType(informe, Control), informe.ResultGrid, "NavigateDocument"),
+                              Tuple.Create(CType(documentos, Control), documentos.dgLista, "Navegar"), Tuple.Create(CType(objetos, Control), objetos.dtgListado, "frmDatos_Navegacion_ActualizarRegistro"), Tuple.Create(CType(facturacion, Control), reporte, "MoveSelectedRow")}
+                Dim rejilla = caso.Item2
+                If rejilla.ColumnCount = 0 Then rejilla.Columns.Add("c", "c")
+                rejilla.Rows.Add(2)
+                rejilla.ClearSelection()
+                rejilla.Rows(0).Selected = True
+                Dim argumentos As Object() = {CByte(1), False}
+                caso.Item1.GetType().GetMethod(caso.Item3, miembros).Invoke(caso.Item1, argumentos)
+                ' Adding rows scrolls the grid, which starts the list's detail timer.
+                FormTimers.StopTimers(caso.Item1)
+                Assert.True(CBool(argumentos(1)))
+                Assert.True(rejilla.Rows(0).Selected, caso.Item1.GetType().Name)
+            Next
+        End Using
+    End Sub
+
+    ' A fractional quantity typed on a whole-unit product line is rounded before the line amount is
+    ' worked out, so the amount (and the subtotal CalcularSubTotal sums from it) is value times the
+    ' quantity the line shows: ProductLinesControl's handler of its grid's CampoAplicado.
+    <Fact>
+    Public Sub WholeUnitLineAmountUsesTheRoundedQuantity()
+        Dim nombre = Function(id As Integer) Fenleza.StringDecoder.GetString(id)
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Using lineas As New Fenleza.ProductLinesControl
+            FormTimers.StopTimers(lineas)
+            ' The origin, company and subtotal label as LoadWindow and CargarOpcionesOrigen leave them.
+            GetType(Fenleza.ProductLinesControl).GetField("pdcOrigen", miembros).SetValue(lineas, DrataLor.Estructuras.dcTipoObjeto.CuentasPorCobrar)
+            GetType(Fenleza.ProductLinesControl).GetField("pcelEmpresa", miembros).SetValue(lineas, New DrataLor.Estructuras.celEmpresa)
+            Dim datos As New Panel With {.Name = "TlDatos"}
+            datos.Controls.Add(New Label With {.Name = nombre(-943493049) & nombre(-943706549)})
+            lineas.TotalsPanel.Controls.Add(datos)
+            For Each id In {-943707827, -943706536, -943605289}
+                lineas.LineGrid.AgregarColumna(nombre(id), String.Empty, 80, objCaptura.Captura.celTipoCampo.Numero, objCaptura.Captura.celEditable.CeldaNoEditable)
+            Next
+            Dim linea = lineas.LineGrid.AgregarLinea(1, False, New DrataLor.Estructuras.celPartida With {.UnidadEntera = 1})
+            linea.Valor(nombre(-943706536)) = 10D
+            linea.Valor(nombre(-943707827)) = 2.5D
+            GetType(Fenleza.ProductLinesControl).GetMethod("LineGrid_CampoAplicado", miembros).Invoke(lineas, {lineas.LineGrid, nombre(-943707827), linea.Index, 2.5D})
+            Assert.Equal(10D * CDec(linea.Valor(nombre(-943707827))), CDec(linea.Valor(nombre(-943605289))))
+        End Using
+    End Sub
+
+    ' A product window that reloads calls its lines panel's LoadWindow again (frm_alPaquete does on
+    ' each reload); typing in the panel afterwards still reaches the window through TextChanged,
+    ' which marks the window modified.
+    <Fact>
+    Public Sub LinesPanelReportsTypingAfterItsWindowReloads()
+        Dim avisos As New List(Of String)
+        Using lineas As New Fenleza.ProductLinesControl
+            FormTimers.StopTimers(lineas)
+            ' The first LoadWindow's set-up, which runs past the grid's and the texts' checks.
+            lineas.IsInitialized = True
+            lineas.LoadWindow(1, New DrataLor.Estructuras.celEmpresa, Nothing, False, 0, 0, DrataLor.Estructuras.dcTipoObjeto.CostoPrecio)
+            AddHandler lineas.TextChanged, Sub(origen As Fenleza.ProductLinesControl, texto As String) avisos.Add(texto)
+            lineas.NotesBox.Text = "Nota"
+            GetType(Fenleza.ProductLinesControl).GetMethod("ModificarControl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lineas, {lineas.NotesBox, EventArgs.Empty})
+        End Using
+        Assert.Single(avisos)
+    End Sub
+
+    ' A local tax line's amounts are written with group separators (SetMaximum/SetMinimum, as
+    ' frm_vnComplemento fills them) and read back whole by GetMaximum/GetMinimum for Accept.
+    <Fact>
+    Public Sub LocalTaxAmountsOfAThousandReadBackWhole()
+        Using impuesto As New Fenleza.TaxEntryEditor()
+            impuesto.SetMaximum(1234.5D)
+            impuesto.SetMinimum(2500D)
+            Assert.Equal(1234.5D, impuesto.GetMaximum())
+            Assert.Equal(2500D, impuesto.GetMinimum())
+        End Using
+    End Sub
+
+    ' The totals report's Copy button with no branch tab yet finds no grid and does nothing.
+    <Fact>
+    Public Sub TotalsReportCopyWithoutABranchTabDoesNothing()
+        Using reporte As New Fenleza.TotalsReportControl(), boton As New ToolStripButton With {.Name = "Copiar"}
+            GetType(Fenleza.TotalsReportControl).GetMethod("Acciones", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(reporte, {boton, EventArgs.Empty})
+            Assert.Equal(0, reporte.PestañasFichas.TabCount)
+        End Using
+    End Sub
+
+    ' The SMS list of a workflow line sits below its tool strip, so its headers and first row show.
+    <Fact>
+    Public Sub WorkflowSmsListSitsBelowItsToolStrip()
+        Using linea As New Fenleza.WorkflowLineControl()
+            linea.PerformLayout()
+            Assert.Equal(linea.grOpcionesVentana.Bottom, linea.ItemListView.Top)
+        End Using
+    End Sub
+
+    ' An SMS item whose numbers all fail the format check (here with spaces) is not reported as
+    ' sent: the result lacks the success prefix that SendPendingMessages marks as correct.
+    <Fact>
+    Public Sub SmsWithNoValidNumberIsNotReportedSent()
+        Dim resultado = Fenleza.WorkflowLineControl.SmsSender.PostSmsToRecipients({"55 1234 5678"}, "Aviso")
+        Assert.False(resultado.StartsWith(Fenleza.StringDecoder.GetString(-943694203)))
+    End Sub
+
 End Class

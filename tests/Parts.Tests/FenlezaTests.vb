@@ -77,4 +77,90 @@ Public Class FenlezaTests
         Fenleza.LicenseManager.Permissions = permisos
     End Sub
 
+    ' Applying a document line's serial/lot grid (DocumentEntryForm.ApplyEdit, option 2) while one
+    ' of its rows fails validation keeps the grid open and stores none of its rows on the line.
+    <Fact>
+    Public Sub SerialLotGridWithAnIncompleteRowIsNotApplied()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Using documento As New Fenleza.DocumentEntryForm
+            FormTimers.StopTimers(documento)
+            GetType(Fenleza.frmDatos).GetField("GuardarVisible", miembros).SetValue(documento, True)
+            Dim partida As New DrataLor.Estructuras.celPartida
+            Dim serie = Fenleza.StringDecoder.GetString(-943692287)
+            Dim lineas = documento.GetCapturaControl(), series = documento.GetSecondCapturaControl()
+            For Each rejilla In {lineas, series}
+                rejilla.AgregarColumna(serie, "Serie", 80, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.Editable, 0, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.No)
+            Next
+            lineas.AgregarLinea(1, True, partida)
+            series.AgregarLinea(7)
+            GetType(Fenleza.DocumentEntryForm).GetMethod("ApplyEdit", miembros).Invoke(documento, {2})
+            Assert.Equal(0, partida.ColeccionSerieLotePedimento.Count)
+        End Using
+    End Sub
+
+    ' A mail send whose worker failed (SendDocument threw) still releases its job's workflow line
+    ' when the worker completes, instead of throwing again from the completion handler.
+    <Fact>
+    Public Sub FailedMailSendStillReleasesItsWorkflowLine()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim envio As New Fenleza.DocumentSender
+        Dim linea = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(DrataLor.clsLineaFlujoTrabajo)), DrataLor.clsLineaFlujoTrabajo)
+        GetType(Fenleza.DocumentSender).GetField("clsLineaFT", miembros).SetValue(envio, linea)
+        Dim tipoTrabajo = GetType(Fenleza.DocumentSender).GetNestedType("SendJob", miembros)
+        Dim trabajo = Runtime.Serialization.FormatterServices.GetUninitializedObject(tipoTrabajo)
+        tipoTrabajo.GetField("bLiberado", miembros).SetValue(trabajo, True)
+        GetType(Fenleza.DocumentSender).GetField("objTrabajo", miembros).SetValue(envio, trabajo)
+        Dim fin As New System.ComponentModel.RunWorkerCompletedEventArgs(Nothing, New InvalidOperationException(), False)
+        GetType(Fenleza.DocumentSender).GetMethod("bgwEnvio_RunWorkerCompleted", miembros).Invoke(envio, {Nothing, fin})
+        Assert.True(CBool(GetType(DrataLor.clsLineaFlujoTrabajo).GetField("_isDisposed", miembros).GetValue(linea)))
+    End Sub
+
+    ' A downloaded message whose header block is a single line without the size line is still
+    ' parsed (MailParser.ParseMessage, which MailSyncSession calls for each new message): its
+    ' header is read, not cut short by looking past the last header line.
+    <Fact>
+    Public Sub MessageWithOneHeaderLineIsParsed()
+        Dim texto = Function(id As Integer) Fenleza.StringDecoder.GetString(id)
+        Dim correo = Fenleza.MailParser.ParseMessage(texto(-943502788) & texto(-943684236) & "Hola" & texto(-943712826) & "Cuerpo")
+        Assert.NotNull(correo)
+        Assert.EndsWith("Hola", correo._Subject)
+    End Sub
+
+    ' The location page hands back "lat/long" with a dot as decimal separator
+    ' (frmUbicacionDireccion.ObtenerUbicacion); a Spanish regional setting must not read the dot as
+    ' a group separator.
+    <Fact>
+    Public Sub LocationFromThePageKeepsItsDecimalsUnderASpanishSetting()
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+            Using ventana As New Fenleza.frmUbicacionDireccion
+                ventana.ObtenerUbicacion("19.4326/-99.1332")
+                Assert.Equal(19.4326, ventana._latitude)
+                Assert.Equal(-99.1332, ventana._longitude)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
+    End Sub
+
+    ' Checking the ID of a non-tool line in the product follow-up (frm_acSeguimientoProducto's
+    ' EliminarPartidas) clears the IDs of the tool lines, while the trailing blank line, which has
+    ' no object yet, is passed over.
+    <Fact>
+    Public Sub CheckingALineIdPassesOverTheBlankLine()
+        Using ventana As New Fenleza.frm_acSeguimientoProducto
+            Dim partidas = ventana.fraPartidas
+            partidas.AgregarColumna("ID", String.Empty, 0, objCaptura.Captura.celTipoCampo.Identificador, objCaptura.Captura.celEditable.BloqueadoPorLinea, 0, HorizontalAlignment.Left, objCaptura.Captura.celOpcional.Total, 0)
+            Dim producto = partidas.AgregarLinea(5, False, New DrataLor.Estructuras.celPartida With {.TipoProducto = DrataLor.Estructuras.dcTipoObjeto.Producto}, False, 0)
+            Dim herramienta = partidas.AgregarLinea(6, False, New DrataLor.Estructuras.celPartida With {.TipoProducto = DrataLor.Estructuras.dcTipoObjeto.Heramienta}, False, 0)
+            partidas.AgregarLinea(0, True, Nothing, False, 0)
+            producto.Valor("ID") = 1
+            herramienta.Valor("ID") = 1
+            GetType(Fenleza.frm_acSeguimientoProducto).GetMethod("EliminarPartidas", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ventana, {producto.Index})
+            Assert.Equal(0, CInt(herramienta.Valor("ID")))
+        End Using
+    End Sub
+
 End Class
