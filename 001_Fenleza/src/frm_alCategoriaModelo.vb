@@ -220,6 +220,7 @@ Public Class frm_alCategoriaModelo
                     End With
                 Next
             End If
+            ObtenerFichas().BotonModificando(1) = False
         Else
             Select Case IndiceContenido
                 Case 1
@@ -261,9 +262,7 @@ Public Class frm_alCategoriaModelo
                         If mColoresCarroceria.Length = 0 Then
                             For N As Integer = 0 To ListChecks.Items.Count - 1
                                 With DirectCast(ListChecks.Items(N), DrataLor.Estructuras.celValores)
-                                    If CByte(.ColN(2)) = 1 Then
-                                        ListChecks.SetItemChecked(N, True)
-                                    End If
+                                    ListChecks.SetItemChecked(N, CByte(.ColN(2)) = 1)
                                 End With
                             Next
                             mAplicandoCambios = True
@@ -525,8 +524,10 @@ Public Class frm_alCategoriaModelo
     Protected Overrides Sub Cancelar()
         If ObtenerFichas().BotonModificando(1) Then
             ' Discards the edits by reloading tab 1 from the database.
+            MostrarGuardar(False)
             ObtenerFichas().BotonCargado(1) = False
             CargarPestaña(1)
+            If mTipoElemento = 2 AndAlso Not String.IsNullOrEmpty(mTreeviewID) Then Categoria(False) = TreeCategories.Nodes.Find(mTreeviewID, True)(0)
         End If
         MostrarGuardar(False)
     End Sub
@@ -703,6 +704,7 @@ Public Class frm_alCategoriaModelo
     Private Sub ListChecks_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ListChecks.ItemCheck
         ' Consumes the flag set before the toggle in SelectedIndexChanged.
         If mAplicandoSeleccion Then mAplicandoSeleccion = False : Exit Sub
+        If GuardarVisible Then ObtenerFichas().BotonModificando(1) = True
     End Sub
 
     Private Sub ListChecks_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListChecks.SelectedIndexChanged
