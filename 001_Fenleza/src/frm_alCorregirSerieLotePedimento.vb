@@ -160,6 +160,7 @@ Public Class frm_alCorregirSerieLotePedimento
         ' Every write from here to COMMIT runs in one transaction. The repeat checks above run
         ' before it and are not part of it.
         AppGlobals.Connection.Ejecutar("BEGIN TRANSACTION", False)
+        Try
 
         Dim CodigoEmpresaSalida As String = String.Empty
         Dim IndiceMoneda As Long
@@ -318,7 +319,6 @@ Public Class frm_alCorregirSerieLotePedimento
 
                 ' Cost is quantity times unit cost. For example, 1 × 125.50 = 125.50.
                 Dim _Costo As Decimal = CDec(RwMovimiento.Item("ExistenciaCapturaCosteo")) * CDec(RwMovimiento.Item("PrimerFolio"))
-                Dim _Cantidad As Decimal = CDec(RwMovimiento.Item("Existencia")) / CDec(RwMovimiento.Item("PrimerFolio"))
 
                 IndiceMovimientoEntrada = New Collection
                 ' The old stock entry is removed before the new serial is added back, and both
@@ -357,12 +357,16 @@ Public Class frm_alCorregirSerieLotePedimento
             AppGlobals.Connection.Guardar("EncopeMovimientos", True)
             'FIN:Descontando los movimientos de entrada del inventario.
 
-            AppGlobals.Connection.Ejecutar("UPDATE FoliosTokens SET Articulos = " & TotalCantidad & ",CantidadLlamado = " & TotalCantidad & " WHERE Indice=" & IndiceFolio, False)
+            AppGlobals.Connection.Ejecutar("UPDATE FolioTokens SET Articulos = " & TotalCantidad & ",CantidadLlamado = " & TotalCantidad & " WHERE Indice=" & IndiceFolio, False)
 
         End Using
 
         ' Commit is reached only if every step above completed. The form then closes.
         AppGlobals.Connection.Ejecutar("COMMIT TRANSACTION", False)
+        Catch
+            AppGlobals.Connection.Ejecutar("ROLLBACK TRANSACTION", False)
+            Throw
+        End Try
 
         Call Me.Close()
 
@@ -380,11 +384,10 @@ Public Class frm_alCorregirSerieLotePedimento
 
                 ' The typed value is kept only if no other line already holds the same serial.
                 ' Otherwise the cell is cleared, so a repeated serial never reaches Aplicar.
-                If ValidarSerieRepetida(cap_Captura.LineaSeleccionada) Then
-                    ' The stored serial is uppercased and trimmed, and the duplicate check
-                    ' compares these stored values.
-                    CapturaActiva.Valor(Campo, IndiceColumna) = AppGlobals.Functions.Formato(Valor, tvTipoCampo.clTextoNormal, 0, True, False).ToUpper.Trim
-                Else
+                ' The stored serial is uppercased and trimmed, and the duplicate check
+                ' compares these stored values.
+                CapturaActiva.Valor(Campo, IndiceColumna) = AppGlobals.Functions.Formato(Valor, tvTipoCampo.clTextoNormal, 0, True, False).ToUpper.Trim
+                If Not ValidarSerieRepetida(cap_Captura.LineaSeleccionada) Then
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, "MsgAfectaInventario", 1, String.Empty), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Fenleza")
                     CapturaActiva.Valor(Campo, IndiceColumna) = String.Empty
                 End If
