@@ -211,9 +211,17 @@ Public Class frm_alGrupoCompatible
         If Not PrepararGuardado(1) Then Exit Function
         Espera_Guardar(True)
         AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943703920), False)
+        Dim mGuardado As Boolean
+        Try
+            mGuardado = GuardarFichas(1)
+        Catch
+            AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943712770), False)
+            Espera_Guardar(False)
+            Throw
+        End Try
         ' On failure the wait state is cleared and False is returned, skipping the audit log and
         ' the base save.
-        If Not GuardarFichas(1) Then
+        If Not mGuardado Then
             AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943712770), False)
             Espera_Guardar(False)
             Exit Function
@@ -477,14 +485,20 @@ Public Class frm_alGrupoCompatible
 
                 'Eliminar las lineas del Detalle
                 AppGlobals.Functions.IniciarProgreso(1, True, Me.fraPadre.GetLineGrid().TotalLineas + 1, Me.FindForm)
-                ' One command for the whole group runs before the per-line commands.
-                AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943666292) & Me.Indice, False)
-                ' The per-line commands follow the lines shown in the grid. Each line's Objeto
-                ' must be a celPartida, or DirectCast throws.
-                For Each it As capLinea In Me.fraPadre.GetLineGrid().Lineas
-                    AppGlobals.Functions.Avanzar()
-                    AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943666245) & Me.Indice & StringDecoder.GetString(-943666234) & DirectCast(it.Objeto, Estructuras.celPartida).IndiceProducto, False)
-                Next
+                Try
+                    ' One command for the whole group runs before the per-line commands.
+                    AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943666292) & Me.Indice, False)
+                    ' The per-line commands follow the lines shown in the grid. Each line's Objeto
+                    ' must be a celPartida, or DirectCast throws.
+                    For Each it As capLinea In Me.fraPadre.GetLineGrid().Lineas
+                        AppGlobals.Functions.Avanzar()
+                        AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943666245) & Me.Indice & StringDecoder.GetString(-943666234) & DirectCast(it.Objeto, Estructuras.celPartida).IndiceProducto, False)
+                    Next
+                Catch
+                    AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943712770), False)
+                    AppGlobals.Functions.TerminarProgreso()
+                    Throw
+                End Try
                 AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943708796), False)
                 AppGlobals.Functions.TerminarProgreso()
 
