@@ -557,7 +557,7 @@ Public Class frm_alListaPrecios
         Select Case tipoLista
             Case DrataLor.Estructuras.dcTipoObjeto.ListaPreciosCatalogo
                 ' The catalog save only updates products that already exist. It never creates any.
-                Call Me.Guardar_PrecioProducto()
+                If Not Me.Guardar_PrecioProducto() Then Return False
             Case DrataLor.Estructuras.dcTipoObjeto.ListaPreciosProductos
                 ' Each type passes its own detail grid, so Guardar_Catalogo reads the key and name
                 ' mappings from the grid the user edited.
@@ -565,7 +565,8 @@ Public Class frm_alListaPrecios
             Case DrataLor.Estructuras.dcTipoObjeto.ListaPreciosTipoCambio
                 Call Me.Guardar_Catalogo(Me.GridThirdDetail, DrataLor.Estructuras.dcTipoObjeto.ListaPreciosTipoCambio)
         End Select
-        ' True is returned once the write routine finishes, whatever that routine returns.
+        ' True is returned once the write routine finishes. A catalog save that stops early
+        ' returns False.
         Return True
 
     End Function
@@ -858,7 +859,7 @@ Public Class frm_alListaPrecios
 
         ' ----------------------------------------------------------------------------------
         ' Solo puedo editar las cabeceras
-        If e.RowIndex Mod 2 = 0 Then Exit Sub
+        If e.RowIndex < 0 OrElse e.RowIndex Mod 2 = 0 Then Exit Sub
 
         ' -----------------------------------------------------------------------------------
         ' Punto dos, solo puedo editar las celdas DesactivarBotonCelda
@@ -1115,8 +1116,8 @@ Public Class frm_alListaPrecios
                     End If
                     myDataRow = Producto.Rows(0)
                     myDataRow.Item(StringTable.GetString(-943717029)) = Mid(mNombreAbreviado.Trim, 1, 255)
-                    ' On update the name is cut to 50 characters. On insert it is cut to 1000.
-                    myDataRow.Item(StringTable.GetString(-943717850)) = Mid(mNombre.Trim, 1, 50)
+                    ' On update the name is cut to 1000 characters, the same as on insert.
+                    myDataRow.Item(StringTable.GetString(-943717850)) = Mid(mNombre.Trim, 1, 1000)
                     myDataRow.Item(StringTable.GetString(-943656568)) = mRenglonCosto
                     myDataRow.Item(StringTable.GetString(-943656574)) = mRenglonMoneda
                     myDataRow.Item(StringTable.GetString(-943656548)) = mRenglonMonedaAplica
@@ -1474,9 +1475,10 @@ Public Class frm_alListaPrecios
                 End If
                 '
                 If mIndiceProducto > 0 Then
-                    ' The product query's first row is taken directly, so the index found above
-                    ' must still have a product row.
+                    ' When the index found above no longer has a product row, the grid row is
+                    ' colored as not found.
                     Using mProducto As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943656267) & CStr(mIndiceProducto), StringTable.GetString(-943681577), True, True)
+                        If mProducto.Rows.Count > 0 Then
                         mFila = mProducto.Rows(0)
                         ' Values are rounded to 6 decimals, half to even, so 12.3456789 is stored
                         ' as 12.345679.
@@ -1491,15 +1493,16 @@ Public Class frm_alListaPrecios
                         ' Continue For skips the coloring below, so only rows whose key was not
                         ' found end up marked.
                         Continue For
+                        End If
                     End Using
                 End If
                 '
                 mRow.DefaultCellStyle.BackColor = AppGlobals.ColorPalette.ProcesoDenegado(False)
             End If
         Next
-        ' Commits the last partial batch. The function then ends without a Return and yields
-        ' False.
+        ' Commits the last partial batch. The function then returns True.
         Call AppGlobals.Connection.Ejecutar("Commit Tran", False)
         Call AppGlobals.Functions.TerminarProgreso()
+        Return True
     End Function
 End Class
