@@ -32,7 +32,7 @@ Partial Public Class frm_alMovimiento
                 If GetDocumentConceptInput().IndiceConceptoDocumento = 0 And _objectType <> dcTipoObjeto.Devoluciones Then
                     ObtenerFichas().BotonSeleccionado(False, False) = 1
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, "Grabando", 8, String.Empty), MsgBoxStyle.Information, "Atencion!")
-                    AppGlobals.Functions.DarFoco(vlsValidarCampos.Objeto, True)
+                    AppGlobals.Functions.DarFoco(GetDocumentConceptInput(), True)
                     Return False
                 End If
 
