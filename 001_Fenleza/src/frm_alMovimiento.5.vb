@@ -152,7 +152,7 @@ Partial Public Class frm_alMovimiento
                             m_Data("IDFACTORUNIDAD") = partida.IndiceFactorUnidad
                             m_Data("TIPOPRODUCTO") = partida.TipoProducto
                             m_Data("ORDEN") = 1
-                            m_Data("TIMESTAMP") = bl.Valor("UNIDADES")
+                            m_Data("UNIDADES") = bl.Valor("UNIDADES")
                             m_Data("COSTOTOTAL") = bl.Valor("COSTOTOTAL")
 
                             m_Data("IDMONEDA") = GetCurrencyDisplay().IndiceMoneda(0)
@@ -160,8 +160,8 @@ Partial Public Class frm_alMovimiento
 
                             m_Data("IDALMACEN") = partida.IndiceAlmacen
                             m_Data("SERIEDOC") = partida.ManejaNumeroSerie
-                            m_Data("LOTEDOC") = partida.ManejaPedimento
-                            m_Data("PEDIMENTO") = partida.ManejaLote
+                            m_Data("LOTEDOC") = partida.ManejaLote
+                            m_Data("PEDIMENTO") = partida.ManejaPedimento
                             m_Data("UBICACION") = partida.ManejaUbicacion
 
                             m_Data("ESTADOSURTIDO") = 1
@@ -179,13 +179,14 @@ Partial Public Class frm_alMovimiento
                                     m_Data("IDMOVIMIENTOORIGEN") = bl.Adicional("IDMOVIMIENTOORIGEN")
                             End Select
 
-                            ' Once set, ConDetalle stays True for the rest of the loop.
+                            ' ConDetalle is True only while a newly added line is processed.
                             ConDetalle = True
 
                             If partida.ManejaUbicacion = 1 Then HasLocations = True
 
                         Else
                             m_Data = adata(0)
+                            ConDetalle = False
 
                         End If
 
