@@ -275,6 +275,7 @@ Partial Public Class frm_alMovimiento
                     dr = vr.Rows(0)
                     Obj.IndiceFactorUnidad = dr(StringTable.GetString(-943716875))
                     Obj.IndiceProducto_FactorUnidad = mValores.Indice
+                    Dim CantidadAnterior As Decimal = Obj.CantidadUnidades
                     Obj.CantidadUnidades = dr(StringTable.GetString(-943662943))
 
                     'Poner en la captura del costo el costo del producto con factor unidad y multiplicado por la cantidad
@@ -285,7 +286,10 @@ Partial Public Class frm_alMovimiento
                     Linea.Valor(StringTable.GetString(-943706520)) = 0D
                     ' Only purchase entries get their cost rewritten on a unit change.
                     If Me._objectType = dcTipoObjeto.Producto_Entradas_Compra Then
-                        If Me._objectType <> dcTipoObjeto.Producto_Salidas_Traspaso Then Linea.Valor(StringTable.GetString(-943681066)) = Obj.CostoActual * Obj.CantidadUnidades
+                        If Me._objectType <> dcTipoObjeto.Producto_Salidas_Traspaso Then
+                            Obj.CostoActual = Obj.CostoActual / CantidadAnterior * Obj.CantidadUnidades
+                            Linea.Valor(StringTable.GetString(-943681066)) = Obj.CostoActual
+                        End If
                     End If
                     ' Stock is re-expressed in the newly chosen unit.
                     Linea.Valor(StringTable.GetString(-943678879)) = Obj.Existencia / Obj.CantidadUnidades
@@ -359,6 +363,10 @@ Partial Public Class frm_alMovimiento
                             End Using
                     End Select
                 End If
+                Select Case Me._objectType
+                    Case dcTipoObjeto.Producto_Salidas_Almacen, dcTipoObjeto.Producto_Salidas_Traspaso
+                        Obj.Existencia -= AppGlobals.Connection.VerificarApartados(Obj.IndiceProducto, Obj.IndiceAlmacen)
+                End Select
                 Linea.Valor(StringTable.GetString(-943678879)) = Obj.Existencia / Obj.CantidadUnidades
             Case Mensaje.AlmacenTraspaso
                 ' Destination chosen by the user, so the origin warehouse and stock are kept.
