@@ -20,7 +20,7 @@ Partial Public Class frm_alMovimiento
             If Not objItem Is Nothing Then
                 Dim objLineaA As objCaptura.Captura.capLinea = objItem
                 For Each objLineaB As objCaptura.Captura.capLinea In GetCaptureInput().Lineas
-                    If objLineaA.Index <> objLineaB.Index Then
+                    If Not objLineaB Is Nothing AndAlso objLineaA.Index <> objLineaB.Index Then
                         ' Only lines with the same value in this column are compared. Every
                         ' ordered pair of distinct lines is visited, so each pair is checked
                         ' twice.
@@ -28,6 +28,7 @@ Partial Public Class frm_alMovimiento
                             For Each objSerieA As celSerieLotePedimento In CType(objLineaA.Objeto, celPartida).ColeccionSerieLotePedimento
                                 If Not objSerieA Is Nothing Then
                                     For Each objSerieB As celSerieLotePedimento In CType(objLineaB.Objeto, celPartida).ColeccionSerieLotePedimento
+                                        If objSerieB Is Nothing Then Continue For
                                         objPartida = CType(objLineaA.Objeto, celPartida)
                                         ' VB binds And tighter than Or, so each field reads as
                                         ' "not captured per document, or captured and equal". A
