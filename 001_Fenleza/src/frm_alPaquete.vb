@@ -611,9 +611,11 @@ Public Class frm_alPaquete
                 Dim pxC As objCaptura.Captura = Me.CostLinesGrid, rsL As objCaptura.Captura.capLinea
                 If pxC.Cargado Then
                     If pxC.TotalLineas() > 0 Then
+                        Dim mLinea As Integer = 0
                         For Each rsL In pxC.Lineas
+                            mLinea += 1
                             If rsL.Adicional(StringDecoder.GetString(-943707689)) = IndiceFactorUnidadBasica Then
-                                Me.CostLinesGrid.Valor(StringDecoder.GetString(-943692747), 1) = mBoton.Text
+                                Me.CostLinesGrid.Valor(StringDecoder.GetString(-943692747), mLinea) = mBoton.Text
                             End If
                         Next
                     End If
