@@ -131,7 +131,7 @@ Partial Public Class frm_alProducto
                     ElseIf GetFourthOptionRadio().Checked Or GetFirstOptionRadio().Checked Then
                         GetCommercialCodeButton().Visible = False
                         GetCodeCaptionLabel().Visible = False
-                    ElseIf GetThirdOptionRadio().Checked Or GetSecondOptionRadio().Checked Then
+                    ElseIf GetThirdOptionRadio().Checked Then
                         Using rs As DataTable = AppGlobals.Connection.Consultar(String.Concat(StringDecoder.GetString(-943645282), CStr(Indice), StringDecoder.GetString(-943645322)), True)
                             If rs.Rows.Count > 0 Then
                                 GetCodeCaptionLabel().Text = Format(rs.Rows(0).Item(StringDecoder.GetString(-943718184)), String.Concat(StringDecoder.GetString(-943679844), CStr(_datosEmpresa.DecimalCostosCompra)))
