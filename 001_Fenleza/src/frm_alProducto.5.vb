@@ -251,7 +251,7 @@ Partial Public Class frm_alProducto
                 If capture.Cargado AndAlso capture.TotalLineas() > 0 Then
                     For Each line In capture.Lineas
                         ' The grid line for the basic unit factor follows this text box.
-                        If line.Adicional(StringTable.GetString(-943707689)) = IndiceFactorUnidadBasica Then GetSecondaryCaptureControl().Valor(StringTable.GetString(-943692747), 1) = changedBox.Text
+                        If line.Adicional(StringTable.GetString(-943707689)) = IndiceFactorUnidadBasica Then line.Valor(StringTable.GetString(-943692747)) = changedBox.Text
                     Next
                 End If
                 capture = Nothing
@@ -283,6 +283,8 @@ Partial Public Class frm_alProducto
 
                     GetPanel09().Visible = GetCheckBox03().Checked
                     GetStockCheckBox().Enabled = GuardarVisible And GetCheckBox03().Checked
+                    If GetCheckBox03().Checked Or GetActiveCheckBox2().Checked Then GetServiceCheckBox().Checked = True
+                    GetServiceCheckBox().Enabled = Not (GetCheckBox03().Checked Or GetActiveCheckBox2().Checked) And GuardarVisible
                 Case StringTable.GetString(-943647088), StringTable.GetString(-943655085)
                     ' CheckBox03 and ActiveCheckBox2 each force the service box on and lock it.
                     ' Clearing them unlocks it only while saving is available.
