@@ -168,9 +168,12 @@ Public Class frm_alSerieLotePedimento
           lDesde = lTabla.Rows.Count - 1
           lHasta = 0
           lPaso = -1
-        ' A costing method not listed above only shows a message here.
+        ' A costing method not listed above shows a message here and lists no rows.
         Case Else
           MsgBox(StringDecoder.GetString(-943651190), MsgBoxStyle.OkOnly)
+          lDesde = 0
+          lHasta = -1
+          lPaso = 1
       End Select
 
       ' Redraw is off while rows are added and turned back on after the loop.
@@ -186,10 +189,10 @@ Public Class frm_alSerieLotePedimento
           End If
         Next
 
-        ' Available is the difference of two row columns. Only an exact zero hides the entry, so a
-        ' negative result would still be listed.
+        ' Available is the difference of two row columns. A zero or negative result hides the
+        ' entry.
         lDisponible = CDec(lFila(StringDecoder.GetString(-943651137))) - CDec(lFila(StringDecoder.GetString(-943651122)))
-        If lDisponible = 0 Then
+        If lDisponible <= 0 Then
           lIncluir = 0
         End If
 
