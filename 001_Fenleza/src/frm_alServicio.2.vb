@@ -323,7 +323,7 @@ Partial Public Class frm_alServicio
         '---------------------------------------
         If Indice = 1 Then
             ' When no Familia row matches, xTipoFamilia stays 0 and TipoFamilia is saved as 0.
-            Using tbTipoFamilia As DataTable = AppGlobals.Connection.Consultar("SELECT Codigo FROM Familia WHERE CodigoF=" & GetTextBox5().Tag & " ", True)
+            Using tbTipoFamilia As DataTable = AppGlobals.Connection.Consultar("SELECT Codigo FROM Familia WHERE CodigoF=" & GetTextBox10().Tag & " ", True)
 
                 If tbTipoFamilia.Rows.Count > 0 Then
                     xTipoFamilia = tbTipoFamilia.Rows(0).Item("Codigo")
