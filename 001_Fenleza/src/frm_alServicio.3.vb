@@ -67,7 +67,7 @@ Partial Public Class frm_alServicio
                         If .TotalLineas > 0 Then
                             For Each bLnk In .Lineas
                                 If bLnk.Adicional(capFactorUnidadBasica.Name) = IndiceFactorUnidadBasica Then
-                                    GetCaptura3().Valor(capNombreUnidadBasica.Name, 1) = mTxt.Text
+                                    GetCaptura3().Valor(capNombreUnidadBasica.Name, bLnk.Index) = mTxt.Text
                                 End If
                             Next
                         End If
@@ -231,7 +231,7 @@ Partial Public Class frm_alServicio
                     Using tDatos
                         ' Because of TOP 1, only the first matching reading's quantity decides
                         ' whether the line is blocked.
-                        If CLng(tDatos.Rows(0).Item(campoCantidad32)) > 0 Then
+                        If tDatos.Rows.Count > 0 AndAlso CLng(tDatos.Rows(0).Item(campoCantidad32)) > 0 Then
                             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, cwCISIP, 13, String.Empty), MsgBoxStyle.Information, AppGlobals.Variables.MostrarSistema(codAdvertencia))
                             Cancelar = True
                             Exit Sub
