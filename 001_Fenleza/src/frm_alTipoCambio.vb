@@ -159,10 +159,17 @@ Public Class frm_alTipoCambio
         Dim I As Long
         ' Only index 1 has a case in Guardar_Tablas; indices 2 to 5 return True without doing
         ' anything.
-        For I = 1 To 5
-            Guardar_Tablas(I)
-        Next
-        AppGlobals.Connection.Ejecutar("COMMIT Transaction", False)
+        Try
+            For I = 1 To 5
+                Guardar_Tablas(I)
+            Next
+            AppGlobals.Connection.Ejecutar("COMMIT Transaction", False)
+        Catch
+            AppGlobals.Connection.Ejecutar("ROLLBACK Transaction", False)
+            Espera_Guardar(False)
+            Throw
+        End Try
+        Resultado = True
         Espera_Guardar(False)
         ' Guardado and the log entry use the Indice assigned in Guardar_Tablas, so both must run
         ' before Indice is cleared.
@@ -200,7 +207,7 @@ Public Class frm_alTipoCambio
                     ' Selects the tab that holds the invalid field first, so the focus call below
                     ' reaches a visible control.
                     ObtenerFichas().BotonSeleccionado(False, False) = mValidacion.IndiceContenido
-                    MsgBox(AppGlobals.Variables.MostrarSistema(modLc_SolicitudPlantillasCredito.Nombre_Objeto_Usuario, mValidacion.MensajeError), MsgBoxStyle.Information, gMensajeBarraTitulo)
+                    MsgBox(AppGlobals.Variables.MostrarSistema(Nombre_Objeto_Usuario, mValidacion.MensajeError), MsgBoxStyle.Information, gMensajeBarraTitulo)
                     AppGlobals.Functions.DarFoco(mValidacion.Objeto, True)
                     Return False
                 End If
