@@ -204,7 +204,7 @@ Partial Public Class frm_alUbicacionInicial
             Case Else
                 ' Removing a line reopens the quantity of the line above, which was locked when
                 ' this line was split off.
-                Captura.CeldaEditable("Cantidad", NumeroLinea - 1) = Captura.celEditable.celNumerica
+                If NumeroLinea >= Captura.TotalLineas - 1 Then Captura.CeldaEditable("Cantidad", NumeroLinea - 1) = Captura.celEditable.celNumerica
                 'Notas: Aquí tengo que regresar la edición de la celda de la cantidad en el detalle anterior
         End Select
 
@@ -414,7 +414,8 @@ Partial Public Class frm_alUbicacionInicial
         Captura.Bloqueado = True
         'Validaciones de Linea Completa
         For Each mLinea In Captura.Lineas
-            ' Every line must have a location picked from the list; a typed name alone leaves the
+            If mLinea.Objeto Is Nothing Then Continue For
+            ' Every product line must have a location picked from the list; a typed name alone leaves the
             ' index at zero.
             If mLinea.Adicional("IndiceUbicacion") = 0 Then
                 Call MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, "ConceptosPersonalizados", 8, String.Empty), MsgBoxStyle.Information, AppGlobals.Languages.MensajeTitulo)
@@ -432,6 +433,7 @@ Partial Public Class frm_alUbicacionInicial
 
         If CLng(txtUbicacionInicial.Tag) = 0 Then
             Call MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, "ConceptosPersonalizados", 7, String.Empty), MsgBoxStyle.Information, AppGlobals.Languages.MensajeTitulo)
+            Captura.Bloqueado = False
             Return False
         Else
             For Each mLinea In Captura.Lineas
@@ -506,7 +508,14 @@ Partial Public Class frm_alUbicacionInicial
 
         ' Identifier and location rebuilding runs between Begin Tran and Commit Tran so the
         ' updates for all products are committed together.
-        AplicarSumaRestaDocumentos()
+        Try
+            AplicarSumaRestaDocumentos()
+        Catch
+            AppGlobals.Connection.Ejecutar("Rollback Tran", False)
+            Call AppGlobals.SetFormBusy(Me, False, TransAct, String.Empty)
+            Captura.Bloqueado = False
+            Throw
+        End Try
 
         AppGlobals.Connection.Ejecutar("Commit Tran", False)
 
@@ -519,7 +528,7 @@ Partial Public Class frm_alUbicacionInicial
 
         ObtenerFichas().BotonModificando(1) = False
 
-        Return Guardar
+        Return True
     End Function
 
     Private Sub AplicarSumaRestaDocumentos()
@@ -577,7 +586,7 @@ Partial Public Class frm_alUbicacionInicial
                                 ' A serial number gets a new identifier only when it has none yet.
                                 ' Each new identifier takes the next counter value, and the serial
                                 ' row is updated to point at it.
-                                If mDatos.IsNull("IndiceIdentificador") Or CLng(mDatos("Identificador")) = 0 Then
+                                If mDatos.IsNull("Identificador") OrElse CLng(mDatos("Identificador")) = 0 Then
                                     Ultimo += 1
                                     Dim mIdentificador As New DrataLor.Estructuras.celNumeroIdentificador(Ultimo, 0)
                                     Fragmentos &= AppGlobals.Connection.FragmentoIdentificador(Empresa, mcelValor.IndiceProducto, mIdentificador, CLng(mFila("Indice")), CLng(mFila("IndiceUbicacion")), 1, 1)
@@ -663,7 +672,7 @@ Partial Public Class frm_alUbicacionInicial
                                             Using mSeries As DataTable = AppGlobals.Connection.Consultar("Select * From alNumeroSerie Where Indice = " & CLng(mIdentificadores.Rows(Posicion)("IndiceNumeroSerie")), True)
                                                 If mSeries.Rows.Count > 0 Then
                                                     AppGlobals.Connection.Ejecutar("Update alNumeroSerie Set IndiceUbicacion = " & mLinea.Adicional("IndiceUbicacion") & " Where Indice = " & CLng(mIdentificadores.Rows(Posicion)("IndiceNumeroSerie")) & ";", False)
-                                                    AppGlobals.Connection.Ejecutar("Update alUbicacinoProducto Set IndiceUbicacion = " & mLinea.Adicional("IndiceUbicacion") & " Where IndiceUbicacionProducto = " & CLng(mIdentificadores.Rows(Posicion)("IndiceUbicacionProducto")) & ";", False)
+                                                    AppGlobals.Connection.Ejecutar("Update alUbicacinoProducto Set IndiceUbicacion = " & mLinea.Adicional("IndiceUbicacion") & " Where Indice = " & CLng(mIdentificadores.Rows(Posicion)("IndiceUbicacionProducto")) & ";", False)
                                                 End If
                                             End Using
                                             Exit For
