@@ -163,7 +163,9 @@ Partial Public Class frm_atConclusionOrdenTrabajo
             Me.SeleccionarHora02.Cargar()
             Me.SeleccionarHora01.Cargar()
 
-            AppGlobals.AddToolStripButton("", Me.ToolStrip, StringTable.GetString(-943711057), 17, StringTable.GetString(-943711057), "", 0, AddressOf BarraBotonClick, "", 1)
+            If Not Me.ToolStrip.Items.ContainsKey(StringTable.GetString(-943711057)) Then
+                AppGlobals.AddToolStripButton("", Me.ToolStrip, StringTable.GetString(-943711057), 17, StringTable.GetString(-943711057), "", 0, AddressOf BarraBotonClick, "", 1)
+            End If
             AppGlobals.BuildToolbar(Me.ToolStrip, True, borrar, True, False, False, True, False, False, AddressOf BarraBotonClick, True, False)
 
             ' The option panel and its three lists are set up only for a special series. Each list
