@@ -126,7 +126,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                         With dtr.Rows(0)
                             ContractConditionIndex = .Item(StringTable.GetString(-943699609))
                             _closingTime = .Item(StringTable.GetString(-943714825))
-                            _closingTime = .Item(StringTable.GetString(-943706937))
+                            ConclusionDate = .Item(StringTable.GetString(-943706937))
                             IndiceAgente = .Item(StringTable.GetString(-943656568))
                             Quantity = .Item(StringTable.GetString(-943699599))
                             IndiceTipoServicio = .Item(StringTable.GetString(-943640437))
@@ -158,7 +158,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                             GetSeleccionarHora03().HoraMaxima = horaMaxima
                             GetSeleccionarHora02().HoraMinima = GetSeleccionarHora03().Hora
                             GetSeleccionarHora02().HoraMaxima = horaMaxima
-                            GetSeleccionarHora01().HoraMinima = GetSeleccionarHora01().Hora
+                            GetSeleccionarHora01().HoraMinima = GetSeleccionarHora02().Hora
                             GetSeleccionarHora01().HoraMaxima = horaMaxima
                             ' The date button and picker 02 both come from the same stored value.
                             ' The button keeps only its date part.
