@@ -232,6 +232,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
 
                 Dim flt As clsLineaFlujoTrabajo
                 flt = New clsLineaFlujoTrabajo(Me.LineaFlujoTrabajo.IndiceLineaFlujoTrabajo, IndiceDocumentoFlujo, dcTipoObjeto.flAtencionCliente, AppGlobals.Connection)
+                Try
 
                 Dim activar As Boolean = False
                 Dim dt As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943638126) & CStr(IndiceDocumentoFlujo), True)
@@ -266,8 +267,10 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                     End If
                 End If
 
+                Finally
                 ' The step object is disposed whether or not it advanced.
                 flt.Dispose()
+                End Try
             End With
             drTra = Nothing
         End Using
