@@ -369,9 +369,9 @@ Partial Public Class frm_atConclusionOrdenTrabajo
         ' Quotes are doubled for the SQL literal, for example O'NEIL becomes O''NEIL. The value is
         ' uppercased first to match the UPPER() comparisons.
         Dim AgenteSql As String = Agente.Replace("'", "''")
-        Using iAdt As DataTable = AppGlobals.Connection.Consultar("SELECT Trbjdr.Indice,Agnt.Nombre,Trbjdr.AdmAgente " & _
+        Using iAdt As DataTable = AppGlobals.Connection.Consultar("SELECT Trbjdr.Indice,Agnt.Nombre,Trbjdr.AdmAgente,Trbjdr.AdmTrabajador " & _
                                                "FROM AdmTrabajador Trbjdr " & _
-                                               "JOIN AdmAgente Agnt ON Agnt.Indice = Trbjdr.Indice WHERE (Trbjdr.Indice = '" & Empresa & "') AND " & _
+                                               "JOIN AdmAgente Agnt ON Agnt.Indice = Trbjdr.Indice WHERE (Trbjdr.Empresa = '" & Empresa & "') AND " & _
                                                    "(UPPER(Trbjdr.CodigoPersonal)  = '" & AgenteSql & "' OR UPPER(Agnt.Nombre) COLLATE DATABASE_DEFAULT LIKE '%" & AgenteSql & "%')", True)
 
             ' With no match the user is asked, and No is the default button. Yes sets ContractId
@@ -389,7 +389,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                 Agente = CStr(iAdtRow("Nombre"))
                 ' A found technician is accepted only when it belongs to the current client;
                 ' otherwise a message is shown and nothing is changed.
-                If CLng(iAdtRow("CaracteristicaOrdenacion")) = ClientId Then
+                If CLng(iAdtRow("AdmAgente")) = ClientId Then
                     ContractId = CLng(iAdtRow("Indice"))
                     IndiceTipoServicio = CLng(iAdtRow("AdmTrabajador"))
                     'Comprobamos si tiene un contrato asociado
@@ -415,6 +415,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
             LoadWorkflowStep()
             'Verificamos si debe estar habilitado el botón de cajas
             LoadLines()
+            Return True
 
         End Using
     End Function
@@ -431,7 +432,8 @@ Partial Public Class frm_atConclusionOrdenTrabajo
     Private Sub LoadWorkflowStep()
         ' The step's flags decide which panels show. Rows(0) needs the query to return at least
         ' one row.
-        Using Dt As DataTable = AppGlobals.Connection.Consultar("SELECT Estado FROM  vComVistaTarea WHERE Indice = " & (New DrataLor.clsLineaFlujoTrabajo(Empresa, Quantity, dcTipoObjeto.ComReparacion, ClientId, AppGlobals.Connection)).IndicePasoFlujoTrabajo, True)
+        Using Lin As New DrataLor.clsLineaFlujoTrabajo(Empresa, Quantity, dcTipoObjeto.ComReparacion, ClientId, AppGlobals.Connection)
+        Using Dt As DataTable = AppGlobals.Connection.Consultar("SELECT Estado, PermiteOrdenTrabajo, PermiteActivoTcn FROM  vComVistaTarea WHERE Indice = " & Lin.IndicePasoFlujoTrabajo, True)
             With Dt.Rows(0)
                 CanShowDetails = CByte(.Item("PermiteOrdenTrabajo")) = 1
                 HasConditions = CByte(.Item("PermiteActivoTcn")) = 1
@@ -444,6 +446,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
             End With
             ' From here on HasConditions is True only when ContractId is nonzero.
             If (HasConditions And ContractId <> 0) = False Then HasConditions = False
+        End Using
         End Using
         ' The save state depends on the panels just set, so it is refreshed last.
         UpdateSaveState()
