@@ -77,7 +77,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                     ptMaterial = Me.GetCaptura().AgregarLinea(CLng(rwMaterial("ptMaterial")), False, Nothing, False, 0)
                     ptMaterial.Valor("MaterialCapturaLinea") = CStr(rwMaterial(StringTable.GetString(-943717029)))
                     ptMaterial.Adicional("MaterialCapturaLinea") = CLng(rwMaterial("ptIndice"))
-                    ptMaterial.Valor("CapturaLineaCant") = CLng(rwMaterial("Cant"))
+                    ptMaterial.Valor("CapturaLineaCant") = CDec(rwMaterial("Cant"))
                     ptMaterial.Adicional("CapturaLineaCant") = CLng(rwMaterial(StringTable.GetString(-943643375)))
 
                 Next
