@@ -134,6 +134,10 @@ Partial Public Class frm_atOrdenTrabajo
                             ' workflow line then comes from the parent order given by Nivel,
                             ' or else from the receivable's step.
                             If CLng(.Item("IndicePasoFlujoTrabajo")) = 0 Then
+                                If Not IsNothing(Me._workflowLine) Then
+                                    Me._workflowLine.Dispose()
+                                    Me._workflowLine = Nothing
+                                End If
                                 If CLng(.Item("Nivel")) > 0 Then
                                     Dim dtNivel As DataTable = AppGlobals.Connection.Consultar("select * from fintATOrdenesTrabajo where IndiceOrdenTrabajo = " & CStr(CLng(.Item("Nivel"))), True)
                                     Try
