@@ -76,7 +76,7 @@ Partial Public Class frm_atOrdenTrabajo
                     AppGlobals.Connection.Ejecutar(StringTable.GetString(-943703920), False)
                 End While
                 'Si el cliente es NO REGISTRADO crear su registro
-                If _contractIndex <> 0 Then
+                If _contractIndex = 0 Then
                     ' The index is passed ByRef, so the helper can replace _contractIndex with the
                     ' index of the record it creates. That value is then stored on the order
                     ' below.
