@@ -26,7 +26,7 @@ Partial Public Class frm_atOrdenTrabajo
                 If mdlrs.Count > 0 Then
                     AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.Telefono, Empresa, 0, 0, AddressOf OnSelected, True, 2, String.Empty, mdlrs, 0, False, String.Empty, AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661079), 2, String.Empty), FindForm(), Nothing, False)
                 Else
-                    AppGlobals.Functions.DarFoco(GetTextBox01(), False)
+                    AppGlobals.Functions.DarFoco(GetTextBox07(), False)
                 End If
             Case StringDecoder.GetString(-943647730)
                 AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.SucursalCliente, Empresa, 0, _contractIndex, AddressOf OnSelected, True, 6, StringDecoder.GetString(-943638423) & CStr(_clientIndex), Nothing, 0, False, GetTextBox06().Text, String.Empty, Me, Nothing, False)
