@@ -27,7 +27,7 @@ Partial Public Class frm_atOrdenTrabajo
         Me.GetPersonalControl().IndicePersonal = 0
 
         ' Single quotes are doubled so that a key such as O'Neil still forms a valid SQL literal.
-        xTabla = AppGlobals.Connection.Consultar("Select IndiceCliente,RazonSocial" & _
+        xTabla = AppGlobals.Connection.Consultar("Select IndiceCliente,RazonSocial," & StringTable.GetString(-943717056) & "," & StringTable.GetString(-943662848) & ",IndicePersonal" & _
                 " From AdmClientes Where Empresa=" & Empresa & " and (Clave='" & mClave.Replace("'", "''") & "' or Nombre='" & mClave.Replace("'", "''") & "') and Estado=1", True)
 
         Try
@@ -70,6 +70,7 @@ Partial Public Class frm_atOrdenTrabajo
             Me.GetTextBox05().ReadOnly = (Me._contractIndex > 0)
             Me.ModificandoCampo = False
             AppGlobals.Functions.DarFoco(Me.GetTextBox05(), False)
+            Return True
         Finally
             If xTabla IsNot Nothing Then
                 xTabla.Dispose()
