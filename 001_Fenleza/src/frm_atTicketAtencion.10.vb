@@ -112,9 +112,12 @@ Partial Public Class frm_atTicketAtencion
                     mIndiceTicket = 0
 
                     d = AppGlobals.Connection.CodigoEntidad(dcTipoObjeto.TicketAtencion, Empresa, False, String.Empty, String.Empty, mMsg) + 1
-                    ' Exit Sub here also skips the closing statement, the button changes and the
-                    ' grid reload at the end of this method.
-                    If d < 0 Then Exit Sub
+                    ' The closing statement runs before Exit Sub, which skips the button changes
+                    ' and the grid reload at the end of this method.
+                    If d < 0 Then
+                        AppGlobals.Connection.Ejecutar(StringTable.GetString(-943708796), False)
+                        Exit Sub
+                    End If
                     'protejo el consecutivo por si el trigger existe
                     Do While Not AppGlobals.Connection.GuardarCodigoEntidad(dcTipoObjeto.TicketAtencion, Empresa, String.Empty, d)
                         d = d + 1
@@ -405,6 +408,7 @@ Partial Public Class frm_atTicketAtencion
             AppGlobals.Functions.DarFoco(GetSearchTextBox(), False)
 
         End Using
+        Return True
     End Function
 
 #End Region
