@@ -11,7 +11,7 @@ Partial Public Class frm_atTicketAtencion
       If lngNivel = 0 Then
          BotonGeneral()
 
-         Dim blnRelacionadas As Boolean = False
+         Dim blnRelacionadas As Boolean = LicenseManager.HasPermission("P0158", Empresa)
          Dim tsBarra As ToolStrip
 
          ' tbRelaciones is the first button added to this strip, and its presence marks the strip
@@ -24,8 +24,8 @@ Partial Public Class frm_atTicketAtencion
             AppGlobals.AddToolStripButton(String.Empty, tsBarra, "tbRelaciones", 14, "objCaptura.Captura", String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
             SetToolStripSecond(tsBarra)
 
-            ' blnRelacionadas is only set inside this first-build block. When the strip already
-            ' has tbRelaciones it stays False, and False is what reaches BuildToolbar.
+            ' blnRelacionadas is taken from the permission on every level-0 call, so the value
+            ' that reaches BuildToolbar does not depend on whether this block runs.
             If LicenseManager.HasPermission("P0158", Empresa) Then
                blnRelacionadas = True
             End If
@@ -139,13 +139,15 @@ Partial Public Class frm_atTicketAtencion
 
          AppGlobals.Functions.BotonVisible(GetToolStripSecond(), "[IT_PictureCuadroImagen]", False, False)
 
-         tsBarra = GetToolStripSecond()
-         AppGlobals.AddToolStripSeparator(tsBarra, "Item", String.Empty)
-         SetToolStripSecond(tsBarra)
+         If GetToolStripSecond().Items.ContainsKey("frmAtencionHistorial") = False Then
+            tsBarra = GetToolStripSecond()
+            AppGlobals.AddToolStripSeparator(tsBarra, "Item", String.Empty)
+            SetToolStripSecond(tsBarra)
 
-         tsBarra = GetToolStripSecond()
-         AppGlobals.AddToolStripButton(String.Empty, tsBarra, "frmAtencionHistorial", 17, "frmAtencionHistorial", String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
-         SetToolStripSecond(tsBarra)
+            tsBarra = GetToolStripSecond()
+            AppGlobals.AddToolStripButton(String.Empty, tsBarra, "frmAtencionHistorial", 17, "frmAtencionHistorial", String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
+            SetToolStripSecond(tsBarra)
+         End If
 
          Dim ehBarraBotonClick As EventHandler = New EventHandler(AddressOf BarraBotonClick)
          ' blnRelacionadas is the only argument here that depends on the company's permissions.
