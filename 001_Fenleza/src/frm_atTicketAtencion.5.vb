@@ -202,6 +202,7 @@ Partial Public Class frm_atTicketAtencion
             End If
             ' Selection is restored only when the reloaded grid has rows.
             If Me.GetItemsGrid().Rows.Count > 0 Then
+                If UltimoRenglon >= Me.GetItemsGrid().Rows.Count Then UltimoRenglon = Me.GetItemsGrid().Rows.Count - 1
                 Me.GetItemsGrid().Rows(UltimoRenglon).Selected = True
                 ' Failures while scrolling the restored row into view are ignored so the load
                 ' still completes.
