@@ -369,9 +369,9 @@ Partial Public Class frm_bsProductoServicio
                     .Valor("Codigo_Alterno", lLinea) = lRegistro("CodigoSistema")
                     .Adicional("CodigoUnidadCaptura", lLinea) = CLng(lRegistro("Indice_Unidad"))
                     If .Adicional("CodigoUnidadCaptura", lLinea) = IndiceFactorUnidadBasica Then
-                        .CeldaEditable("CodigoUnidadCaptura", 1) = objCaptura.Captura.celEditable.captNinguna
-                        .CeldaEditable("Razon_Conversion", 1) = objCaptura.Captura.celEditable.captNinguna
-                        .CeldaEditable("Codigo_Alterno", 1) = objCaptura.Captura.celEditable.captNinguna
+                        .CeldaEditable("CodigoUnidadCaptura", lLinea) = objCaptura.Captura.celEditable.captNinguna
+                        .CeldaEditable("Razon_Conversion", lLinea) = objCaptura.Captura.celEditable.captNinguna
+                        .CeldaEditable("Codigo_Alterno", lLinea) = objCaptura.Captura.celEditable.captNinguna
                     End If
                     ' With a fixed unit type the ratio cannot be edited, and GuardarTipoUnidad
                     ' saves 0 for it.
@@ -414,7 +414,7 @@ Partial Public Class frm_bsProductoServicio
         Dim lCostoPromedio As String = String.Empty
         ' When TecnicoAlmacen is 0, rows without an average cost are excluded from the query.
         If _datosEmpresa.TecnicoAlmacen = 0 Then lCostoPromedio = "AND Costo_Promedio IS NOT NULL"
-        lSQL = {"SELECT * FROM vConsultaInventariosResumidos_Fisico WHERE IndiceProducto = ", Indice, " UNION ALL SELECT * FROM vConsultaInventariosResumidos_Servicio WHERE IndiceProducto = ", Indice, " UNION ALL SELECT *  FROM vConsultaInventariosResumidos_Kit WHERE IndiceProducto = ", Indice, " WHERE Empresa = ", Empresa, " ", lCostoPromedio, " ORDER BY Almacen"}
+        lSQL = {"SELECT * FROM vConsultaInventariosResumidos_Fisico WHERE IndiceProducto = ", Indice, " UNION ALL SELECT * FROM vConsultaInventariosResumidos_Servicio WHERE IndiceProducto = ", Indice, " UNION ALL SELECT *  FROM vConsultaInventariosResumidos_Kit WHERE IndiceProducto = ", Indice, " AND Empresa = ", Empresa, " ", lCostoPromedio, " ORDER BY Almacen"}
         Using lRegistros As DataTable = AppGlobals.Connection.Consultar(String.Concat(lSQL), True)
             With Objeto
                 .Dibujar = False
@@ -495,7 +495,7 @@ Partial Public Class frm_bsProductoServicio
 
     Protected Sub GuardarTipoUnidad(ByVal Objeto As objCaptura.Captura, ByVal Nombre As String, ByVal Descripcion As String, ByVal ProductoVisible As Boolean)
         Dim lFila As DataRow
-        Using lRegistros As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM Codigos_Alternos WHERE Indice = " & Indice & " AND TipoUnidad = 0 ORDER BY Indice", "Codigo_Alterno", True, True)
+        Using lRegistros As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM Codigos_Alternos WHERE Indice = " & Indice & " ORDER BY Indice", "Codigo_Alterno", True, True)
             'Se va grabar los datos en el registro principal
             'Se va grabar el codigo alterno del nombre del producto como codigo alterno
             If TipoProducto = DrataLor.Estructuras.dcTipoObjeto.dcFactorUnidad Then
@@ -685,7 +685,7 @@ Partial Public Class frm_bsProductoServicio
         If AppGlobals.Connection.VerificarExistencia(Indice, 0) = 0 Then
             'Leer si tiene movimientos
             Using lFila As DataTable = AppGlobals.Connection.Consultar("SELECT Sum(Total_Operaciones_Inventario) AS Total FROM vConsultaOperacionesInventarios WHERE IndiceProducto = " & Indice, True)
-                If CLng(lFila.Rows(0).Item("Total")) > 0 Then
+                If Not lFila.Rows(0).IsNull("Total") AndAlso CLng(lFila.Rows(0).Item("Total")) > 0 Then
                     BloqueoPorUso = True
                     Exit Sub
                 End If
@@ -695,7 +695,7 @@ Partial Public Class frm_bsProductoServicio
         End If
         'Leer si esta en algun lote
         Using lFila As DataTable = AppGlobals.Connection.Consultar("SELECT Sum(Total_Productos_Lotes) AS Total FROM vConsultaProductosLotes WHERE IndiceProducto = " & Indice, True)
-            If CLng(lFila.Rows(0).Item("Total")) > 0 Then
+            If Not lFila.Rows(0).IsNull("Total") AndAlso CLng(lFila.Rows(0).Item("Total")) > 0 Then
                 BloqueoPorUso = True
                 Exit Sub
             End If
