@@ -250,6 +250,7 @@ Partial Public Class frm_clCliente
                 GetConditionsPanel().Hide()
                 GetPhonesPanel().Hide()
                 GetFilterPanel().Hide()
+                GetCapturePanel().Hide()
                 CType(cnt, ContentHost).ColorearFichas()
             Case StringDecoder.GetString(-943622117)
                 cnt = GetOrAddSectionPanel(GetFooterPanel2(), Ficha)
@@ -356,7 +357,7 @@ Partial Public Class frm_clCliente
     Private Sub ShowPanel(ByVal Ficha As String, ByVal Flujo As Long,
             ByVal TipoObjeto As Long)
         Dim cnt As Control = GetOrAddTotalsPanel(GetDetailPanel(), Ficha)
-        CType(cnt, RecordListControl).Open(Empresa, Indice, CType(Flujo, flFlujoTrabajo), dcTipoObjeto.dcCliente)
+        CType(cnt, RecordListControl).Open(Empresa, Indice, CType(Flujo, flFlujoTrabajo), _objectType)
         CType(cnt, RecordListControl).FocusGrid()
         ShowOnlyChild(GetDetailPanel(), Ficha)
     End Sub
