@@ -359,11 +359,11 @@ Partial Public Class frm_clCliente
             If CLng(dr.Tag) = mIndice Then
                 dr.Selected = True
                 ' Scrolls only when the row is outside the fully visible range. With the first
-                ' shown row 10 and 8 rows fully displayed, row 5 or row 19 scrolls, while rows 10
-                ' to 18 do not.
+                ' shown row 10 and 8 rows fully displayed, row 5 or row 18 scrolls, while rows 10
+                ' to 17 do not.
                 If GetRecordsGrid().FirstDisplayedScrollingRowIndex > dr.Index Then
                     GetRecordsGrid().FirstDisplayedCell = dr.Cells(0)
-                ElseIf GetRecordsGrid().FirstDisplayedScrollingRowIndex + GetRecordsGrid().DisplayedRowCount(False) < dr.Index Then
+                ElseIf GetRecordsGrid().FirstDisplayedScrollingRowIndex + GetRecordsGrid().DisplayedRowCount(False) <= dr.Index Then
                     GetRecordsGrid().FirstDisplayedCell = dr.Cells(0)
                 End If
 
@@ -407,7 +407,7 @@ Partial Public Class frm_clCliente
                 dr.Selected = True
                 If GetDetailGrid().FirstDisplayedScrollingRowIndex > dr.Index Then
                     GetDetailGrid().FirstDisplayedCell = dr.Cells(0)
-                ElseIf GetDetailGrid().FirstDisplayedScrollingRowIndex + GetDetailGrid().DisplayedRowCount(False) < dr.Index Then
+                ElseIf GetDetailGrid().FirstDisplayedScrollingRowIndex + GetDetailGrid().DisplayedRowCount(False) <= dr.Index Then
                     GetDetailGrid().FirstDisplayedCell = dr.Cells(0)
                 End If
 

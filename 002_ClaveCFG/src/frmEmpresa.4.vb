@@ -499,7 +499,7 @@ Partial Public Class frmEmpresa
                 'scroll si hace falta
                 If Me.GetResultGrid().FirstDisplayedScrollingRowIndex > eFila.Index Then
                     Me.GetResultGrid().FirstDisplayedCell = eFila.Cells(0)
-                ElseIf Me.GetResultGrid().FirstDisplayedScrollingRowIndex + Me.GetResultGrid().DisplayedRowCount(False) < eFila.Index Then
+                ElseIf Me.GetResultGrid().FirstDisplayedScrollingRowIndex + Me.GetResultGrid().DisplayedRowCount(False) <= eFila.Index Then
                     Me.GetResultGrid().FirstDisplayedCell = eFila.Cells(0)
                 End If
 
