@@ -54,11 +54,11 @@ Partial Public Class frm_clCliente
     Public Overrides Sub Cargar(ByVal mIndice As Long, ByVal mEmpresa As Long, ByVal mTipoCliente As Long, _
                                   ByVal Opcion2 As Long, ByVal Opcion3 As Long, ByVal Opcion4 As Long, ByVal mTipoObjetoPropietario As dcTipoObjeto, _
                                   ByVal mLineaFlujoTrabajo As DrataLor.clsLineaFlujoTrabajo)
-        MyBase.Cargar(mIndice, mEmpresa, _objectType, Opcion2, Opcion3, Opcion4, mTipoObjetoPropietario, mLineaFlujoTrabajo)
-
         ' _objectType decides every per-tab rule in FichaClick and ApplyLockState, so it must be
         ' set before any tab is clicked.
         _objectType = mTipoCliente
+        MyBase.Cargar(mIndice, mEmpresa, _objectType, Opcion2, Opcion3, Opcion4, mTipoObjetoPropietario, mLineaFlujoTrabajo)
+
         TipoObjetoPropietario = _objectType
         PrepararBoton(0)
         TerminarCarga(False)
