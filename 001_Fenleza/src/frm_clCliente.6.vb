@@ -13,6 +13,7 @@ Partial Public Class frm_clCliente
         If ObtenerFichas().BotonCargado(Boton) Then Exit Sub
 
         If Nuevo Then
+            If ObtenerFichas().BotonCargado(1) Then Exit Sub
             GetRadioOptionOne().Checked = True
             GetRadioOptionThree().Checked = True
             GetRadioOptionTwo().Checked = True
@@ -146,6 +147,8 @@ Partial Public Class frm_clCliente
                     Using tblReferencias As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943621605) & Indice & StringTable.GetString(-943630674) & CInt(_objectType) & StringTable.GetString(-943626991) & Empresa & StringTable.GetString(-943667318), True)
                         GetCaptureControl2().Dibujar = False
                         GetCaptureControl2().BorrarLineas(False)
+                        _currentIndex = 0
+                        RecordOwner = 0
                         For Each Fila As DataRow In tblReferencias.Rows
                             Dim lin As Captura.capLinea = GetCaptureControl2().AgregarLinea(CLng(Fila(StringTable.GetString(-943717056))), False, Nothing, False, 0)
                             lin.Valor(StringTable.GetString(-943692747)) = CStr(Fila(StringTable.GetString(-943716409)))
@@ -159,7 +162,7 @@ Partial Public Class frm_clCliente
 
                             ' A row flagged 1 sets the current reference and its owner. With
                             ' several flagged rows the last one wins; with none, both fields
-                            ' keep the value they already held.
+                            ' stay 0.
                             If CByte(Fila(StringTable.GetString(-943626921))) = 1 Then
                                 _currentIndex = CInt(Fila(StringTable.GetString(-943626887)))
                                 RecordOwner = CLng(Fila(StringTable.GetString(-943626931)))
@@ -205,13 +208,11 @@ Partial Public Class frm_clCliente
                     Using tblCamposLibres As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943656737) & Indice & StringTable.GetString(-943669785) & CInt(_objectType) & StringTable.GetString(-943670263) & CByte(1), True)
                         Dim linCLicli As Captura = GetFreeFieldsCapture()
 
-                        If linCLicli.TotalColumnas() = 0 Then
-                            Exit Sub
-                        Else
+                        If linCLicli.TotalColumnas() > 0 Then
                             linCLicli.Dibujar = False
                         End If
 
-                        If tblCamposLibres.Rows.Count > 0 Then
+                        If linCLicli.TotalColumnas() > 0 AndAlso tblCamposLibres.Rows.Count > 0 Then
                             With tblCamposLibres.Rows(0)
                                 For Each linCLCliente As Captura.capLinea In linCLicli.Lineas
                                     ' Only the first result row is used. The column name is a
@@ -231,8 +232,8 @@ Partial Public Class frm_clCliente
                     Using tblImpObjetos As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943656737) & Indice & StringTable.GetString(-943669785) & CInt(_objectType) & StringTable.GetString(-943670263) & CLng(IIf(_objectType = dcTipoObjeto.Clientes, imImpuestos.ClientesRetenciones, imImpuestos.ProveedoresRetenciones)), True)
                         Dim linImpObjetos As Captura = GetCaptureSource()
 
-                        ' Same early return as the free fields: it skips permissions, details
-                        ' and the loaded mark for tab 1.
+                        ' Returning here skips permissions, details and the loaded mark for
+                        ' tab 1.
                         If linImpObjetos.TotalColumnas() = 0 Then
                             Exit Sub
                         Else
@@ -300,26 +301,25 @@ Partial Public Class frm_clCliente
                     LoadGrid()
                 Case 5
                     Using tblAsignaciones As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943626442) & Indice & StringTable.GetString(-943626382), True)
-                        ' Returning here skips the second assignment list and the document
-                        ' types, and tab 5 is not marked loaded, so the next click retries the
-                        ' whole tab.
-                        If GetFirstAssignmentCapture().TotalColumnas() = 0 Then Exit Sub
+                        ' With no columns this list is just left unfilled; the rest of the tab
+                        ' still loads.
+                        If GetFirstAssignmentCapture().TotalColumnas() > 0 Then
+                            GetFirstAssignmentCapture().Dibujar = False
+                            GetFirstAssignmentCapture().BorrarLineas(False)
 
-                        GetFirstAssignmentCapture().Dibujar = False
-                        GetFirstAssignmentCapture().BorrarLineas(False)
-
-                        For Each Fila As DataRow In tblAsignaciones.Rows
-                            Dim lin As Captura.capLinea = GetFirstAssignmentCapture().AgregarLinea(CLng(Fila(StringTable.GetString(-943717056))), False, Nothing, False, 0)
-                            lin.Valor(StringTable.GetString(-943622109)) = CByte(Fila(StringTable.GetString(-943716409)))
-                            lin.Valor(StringTable.GetString(-943628487)) = Fila(StringTable.GetString(-943717850))
-                        Next
-                        GetFirstAssignmentCapture().Dibujar = True
+                            For Each Fila As DataRow In tblAsignaciones.Rows
+                                Dim lin As Captura.capLinea = GetFirstAssignmentCapture().AgregarLinea(CLng(Fila(StringTable.GetString(-943717056))), False, Nothing, False, 0)
+                                lin.Valor(StringTable.GetString(-943622109)) = CByte(Fila(StringTable.GetString(-943716409)))
+                                lin.Valor(StringTable.GetString(-943628487)) = Fila(StringTable.GetString(-943717850))
+                            Next
+                            GetFirstAssignmentCapture().Dibujar = True
+                        End If
                     End Using
 
                     Using tblAsignaciones2 As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943626442) & Indice & StringTable.GetString(-943626350), True)
                         Dim capAsignaciones As Captura = GetSecondAssignmentCapture()
 
-                        ' Same early return: document types are skipped and tab 5 stays
+                        ' Returning here skips the document types and tab 5 stays
                         ' unloaded.
                         If capAsignaciones.TotalColumnas() = 0 Then Exit Sub
 
