@@ -96,24 +96,35 @@ Partial Public Class frm_clCliente
 
         AppGlobals.Connection.Ejecutar(StringTable.GetString(-943703920), False)
 
-        ' Only a failure in section 1 takes this early exit. The results of sections 4, 5 and 9
-        ' are not checked.
-        If Not HandleAction(1) Then
+        Try
+            ' A failure in section 1, 4, 5 or 9 takes an early exit.
+            If Not HandleAction(1) Then
+                AppGlobals.Connection.Ejecutar(StringTable.GetString(-943712770), False)
+                ' The wait indicator is cleared on this exit too, or it would stay on.
+                Espera_Guardar(False)
+                Return False
+            End If
+
+            If Not HandleAction(4) OrElse Not HandleAction(5) Then
+                AppGlobals.Connection.Ejecutar(StringTable.GetString(-943712770), False)
+                Espera_Guardar(False)
+                Return False
+            End If
+
+            SaveCustomerRecord()
+
+            If Not HandleAction(9) Then
+                AppGlobals.Connection.Ejecutar(StringTable.GetString(-943712770), False)
+                Espera_Guardar(False)
+                Return False
+            End If
+
+            AppGlobals.Connection.Ejecutar(StringTable.GetString(-943708796), False)
+        Catch
             AppGlobals.Connection.Ejecutar(StringTable.GetString(-943712770), False)
-            ' The wait indicator is cleared on this exit too, or it would stay on.
             Espera_Guardar(False)
-            Return False
-        End If
-
-        HandleAction(4)
-
-        HandleAction(5)
-
-        SaveCustomerRecord()
-
-        HandleAction(9)
-
-        AppGlobals.Connection.Ejecutar(StringTable.GetString(-943708796), False)
+            Throw
+        End Try
 
         ' Finalizar la espera de guardado
         Espera_Guardar(False)
