@@ -340,6 +340,8 @@ Partial Public Class frm_clCliente
                             End If
                             varDato.Item(StringDecoder.GetString(-943716409)) = varObjeto.Valor(StringDecoder.GetString(-943622109))
                             varDato.Item(StringDecoder.GetString(-943717850)) = varObjeto.Valor(StringDecoder.GetString(-943628487))
+                            AppGlobals.Connection.Guardar("crmleccliente", False)
+                            varObjeto.ID = varDato.Item(StringDecoder.GetString(-943717056))
                             varDato = Nothing
                         Next
                         AppGlobals.Connection.Guardar("crmleccliente", True)
@@ -365,6 +367,8 @@ Partial Public Class frm_clCliente
                             End If
                             varDato.Item(StringDecoder.GetString(-943716409)) = varObjeto.Valor(StringDecoder.GetString(-943622109))
                             varDato.Item(StringDecoder.GetString(-943717850)) = varObjeto.Valor(StringDecoder.GetString(-943628487))
+                            AppGlobals.Connection.Guardar("crmleccliente", False)
+                            varObjeto.ID = varDato.Item(StringDecoder.GetString(-943717056))
                             varDato = Nothing
                         Next
                         AppGlobals.Connection.Guardar("crmleccliente", True)
