@@ -50,6 +50,8 @@ Public Class frm_clDocumentacionGeneral
 
         AppGlobals.AddGridColumn(mNombreFormulario(), dgw_Datos, "colNombreProceso", 5, 180, DataGridViewContentAlignment.NotSet, tvTipoCampo.Texto, 0, "")
 
+        AppGlobals.AddGridColumn(mNombreFormulario(), dgw_Datos, "colNombreDocumento_Referencia", 7, 180, DataGridViewContentAlignment.NotSet, tvTipoCampo.Texto, 0, "")
+
         ' Hides the column at index 1 only. Its cells can still hold values and Tags that are read
         ' elsewhere.
         dgw_Datos.Columns(1).Visible = False
