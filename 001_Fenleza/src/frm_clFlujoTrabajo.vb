@@ -633,6 +633,7 @@ Public Class frm_clFlujoTrabajo
         ' That covers the document row, the agenda link, the step capture, the alert flags and
         ' the rotation entry.
         AppGlobals.Connection.Ejecutar("BEGIN TRANSACTION", False)
+        Try
 
         ' The "Cancelar" key ties this table to the later Guardar("Cancelar") calls. A
         ' different key would leave the new row unsaved.
@@ -678,6 +679,13 @@ Public Class frm_clFlujoTrabajo
         ClientRotationService.AsignarRotacionCliente(mEmpresaActual, mTipoFlujo, CType(4, DrataLor.Estructuras.grRotacionCliente), mClienteActual, 0, AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, mEmpresaActual, mTipoFlujo), AppGlobals.Connection)
 
         AppGlobals.Connection.Ejecutar("COMMIT TRANSACTION", False)
+        Catch
+            AppGlobals.Connection.Ejecutar("ROLLBACK TRANSACTION", False)
+            mDocumentoModelo = 0
+            AppGlobals.SetFormBusy(Me, False, mMensajeCursor, String.Empty)
+            Me.Enabled = True
+            Throw
+        End Try
         AppGlobals.SetFormBusy(Me, False, mMensajeCursor, String.Empty)
         AppGlobals.ResetMainSession()
 
