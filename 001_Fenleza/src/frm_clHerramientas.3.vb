@@ -126,6 +126,7 @@ Partial Public Class frm_clHerramientas
                 Me.GetThirdPanel().Parent = Me.GetExitPanel()
                 Me.GetThirdPanel().SendToBack()
                 Me.GetDataCaptionLabel().Hide()
+                Me.GetContentManagerPanel().Parent = Me.GetExitPanel()
                 Me.GetExtraFieldsGroup().Hide()
                 Me.GetContentManagerPanel().BringToFront()
                 Me.GetFirstPanel().Parent = Me.GetExitPanel()
