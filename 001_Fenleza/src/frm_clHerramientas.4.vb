@@ -153,6 +153,9 @@ Partial Public Class frm_clHerramientas
                         GetNotifyObjectButton().Tag = 0
                         GetSecondButton().Text = String.Empty
                         GetSecondButton().Tag = 0
+                        If TypeOf GetNotifyWorkflowButton().Tag Is clsLineaFlujoTrabajo Then CType(GetNotifyWorkflowButton().Tag, clsLineaFlujoTrabajo).Dispose()
+                        If TypeOf GetReviewWorkflowButton().Tag Is clsLineaFlujoTrabajo Then CType(GetReviewWorkflowButton().Tag, clsLineaFlujoTrabajo).Dispose()
+                        If TypeOf GetObjectWorkflowButton().Tag Is clsLineaFlujoTrabajo Then CType(GetObjectWorkflowButton().Tag, clsLineaFlujoTrabajo).Dispose()
                         ' The three buttons get lines that differ in stage and object type. Each
                         ' Tag then supplies the step index for its own query in HandleToolAction.
                         GetNotifyWorkflowButton().Tag = New clsLineaFlujoTrabajo(Empresa, CType(cv.Indice, flFlujoTrabajo), flFase.ccRevisar, flEtapa.ccCalcular, _
