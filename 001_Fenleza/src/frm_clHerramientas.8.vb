@@ -93,10 +93,10 @@ Partial Public Class frm_clHerramientas
                             If CodigoClienteTmp.Length > 0 And FindRowValueByTag(StringTable.GetString(-943619712), gRowCopia) = CodigoClienteTmp Then gRow.Tag = 0
                         End If
                         If CType(gRow.Tag, Byte) = 1 Then
-                            ' The cleaned value of this row is compared with the raw value of the
-                            ' other row. A match needs the other row's text to equal the cleaned
-                            ' form. "X" and "XI" never count as duplicates.
-                            If RfcClienteTmp <> "X" And RfcClienteTmp <> "XI" And RfcClienteTmp.Length > 0 And FindRowValueByTag(StringTable.GetString(-943692518), gRowCopia) = RfcClienteTmp Then gRow.Tag = 0
+                            ' The cleaned value of this row is compared with the value of the
+                            ' other row, cleaned the same way. "X" and "XI" never count as
+                            ' duplicates.
+                            If RfcClienteTmp <> "X" And RfcClienteTmp <> "XI" And RfcClienteTmp.Length > 0 And Mid(FindRowValueByTag(StringTable.GetString(-943692518), gRowCopia).Replace("_", String.Empty).Replace("-", String.Empty).Replace(".", String.Empty).Replace(" ", String.Empty), 1, 13) = RfcClienteTmp Then gRow.Tag = 0
                         End If
 
                     End If
