@@ -185,13 +185,16 @@ Public Class frm_clProductoCompetencia
         ' again.
         ObtenerFichas().BotonCargado(1) = False
 
+        Dim EraNuevo As Boolean = Nuevo
+        Dim Resultado As Boolean = MyBase.Guardar()
+
         ' A new record's form closes once the record is saved, after the base save logic has been
         ' reached.
-        If Nuevo Then
+        If EraNuevo Then
             Me.Close()
         End If
 
-        Return MyBase.Guardar()
+        Return Resultado
     End Function
 
     Private Function ValidarObjeto(ByVal IndiceContenido As Long) As Boolean
