@@ -168,9 +168,9 @@ Partial Public Class frm_cmCompra
                     .IndiceFactorUnidad = NumeroUnidadesBasica
 
                     .IndiceAlmacen = IndiceAlmacen
-                    ' This runs before CantidadUnidades is reset to 1, so it uses the unit count
-                    ' read from the product row.
-                    Linea.Valor("Vinculo") = .CostoActual * .CantidadUnidades / GetCurrencyControl().TipoCambio
+                    ' CostoActual is already scaled by the unit count read from the product row, so
+                    ' only the currency conversion is applied.
+                    Linea.Valor("Vinculo") = .CostoActual / GetCurrencyControl().TipoCambio
                     Linea.Valor("Referencia") = NombreRubroProducto
                     Linea.Adicional("Referencia") = True
 
@@ -275,6 +275,7 @@ Partial Public Class frm_cmCompra
             Case 4
                 Partida = Linea.Objeto
 
+                Dim AlmacenAnterior As Long = Partida.IndiceAlmacen
                 Partida.IndiceAlmacen = dv.Indice
                 Partida.Existencia = AppGlobals.Connection.VerificarExistencia(Partida.IndiceProducto, Partida.IndiceAlmacen)
                 If _objectType = devEntradaSinDocumento Then Partida.Existencia -= AppGlobals.Connection.VerificarApartados(Partida.IndiceProducto, Partida.IndiceAlmacen)
@@ -293,11 +294,10 @@ Partial Public Class frm_cmCompra
                         Partida.CostoActual = 0
                 End Select
 
-                If (Partida.IndiceAlmacen = dv.Indice) = False Or CDec(Linea.Valor("Vinculo")) = 0 Then
+                If (AlmacenAnterior = dv.Indice) = False Or CDec(Linea.Valor("Vinculo")) = 0 Then
                     Select Case Partida.MetodoCosteo
-                        Case prMetodoCosteo.PEPS, prMetodoCosteo.UEPS
-                            ' Only PEPS and UEPS read a warehouse cost here, and the other average
-                            ' methods stay at 0.
+                        Case prMetodoCosteo.PEPS, prMetodoCosteo.UEPS, prMetodoCosteo.CostoPromedio, prMetodoCosteo.CostoPromedioSinImpuestos, prMetodoCosteo.CostoPromedioConImpuestos
+                            ' The methods with a cost per warehouse read that warehouse's cost here.
                             Using Tabla As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943610299) & Partida.IndiceProducto & StringTable.GetString(-943660436) & Partida.IndiceAlmacen & ")", True)
                                 If Tabla.Rows.Count > 0 Then
                                     Producto = Tabla.Rows(0)
