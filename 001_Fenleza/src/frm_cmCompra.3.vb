@@ -235,6 +235,7 @@ Partial Public Class frm_cmCompra
                         .AgregarColumna(StringTable.GetString(-943665276), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 6), 100, Captura.celTipoCampo.ctcTexto, Captura.celEditable.cePideDesglose, 60, HorizontalAlignment.Left, Captura.celOpcional.cosNulo)
                         .AgregarColumna(StringTable.GetString(-943705297), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 8), 80, Captura.celTipoCampo.ctcNumero, Captura.celEditable.cePideDesglose, 4, HorizontalAlignment.Right, Captura.celOpcional.cosNulo)
                         .AgregarColumna(StringTable.GetString(-943653927), AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringTable.GetString(-943668798), 9), 100, Captura.celTipoCampo.ctcCombo, Captura.celEditable.cePideDesglose, 0, HorizontalAlignment.Left, Captura.celOpcional.cosSoloLectura)
+                        .Dibujar = True
                     End If
                 End With ' Desglose
         End Select
