@@ -146,7 +146,7 @@ Partial Public Class frm_cmCompra
                         Me.GetLineLabel().Text = AppGlobals.Functions.Formato(CDate(rwE(StringTable.GetString(-943706937))), 16, 0, True, False)
                         Me.GetLineLabel().Tag = CDate(rwE(StringTable.GetString(-943706937)))
                         Me.GetTotalLabel().Text = AppGlobals.Functions.Formato(CDate(rwE(StringTable.GetString(-943604006))), 16, 0, True, False)
-                        Me.GetTotalLabel().Tag = CDate(rwE(StringTable.GetString(-943706937)))
+                        Me.GetTotalLabel().Tag = CDate(rwE(StringTable.GetString(-943604006)))
 
                         Me.GetAcceptButton().Tag = CDate(rwE(StringTable.GetString(-943706937)))
 
