@@ -39,7 +39,7 @@ Partial Public Class frm_cmCompra
                     AppGlobals.Connection.Ejecutar("Update tblCL_Folios Set Folio = Folio - 1 Where ID = " & CLng(GetDocumentFolioControl().IndiceFolio), False)
                 Loop
 
-                Using dtsDocumento As DataTable = AppGlobals.Connection.Consultar("Select * From tblDocumento Where ID = " & Indice, "Documento", True, True)
+                Using dtsDocumento As DataTable = AppGlobals.Connection.Consultar("Select * From tblDocumento Where ID_Documento = " & Indice, "Documento", True, True)
                     Dim dr As DataRow
                     If Nuevo Then
                         dr = dtsDocumento.NewRow
@@ -186,6 +186,7 @@ Partial Public Class frm_cmCompra
                             Else
                                 'si tiene movimiento origen. cargar datos y restar un valor monetario de lo surtido
                                 drMovimiento = drw(0)
+                                blnInsertarVacio = False
                                 Dim decCantidad As Decimal = CDec(drMovimiento("ProcesadoPorDispositivo")) + (CDec(cActualizar.Valor("UnidadesConDescripcion")) - CDec(drMovimiento("PrecioSinIVASinDscto")))
                                 If decCantidad < 0 Then decCantidad = 0
                                 drMovimiento("ProcesadoPorDispositivo") = Math.Round(decCantidad, 6)
@@ -219,10 +220,8 @@ Partial Public Class frm_cmCompra
                             ' Any line that is not a concept makes the document end with
                             ' Actualizado = 0.
                             If oPartida.TipoProducto <> Estructuras.dcTipoObjeto.kConcepto Then blnExistenciaPreviaAutomatica = True
-                            ' Once a new line has been inserted, this flag stays True for
-                            ' every later line in the loop, including lines matched to
-                            ' existing rows. The serial, origin and stock block then runs for
-                            ' them too.
+                            ' This flag is True only for a line inserted in this pass, so
+                            ' the serial, origin and stock block runs only for new lines.
                             If blnInsertarVacio Then
                                 ' Serial, lot and customs rows are written only for non-order
                                 ' documents, and only when one of the three flags is 1.
@@ -344,7 +343,10 @@ Partial Public Class frm_cmCompra
                         'si es coactiva o de pedimento no existira consulta
                         Using dtsOrigen As DataTable = AppGlobals.Connection.Consultar("Select Reemplazado From tblCo_Documento Where ID_Documento = " & _documentIndex & " And TipoObjeto = " & 5, True)
                             ' The source document is marked only if it is not already marked.
-                            If CLng(dtsOrigen.Rows(0)("Reemplazado")) = 0 Then AppGlobals.Connection.Ejecutar("Update tblCO_Documento Set Reemplazado = " & CByte(1) & " Where ID_Documento = " & _documentIndex & " and TipoObjeto = 5", False)
+                            If CLng(dtsOrigen.Rows(0)("Reemplazado")) = 0 Then
+                                If _objectType = Estructuras.dcTipoObjeto.kFacturaCompra Then blnNotificarSurtidoCompleto = True
+                                AppGlobals.Connection.Ejecutar("Update tblCO_Documento Set Reemplazado = " & CByte(1) & " Where ID_Documento = " & _documentIndex & " and TipoObjeto = 5", False)
+                            End If
                         End Using
                     End If
 
@@ -364,7 +366,7 @@ Partial Public Class frm_cmCompra
                             Using dtsSurtido As DataTable = AppGlobals.Connection.Consultar("Select * from tblCO_Documento Where ID_Documento = " & _documentIndex & " And TipoObjeto = 5", True)
                                 ' The notification flag is True only when the source row's
                                 ' Reemplazado is still 0.
-                                If CLng(dtsSurtido.Rows(0)("Reemplazado")) = 0 Then
+                                If dtsSurtido.Rows.Count > 0 AndAlso CLng(dtsSurtido.Rows(0)("Reemplazado")) = 0 Then
                                     blnNotificarSurtidoCompleto = True
                                 End If
                             End Using
