@@ -133,6 +133,7 @@ Dim interestLine As capLinea
      If GetPaymentMethodControl().TipoFormaPago = 1 Then Return True
      Dim serverTime As DateTime = AppGlobals.Connection.HoraServidor()
      documentTaxes = New clsImpuestosDocumento(AppGlobals.Connection, Me.Indice)
+     Try
      startDate = CDate(GetRefreshButton().Tag).Date
      If _objectType <> dcTipoObjeto.DocumentoFacturasCompra Then startDate = serverTime
      If GetPaymentMethodControl().TipoCredito = 1 Then
@@ -207,10 +208,10 @@ Dim interestLine As capLinea
                     Case grTipoPeriodo.Días
                          paymentDate = DateAdd(DateInterval.Day, GetPaymentMethodControl().ValorPeriodo, paymentDate)
                     Case grTipoPeriodo.Semanas
-                         paymentDate = DateAdd(DateInterval.WeekOfYear, GetPaymentMethodControl().TiempoDePago, paymentDate)
+                         paymentDate = DateAdd(DateInterval.WeekOfYear, GetPaymentMethodControl().ValorPeriodo, paymentDate)
                     Case grTipoPeriodo.Quincenas
-                         paymentDate = DateAdd(DateInterval.Month, GetPaymentMethodControl().TiempoDePago / 2, paymentDate)
-                         paymentDate = DateAdd(DateInterval.Day, (GetPaymentMethodControl().TiempoDePago Mod 2) * 15, paymentDate)
+                         paymentDate = DateAdd(DateInterval.Month, GetPaymentMethodControl().ValorPeriodo / 2, paymentDate)
+                         paymentDate = DateAdd(DateInterval.Day, (GetPaymentMethodControl().ValorPeriodo Mod 2) * 15, paymentDate)
                     Case grTipoPeriodo.Meses
                          paymentDate = DateAdd(DateInterval.Month, GetPaymentMethodControl().ValorPeriodo, paymentDate)
                End Select
@@ -233,6 +234,9 @@ Dim interestLine As capLinea
           Return False
      End If
      Return True
+     Finally
+          documentTaxes.Dispose()
+     End Try
 
 End Function
 
