@@ -178,6 +178,9 @@ Public Class frm_crCarpeta
                                           ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         ' -------------------------------------------------------------------------------------------------------------------
         If mvDatosCambiados Then
+            ' The prompt takes focus from the form, so closing on Deactivate is held off while it
+            ' is shown.
+            mvActivada = False
             AppGlobals.LastMsgBoxResult = MsgBox(AppGlobals.Variables.MostrarSistema(cXMSG_DATOS_PUESTOS_OTRA_PARTE, _
                                                                                      12), _
                                                  MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton3)
@@ -194,6 +197,7 @@ Public Class frm_crCarpeta
                         e.Cancel = True
                     End If
             End Select
+            mvActivada = True
         End If
 
         ' -------------------------------------------------------------------------------------------------------------------
