@@ -170,8 +170,17 @@ Public Class frm_crContacto
 
         AppGlobals.Connection.Ejecutar("BEGIN TRANSACTION ", False)
 
-        ' Only a False result from GuardarCampos rolls the transaction back.
-        If Not GuardarCampos(1) Then
+        Dim mGuardado As Boolean
+        Try
+            mGuardado = GuardarCampos(1)
+        Catch
+            AppGlobals.Connection.Ejecutar("ROLLBACK TRANSACTION ", False)
+            Espera_Guardar(False)
+            Throw
+        End Try
+
+        ' A False result or an exception from GuardarCampos rolls the transaction back.
+        If Not mGuardado Then
             AppGlobals.Connection.Ejecutar("ROLLBACK TRANSACTION ", False)
             Espera_Guardar(False)
             Return False
