@@ -103,6 +103,8 @@ Public Class frm_crCuentaCorreo
                         If CByte(DatosCampos1.Item(StringTable.GetString(-943706937))) = 100 Then
                             ConfigurarEmailPredeterminado.Checked = True
                             DatosCampos1.Item(StringTable.GetString(-943706937)) = 0
+                        Else
+                            ConfigurarEmailPredeterminado.Checked = False
                         End If
 
                         DatosCampos1 = Nothing
@@ -132,7 +134,16 @@ Public Class frm_crCuentaCorreo
         ' on success, and Espera_Guardar(False) must be reached on both paths.
         AppGlobals.Connection.Ejecutar(StringTable.GetString(-943703920), False)
 
-        If Not GuardarBoton(1) Then
+        Dim BotonGuardado As Boolean
+        Try
+            BotonGuardado = GuardarBoton(1)
+        Catch
+            AppGlobals.Connection.Ejecutar(StringTable.GetString(-943712770), False)
+            Espera_Guardar(False)
+            Throw
+        End Try
+
+        If Not BotonGuardado Then
             AppGlobals.Connection.Ejecutar(StringTable.GetString(-943712770), False)
             Espera_Guardar(False)
             Return False
@@ -340,6 +351,12 @@ Public Class frm_crCuentaCorreo
                 AppGlobals.Functions.TerminarProgreso()
                 Button1.Enabled = True
                 MsgBox(Pop3.LastLineRead, vbInformation, StringTable.GetString(-943712925))
+                ' Disconnect reads the reply to QUIT into LastLineRead, so it runs after the
+                ' message.
+                Try
+                    Pop3.Disconnect()
+                Catch
+                End Try
                 Exit Sub
 
             End Try
