@@ -77,7 +77,7 @@ Public Class frm_dcInventario
 
                                 If bEncontrado1 = 0 Then
                                     ' The fallback takes only the lowest-numbered warehouse row.
-                                    Using mPartidas As DataTable = AppGlobals.Connection.Consultar("SELECT U.* FROM usuarios_almacenes U WHERE noalmacen <> 0 AND nocliente = " & mCelPartida.IndiceProducto & " ORDER BY U.noalmacen LIMIT 1", True)
+                                    Using mPartidas As DataTable = AppGlobals.Connection.Consultar("SELECT U.* FROM usuarios_almacenes U WHERE noalmacen <> 0 AND nocliente = " & mCelPartida.IndiceClasificacion & " ORDER BY U.noalmacen LIMIT 1", True)
                                         If mPartidas.Rows.Count > 0 Then
                                             Dim mCeldas As DataRow = mPartidas.Rows(0)
                                             Dim mDisponible As Decimal = AppGlobals.Connection.VerificarExistencia(mCelPartida.IndiceProducto, mCeldas("noalmacen")) - AppGlobals.Connection.VerificarApartados(mCelPartida.IndiceProducto, mCeldas("noalmacen"))
@@ -91,11 +91,11 @@ Public Class frm_dcInventario
                                     End Using
                                 End If
                             Else
-                                ' Builds the text placed inside the IN list below: the group name,
+                                ' Builds the text placed inside the IN list below: NULL, which matches no user,
                                 ' then every user number of the current user's work groups,
                                 ' separated by commas. A user in several groups repeats, which
                                 ' does not change the IN result.
-                                Dim mGrupos As String = "grpVentasTodasSucursales"
+                                Dim mGrupos As String = "NULL"
 
                                 For Each mGrupoTrabajo As Long In LicenseManager.CurrentUser.IndicesGrupoTrabajo
                                     Using mUsuarios As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM usuarios_grupos where nogrupo = " & mGrupoTrabajo & " AND nosucursal = " & 4 & " AND nodepartamento = " & 13 & " AND noestatus = " & CByte(49) & "", True)
@@ -118,7 +118,7 @@ Public Class frm_dcInventario
                                     mSucursalEmpresa = "AND nopuesto = 4"
                                 End If
 
-                                Using mPartidas As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM usuarios_almacenes U WHERE noalmacen <> 0 AND nousuario IN (" & mGrupos & " AND noempresa = " & Me.mEmpresa & " " & mSucursalEmpresa & ")", True)
+                                Using mPartidas As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM usuarios_almacenes U WHERE noalmacen <> 0 AND nousuario IN (" & mGrupos & " AND noempresa = " & Me.mEmpresa & " " & mSucursalEmpresa, True)
                                     ' Every matching warehouse fills its own column. When the line
                                     ' has no warehouse, the code of the last row returned is the
                                     ' one left in frescoAlmacen.
@@ -161,7 +161,7 @@ Public Class frm_dcInventario
                             mGrupos = "AND nopuesto = 4"
                         End If
 
-                        Using mPartidas As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM usuarios_almacenes U WHERE noalmacen <> 0 AND nocliente = " & Me.mEmpresa & " " & mGrupos, True)
+                        Using mPartidas As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM usuarios_almacenes U WHERE noalmacen <> 0 AND noempresa = " & Me.mEmpresa & " " & mGrupos, True)
                             For Each mCeldas As DataRow In mPartidas.Rows
                                 Dim mDisponible As Decimal = AppGlobals.Connection.VerificarExistencia(mCelPartida.IndiceProducto, mCeldas("noalmacen")) - AppGlobals.Connection.VerificarApartados(mCelPartida.IndiceProducto, mCeldas("noalmacen"))
                                 dgvPartidas.Columns("col" & CStr(CLng(mCeldas("noalmacen")))).Visible = True
@@ -185,7 +185,7 @@ Public Class frm_dcInventario
                         mMetodoCosteo = "AND fechaingreso <> '0000-00-00 00:00:00' ORDER BY fechaingreso"
                     End If
 
-                    Using mPartidas As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM existenciasxalmacen WHERE noproducto = " & mCelPartida.IndiceProducto & " AND noalmacen = " & mCelPartida.IndiceAlmacen & " " & mMetodoCosteo & " AND cantidad >= " & CInt(mCelPartida.CantidadMaxima), True)
+                    Using mPartidas As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM existenciasxalmacen WHERE noproducto = " & mCelPartida.IndiceProducto & " AND noalmacen = " & mCelPartida.IndiceAlmacen & " AND cantidad >= " & CInt(mCelPartida.CantidadMaxima) & " " & mMetodoCosteo, True)
                         For Each mCeldas As DataRow In mPartidas.Rows
 
                             Dim mDescripcionProducto As String = String.Empty
