@@ -462,6 +462,7 @@ MostrarAnticipos:
 
                 ' Rows are created up front and filled by position x. With no rows, the loop body
                 ' never runs.
+                GridPagos.Rows.Clear()
                 GridPagos.RowCount = rs.Rows.Count
 
                 Dim x As Integer = 0
@@ -575,12 +576,11 @@ MostrarAnticipos:
                         mPermitirReprogramar = False
 
                         ' Due date on or before today's server date marks the cell as in review
-                        ' (1). This runs after a closed row was painted as finished (3), so an
-                        ' overdue closed row ends with the later color.
+                        ' (1). Closed rows keep the finished color (3).
                         Dim fechaActividad As Date = CDate(.Item(StringDecoder.GetString(-943596559)).Value)
 
                         'Vencido
-                        If fechaActividad.Date <= fecha.Date Then
+                        If fechaActividad.Date <= fecha.Date AndAlso CByte(r.Item(StringDecoder.GetString(-943700917))) <> 1 Then
                             'Marcar con bandera la fila.
                             MostrarEstadoVencimiento(.Item(StringDecoder.GetString(-943596559)), 1)
                         End If
@@ -625,6 +625,7 @@ MostrarAnticipos:
             Using rs As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943602407) & CStr(DocumentoControl.IndiceDocumento) & StringDecoder.GetString(-943602685) & TipoObjetoAbono & StringDecoder.GetString(-943695351), True)
 
                 ' Rows are created up front and filled by position x.
+                GridPagos.Rows.Clear()
                 GridPagos.RowCount = rs.Rows.Count
 
                 ' When the credit-note query returns no rows, control jumps back to the advances
@@ -790,7 +791,7 @@ MostrarAnticipos:
                         Dim fechaActividad As Date = CDate(.Item(StringDecoder.GetString(-943596559)).Value)
 
                         'Vencido
-                        If fechaActividad.Date <= fecha.Date Then
+                        If fechaActividad.Date <= fecha.Date AndAlso CByte(r.Item(StringDecoder.GetString(-943700917))) <> 1 Then
                             'Marcar con bandera la fila.
                             MostrarEstadoVencimiento(.Item(StringDecoder.GetString(-943596559)), 1)
                         End If
@@ -1001,7 +1002,7 @@ MostrarAnticipos:
                 AppGlobals.OpenFormByName(StringDecoder.GetString(-943674845), Empresa, mIndiceDocumentoPrincipal, TipoDocumento, 0, mIndiceCliente, 0, dcTipoObjeto.SIN_OBJETO, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
 
             Case StringDecoder.GetString(-943648226)
-                MostrarPagosCxCPagos(0, True)
+                If DocumentoControl.IndiceDocumento > 0 Then MostrarPagosCxCPagos(0, True)
 
         End Select
 
@@ -1343,6 +1344,7 @@ MostrarAnticipos:
                     RemoveHandler .Reprogramado, AddressOf ReprogramarPago
                     GeneralHabilitado(True)
                 End If
+                LineaFlujo.Dispose()
             End With
         End Using
 
