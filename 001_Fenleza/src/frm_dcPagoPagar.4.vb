@@ -259,9 +259,9 @@ Partial Public Class frm_dcPagoPagar
                     ' adding it twice.
                     If _objectType = dcTipoObjeto.offPagoCliente And GetLcd().TipoConcepto = dcTipoConcepto.Concepto Then
                         Using rsConcepto As DataTable = AppGlobals.Connection.Consultar("Select * From DocumentosAplicados Where IndiceAplicado=" & Indice & " And TipoAplicado=" & dcTipoObjeto.offAnticipoCliente, True)
-                            ' Expects DocumentosAplicados to return a row. With an empty result,
-                            ' Rows(0) raises an exception.
-                            If CLng(rsConcepto.Rows(0).Item("CxP")) > 0 Then
+                            ' An empty DocumentosAplicados result means no applied advances, so no
+                            ' button is added.
+                            If rsConcepto.Rows.Count > 0 AndAlso CLng(rsConcepto.Rows(0).Item("CxP")) > 0 Then
                                 If Not ObtenerFichas().Botones.Contains("cmdAplicarConsignacion") Then
                                     Dim fichasVentana As Fichas = ObtenerFichas()
                                     AppGlobals.AddToolStripButtonFor(Nombre, fichasVentana, "cmdAplicarConsignacion", 6, "Aplicar consignación", String.Empty, 3, Nothing, Nothing, 1)
@@ -275,7 +275,7 @@ Partial Public Class frm_dcPagoPagar
                     ' using menu slot 7 instead of 6.
                     If _objectType = dcTipoObjeto.offPagoComisionista Then
                         Using rsConcepto As DataTable = AppGlobals.Connection.Consultar("Select * From DocumentosAplicados Where IndiceAplicado=" & Indice & " And TipoAplicado=" & dcTipoObjeto.offAnticipoComisionista, True)
-                            If CLng(rsConcepto.Rows(0).Item("CxP")) > 0 Then
+                            If rsConcepto.Rows.Count > 0 AndAlso CLng(rsConcepto.Rows(0).Item("CxP")) > 0 Then
                                 If Not ObtenerFichas().Botones.Contains("cmdAplicarConsignacion") Then
                                     Dim fichasVentana As Fichas = ObtenerFichas()
                                     AppGlobals.AddToolStripButtonFor(Nombre, fichasVentana, "cmdAplicarConsignacion", 7, "Aplicar consignación", String.Empty, 3, Nothing, Nothing, 1)
