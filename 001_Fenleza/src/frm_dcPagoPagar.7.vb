@@ -66,7 +66,7 @@ Partial Public Class frm_dcPagoPagar
                                     ' Splits the gross amount into its base. For example, 116 at
                                     ' 16% gives a base of 116 / 1.16 = 100.000000, and 116 - 100 =
                                     ' 16 is recorded as the tax.
-                                    TaxTotal += Decimal.Round(AmountToPay / (Decimal.One + (porcentaje / 100)), 6, MidpointRounding.AwayFromZero)
+                                    TaxTotal = Decimal.Round(AmountToPay / (Decimal.One + (porcentaje / 100)), 6, MidpointRounding.AwayFromZero)
                                     TaxSummary.AgregarImpuesto(impuesto.Numero, porcentaje, AmountToPay - TaxTotal)
                                 End If
                                 combo = Nothing
@@ -82,7 +82,7 @@ Partial Public Class frm_dcPagoPagar
                         ' chosen on screen.
                         For Each impuesto As celImpuesto In _taxes
                             If impuesto.Numero = 1 Or impuesto.Porcentaje > Decimal.Zero Then
-                                TaxTotal += Decimal.Round(AmountToPay / (Decimal.One + (impuesto.Porcentaje / 100)), 6, MidpointRounding.AwayFromZero)
+                                TaxTotal = Decimal.Round(AmountToPay / (Decimal.One + (impuesto.Porcentaje / 100)), 6, MidpointRounding.AwayFromZero)
                                 TaxSummary.AgregarImpuesto(impuesto.Numero, impuesto.Porcentaje, AmountToPay - TaxTotal)
                             End If
                         Next
