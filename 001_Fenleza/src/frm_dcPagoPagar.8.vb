@@ -123,7 +123,7 @@ Partial Public Class frm_dcPagoPagar
                 ' amount above the balance is kept.
                 If CustomerIndex > 0 Then
                     ' Validar que el importe no pueda ser negativo.
-                    If AmountToPay < 0 Then GetLck().Text = StringTable.GetString(-943711661)
+                    If AmountToPay < 0 Then AmountToPay = 0
 
                     ' Validar que el importe de la comision no pueda ser superior al total del cargo.
                     If AmountToPay > BalanceDue Then AmountToPay = BalanceDue
@@ -162,7 +162,7 @@ Partial Public Class frm_dcPagoPagar
 
                 If CustomerIndex > 0 Then
                     ' Validar que el importe no pueda ser negativo.
-                    If AmountToPay < 0 Then GetLck().Text = StringTable.GetString(-943711661)
+                    If AmountToPay < 0 Then AmountToPay = 0
 
                     ' Validar que el importe de la comision no pueda ser superior al total del cargo.
                     If AmountToPay > BalanceDue Then AmountToPay = BalanceDue
@@ -366,6 +366,7 @@ Partial Public Class frm_dcPagoPagar
             ' When validation is not skipped, both flags are True.
             applier.QueueSend(contentIndex, CType(row.Item(StringTable.GetString(-943717850)), dcTipoObjeto), Not skipValidation, Not skipValidation, 0, Nothing)
             row = Nothing
+            Return True
         Finally
             ' Runs on every exit, including the early Return False paths, so the table is always
             ' released.
