@@ -347,9 +347,9 @@ Partial Public Class frm_dcPagoPagar
     Private Sub OpenSecondaryEditor()
         Select Case Me.ParentKind
             Case dcTipoObjeto.dcFactura
-                Call Me.OpenPaymentEditor(dcTipoObjeto.dcFacturaAplicandoNC)
+                Call Me.OpenPaymentEditor(dcTipoObjeto.dcFacturaPagoExcepcion)
             Case dcTipoObjeto.dcNotaCargo
-                Call Me.OpenPaymentEditor(dcTipoObjeto.dcNotaCargoAplicandoNC)
+                Call Me.OpenPaymentEditor(dcTipoObjeto.dcNotaCargoPagoExcepcion)
         End Select
     End Sub
 
