@@ -155,7 +155,7 @@ Public Class frm_dcUbicacion
         ' The table depends on the line type. ORDER BY Indice loads the lines in stored order.
         Using Tabla As DataTable = AppGlobals.Connection.Consultar("SELECT Cantidad.Valor AS Cantidad, Almacen.Valor AS Almacen, Concepto.Valor AS LinkR, Concepto.Adicional AS LinkDetalle, LinkDetalle AS NoLinea, " & _
                                          "Ubicacion.Valor AS Ubicacion, Ubicacion.Adicional AS LinkUbicacion, UnidadMedida, ClavePresentacion, Cantidad AS NoCantidad, " & _
-                                         "NoSerie AS LineaNoSerie, NoUbicacion AS LineaNoUbicacion, Almacen AS LinkAlmacen, Concepto AS LinkConcepto " & _
+                                         "NoSerie AS LineaNoSerie, NoUbicacion AS LineaNoUbicacion, Almacen AS LinkAlmacen, Concepto AS LinkConcepto, LinkPartidas, LinkRPartida, NoUbicaciones " & _
                                          "FROM " & sTabla & " WHERE Empresa = " & Me.mIndiceDocumento & " ORDER BY Indice", True)
 
             'Bloquear Grid
@@ -165,9 +165,8 @@ Public Class frm_dcUbicacion
             For Each Linea As DataRow In Tabla.Rows
                 Dim UUID As String = String.Empty
 
-                ' The presentation key is shown as the concept only when the concept column has a
-                ' value.
-                If Linea.IsNull(sConcepto) = False Then
+                ' The presentation key is shown as the concept only when it has a value.
+                If Linea.IsNull("ClavePresentacion") = False Then
                     UUID = Linea("ClavePresentacion")
                 End If
 
@@ -210,7 +209,7 @@ Public Class frm_dcUbicacion
                     ' line.
                     .ID = Linea("NoLinea")
 
-                    If Not Linea.IsNull(sSerie) Then
+                    If Not Linea.IsNull("LineaNoSerie") Then
                         .Valor(sSerie) = Linea("LineaNoSerie")
                         .Adicional(sSerie) = Linea("LineaNoUbicacion")
                     Else
@@ -497,7 +496,7 @@ Public Class frm_dcUbicacion
 
                                                     If Serie_.Rows.Count > 0 Then
                                                         AppGlobals.Connection.Ejecutar("UPDATE DocumentosDetalleSeries SET Empresa = " & CStr(mLinea.Adicional(sConcepto)) & StringTable.GetString(-943703865) & CStr(CLng(Rows.Rows(Linea)("LinkLinea"))) & StringTable.GetString(-943703518), False)
-                                                        AppGlobals.Connection.Ejecutar("UPDATE DocumentosDetalleSeries SET Empresa = " & CStr(mLinea.Adicional(sConcepto)) & ", De = " & CStr(CLng(Rows.Rows(Linea)("LinkLineas"))) & StringTable.GetString(-943703518), False)
+                                                        AppGlobals.Connection.Ejecutar("UPDATE DocumentosDetalleSeries SET Empresa = " & CStr(mLinea.Adicional(sConcepto)) & ", De = " & CStr(CLng(Rows.Rows(Linea)("LinkLinea"))) & StringTable.GetString(-943703865) & CStr(CLng(Rows.Rows(Linea)("LinkLinea"))) & StringTable.GetString(-943703518), False)
                                                     End If
                                                 End Using
 
