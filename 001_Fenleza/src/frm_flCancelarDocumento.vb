@@ -396,11 +396,11 @@ Public Class frm_flCancelarDocumento
                                                     If CDec(.Item(StringTable.GetString(-943717442))) <= 0.1D Then .Item(StringTable.GetString(-943717442)) = 0D
 
                                                     ' When the first amount reaches zero, the row is
-                                                    ' removed from the table before the save, and the
+                                                    ' marked deleted before the save, and the
                                                     ' line counts as fully reversed.
                                                     If CDec(.Item(StringTable.GetString(-943714845))) = 0 Then
                                                         bCancelarDocumento = True
-                                                        oDatosAUX.Rows.Clear()
+                                                        .Delete()
                                                     End If
                                                 End With
                                             End If
@@ -575,12 +575,10 @@ Public Class frm_flCancelarDocumento
                                         Using oDatosREQ As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943594970) & CLng(Fila.Item(StringTable.GetString(-943656568))), StringTable.GetString(-943648223), True, True)
                                             If oDatosREQ.Rows.Count > 0 Then
                                                 With oDatosREQ.Rows(0)
-                                                    ' Decimal.Round without decimals gives a whole
-                                                    ' number, with halves going to the even neighbour.
-                                                    ' For example, 10 − 2.5 gives 7.5, which becomes 8,
-                                                    ' and 10 − 3.5 gives 6.5, which becomes 6. Results
+                                                    ' The result is rounded to six decimals.
+                                                    ' For example, 10 − 2.5 gives 7.5. Results
                                                     ' at or below 0.1 become 0.
-                                                    .Item(StringTable.GetString(-943714819)) = Decimal.Round(CDec(.Item(StringTable.GetString(-943714819))) - CDec(Fila.Item(StringTable.GetString(-943717442))) * CDec(Fila.Item(StringTable.GetString(-943714849))))
+                                                    .Item(StringTable.GetString(-943714819)) = Decimal.Round(CDec(.Item(StringTable.GetString(-943714819))) - CDec(Fila.Item(StringTable.GetString(-943717442))) * CDec(Fila.Item(StringTable.GetString(-943714849))), 6)
                                                     If CDec(.Item(StringTable.GetString(-943714819))) <= 0.1D Then .Item(StringTable.GetString(-943714819)) = 0D
                                                 End With
                                             End If
@@ -1137,6 +1135,7 @@ Public Class frm_flCancelarDocumento
                                 LFDocumento.Dispose()
                                 Exit For
                             End If
+                            LFDocumento.Dispose()
                         Next
                     End Using
                 End If
@@ -1504,6 +1503,7 @@ Public Class frm_flCancelarDocumento
                     Dim TotalSeries As Decimal = 0
 
                     For Each oMovimiento As Estructuras.celSerieLotePedimento In SerieLotePedimento
+                        bEncontrado = False
                         TotalSeries += oMovimiento.Cantidad
                         ' Apostrophes are doubled so the series, lot and pedimento values stay
                         ' inside their quoted literals.
