@@ -470,11 +470,9 @@ Public Class frm_flConclusion
                     .Items.Add(New celValores(L, CStr(Fila.Item(StringDecoder.GetString(-943629538) & Format(L, StringDecoder.GetString(-943684253)))), String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))
                     Try
                         If L = CInt(Fila.Item(StringDecoder.GetString(-943706937))) Then
-                            ' Index L - 1 points at option L only when every lower-numbered option
-                            ' was also added. Example: options 1, 2 and 4 enabled with stored
-                            ' answer 4 gives index 3, but only three items exist, so nothing is
-                            ' selected.
-                            .SelectedIndex = L - 1
+                            ' The item for option L was just added, so it is the last one in the
+                            ' list, whichever lower-numbered options were skipped.
+                            .SelectedIndex = .Items.Count - 1
                         End If
                     Catch
                     End Try
