@@ -430,6 +430,7 @@ Public Class frm_flEnvioNotificacion
 
         ' The server time is used, not the local clock.
         Dim mHoraServidor = AppGlobals.Connection.HoraServidor()
+        If Not IsNothing(mLineaFlujoTrabajo) Then
         Select Case dcTipoObjeto
 
             Case Estructuras.dcTipoObjeto.PedidoVenta
@@ -443,7 +444,7 @@ Public Class frm_flEnvioNotificacion
                     AppGlobals.Connection.ValoresPredeterminados(dtDetalle, dRow)
 
                     dRow.Item(StringDecoder.GetString(-943717296)) = mEmpresa
-                    ' Requires mLineaFlujoTrabajo, even though Cargar accepts Nothing.
+                    ' Requires mLineaFlujoTrabajo, which the If above checks, as Cargar accepts Nothing.
                     dRow.Item(StringDecoder.GetString(-943716875)) = mLineaFlujoTrabajo.IndiceCliente
                     dRow.Item(StringDecoder.GetString(-943700982)) = mLineaFlujoTrabajo.IndiceDocumentoModelo
                     dRow.Item(StringDecoder.GetString(-943717850)) = Estructuras.dcTipoObjeto.PedidoVenta
@@ -468,6 +469,7 @@ Public Class frm_flEnvioNotificacion
             Case Estructuras.dcTipoObjeto.DevolucionVenta
                 mLineaFlujoTrabajo.GenerarActividadNotificacion(txtMensaje.Text)
         End Select
+        End If
 
 
         AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943708796), False)
@@ -505,8 +507,8 @@ Public Class frm_flEnvioNotificacion
         ' - Se valida si alguien fue seleccionado
         Dim VinculacionValida As Boolean = False
         For Each fila As DataGridViewRow In dgvListado.Rows
-            ' Any SMS row, checked or not, stops validation before the selection is checked.
-            If CByte(fila.Cells(StringDecoder.GetString(-943580079)).Tag) = Estructuras.grTipoNotificacion.nNotificacionViaSMS Then
+            ' A checked SMS row stops validation before the selection is checked.
+            If CByte(fila.Cells(StringDecoder.GetString(-943580079)).Tag) = Estructuras.grTipoNotificacion.nNotificacionViaSMS AndAlso CByte(fila.Cells(StringDecoder.GetString(-943580093)).Value) = 1 Then
                 If aMensaje Then MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943717423), 2, String.Empty), vbInformation, StringDecoder.GetString(-943712925))
                 Return False
             End If
