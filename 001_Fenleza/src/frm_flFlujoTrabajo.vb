@@ -165,7 +165,7 @@ Public Class frm_flFlujoTrabajo
         Dim objTablaLineas As System.Data.DataTable
         objTablaLineas = AppGlobals.Connection.Consultar("Select * from ftLineaFlujoTrabajoDetalle where " & _
                                                           "IndiceLineaFlujoTrabajo=" & Me.LineaFlujoTrabajo.IndiceLineaFlujoTrabajo & _
-                              " and TipoObjeto=" & dcTipoObjeto.TareaCampo & " or TipoObjeto=" & dcTipoObjeto.PresupuestoCotizacion & _
+                              " and (TipoObjeto=" & dcTipoObjeto.TareaCampo & " or TipoObjeto=" & dcTipoObjeto.PresupuestoCotizacion & _
                               " or TipoObjeto=" & dcTipoObjeto.PresupuestoContrato & " or TipoObjeto=" & dcTipoObjeto.PresupuestoFabricacion & _
                               " or TipoObjeto=" & dcTipoObjeto.PresupuestoServicio & " or TipoObjeto=" & dcTipoObjeto.PresupuestoObra & _
                               " or TipoObjeto=" & dcTipoObjeto.PresupuestoMuestra & _
@@ -177,7 +177,7 @@ Public Class frm_flFlujoTrabajo
                               " or TipoObjeto=" & dcTipoObjeto.AlbaranDevolucion & " or TipoObjeto=" & dcTipoObjeto.FacturaFabricacion & _
                               " or TipoObjeto=" & dcTipoObjeto.FacturaEntrega & _
                               " or TipoObjeto=" & dcTipoObjeto.PresupuestoInterno & _
-                              " and SubLinea=" & Me.LineaFlujoTrabajo.IndiceSubLinea, True)
+                              ") and SubLinea=" & Me.LineaFlujoTrabajo.IndiceSubLinea, True)
         Using objTablaLineas
           For Each FilaLinea As Data.DataRow In objTablaLineas.Rows
             Dim mcFicha As New StepCard
@@ -224,9 +224,9 @@ Public Class frm_flFlujoTrabajo
         Dim objTablaLineas As System.Data.DataTable
         objTablaLineas = AppGlobals.Connection.Consultar("Select * from ftLineaFlujoTrabajoDetalle where " & _
                               "IndiceLineaFlujoTrabajo=" & Me.LineaFlujoTrabajo.IndiceLineaFlujoTrabajo & _
-                              " and TipoObjeto=" & dcTipoObjeto.HistorialExpediente & _
+                              " and (TipoObjeto=" & dcTipoObjeto.HistorialExpediente & _
                               " or TipoObjeto=" & dcTipoObjeto.CampaniaVenta & _
-                              " and SubLinea=" & Me.LineaFlujoTrabajo.IndiceSubLinea, True)
+                              ") and SubLinea=" & Me.LineaFlujoTrabajo.IndiceSubLinea, True)
         Using objTablaLineas
           For Each FilaLinea As Data.DataRow In objTablaLineas.Rows
             Dim mcFicha As New StepCard
@@ -247,9 +247,9 @@ Public Class frm_flFlujoTrabajo
         Dim objTablaLineas As System.Data.DataTable
         objTablaLineas = AppGlobals.Connection.Consultar("Select * from ftLineaFlujoTrabajoDetalle where " & _
                               "IndiceLineaFlujoTrabajo=" & Me.LineaFlujoTrabajo.IndiceLineaFlujoTrabajo & _
-                              " and TipoObjeto=" & dcTipoObjeto.ContactoCliente & _
+                              " and (TipoObjeto=" & dcTipoObjeto.ContactoCliente & _
                               " or TipoObjeto=" & dcTipoObjeto.ContactoProveedor & _
-                              " and SubLinea=" & Me.LineaFlujoTrabajo.IndiceSubLinea, True)
+                              ") and SubLinea=" & Me.LineaFlujoTrabajo.IndiceSubLinea, True)
         Using objTablaLineas
           For Each FilaLinea As Data.DataRow In objTablaLineas.Rows
             Dim mcFicha As New StepCard
@@ -270,10 +270,10 @@ Public Class frm_flFlujoTrabajo
         Dim objTablaLineas As System.Data.DataTable
         objTablaLineas = AppGlobals.Connection.Consultar("Select * from ftLineaFlujoTrabajoDetalle where " & _
                               "IndiceLineaFlujoTrabajo=" & Me.LineaFlujoTrabajo.IndiceLineaFlujoTrabajo & _
-                              " and TipoObjeto=" & dcTipoObjeto.AlbaranEntrega & _
+                              " and (TipoObjeto=" & dcTipoObjeto.AlbaranEntrega & _
                               " or TipoObjeto=" & dcTipoObjeto.AlbaranDevolucion & _
                               " or TipoObjeto=" & dcTipoObjeto.PresupuestoInterno & _
-                              " and SubLinea=" & Me.LineaFlujoTrabajo.IndiceSubLinea, True)
+                              ") and SubLinea=" & Me.LineaFlujoTrabajo.IndiceSubLinea, True)
         Using objTablaLineas
           For Each FilaLinea As Data.DataRow In objTablaLineas.Rows
             Dim mcFicha As New StepCard
