@@ -133,6 +133,7 @@ Public Class frm_flPosponerActividad
         ' Autocommit is switched off, so every write from here to the COMMIT further down is part
         ' of one transaction.
         Connection.Ejecutar("SET AUTOCOMMIT=0;", False)
+        Try
 
         ' Handlers run with the picked date before any write, inside the still-open transaction.
         RaiseEvent Reprogramado(CDate(Me.PickDateButton.Tag))
@@ -214,8 +215,14 @@ Public Class frm_flPosponerActividad
 
         End If
 
-        ' Busy state and session are reset only after the COMMIT.
+        ' On success, busy state and session are reset only after the COMMIT.
         Call Connection.Ejecutar("COMMIT;", False)
+        Catch
+            Connection.Ejecutar("ROLLBACK;", False)
+            SetFormBusy(Me, False, mUsuario, String.Empty)
+            Call ResetMainSession()
+            Throw
+        End Try
         SetFormBusy(Me, False, mUsuario, String.Empty)
 
         Call ResetMainSession()
