@@ -1240,7 +1240,7 @@ Public Class frm_rAgenda
         Using dtLineas As DataTable = AppGlobals.Connection.Consultar("SELECT * From ModelosFlujoTrabajoLineasFlujoTrabajo", True)
             For Each lrwLn In dtLineas.Rows
 
-                Dim lmtxUpdate As DateTime = CDate(lrwLn(StringDecoder.GetString(-943717029)))
+                Dim lmtxUpdate As DateTime = CDate(lrwLn(StringDecoder.GetString(-943716409)))
 
                 ' DateDiff counts whole seconds, and both bounds are strict, so only lines due
                 ' within 29 seconds either side of the server time are kept. For example, a line
@@ -1248,7 +1248,7 @@ Public Class frm_rAgenda
                 ' is not.
                 If DateDiff(DateInterval.Second, lmtxUpdate, fctActual) < 30 And DateDiff(DateInterval.Second, lmtxUpdate, fctActual) > -30 Then
                     If lineasAgenda.Contains(StringDecoder.GetString(-943694192) & CStr(CLng(lrwLn(StringDecoder.GetString(-943717296))))) = False Then
-                        lnuevo = New LinkedItem(CLng(lrwLn(StringDecoder.GetString(-943717296))), CStr(lrwLn(StringDecoder.GetString(-943717850))), CDate(lrwLn(StringDecoder.GetString(-943717029))))
+                        lnuevo = New LinkedItem(CLng(lrwLn(StringDecoder.GetString(-943717296))), CStr(lrwLn(StringDecoder.GetString(-943717850))), lmtxUpdate)
                         lnuevo.IsMarked = True
                         lineasAgenda.Add(lnuevo, StringDecoder.GetString(-943694192) & CStr(CLng(lrwLn(StringDecoder.GetString(-943717296)))))
                     Else
@@ -1390,8 +1390,8 @@ Public Class frm_rAgenda
             'al control agenda
             Indice = CLng(rlnFlujoTrabajo.Tag)
 
-            ' Errors inside the block are caught and ignored, so COMMIT runs only if every step
-            ' succeeded.
+            ' Errors inside the block roll back the transaction and skip the row, so COMMIT runs
+            ' only if every step succeeded.
             Try
                 AppGlobals.Connection.Ejecutar("BEGIN", False)
                 'Obtener datos del objeto
@@ -1399,7 +1399,8 @@ Public Class frm_rAgenda
 
                     'Validar que haya datos en la tabla
                     If ldatLineaFlujoTrabajo.Rows.Count.Equals(0) Then
-                        Exit Sub
+                        AppGlobals.Connection.Ejecutar("ROLLBACK", False)
+                        Continue For
                     End If
 
                     rwLF = ldatLineaFlujoTrabajo.Rows(0)
@@ -1410,10 +1411,11 @@ Public Class frm_rAgenda
 
                         Case dcTipoObjeto.DocumentoFlujoTrabajo
                             ' Desactivamos el flujo de trabajo asociado al objeto titulo
-                            lFTAsignar = New clsLineaFlujoTrabajo(CLng(rwLF(StringDecoder.GetString(-943717296))), AppGlobals.Connection)
+                            Dim lFTOrigen As New clsLineaFlujoTrabajo(CLng(rwLF(StringDecoder.GetString(-943717296))), AppGlobals.Connection)
                             ' The line is reloaded from its model start line, so the suspension is
                             ' generated on that start line.
-                            lFTAsignar = New clsLineaFlujoTrabajo(lFTAsignar.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo, AppGlobals.Connection)
+                            lFTAsignar = New clsLineaFlujoTrabajo(lFTOrigen.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo, AppGlobals.Connection)
+                            lFTOrigen.Dispose()
                             lFTAsignar.GenerarActividadSuspension()
                             lFTAsignar.Dispose()
                             lFTAsignar = Nothing
@@ -1431,16 +1433,17 @@ Public Class frm_rAgenda
                                     Select Case linpTipoObjeto
 
                                         Case dcTipoObjeto.DocumentoFlujoTrabajo
-                                            lFTResponsable = New clsLineaFlujoTrabajo(CLng(rwObjeto(StringDecoder.GetString(-943717296))), AppGlobals.Connection)
+                                            Dim lFTOrigenResponsable As New clsLineaFlujoTrabajo(CLng(rwObjeto(StringDecoder.GetString(-943717296))), AppGlobals.Connection)
 
                                             'Crear una actividad de suspension
-                                            If lFTResponsable.SinProceso = False Then
-                                                lFTResponsable = New clsLineaFlujoTrabajo(lFTResponsable.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo, AppGlobals.Connection)
+                                            If lFTOrigenResponsable.SinProceso = False Then
+                                                lFTResponsable = New clsLineaFlujoTrabajo(lFTOrigenResponsable.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo, AppGlobals.Connection)
                                                 lFTResponsable.GenerarActividadSuspension()
                                                 lFTResponsable.Dispose()
                                                 lFTResponsable = Nothing
 
                                             End If
+                                            lFTOrigenResponsable.Dispose()
 
                                     End Select
 
@@ -1455,6 +1458,8 @@ Public Class frm_rAgenda
                 AppGlobals.Connection.Ejecutar("COMMIT", False)
 
             Catch
+                AppGlobals.Connection.Ejecutar("ROLLBACK", False)
+                Continue For
             End Try
 
             ' The state update runs outside the try block for every row that reaches it.
