@@ -479,12 +479,12 @@ Partial Public Class frm_rBitacora
                             mDetalle = CStr(mDatarow("NumeroGrupo"))
                         End If
                     Case dcTipoObjeto.Seccion_Contacto
-                        Dim mOtros As String() = Split(CStr(mDatarow("DirigeNumeroSeccionDirigeCampana")), "~")
-                        If mDatarow.IsNull("DirigeNumeroSeccionDirigeCampana") = False Then
+                        Dim mOtros As String() = Split(mDatarow("DirigeNumeroSeccionDirigeCampana").ToString(), "~")
+                        If mDatarow.IsNull("DirigeNumeroSeccionDirigeCampana") = False AndAlso mOtros.Length > 1 Then
                             mDetalle = LicenseManager.DecodeCipherText(mOtros(0)) & "-" & mOtros(1)
                         End If
                     Case dcTipoObjeto.Seccion_Cuenta
-                        Dim mOtros As String() = Split(CStr(mDatarow("DirigeNumeroSeccionDirigeCampana")), "~")
+                        Dim mOtros As String() = Split(mDatarow("DirigeNumeroSeccionDirigeCampana").ToString(), "~")
                         ' The value must split on "~" into at least two parts; otherwise the
                         ' detail reads "Error".
                         If mDatarow.IsNull("DirigeNumeroSeccionDirigeCampana") = False AndAlso mOtros.Length > 1 Then
@@ -527,7 +527,6 @@ Partial Public Class frm_rBitacora
                         .Item("MensajeBitácora_TipoTrabajo").Value = mObjetoMostrar
                         .Item("MensajeBitácora_TipoTrabajo").Tag = CLng(mDatarow("IDTipoTrabajo"))
                         .Item("MensajeBitácora_Detalle").Value = mDetalle
-                        .Item("MensajeBitácora_Detalle").Value = CStr(mDatarow(""))
                         .Item("txt_Objeto").Tag = 1
                         .Item("MensajeBitácora_Detalle").Tag = mAyuda
                     End With
