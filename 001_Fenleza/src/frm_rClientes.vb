@@ -555,7 +555,7 @@ Public Class frm_rClientes
                                     ' column, so fewer than six may follow. With the head at index
                                     ' 20 and data 1 and 3, x = 21 reads 1, x = 22 reads 3, and x =
                                     ' 23 is the next head.
-                                    For x = intColumna + 1 To intColumna + 6
+                                    For x = intColumna + 1 To Math.Min(intColumna + 6, tcNuevo.Filtro.Columns.Count - 1)
                                         If tcNuevo.Filtro.Columns(x).Name.Contains(StringTable.GetString(-943692235)) Then Exit For
 
                                         ' The data number is read back from the column name after
@@ -1152,7 +1152,7 @@ Public Class frm_rClientes
             ' mostrarGrupo.
             Case "Sistema de Grupos"
                 Me.ocxComandos1.BotonHabilitado("Empresas", Not mHabilita)
-                Me.ocxComandos1.BotonHabilitado(StringTable.GetString(-943692469), Not mHabilita And Not Me.lst_Periodo.Seleccionado(-1))
+                Me.ocxComandos1.BotonHabilitado(StringTable.GetString(-943692469), Not mHabilita And Not Me.lst_Ejercicio.Seleccionado(-1))
 
             Case "Empresas"
                 Me.ocxComandos1.BotonHabilitado(StringTable.GetString(-943692469), Not mHabilita And Not Me.lst_Periodo.Seleccionado(-1))
