@@ -393,7 +393,7 @@ Public Class frm_rCoberturaServicio
 
         ' A change in the date range, grouping or client option throws away every tab. Otherwise
         ' the tabs are reused and only reset.
-        If Not Date.Compare(mFechaInicial, FechaInicialReporte) = 0 Or Not Date.Compare(FechaFinalReporte, FechaFinalReporte) = 0 Or Not AgrupacionReporte = mAgrupacion Or Not mTipoCliente = ClienteReporte Or Not mTipoFecha = TipoFechaReporte Then
+        If Not Date.Compare(mFechaInicial, FechaInicialReporte) = 0 Or Not Date.Compare(mFechaFinal, FechaFinalReporte) = 0 Or Not AgrupacionReporte = mAgrupacion Or Not mTipoCliente = ClienteReporte Or Not mTipoFecha = TipoFechaReporte Then
             LimpiarFiltros(True)
         End If
         AgrupacionReporte = mAgrupacion
