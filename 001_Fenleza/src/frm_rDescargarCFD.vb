@@ -93,19 +93,21 @@ Public Class frm_rDescargarCFD
                 mCarpetaDestino &= "\" & CStr(.Year) & "\" & Format(.Month, "00")
                 If Not IO.Directory.Exists(mCarpetaDestino) Then IO.Directory.CreateDirectory(mCarpetaDestino)
             End With
-            ' Without the dated option no separator is added, so names are appended directly to
-            ' the chosen folder text.
-            mCarpetaDestino &= "\"
         End If
+        ' A separator is added with or without the dated option, so names are appended inside
+        ' the chosen folder.
+        mCarpetaDestino &= "\"
 
         Dim mIncluirPDF As Boolean = IncludeFirstFileCheckBox.Checked
         Dim mIncluirXML As Boolean = IncludeSecondFileCheckBox.Checked
 
         ' The form is hidden during the loop and closed when it ends.
         Me.Hide()
+        Try
 
         Using mRegistros As DataTable = AppGlobals.Connection.Consultar("Select Objeto, TipoObjeto, FechaCaptura, ObjetoSerie, ObjetoFolio from ObjetosCFDs where TipoObjeto in (" & tIn, True)
             AppGlobals.Functions.IniciarProgreso(1, True, mRegistros.Rows.Count, Me)
+            Try
             Dim mNumero As Integer = 0
 
             For Each mRegistro As DataRow In mRegistros.Rows
@@ -188,6 +190,7 @@ Public Class frm_rDescargarCFD
 
                                         For Each mPDF As Byte() In mListaReportes
                                             Dim mNombre As String = miArchivo
+                                            If mListaReportes.Count > 1 Then mNombre = mNombre & "_" & CStr(mReporte)
                                             mNombre &= ".pdf"
                                             IO.File.WriteAllBytes(mNombre, mPDF)
                                             mReporte += 1
@@ -224,9 +227,13 @@ Public Class frm_rDescargarCFD
                 End If
             Next
 
+            Finally
             AppGlobals.Functions.TerminarProgreso()
+            End Try
         End Using
 
+        Finally
         Close()
+        End Try
     End Sub
 End Class
