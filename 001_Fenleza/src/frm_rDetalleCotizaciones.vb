@@ -22,6 +22,7 @@ Public Class frm_rDetalleCotizaciones
     ''' Tabs of the current report, keyed by the normalised key from AgregarColumnas.
     ''' </summary>
     Private mcolCelTotales As Collection
+    Private mfntNegrita As Font
 
     ''' <summary>
     ''' Values from the previous run, compared in obuFiltro_Aplicar to decide whether tabs are kept.
@@ -437,6 +438,8 @@ Public Class frm_rDetalleCotizaciones
         RemoveHandler obuExistencia.UnSeleccionado, AddressOf CambiaColumna
         ' Disposes all tabs and their grids before the lists they read from are released.
         LimpiaTodo(True)
+        If mfntNegrita IsNot Nothing Then mfntNegrita.Dispose()
+        mfntNegrita = Nothing
 
         If obuRepositorio IsNot Nothing Then obuRepositorio.Dispose()
         If obuEjecutivo IsNot Nothing Then obuEjecutivo.Dispose()
@@ -1152,8 +1155,8 @@ Public Class frm_rDetalleCotizaciones
             Case "Clasificación"
                 For Each objCelTotFil In mcolCelTotales
                     With objCelTotFil.Filtro.Columns(CInt(Clave))
-                        If Not .Visible = Seleccion Then
-                            .Visible = Seleccion
+                        If Not .Visible = (Seleccion And CInt(.Tag) > -1) Then
+                            .Visible = Seleccion And CInt(.Tag) > -1
                         End If
                     End With
                 Next
@@ -1248,7 +1251,8 @@ Public Class frm_rDetalleCotizaciones
 
         objEstiloTotal = New DataGridViewCellStyle
         With objEstiloTotal
-            .Font = New Font(GridDetalle.ColumnHeadersDefaultCellStyle.Font, FontStyle.Bold)
+            If mfntNegrita Is Nothing Then mfntNegrita = New Font(GridDetalle.ColumnHeadersDefaultCellStyle.Font, FontStyle.Bold)
+            .Font = mfntNegrita
             .BackColor = AppGlobals.ColorPalette.FondoPrincipal
             .ForeColor = AppGlobals.ColorPalette.TextoPrincipal
             .SelectionBackColor = AppGlobals.ColorPalette.FondoPrincipal
@@ -1276,7 +1280,7 @@ Public Class frm_rDetalleCotizaciones
                 ' those rows in place.
                 objReferencias.Filtro.RowCount += objCelTotFil.Filtro.RowCount
                 For Each objFila In objCelTotFil.Filtro.Rows
-                    AppGlobals.Functions.Avanzar()
+                    If objFila.Index < objCelTotFil.Filtro.RowCount - 1 Then AppGlobals.Functions.Avanzar()
                     intFila += 1
                     With objReferencias.Filtro.Rows(intFila)
                         .Tag = objFila.Tag
