@@ -438,7 +438,7 @@ Partial Public Class frm_rDetalleVentas
 
                     .Item(StringTable.GetString(-943678907)).Value = CDec(.Item(StringTable.GetString(-943678907)).Value) + CDec(dr(StringTable.GetString(-943678907)))
                     .Item(StringTable.GetString(-943705313)).Value = CDec(.Item(StringTable.GetString(-943705313)).Value) + CDec(dr(StringTable.GetString(-943705313)))
-                    .Item(StringTable.GetString(-943711212)).Value = CDec(.Item(StringTable.GetString(-943711212)).Value) + CDec(dr(StringTable.GetString(-943711212)))
+                    .Item(StringTable.GetString(-943711212)).Value = CDec(.Item(StringTable.GetString(-943711212)).Value) + (CDec(dr(StringTable.GetString(-943711212))) - decRetencionIVA)
                     For Each ics As celImpuesto In _taxes
                         .Item(StringTable.GetString(-943707745) & ics.Numero).Value = CDec(.Item(StringTable.GetString(-943707745) & ics.Numero).Value) + _
                                                                 CDec(dr(StringTable.GetString(-943577006) & ics.Numero))
