@@ -184,15 +184,15 @@ Partial Public Class frm_rDetalleVentas
 
                 ' A column Tag of -1 marks it as permanently hidden. The loop below hides it, and
                 ' the visibility loop never shows it again.
-                If Me._objectType = dcTipoObjeto.Producto Then .Filtro.Columns(clsProductos.Nombres.CodigoProd).Tag = -1
+                If Me._objectType = dcTipoObjeto.Producto AndAlso .Filtro.Columns.Contains(clsProductos.Nombres.CodigoProd) Then .Filtro.Columns(clsProductos.Nombres.CodigoProd).Tag = -1
                 If Me._objectType = dcTipoObjeto.Cliente Then .Filtro.Columns(clsContactosDatosFactura.Nombres._CodigoContacto).Tag = -1
 
                 ' Option level 1 hides the product code, original folio and special-series status
                 ' columns.
                 If Me.NivelOpcion = 1 Then
-                    .Filtro.Columns(clsProductos.Nombres.CodigoProd).Tag = -1
-                    .Filtro.Columns(clsVentas.Nombres.FolioOriginal).Tag = -1
-                    .Filtro.Columns(clsVentas.Nombres.EstatusSerieEspecial).Tag = -1
+                    If .Filtro.Columns.Contains(clsProductos.Nombres.CodigoProd) Then .Filtro.Columns(clsProductos.Nombres.CodigoProd).Tag = -1
+                    If .Filtro.Columns.Contains(clsVentas.Nombres.FolioOriginal) Then .Filtro.Columns(clsVentas.Nombres.FolioOriginal).Tag = -1
+                    If .Filtro.Columns.Contains(clsVentas.Nombres.EstatusSerieEspecial) Then .Filtro.Columns(clsVentas.Nombres.EstatusSerieEspecial).Tag = -1
                 End If
 
                 .Filtro.Name = nombreFiltro
@@ -365,6 +365,9 @@ Partial Public Class frm_rDetalleVentas
                 GeneralHabilitado(True)
                 grid.Rows.Remove(grid.Rows(grid.RowCount - 1))
                 GetGridVentas().Rows.Remove(GetGridVentas().Rows(GetGridVentas().RowCount - 1))
+                For Each ct As celTotalFiltro In FilterTotals
+                    If ct.NombreFiltro <> clsProductos.Nombres.ProductoServicio AndAlso ct.Filtro IsNot grid Then ct.Filtro.Rows.Remove(ct.Filtro.Rows(ct.Filtro.RowCount - 1))
+                Next
                 AddSummaryLines()
             End With
         End Using
