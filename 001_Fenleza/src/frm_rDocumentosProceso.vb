@@ -683,7 +683,7 @@ Partial Public Class frm_rDocumentosProceso
 
         mSelectFecha = mSelectFecha & ", "
 
-        mSelectFecha = mSelectFecha.Replace(", , ", "SELECT ")
+        mSelectFecha = mSelectFecha.Replace("SELECT , ", "SELECT ")
 
         'Agregar el filtro a la consulta de agrupamiento
         Dim mWhereSeleccionado As String
@@ -1143,6 +1143,8 @@ Partial Public Class frm_rDocumentosProceso
 
             Dim mRow As DataRow
 
+            If mTable.Rows.Count = 0 Then Exit Sub
+
             mRow = mTable.Rows.Item(0)
 
             Call Me.AbrirFlujoTrabajo(New clsLineaFlujoTrabajo(CLng(mRow("Objeto")), _
@@ -1587,7 +1589,7 @@ Partial Public Class frm_rDocumentosProceso
                             ' Both = signs are comparisons here; the test means "Visible differs
                             ' from Seleccionado".
                             If .Visible = Seleccionado = False Then
-                                .Visible = Seleccionado
+                                .Visible = Seleccionado And CInt(.Tag) > -1
                             End If
 
                         End With
