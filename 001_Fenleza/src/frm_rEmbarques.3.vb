@@ -219,17 +219,17 @@ Partial Class frm_rEmbarques
                 ' index -2 entry and the current user's staff index for this company, and their
                 ' buttons are hidden.
                 If ReportCode = 1 Then
-                    GetSecondCommandsControl().BotonMostrado(StringTable.GetString(-943579069), False)
+                    GetFirstCommandsControl().BotonMostrado(StringTable.GetString(-943579069), False)
                     _commandListD.IniciarCargaManual()
                     _commandListD.AgregarElementoManual(-2, StringTable.GetString(-943557921), 0)
                     _commandListD.AgregarElementoManual(LicenseManager.CurrentUser.IndicePersonal(Empresa), LicenseManager.CurrentUser.Nombre, 0)
                     _commandListD.TerminarCargaManual()
-                    GetSecondCommandsControl().BotonMostrado(StringTable.GetString(-943558096), False)
+                    GetFirstCommandsControl().BotonMostrado(StringTable.GetString(-943558096), False)
                     _commandListB.IniciarCargaManual()
                     _commandListB.AgregarElementoManual(-2, StringTable.GetString(-943557921), 0)
                     _commandListB.AgregarElementoManual(LicenseManager.CurrentUser.IndicePersonal(Empresa), LicenseManager.CurrentUser.Nombre, 0)
                     _commandListB.TerminarCargaManual()
-                    GetSecondCommandsControl().BotonMostrado(StringTable.GetString(-943579036), False)
+                    GetFirstCommandsControl().BotonMostrado(StringTable.GetString(-943579036), False)
                     _clientList.IniciarCargaManual()
                     _clientList.AgregarElementoManual(-2, StringTable.GetString(-943557921), 0)
                     _clientList.AgregarElementoManual(LicenseManager.CurrentUser.IndicePersonal(Empresa), LicenseManager.CurrentUser.Nombre, 0)
