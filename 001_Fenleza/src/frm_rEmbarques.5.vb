@@ -561,10 +561,12 @@ Partial Public Class frm_rEmbarques
                             dgvrCeldas(StringTable.GetString(-943561493)).Value = decPrecioU
 
                             'Esta variable se ocupaba en los filtros y se asignaba durante el ciclo de obtención
-                            lonTotalAtraso = AppGlobals.Functions.CalcularHorarioHabil(objBanderas, dtmFR, CDate(dbRow(StringTable.GetString(-943706937))))
-                            If CByte(dbRow(StringTable.GetString(-943704759))) <> 1 Then
-                                dgvrCeldas(StringTable.GetString(-943561507)).Value = lonTotalAtraso
-                                dgvrCeldas(StringTable.GetString(-943561507)).Tag = 1
+                            If dtmFR <> Nothing Then
+                                lonTotalAtraso = AppGlobals.Functions.CalcularHorarioHabil(objBanderas, dtmFR, CDate(dbRow(StringTable.GetString(-943706937))))
+                                If CByte(dbRow(StringTable.GetString(-943704759))) <> 1 Then
+                                    dgvrCeldas(StringTable.GetString(-943561507)).Value = lonTotalAtraso
+                                    dgvrCeldas(StringTable.GetString(-943561507)).Tag = 1
+                                End If
                             End If
                     End Select
                     dgvrCeldas = Nothing
@@ -616,7 +618,7 @@ Partial Public Class frm_rEmbarques
 
                 End If
                 dgvrCels = Nothing
-                objTFiltro.Filtro.Rows(objTFiltro.Filtro.RowCount - 1).Tag = CLng(dbRow(StringTable.GetString(-943717056)))
+                dgvrFilaTmp.Tag = CLng(dbRow(StringTable.GetString(-943717056)))
                 objTFiltro = Nothing
             Next
             AppGlobals.Functions.TerminarProgreso()
