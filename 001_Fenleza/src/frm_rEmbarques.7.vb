@@ -278,6 +278,7 @@ Partial Public Class frm_rEmbarques
                     If Fila.Cells(StringTable.GetString(-943561602)).Tag IsNot Nothing AndAlso CByte(Fila.Cells(StringTable.GetString(-943560993)).Tag) = 0 Then
                         ' Date tags hold OLE Automation date numbers.
                         orderDate = Date.FromOADate(CDbl(Fila.Cells(StringTable.GetString(-943561602)).Tag))
+                        deliveryDate = Nothing
                         Select Case outputType
                             Case DrataLor.Estructuras.dcTipoObjeto.Embarque
                                 If Fila.Cells(StringTable.GetString(-943561544)).Tag IsNot Nothing AndAlso CByte(Fila.Cells(StringTable.GetString(-943560993)).Tag) = 0 Then
