@@ -146,8 +146,6 @@ Public Class frm_rFolioFiscal
 
         End Using
 
-        FechaFolioFiscal = New Date(2014, 3, 1)
-
         Dim i As Integer
         Dim Fecha As Date
 
