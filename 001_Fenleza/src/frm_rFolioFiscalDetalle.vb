@@ -85,7 +85,7 @@ Public Class frm_rFolioFiscalDetalle
         If mTipoFolio = dcTipoFolio.CFDI Then
             'Carga los registros de Adelanto
             If mFechaSeleccionada >= New Date(2012, 6, 1) Then
-                Using mPolizas As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID FROM cfdfolio WHERE RefTipo = " & CStr(52) & " AND PolizaTipo = " & CStr(CByte(mTipoFolio)) & " AND Empresa = " & CStr(Empresa) & " AND PolizaTipo IN " & mTiposPoliza & " AND PolizaFecha >= " & AppGlobals.Functions.FechaHoraMySQL(mFechaSeleccionada, True) & " AND PolizaFecha <= " & AppGlobals.Functions.FechaHoraMySQL(mFechaFin, True) & " AND Status>0 AND IngresoTipo = " & CStr(dcEstatusIngresoPoliza.Adelanto) & " AND PolizaFechaContable < " & AppGlobals.Functions.FechaHoraMySQL(mFechaSeleccionada, True), True)
+                Using mPolizas As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID, PolizaAfectacionFecha, PolizaFechaContable, PolizaAfectacionTipo, Saldo, Certificado FROM cfdfolio WHERE RefTipo = " & CStr(52) & " AND PolizaTipo = " & CStr(CByte(mTipoFolio)) & " AND Empresa = " & CStr(Empresa) & " AND PolizaTipo IN " & mTiposPoliza & " AND PolizaFecha >= " & AppGlobals.Functions.FechaHoraMySQL(mFechaSeleccionada, True) & " AND PolizaFecha <= " & AppGlobals.Functions.FechaHoraMySQL(mFechaFin, True) & " AND Status>0 AND IngresoTipo = " & CStr(dcEstatusIngresoPoliza.Adelanto) & " AND PolizaFechaContable < " & AppGlobals.Functions.FechaHoraMySQL(mFechaSeleccionada, True), True)
                     CompletarPolizas(mPolizas, 2)
                 End Using
             End If
@@ -96,7 +96,7 @@ Public Class frm_rFolioFiscalDetalle
             AppGlobals.Functions.BotonVisible(tlsConsulta, Me.Name & "-05", False, False)
         End If
         'Carga los registros de Egreso
-        Using mPolizas As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID FROM cfdfolio WHERE RefTipo = " & CStr(52) & " AND PolizaTipo = " & CStr(CByte(mTipoFolio)) & " AND Empresa = " & CStr(Empresa) & " AND PolizaTipo IN " & mTiposPoliza & " AND Status>0 AND PolizaFecha >= " & AppGlobals.Functions.FechaHoraMySQL(mFechaSeleccionada, True) & " AND PolizaFecha <= " & AppGlobals.Functions.FechaHoraMySQL(mFechaFin, True), True)
+        Using mPolizas As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID, PolizaAfectacionFecha, PolizaFechaContable, PolizaAfectacionTipo, Saldo, Certificado FROM cfdfolio WHERE RefTipo = " & CStr(52) & " AND PolizaTipo = " & CStr(CByte(mTipoFolio)) & " AND Empresa = " & CStr(Empresa) & " AND PolizaTipo IN " & mTiposPoliza & " AND Status>0 AND PolizaFecha >= " & AppGlobals.Functions.FechaHoraMySQL(mFechaSeleccionada, True) & " AND PolizaFecha <= " & AppGlobals.Functions.FechaHoraMySQL(mFechaFin, True), True)
             CompletarPolizas(mPolizas, 1)
         End Using
         grdPolizas.ResumeLayout()
@@ -113,7 +113,7 @@ Public Class frm_rFolioFiscalDetalle
                 If AppGlobals.Functions.RFCValido(mRFC) = False Then .Item("CuentaCXP").Style.BackColor = AppGlobals.ColorPalette.ProcesoDenegado(False)
                 .Item("PolizaTipo").Value = Mid(CStr(mRegistro("PolizaTipo")), 1, 10)
                 .Item("PolizaIndice").Value = CStr(mRegistro("PolizaIndice"))
-                .Item("PolizaIndice").Tag = 1
+                .Item("PolizaIndice").Tag = CLng(mRegistro("PolizaIndice"))
                 .Item("PolizaFecha").Value = mRegistro("PolizaFecha")
                 .Item("RefTipo").Value = Mid(CStr(mRegistro("RefTipo")), 1, 14)
                 Select Case mSeleccion
@@ -158,7 +158,7 @@ Public Class frm_rFolioFiscalDetalle
         Dim mPolizaID As Long = AppGlobals.Functions.ItemID(grdPolizas)
         If mPolizaID = 0 Then Exit Sub
         Dim mPoliza As Long
-        Using mDatos As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID FROM cfdfolio WHERE ID = " & CStr(mPolizaID), True)
+        Using mDatos As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID, PolizaAfectacionTipo FROM cfdfolio WHERE ID = " & CStr(mPolizaID), True)
             With mDatos.Rows(0)
                 mTipoObjeto = CType(.Item("PolizaAfectacionTipo"), dcTipoObjeto)
                 Dim mPedimentoID As Long = CLng(.Item("PolizaIndice"))
@@ -204,7 +204,7 @@ Public Class frm_rFolioFiscalDetalle
                 GenerarTXT()
         End Select
         If mNombre.StartsWith(Me.Name & "-02") = True Then
-            mTipoFolio = CType(CByte(mNombre.Substring(9, 1)), dcTipoFolio)
+            mTipoFolio = CType(CByte(mNombre.Substring((Me.Name & "-02").Length, 1)), dcTipoFolio)
             AplicarFiltros()
         End If
     End Sub
@@ -214,6 +214,7 @@ Public Class frm_rFolioFiscalDetalle
         If mNombreArchivo = String.Empty Then Exit Sub
         Dim mDirectorio As New System.IO.FileInfo(mNombreArchivo)
         Dim mRutaPrincipal As String = mDirectorio.DirectoryName
+        System.IO.Directory.CreateDirectory(mRutaPrincipal & "\Polizas")
         Dim mFechaEstatus, mFechaReferencia As Date
         Dim mHoraServidor As Date = AppGlobals.Connection.HoraServidor()
         AppGlobals.Functions.IniciarProgreso(1, True, grdPolizas.SelectedRows.Count, Me)
@@ -224,8 +225,8 @@ Public Class frm_rFolioFiscalDetalle
             With mFila
                 mIndice = CLng(.Tag)
                 mFechaEstatus = Nothing
-                Using mSaldoefo As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, SaldoFecha, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID FROM cfdsaldoefo WHERE PolizaTipo = " & CStr(CByte(mTipoFolio)) & " AND Poliza = " & CStr(mIndice), True)
-                    mFechaEstatus = CDate(mSaldoefo.Rows(0).Item("PolizaAfectacionFecha"))
+                Using mSaldoefo As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, SaldoFecha, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID, PolizaAfectacionFecha FROM cfdsaldoefo WHERE PolizaTipo = " & CStr(CByte(mTipoFolio)) & " AND Poliza = " & CStr(mIndice), True)
+                    If mSaldoefo.Rows.Count > 0 Then mFechaEstatus = CDate(mSaldoefo.Rows(0).Item("PolizaAfectacionFecha"))
                 End Using
 
                 mFechaReferencia = CDate(.Cells("RefID").Value).Date
@@ -272,6 +273,7 @@ Public Class frm_rFolioFiscalDetalle
         If mNombreArchivo = String.Empty Then Exit Sub
         Dim mDirectorio As New System.IO.FileInfo(mNombreArchivo)
         Dim mRutaPrincipal As String = mDirectorio.DirectoryName
+        System.IO.Directory.CreateDirectory(mRutaPrincipal & "\Polizas")
         Dim mFechaEstatus As Date
         Dim mTipoObjetoPoliza As dcTipoObjeto
         Dim mHoraServidor As Date = AppGlobals.Connection.HoraServidor()
@@ -283,7 +285,7 @@ Public Class frm_rFolioFiscalDetalle
             With mFila
                 mIndice = CLng(.Tag)
                 mFechaEstatus = Nothing
-                Using mSaldoefo As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, SaldoFecha, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID FROM cfdsaldoefo WHERE PolizaTipo = " & CStr(CByte(mTipoFolio)) & " AND Poliza = " & CStr(mIndice), True)
+                Using mSaldoefo As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, SaldoFecha, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID, PolizaAfectacionFecha, PolizaAfectacionTipo FROM cfdsaldoefo WHERE PolizaTipo = " & CStr(CByte(mTipoFolio)) & " AND Poliza = " & CStr(mIndice), True)
                     With mSaldoefo.Rows(0)
                         mFechaEstatus = CDate(.Item("PolizaAfectacionFecha"))
                         mTipoObjetoPoliza = CType(.Item("PolizaAfectacionTipo"), dcTipoObjeto)
@@ -360,11 +362,11 @@ Public Class frm_rFolioFiscalDetalle
         Dim mTiposPoliza As String = "(" & CStr(dcTipoObjeto.FacturaCXP) & "," & CStr(dcTipoObjeto.NotaCargoCXP) & "," & CStr(dcTipoObjeto.RecepcionPagos) & "," & CStr(dcTipoObjeto.NotaCreditoCXP) & "," & CStr(dcTipoObjeto.EventoSustitucionCFDI) & ")"
         If mFechaSeleccionada >= New Date(2012, 6, 1) Then
             'Carga los registros de Adelanto
-            Using mPolizas As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID FROM cfdfolio WHERE RefTipo = " & CStr(52) & " AND PolizaTipo = " & CStr(CByte(mTipoFolio)) & " AND Empresa = " & CStr(Empresa) & " AND PolizaTipo IN " & mTiposPoliza & " AND PolizaFecha >= " & AppGlobals.Functions.FechaHoraMySQL(mFechaSeleccionada, True) & " AND PolizaFecha <= " & AppGlobals.Functions.FechaHoraMySQL(mFechaFin, True) & " AND Status>0 AND IngresoTipo = " & CStr(dcEstatusIngresoPoliza.Adelanto) & " AND PolizaFechaContable < " & AppGlobals.Functions.FechaHoraMySQL(mFechaSeleccionada, True), True)
+            Using mPolizas As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID, PolizaAfectacionFecha, PolizaFechaContable, PolizaAfectacionTipo, Saldo FROM cfdfolio WHERE RefTipo = " & CStr(52) & " AND PolizaTipo = " & CStr(CByte(mTipoFolio)) & " AND Empresa = " & CStr(Empresa) & " AND PolizaTipo IN " & mTiposPoliza & " AND PolizaFecha >= " & AppGlobals.Functions.FechaHoraMySQL(mFechaSeleccionada, True) & " AND PolizaFecha <= " & AppGlobals.Functions.FechaHoraMySQL(mFechaFin, True) & " AND Status>0 AND IngresoTipo = " & CStr(dcEstatusIngresoPoliza.Adelanto) & " AND PolizaFechaContable < " & AppGlobals.Functions.FechaHoraMySQL(mFechaSeleccionada, True), True)
                 CompletarPolizasTXT(mPolizas, mSb, 2)
             End Using
         End If
-        Using mPolizas As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID FROM cfdfolio WHERE RefTipo = " & CStr(52) & " AND PolizaTipo = " & CStr(CByte(mTipoFolio)) & " AND Empresa = " & CStr(Empresa) & " AND PolizaTipo IN " & mTiposPoliza & " AND Status>0 AND PolizaFecha >= " & AppGlobals.Functions.FechaHoraMySQL(mFechaSeleccionada, True) & " AND PolizaFecha <= " & AppGlobals.Functions.FechaHoraMySQL(mFechaFin, True), True)
+        Using mPolizas As DataTable = AppGlobals.Connection.Consultar("SELECT ID, PolizaTipo, PolizaIndice, PolizaSubIndice, PolizaFecha, CuentaCXP, CuentaCXPCargo, PolizaTotal, UUID, EstatusSAT, TimbreSelloCFD, FolioFiscal, RefTipo, RefID, PolizaAfectacionFecha, PolizaFechaContable, PolizaAfectacionTipo, Saldo FROM cfdfolio WHERE RefTipo = " & CStr(52) & " AND PolizaTipo = " & CStr(CByte(mTipoFolio)) & " AND Empresa = " & CStr(Empresa) & " AND PolizaTipo IN " & mTiposPoliza & " AND Status>0 AND PolizaFecha >= " & AppGlobals.Functions.FechaHoraMySQL(mFechaSeleccionada, True) & " AND PolizaFecha <= " & AppGlobals.Functions.FechaHoraMySQL(mFechaFin, True), True)
             If mPolizas.Rows.Count = 0 Then
                 MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "No hay registros en el periodo seleccionado", 1, String.Empty), MsgBoxStyle.Information, "Aviso")
                 Exit Sub
