@@ -545,14 +545,14 @@ Partial Public Class frm_rLaborVenta
 		' Runs only after every row has been placed in its group.
 		ClearFilters(False)
 
-		' A count of 0 is skipped, which avoids dividing by zero. CLng rounds quantity and
-		' amount to whole numbers before dividing, and / returns a Double. For example, 10.6
-		' over 2 rows gives 11 / 2 = 5.5.
+		' A count of 0 is skipped, which avoids dividing by zero. Quantity and amount are
+		' divided as Decimal values, keeping their fractions. For example, 10.6 over 2 rows
+		' gives 5.3.
 		For Each gridRow As DataGridViewRow In GetDataGridView().Rows
 			If CLng(gridRow.Cells(StringTable.GetString(-943711212)).Value) > 0 Then
 				With gridRow.Cells
-					.Item(StringTable.GetString(-943540179)).Value = CLng(gridRow.Cells(StringTable.GetString(-943539922)).Value) / CLng(gridRow.Cells(StringTable.GetString(-943711212)).Value)
-					.Item(StringTable.GetString(-943540176)).Value = CLng(gridRow.Cells(StringTable.GetString(-943539821)).Value) / CLng(gridRow.Cells(StringTable.GetString(-943711212)).Value)
+					.Item(StringTable.GetString(-943540179)).Value = CDec(gridRow.Cells(StringTable.GetString(-943539922)).Value) / CLng(gridRow.Cells(StringTable.GetString(-943711212)).Value)
+					.Item(StringTable.GetString(-943540176)).Value = CDec(gridRow.Cells(StringTable.GetString(-943539821)).Value) / CLng(gridRow.Cells(StringTable.GetString(-943711212)).Value)
 					' This cell is replaced by its own value divided by the count, so running
 					' the loop twice would divide it twice.
 					.Item(StringTable.GetString(-943585003)).Value = CLng(gridRow.Cells(StringTable.GetString(-943585003)).Value) / CLng(gridRow.Cells(StringTable.GetString(-943711212)).Value)
