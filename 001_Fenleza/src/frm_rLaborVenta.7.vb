@@ -108,6 +108,7 @@ Partial Public Class frm_rLaborVenta
         ' Reuses a window that is still open, restoring it if minimized, instead of opening a
         ' second one.
         If Not _toolsForm Is Nothing AndAlso Not _toolsForm.IsDisposed Then
+            _toolsForm.Listado(StringTable.GetString(-943686942)) = grid
             _toolsForm.WindowState = FormWindowState.Normal
             _toolsForm.Activate()
             _toolsForm.Show()
