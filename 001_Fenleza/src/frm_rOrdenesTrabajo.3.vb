@@ -149,7 +149,7 @@ Partial Public Class frm_rOrdenesTrabajo
         Me.ListaAcciones.Dispose()
         Me.ListaNotas.Dispose()
         Me.ListaHistorial.Dispose()
-        Me.ListaNotas.Dispose()
+        Me.ListaTerciaria.Dispose()
         Me.ListaFases.Dispose()
         Me.ListaEstados.Dispose()
         Me.ListaPersonal = Nothing
