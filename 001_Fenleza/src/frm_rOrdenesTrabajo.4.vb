@@ -400,7 +400,7 @@ Partial Public Class frm_rOrdenesTrabajo
                         If Not idrServicio.IsNull(StringDecoder.GetString(-943531561)) Then
                             lstrDetalleCaida = CStr(idrServicio(StringDecoder.GetString(-943531561)))
                         Else
-                            lstrError = AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 41)
+                            lstrDetalleCaida = AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 41)
                         End If
                     End If
                     If Not idrServicio.IsNull(StringDecoder.GetString(-943531523)) Then
@@ -697,12 +697,6 @@ Partial Public Class frm_rOrdenesTrabajo
                                     .Item(StringDecoder.GetString(-943631112)).Tag = 0
                                 End If
                             End If
-                            ' Only a schedule loaded for this order is released here. The
-                            ' shared schedule is still needed by later rows and is released at
-                            ' the end of the method.
-                            If Not idrServicio.IsNull(StringDecoder.GetString(-943631258)) AndAlso CByte(idrServicio(StringDecoder.GetString(-943631258))) = 1 Then
-                                Call AppGlobals.Functions.TerminarHorariosHabil(lcolHorario)
-                            End If
                             ' When this column is not positive, the service time is forced to
                             ' 0. The order then adds nothing to the group's service sum, but
                             ' it still raises the group's count by one.
@@ -798,6 +792,12 @@ Partial Public Class frm_rOrdenesTrabajo
                                 Next
                                 .Item(StringDecoder.GetString(-943531271)).Value = llngTiempoLineas
                                 .Item(StringDecoder.GetString(-943531271)).Tag = 1
+                            End If
+                            ' Only a schedule loaded for this order is released here. The
+                            ' shared schedule is still needed by later rows and is released at
+                            ' the end of the method.
+                            If Not idrServicio.IsNull(StringDecoder.GetString(-943631258)) AndAlso CByte(idrServicio(StringDecoder.GetString(-943631258))) = 1 Then
+                                Call AppGlobals.Functions.TerminarHorariosHabil(lcolHorario)
                             End If
                             .Item(StringDecoder.GetString(-943531762)).Value = lstrEncargado
                             If _showExtraColumns Then
@@ -896,13 +896,13 @@ Partial Public Class frm_rOrdenesTrabajo
                         If CByte(.Item(StringDecoder.GetString(-943631170)).Tag) = 1 Or irwTotalFiltro.Index = lcelTotal.Filtro.RowCount - 1 Then
                             .Item(StringDecoder.GetString(-943631170)).Value = AppGlobals.Functions.Formato(CDec(Val(.Item(StringDecoder.GetString(-943631170)).Value)) / 60 / 60, tvTipoCampo.tvDecimal, 2, True, False)
                         End If
-                        If CByte(.Item(StringDecoder.GetString(-943531271)).Tag) = 1 Then
+                        If CByte(.Item(StringDecoder.GetString(-943531271)).Tag) = 1 Or irwTotalFiltro.Index = lcelTotal.Filtro.RowCount - 1 Then
                             .Item(StringDecoder.GetString(-943531271)).Value = AppGlobals.Functions.Formato(CDec(Val(.Item(StringDecoder.GetString(-943531271)).Value)) / 60 / 60, tvTipoCampo.tvDecimal, 2, True, False)
                         End If
-                        If CByte(.Item(StringDecoder.GetString(-943583506)).Tag) = 1 Then
+                        If CByte(.Item(StringDecoder.GetString(-943583506)).Tag) = 1 Or irwTotalFiltro.Index = lcelTotal.Filtro.RowCount - 1 Then
                             .Item(StringDecoder.GetString(-943583506)).Value = AppGlobals.Functions.Formato(CDec(Val(.Item(StringDecoder.GetString(-943583506)).Value)) / 60 / 60, tvTipoCampo.tvDecimal, 2, True, False)
                         End If
-                        If CByte(.Item(StringDecoder.GetString(-943561507)).Tag) = 1 Then
+                        If CByte(.Item(StringDecoder.GetString(-943561507)).Tag) = 1 Or irwTotalFiltro.Index = lcelTotal.Filtro.RowCount - 1 Then
                             .Item(StringDecoder.GetString(-943561507)).Value = AppGlobals.Functions.Formato(CDec(Val(.Item(StringDecoder.GetString(-943561507)).Value)) / 60 / 60, tvTipoCampo.tvDecimal, 2, True, False)
                         End If
                     End If
@@ -941,6 +941,7 @@ Partial Public Class frm_rOrdenesTrabajo
                     .Item(StringDecoder.GetString(-943631170)).Value = AppGlobals.Functions.Formato(CDec(Val(.Item(StringDecoder.GetString(-943631170)).Value)) / 60 / 60, tvTipoCampo.tvDecimal, 2, True, False)
                     .Item(StringDecoder.GetString(-943631112)).Value = AppGlobals.Functions.Formato(CDec(Val(.Item(StringDecoder.GetString(-943631112)).Value)) / 60 / 60, tvTipoCampo.tvDecimal, 2, True, False)
                     .Item(StringDecoder.GetString(-943531271)).Value = AppGlobals.Functions.Formato(CDec(Val(.Item(StringDecoder.GetString(-943531271)).Value)) / 60 / 60, tvTipoCampo.tvDecimal, 2, True, False)
+                    .Item(StringDecoder.GetString(-943583506)).Value = AppGlobals.Functions.Formato(CDec(Val(.Item(StringDecoder.GetString(-943583506)).Value)) / 60 / 60, tvTipoCampo.tvDecimal, 2, True, False)
                     .Item(StringDecoder.GetString(-943561507)).Value = AppGlobals.Functions.Formato(CDec(Val(.Item(StringDecoder.GetString(-943561507)).Value)) / 60 / 60, tvTipoCampo.tvDecimal, 2, True, False)
                 End If
             End With
