@@ -328,9 +328,11 @@ Partial Public Class frm_rOrdenesTrabajo
 
             End If
 
-            ' The start is overwritten on every call, while the end only moves later. Example:
-            ' spans 08:00–10:00 then 09:00–09:30 leave 09:00–10:00.
-            entrada.StartTime = inicio
+            ' The start only moves earlier, while the end only moves later. Example:
+            ' spans 08:00–10:00 then 09:00–09:30 leave 08:00–10:00.
+            If entrada.StartTime = Date.MinValue OrElse inicio < entrada.StartTime Then
+                entrada.StartTime = inicio
+            End If
 
             If entrada.EndTime < fin Then
                 entrada.EndTime = fin
