@@ -935,7 +935,11 @@ Partial Public Class frm_rRendimientoPartes
         ' rounds half to even, so a total of 2.5 divides as 2.
         For Each mFilaTotal As DataGridViewRow In Me.GridResultados.Rows
             With mFilaTotal.Cells
-                .Item(StringDecoder.GetString(-943522488)).Value = CDec(.Item(StringDecoder.GetString(-943524540)).Value) / CDec(.Item(StringDecoder.GetString(-943522488)).Tag)
+                If CDec(.Item(StringDecoder.GetString(-943522488)).Tag) <> 0 Then
+                    .Item(StringDecoder.GetString(-943522488)).Value = CDec(.Item(StringDecoder.GetString(-943524540)).Value) / CDec(.Item(StringDecoder.GetString(-943522488)).Tag)
+                Else
+                    .Item(StringDecoder.GetString(-943522488)).Value = 0
+                End If
                 mCantidad = CInt(mFilaTotal.Cells(StringDecoder.GetString(-943524540)).Value)
                 If mCantidad > 0 Then
                     mFilaTotal.Cells(StringDecoder.GetString(-943634641)).Value = CDec(mFilaTotal.Cells(StringDecoder.GetString(-943678907)).Value) / mCantidad
