@@ -722,7 +722,7 @@ Public Class frm_rRutaTrabajo
         wbJava.BringToFront()
 
         Using mStream As New IO.BinaryReader(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(StringDecoder.GetString(-943674526)), System.Text.Encoding.UTF8)
-            Dim Longitud As Long = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(StringDecoder.GetString(-943674526)).Length
+            Dim Longitud As Long = mStream.BaseStream.Length
             ' The buffer is sized from the resource length, and CInt limits that length to Integer
             ' range.
             Dim bytes(CInt(Longitud) - 1) As Byte
