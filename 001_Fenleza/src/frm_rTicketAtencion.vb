@@ -260,6 +260,7 @@ Public Class frm_rTicketAtencion
         frmPerfil.QuitarEventos(Me.PeriodOptionsPanel)
         frmPerfil.QuitarEventos(Me.RangeOptionsPanel)
         frmPerfil.QuitarEventos(Me.CustomerOptionsPanel)
+        frmPerfil.QuitarEventos(Me.CheckOptionsPanel)
         RemoveHandler frmPerfil.GeneralHabilitado, AddressOf Me.GeneralHabilitado
         RemoveHandler frmPerfil.CambiarReporte, AddressOf CambiarReporte
         RemoveHandler frmPerfil.Modificado, AddressOf PerfilModificado
@@ -318,7 +319,7 @@ Public Class frm_rTicketAtencion
 
     Private Sub ClimpiarFiltro()
         OcultarVálvula(True)
-        Dim mPeriodo As Integer = CInt(frmPerfil.LeerValor(StringDecoder.GetString(-943572923), 1))
+        Dim mPeriodo As Integer = CInt(frmPerfil.LeerValor(StringDecoder.GetString(-943572923), 2))
         Dim mEvaluacion As Integer = CInt(frmPerfil.LeerValor(StringDecoder.GetString(-943585778), 1))
         Dim mOpcionCliente As Integer = CInt(frmPerfil.LeerValor(StringDecoder.GetString(-943585393), 1))
         Dim mAtendida As Byte = CByte(frmPerfil.LeerValor(StringDecoder.GetString(-943559491), 0))
