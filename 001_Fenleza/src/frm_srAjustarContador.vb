@@ -116,7 +116,7 @@ Partial Public Class frm_srAjustarContador
         End If
 
         'Actualizar contador
-        AppGlobals.Connection.Ejecutar("UPDATE srCatContador SET lectanterior = lectactual", False)
+        AppGlobals.Connection.Ejecutar("UPDATE srCatContador SET lectanterior = lectactual WHERE idsrcontador = " & CStr(mlngIdSrContador), False)
 
         ' Guardar below takes the same "Aceptar" key passed to this query, which ties the edited
         ' row to the save.
