@@ -22,7 +22,7 @@ Public Class frm_srCondicionContrato
     ''' pIndiceContrato to load the contract's status.
     ''' </summary>
     Public Overrides Sub Cargar(ByVal mIndice As Long, ByVal mEmpresa As Long, ByVal mIndiceCliente As Long, ByVal mIndiceContrato As Long, ByVal Opcion3 As Long, ByVal Opcion4 As Long, ByVal mTipoObjetoPropietario As DrataLor.Estructuras.dcTipoObjeto, ByVal mLineaFlujoTrabajo As DrataLor.clsLineaFlujoTrabajo)
-        Call MyBase.Cargar(mIndice, mEmpresa, mIndiceCliente, pIndiceContrato, Opcion3, Opcion4, mTipoObjetoPropietario, mLineaFlujoTrabajo)
+        Call MyBase.Cargar(mIndice, mEmpresa, mIndiceCliente, mIndiceContrato, Opcion3, Opcion4, mTipoObjetoPropietario, mLineaFlujoTrabajo)
         pIndiceCliente = mIndiceCliente
         pIndiceContrato = mIndiceContrato
 
@@ -252,13 +252,19 @@ Public Class frm_srCondicionContrato
         ' -- Transacción .... 
         AppGlobals.Connection.Ejecutar("BEGIN TRAN", False)
 
-        If Not GuardarFicha(1) Then
+        Try
+            If Not GuardarFicha(1) Then
+                AppGlobals.Connection.Ejecutar("ROLLBACK TRAN", False)
+                Espera_Guardar(False)
+                Return False
+            End If
+
+            AppGlobals.Connection.Ejecutar("COMMIT TRAN", False)
+        Catch
             AppGlobals.Connection.Ejecutar("ROLLBACK TRAN", False)
             Espera_Guardar(False)
-            Return False
-        End If
-
-        AppGlobals.Connection.Ejecutar("COMMIT TRAN", False)
+            Throw
+        End Try
 
         Espera_Guardar(False)
 
