@@ -173,7 +173,6 @@ Public Class frm_srContrato
                             Case 2
                                 fPaso1 = DateAdd(DateInterval.WeekOfYear, 1, fPaso1)
                             Case 3
-                                fPaso1 = DateAdd(DateInterval.Month, 1, fPaso1)
                                 fPaso1 = DateAdd(DateInterval.Day, 15, fPaso1)
                             Case 4
                                 fPaso1 = DateAdd(DateInterval.Month, CInt(dr.Item(StringDecoder.GetString(-943715327))), fPaso1)
@@ -645,9 +644,8 @@ Public Class frm_srContrato
             Next
             Functions.TerminarProgreso()
 
-            mForma.Dispose()
-
         End If
+        mForma.Dispose()
         Return True
     End Function
     ''' <summary>
@@ -816,11 +814,14 @@ Public Class frm_srContrato
         Click_Personal(CType(sender, Button).Name)
     End Sub
     Protected Overrides Sub Texto_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim DuracionEditada As Boolean = CType(sender, TextBox).Modified
         MyBase.Texto_LostFocus(sender, e)
         With CType(sender, TextBox)
             Select Case .Name
                 Case "txtDuracion"
-                    ModificarVigencia()
+                    If DuracionEditada Then ModificarVigencia()
+                    ' The rewritten day count is not the user's entry.
+                    .Modified = False
 
             End Select
         End With
