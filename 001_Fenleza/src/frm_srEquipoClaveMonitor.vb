@@ -125,9 +125,9 @@ Public Class frm_srEquipoClaveMonitor
         If HayDatos Then
             'MPV410-861 10/08/2017
             'SOBREESCRIBIR MONITOR DEL EQUIPO
-            AppGlobals.Connection.Ejecutar("DELETE Sr_Monitor_Equipo WHERE IdTipoMonitor = " & accIDMonitor, False)
+            AppGlobals.Connection.Ejecutar("DELETE Sr_Monitor_Equipo WHERE IdMonitor = " & IdDato & " AND IdEquipo = " & accIDEquipo, False)
             AppGlobals.Connection.Ejecutar("INSERT INTO Sr_Monitor_Equipo (IdMonitor, IdEquipo)" & _
-                        " SELECT " & accIDMonitor & ", " & IdDato, False)
+                        " SELECT " & accIDMonitor & ", " & accIDEquipo, False)
 
             'Llama a la sobrecarga para recargar la grilla desde el formulario que quedo seleccionado
             accClase.ReloadRows(False)
@@ -139,7 +139,7 @@ Public Class frm_srEquipoClaveMonitor
     End Sub
 
     Private Sub DatosVariables()
-        Const SqlPlanta As String = "Select NombreMonitor, DireccionMonitor, Monitor.IdMonitor From Monitor Where Monitor.IdMonitor = "
+        Const SqlPlanta As String = "Select NombreMonitor, DireccionMonitor, Monitor.IdMonitor, Monitor.IdTipoMonitor From Monitor Where Monitor.IdMonitor = "
         Dim FilaPlanta As DataRow
 
         ' Expects a matching row; an empty result makes Rows(0) throw.
