@@ -126,9 +126,9 @@ Partial Public Class frm_srReiniciarContador
         For Each ln As objCaptura.Captura.capLinea In Me.CapturaLineas.Lineas
             Select Case CByte(ln.Valor("SEL"))
                 Case 1
-                    ' CLng uses banker's rounding, so a new level of 0.4 or 0.5 becomes 0 and is
-                    ' rejected, while 1.5 becomes 2 and passes.
-                    If CLng(ln.Valor("NIVELNUEVO")) = 0 Then
+                    ' The new level is compared as a Decimal, so only a level of exactly 0 is
+                    ' rejected.
+                    If CDec(ln.Valor("NIVELNUEVO")) = 0D Then
                         Call MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "Mensajes", 9, String.Empty), MsgBoxStyle.Information, "Clave 40")
                         Return False
                     End If
@@ -222,9 +222,9 @@ Partial Public Class frm_srReiniciarContador
                             AppGlobals.Connection.ValoresPredeterminados(dt, row)
 
                             row("lngIDRegistro") = mlID
-                            row("lngIDContador") = 0
+                            row("lngIDContador") = ln.ID
                             row("lngIDLinea") = 0
-                            row("lngIDEntidad") = ln.ID
+                            row("lngIDEntidad") = mlIDEntidad
                             row("dteFecha") = CDate(dtpFechaHora.Tag)
                             ' dteFecha keeps the chosen time, while dteFechaSistema keeps only the
                             ' date. For example, 14:30 on a given day is stored with the time in
