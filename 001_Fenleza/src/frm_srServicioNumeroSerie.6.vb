@@ -134,12 +134,18 @@ Partial Public Class frm_srServicioNumeroSerie
         If seleccion.Count = 0 Then Exit Sub
 
         AppGlobals.LastMsgBoxResult = MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943717423), 1, String.Empty), vbYesNo Or vbQuestion, StringDecoder.GetString(-943712925))
-        If AppGlobals.LastMsgBoxResult = vbNo Then Exit Sub
+        If AppGlobals.LastMsgBoxResult = vbNo Then
+            DisposeSelection(seleccion)
+            Exit Sub
+        End If
 
         Dim cancelado As Boolean = False
         AppGlobals.General.SeleccionGeneral(AddressOf Me.GeneralHabilitado, 0, Me.Empresa, 0, 0, AddressOf OnItemsSelected, True, 5, String.Empty, seleccion, 0, cancelado, String.Empty, StringDecoder.GetString(-943518318), Me.FindForm, Nothing, False)
 
-        If cancelado Then Exit Sub
+        If cancelado Then
+            DisposeSelection(seleccion)
+            Exit Sub
+        End If
 
         ' Collection is 1-based, so Item(Count) is the last element. Removing from the end keeps
         ' the remaining indexes valid while each celValores is disposed.
@@ -150,6 +156,13 @@ Partial Public Class frm_srServicioNumeroSerie
             seleccion.Remove(seleccion.Count)
         Loop
 
+    End Sub
+
+    Private Sub DisposeSelection(ByVal seleccion As Collection)
+        Do While seleccion.Count > 0
+            CType(seleccion.Item(seleccion.Count), celValores).Dispose()
+            seleccion.Remove(seleccion.Count)
+        Loop
     End Sub
 
     Private Sub OpenEventRecord(ByVal indiceRegistro As Long, ByVal tipo As Integer, ByVal conexion As clsConexion)
