@@ -339,13 +339,13 @@ Public Class frm_srTomaLectura
 
                         '003 Buscar si existe el folio
                         Using tablaFolio As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943643968) & linea.Adicional(StringTable.GetString(-943692287)), True)
-                            ' When no folio row is found, indiceFolio keeps the value from the
-                            ' previous line in this loop, or 0 on the first line, because it is
-                            ' declared outside the loop.
+                            ' When no folio row is found, indiceFolio is set to 0 for this line.
                             If tablaFolio.Rows.Count > 0 Then
                                 filaFolio = tablaFolio.Rows(0)
                                 indiceFolio = CLng(filaFolio.Item(StringTable.GetString(-943717558)))
                                 filaFolio = Nothing
+                            Else
+                                indiceFolio = 0
                             End If
                         End Using
 
@@ -895,7 +895,7 @@ Public Class frm_srTomaLectura
                         linea.Adicional(StringTable.GetString(-943579036)) = CLng(fila.Item(StringTable.GetString(-943508272)))
                     End If
                     linea.Valor(StringTable.GetString(-943692235)) = fila.Item(StringTable.GetString(-943715876))
-                    linea.Adicional(StringTable.GetString(-943628824)) = CLng(fila.Item(StringTable.GetString(-943689321)))
+                    linea.Adicional(StringTable.GetString(-943692235)) = CLng(fila.Item(StringTable.GetString(-943689321)))
 
                     sinPendientes = False
                 End If
