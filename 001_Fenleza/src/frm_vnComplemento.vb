@@ -455,7 +455,7 @@ Public Class frm_vnComplemento
 
         If (_tipoComplemento.ExisteTipoComplemento(DrataLor.Estructuras.dcTipoComplemento.RetencionIVA6)) Then
             'Retenciones de IVA 6%
-            If (RetentionItems.Items.Count = 0 OrElse RetentionItems.SelectedItems.Count = 0) Then
+            If (RetentionItems.Items.Count = 0 OrElse RetentionItems.CheckedItems.Count = 0) Then
                 ShowInvalidValuesMessage()
 
                 Exit Sub
@@ -611,7 +611,7 @@ Public Class frm_vnComplemento
                 .DarFoco(ComplementTypes, False)
             End With
 
-            ComplementTypes.SelectedIndex = 0
+            If (ComplementTypes.Items.Count > 0) Then ComplementTypes.SelectedIndex = 0
             _isActivated = True
         End If
     End Sub
