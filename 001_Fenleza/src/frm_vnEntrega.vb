@@ -190,11 +190,9 @@ Public Class frm_vnEntrega
                             FechaButton.Text = AppGlobals.Functions.Formato(Now, tvTipoCampo.FechaHoraMinutos, 0, True, False)
                             FechaMinima = CDate(e(StringTable.GetString(-943706937)))
                             FechaOrigen = CDate(e(StringTable.GetString(-943685829)))
-                            ' Now.Date is midnight, so a minimum later today takes the else
-                            ' branch. For example, a minimum of 15:00 today gives a maximum of
-                            ' 16:00 today, even at 17:00. When today is after the minimum's date,
-                            ' the maximum is the current time.
-                            If Now.Date >= FechaMinima Then
+                            ' When the current time is at or after the minimum, the maximum is
+                            ' the current time. Otherwise it is one hour after the minimum.
+                            If Now >= FechaMinima Then
                                 FechaMaxima = Now
                             Else
                                 FechaMaxima = CDate(e(StringTable.GetString(-943706937))).AddHours(1)
@@ -457,8 +455,9 @@ Public Class frm_vnEntrega
                     fila = Nothing
                 End Using
 
-                ' This appends a row linking the document to its source type and index each time
-                ' this point is reached. There is no check on Nuevo.
+                ' This appends a row linking the document to its source type and index on the
+                ' first save only.
+                If Nuevo Then
                 Using tabla As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943506208), StringTable.GetString(-943681577), False, True)
                     Dim fila As DataRow = tabla.NewRow
 
@@ -475,6 +474,7 @@ Public Class frm_vnEntrega
                 ' This runs after Indice is known, because the workflow step and the link
                 ' statement both use it.
                 AvanzarFlujoTrabajo()
+                End If
 
                 AppGlobals.Connection.Ejecutar(StringTable.GetString(-943505658) & IndiceDocumentoOrigen & StringTable.GetString(-943703518), False)
 
@@ -736,7 +736,7 @@ Public Class frm_vnEntrega
     Private Sub FechaSeleccionada(ByVal mFecha As Date, ByVal mCancelado As Boolean, ByVal mOpcion As Integer)
         If mCancelado Then Exit Sub
         FechaButton.Tag = mFecha
-        FechaButton.Text = AppGlobals.Functions.Formato(mFecha, tvTipoCampo.Fecha, 0, True, False)
+        FechaButton.Text = AppGlobals.Functions.Formato(mFecha, tvTipoCampo.FechaHoraMinutos, 0, True, False)
         PersonalControl.DarFoco(False)
     End Sub
 
