@@ -245,6 +245,7 @@ Public Class frm_vnPaqueteria
         If RatesGrid.SelectedRows.Count = 0 Then Exit Sub
         ' Header clicks arrive with RowIndex -1.
         If e.RowIndex < 0 Then Exit Sub
+        If e.ColumnIndex < 0 Then Exit Sub
 
         Dim selectedRow As DataGridViewRow = RatesGrid.Rows(e.RowIndex)
         Select Case RatesGrid.Columns(e.ColumnIndex).Name
@@ -278,6 +279,7 @@ Public Class frm_vnPaqueteria
                     End If
 
                     Dim record As DataRow
+                    Dim batchCode As Long
 
                     'registrar en la base de datos
                     Dim tableName As String = "GUIA" & Format(Int(Now.Month / 3), "00") & Now.Year
@@ -293,6 +295,7 @@ Public Class frm_vnPaqueteria
 
                     ' Everything until the switch back to zFenlezaTB below runs in the Fenleza
                     ' database context.
+                    Try
                     AppGlobals.Connection.Ejecutar("use Fenleza", False)
 
                     '<summary>
@@ -318,16 +321,16 @@ Public Class frm_vnPaqueteria
                         record("propietarioUsuario") = AppGlobals.Connection.IndiceUsuario
                         AppGlobals.Connection.Guardar("paqueterialoteguias", True)
 
-                        ' The batch code is read back after saving. The chunk query below and
-                        ' every later copy in this loop use this value, not the one passed to
-                        ' LoadPackageData.
-                        _batchId = record("pqgulotecodigo")
+                        ' The batch code is read back after saving. The chunk query below uses
+                        ' this value; every copy keeps the order passed to LoadPackageData.
+                        batchCode = CLng(record("pqgulotecodigo"))
                     End Using
 
-                    Using chunks As DataTable = AppGlobals.Connection.Consultar("select * from " & tableName & " with(NOLOCK) WHERE loteguiaPedido = " & _batchId, "paqueterialoteguias", True, True)
+                    Using chunks As DataTable = AppGlobals.Connection.Consultar("select * from " & tableName & " with(NOLOCK) WHERE pqgulotecodigo = " & batchCode, "paqueterialoteguias", True, True)
                         Using stream As New MemoryStream(label.guia)
                             Dim buffer(-1) As Byte
                             Dim chunkSize As Integer
+                            Dim chunkIndex As Integer = 0
 
                             ' The label PDF is stored in pieces of at most 1,000,000 bytes. For
                             ' example, 2,500,000 bytes becomes three rows of 1,000,000, 1,000,000
@@ -349,29 +352,34 @@ Public Class frm_vnPaqueteria
                                 '<summary>
                                 'C - crear fila 
                                 '</summary>
-                                If i <= chunks.Rows.Count - 1 Then
+                                If chunkIndex <= chunks.Rows.Count - 1 Then
                                     ' Rows already returned for this batch are overwritten in
                                     ' place. Past the end of them, new rows are appended.
-                                    record = chunks.Rows(i)
+                                    record = chunks.Rows(chunkIndex)
                                 Else
                                     record = chunks.NewRow
                                     chunks.Rows.Add(record)
                                 End If
 
-                                record("pqgulotecodigo") = _batchId
+                                record("pqgulotecodigo") = batchCode
                                 record("pqgubytes") = buffer
                                 record("pqgutamano") = buffer.Length
-                                record("consecutivo") = i
+                                record("consecutivo") = chunkIndex + 1
 
                                 AppGlobals.Connection.Guardar("paqueterialoteguias", False)
-                                i += 1
+                                chunkIndex += 1
                             Next
                         End Using
 
                         AppGlobals.Connection.Guardar("paqueterialoteguias", True)
                     End Using
 
-                    AppGlobals.Connection.Ejecutar("use zFenlezaTB", False)
+                    Catch
+                        AppGlobals.SetFormBusy(Me, False, busyState, String.Empty)
+                        Throw
+                    Finally
+                        AppGlobals.Connection.Ejecutar("use zFenlezaTB", False)
+                    End Try
 
                     ShowLabel(label.guia)
                 Next
@@ -389,9 +397,11 @@ Public Class frm_vnPaqueteria
 
         Try
             ' The extension is changed to .PDF so the shell opens the file with the PDF handler.
-            Dim tempFile As String = My.Computer.FileSystem.GetTempFileName.Replace(".tmp", ".PDF")
+            Dim baseFile As String = My.Computer.FileSystem.GetTempFileName
+            Dim tempFile As String = baseFile.Replace(".tmp", ".PDF")
             Dim startInfo As ProcessStartInfo
 
+            File.Delete(baseFile)
             File.WriteAllBytes(tempFile, data)
 
             startInfo = New ProcessStartInfo
