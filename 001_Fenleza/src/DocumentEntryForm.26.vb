@@ -232,10 +232,13 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
             If oPartida.TipoProducto = Estructuras.dcTipoObjeto.Paquete Then
                 ' Bundles are grouped by product and warehouse; only the first line for each
-                ' key is kept, and the quantities of later lines with the same key are not
-                ' added.
+                ' key is kept, and the quantities of later lines with the same key are added
+                ' to it.
                 sLlave = oPartida.IndiceProducto & StringDecoder.GetString(-943716936) & oPartida.IndiceAlmacen
-                If cCon.Contains(sLlave) Then Continue For
+                If cCon.Contains(sLlave) Then
+                    CType(cCon.Item(sLlave), Estructuras.celPartida).CantidadMaxima += CDec(cPartida.Valor(StringDecoder.GetString(-943707827)))
+                    Continue For
+                End If
 
                 oPartidaB = New Estructuras.celPartida
                 With oPartidaB

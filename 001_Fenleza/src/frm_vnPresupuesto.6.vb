@@ -412,7 +412,7 @@ EncontroLlave:
                 If clPartida.TipoProducto = dcTipoObjeto.Inventario Then
                     tlLlave = clPartida.IndiceProducto & StringDecoder.GetString(-943716936) & clPartida.IndiceAlmacen
                     ' Only the first line for each product and warehouse pair is kept. Later lines
-                    ' with the same key are skipped and add nothing to CantidadMaxima.
+                    ' with the same key add their quantity to CantidadMaxima.
                     If Not colPartidas.Contains(tlLlave) Then
                         Dim clNueva As New celPartida
                         clNueva.IndiceProducto = clPartida.IndiceProducto
@@ -424,6 +424,8 @@ EncontroLlave:
                         clNueva.IndicePartida = glLinea.ID
                         clNueva.MetodoCosteo = clPartida.MetodoCosteo
                         colPartidas.Add(clNueva, tlLlave)
+                    Else
+                        CType(colPartidas.Item(tlLlave), celPartida).CantidadMaxima += CDec(glLinea.Valor(StringDecoder.GetString(-943707827)))
                     End If
                 End If
             End If
