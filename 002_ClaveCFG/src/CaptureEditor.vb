@@ -223,7 +223,7 @@ Public NotInheritable Class CaptureEditor
                     Else
                         drRelacion = drRelaciones(0)
                     End If
-                    drRelacion(StringResolver.Decode(-2072623181)) = oLinea.Index + 1
+                    drRelacion(StringResolver.Decode(-2072623181)) = oElemento.Index + 1
                     drRelacion(StringResolver.Decode(-2072623977)) = 1
                     If sElementos.Length > 0 Then
                         sElementos &= StringResolver.Decode(-2072620160)
@@ -381,9 +381,9 @@ Public NotInheritable Class CaptureEditor
                 If oLinea.Index = 1 Then
                     oLinea.Valor(StringResolver.Decode(-2072641215)) = 0D
                 Else
-                    ' The line above's end plus 0.000001 gives the next start, so adjacent ranges
-                    ' never share a value.
-                    oLinea.Valor(StringResolver.Decode(-2072641215)) = CDec(sender.Valor(StringResolver.Decode(-2072595787), oLinea.Index - 1)) + 0.000001D
+                    ' The line above's end plus 0.000001, capped at 100, gives the next start, so
+                    ' adjacent ranges below the cap never share a value.
+                    oLinea.Valor(StringResolver.Decode(-2072641215)) = Math.Min(CDec(sender.Valor(StringResolver.Decode(-2072595787), oLinea.Index - 1)) + 0.000001D, 100D)
                 End If
             Next
         End If
