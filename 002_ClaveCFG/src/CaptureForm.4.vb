@@ -269,6 +269,7 @@ Partial Friend NotInheritable Class CaptureForm
             GetPersonnelBox().Text = FormManager.Variables.MostrarSistema(StringResolver.Decode(-2072616734), 16)
             GetCatalogPicker().CodigoFiscal = String.Empty
             GetSecondCatalogPicker().CodigoFiscal = String.Empty
+            _forceEnabled = False
         Else
             Using tabla As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072546489) & CStr(_endTicks), True)
                 ' Rows(0) assumes the query returns at least one row. An empty result throws here.
@@ -301,9 +302,9 @@ Partial Friend NotInheritable Class CaptureForm
                         End If
                     End If
 
-                    ' _forceEnabled is assigned only when a stored record is loaded. For a new
-                    ' record (_endTicks = 0) it keeps whatever value it had from the previous
-                    ' LoadRecord, and that value decides the hiding at the end of this method.
+                    ' _forceEnabled is read from the stored record here. For a new record
+                    ' (_endTicks = 0) it is set to False, and that value decides the hiding at the
+                    ' end of this method.
                     _forceEnabled = (CByte(.Item(StringResolver.Decode(-2072637979))) = 1)
 
                     ' The series text is read only when the connection uses the special series.
