@@ -155,6 +155,7 @@ Partial Friend NotInheritable Class CaptureForm
 
             Case 122
 
+                If GetRecordGrid().SelectedRows.Count = 0 Then Exit Sub
                 Dim lin As CaptureGrid = GetRecordGrid().SelectedRows(0).Tag
 
                 With GetPendingCapture()
@@ -484,7 +485,7 @@ Partial Friend NotInheritable Class CaptureForm
                 FormManager.Functions.SubirElemento(GetTeam1PossessionList())
 
             Case 15
-                FormManager.Functions.SubirElemento(GetTeam2ProgressionList())
+                FormManager.Functions.SubirElemento(GetTeam2SupportList())
 
             Case 22
 
@@ -541,7 +542,7 @@ Partial Friend NotInheritable Class CaptureForm
 
             Case 15
 
-                FormManager.Functions.BajarElemento(GetTeam2ProgressionList())
+                FormManager.Functions.BajarElemento(GetTeam2SupportList())
 
             Case 22
 
