@@ -31,7 +31,7 @@ Public NotInheritable Class ClientUpdateForm
                                 .ProductBuildPart.ToString & "." & .ProductPrivatePart.ToString
         End With
 
-        With oVer
+        With oVerL
             SecondVersionLabel.Text = .ProductMajorPart.ToString & "." & .ProductMinorPart.ToString & "." & _
                                 .ProductBuildPart.ToString & "." & .ProductPrivatePart.ToString
         End With
@@ -207,7 +207,7 @@ Public NotInheritable Class ClientUpdateForm
                 FormManager.Functions.MostrarMensajeAvance(FormManager.Languages.MensajePantallaReferencia(Me.GetFormKey(), StringResolver.Decode(-2072613175), 5, String.Empty))
                 For Each cInstruccion In vsInstrucciones
                     FormManager.Functions.Avanzar()
-                    cSql &= cInstruccion
+                    cSql &= If(cSql = String.Empty, cInstruccion, " " & cInstruccion)
                     If cSql.EndsWith(";") Or (cSql.StartsWith("DROP ") And cSql <> String.Empty) Then
                         FormManager.Connection.Ejecutar(cSql, False)
                         cSql = String.Empty
@@ -215,6 +215,7 @@ Public NotInheritable Class ClientUpdateForm
                 Next
                 System.IO.File.Delete(My.Application.Info.DirectoryPath & "\temp_actualizar_clavecfg.ddl")
             Catch
+                Throw
             End Try
         End If
 
