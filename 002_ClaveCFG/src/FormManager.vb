@@ -97,10 +97,10 @@ Module FormManager
             .OnListUpdated = listHandler
             .OnSaved = savedHandler
         End With
-        ' The key is the name with both ids appended and no separator. For example, name "X" with
-        ' ids 5 and 12 gives "X512". RekeyForm, SetFormWindowState and CloseForm rebuild the key
-        ' the same way, so all of them must keep this format.
-        openForms.Add(entry, name & CStr(firstId) & CStr(secondId), , )
+        ' The key is the name with both ids appended, each after a "|" separator. For example, name
+        ' "X" with ids 5 and 12 gives "X|5|12". RekeyForm, SetFormWindowState and CloseForm rebuild
+        ' the key the same way, so all of them must keep this format.
+        openForms.Add(entry, FormKey(name, firstId, secondId), , )
         entry = Nothing
         frm.Name = name
         AddHandler frm.ActualizarLista, listHandler
@@ -178,9 +178,9 @@ Module FormManager
     End Function
 
     Public Sub RekeyForm(ByVal name As String, ByVal firstId As Long, ByVal newSecondId As Long, ByVal oldSecondId As Long)
-        If Not openForms.Contains(name & CStr(firstId) & CStr(oldSecondId)) Then Return
+        If Not openForms.Contains(FormKey(name, firstId, oldSecondId)) Then Return
         If newSecondId = oldSecondId Then Return
-        Dim oldEntry As OpenFormEntry = DirectCast(openForms.Item(name & CStr(firstId) & CStr(oldSecondId)), OpenFormEntry)
+        Dim oldEntry As OpenFormEntry = DirectCast(openForms.Item(FormKey(name, firstId, oldSecondId)), OpenFormEntry)
         Dim newEntry As New OpenFormEntry
         With newEntry
             ' The same delegate instances are carried over because CloseForm detaches handlers
@@ -196,23 +196,23 @@ Module FormManager
         ' The new entry is added before the old one is removed, and Add appends, so a rekeyed
         ' window moves to the end of the Collection. CloseAllForms works from that end. The check
         ' above keeps Add from using a key that is still present.
-        openForms.Add(newEntry, name & CStr(firstId) & CStr(newSecondId), , )
+        openForms.Add(newEntry, FormKey(name, firstId, newSecondId), , )
         newEntry = Nothing
         oldEntry = Nothing
-        openForms.Remove(name & CStr(firstId) & CStr(oldSecondId))
+        openForms.Remove(FormKey(name, firstId, oldSecondId))
     End Sub
 
     Public Sub SetFormWindowState(ByVal name As String, ByVal firstId As Long, ByVal secondId As Long, ByVal state As FormWindowState)
-        If Not openForms.Contains(name & CStr(firstId) & CStr(secondId)) Then Return
+        If Not openForms.Contains(FormKey(name, firstId, secondId)) Then Return
         ' Minimized is never stored, so reopening a window returns it to its last Normal or
         ' Maximized state.
         If state = FormWindowState.Minimized Then Return
-        DirectCast(openForms.Item(name & CStr(firstId) & CStr(secondId)), OpenFormEntry).WindowState = state
+        DirectCast(openForms.Item(FormKey(name, firstId, secondId)), OpenFormEntry).WindowState = state
     End Sub
 
     Public Sub CloseForm(ByVal name As String, ByVal firstId As Long, ByVal secondId As Long)
-        If Not openForms.Contains(name & CStr(firstId) & CStr(secondId)) Then Return
-        Dim entry As OpenFormEntry = DirectCast(openForms.Item(name & CStr(firstId) & CStr(secondId)), OpenFormEntry)
+        If Not openForms.Contains(FormKey(name, firstId, secondId)) Then Return
+        Dim entry As OpenFormEntry = DirectCast(openForms.Item(FormKey(name, firstId, secondId)), OpenFormEntry)
         ' RemoveHandler needs the same delegates that were passed to AddHandler in
         ' OpenOrFocusForm, which is why the entry keeps them.
         RemoveHandler entry.Form.ActualizarLista, entry.OnListUpdated
@@ -220,7 +220,7 @@ Module FormManager
         ' Disposing the entry disposes the form itself, so the entry must not be used after this
         ' point.
         entry.Dispose()
-        openForms.Remove(name & CStr(firstId) & CStr(secondId))
+        openForms.Remove(FormKey(name, firstId, secondId))
         entry = Nothing
         If openForms.Count > 0 Then
             Dim lastForm As frmDatos = DirectCast(openForms.Item(openForms.Count), OpenFormEntry).Form
@@ -472,6 +472,10 @@ Module FormManager
     Private Function EscapeSqlText(ByVal value As String) As String
         If value Is Nothing Then Return String.Empty
         Return value.Replace("'", "''")
+    End Function
+
+    Private Function FormKey(ByVal name As String, ByVal firstId As Long, ByVal secondId As Long) As String
+        Return name & "|" & CStr(firstId) & "|" & CStr(secondId)
     End Function
 
     Friend Sub EnsureWorkflowRecord(ByVal visitDate As DateTime)
