@@ -253,7 +253,9 @@ Partial Public Class frmActividad
                 Saltar.Items.Clear()
             Case 14 : Saltar = GetItemsList()
             Case 4
+                Exit Sub
             Case 10
+                Exit Sub
         End Select
 
         For Each celda As [Estructuras].celValores In Filas
