@@ -130,7 +130,7 @@ Public Class HostPanelControl
             End If
 
             ' The list position includes the placeholder at index 0. A failing card with no
-            ' matching item is passed over.
+            ' matching item also returns False, leaving the selection as it is.
             intCelda = 0
             For Each objCelda In cmbCategorias.Items
                 If objCelda.Indice = CLng(crlTarjeta.Tag) Then
@@ -140,6 +140,8 @@ Public Class HostPanelControl
                 End If
                 intCelda += 1
             Next
+            FormManager.Connection.Ejecutar("UPDATE TIT_CATEGORIAS SET TIT_VISIBLE=TIT_VISIBLE-1", False)
+            Return False
         Next
 
         FormManager.Connection.Ejecutar("UPDATE TIT_CATEGORIAS SET TIT_VISIBLE=TIT_VISIBLE-1", False)
