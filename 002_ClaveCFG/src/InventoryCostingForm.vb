@@ -646,8 +646,8 @@ Public NotInheritable Class InventoryCostingForm
                                             Dim counted As Integer = 0
 
                                             ' Units are counted across the lot rows in the order
-                                            ' the query returns them. Every unit past lotQuantity
-                                            ' takes 1 off its own lot. Example: lotQuantity 5 with
+                                            ' the query returns them. Every unit past stockQuantity
+                                            ' takes 1 off its own lot. Example: stockQuantity 5 with
                                             ' lots of 3 and 4 counts units 6 and 7 in the second
                                             ' lot, which drops to 2.
                                             For Each lotRow As DataRow In lotRows.Rows
@@ -659,7 +659,7 @@ Public NotInheritable Class InventoryCostingForm
                                                 ' loads and saves the lot row on its own.
                                                 For unit As Integer = 1 To lotCount
                                                     counted += 1
-                                                    If counted > lotQuantity Then
+                                                    If counted > stockQuantity Then
                                                         Using lotTable As DataTable = Connection.Consultar(StringResolver.Decode(-2072547470) & CStr(CLng(lotRow(StringResolver.Decode(-2072614484)))), StringResolver.Decode(-2072547518), True, True)
                                                             With lotTable.Rows(0)
                                                                 .Item(StringResolver.Decode(-2072617040)) = Math.Round(CDec(.Item(StringResolver.Decode(-2072617040))) - 1D, 6)
@@ -840,9 +840,12 @@ Public NotInheritable Class InventoryCostingForm
         WriteKey("GiroHoa", Connection.HoraServidor)
         LastFullRecalcLabel.Text = "Desde " & Functions.Formato(Connection.HoraServidor, tvTipoCampo.Fecha, 0, True, False)
 
-        RecalculateCosts()
-
-        Me.Enabled = True
+        Try
+            RecalculateCosts()
+        Finally
+            Connection.Ejecutar("unlock tables;", False)
+            Me.Enabled = True
+        End Try
 
         MsgBox(Languages.MensajePantallaReferencia(GetCaptionKey, StringResolver.Decode(-2072613175), 2, String.Empty), MsgBoxStyle.Information, StringResolver.Decode(-2072613549))
 
