@@ -61,7 +61,7 @@ Public NotInheritable Class ItemsForm
                     ' counts.
                     FormManager.Connection.Ejecutar("DELETE FROM Tokens WHERE servidor=" & CStr(serverId) & StringResolver.Decode(-2072618526), False)
                     FormManager.Connection.Ejecutar("UPDATE Usuarios SET Tokens= 0 WHERE servidor=" & CStr(serverId), False)
-                    FormManager.Connection.Ejecutar("UPDATE Servidores SET Usuarios=" & CStr(serverId) & ",Tokens=" & CStr(12), False)
+                    FormManager.Connection.Ejecutar("UPDATE Servidores SET Usuarios=" & CStr(serverId) & ",Tokens=" & CStr(12) & " WHERE ServerID=" & CStr(serverId), False)
                 End If
             Case "Colas"
                 Me.LoadItems(False)
@@ -78,7 +78,7 @@ Public NotInheritable Class ItemsForm
             Dim serverTable As DataTable = FormManager.Connection.Consultar("SELECT ServerID, Servidor,Estado,(SELECT count(ColasEnTraza.ServerID) FROM ColasEnTraza WHERE ColasEnTraza.ServerID= Servidores.ServerID)as NumColas FROM Servidores ORDER BY Servidor", True)
             Try
                 For Each serverRow As DataRow In serverTable.Rows
-                    Dim itemText As String = SessionManager.DecodeText(CStr(serverRow.Item("Cola"))) & " <Servidor>"
+                    Dim itemText As String = SessionManager.DecodeText(CStr(serverRow.Item("Servidor"))) & " <Servidor>"
                     ' A row is shown ticked when its state is 1 or 2; state 0 shows unticked.
                     Me.AddListItem(CLng(serverRow.Item("ServerID")), itemText, SessionManager.DecodeText(CStr(serverRow.Item("Servidor"))), String.Empty, CByte(serverRow.Item("estado")) = 1 Or CByte(serverRow.Item("estado")) = 2, False, String.Empty)
                 Next
@@ -90,7 +90,12 @@ Public NotInheritable Class ItemsForm
             Try
                 For Each queueRow As DataRow In queueTable.Rows
                     Dim itemText As String = SessionManager.DecodeText(CStr(queueRow.Item("Cola")))
-                    Me.AddListItem(CLng(queueRow.Item("ServerID")), itemText, SessionManager.DecodeText(CStr(queueRow.Item("Servidor"))), String.Empty, CByte(queueRow.Item("estado")) = 1 Or CByte(queueRow.Item("estado")) = 2, False, String.Empty)
+                    ' The Tag keeps the server id that the server commands read; the Name carries the
+                    ' queue id that unticking the row acts on.
+                    With Me.AddListItem(CLng(queueRow.Item("ServerID")), itemText, SessionManager.DecodeText(CStr(queueRow.Item("Servidor"))), String.Empty, False, String.Empty, String.Empty)
+                        .Checked = CByte(queueRow.Item("estado")) = 1 Or CByte(queueRow.Item("estado")) = 2
+                        .Name = CStr(CLng(queueRow.Item("Colaid")))
+                    End With
                 Next
             Finally
                 If Not queueTable Is Nothing Then queueTable.Dispose()
@@ -199,6 +204,7 @@ Public NotInheritable Class ItemsForm
                 End Try
                 FormManager.Connection.Ejecutar("DELETE FROM ColasEnTraza WHERE ServerID=" & CStr(itemId) & StringResolver.Decode(-2072618526), False)
             Else
+                itemId = CLng(Me.ItemListView.Items(e.Index).Name)
                 queueTable = FormManager.Connection.Consultar("SELECT ServerID, Cola FROM ColasEnTraza WHERE Colaid=" & CStr(itemId), True)
                 Try
                     If queueTable.Rows.Count > 0 Then
@@ -216,7 +222,7 @@ Public NotInheritable Class ItemsForm
                             Dim Resto As String = String.Empty
                             FormManager.LastMessageResult = MsgBox(oIdioma.MensajePantallaReferencia(IdiomaMsg, IDMensaje, 3, Resto), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "Recuperación de usuario")
                             If FormManager.LastMessageResult = MsgBoxResult.Yes Then
-                                FormManager.Connection.Ejecutar("DELETE FROM Usuarios WHERE Colaid=" & CStr(CLng(queueTable.Rows(0).Item("ServerID"))), False)
+                                FormManager.Connection.Ejecutar("DELETE FROM Usuarios WHERE Colaid=" & CStr(itemId), False)
                             End If
                         End If
                     End If
@@ -229,7 +235,11 @@ Public NotInheritable Class ItemsForm
             End If
         End If
         ' Server rows leave the list once handled; queue rows stay.
-        If Me.ItemListView.Items(e.Index).Text.Contains(" <Servidor>") Then Me.ItemListView.Items.RemoveAt(e.Index)
+        If Me.ItemListView.Items(e.Index).Text.Contains(" <Servidor>") Then Me.BeginInvoke(New Action(Of ListViewItem)(AddressOf Me.RemoveListItem), Me.ItemListView.Items(e.Index))
+    End Sub
+
+    Private Sub RemoveListItem(ByVal item As ListViewItem)
+        item.Remove()
     End Sub
 
 
