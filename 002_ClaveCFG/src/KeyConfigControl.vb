@@ -63,6 +63,7 @@ Public NotInheritable Class KeyConfigControl
         Call BloquearFicha(False)
 
         mblnCargandoRenglones = False
+        mblnCambios = False
         mblnObjetoCargado = True
     End Sub
     Private Sub CargarValoresPresentacionCandidato()
@@ -72,7 +73,8 @@ Public NotInheritable Class KeyConfigControl
         Dim ctl As Control
 
         ' Needs an item selected in the combo. LoadData selects only the item whose code matches
-        ' the stored default, and a SelectedIndex of -1 fails here.
+        ' the stored default, and with a SelectedIndex of -1 nothing is loaded.
+        If cboCandidatos.SelectedIndex < 0 Then Exit Sub
         lngIdItem = CType(cboCandidatos.Items.Item(cboCandidatos.SelectedIndex), celValores).Indice
         idt = FormManager.Connection.Consultar("SELECT * FROM PresentacionCandidato WHERE ICO_Codigo = " & lngIdItem & StringResolver.Decode(-2072608177), True)
 
@@ -109,7 +111,7 @@ Public NotInheritable Class KeyConfigControl
         With barHerramientas.Items
             .Item(StringResolver.Decode(-2072623920)).Visible = blnBloquear
             .Item("PCOrUNDO").Visible = blnBloquear
-            .Item("PCOrPRIN").Visible = blnBloquear
+            If .ContainsKey("PCOrPRIN") Then .Item("PCOrPRIN").Visible = blnBloquear
             .Item("PCOrEDIT").Visible = Not blnBloquear
         End With
 
