@@ -161,8 +161,11 @@ Friend NotInheritable Class MainForm
         Dim intTipoVentana1 As Long = 0
         Dim intTipoVentana2 As Long = 0
 
-        ' Stored even when no page opens. ProcessCmdKey uses this id to find the current submenu.
-        intIdEventoMostrado = lngValor1
+        ' Stored even when no page opens. ProcessCmdKey uses this id to find the current submenu,
+        ' and an id of 0 keeps the submenu already shown.
+        If lngValor1 <> 0 Then
+            intIdEventoMostrado = lngValor1
+        End If
 
         Me.WorkArea.BackColor = FormManager.Colors.FondoMarco
         Select Case strTexto.Substring(0, 4)
