@@ -115,6 +115,10 @@ Partial Public NotInheritable Class RecordEditorControl
         Dim intI As Integer
         Dim strKey As String
 
+        For intI = PagesPanel.Controls.Count - 1 To 0 Step -1
+            If CLng(PagesPanel.Controls(intI).Tag) <> _masterId Then PagesPanel.Controls(intI).Dispose()
+        Next
+
         Using dtbMaster As DataTable = FormManager.Connection.Consultar("SELECT * FROM tbMaster WHERE IdMaster = " & _masterId & " AND Tipo = " & 5 & " ORDER BY IdMaster", True)
             ' With zero rows the grid is emptied and no page is shown.
             GridView.RowCount = dtbMaster.Rows.Count
@@ -189,7 +193,7 @@ Partial Public NotInheritable Class RecordEditorControl
         ' Returns True without writing anything when no page has reported a change since the last
         ' edit-mode switch, so callers treat "nothing changed" as a successful save.
         If Not _isReady Then Return True
-        FormManager.Connection.Ejecutar("DELETE FROM tbIndicadoresLogrosProgramacion WHERE IdMaster = ", False)
+        FormManager.Connection.Ejecutar("DELETE FROM tbIndicadoresLogrosProgramacion WHERE IdMaster = " & _masterId, False)
 
         Dim kcf As WindowOptionsControl
         For Each kcf In PagesPanel.Controls
@@ -199,8 +203,6 @@ Partial Public NotInheritable Class RecordEditorControl
                 Return False
             End If
         Next
-
-        FormManager.Connection.Ejecutar("DELETE FROM tbMaster WHERE IdMaster = ", False)
 
         'Se ajusta el estado de la Barra Superior
         SetEditMode(False)
