@@ -77,10 +77,11 @@ Public NotInheritable Class WindowOptionsControl
 
         ' A Tag of 0 means no concept. Resetting first leaves 0 when a query returns no row or a
         ' null concept.
+        mblnAsignando = True
+        Try
         txtCtePrefact.Tag = 0
         txtConceptoGasto.Tag = 0
-        ' Setting Checked raises chk_CheckedChanged, which notifies listeners and sets
-        ' mblnCambiosFirmas.
+        ' Setting Checked raises chk_CheckedChanged, which ignores it while mblnAsignando is set.
         chkCteConv.Checked = False
         chkPrefactura.Checked = False
         chkFirmaElectronica.Checked = False
@@ -117,6 +118,9 @@ Public NotInheritable Class WindowOptionsControl
             Next
 
         End Using
+        Finally
+            mblnAsignando = False
+        End Try
 
         Using dtPlan As DataTable = FormManager.Connection.Consultar(StringResolver.Decode(-2072592682) & mlngCodigoPlan, True)
             ' Rows(0) requires the plan query to return a row. chkCteConv is shown only when the
@@ -237,10 +241,10 @@ Public NotInheritable Class WindowOptionsControl
 
         Dim strControl As String
 
-        ' The option comes from the last two characters of the button Name. The name must end in
-        ' digits that parse to 1 or 2. Otherwise CInt throws or no lookup opens.
+        ' The option comes from the button that was clicked: cmdConceptoGastoEliminar, beside
+        ' txtConceptoGasto, opens option 2 and cmdConceptoGasto, beside txtCtePrefact, option 1.
         strControl = CType(sender, Button).Name
-        CargarSelector(CInt(strControl.Substring(strControl.Length - 2)), True)
+        CargarSelector(If(sender Is cmdConceptoGastoEliminar, 2, 1), True)
 
     End Sub
 
@@ -316,6 +320,8 @@ Public NotInheritable Class WindowOptionsControl
     End Sub
 
     Private Sub chk_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkCteConv.CheckedChanged, chkFirmaElectronica.CheckedChanged, chkPrefactura.CheckedChanged
+
+        If mblnAsignando Then Exit Sub
 
         Dim dlgSeleccion As SelectionChangedHandler = mdlgSeleccion
         If dlgSeleccion IsNot Nothing Then dlgSeleccion.Invoke()
