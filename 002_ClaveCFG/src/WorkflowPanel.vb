@@ -110,6 +110,7 @@ Partial Class WorkflowPanel
     Private Sub LoadData()
         Dim lastIndex As Integer
 
+        _isLoading = True
         ' Clears the controls first, so fields missing from the query keep no stale values from
         ' the previous owner or rotation.
         FormManager.Functions.LimpiarVentana(Me)
@@ -134,11 +135,11 @@ Partial Class WorkflowPanel
             End If
         End Using
 
+        ' The current selection index is remembered here and restored after the list is
+        ' refilled.
+        FormManager.Functions.ObtenerUltimo(Me.ItemsList, lastIndex, True)
         Me.ItemsList.Items.Clear()
         Using table As DataTable = FormManager.Connection.Consultar("" & _configId & "" & dcTipoObjeto.ValorPredeterminado & "" & dcTipoObjeto.Actividad & "" & tsSeccion.ValoresPredeterminados & "", True)
-            ' The current selection index is remembered here and restored after the list is
-            ' refilled.
-            FormManager.Functions.ObtenerUltimo(Me.ItemsList, lastIndex, True)
             For Each row As DataRow In table.Rows
                 Dim item As New ListViewItem
                 With item
@@ -179,6 +180,7 @@ Partial Class WorkflowPanel
                 Me.SelectionPanel.Show()
                 Me.ConfigPanel.Show()
         End Select
+        _isLoading = False
     End Sub
 
     Private Function SaveData() As Boolean
@@ -209,6 +211,7 @@ Partial Class WorkflowPanel
             ' Read after Guardar, so a new row's key is available for the item rows saved next.
             ' The config row must be saved first.
             _configId = CLng(row(""))
+            _isNew = False
             row = Nothing
         End Using
 
@@ -238,6 +241,7 @@ Partial Class WorkflowPanel
             ' ProcesarEliminados.
             FormManager.Connection.ProcesarEliminados(Me.ItemsList, itemsTable, "", "")
         End Using
+        _dataChanged = False
         Return True
     End Function
 
@@ -407,6 +411,7 @@ Partial Class WorkflowPanel
                         Me.FlowButton.Tag = selectedValue.Indice
                         Me.FlowButton.Text = selectedValue.ColN(1)
                 End Select
+                _dataChanged = True
                 RaiseEvent DataChanged(True)
         End Select
     End Sub
@@ -452,6 +457,7 @@ Partial Class WorkflowPanel
     End Sub
 
     Private Sub TextBox_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles DetailTextBox.TextChanged, FlowTextBox.TextChanged, ConfigTextBox.TextChanged
+        If _isLoading Then Exit Sub
         _dataChanged = True
         Dim name As String
         If _locked Then
