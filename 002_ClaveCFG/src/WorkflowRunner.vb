@@ -73,7 +73,7 @@ Module WorkflowRunner
 		' Phase 2 adds 3 for Flujo01 plus 1 each for Flujo16, Flujo17 and Flujo09. That makes 42
 		' steps in all.
 		If contador = 0 Then
-			FormManager.Functions.IniciarProgreso(1, True, 40, forma)
+			FormManager.Functions.IniciarProgreso(1, True, 42, forma)
 
 			' The number passed to MostrarFlujoTrabajo matches the flow that follows, here 2 for
 			' Flujo02. Keep the two together when editing.
