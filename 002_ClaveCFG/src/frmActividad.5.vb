@@ -36,8 +36,9 @@ Partial Public Class frmActividad
         End If
         TotalNuevo = False
 
-        Close()
-        Return MyBase.Guardar()
+        Dim resultado As Boolean = MyBase.Guardar()
+        If resultado AndAlso Not Nuevo Then Close()
+        Return resultado
     End Function
 
     Private Function ValidateActivity(ByVal e As Long) As Boolean
