@@ -106,8 +106,8 @@ Public Class frmAddenda
                             If Descripcion.Length > 1 Then
                                 FirstBox.Text = Descripcion(0)
                                 SecondBox.Text = Descripcion(1)
-                                ExtraBox.Text = Descripcion(2)
-                                NotesBox.Text = Descripcion(3)
+                                ExtraBox.Text = If(Descripcion.Length > 2, Descripcion(2), String.Empty)
+                                NotesBox.Text = If(Descripcion.Length > 3, Descripcion(3), String.Empty)
                             End If
 
                         End With
