@@ -17,7 +17,7 @@ Public Class frmAlmacenUbicacion
     ' --------------------------------------------------------------------------------
 
     Public Overloads Overrides Sub Cargar(ByVal mIndice As Long, ByVal mEmpresa As Long, ByVal mIndiceAlmacen As Long, ByVal Opcion2 As Long, ByVal mTipoObjetoPropietario As dcTipoObjeto)
-        MyBase.Cargar(mIndice, mEmpresa, mAlmacen, Opcion2, mTipoObjetoPropietario)
+        MyBase.Cargar(mIndice, mEmpresa, mIndiceAlmacen, Opcion2, mTipoObjetoPropietario)
 
         ' mAlmacen scopes the duplicate query and fills CodigoAlmacen of new rows, so it must be
         ' set before any save.
