@@ -89,7 +89,7 @@ Partial Public Class frmCertificado
                         Me.cmdKey.Tag = My.Resources.Resources._3_PUNTOS
 
                         Me.lblCtContacto.Text = CStr(d.Item("UsuarioCTL"))
-                        Me.contenidoUsuario = d.Item("CertificadoACE")
+                        Me.contenidoUsuario = SessionManager.UnscrambleBytes(d.Item("CertificadoACE"), CLng(d.Item(CampoId)))
 
                         fics = SessionManager.UnscrambleBytes(d.Item("FicheroAtestado"), CLng(d.Item(CampoId)))
                         SessionManager.UnscrambleBytes(d.Item("FicheroFirmadoATE"), CLng(d.Item(CampoId)))
@@ -171,7 +171,7 @@ Partial Public Class frmCertificado
                     Return False
                 End If
 
-                If FormManager.Connection.Duplicado("SELECT Empresa FROM Certificado WHERE Empresa = " & Me.Empresa & " AND UsuarioCLT = '" & Me.lblCtContacto.Text.Replace("'", "''") & "' AND IdCertificado <> ?", Me.Indice) Then
+                If FormManager.Connection.Duplicado("SELECT Empresa FROM Certificado WHERE Empresa = " & Me.Empresa & " AND UsuarioCTL = '" & Me.lblCtContacto.Text.Replace("'", "''") & "' AND IdCertificado <> ?", Me.Indice) Then
                     MsgBox(FormManager.Languages.MensajePantallaReferencia(Me.Nombre, "Certificado", 1, String.Empty), _
                                                  MsgBoxStyle.Information, _
                                                  My.Resources.Resources.msTITULO)
@@ -338,7 +338,7 @@ Partial Public Class frmCertificado
             Me.cmdCertificado.Tag = String.Empty
         Else
             Me.lblCtContacto.Text = FormManager.General.InformacionCertificado(resCertificado, DrataLor.Estructuras.ctTipoDato.LLave)
-            Me.lblCertificado.Text = resultado.Substring(InStr(resultado, My.Resources.Resources.StrComillaSimple, CompareMethod.Text) + 1)
+            Me.lblCertificado.Text = resultado.Substring(InStr(resultado, My.Resources.Resources.StrComillaSimple, CompareMethod.Text))
             Me.lblCertificado.Text = Me.lblCertificado.Text.Substring(0, InStr(Me.lblCertificado.Text, My.Resources.Resources.StrComillaSimple, CompareMethod.Text) - 1)
             Me.lblCertificado.Text = Me.lblCertificado.Text.Replace(My.Resources.Resources.StrDiagonal, String.Empty)
             Me.lblConfirmaClave.Text = FormManager.General.InformacionCertificado(resCertificado, DrataLor.Estructuras.ctTipoDato.Vigencia) & " " & FormManager.General.InformacionCertificado(resCertificado, DrataLor.Estructuras.ctTipoDato.FechaVencimiento)
@@ -453,7 +453,7 @@ Partial Public Class frmCertificado
 
         With proceso.StartInfo
             .FileName = FormManager.ActiveUserName & "CONVERTIDOR_EXE"
-            .Arguments = "ARG_ENTRADA " & fichero & " ARG_SALIDA " & ficheroTemporal & " ARG_CLAVE " & Me.txtCtClave.Text
+            .Arguments = "ARG_ENTRADA """ & fichero & """ ARG_SALIDA """ & ficheroTemporal & """ ARG_CLAVE " & Me.txtCtClave.Text
             .Arguments = .Arguments.Replace("TEXTO_ORIGEN", "TEXTO_DESTINO")
             .RedirectStandardError = True
             .RedirectStandardOutput = True
@@ -463,7 +463,10 @@ Partial Public Class frmCertificado
         proceso.Start()
 
         contenido = New Byte() {0}
-        If proceso.StandardOutput.ReadToEnd().Length > 0 Then
+        Dim salida As String = proceso.StandardOutput.ReadToEnd()
+        proceso.Dispose()
+        If salida.Length > 0 Then
+            Kill(ficheroTemporal)
             Return contenido
         End If
 
