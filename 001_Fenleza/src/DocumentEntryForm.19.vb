@@ -27,9 +27,9 @@ Friend NotInheritable Partial Class DocumentEntryForm
                 Case Estructuras.dcTipoObjeto.Salida, Estructuras.dcTipoObjeto.TrasladoSalida
                     'Aquí corto y agrego según los datos contenidos en la coleccion iventario series
                     If CDec(Me.GetCapturaControl().Valor(StringDecoder.GetString(-943707827), Linea)) = 0 Then
-                        ' A zero quantity leaves here with the panel shown and the main grid
-                        ' still enabled; drawing is turned back on first.
+                        ' A zero quantity hides the panel and leaves; drawing is turned back on first.
                         .Dibujar = True
+                        Me.GetSearchPanel().Visible = False
                         Exit Sub
                     End If
                     'Evalua si el artículo maneja numero último de serie.

@@ -182,10 +182,10 @@ Partial Public Class frm_alMovimiento
       .BorrarLineas(False)
 
       If Me._objectType = dcTipoObjeto.AlmEntrada Then
-        ' A zero quantity returns here with the panel shown and the second grid cleared. Dibujar
-        ' is turned back on and the main grid stays enabled.
+        ' A zero quantity turns Dibujar back on, hides the panel and returns.
         If CDec(GetCaptureInput().Valor(StringDecoder.GetString(-943707827), linea)) = 0 Then
           .Dibujar = True
+          GetSerialLotPanel().Visible = False
           Exit Sub
         ElseIf partida.ManejaNumeroSerie = 1 Then
           partida.SerieLotePedimento(CInt(GetCaptureInput().Valor(StringDecoder.GetString(-943707827), linea)), partida.ManejaNumeroSerie, partida.ManejaLote, partida.ManejaPedimento, 1)
