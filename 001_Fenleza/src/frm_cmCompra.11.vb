@@ -96,6 +96,7 @@ Partial Public Class frm_cmCompra
                 'Si es devolucion se importa una coleccion exacta
                 If CDec(GetCaptureControl().Valor(StringTable.GetString(-943707827), Linea)) = 0 Then
                     .Dibujar = True
+                    GetToolStripPanel().Visible = False
                     Exit Sub
                 End If
                 If partida.ManejaNumeroSerie = 1 Then
