@@ -163,4 +163,23 @@ Public Class FenlezaTests
         End Using
     End Sub
 
+    ' A negative amount typed on a purchase-type payment with a customer set
+    ' (frm_dcPagoPagar.UpdateAmount) is taken as zero, not kept negative for the payment and its
+    ' taxes.
+    <Fact>
+    Public Sub NegativePaymentAmountWithACustomerIsTakenAsZero()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Using pago As New Fenleza.frm_dcPagoPagar
+            FormTimers.StopTimers(pago)
+            Dim tipo = GetType(Fenleza.frm_dcPagoPagar)
+            tipo.GetField("_objectType", miembros).SetValue(pago, DrataLor.Estructuras.dcTipoObjeto.CompraMateriaPrimaGeneral)
+            tipo.GetField("CustomerIndex", miembros).SetValue(pago, 7L)
+            tipo.GetField("BalanceDue", miembros).SetValue(pago, 100D)
+            pago.GetAmountTextBox().Text = "-5"
+            tipo.GetMethod("UpdateAmount", miembros).Invoke(pago, {True})
+            Assert.Equal(0D, CDec(tipo.GetField("AmountToPay", miembros).GetValue(pago)))
+        End Using
+    End Sub
+
 End Class
