@@ -239,7 +239,7 @@ Public Class frm_rExistenciaFisica
             Case StringDecoder.GetString(-943559168)
                 If dtgActivo(False) IsNot Nothing Then ImprimirDetalle(dtgActivo(False))
             Case StringDecoder.GetString(-943559146)
-                If dtgActivo(True) IsNot Nothing Then exportarDetalle(dtgActivo(False))
+                If dtgActivo(False) IsNot Nothing Then exportarDetalle(dtgActivo(False))
 
             Case StringDecoder.GetString(-943587137)  'filtros
                 tbcFiltros.SelectedTab = tbcFiltros.TabPages(0)
