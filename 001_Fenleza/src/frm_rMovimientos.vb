@@ -223,6 +223,7 @@ Public Class frm_rMovimientos
         Call Me.lstAgrupar.Recargar()
         Call Me.lstLote.Recargar()
         Call Me.lstColumnas.Recargar()
+        Call Me.lstTiposObjeto.Recargar()
         Call Me.DateRangeSelector.Recargar()
         Call Me.MostrarOpciones()
     End Sub
