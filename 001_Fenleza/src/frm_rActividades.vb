@@ -1027,11 +1027,12 @@ Partial Public Class frm_rActividades
         MyBase.frmDatos_FormClosing(sender, e)
     End Sub
     ''' <summary>
-    ''' Only one tools window is kept. An open window is brought forward and keeps the grid it was
-    ''' first given. A new window is created only if there is none or it was disposed.
+    ''' Only one tools window is kept. An open window is given this grid and brought forward. A
+    ''' new window is created only if there is none or it was disposed.
     ''' </summary>
     Private Sub CargarHerramientas(ByVal Lista As DataGridView)
         If frmHerramientas IsNot Nothing AndAlso Not frmHerramientas.IsDisposed Then
+            frmHerramientas.Listado("Actividad") = Lista
             frmHerramientas.WindowState = FormWindowState.Normal
             frmHerramientas.Activate()
             frmHerramientas.Show()

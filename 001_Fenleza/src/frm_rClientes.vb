@@ -1167,6 +1167,7 @@ Public Class frm_rClientes
         ' An open tools window is reused and brought back instead of creating another.
         If Me.herramientas IsNot Nothing AndAlso Me.herramientas.IsDisposed = False Then
             ' Se recupera y se trae al frente la forma
+            Me.herramientas(StringTable.GetString(-943686942)) = Me.DataGridDetail(True)
             Me.herramientas.WindowState = FormWindowState.Normal
             Me.herramientas.Activate()
             Me.herramientas.Show()

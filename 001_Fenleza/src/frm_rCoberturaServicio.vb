@@ -983,6 +983,7 @@ Public Class frm_rCoberturaServicio
     ''' </summary>
     Private Sub AbrirHerramientas(ByVal mGrid As DataGridView)
         If mfrmClases IsNot Nothing AndAlso Not mfrmClases.IsDisposed Then
+            mfrmClases(StringDecoder.GetString(-943686942)) = mGrid
             mfrmClases.WindowState = FormWindowState.Normal
             mfrmClases.Activate()
             mfrmClases.Show()

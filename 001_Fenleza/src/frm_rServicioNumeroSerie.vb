@@ -1393,9 +1393,9 @@ Public Class frm_rServicioNumeroSerie
     End Sub
 
     Private Sub bonHerramientas(ByVal Tabla As DataGridView)
-        ' One tools window is reused until it is disposed. The grid is only passed when the window
-        ' is created.
+        ' One tools window is reused until it is disposed. Each call passes it the grid.
         If pvHerramientas IsNot Nothing AndAlso Not pvHerramientas.IsDisposed Then
+            pvHerramientas(StringDecoder.GetString(-943686942)) = Tabla
             pvHerramientas.WindowState = FormWindowState.Normal
             pvHerramientas.Activate()
             pvHerramientas.Show()
@@ -1404,7 +1404,6 @@ Public Class frm_rServicioNumeroSerie
 
         pvHerramientas = New frm_clHerramientas
         pvHerramientas.Cargar(0, Empresa, 0, 0, 0, 0, dcTipoObjeto.clientes, Nothing)
-        ' A later call with another grid still shows the tools tied to the grid given here.
         pvHerramientas(StringDecoder.GetString(-943686942)) = Tabla
         pvHerramientas.Show()
     End Sub
