@@ -182,4 +182,21 @@ Public Class FenlezaTests
         End Using
     End Sub
 
+    ' The line times of a work order (frm_rOrdenesTrabajo's OrderLineTimes.RecordTimeSpan, fed by
+    ' LoadWorkOrders) keep the earliest start and the latest end of the spans recorded for one
+    ' index: 08:00-10:00 then 09:00-09:30 stay 08:00-10:00.
+    <Fact>
+    Public Sub LineTimesKeepTheEarliestStartOfTheSpansOfOneIndex()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim tipoTiempos = GetType(Fenleza.frm_rOrdenesTrabajo).GetNestedType("OrderLineTimes", miembros Or Reflection.BindingFlags.Static)
+        Dim tiempos = Activator.CreateInstance(tipoTiempos, True)
+        Dim registrar = tipoTiempos.GetMethod("RecordTimeSpan", miembros)
+        registrar.Invoke(tiempos, {7L, #3/15/2024 8:00:00 AM#, #3/15/2024 10:00:00 AM#, False})
+        registrar.Invoke(tiempos, {7L, #3/15/2024 9:00:00 AM#, #3/15/2024 9:30:00 AM#, False})
+        Dim entradas = CType(tipoTiempos.GetField("_entries", miembros).GetValue(tiempos), Collection)
+        Dim entrada = entradas("7")
+        Assert.Equal(#3/15/2024 8:00:00 AM#, CDate(entrada.GetType().GetField("StartTime", miembros).GetValue(entrada)))
+        Assert.Equal(#3/15/2024 10:00:00 AM#, CDate(entrada.GetType().GetField("EndTime", miembros).GetValue(entrada)))
+    End Sub
+
 End Class
