@@ -199,4 +199,23 @@ Public Class FenlezaTests
         Assert.Equal(#3/15/2024 10:00:00 AM#, CDate(entrada.GetType().GetField("EndTime", miembros).GetValue(entrada)))
     End Sub
 
+    ' Ticking the colour of the row already selected in a category (frm_alCategoriaModelo's
+    ' ListChecks.ItemCheck, with no selection change before it) while editing marks tab 1 modified,
+    ' so the save writes the new colour list instead of skipping the tab.
+    <Fact>
+    Public Sub TickingTheSelectedColourMarksTheCategoryModified()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Using categoria As New Fenleza.frm_alCategoriaModelo
+            FormTimers.StopTimers(categoria)
+            Dim fichas = categoria.ObtenerFichas()
+            fichas.Cargado = True
+            fichas.Botones = New Collection
+            fichas.AgregarBoton("General", "General", "", 1)
+            GetType(Fenleza.frmDatos).GetField("GuardarVisible", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(categoria, True)
+            categoria.ListChecks.Items.Add(New DrataLor.Estructuras.celValores(4, "Rojo", "Rojo", "0"))
+            categoria.ListChecks.SetItemChecked(0, True)
+            Assert.True(fichas.BotonModificando(1))
+        End Using
+    End Sub
+
 End Class
