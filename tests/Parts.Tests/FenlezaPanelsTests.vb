@@ -308,4 +308,33 @@ Public Class FenlezaPanelsTests
         Assert.False(resultado.StartsWith(Fenleza.StringDecoder.GetString(-943694203)))
     End Sub
 
+    ' Editing a bundle's code box (frm_alPaquete.Texto_TextChanged) renames the cost line of its
+    ' basic unit wherever that line sits, and leaves the line of another unit as it was.
+    <Fact>
+    Public Sub BundleCodeReachesTheBasicUnitLineWhereverItSits()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Using paquete As New Fenleza.frm_alPaquete
+            FormTimers.StopTimers(paquete)
+            Fenleza.AppGlobals.BuildSidebarPanel(paquete.ObtenerPanelCabecera(), 2)
+            For Each campo In {"Cargado", "Activado"}
+                GetType(Fenleza.frmDatos).GetField(campo, miembros).SetValue(paquete, True)
+            Next
+            GetType(Fenleza.frm_bsProductoServicio).GetField("IndiceFactorUnidadBasica", miembros).SetValue(paquete, 7L)
+            Dim codigo = Fenleza.StringDecoder.GetString(-943692747), factor = Fenleza.StringDecoder.GetString(-943707689)
+            Dim costos = paquete.CostLinesGrid
+            costos.Iniciar(Nothing, Nothing, Nothing, Nothing, 0)
+            costos.AgregarColumna(codigo, "Codigo", 80, objCaptura.Captura.celTipoCampo.Texto, objCaptura.Captura.celEditable.Editable)
+            Dim caja = costos.AgregarLinea(1), pieza = costos.AgregarLinea(2)
+            caja.Valor(codigo) = "CAJA"
+            caja.Adicional(factor) = 9L
+            pieza.Valor(codigo) = "PZA"
+            pieza.Adicional(factor) = 7L
+            paquete.CodeTextBox.Text = "PQ1"
+            GetType(Fenleza.frm_alPaquete).GetMethod("Texto_TextChanged", miembros).Invoke(paquete, {paquete.CodeTextBox, EventArgs.Empty})
+            Assert.Equal("PQ1", CStr(pieza.Valor(codigo)))
+            Assert.Equal("CAJA", CStr(caja.Valor(codigo)))
+        End Using
+    End Sub
+
 End Class
