@@ -54,6 +54,7 @@ Partial Public NotInheritable Class SectionListControl
 		Do While (tblOpciones.Count > 0)
 			CType(tblOpciones.Item(tblOpciones.Count), SectionItem).Dispose()
 		Loop
+		ContentHeight = 0
 		Me.MainPanel.ResumeLayout()
 	End Sub
 
