@@ -150,4 +150,18 @@ Public Class ClaveCFGWindowsTests
             Assert.True(actividad.ctrReferencia().Visible)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' The key settings page's toolbar holds Edit, Save and Undo (no print button); a click on Edit
+    ''' unlocks the page, showing Save and Undo in place of Edit.
+    ''' </summary>
+    <Fact>
+    Public Sub KeySettings_EditClickShowsSaveAndUndo()
+        Using page As New KeyConfigControl
+            GetType(KeyConfigControl).GetMethod("ConfigurarBarraHerramientas", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(page, Nothing)
+            page.barHerramientas.Items("PCOrEDIT").PerformClick()
+            Assert.False(page.barHerramientas.Items("PCOrEDIT").Available)
+            Assert.True(page.barHerramientas.Items("PCOrUNDO").Available)
+        End Using
+    End Sub
 End Class
