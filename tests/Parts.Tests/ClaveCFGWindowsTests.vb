@@ -164,4 +164,20 @@ Public Class ClaveCFGWindowsTests
             Assert.True(page.barHerramientas.Items("PCOrUNDO").Available)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' A menu emptied with ClearSections and built again reports the height of its new sections
+    ''' alone, the height MainForm pins the menu to.
+    ''' </summary>
+    <Fact>
+    Public Sub SectionList_RebuiltMenuReportsItsOwnHeight()
+        Using home As New MainForm, menu As New SectionListControl
+            FormManager.Home = home
+            menu.SetItem(3, "Empresa", String.Empty)
+            Dim alto As Integer = menu.ContentHeight
+            menu.ClearSections()
+            menu.SetItem(3, "Empresa", String.Empty)
+            Assert.Equal(alto, menu.ContentHeight)
+        End Using
+    End Sub
 End Class
