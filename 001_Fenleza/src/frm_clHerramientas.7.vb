@@ -19,6 +19,8 @@ Partial Public Class frm_clHerramientas
 
         Dim li As System.Windows.Forms.ListViewItem
 
+        ' The box may still hold an unclamped value when the window closes without leaving it.
+        Call NormalizeTextInput(GetInputTextBox(), EventArgs.Empty)
         WriteKeyValue(Nombre & GetString(-943611968), CByte(GetInputTextBox().Text))
         WriteKeyValue(Nombre & GetString(-943649889), GetEntityCodeTextBox().Text)
 
@@ -31,10 +33,9 @@ Partial Public Class frm_clHerramientas
 
     Private Sub NormalizeTextInput(ByVal sender As Object, ByVal e As System.EventArgs)
         Call Functions.FormatoTexto(GetInputTextBox(), tvTipoCampo.Numerico, 0, False)
-        ' CByte needs a whole number from 0 to 255. The value is then clamped to the range 1 to
-        ' 60.
-        If CByte(GetInputTextBox().Text) < 1 Then GetInputTextBox().Text = GetString(-943702969)
-        If CByte(GetInputTextBox().Text) > 60 Then GetInputTextBox().Text = GetString(-943617484)
+        ' The value is read as a number and clamped to the range 1 to 60.
+        If CDbl(GetInputTextBox().Text) < 1 Then GetInputTextBox().Text = GetString(-943702969)
+        If CDbl(GetInputTextBox().Text) > 60 Then GetInputTextBox().Text = GetString(-943617484)
     End Sub
 
     Private Sub FormatTextBoxInput(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -172,7 +173,7 @@ Partial Public Class frm_clHerramientas
         Dim dgv As DataGridView = CType(sender, DataGridView)
         ' Only odd rows react to clicks. Rows come in pairs, and the odd row holds the button and
         ' the chosen-column cell.
-        If e.RowIndex Mod 2 = 0 Then Exit Sub
+        If e.RowIndex < 0 OrElse e.RowIndex Mod 2 = 0 Then Exit Sub
 
         If TypeOf dgv.Rows(e.RowIndex).Cells(e.ColumnIndex) Is DataGridViewDisableButtonCell Then
             If Not CType(dgv.Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewDisableButtonCell).Mostrado Then Exit Sub
