@@ -218,4 +218,17 @@ Public Class FenlezaTests
         End Using
     End Sub
 
+    ' A number above 255 typed into the tools window's interval box (frm_clHerramientas, checked
+    ' when the box is left) is brought down to the top of its range instead of overflowing.
+    <Fact>
+    Public Sub IntervalAboveAByteIsClampedWhenTheBoxIsLeft()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Using ventana As New Fenleza.frm_clHerramientas
+            FormTimers.StopTimers(ventana)
+            ventana.GetInputTextBox().Text = "300"
+            GetType(Fenleza.frm_clHerramientas).GetMethod("NormalizeTextInput", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ventana, {Nothing, EventArgs.Empty})
+            Assert.Equal(Fenleza.StringTable.GetString(-943617484), ventana.GetInputTextBox().Text)
+        End Using
+    End Sub
+
 End Class
