@@ -231,4 +231,25 @@ Public Class FenlezaTests
         End Using
     End Sub
 
+    ' A click on a column header of the tools window's field grid (frm_clHerramientas'
+    ' HandleCellClick, row index -1) while the import grid is shown with a column chosen does
+    ' nothing.
+    <Fact>
+    Public Sub HeaderClickInTheFieldGridDoesNothing()
+        Using host As New Form, ventana As New Fenleza.frm_clHerramientas
+            FormTimers.StopTimers(ventana)
+            Dim datos = ventana.GetPrimaryGrid(), campos = ventana.GetGroupContentGrid()
+            For Each nombre In {"A", "B"}
+                datos.Columns.Add(New DataGridViewTextBoxColumn With {.Name = nombre, .SortMode = DataGridViewColumnSortMode.NotSortable})
+            Next
+            datos.SelectionMode = DataGridViewSelectionMode.ColumnHeaderSelect
+            datos.Rows.Add("1", "2")
+            datos.Parent = host
+            host.Show()
+            datos.Columns(0).Selected = True
+            GetType(Fenleza.frm_clHerramientas).GetMethod("HandleCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ventana, {campos, New DataGridViewCellEventArgs(0, -1)})
+            Assert.Equal(1, datos.SelectedColumns.Count)
+        End Using
+    End Sub
+
 End Class
