@@ -252,4 +252,31 @@ Public Class FenlezaTests
         End Using
     End Sub
 
+    ' A sales detail tab for an option-level-1 user without the special series
+    ' (frm_rDetalleVentas.CreateTotalFilter) is built with its level-1 columns hidden, instead of
+    ' failing on the product code column that only the special series adds.
+    <Fact>
+    Public Sub OptionLevelOneSalesTabIsBuiltWithoutTheSpecialSeries()
+        If Fenleza.AppGlobals.Languages Is Nothing Then Fenleza.AppGlobals.Languages = New DrataLor.clsIdiomas()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim conexion = Fenleza.AppGlobals.Connection
+        Fenleza.AppGlobals.Connection = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(DrataLor.clsConexion)), DrataLor.clsConexion)
+        Try
+            Using ventana As New Fenleza.frm_rDetalleVentas, lista As New DrataLor.ocxListaComando
+                FormTimers.StopTimers(ventana)
+                Dim tipo = GetType(Fenleza.frm_rDetalleVentas)
+                tipo.GetField("NivelOpcion", miembros).SetValue(ventana, CByte(1))
+                tipo.GetField("_objectType", miembros).SetValue(ventana, DrataLor.Estructuras.dcTipoObjeto.Cliente)
+                tipo.GetField("_taxes", miembros).SetValue(ventana, New Collection)
+                tipo.GetField("FilterTotals", miembros).SetValue(ventana, New Collection)
+                tipo.GetField("_closeCommandList", miembros).SetValue(ventana, lista)
+                ventana.GetGridVentas().Columns.Add(DrataLor.ResourceStringDecoder.GetString(1884950278), String.Empty)
+                Dim total = CType(tipo.GetMethod("CreateTotalFilter", miembros).Invoke(ventana, {"Ventas", "Ventas"}), DrataLor.Estructuras.celTotalFiltro)
+                Assert.False(total.Filtro.Columns(Fenleza.clsVentas.Nombres.FolioOriginal).Visible)
+            End Using
+        Finally
+            Fenleza.AppGlobals.Connection = conexion
+        End Try
+    End Sub
+
 End Class
