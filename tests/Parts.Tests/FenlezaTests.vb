@@ -279,4 +279,26 @@ Public Class FenlezaTests
         End Try
     End Sub
 
+    ' Sending a notification (frm_flEnvioNotificacion.ValidarCaptura) to a checked e-mail user
+    ' passes validation although the list also holds an SMS user, whose row starts unchecked.
+    <Fact>
+    Public Sub NotificationToAnEmailUserPassesBesideAnUncheckedSmsUser()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim nombre = Function(id As Integer) Fenleza.StringDecoder.GetString(id)
+        Using ventana As New Fenleza.frm_flEnvioNotificacion
+            ventana.txtMensaje.Text = "Aviso"
+            With ventana.dgvListado
+                .Columns.Add(nombre(-943580093), String.Empty)
+                .Columns.Add(nombre(-943580079), String.Empty)
+                For Each tipo In {DrataLor.Estructuras.grTipoNotificacion.nNotificacionViaSMS, DrataLor.Estructuras.grTipoNotificacion.nNotificacionEmail}
+                    Dim fila = .Rows(.Rows.Add())
+                    fila.Cells(nombre(-943580079)).Tag = tipo
+                    fila.Cells(nombre(-943580093)).Value = If(tipo = DrataLor.Estructuras.grTipoNotificacion.nNotificacionEmail, 1, 0)
+                Next
+            End With
+            Dim valida = GetType(Fenleza.frm_flEnvioNotificacion).GetMethod("ValidarCaptura", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ventana, {False})
+            Assert.True(CBool(valida))
+        End Using
+    End Sub
+
 End Class
