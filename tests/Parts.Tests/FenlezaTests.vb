@@ -301,4 +301,24 @@ Public Class FenlezaTests
         End Using
     End Sub
 
+    ' A duration typed in months sets the contract's end date, and leaving the box again after the
+    ' window has rewritten it as a day count keeps that date (frm_srContrato.Texto_LostFocus).
+    <Fact>
+    Public Sub ContractDurationRewrittenInDaysKeepsTheEndDate()
+        If Fenleza.AppGlobals.Languages Is Nothing Then Fenleza.AppGlobals.Languages = New DrataLor.clsIdiomas()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim salir = GetType(Fenleza.frm_srContrato).GetMethod("Texto_LostFocus", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Using ventana As New Fenleza.frm_srContrato
+            FormTimers.StopTimers(ventana)
+            ventana.btnVigencia.Tag = #1/10/2025#
+            ventana.btnVencimiento.Tag = #1/10/2025#
+            ventana.txtDuracion.Text = "3"
+            ventana.txtDuracion.Modified = True
+            salir.Invoke(ventana, {ventana.txtDuracion, EventArgs.Empty})
+            Assert.Equal(#4/9/2025#, CDate(ventana.btnVencimiento.Tag))
+            salir.Invoke(ventana, {ventana.txtDuracion, EventArgs.Empty})
+            Assert.Equal(#4/9/2025#, CDate(ventana.btnVencimiento.Tag))
+        End Using
+    End Sub
+
 End Class
