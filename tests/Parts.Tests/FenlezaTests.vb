@@ -321,4 +321,15 @@ Public Class FenlezaTests
         End Using
     End Sub
 
+    ' The complement window whose list of types is empty (the profile may add none of them) opens
+    ' without throwing on its first activation (frm_vnComplemento_Activated).
+    <Fact>
+    Public Sub ComplementWindowWithNoTypesActivates()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Using ventana As New Fenleza.frm_vnComplemento
+            GetType(Fenleza.frm_vnComplemento).GetMethod("frm_vnComplemento_Activated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ventana, {ventana, EventArgs.Empty})
+            Assert.Equal(-1, ventana.ComplementTypes.SelectedIndex)
+        End Using
+    End Sub
+
 End Class
