@@ -163,4 +163,173 @@ Public Class FenlezaTests
         End Using
     End Sub
 
+    ' A negative amount typed on a purchase-type payment with a customer set
+    ' (frm_dcPagoPagar.UpdateAmount) is taken as zero, not kept negative for the payment and its
+    ' taxes.
+    <Fact>
+    Public Sub NegativePaymentAmountWithACustomerIsTakenAsZero()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Using pago As New Fenleza.frm_dcPagoPagar
+            FormTimers.StopTimers(pago)
+            Dim tipo = GetType(Fenleza.frm_dcPagoPagar)
+            tipo.GetField("_objectType", miembros).SetValue(pago, DrataLor.Estructuras.dcTipoObjeto.CompraMateriaPrimaGeneral)
+            tipo.GetField("CustomerIndex", miembros).SetValue(pago, 7L)
+            tipo.GetField("BalanceDue", miembros).SetValue(pago, 100D)
+            pago.GetAmountTextBox().Text = "-5"
+            tipo.GetMethod("UpdateAmount", miembros).Invoke(pago, {True})
+            Assert.Equal(0D, CDec(tipo.GetField("AmountToPay", miembros).GetValue(pago)))
+        End Using
+    End Sub
+
+    ' The line times of a work order (frm_rOrdenesTrabajo's OrderLineTimes.RecordTimeSpan, fed by
+    ' LoadWorkOrders) keep the earliest start and the latest end of the spans recorded for one
+    ' index: 08:00-10:00 then 09:00-09:30 stay 08:00-10:00.
+    <Fact>
+    Public Sub LineTimesKeepTheEarliestStartOfTheSpansOfOneIndex()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim tipoTiempos = GetType(Fenleza.frm_rOrdenesTrabajo).GetNestedType("OrderLineTimes", miembros Or Reflection.BindingFlags.Static)
+        Dim tiempos = Activator.CreateInstance(tipoTiempos, True)
+        Dim registrar = tipoTiempos.GetMethod("RecordTimeSpan", miembros)
+        registrar.Invoke(tiempos, {7L, #3/15/2024 8:00:00 AM#, #3/15/2024 10:00:00 AM#, False})
+        registrar.Invoke(tiempos, {7L, #3/15/2024 9:00:00 AM#, #3/15/2024 9:30:00 AM#, False})
+        Dim entradas = CType(tipoTiempos.GetField("_entries", miembros).GetValue(tiempos), Collection)
+        Dim entrada = entradas("7")
+        Assert.Equal(#3/15/2024 8:00:00 AM#, CDate(entrada.GetType().GetField("StartTime", miembros).GetValue(entrada)))
+        Assert.Equal(#3/15/2024 10:00:00 AM#, CDate(entrada.GetType().GetField("EndTime", miembros).GetValue(entrada)))
+    End Sub
+
+    ' Ticking the colour of the row already selected in a category (frm_alCategoriaModelo's
+    ' ListChecks.ItemCheck, with no selection change before it) while editing marks tab 1 modified,
+    ' so the save writes the new colour list instead of skipping the tab.
+    <Fact>
+    Public Sub TickingTheSelectedColourMarksTheCategoryModified()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Using categoria As New Fenleza.frm_alCategoriaModelo
+            FormTimers.StopTimers(categoria)
+            Dim fichas = categoria.ObtenerFichas()
+            fichas.Cargado = True
+            fichas.Botones = New Collection
+            fichas.AgregarBoton("General", "General", "", 1)
+            GetType(Fenleza.frmDatos).GetField("GuardarVisible", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(categoria, True)
+            categoria.ListChecks.Items.Add(New DrataLor.Estructuras.celValores(4, "Rojo", "Rojo", "0"))
+            categoria.ListChecks.SetItemChecked(0, True)
+            Assert.True(fichas.BotonModificando(1))
+        End Using
+    End Sub
+
+    ' A number above 255 typed into the tools window's interval box (frm_clHerramientas, checked
+    ' when the box is left) is brought down to the top of its range instead of overflowing.
+    <Fact>
+    Public Sub IntervalAboveAByteIsClampedWhenTheBoxIsLeft()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Using ventana As New Fenleza.frm_clHerramientas
+            FormTimers.StopTimers(ventana)
+            ventana.GetInputTextBox().Text = "300"
+            GetType(Fenleza.frm_clHerramientas).GetMethod("NormalizeTextInput", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ventana, {Nothing, EventArgs.Empty})
+            Assert.Equal(Fenleza.StringTable.GetString(-943617484), ventana.GetInputTextBox().Text)
+        End Using
+    End Sub
+
+    ' A click on a column header of the tools window's field grid (frm_clHerramientas'
+    ' HandleCellClick, row index -1) while the import grid is shown with a column chosen does
+    ' nothing.
+    <Fact>
+    Public Sub HeaderClickInTheFieldGridDoesNothing()
+        Using host As New Form, ventana As New Fenleza.frm_clHerramientas
+            FormTimers.StopTimers(ventana)
+            Dim datos = ventana.GetPrimaryGrid(), campos = ventana.GetGroupContentGrid()
+            For Each nombre In {"A", "B"}
+                datos.Columns.Add(New DataGridViewTextBoxColumn With {.Name = nombre, .SortMode = DataGridViewColumnSortMode.NotSortable})
+            Next
+            datos.SelectionMode = DataGridViewSelectionMode.ColumnHeaderSelect
+            datos.Rows.Add("1", "2")
+            datos.Parent = host
+            host.Show()
+            datos.Columns(0).Selected = True
+            GetType(Fenleza.frm_clHerramientas).GetMethod("HandleCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ventana, {campos, New DataGridViewCellEventArgs(0, -1)})
+            Assert.Equal(1, datos.SelectedColumns.Count)
+        End Using
+    End Sub
+
+    ' A sales detail tab for an option-level-1 user without the special series
+    ' (frm_rDetalleVentas.CreateTotalFilter) is built with its level-1 columns hidden, instead of
+    ' failing on the product code column that only the special series adds.
+    <Fact>
+    Public Sub OptionLevelOneSalesTabIsBuiltWithoutTheSpecialSeries()
+        If Fenleza.AppGlobals.Languages Is Nothing Then Fenleza.AppGlobals.Languages = New DrataLor.clsIdiomas()
+        Dim miembros = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim conexion = Fenleza.AppGlobals.Connection
+        Fenleza.AppGlobals.Connection = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(DrataLor.clsConexion)), DrataLor.clsConexion)
+        Try
+            Using ventana As New Fenleza.frm_rDetalleVentas, lista As New DrataLor.ocxListaComando
+                FormTimers.StopTimers(ventana)
+                Dim tipo = GetType(Fenleza.frm_rDetalleVentas)
+                tipo.GetField("NivelOpcion", miembros).SetValue(ventana, CByte(1))
+                tipo.GetField("_objectType", miembros).SetValue(ventana, DrataLor.Estructuras.dcTipoObjeto.Cliente)
+                tipo.GetField("_taxes", miembros).SetValue(ventana, New Collection)
+                tipo.GetField("FilterTotals", miembros).SetValue(ventana, New Collection)
+                tipo.GetField("_closeCommandList", miembros).SetValue(ventana, lista)
+                ventana.GetGridVentas().Columns.Add(DrataLor.ResourceStringDecoder.GetString(1884950278), String.Empty)
+                Dim total = CType(tipo.GetMethod("CreateTotalFilter", miembros).Invoke(ventana, {"Ventas", "Ventas"}), DrataLor.Estructuras.celTotalFiltro)
+                Assert.False(total.Filtro.Columns(Fenleza.clsVentas.Nombres.FolioOriginal).Visible)
+            End Using
+        Finally
+            Fenleza.AppGlobals.Connection = conexion
+        End Try
+    End Sub
+
+    ' Sending a notification (frm_flEnvioNotificacion.ValidarCaptura) to a checked e-mail user
+    ' passes validation although the list also holds an SMS user, whose row starts unchecked.
+    <Fact>
+    Public Sub NotificationToAnEmailUserPassesBesideAnUncheckedSmsUser()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim nombre = Function(id As Integer) Fenleza.StringDecoder.GetString(id)
+        Using ventana As New Fenleza.frm_flEnvioNotificacion
+            ventana.txtMensaje.Text = "Aviso"
+            With ventana.dgvListado
+                .Columns.Add(nombre(-943580093), String.Empty)
+                .Columns.Add(nombre(-943580079), String.Empty)
+                For Each tipo In {DrataLor.Estructuras.grTipoNotificacion.nNotificacionViaSMS, DrataLor.Estructuras.grTipoNotificacion.nNotificacionEmail}
+                    Dim fila = .Rows(.Rows.Add())
+                    fila.Cells(nombre(-943580079)).Tag = tipo
+                    fila.Cells(nombre(-943580093)).Value = If(tipo = DrataLor.Estructuras.grTipoNotificacion.nNotificacionEmail, 1, 0)
+                Next
+            End With
+            Dim valida = GetType(Fenleza.frm_flEnvioNotificacion).GetMethod("ValidarCaptura", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ventana, {False})
+            Assert.True(CBool(valida))
+        End Using
+    End Sub
+
+    ' A duration typed in months sets the contract's end date, and leaving the box again after the
+    ' window has rewritten it as a day count keeps that date (frm_srContrato.Texto_LostFocus).
+    <Fact>
+    Public Sub ContractDurationRewrittenInDaysKeepsTheEndDate()
+        If Fenleza.AppGlobals.Languages Is Nothing Then Fenleza.AppGlobals.Languages = New DrataLor.clsIdiomas()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim salir = GetType(Fenleza.frm_srContrato).GetMethod("Texto_LostFocus", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Using ventana As New Fenleza.frm_srContrato
+            FormTimers.StopTimers(ventana)
+            ventana.btnVigencia.Tag = #1/10/2025#
+            ventana.btnVencimiento.Tag = #1/10/2025#
+            ventana.txtDuracion.Text = "3"
+            ventana.txtDuracion.Modified = True
+            salir.Invoke(ventana, {ventana.txtDuracion, EventArgs.Empty})
+            Assert.Equal(#4/9/2025#, CDate(ventana.btnVencimiento.Tag))
+            salir.Invoke(ventana, {ventana.txtDuracion, EventArgs.Empty})
+            Assert.Equal(#4/9/2025#, CDate(ventana.btnVencimiento.Tag))
+        End Using
+    End Sub
+
+    ' The complement window whose list of types is empty (the profile may add none of them) opens
+    ' without throwing on its first activation (frm_vnComplemento_Activated).
+    <Fact>
+    Public Sub ComplementWindowWithNoTypesActivates()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Using ventana As New Fenleza.frm_vnComplemento
+            GetType(Fenleza.frm_vnComplemento).GetMethod("frm_vnComplemento_Activated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ventana, {ventana, EventArgs.Empty})
+            Assert.Equal(-1, ventana.ComplementTypes.SelectedIndex)
+        End Using
+    End Sub
+
 End Class
