@@ -348,15 +348,15 @@ Public Class frmClasificacion
                         End If
 
                         ' Rebuilding the internal structure is two passes and the order
-                        ' matters. First, Estructura is cleared for every row of the company,
-                        ' across all object types and not only this one. Then only the rows
+                        ' matters. First, Estructura is cleared for every row of the company
+                        ' with this object type. Then only the rows
                         ' referenced from this entry are marked. Running the marking first
                         ' would have it wiped by the reset.
                         If Registro = 1 And Me.EnabledCheckBox.Checked Then
 
                             FormManager.Functions.IniciarProgreso(1, True, 1, Me.FindForm)
                             FormManager.Functions.MostrarMensajeAvance("Покрасив текущий внутренний уровень")
-                            FormManager.Connection.Ejecutar("UPDATE et_fac_Clasificacion SET Estructura = 0 WHERE Empresa = " & Empresa, False)
+                            FormManager.Connection.Ejecutar("UPDATE et_fac_Clasificacion SET Estructura = 0 WHERE Empresa = " & Empresa & " AND TipoObjeto = " & CInt(TipoObjeto), False)
                             FormManager.Functions.TerminarProgreso()
 
                             Using dtRaiz As DataTable = FormManager.Connection.Consultar("SELECT Indice, Registro FROM et_fac_Clasificacion WHERE IndiceBase = " & Indice, True)
@@ -426,7 +426,7 @@ Public Class frmClasificacion
         GetRecordList().SetFlaggedById(1, True)
 
         If Me.SubtypeListBox.SelectedItem Is Nothing Then
-            Me.SubtypeListBox.Hide()
+            Me.FooterPanel.Hide()
         Else
             With CType(Me.SubtypeListBox.SelectedItem, celValores)
                 ' The footer needs both the item's third column equal to 1 and a grace period
