@@ -281,14 +281,17 @@ Public Class frmCuentaCorreo
                 Exit Sub
             End Try
 
+            Try
+            Response = LeerRespuesta(mStreamSR)
+
             write = ConvertToByte("EHLO " & UserTextBox.Text & "")
 
             mStream.Write(write, 0, write.Length)
             Threading.Thread.Sleep(500)
 
-            Response = mStreamSR.ReadLine()
+            Response = LeerRespuesta(mStreamSR)
 
-            If Response Is Nothing OrElse Response.Contains("ERR") Then
+            If Response Is Nothing OrElse Response.StartsWith("4") OrElse Response.StartsWith("5") Then
                 mStream.Close()
                 mStreamSR.Close()
                 mTcpClient.Close()
@@ -307,9 +310,9 @@ Public Class frmCuentaCorreo
             mStream.Write(write, 0, write.Length)
             Threading.Thread.Sleep(500)
 
-            Response = mStreamSR.ReadLine()
+            Response = LeerRespuesta(mStreamSR)
 
-            If Response Is Nothing OrElse Response.Contains("ERR") Then
+            If Response Is Nothing OrElse Response.StartsWith("4") OrElse Response.StartsWith("5") Then
                 mStream.Close()
                 mStreamSR.Close()
                 mTcpClient.Close()
@@ -328,9 +331,9 @@ Public Class frmCuentaCorreo
             mStream.Write(write, 0, write.Length)
             Threading.Thread.Sleep(500)
 
-            Response = mStreamSR.ReadLine()
+            Response = LeerRespuesta(mStreamSR)
 
-            If Response Is Nothing OrElse Response.Contains("ERR") Then
+            If Response Is Nothing OrElse Response.StartsWith("4") OrElse Response.StartsWith("5") Then
                 TestButton.Enabled = True
 
                 write = ConvertToByte("quit")
@@ -357,6 +360,19 @@ Public Class frmCuentaCorreo
             mStream.Close()
             mStreamSR.Close()
             mTcpClient.Close()
+            Catch ex As Exception
+                mStream.Close()
+                mStreamSR.Close()
+                mTcpClient.Close()
+
+                FormManager.Functions.TerminarProgreso()
+
+                MsgBox(ex.Message, MsgBoxStyle.Information, "Clave Cuenta")
+
+                TestButton.Enabled = True
+
+                Exit Sub
+            End Try
         End If
 
         FormManager.Functions.Avanzar()
@@ -380,7 +396,15 @@ Public Class frmCuentaCorreo
     ''' Convert a string to a byte array.  NOTE: SMTP protocol is inherently ASCII, not Unicode.
     ''' </summary>
     Private Function ConvertToByte(ByVal thisString As String) As Byte()
-        Return System.Text.Encoding.ASCII.GetBytes(thisString.ToCharArray())
+        Return System.Text.Encoding.ASCII.GetBytes((thisString & vbCrLf).ToCharArray())
+    End Function
+
+    Private Function LeerRespuesta(ByVal mLector As IO.StreamReader) As String
+        Dim mLinea As String = mLector.ReadLine()
+        Do While mLinea IsNot Nothing AndAlso mLinea.Length > 3 AndAlso mLinea.Chars(3) = "-"c
+            mLinea = mLector.ReadLine()
+        Loop
+        Return mLinea
     End Function
 
     Private Sub mChkUtilizarParaEnviar_CheckChanged(ByVal sender As Object, ByVal e As EventArgs) Handles SslCheckBox.CheckedChanged, AuthCheckBox.CheckedChanged, TlsCheckBox.CheckedChanged, PlainRadioButton.CheckedChanged, HiddenRadioButton.CheckedChanged, SecureRadioButton.CheckedChanged, HiddenCheckBox.CheckedChanged
