@@ -169,6 +169,7 @@ Partial Public Class frmEmpresa
 
     'Inicar transaccion
     AppGlobals.Connection.Ejecutar(StringDecoder.Decode(-2072623896), False)
+    Try
 
     ' A failed tab rolls back the open transaction, so no partial company record stays in the
     ' database.
@@ -185,6 +186,11 @@ Partial Public Class frmEmpresa
 
     '
     SaveTab(2)
+    Catch
+      AppGlobals.Connection.Ejecutar(StringDecoder.Decode(-2072613399), False)
+      Text = sTexto
+      Throw
+    End Try
     ' The commit is reached only after tabs 1 and 4 have both saved.
     AppGlobals.Connection.Ejecutar(StringDecoder.Decode(-2072623612), False)
 
