@@ -16,10 +16,7 @@ Partial Public Class frmEmpresa
         Me.accBoton.Hide()
 
         Select Case vTexto.Name
-            Case StringResolver.Decode(-2072626355)
-            Case StringResolver.Decode(-2072609712)
-            Case StringResolver.Decode(-2072611288)
-            Case StringResolver.Decode(-2072626303)
+            Case StringResolver.Decode(-2072626355), StringResolver.Decode(-2072609712), StringResolver.Decode(-2072611288), StringResolver.Decode(-2072626303)
                 If vTexto.Text.Length > 0 Then
                     With Me.accBoton
                         .Parent = vTexto.Parent
@@ -44,8 +41,7 @@ Partial Public Class frmEmpresa
             Case Keys.Back
                 With DirectCast(sender, TextBox)
                     Select Case .Name
-                        Case StringResolver.Decode(-2072626303)
-                        Case StringResolver.Decode(-2072626355)
+                        Case StringResolver.Decode(-2072626303), StringResolver.Decode(-2072626355)
                             Me._code = 0
                             Me._secondaryId = 0
                             Me._tertiaryId = 0
@@ -248,7 +244,7 @@ Partial Public Class frmEmpresa
                     If vTabla.Rows.Count > 0 Then
                         vOrden = vTabla.Rows(0)
 
-                        Me.GetTextBox12().Text = CStr(vOrden.Item(StringResolver.Decode(-2072639455)))
+                        Me.GetTextBox10().Text = CStr(vOrden.Item(StringResolver.Decode(-2072639455)))
                         Me._secondaryId = CLng(vOrden.Item(StringResolver.Decode(-2072639371)))
                     End If
                 End Using
