@@ -119,7 +119,10 @@ Public Class frmFlujoTrabajoAtencionCliente
         mText = Text
         Text = AppGlobals.Variables.MostrarSistema(app__GuardandoInformacion, dcColores.coGuardandoInfo)
 
-        If Not ContenidoPrincipal.SaveRecord(False) Then Return False
+        If Not ContenidoPrincipal.SaveRecord(False) Then
+            Text = mText
+            Return False
+        End If
 
         Text = mText
 
