@@ -184,6 +184,7 @@ Public Class frmFolioDocumento
                     ' Abre conexion
                     Using DatosTabla As DataTable = Connection.Consultar("exec spFoliosConcepto " & Empresa & StringDecoder.Decode(-2072634152) & strNombreDocumento, True)
 
+                        lstDocumentoConceptos.Items.Clear()
                         For Each DatosRow In DatosTabla.Rows
                             ListaItem = New ListViewItem
                             With ListaItem
