@@ -216,8 +216,6 @@ Partial Public Class frmFolioFiscal
                 End If
 
 
-                If Me.GetCbFechaCertificado().SelectedItem Is Nothing Then Return False
-
                 Dim va As DrataLor.Estructuras.ValidacionCampo = Connection.ValidarCamposVentana(Me, Me.Campos, StringResolver.Decode(-2072635790), False)
 
                 If Not va.Valido Then
@@ -245,8 +243,8 @@ Partial Public Class frmFolioFiscal
 
                 Catch ex As Exception
                     FolFis = Val(Me.GetNuFolio().Text)
-                    LimInf = Val(Me.GetNuFolio().Text)
-                    LimSup = Val(Me.GetNuFolio().Text)
+                    LimInf = Val(Me.GetTextBox3().Text)
+                    LimSup = Val(Me.GetTextBox2().Text)
 
 
                 End Try
