@@ -137,10 +137,13 @@ Partial Public Class frmFolioFiscal
                 newHeight = 500
                 newWidth = ((newHeight * imagen.Size.Width) / imagen.Size.Height)
             End If
-            imagen = New Bitmap(imagen, newWidth, newHeight)
+            Dim original As Bitmap = imagen
+            imagen = New Bitmap(original, newWidth, newHeight)
+            original.Dispose()
         End If
 
         Me._binaryContent = FormManager.Functions.ImagenBytes(imagen)
+        imagen.Dispose()
         Me.GetRecordList().SetFlaggedById(1, True)
         Me.GetStatusLabel().Text = "Se han modificado los datos"
     End Sub
