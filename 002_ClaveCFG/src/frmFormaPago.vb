@@ -349,6 +349,8 @@ Public Class frmFormaPago
     Protected Overrides Sub Cancelar()
         If GetRecordList.IsFlaggedById(1) Then
             GetRecordList.SetLockedById(1, False)
+            PrimaryListView.Items.Clear()
+            SecondaryListView.Items.Clear()
             CargarLista(CInt(1))
         End If
         MostrarGuardar(False)
