@@ -112,7 +112,7 @@ Public Class frmFormaPagoPrueba
                 .Columns("col_IVA_Interes").Visible = False
 
                 'INTERÉS SIMPLE
-                Dim Amortizacion_Simple As Decimal = Amortizacion / Plazo
+                Dim Amortizacion_Simple As Decimal = If(Plazo > 0, Amortizacion / Plazo, 0D)
 
                 .Rows(0).Cells("col_Saldo").Value = Amortizacion
 
@@ -161,7 +161,7 @@ Public Class frmFormaPagoPrueba
                 ' evenly. For example, 800 at 10% becomes 880, which is 220 per payment over 4
                 ' payments.
                 Amortizacion = Amortizacion * (1D + Interes_Global / 100)
-                Dim Amortizacion_Global As Decimal = Amortizacion / Plazo
+                Dim Amortizacion_Global As Decimal = If(Plazo > 0, Amortizacion / Plazo, 0D)
 
                 For Pago As Integer = 1 To Plazo
                     .Rows(Pago).Cells("col_No_Pago").Value = Pago
@@ -189,8 +189,8 @@ Public Class frmFormaPagoPrueba
                 For Pago As Integer = 1 To Plazo
                     .Rows(Pago).Cells("col_No_Pago").Value = Pago
 
-                    .Rows(Pago).Cells("col_Capital").Value = Amortizacion
-                    .Rows(Pago).Cells("col_Importe").Value = Cuota_Fija
+                    .Rows(Pago).Cells("col_Importe").Value = Amortizacion
+                    .Rows(Pago).Cells("col_Capital").Value = Cuota_Fija
                     Amortizacion = Amortizacion - Cuota_Fija
 
                     .Rows(Pago).Cells("col_Saldo").Value = Amortizacion
@@ -198,7 +198,7 @@ Public Class frmFormaPagoPrueba
             End If
 
             ' With no down payment, row 0 is hidden so that only instalments show.
-            If CDec(.Rows(0).Cells("col_Capital").Value) = 0 Then .Rows(0).Visible = False
+            .Rows(0).Visible = (CDec(.Rows(0).Cells("col_Capital").Value) <> 0)
 
             .ResumeLayout()
         End With
