@@ -744,7 +744,7 @@ ContinuarOpcionesVentana:
                         Fila = fs.NewRow
                         fs.Rows.Add(Fila)
                         Fila(CampoCodigoEmpresaGrupoTrabajo) = mEmpresa
-                        Fila(CampoNombreGrupoTrabajo) = x.Name
+                        Fila(CampoOpcion) = x.Name
                     Else
                         Fila = rr(0)
                     End If
