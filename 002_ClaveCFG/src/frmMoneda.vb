@@ -66,7 +66,7 @@ Public Class frmMoneda
 			Contenido(1)
 			FechaLabel.Text = "Ninguno"
 			CurrencyListView.SelectedItems.Clear()
-			CentsNameLabel.Show()
+			ValorLabel.Show()
 			ValorTextBox.Show()
 			CatalogoFiscal.CodigoFiscal = String.Empty
 			GetRecordList().SetFlaggedById(1, False)
@@ -171,6 +171,7 @@ Public Class frmMoneda
 					Campo.Item("Ic_St_Moneda") = CurrencyListView.SelectedItems(0).ImageKey
 					Campo.Item("St_Moneda_Activo") = 1
 					Connection.GuardarCamposVentana(Me, Campos, mDatos, "Id", False)
+					If CByte(Campo.Item("Cl_St_Moneda_Redondeo")) = 0 Then Campo.Item("St_Moneda_Digitos") = Functions.FormatoValor(ValorTextBox, DrataLor.Estructuras.tvTipoCampo.vTexto, 6)
 					Connection.Guardar("St_Moneda", True)
 
 					' Indice is read back only after the save, so a new record picks up the
@@ -181,12 +182,11 @@ Public Class frmMoneda
 					' History is written only when the rounding flag is 0. Records with the flag
 					' set to 1 also have the digits field hidden when loaded.
 					If CByte(Campo.Item("Cl_St_Moneda_Redondeo")) = 0 Then
-						Campo.Item("St_Moneda_Digitos") = Functions.FormatoValor(ValorTextBox, DrataLor.Estructuras.tvTipoCampo.vTexto, 6)
 						Using mDatosTra As DataTable = Connection.Consultar("Id_Tra_Moneda, Fh_Tra_Moneda", "Tra_Moneda", False, True)
 							CampoTra = mDatosTra.NewRow : mDatosTra.Rows.Add(CampoTra)
-							CampoTra.Item("Id_St_Empresa") = Indice
+							CampoTra.Item("Id_St_Empresa") = Empresa
 							CampoTra.Item("Fh_Tra_Moneda") = Now
-							CampoTra.Item("Cl_St_Moneda") = CDate(CampoTra.Item("Fh_Tra_Moneda")).Date
+							CampoTra.Item("Cl_St_Moneda") = CatalogoFiscal.CodigoFiscal
 							CampoTra.Item("St_Moneda_Digitos") = Functions.FormatoValor(ValorTextBox, DrataLor.Estructuras.tvTipoCampo.vTexto, 6)
 							Connection.Guardar("Tra_Moneda", True)
 						End Using
@@ -232,7 +232,7 @@ Public Class frmMoneda
 
 	Protected Overrides Sub MostrarGuardar(ByVal Valor As Boolean)
 		MyBase.MostrarGuardar(Valor)
-		ValorTextBox.Enabled = False
+		ValorTextBox.Enabled = Valor
 		CatalogoFiscal.MostrarGuardar(Valor)
 	End Sub
 
