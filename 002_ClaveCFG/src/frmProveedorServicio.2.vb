@@ -242,8 +242,8 @@ Partial Public Class frmProveedorServicio
                                         ' Tag holds the service index. Name repeats that index
                                         ' after a fixed prefix, so each item's key depends on its
                                         ' service.
-                                        .Tag = CLng(rowLinea.Item("Servicios.Indice"))
-                                        .Name = StringResolver.Decode(-2072622682) & rowLinea.Item("Servicios.Indice")
+                                        .Tag = CLng(rowLinea.Item("Clave"))
+                                        .Name = StringResolver.Decode(-2072622682) & rowLinea.Item("Clave")
                                     End With
 
                                     Me.GetListView1.Items.Add(lvItem)
@@ -365,6 +365,8 @@ Partial Public Class frmProveedorServicio
         GetRecordList.SetFlaggedById(1, False)
 
         Call MostrarGuardar(False)
+
+        Return True
 
     End Function
 
