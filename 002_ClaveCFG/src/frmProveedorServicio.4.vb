@@ -251,7 +251,7 @@ Partial Public Class frmProveedorServicio
 							Using dal = FormManager.Connection.Consultar(StringResolver.Decode(-2072591319) & Indice,
 							 StringResolver.Decode(-2072623920), True, True)
 
-								' Each group must split into at least five fields: name, id, days,
+								' Each non-empty group must split into at least five fields: name, id, days,
 								' start and period. A field that is missing throws
 								' IndexOutOfRangeException. Days and start must fit a Byte (0 to
 								' 255), or CByte throws OverflowException.
@@ -260,6 +260,7 @@ Partial Public Class frmProveedorServicio
 								Dim datos As String
 								For i As Integer = 0 To Grupos.Length - 1
 									datos = Grupos(i)
+									If datos.Length = 0 Then Continue For
 									Dim g() As String = Split(datos, StringResolver.Decode(-2072591173))
 
 									Dim ben As String = g(0)
@@ -288,11 +289,12 @@ Partial Public Class frmProveedorServicio
 										SaveProviderService(ben, CLng(filaben.Item(StringResolver.Decode(-2072622661))), e_CantActiv, dias, inicio)
 									End If
 
-									' Each period entry must hold a name and a numeric id.
+									' Each non-empty period entry must hold a name and a numeric id.
 									' Anything else throws in the indexing or in the CType
 									' conversion.
 									Dim filaLinea() As String = Split(periodo, StringResolver.Decode(-2072591179))
 									For j As Integer = 0 To filaLinea.Length - 1
+										If filaLinea(j).Length = 0 Then Continue For
 										Dim filaAgenda() As String = Split(filaLinea(j), StringResolver.Decode(-2072591185))
 										Dim grup As String = filaAgenda(0)
 										Dim periodo1 As Long = CType(filaAgenda(1), Long)
