@@ -229,6 +229,7 @@ Partial Public Class frmProveedorServicio
         dg.Dibujar = False
 
         For Each f As String In Split(Result, StringDecoder.Decode(-2072592312))
+            If f.Length = 0 Then Continue For
             dts = Split(f, StringDecoder.Decode(-2072592232))
 
             ' Each record splits into ID, text and flag. Flag 1 adds a row or updates an existing
@@ -286,6 +287,7 @@ Partial Public Class frmProveedorServicio
 
         dg2.Dibujar = False
         For Each f As String In Split(Result, StringDecoder.Decode(-2072592312))
+            If f.Length = 0 Then Continue For
             dt = Split(f, StringDecoder.Decode(-2072592232))
 
             ' Same record rules as the product grid: ID, text and flag, where 1 adds or updates
