@@ -312,7 +312,7 @@ Public Class frmTipoDocumentacion
                     Dim oRow As DataRow
                     'Comprobar los elementos añadidos
                     For Each Item As System.Windows.Forms.ListViewItem In lvReferencias.Items
-                        Dim rows() As DataRow = tReferencias.Select("ObjetoTipoObjeto = " & CStr(Item.Tag))
+                        Dim rows() As DataRow = tReferencias.Select("ObjetoSeleccionado = " & CStr(Item.Tag))
                         If rows.Length = 0 Then 'Nuevo
                             oRow = tReferencias.NewRow
 
@@ -544,8 +544,7 @@ Public Class frmTipoDocumentacion
     End Sub
 
     Private Sub Referencias_Eliminar_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnReferencia.Click
-        Dim V As String = DirectCast(sender, System.Windows.Forms.Button).Name
-        BotonEliminarPulsado(CInt(V.Substring(V.Length - 1)))
+        BotonEliminarPulsado(1)
     End Sub
 #End Region
 End Class
