@@ -204,7 +204,9 @@ Public Class frmTipoUnidad
 
 
                         With NewRow
-                            .Item("EmpresaIndice") = Indice
+                            .Item("EmpresaIndice") = Empresa
+                            .Item("CatalogoUnidadID") = Indice
+                            .Item("TipoUnidadIncremento") = 100
                             .Item("UnidadLongitudNombre") = NombreTextBox.Text
                             ' Mid takes up to three characters: "Kilo" gives "KIL", "m" gives "M",
                             ' and an empty name gives "".
