@@ -142,7 +142,7 @@ Public Class frmTipoUnidadFactor
                             ' The abbreviation can be edited only on records that are not system
                             ' records (TUA_IND_SISTEMA=0).
                             TxtAbreviatura.Enabled = (CByte(.Item("TUA_IND_SISTEMA")) = 0)
-                            CodigoFiscal.CodigoFiscal = CStr(.Item("TU_CODIGO_FISCAL"))
+                            CodigoFiscal.CodigoFiscal = .Item("TU_CODIGO_FISCAL").ToString()
                         End With
                     End Using
             End Select
@@ -220,7 +220,7 @@ Public Class frmTipoUnidadFactor
                     ' Single quotes are doubled to keep the code inside the SQL literal. Only
                     ' active rows (TUA_IND_BAJA=0) under the same parent unit type count as
                     ' duplicates.
-                    If AppGlobals.Connection.Duplicado("SELECT TUA_ID_ALTERNATIVO FROM TIPOUNIDADALTERNATIVO WHERE TUA_ID_ALTERNATIVO='" & Replace(TxtCodigo.Text, "'", "''") & "' AND TUA_IND_BAJA=0 AND TUA_TUA_ID_PADRE=" & CStr(mTipoUnidad), Indice) Then
+                    If AppGlobals.Connection.Duplicado("SELECT TUA_ID_ALTERNATIVO FROM TIPOUNIDADALTERNATIVO WHERE TUA_CODIGO='" & Replace(TxtCodigo.Text, "'", "''") & "' AND TUA_IND_BAJA=0 AND TUA_TUA_ID_PADRE=" & CStr(mTipoUnidad), Indice) Then
                         MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, "TIPOUNIDADALTERNATIVO", 1, String.Empty), MsgBoxStyle.Information, Caption)
                         AppGlobals.Functions.DarFoco(TxtCodigo, True)
                         Return False
@@ -248,7 +248,7 @@ Public Class frmTipoUnidadFactor
         Select Case IndiceContenido
             Case 1
                 'Contenido Texto
-                Using mdt As DataTable = AppGlobals.Connection.Consultar("SELECT TU_TUA_ID_ALTERNATIVO, TU_CODIGO_FISCAL, " & _
+                Using mdt As DataTable = AppGlobals.Connection.Consultar("SELECT TU_TUA_ID_ALTERNATIVO, TU_CODIGO_FISCAL, TU_IND_SISTEMA, " & _
                                      "TUA_ID_ALTERNATIVO, TUA_TUA_ID_PADRE, TUA_ID_FACTOR_VALOR, TUA_CODIGO, TUA_NOMBRE, TUA_DESCRIPCION, " & _
                                      "TUA_IND_SISTEMA, TUA_IND_BAJA FROM TIPOUNIDADALTERNATIVO " & _
                                      "LEFT JOIN TIPOUNIDAD ON TU_TUA_ID_ALTERNATIVO = TUA_ID_ALTERNATIVO AND TU_IND_BAJA = 0 WHERE TUA_ID_ALTERNATIVO=" & CStr(Indice), "TIPOUNIDADALTERNATIVO", True, True)
