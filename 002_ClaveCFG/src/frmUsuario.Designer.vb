@@ -185,7 +185,7 @@ Partial Public Class frmUsuario
         Me.lblPassword.Name = "lblPassword"
         Me.lblPassword.Size = New System.Drawing.Size(160, 15)
         Me.lblPassword.TabIndex = 0
-        Me.lblPassword.Text = "Usuario:"
+        Me.lblPassword.Text = "Contraseña:"
         Me.lblPassword.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
         'txtLogin
