@@ -215,7 +215,7 @@ Public Class frmUsuario
                         Using dtContraseña As DataTable = FormManager.Connection.Consultar("SELECT Valor FROM tblClave WHERE IndiceNK=" & CStr(Indice), Objeto, True, True)
                             rowDatos = dtContraseña.Rows(0)
 
-                            rowDatos("AutorNK") = SessionManager.ScrambleBytes(System.Text.Encoding.ASCII.GetBytes(SessionManager.EncodeText(txtNombre.Text)), Indice)
+                            rowDatos("Valor") = SessionManager.ScrambleBytes(System.Text.Encoding.ASCII.GetBytes(SessionManager.EncodeText(txtNombre.Text)), Indice)
 
                             FormManager.Connection.Guardar(Objeto, True)
                         End Using
