@@ -16,6 +16,7 @@ Public Class ocxActividades
         companyId = mEmpresa
         moduleArea = mModulo
         workflow = mFlujoTrabajo
+        ownerObjectType = mTipoObjetoPropietario
         ' Company, area and workflow are always updated. The lists are rebuilt only on the first
         ' call or when mRecargar is True, so otherwise they keep showing the earlier data.
         If mRecargar Or Not Cargado Then
@@ -115,7 +116,7 @@ Public Class ocxActividades
     Private Sub ToolStripItem_Click(ByVal e As Object, ByVal s As System.EventArgs)
         Select Case CType(e, ToolStripItem).Name
             Case clsIdiomas.Itemstrip_acCrearActividad
-                OpenActivityForm(False)
+                OpenActivityForm(True)
             Case clsIdiomas.Itemstrip_acEliminarActividad
                 DeleteActivity()
         End Select
@@ -129,7 +130,7 @@ Public Class ocxActividades
 
         Dim Borrar As Boolean = True
         Using mRs As DataTable = Connection.Consultar("SELECT COUNT(*) FROM Diseno WHERE TipoObjeto = " & mID & " AND TipoDisenoEncargo = " & 11 & " AND EstadoEncargo = " & 9 & "", True)
-            If mRs.Rows.Count > 0 Then
+            If CLng(mRs.Rows(0)(0)) > 0 Then
                 Borrar = False
                 ' The confirmation text depends on the area. For any area outside 1 to 5 this
                 ' branch leaves without deleting.
