@@ -203,7 +203,7 @@ Friend Module AppUtilities
                     Dato = Val(valor)
                 End Try
                 If Not ConFormato Then Return Format(Dato, "#,##0" & CStr(IIf(Decimales = 0, String.Empty, "." & StrDup(Decimales, "0"))))
-                Return Format(Dato, "$#,##0." & CStr(Decimales))
+                Return Format(Dato, "$#,##0" & CStr(IIf(Decimales = 0, String.Empty, "." & StrDup(Decimales, "0"))))
             Case Estructuras.tvTipoCampo.Telefono
                 valor = valor.Replace("-", String.Empty)
                 Dim Telefonos() As String = Split(valor, ResourceStringDecoder.GetString(1884948380))
@@ -262,9 +262,9 @@ Friend Module AppUtilities
                         'Ingresaron hh:mm
                         horas = CInt(valor.Substring(0, 2))
                         minutos = CInt(valor.Substring(2, 2))
-                        If minutos < 1 Then minutos = 1
+                        If minutos < 0 Then minutos = 0
                         If minutos > 59 Then minutos = 59
-                        If horas < 1 Then horas = 1
+                        If horas < 0 Then horas = 0
                         If horas > 23 Then horas = 23
                         If horas > 12 Then signo = "p"
                         valor = Format(horas, "00") & Format(minutos, "00") & signo
@@ -273,14 +273,14 @@ Friend Module AppUtilities
                         horas = CInt(valor.Substring(0, 2))
                         minutos = CInt(valor.Substring(2, 2))
                         signo = valor.Substring(4, 1)
-                        If minutos < 1 Then minutos = 1
+                        If minutos < 0 Then minutos = 0
                         If minutos > 59 Then minutos = 59
-                        If horas < 1 Then horas = 1
+                        If horas < 0 Then horas = 0
                         If horas > 23 Then horas = 23
                         If horas > 12 Then signo = "p"
                         If signo.Substring(0, 1) = "s" Then signo = "a"
                         If signo.Substring(0, 1) = "M" Then signo = "p"
-                        If Not signo.Substring(0, 1) = "s" And Not signo.Substring(0, 1) = "M" Then signo = "a"
+                        If Not signo.Substring(0, 1) = "p" Then signo = "a"
                         valor = Format(horas, "00") & Format(minutos, "00") & signo
                 End Select
                 Return FormatTimeDigits(valor)
@@ -1066,6 +1066,8 @@ Friend Module AppUtilities
             Catch ex As Exception
                 If MostrarErrores Then MsgBox(Err.Description, MsgBoxStyle.Information)
                 Resultado = Err.Description
+                Mensaje.Dispose()
+                Return Resultado
             End Try
         End If
         With Mensaje
@@ -1230,7 +1232,7 @@ Friend Module AppUtilities
         Dim Stopwords() As String
         Dim Indice As Integer
         Dim ProperCase As String
-        If ProperCaseExceptions.Length = 0 Then
+        If ProperCaseExceptions Is Nothing OrElse ProperCaseExceptions.Length = 0 Then
             Stopwords = New String() {ResourceStringDecoder.GetString(1884993545), ResourceStringDecoder.GetString(1884993556), ResourceStringDecoder.GetString(1884993567), ResourceStringDecoder.GetString(1884994026), ResourceStringDecoder.GetString(1884994037), _
                                       ResourceStringDecoder.GetString(1884993984), ResourceStringDecoder.GetString(1884993994), ResourceStringDecoder.GetString(1884994005), ResourceStringDecoder.GetString(1884993954), ResourceStringDecoder.GetString(1884993966)}
             ProperCaseExceptions = Stopwords
@@ -1314,7 +1316,7 @@ Friend Module AppUtilities
                     LineNum = LineNum.Replace(Chr(34), String.Empty)
                     StepProgress()
                     If Export = 1 Then
-                        TBCols = Split(LineNum, ",")
+                        TBCols = Split(LineNum, Chr(9))
                         For Each Col In TBCols
                             Dim Dummy As String = String.Empty
                             UiHelpers.AddGridColumn(Dummy, Grid, Col.Trim.Replace(Chr(10), String.Empty), 0, 100, DataGridViewContentAlignment.MiddleLeft, Estructuras.tvTipoCampo.Texto, 0, Col)
@@ -1327,6 +1329,8 @@ Friend Module AppUtilities
             Next
             CloseProgress()
         Catch
+            CloseProgress()
+            Grid.ResumeLayout()
             Return False
         End Try
         Grid.ResumeLayout()
@@ -1578,7 +1582,7 @@ Friend Module AppUtilities
         'libera recursos no administrados
         GC.Collect()
         'suspende el Thread actual hasta que finaliza el recolector
-        GC.WaitForFullGCComplete()
+        GC.WaitForPendingFinalizers()
     End Sub
 
     Friend Sub ParseNumericPart(ByVal Texto As String, ByRef Prefijo As String, ByRef Numero As Long)
@@ -1695,7 +1699,12 @@ Friend Module AppUtilities
         Dim S01 As New IO.MemoryStream(Datos)
         Dim b() As Byte = New Byte(CInt(Tamano * 10)) {}
         Using gzs As New IO.Compression.GZipStream(S01, IO.Compression.CompressionMode.Decompress)
-            Dim F1 As Integer = gzs.Read(b, 0, b.Length)
+            Dim F1 As Integer = 0
+            Dim Leidos As Integer
+            Do
+                Leidos = gzs.Read(b, F1, b.Length - F1)
+                F1 += Leidos
+            Loop While Leidos > 0 AndAlso F1 < b.Length
             ReDim Preserve b(F1 - 1)
             gzs.Close()
         End Using
@@ -1708,7 +1717,12 @@ Friend Module AppUtilities
         Dim S01 As New IO.MemoryStream(Datos)
         Dim b() As Byte = New Byte(Datos.Length * 100) {}
         Using gzs As New IO.Compression.GZipStream(S01, IO.Compression.CompressionMode.Decompress)
-            Dim F1 As Integer = gzs.Read(b, 0, b.Length)
+            Dim F1 As Integer = 0
+            Dim Leidos As Integer
+            Do
+                Leidos = gzs.Read(b, F1, b.Length - F1)
+                F1 += Leidos
+            Loop While Leidos > 0 AndAlso F1 < b.Length
             ReDim Preserve b(F1 - 1)
             gzs.Close()
         End Using
@@ -1718,7 +1732,7 @@ Friend Module AppUtilities
 
     Friend Function RunProcess(ByVal Archivo As String, ByVal Argumentos As String, ByVal CapturarSalida As Boolean) As String
         Dim RetVal As String
-        Dim objProceso As New Process
+        Using objProceso As New Process
         With objProceso
             Dim objStartInfo As ProcessStartInfo = .StartInfo
             With objStartInfo
@@ -1735,6 +1749,7 @@ Friend Module AppUtilities
             objStartInfo = Nothing
             .Start()
             If CapturarSalida = True Then
+                .BeginErrorReadLine()
                 RetVal = .StandardOutput.ReadToEnd()
                 Do
                 Loop Until .HasExited
@@ -1742,6 +1757,7 @@ Friend Module AppUtilities
                 RetVal = String.Empty
             End If
         End With
+        End Using
         Return RetVal
     End Function
 
@@ -1753,7 +1769,7 @@ Friend Module AppUtilities
     End Sub
 
     Friend Function ShowFolderBrowser(ByVal ClaveCarpeta As String) As String
-        Dim dDir As New FolderBrowserDialog
+        Using dDir As New FolderBrowserDialog
         With dDir
             .RootFolder = Environment.SpecialFolder.Desktop
             .Description = "Selecciona la carpeta de destino del respaldo"
@@ -1764,6 +1780,7 @@ Friend Module AppUtilities
                 Return .SelectedPath
             End If
         End With
+        End Using
         Return String.Empty
     End Function
 
