@@ -484,7 +484,7 @@ Partial Public Class clsLineaFlujoTrabajo
                 If vgUsuariosProgramados.Length > 0 Then
                     vgUsuariosProgramados &= vbNewLine
                 End If
-                vgUsuariosProgramados &= "[UE-P(U)=" & CLng(rsImpresora("IPFLjT")) & "]"
+                vgUsuariosProgramados &= "[UE-P(U)=" & CLng(rsImpresora("CoA")) & "]"
             Next
 
             ' Only the Aviso activity type gets an agenda entry. Other types leave the step
