@@ -10,13 +10,21 @@ Module DataQueries
 
     ''' <summary>
     ''' Cache key for LoadCustomerInfo: the last company index and last address index loaded. It is
-    ''' shared by every caller, and iwActualizar is not part of the key.
+    ''' shared by every caller, together with iwActualizar and the RazonSocial last loaded.
     ''' </summary>
     Private lwIndiceEmpresaUltimoConsultado As Long = -1
     ''' <summary>
     ''' Compared with, and set from, iwIndiceDireccion.
     ''' </summary>
     Private lwIndiceSucursalUltimoConsultado As Long = -1
+    ''' <summary>
+    ''' iwActualizar of the last load.
+    ''' </summary>
+    Private lbActualizarUltimoConsultado As Boolean = False
+    ''' <summary>
+    ''' RazonSocial filled by the last load.
+    ''' </summary>
+    Private lsRazonSocialUltimoConsultado As String = String.Empty
 
     ''' <summary>
     ''' Every Format* catalogue helper returns empty text while AppUtilities.Connection is Nothing,
@@ -98,7 +106,7 @@ Module DataQueries
     ByVal iwIndiceSucursal As Long, ByVal iwIndiceDireccion As Long)
         'Verificar si el indice de empresa es el mismo que se consulto previamente,
         'ya que ya se tienen los datos para este indice de empresa.
-        If lwIndiceEmpresaUltimoConsultado = iwIndiceEmpresa And lwIndiceSucursalUltimoConsultado = iwIndiceDireccion And Not ioEmpresa.RazonSocial Is Nothing AndAlso ioEmpresa.RazonSocial.Length > 0 Then
+        If lwIndiceEmpresaUltimoConsultado = iwIndiceEmpresa And lwIndiceSucursalUltimoConsultado = iwIndiceDireccion And lbActualizarUltimoConsultado = iwActualizar And Not ioEmpresa.RazonSocial Is Nothing AndAlso ioEmpresa.RazonSocial.Length > 0 AndAlso ioEmpresa.RazonSocial = lsRazonSocialUltimoConsultado Then
             Return
         End If
         ' Zero is never stored as the last company. The reset below empties RazonSocial, so the
@@ -107,6 +115,7 @@ Module DataQueries
             lwIndiceEmpresaUltimoConsultado = iwIndiceEmpresa
         End If
         lwIndiceSucursalUltimoConsultado = iwIndiceDireccion
+        lbActualizarUltimoConsultado = iwActualizar
         ' Every listed field is blanked first, so fields a branch does not read come back empty or
         ' 0 instead of stale. TipoCredito, DiasCredito, LimiteCredito, LimiteVencido and the
         ' Permitir and Aviso fields are not in this reset and keep earlier values when no row is
@@ -304,6 +313,7 @@ Module DataQueries
                 End With
             End Using
         End If
+        lsRazonSocialUltimoConsultado = ioEmpresa.RazonSocial
     End Sub
 
     Friend Function GetLegalNameById(ByVal ioConexionPrincipal As clsConexion, ByVal iwIndiceEmpresa As Long) As String
