@@ -132,7 +132,7 @@ Namespace Estructuras
                     ' difference of the readings.
                     If KEY_CCO_I > 0 And KEY_CCO_F > 0 Then
                         'Obtenemos el rendimiento definido durante el periodo de facturación
-                        Using dtCONREN As DataTable = Conexion.Consultar("SELECT IndiceLecturaContador,IndiceLecturaContadorA, CantidadUsada, CantidadUsadaA FROM VerMovimientosContador WHERE (ba_cotizacion_det.IndiceNumeroSerie=" & Me.IndiceNumeroSerie & "  AND ba_cotizacion_det.IndiceTipoContador=" & IndiceTipoContador & " AND ba_cotizacion_det.IndiceTipoMovimiento=" & CByte(4) & ") AND (ba_documento.FechaEmision BETWEEN '" & AppUtilities.FormatDate(FechaI, True) & "' AND '" & AppUtilities.FormatDate(FechaF, True) & "')", True)
+                        Using dtCONREN As DataTable = Conexion.Consultar("SELECT IndiceLecturaContador,IndiceLecturaContadorA, CantidadUsada, CantidadUsadaA FROM VerMovimientosContador WHERE (VerMovimientosContador.IndiceNumeroSerie=" & Me.IndiceNumeroSerie & "  AND VerMovimientosContador.IndiceTipoContador=" & IndiceTipoContador & " AND VerMovimientosContador.IndiceTipoMovimiento=" & CByte(4) & ") AND (VerMovimientosContador.FechaEmision BETWEEN '" & AppUtilities.FormatDate(FechaI, True) & "' AND '" & AppUtilities.FormatDate(FechaF, True) & "')", True)
                             For Each drCONREN In dtCONREN.Rows
                                 ' CDec fails on DBNull, so both quantity columns must hold a value
                                 ' in every returned row. Each row adds its own difference, which
