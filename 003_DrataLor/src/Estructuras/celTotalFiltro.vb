@@ -92,12 +92,11 @@ Partial Public Class celTotalFiltro
 
         Filtro.Rows.Clear()
         Cont = -1
-
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
         If Not Linea Is Nothing Then
             Linea.Dispose()
         End If
-    End Sub
-    Public Sub Dispose() Implements IDisposable.Dispose
         Dispose(True)
         GC.SuppressFinalize(Me)
     End Sub
