@@ -424,29 +424,29 @@ Namespace Estructuras
             Get
                 Select Case Codigo
                     Case "102"
-                        If Not Text.RegularExpressions.Regex.IsMatch(Cuenta, "\d{10}") Then
+                        If Not Text.RegularExpressions.Regex.IsMatch(Cuenta, "^\d{10}\z") Then
                             Return False
                         End If
                     Case "104"
-                        If Not Text.RegularExpressions.Regex.IsMatch(Cuenta, "\d{11}") Then
+                        If Not Text.RegularExpressions.Regex.IsMatch(Cuenta, "^\d{11}\z") Then
                             Return False
                         End If
                     ' These three codes share the same 16-digit rule. "4" has its own case but the
                     ' same pattern, so changing one does not change the other.
                     Case "2", "30"
-                        If Not Text.RegularExpressions.Regex.IsMatch(Cuenta, "\d{16}") Then
+                        If Not Text.RegularExpressions.Regex.IsMatch(Cuenta, "^\d{16}\z") Then
                             Return False
                         End If
                     Case "28"
-                        If Not Text.RegularExpressions.Regex.IsMatch(Cuenta, "\d{14}") Then
+                        If Not Text.RegularExpressions.Regex.IsMatch(Cuenta, "^\d{14}\z") Then
                             Return False
                         End If
                     Case "3"
-                        If Not Text.RegularExpressions.Regex.IsMatch(Cuenta, "\d{13}") Then
+                        If Not Text.RegularExpressions.Regex.IsMatch(Cuenta, "^\d{13}\z") Then
                             Return False
                         End If
                     Case "4"
-                        If Not Text.RegularExpressions.Regex.IsMatch(Cuenta, "\d{16}") Then
+                        If Not Text.RegularExpressions.Regex.IsMatch(Cuenta, "^\d{16}\z") Then
                             Return False
                         End If
                 End Select
