@@ -33,30 +33,33 @@ Namespace Estructuras
             Dim ImpDoc As DataRow
             If mIndiceDocumento > 0 Then
                 Dim TotalDocumento As Decimal = 0
-                Using dt As DataTable = cCon.Consultar("SELECT ImpuestoGeneral1,ImpuestoGeneral2,RetencionGeneral1,RetencionGeneral2,PorcentajeIVA,TotalIVA,ImporteImpuesto1,PorcentajeImpuesto1,ImporteImpuesto2,PorcentajeImpuesto2,TotalDocumento FROM Documentos WHERE DocumentoID = " & mIndiceDocumento & " AND Serie = ''", True)
+                Using dt As DataTable = cCon.Consultar("SELECT ImpuestoGeneral1,ImpuestoGeneral2,RetencionGeneral1,RetencionGeneral2,PorcentajeIVA,TotalIVA,ImporteImpuesto1,PorcentajeImpuesto1,ImporteImpuesto2,PorcentajeImpuesto2,TotalDocumento,TotalRetencionGeneral1,TotalRetencionGeneral2,PorcentajeRetencionGeneral1,PorcentajeRetencionGeneral2 FROM Documentos WHERE DocumentoID = " & mIndiceDocumento & " AND Serie = ''", True)
                     If dt.Rows.Count > 0 Then
                         dr = dt.Rows(0)
-                        Me.AgregarRetencion(1, CDec(dr("PorcentajeRetencionGeneral1")), CDec(dr("TotalRetencionGeneral1")) / CDec(dr("TotalDocumento")))
-                        Me.AgregarRetencion(2, CDec(dr("PorcentajeRetencionGeneral2")), CDec(dr("TotalRetencionGeneral2")) / CDec(dr("TotalDocumento")))
-                        ' The VAT amount, VAT base and both general rates are all divided by
-                        ' TotalDocumento. For example, a VAT amount of 160 on a total of 1160 is
-                        ' kept as about 0.1379.
-                        mvarTotalIVA = CDec(dr("TotalIVA")) / CDec(dr("TotalDocumento"))
-                        mvarPorcentajeIVA = CDec(dr("PorcentajeIVA")) / CDec(dr("TotalDocumento"))
-                        GeneralTaxRate1 = CDec(dr("PorcentajeImpuesto1")) / CDec(dr("TotalDocumento"))
-                        GeneralTaxRate2 = CDec(dr("PorcentajeImpuesto2")) / CDec(dr("TotalDocumento"))
+                        Me.AgregarRetencion(1, CDec(dr("PorcentajeRetencionGeneral1")), Proporcion(CDec(dr("TotalRetencionGeneral1")), CDec(dr("TotalDocumento"))))
+                        Me.AgregarRetencion(2, CDec(dr("PorcentajeRetencionGeneral2")), Proporcion(CDec(dr("TotalRetencionGeneral2")), CDec(dr("TotalDocumento"))))
+                        ' The VAT amount and VAT base are divided by TotalDocumento. For example, a
+                        ' VAT amount of 160 on a total of 1160 is kept as about 0.1379.
+                        mvarTotalIVA = Proporcion(CDec(dr("TotalIVA")), CDec(dr("TotalDocumento")))
+                        mvarPorcentajeIVA = Proporcion(CDec(dr("PorcentajeIVA")), CDec(dr("TotalDocumento")))
+                        GeneralTaxRate1 = CDec(dr("PorcentajeImpuesto1"))
+                        GeneralTaxRate2 = CDec(dr("PorcentajeImpuesto2"))
                         TotalDocumento = CDec(dr("TotalDocumento"))
                     End If
                 End Using
                 Using dtDoc As DataTable = cCon.Consultar("SELECT * FROM DocumentosImpuestos WHERE DocumentoID = " & mIndiceDocumento, True)
                     For Each ImpDoc In dtDoc.Rows
                         ' The divisor is the total read above. If no header row was found it stays
-                        ' 0, and Decimal division by zero throws.
-                        Me.AgregarImpuesto(CInt(ImpDoc("NumeroImpuesto")), CDec(ImpDoc("PorcentajeImpuesto")), CDec(ImpDoc("ValorImpuesto")) / TotalDocumento)
+                        ' 0, and the ratio is kept as 0.
+                        Me.AgregarImpuesto(CInt(ImpDoc("NumeroImpuesto")), CDec(ImpDoc("PorcentajeImpuesto")), Proporcion(CDec(ImpDoc("ValorImpuesto")), TotalDocumento))
                     Next
                 End Using
             End If
         End Sub
+        Private Shared Function Proporcion(ByVal Importe As Decimal, ByVal Total As Decimal) As Decimal
+            If Total = 0 Then Return 0
+            Return Importe / Total
+        End Function
         ''' <summary>
         ''' Only indices 1 and 2 are stored. Any other index is ignored without error.
         ''' </summary>
@@ -171,7 +174,7 @@ Namespace Estructuras
         Public Sub Guardar(ByVal mIndiceDocumento As Long, ByVal TipoCambio As Decimal)
             intIndiceDocumento = mIndiceDocumento
             Dim intImpuesto As celImpuestoDocumento
-            Using dtDoc As DataTable = cCon.Consultar("Movimientos WHERE DocumentoID =" & intIndiceDocumento, "SELECT * FROM DocumentosImpuestos WHERE DocumentoID = " & intIndiceDocumento, True, True)
+            Using dtDoc As DataTable = cCon.Consultar("SELECT * FROM DocumentosImpuestos WHERE DocumentoID = " & intIndiceDocumento, "SELECT * FROM DocumentosImpuestos WHERE DocumentoID = " & intIndiceDocumento, True, True)
                 Dim row As DataRow
                 For Each row In dtDoc.Rows
                     row("Activo") = 0
@@ -179,7 +182,7 @@ Namespace Estructuras
                 Dim NuevoRegistroDoc As DataRow = Nothing
                 With Me
                     For Each intImpuesto In .Impuestos
-                        Dim ImpDoc() As DataRow = dtDoc.Select("NumeroImpuesto = " & intImpuesto.NumeroImpuesto & " AND PorcentajeImpuesto = " & Math.Round(intImpuesto.Porcentaje))
+                        Dim ImpDoc() As DataRow = dtDoc.Select("NumeroImpuesto = " & intImpuesto.NumeroImpuesto & " AND PorcentajeImpuesto = " & Math.Round(intImpuesto.Porcentaje, 6).ToString(CultureInfo.InvariantCulture))
                         NuevoRegistroDoc = Nothing
                         If ImpDoc.Length = 0 Then
                             NuevoRegistroDoc = dtDoc.NewRow
@@ -204,7 +207,7 @@ Namespace Estructuras
 
                 For Each row In dtDoc.Rows
                     If CByte(row("Activo")) = 0 Then
-                        cCon.Ejecutar("DELETE FROM DocumentosImpuestos WHERE DocumentoID = " & CLng(row("IndiceDocumento")) & " AND Serie = ''", False)
+                        cCon.Ejecutar("DELETE FROM DocumentosImpuestos WHERE DocumentoID = " & CLng(row("IndiceDocumento")) & " AND Serie = '' AND Activo = 0", False)
                     End If
                 Next
             End Using
