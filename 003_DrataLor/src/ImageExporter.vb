@@ -58,7 +58,7 @@ Friend NotInheritable Class ImageExporter
     Public Shared Function SaveImageWithDialog(strNombre As String, pInfo As IntPtr, pDados As IntPtr) As Boolean
         Dim imgguid As Guid
 
-        Dim SFD As New SaveFileDialog()
+        Using SFD As New SaveFileDialog()
         With SFD
             .FileName = strNombre
             .Title = ResourceStringDecoder.GetString(1884948772)
@@ -94,6 +94,7 @@ Friend NotInheritable Class ImageExporter
         End If
 
         Return bReturn
+        End Using
     End Function
 #End Region
 
