@@ -11,7 +11,7 @@ Partial Public Class clsConexion
 
     Public Function intVerificarUltimoCosto(ByVal mIndiceProducto As Long, ByVal mIndiceAlmacen As Long) As Decimal
         Dim qry(4) As String
-        qry(0) = "Select UltimoCostoPromedio From MovimientosInventario Where "
+        qry(0) = "Select UltimoCostoPromedio From MovimientosInventario Where IndiceProducto = "
         qry(1) = mIndiceProducto
         qry(2) = " And IndiceAlmacen = "
         qry(3) = mIndiceAlmacen
@@ -95,19 +95,19 @@ ConsultaHora:
                 End If
             End Using
         Catch
-            ' When the connection is still open, the query is retried at once. Otherwise it is
-            ' retried only if reconnecting succeeds.
+            ' When the connection is still open, the error goes to the caller. Otherwise the query
+            ' is retried only if reconnecting succeeds, and the error goes to the caller if not.
             If Not _connection.State = ConnectionState.Open Then
                 If Me.ReintentarConexion = True Then
                     GoTo ConsultaHora
                 End If
+                Throw
             Else
-                GoTo ConsultaHora
+                Throw
             End If
 
         End Try
-        ' This is reached only when reconnecting fails, and Fecha was never assigned, so the
-        ' caller gets the default Date value.
+        ' Every path above returns or throws, so this line is not reached.
         Return Fecha
     End Function
     Private Function GetFolioTimestamp(ByVal TipoFolio As dcTipoFolio) As DateTime
