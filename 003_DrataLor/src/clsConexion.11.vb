@@ -144,12 +144,14 @@ Partial Public Class clsConexion : Implements IDisposable
                     If Item.IndiceMovimientoEntrada = 0 Then Item.IndiceMovimientoEntrada = LocalizarIndiceMovimientoEntrada(Item, mIndiceProducto)
                     With Me.QueryNamed("SELECT * FROM tblistmovimientos WHERE STMindice = " & CStr(Item.IndiceMovimientoEntrada), "Apartados", True, False)
                         Try
-                            With .Rows(0)
-                                .Item("STMExistencia") = Math.Round(CDec(.Item("STMExistencia")) + Item.Cantidad, 6)
-                                'Si por alguna razon el usuario disminuye la cantidad despues de haberla surtido
-                                'OrdenEmbarque, entonces la existencia se establece con un valor maximo = STMCantidadRecepcion
-                                If CDec(.Item("STMExistencia")) > CDec(.Item("STMCantidadRecepcion")) Then .Item("STMExistencia") = Math.Round(CDec(.Item("STMCantidadRecepcion")), 6)
-                            End With
+                            If .Rows.Count > 0 Then
+                                With .Rows(0)
+                                    .Item("STMExistencia") = Math.Round(CDec(.Item("STMExistencia")) + Item.Cantidad, 6)
+                                    'Si por alguna razon el usuario disminuye la cantidad despues de haberla surtido
+                                    'OrdenEmbarque, entonces la existencia se establece con un valor maximo = STMCantidadRecepcion
+                                    If CDec(.Item("STMExistencia")) > CDec(.Item("STMCantidadRecepcion")) Then .Item("STMExistencia") = Math.Round(CDec(.Item("STMCantidadRecepcion")), 6)
+                                End With
+                            End If
                             Me.ResolveSave("Apartados", True)
                         Finally
                             .Dispose()
@@ -188,7 +190,7 @@ Partial Public Class clsConexion : Implements IDisposable
             If mIndicePartidaAnterior > 0 Then
                 With Me.FillDataTable("SELECT * FROM tblcsconexionctr INNER JOIN tblinconceptos ON tblcsconexionctr.CNCTRIpedido = tblinconceptos.INCindice WHERE CNCTRIremision = " & CStr(mIndicePartidaAnterior), True)
                     Try
-                        If CLng(.Rows(0).Item("CNCTRIpedido")) > 0 Then
+                        If .Rows.Count > 0 AndAlso CLng(.Rows(0).Item("CNCTRIpedido")) > 0 Then
                             mSQLPartidaOrdenEmbarque = "SELECT * FROM tblincpedidos WHERE INPindice = " & CStr(CLng(.Rows(0).Item("CNCTRIpedido")))
                         Else
                             ' A zero order link falls back to matching the remision line directly.
@@ -356,7 +358,7 @@ Partial Public Class clsConexion : Implements IDisposable
                                     If .Rows.Count > 0 Then
                                         With .Rows(0)
                                             If .IsNull("CP11Fecha") OrElse CDate(.Item("CP11Fecha")) < FechaEntrega Then
-                                                Me.ExecuteCommand("UPDATE tblcpextensiones11 SET CP11Dato = " & CStr(IndiceOrdenCompra) & " WHERE CP11Id = " & CStr(CLng(FilaOC.Item("CPOCcliente"))) & ";", False)
+                                                Me.ExecuteCommand("UPDATE tblcpextensiones11 SET CP11Dato = " & CStr(IndiceOrdenCompra) & " WHERE CP11Id = " & CStr(CLng(.Item("CP11Id"))) & ";", False)
                                             End If
                                         End With
                                     End If
