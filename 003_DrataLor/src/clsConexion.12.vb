@@ -56,66 +56,69 @@ Partial Public Class clsConexion
         Dim nombre As String
         Dim datos As String
         Dim progreso As New frmProgreso()
-        ExecuteCommand(ResourceStringDecoder.GetString(1884959843), False)
-        ' The three tables are loaded once and filtered in memory for each client, which avoids
-        ' one query per client.
-        Using clientes As DataTable = FillDataTable(ResourceStringDecoder.GetString(1884959869), True)
-            Using direcciones As DataTable = FillDataTable(ResourceStringDecoder.GetString(1884959774) & CStr(2) & ResourceStringDecoder.GetString(1884949069) & CStr(3) & ResourceStringDecoder.GetString(1884960176), True)
-                Using adicionales As DataTable = FillDataTable(ResourceStringDecoder.GetString(1884960135) & CStr(138), True)
-                    ' The progress maximum is the client count, and Avanzar is called exactly once
-                    ' per client.
-                    progreso(100) = clientes.Rows.Count
-                    progreso.Show(forma)
-                    For Each fila As DataRow In clientes.Rows
-                        progreso.Avanzar()
-                        ' Keeps the owner form responsive during the loop.
-                        Application.DoEvents()
-                        nombre = String.Empty
-                        datos = String.Empty
-                        ' A failed decode leaves the name empty, and the client is still indexed
-                        ' with whatever text the other fields give.
-                        Try
-                            nombre = SecurityProbe.DecodeText(CStr(fila(ResourceStringDecoder.GetString(1884949251)))) & ResourceStringDecoder.GetString(1884948380) & SecurityProbe.DecodeText(CStr(fila(ResourceStringDecoder.GetString(1884948583))))
-                        Catch ex As Exception
-                        End Try
-                        Try
-                            datos = SecurityProbe.DecodeText(CStr(fila(ResourceStringDecoder.GetString(1884948593)))) & ResourceStringDecoder.GetString(1884948380) & SecurityProbe.DecodeText(CStr(fila(ResourceStringDecoder.GetString(1884952096)))) & ResourceStringDecoder.GetString(1884948380) & SecurityProbe.DecodeText(CStr(fila(ResourceStringDecoder.GetString(1884952821))))
-                        Catch ex As Exception
-                        End Try
-                        Try
-                            Dim encontrados As DataRow() = adicionales.Select(ResourceStringDecoder.GetString(1884960116) & CStr(fila(ResourceStringDecoder.GetString(1884948574))))
-                            If encontrados.Length > 0 Then
-                                datos = datos & ResourceStringDecoder.GetString(1884948380) & SecurityProbe.DecodeText(CStr(encontrados(0)(ResourceStringDecoder.GetString(1884948583))))
-                            End If
-                        Catch ex As Exception
-                        End Try
-                        contactos = String.Empty
-                        ' Each client can have any number of contact rows. Of fields 1 to 6, only
-                        ' non-empty ones are added.
-                        Dim filasContacto As DataRow() = direcciones.Select(ResourceStringDecoder.GetString(1884960065) & CStr(fila(ResourceStringDecoder.GetString(1884948574))))
-                        For Each contacto As DataRow In filasContacto
-                            contactos = contactos & ResourceStringDecoder.GetString(1884954014) & CStr(CLng(contacto(ResourceStringDecoder.GetString(1884954826)))) & ResourceStringDecoder.GetString(1884954014) & SecurityProbe.DecodeText(CStr(contacto(ResourceStringDecoder.GetString(1884948660))))
-                            For campo As Integer = 1 To 6
-                                If CStr(contacto(ResourceStringDecoder.GetString(1884960078) & CStr(campo))).Length > 0 Then
-                                    contactos = contactos & ResourceStringDecoder.GetString(1884948380) & SecurityProbe.DecodeText(CStr(contacto(ResourceStringDecoder.GetString(1884960078) & CStr(campo))))
+        Try
+            ExecuteCommand(ResourceStringDecoder.GetString(1884959843), False)
+            ' The three tables are loaded once and filtered in memory for each client, which avoids
+            ' one query per client.
+            Using clientes As DataTable = FillDataTable(ResourceStringDecoder.GetString(1884959869), True)
+                Using direcciones As DataTable = FillDataTable(ResourceStringDecoder.GetString(1884959774) & CStr(2) & ResourceStringDecoder.GetString(1884949069) & CStr(3) & ResourceStringDecoder.GetString(1884960176), True)
+                    Using adicionales As DataTable = FillDataTable(ResourceStringDecoder.GetString(1884960135) & CStr(138), True)
+                        ' The progress maximum is the client count, and Avanzar is called exactly once
+                        ' per client.
+                        progreso(100) = clientes.Rows.Count
+                        progreso.Show(forma)
+                        For Each fila As DataRow In clientes.Rows
+                            progreso.Avanzar()
+                            ' Keeps the owner form responsive during the loop.
+                            Application.DoEvents()
+                            nombre = String.Empty
+                            datos = String.Empty
+                            ' A failed decode leaves the name empty, and the client is still indexed
+                            ' with whatever text the other fields give.
+                            Try
+                                nombre = SecurityProbe.DecodeText(CStr(fila(ResourceStringDecoder.GetString(1884949251)))) & ResourceStringDecoder.GetString(1884948380) & SecurityProbe.DecodeText(CStr(fila(ResourceStringDecoder.GetString(1884948583))))
+                            Catch ex As Exception
+                            End Try
+                            Try
+                                datos = SecurityProbe.DecodeText(CStr(fila(ResourceStringDecoder.GetString(1884948593)))) & ResourceStringDecoder.GetString(1884948380) & SecurityProbe.DecodeText(CStr(fila(ResourceStringDecoder.GetString(1884952096)))) & ResourceStringDecoder.GetString(1884948380) & SecurityProbe.DecodeText(CStr(fila(ResourceStringDecoder.GetString(1884952821))))
+                            Catch ex As Exception
+                            End Try
+                            Try
+                                Dim encontrados As DataRow() = adicionales.Select(ResourceStringDecoder.GetString(1884960116) & CStr(fila(ResourceStringDecoder.GetString(1884948574))))
+                                If encontrados.Length > 0 Then
+                                    datos = datos & ResourceStringDecoder.GetString(1884948380) & SecurityProbe.DecodeText(CStr(encontrados(0)(ResourceStringDecoder.GetString(1884948583))))
                                 End If
+                            Catch ex As Exception
+                            End Try
+                            contactos = String.Empty
+                            ' Each client can have any number of contact rows. Of fields 1 to 6, only
+                            ' non-empty ones are added.
+                            Dim filasContacto As DataRow() = direcciones.Select(ResourceStringDecoder.GetString(1884960065) & CStr(fila(ResourceStringDecoder.GetString(1884948574))))
+                            For Each contacto As DataRow In filasContacto
+                                contactos = contactos & ResourceStringDecoder.GetString(1884954014) & CStr(CLng(contacto(ResourceStringDecoder.GetString(1884954826)))) & ResourceStringDecoder.GetString(1884954014) & SecurityProbe.DecodeText(CStr(contacto(ResourceStringDecoder.GetString(1884948660))))
+                                For campo As Integer = 1 To 6
+                                    If CStr(contacto(ResourceStringDecoder.GetString(1884960078) & CStr(campo))).Length > 0 Then
+                                        contactos = contactos & ResourceStringDecoder.GetString(1884948380) & SecurityProbe.DecodeText(CStr(contacto(ResourceStringDecoder.GetString(1884960078) & CStr(campo))))
+                                    End If
+                                Next
                             Next
+                            ' The name and data texts are normalised the same way so that searches
+                            ' match regardless of accents or case. The contact text is handled
+                            ' slightly differently: dots become spaces.
+                            nombre = AppUtilities.RemoveAccents(nombre).Replace(ResourceStringDecoder.GetString(1884953947), String.Empty).Replace("/"c, " "c).Replace(ResourceStringDecoder.GetString(1884950235), String.Empty).Replace("%"c, " "c).Replace(ResourceStringDecoder.GetString(1884954306), String.Empty).Trim().ToLower()
+                            datos = AppUtilities.RemoveAccents(datos).Replace(ResourceStringDecoder.GetString(1884953947), String.Empty).Replace("/"c, " "c).Replace(ResourceStringDecoder.GetString(1884950235), String.Empty).Replace("%"c, " "c).Replace(ResourceStringDecoder.GetString(1884954306), String.Empty).Trim().ToLower()
+                            contactos = AppUtilities.RemoveAccents(contactos).Replace(ResourceStringDecoder.GetString(1884953947), String.Empty).Replace("/"c, " "c).Replace("."c, " "c).Replace(ResourceStringDecoder.GetString(1884960087), String.Empty).Replace(ResourceStringDecoder.GetString(1884954306), String.Empty).Trim().ToLower()
+                            ' Text values are escaped with MySqlHelper.EscapeString before
+                            ' concatenation. The two CByte conversions throw OverflowException if a
+                            ' stored value is outside 0 to 255.
+                            ExecuteCommand(ResourceStringDecoder.GetString(1884960095) & CStr(CLng(fila(ResourceStringDecoder.GetString(1884954826)))) & ResourceStringDecoder.GetString(1884949069) & CStr(CLng(fila(ResourceStringDecoder.GetString(1884948574)))) & ResourceStringDecoder.GetString(1884952603) & MySqlHelper.EscapeString(CStr(fila(ResourceStringDecoder.GetString(1884949261)))) & ResourceStringDecoder.GetString(1884959471) & MySqlHelper.EscapeString(nombre) & ResourceStringDecoder.GetString(1884953060) & CStr(CByte(fila(ResourceStringDecoder.GetString(1884959481)))) & ResourceStringDecoder.GetString(1884949069) & CStr(CByte(fila(ResourceStringDecoder.GetString(1884959427)))) & ResourceStringDecoder.GetString(1884952603) & MySqlHelper.EscapeString(contactos) & ResourceStringDecoder.GetString(1884959437) & MySqlHelper.EscapeString(datos) & ResourceStringDecoder.GetString(1884959449), False)
                         Next
-                        ' The name and data texts are normalised the same way so that searches
-                        ' match regardless of accents or case. The contact text is handled
-                        ' slightly differently: dots become spaces.
-                        nombre = AppUtilities.RemoveAccents(nombre).Replace(ResourceStringDecoder.GetString(1884953947), String.Empty).Replace("/"c, " "c).Replace(ResourceStringDecoder.GetString(1884950235), String.Empty).Replace("%"c, " "c).Replace(ResourceStringDecoder.GetString(1884954306), String.Empty).Trim().ToLower()
-                        datos = AppUtilities.RemoveAccents(datos).Replace(ResourceStringDecoder.GetString(1884953947), String.Empty).Replace("/"c, " "c).Replace(ResourceStringDecoder.GetString(1884950235), String.Empty).Replace("%"c, " "c).Replace(ResourceStringDecoder.GetString(1884954306), String.Empty).Trim().ToLower()
-                        contactos = AppUtilities.RemoveAccents(contactos).Replace(ResourceStringDecoder.GetString(1884953947), String.Empty).Replace("/"c, " "c).Replace("."c, " "c).Replace(ResourceStringDecoder.GetString(1884960087), String.Empty).Replace(ResourceStringDecoder.GetString(1884954306), String.Empty).Trim().ToLower()
-                        ' Text values are escaped with MySqlHelper.EscapeString before
-                        ' concatenation. The two CByte conversions throw OverflowException if a
-                        ' stored value is outside 0 to 255.
-                        ExecuteCommand(ResourceStringDecoder.GetString(1884960095) & CStr(CLng(fila(ResourceStringDecoder.GetString(1884954826)))) & ResourceStringDecoder.GetString(1884949069) & CStr(CLng(fila(ResourceStringDecoder.GetString(1884948574)))) & ResourceStringDecoder.GetString(1884952603) & MySqlHelper.EscapeString(CStr(fila(ResourceStringDecoder.GetString(1884949261)))) & ResourceStringDecoder.GetString(1884959471) & MySqlHelper.EscapeString(nombre) & ResourceStringDecoder.GetString(1884953060) & CStr(CByte(fila(ResourceStringDecoder.GetString(1884959481)))) & ResourceStringDecoder.GetString(1884949069) & CStr(CByte(fila(ResourceStringDecoder.GetString(1884959427)))) & ResourceStringDecoder.GetString(1884952603) & MySqlHelper.EscapeString(contactos) & ResourceStringDecoder.GetString(1884959437) & MySqlHelper.EscapeString(datos) & ResourceStringDecoder.GetString(1884959449), False)
-                    Next
+                    End Using
                 End Using
             End Using
-        End Using
-        progreso.Dispose()
+        Finally
+            progreso.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -189,7 +192,7 @@ Partial Public Class clsConexion
                 If contadorActual < 0D Then
                     contadorActual = 0D
                 End If
-                ExecuteCommand(ResourceStringDecoder.GetString(1884959697) & CStr(contadorActual) & ResourceStringDecoder.GetString(1884959662) & CStr(contadorAjuste) & ResourceStringDecoder.GetString(1884950910) & CStr(indiceContador) & ResourceStringDecoder.GetString(1884949452), False)
+                ExecuteCommand(ResourceStringDecoder.GetString(1884959697) & contadorActual.ToString(System.Globalization.CultureInfo.InvariantCulture) & ResourceStringDecoder.GetString(1884959662) & contadorAjuste.ToString(System.Globalization.CultureInfo.InvariantCulture) & ResourceStringDecoder.GetString(1884950910) & CStr(indiceContador) & ResourceStringDecoder.GetString(1884949452), False)
             Next
         End Using
         Return False
