@@ -51,6 +51,7 @@ Partial Public Class clsConexion
           Me.SetColumnDefaults(dtActividad, drActividad)
           drActividad(acIndice) = IndiceActividad
           drActividad(acTipoObjeto) = dcTipoObjeto.RevisionParametro
+          drActividad(acIndiceObjeto) = mIndiceCliente
         Else
           drActividad = dtActividad.Rows(0)
         End If
