@@ -118,6 +118,7 @@ Partial Public Class clsConexion
         If _queryCollection.Contains(mNombreConsulta) Then
             ' Collection keys compare without regard to case, so names differing only in case
             ' replace each other.
+            CType(_queryCollection.Item(mNombreConsulta), CachedTableSet).Dispose()
             _queryCollection.Remove(mNombreConsulta)
         End If
         mSQLServerRS.Description = mNombreConsulta
@@ -209,6 +210,7 @@ Partial Public Class clsConexion
 
         Dim mComandoSQL As MySqlCommand
         mComandoSQL = Nothing
+        Dim mEjecutado As Boolean
 
         Dim mHoraPing As DateTime
         Try
@@ -245,6 +247,7 @@ Partial Public Class clsConexion
                     ' above. With TiempoEspera = 30 the command timeout is 60 seconds.
                     mComandoSQL.CommandTimeout = TiempoEspera * 2
                     mComandoSQL.ExecuteNonQuery()
+                    mEjecutado = True
                     lngidentity = 0
 
                     If mInsertar Then
@@ -307,10 +310,10 @@ Partial Public Class clsConexion
                         Continue While
                     End If
                     Throw New Exception(CType(err, System.Runtime.InteropServices.ExternalException).ErrorCode & ResourceStringDecoder.GetString(1884948380) & err.Message, err)
-                Catch ex As Exception When _connection.State = ConnectionState.Open
+                Catch ex As Exception When _connection.State = ConnectionState.Open And Not mEjecutado
                     ' Only exceptions whose message contains this resource text are thrown,
                     ' with the message only. Any other exception while the connection is open
-                    ' runs the command again.
+                    ' and before the command has run runs the command again.
                     If ex.Message.Contains(ResourceStringDecoder.GetString(1884954382)) Then
                         Throw New Exception(ex.Message)
                     End If
@@ -347,6 +350,8 @@ Partial Public Class clsConexion
                 ProcesoTransaccion = True
             ElseIf mComando.ToLower.StartsWith("commit") Then
                 ProcesoTransaccion = False
+            ElseIf mComando.ToLower.StartsWith("rollback") Then
+                ProcesoTransaccion = False
             End If
 
             ' This replaces the timeout set above, so quiet commands always get 600 seconds.
@@ -355,9 +360,10 @@ Partial Public Class clsConexion
             Return 0
         Catch ex As MySqlException
             ' Returns the Err.Number the runtime set for the caught exception. Exceptions
-            ' other than MySqlException reach the caller. Unlike Ejecutar there is no retry,
-            ' and rollback does not clear ProcesoTransaccion.
+            ' other than MySqlException reach the caller. Unlike Ejecutar there is no retry.
             Return Err.Number
+        Finally
+            mComandoSQL.Dispose()
         End Try
 
     End Function
