@@ -217,7 +217,7 @@ Partial Public Class clsConexion
                         Case Estructuras.tvTipoCampo.Telefono
                             valor = CStr(valor).Trim().Replace("-", String.Empty).Replace("ñ", String.Empty).Replace("""", String.Empty).Replace("'", String.Empty).Replace("\", "/").Replace("'", String.Empty).Replace("""", "'").Replace("‘", "'").Replace("´", "'").Replace(Chr(9), " ")
                         Case Estructuras.tvTipoCampo.CorreoElectronico
-                            valor = CStr(valor).Trim().Replace("-", String.Empty).Replace("ñ", String.Empty).Replace("""", String.Empty).Replace("'", String.Empty).Replace("\", "/").Replace("""", "'").Replace("‘", "'").Replace("´", "'").Replace(Chr(9), " ")
+                            valor = CStr(valor).Trim().Replace("ñ", String.Empty).Replace("""", String.Empty).Replace("'", String.Empty).Replace("\", "/").Replace("""", "'").Replace("‘", "'").Replace("´", "'").Replace(Chr(9), " ")
                             If CStr(valor).Length > 0 Then
                                 Dim lgPos As Integer = InStr(CStr(valor), "@")
                                 If lgPos = 0 Then
@@ -261,10 +261,9 @@ Partial Public Class clsConexion
                             End Try
                             If campo.Mensaje.TipoCampo <> Estructuras.tvTipoCampo.NumeroDoble Then
                                 If campo.Mensaje.TipoCampo = Estructuras.tvTipoCampo.NumeroEnteroLargo Then
-                                    ' CLng and CInt round half to even, so "2.5" passes and is
-                                    ' stored as 2. A value beyond the Long range makes CLng throw
-                                    ' instead of returning ValorInvalido.
-                                    If CLng(valor) > Integer.MaxValue Or CLng(valor) < Integer.MinValue Then
+                                    ' Math.Round and CInt round half to even, so "2.5" passes and
+                                    ' is stored as 2.
+                                    If Math.Round(CDbl(valor)) > Integer.MaxValue Or Math.Round(CDbl(valor)) < Integer.MinValue Then
                                         resultado.Objeto = ctl
                                         resultado.MensajeError = Estructuras.evErroresValidacion.ValorInvalido
                                         resultado.Valido = False
@@ -272,7 +271,7 @@ Partial Public Class clsConexion
                                     End If
                                     valor = CInt(valor)
                                 ElseIf campo.Mensaje.TipoCampo = Estructuras.tvTipoCampo.NumeroEnteroMedio Then
-                                    If CLng(valor) > Short.MaxValue Or CLng(valor) < Short.MinValue Then
+                                    If Math.Round(CDbl(valor)) > Short.MaxValue Or Math.Round(CDbl(valor)) < Short.MinValue Then
                                         resultado.Objeto = ctl
                                         resultado.MensajeError = Estructuras.evErroresValidacion.ValorInvalido
                                         resultado.Valido = False
@@ -280,7 +279,7 @@ Partial Public Class clsConexion
                                     End If
                                     valor = CShort(valor)
                                 ElseIf campo.Mensaje.TipoCampo = Estructuras.tvTipoCampo.NumeroEnteroPequeño Then
-                                    If CLng(valor) > 255 Or CLng(valor) < 0 Then
+                                    If Math.Round(CDbl(valor)) > 255 Or Math.Round(CDbl(valor)) < 0 Then
                                         resultado.Objeto = ctl
                                         resultado.MensajeError = Estructuras.evErroresValidacion.ValorInvalido
                                         resultado.Valido = False
@@ -288,7 +287,7 @@ Partial Public Class clsConexion
                                     End If
                                     valor = CByte(valor)
                                 ElseIf campo.Mensaje.TipoCampo = Estructuras.tvTipoCampo.Moneda Then
-                                    If CLng(valor) > Decimal.MaxValue Or CLng(valor) < Decimal.MinValue Then
+                                    If CDbl(valor) >= Decimal.MaxValue Or CDbl(valor) <= Decimal.MinValue Then
                                         resultado.Objeto = ctl
                                         resultado.MensajeError = Estructuras.evErroresValidacion.ValorInvalido
                                         resultado.Valido = False
