@@ -68,9 +68,9 @@ Partial Public Class clsConexion : Implements IDisposable
                     Replace(vbTab, String.Empty). _
                     Replace("\"c, "/"c). _
                     Replace(Chr(34), String.Empty). _
+                    Replace(vbCrLf, "<br>"). _
                     Replace(vbCr, "<br>"). _
-                    Replace(vbLf, "<br>"). _
-                    Replace(vbCrLf, "<br>")
+                    Replace(vbLf, "<br>")
 
             Case Estructuras.tvTipoCampo.Texto
 
@@ -85,9 +85,9 @@ Partial Public Class clsConexion : Implements IDisposable
                     Replace("/", String.Empty). _
                     Replace("\"c, "/"c). _
                     Replace(Chr(34), String.Empty). _
+                    Replace(vbCrLf, "<br>"). _
                     Replace(vbCr, "<br>"). _
-                    Replace(vbLf, "<br>"). _
-                    Replace(vbCrLf, "<br>")
+                    Replace(vbLf, "<br>")
 
 
             Case Estructuras.tvTipoCampo.Telefono
@@ -100,9 +100,9 @@ Partial Public Class clsConexion : Implements IDisposable
                     Replace("-", String.Empty). _
                     Replace("\"c, "/"c). _
                     Replace(Chr(34), String.Empty). _
+                    Replace(vbCrLf, "<br>"). _
                     Replace(vbCr, "<br>"). _
-                    Replace(vbLf, "<br>"). _
-                    Replace(vbCrLf, "<br>")
+                    Replace(vbLf, "<br>")
 
             ' Backslashes and line breaks are kept in e-mail addresses, unlike the other text
             ' types.
@@ -150,9 +150,9 @@ Partial Public Class clsConexion : Implements IDisposable
                     Replace("-", String.Empty). _
                     Replace("\"c, "/"c). _
                     Replace(Chr(34), String.Empty). _
+                    Replace(vbCrLf, "<br>"). _
                     Replace(vbCr, "<br>"). _
-                    Replace(vbLf, "<br>"). _
-                    Replace(vbCrLf, "<br>")
+                    Replace(vbLf, "<br>")
 
             Case Estructuras.tvTipoCampo.RFC, Estructuras.tvTipoCampo.RFCCorto
 
@@ -164,9 +164,9 @@ Partial Public Class clsConexion : Implements IDisposable
                     Replace("-", String.Empty). _
                     Replace("\"c, "/"c). _
                     Replace(Chr(34), String.Empty). _
+                    Replace(vbCrLf, "<br>"). _
                     Replace(vbCr, "<br>"). _
-                    Replace(vbLf, "<br>"). _
-                    Replace(vbCrLf, "<br>")
+                    Replace(vbLf, "<br>")
 
                 ' An empty RFC is accepted as valid. RFCCorto calls IsValidRfc with True and RFC
                 ' with False.
@@ -202,10 +202,10 @@ Partial Public Class clsConexion : Implements IDisposable
 
                     Case Estructuras.tvTipoCampo.NumeroEnteroLargo
 
-                        ' Converting to Long rounds half to even, so 2.5 checks and is stored as 2
+                        ' Math.Round rounds half to even, so 2.5 checks and is stored as 2
                         ' and 3.5 as 4. When the range check fails, Valor is left as the Double
                         ' from the conversion above.
-                        If CType(Valor, Long) > 2147483647 Or (CType(Valor, Long) < -2147483648) Then
+                        If Math.Round(CDbl(Valor)) > 2147483647 Or (Math.Round(CDbl(Valor)) < -2147483648) Then
 
                             ValidacionRegreso.MensajeError = Estructuras.evErroresValidacion.ValorInvalido
                             ValidacionRegreso.Valido = False
@@ -217,7 +217,7 @@ Partial Public Class clsConexion : Implements IDisposable
 
                     Case Estructuras.tvTipoCampo.NumeroEnteroMedio
 
-                        If CType(Valor, Long) > 32767 Or (CType(Valor, Long) < -32768) Then
+                        If Math.Round(CDbl(Valor)) > 32767 Or (Math.Round(CDbl(Valor)) < -32768) Then
                             ValidacionRegreso.MensajeError = Estructuras.evErroresValidacion.ValorInvalido
                             ValidacionRegreso.Valido = False
                             Return ValidacionRegreso
@@ -228,7 +228,7 @@ Partial Public Class clsConexion : Implements IDisposable
                     Case Estructuras.tvTipoCampo.NumeroEnteroPequeño
 
                         ' Only 0 to 255 is accepted, so negatives are rejected.
-                        If CType(Valor, Long) > 255 Or (CType(Valor, Long) < 0) Then
+                        If Math.Round(CDbl(Valor)) > 255 Or (Math.Round(CDbl(Valor)) < 0) Then
 
                             ValidacionRegreso.MensajeError = Estructuras.evErroresValidacion.ValorInvalido
                             ValidacionRegreso.Valido = False
@@ -239,7 +239,7 @@ Partial Public Class clsConexion : Implements IDisposable
 
                     Case Estructuras.tvTipoCampo.Moneda
 
-                        If CType(Valor, Long) > Decimal.MaxValue Or CType(Valor, Long) < Decimal.MinValue Then
+                        If CDbl(Valor) >= Decimal.MaxValue Or CDbl(Valor) <= Decimal.MinValue Then
 
                             ValidacionRegreso.MensajeError = Estructuras.evErroresValidacion.ValorInvalido
                             ValidacionRegreso.Valido = False
@@ -405,15 +405,15 @@ Partial Public Class clsConexion : Implements IDisposable
             Case Estructuras.dcTipoObjeto.Cliente
 
                 ' The column name holds the company ID, so company 3 reads CodigoEst3.
-                ConsultaSQL = "SELECT CodigoEst" & mEmpresa & " FROM " & gc_db & ".Cliente"
+                ConsultaSQL = "SELECT MAX(CodigoEst" & mEmpresa & ") FROM " & gc_db & ".Cliente"
 
             Case Estructuras.dcTipoObjeto.Proveedor
 
-                ConsultaSQL = "SELECT CodigoEst" & mEmpresa & " FROM " & gc_db & ".Proveedo"
+                ConsultaSQL = "SELECT MAX(CodigoEst" & mEmpresa & ") FROM " & gc_db & ".Proveedo"
 
             Case Estructuras.dcTipoObjeto.Personal
 
-                ConsultaSQL = "SELECT CodigoEst" & mEmpresa & " FROM " & gc_db & ".Personal"
+                ConsultaSQL = "SELECT MAX(CodigoEst" & mEmpresa & ") FROM " & gc_db & ".Personal"
 
             Case Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.NotaCreditoCliente, _
                 Estructuras.dcTipoObjeto.NotaCargoCliente, Estructuras.dcTipoObjeto.DevolucionCliente, _
@@ -423,20 +423,20 @@ Partial Public Class clsConexion : Implements IDisposable
                 ' All the document types listed above build this same query with TipoObjeto fixed
                 ' at 52, whatever mTipoObjeto is, so they share one counter per company and
                 ' series.
-                Dim CodigoEstado() As String = {"SELECT CodigoEst", CStr(mEmpresa),
-                                                " FROM " & gc_db & ".Folios WHERE TipoObjeto = ", CStr(52),
+                Dim CodigoEstado() As String = {"SELECT MAX(CodigoEst", CStr(mEmpresa),
+                                                ") FROM " & gc_db & ".Folios WHERE TipoObjeto = ", CStr(52),
                                                 " AND Serie = '", SerieSQL, gc_CadenaCierre}
 
                 ConsultaSQL = String.Concat(CodigoEstado)
 
             Case Estructuras.dcTipoObjeto.ServicioNumeroSerie
 
-                ConsultaSQL = "SELECT Codigo FROM " & gc_db & ".numeroserie WHERE ClaveEmpresa = " & mEmpresa
+                ConsultaSQL = "SELECT MAX(Codigo) FROM " & gc_db & ".numeroserie WHERE ClaveEmpresa = " & mEmpresa
 
             Case Else
 
-                Dim CodigoEstado() As String = {"SELECT CodigoEst", CStr(mEmpresa),
-                                                " FROM " & gc_db & ".Folios WHERE TipoObjeto = ", CStr(mTipoObjeto),
+                Dim CodigoEstado() As String = {"SELECT MAX(CodigoEst", CStr(mEmpresa),
+                                                ") FROM " & gc_db & ".Folios WHERE TipoObjeto = ", CStr(mTipoObjeto),
                                                 " AND Serie = '", SerieSQL, gc_CadenaCierre}
 
                 ConsultaSQL = String.Concat(CodigoEstado)
@@ -451,13 +451,13 @@ Partial Public Class clsConexion : Implements IDisposable
             With dBCodigo.Rows(0)
 
                 ' Without a stored code, numbering starts at 1.
-                If .Item("CodigoEst") Is System.DBNull.Value Then
+                If .Item(0) Is System.DBNull.Value Then
 
                     mIndicador = 1
 
                 Else
 
-                    mIndicador = CType(.Item("CodigoEst"), Long) + 1
+                    mIndicador = CType(.Item(0), Long) + 1
 
                 End If
 
