@@ -88,6 +88,7 @@ Partial Public Class clsConexion
                             ResourceStringDecoder.GetString(1884954306)
         End Select
         Using Registros As DataTable = FillDataTable(Consulta, True)
+            If Registros.Rows.Count > 0 Then
             With Registros.Rows(0)
                 ' A NULL result means nothing has been used yet, so it counts as 0.
                 If IsDBNull(.Item("cfn_folio_siguiente")) Then
@@ -96,6 +97,7 @@ Partial Public Class clsConexion
                     FolioSiguiente = CLng(.Item("cfn_folio_siguiente"))
                 End If
             End With
+            End If
         End Using
 
         ' The configured value wins only when it is ahead of what has been used. This lets a
@@ -135,7 +137,7 @@ Partial Public Class clsConexion
                 Consulta = "INSERT INTO rel_comprobantes_folio (cfn_id_empresa, ccve_tipo, ccve_serie, ccn_folio) VALUES(" & _
                     mEmpresa & ",'" & CInt(mTipoObjeto) & ResourceStringDecoder.GetString(1884952603) & MySqlHelper.EscapeString(If(mSerie, String.Empty)) & ResourceStringDecoder.GetString(1884953060) & mFolio & "')"
         End Select
-        Dim Comando As New MySqlCommand(Consulta, _connection)
+        Using Comando As New MySqlCommand(Consulta, _connection)
         ' Inserts get twice the normal wait before they time out.
         Comando.CommandTimeout = TiempoEspera * 2
 
@@ -146,10 +148,11 @@ Partial Public Class clsConexion
             ' When messages are turned off, the error goes to the caller wrapped with its MySQL
             ' error code. When they are on, the caller only sees False.
             If Not AppUtilities.ShowMessages Then
-                Throw New Exception(myex.ErrorCode & ": " & myex.Message, myex)
+                Throw New Exception(myex.Number & ": " & myex.Message, myex)
             End If
             Return False
         End Try
+        End Using
         Return False
     End Function
 #End Region
