@@ -131,11 +131,8 @@ Partial Public Class clsConexion
                                         Dim Obj As New celImpuesto
                                         Obj.Nombre = CStr(dr.Item("Nombre"))
                                         Obj.Numero = CInt(dr.Item("Numero"))
-                                        ' Every tax gets the same percentage, read from the first
-                                        ' row of dtImps rather than from its own row. The column
-                                        ' name is "Predeterminado" followed by Obj.Base and must
-                                        ' exist in that result, or the lookup throws.
-                                        Obj.Porcentaje = CDec(dtImps.Rows(0).Item("Predeterminado" & Obj.Base))
+                                        ' Each tax takes the percentage from its own row.
+                                        Obj.Porcentaje = CDec(dr.Item("Porcentaje"))
                                         ' The key is "K" plus Numero. A second row with the same
                                         ' Numero makes Add throw, so Numero must be unique within
                                         ' the result.
@@ -202,13 +199,13 @@ Partial Public Class clsConexion
     ''' <remarks>Regresa True si existe un duplicado, un False si no hay duplicidad</remarks>
     Function Duplicado(ByVal Cadena As String, ByVal ID As Long) As Boolean
         Using dtBusqueda As DataTable = FillDataTable(Cadena, True)
-            ' Only the first row is examined. If it carries the ignored ID, the result is False
-            ' even when further rows exist. The query must return a column named "ID".
-            If dtBusqueda.Rows.Count > 0 Then
-                If CLng(dtBusqueda.Rows(0).Item("ID")) <> ID Then
+            ' Every row is examined. Any row whose ID differs from the ignored ID counts as a
+            ' duplicate. The query must return a column named "ID".
+            For Each drBusqueda As DataRow In dtBusqueda.Rows
+                If CLng(drBusqueda.Item("ID")) <> ID Then
                     Return True
                 End If
-            End If
+            Next
         End Using
         Return False
     End Function
