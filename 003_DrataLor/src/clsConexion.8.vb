@@ -45,6 +45,7 @@ Partial Public Class clsConexion
 
         'Series y lotes:
         Dim cantidadTotalLotes As Decimal
+        Dim cantidadAsignadaPrevia As Decimal
         Dim indiceSerieLote As Long
         Dim drLote As DataRow
         Dim consultaEntradas As String
@@ -107,6 +108,7 @@ Partial Public Class clsConexion
             cantidadTotalLotes = 0D
             For Each lote As celSerieLotePedimento In seriesLotes
                 indiceSerieLote = 0
+                cantidadAsignadaPrevia = cantidadAsignada
                 ' Values are joined into the SQL text. The three text values pass through
                 ' EscapeLotLiteral; the product key is a Long.
                 Using dtLote As DataTable = QueryNamed(ResourceStringDecoder.GetString(1884957265) & indiceProducto _
@@ -306,7 +308,7 @@ Partial Public Class clsConexion
                     Guardar(ResourceStringDecoder.GetString(1884956352), True)
 
                     'Agregamos Nuevo registro si sobra cantidad:
-                    If lote.Cantidad - cantidadAsignada > 0 Then
+                    If lote.Cantidad - (cantidadAsignada - cantidadAsignadaPrevia) > 0 Then
                         ' Quantity not found in the receipts gets one extra detail row at
                         ' ultimoCosto that still carries the lot key.
                         Using dtDetalleExtra As DataTable = QueryNamed(ResourceStringDecoder.GetString(1884957604), ResourceStringDecoder.GetString(1884957685), True, False)
@@ -316,7 +318,7 @@ Partial Public Class clsConexion
                             drDetalleExtra(ResourceStringDecoder.GetString(1884957578)) = indiceProducto
                             drDetalleExtra(ResourceStringDecoder.GetString(1884957588)) = indiceAlmacen
                             drDetalleExtra(ResourceStringDecoder.GetString(1884950365)) = Math.Round(ultimoCosto, 6)
-                            drDetalleExtra(ResourceStringDecoder.GetString(1884948660)) = Math.Round(cantidad - cantidadAsignada, 6)
+                            drDetalleExtra(ResourceStringDecoder.GetString(1884948660)) = Math.Round(lote.Cantidad - (cantidadAsignada - cantidadAsignadaPrevia), 6)
                             drDetalleExtra(ResourceStringDecoder.GetString(1884957598)) = partida
                             drDetalleExtra(ResourceStringDecoder.GetString(1884952821)) = 0
                             drDetalleExtra(ResourceStringDecoder.GetString(1884952096)) = 2
@@ -329,7 +331,7 @@ Partial Public Class clsConexion
                             drDetalleExtra(ResourceStringDecoder.GetString(1884957564)) = fecha.Month
                             drDetalleExtra(ResourceStringDecoder.GetString(1884957510)) = fecha.Year
                             drDetalleExtra(ResourceStringDecoder.GetString(1884957520)) = 0
-                            drDetalleExtra(ResourceStringDecoder.GetString(1884957530)) = Math.Round(existencia - (cantidad - cantidadAsignada), 6)
+                            drDetalleExtra(ResourceStringDecoder.GetString(1884957530)) = Math.Round(existencia - (lote.Cantidad - (cantidadAsignada - cantidadAsignadaPrevia)), 6)
                             drDetalleExtra(ResourceStringDecoder.GetString(1884957476)) = indiceSerieLote
                             drDetalleExtra(ResourceStringDecoder.GetString(1884957486)) = 0D
                             drDetalleExtra(ResourceStringDecoder.GetString(1884957496)) = lote.Indice
