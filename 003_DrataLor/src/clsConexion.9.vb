@@ -72,7 +72,8 @@ Partial Public Class clsConexion
                     bEnvio = " AND tblicu.PrecioUnitario>0 "
             End Select
             Dim ObtenerIdentificadores As String = String.Empty
-            Using TblIdentificadores As DataTable = QueryNamed("SELECT tblicu.* FROM tblicu WHERE IndiceProducto=" & CStr(mIndiceProducto) & " AND tblicu.IndiceAlmacen=" & bEnvio, "tblicu", True, False)
+            ' Callers may pass no location indices (Nothing); the warehouse is then not filtered.
+            Using TblIdentificadores As DataTable = QueryNamed("SELECT tblicu.* FROM tblicu WHERE IndiceProducto=" & CStr(mIndiceProducto) & If(mIndicesUbicaciones Is Nothing OrElse mIndicesUbicaciones.Length = 0, String.Empty, " AND tblicu.IndiceAlmacen IN (" & String.Join(",", Array.ConvertAll(mIndicesUbicaciones, Function(x As Long) CStr(x))) & ")") & bEnvio, "tblicu", True, False)
                 Dim intCont As Integer = 0
                 With TblIdentificadores
                     For Each dr In .Rows
@@ -180,10 +181,10 @@ Partial Public Class clsConexion
             TblCargos.Rows.Add(Fila)
             Guardar("tblcargos", True)
         End Using
-        ' A charge (1) sets CosteadoTotal to this total, replacing the previous value. A payment
+        ' A charge (1) adds its total to the current value of CosteadoTotal. A payment
         ' (2) subtracts its total from the current value.
         If mAgregarComo = 1 Then
-            ExecuteCommand("UPDATE tblcosto SET CosteadoTotal=" & CStr(mTotal) & " WHERE RIndiceMovimiento=" & CStr(IndiceCostoMensual) & ";", False)
+            ExecuteCommand("UPDATE tblcosto SET CosteadoTotal=CosteadoTotal+" & CStr(mTotal) & " WHERE RIndiceMovimiento=" & CStr(IndiceCostoMensual) & ";", False)
         Else
             ExecuteCommand("UPDATE tblcosto SET CosteadoTotal=CosteadoTotal-" & CStr(mTotal) & " WHERE RIndiceMovimiento=" & CStr(IndiceCostoMensual) & ";", False)
         End If
