@@ -184,7 +184,7 @@ Partial Public Class clsConexion
                             ' unit.
                             If serieLote.ManejaNumeroSerie = Recursos.prManejaNumeroSerie.SiManeja Then
                                 serieLote.NumeroIdentificador = identificadorPartida
-                                ExecuteCommand("UPDATE trdetallepedimentos SET rzentidad=" & identificadorPartida.Identificador & ",rzindiceentidad=" & identificadorPartida.IndiceUbicacion & " WHERE indicemovimiento=" & indiceSerieLote, False)
+                                ExecuteCommand("UPDATE trdetallepedimentos SET rzentidad=" & identificadorPartida.Identificador & ",rzindiceentidad=" & identificadorPartida.IndiceUbicacion & " WHERE indicemovimiento=" & CStr(filaPartida.Item("indice")), False)
                                 ExecuteCommand("UPDATE tlidentificadores SET referenciapartida=" & identificadorPartida.Identificador & ",referenciaindice=" & identificadorPartida.IndiceUbicacion & " WHERE referenciaindicepartida=" & serieLote.Indice, False)
                             End If
 
