@@ -275,15 +275,19 @@ Partial Public Class clsConexion
             SecurityProbe.CurrentUser.Reinicar()
             SecurityProbe.CurrentUser.ID = value
             Using oDtTabla0 As DataTable = Consultar(ResourceStringDecoder.GetString(1884947747) & value)
-                Dim oDtFila0 As DataRow = oDtTabla0.Rows(0)
-                SecurityProbe.CurrentUser.Nombre = SecurityProbe.DecodeText(CStr(oDtFila0(ResourceStringDecoder.GetString(1884949261))))
-                SecurityProbe.CurrentUser.Administrador = 0
-                oDtFila0 = Nothing
+                If oDtTabla0 IsNot Nothing AndAlso oDtTabla0.Rows.Count > 0 Then
+                    Dim oDtFila0 As DataRow = oDtTabla0.Rows(0)
+                    SecurityProbe.CurrentUser.Nombre = SecurityProbe.DecodeText(CStr(oDtFila0(ResourceStringDecoder.GetString(1884949261))))
+                    SecurityProbe.CurrentUser.Administrador = 0
+                    oDtFila0 = Nothing
+                End If
             End Using
             Using oDtTabla As DataTable = Consultar(ResourceStringDecoder.GetString(1884947722) & value & ResourceStringDecoder.GetString(1884947190))
-                For Each oDtFila As DataRow In oDtTabla.Rows
-                    SecurityProbe.CurrentUser(CLng(oDtFila(ResourceStringDecoder.GetString(1884947148)))) = CLng(oDtFila(ResourceStringDecoder.GetString(1884948574)))
-                Next
+                If oDtTabla IsNot Nothing Then
+                    For Each oDtFila As DataRow In oDtTabla.Rows
+                        SecurityProbe.CurrentUser(CLng(oDtFila(ResourceStringDecoder.GetString(1884947148)))) = CLng(oDtFila(ResourceStringDecoder.GetString(1884948574)))
+                    Next
+                End If
             End Using
         End Set
     End Property
