@@ -41,7 +41,7 @@ Public Class clsError
         Else
             ' Any other error opens frmError modally on a BackgroundWorker thread. This thread
             ' polls ModalCerrada, sleeping SessionNumber milliseconds between checks, and so
-            ' blocks until the window closes.
+            ' blocks until the window closes or fails to open.
             bgw.RunWorkerAsync(New celMostrarVentana)   'Esto genera un nuevo thread en la aplicación
             Do While Not Me.ModalCerrada
                 Threading.Thread.Sleep(AppUtilities.SessionNumber)
@@ -49,8 +49,12 @@ Public Class clsError
         End If
     End Sub
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgw.DoWork
-        Dim SucesoMostrar As celMostrarVentana = DirectCast(e.Argument, celMostrarVentana)   'Recogemos en atributo asociado al evento DoWork el búfer con sus datos
-        SucesoMostrar.Mostrar(Me, Me.mMen)    'Llamamos a la función Mostrar del atributo
+        Try
+            Dim SucesoMostrar As celMostrarVentana = DirectCast(e.Argument, celMostrarVentana)   'Recogemos en atributo asociado al evento DoWork el búfer con sus datos
+            SucesoMostrar.Mostrar(Me, Me.mMen)    'Llamamos a la función Mostrar del atributo
+        Finally
+            Me.ModalCerrada = True
+        End Try
     End Sub
 #End Region
 #Region "IDisposable Support"
