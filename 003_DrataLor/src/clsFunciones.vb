@@ -1072,7 +1072,7 @@ Public Class clsFunciones
                     ' The Tag totals are written into the Value of the ColumnasTag columns on the
                     ' totals row.
                     Objeto.Rows(LineaDestino).Cells(ColumnasTag(intTotal2)).Value = decTotales2(intTotal2)
-                    Objeto.Rows(LineaDestino).Cells(Columnas(intTotal2)).Tag = 0
+                    Objeto.Rows(LineaDestino).Cells(ColumnasTag(intTotal2)).Tag = 0
                 Catch ex As Exception
                 End Try
             Next
