@@ -34,154 +34,157 @@ Public Class clsGeneral
         mCancelado = False
         Abierto = True
 
-        AddHandler Seleccionados, dSeleccionados
+        Try
+            AddHandler Seleccionados, dSeleccionados
 
-        If mCodigo.Length > 0 Then
-            Dim ssgDatos As New celValores
-            mSeleccionado = False
-            Select Case mTipoSeleccion
-                Case tsgTipoSeleccion.Proveedores
-                    If SeleccionGeneral_Proveedores(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
-                Case tsgTipoSeleccion.FactorUnidad
-                    If SeleccionGeneral_FactorUnidad(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
-                Case tsgTipoSeleccion.Productos
-                    If SeleccionGeneral_Producto(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
-                Case tsgTipoSeleccion.Producto_FactorUnidad
-                    If SeleccionGeneral_Producto_Factores(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
-                Case tsgTipoSeleccion.Almacen_Producto
-                    If SeleccionGeneral_AlmacenProducto(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
-                Case tsgTipoSeleccion.ClasificacionClientes
-                    If SeleccionGeneral_Clasificacion(mCodigo.ToUpper, ssgDatos, dcTipoObjeto.Cliente) Then mSeleccionado = True
-                Case tsgTipoSeleccion.ClasificacionProducto
-                    If SeleccionGeneral_Clasificacion(mCodigo.ToUpper, ssgDatos, dcTipoObjeto.Producto) Then mSeleccionado = True
-                Case tsgTipoSeleccion.ClasificacionProveedores
-                    If SeleccionGeneral_Clasificacion(mCodigo.ToUpper, ssgDatos, dcTipoObjeto.Proveedor) Then mSeleccionado = True
-                Case tsgTipoSeleccion.Almacenes
-                    If SeleccionGeneral_Almacen(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
-                Case tsgTipoSeleccion.Ubicacion
-                    If SeleccionGeneral_ZonaColonia(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
-                Case tsgTipoSeleccion.TipoUnidad
-                Case tsgTipoSeleccion.Monedas
-                Case tsgTipoSeleccion.Clientes
-                Case tsgTipoSeleccion.DoctosVentas
-                Case tsgTipoSeleccion.FormaPago
-                Case tsgTipoSeleccion.ConceptoDocumento
-                Case tsgTipoSeleccion.TipoDocumento_Series
-                Case tsgTipoSeleccion.DocumentosPendientes_Cliente
-                Case tsgTipoSeleccion.DocumentosPendientes
-                Case tsgTipoSeleccion.GruposTrabajo
-                Case tsgTipoSeleccion.FlujosTrabajo
-                Case tsgTipoSeleccion.Usuarios
-                Case tsgTipoSeleccion.TipoContacto_Fijo
-                Case tsgTipoSeleccion.ConclusionSeguimiento_Fijo
-                Case tsgTipoSeleccion.CuentaCorreo
-                Case tsgTipoSeleccion.CategoriasModelos
-                Case tsgTipoSeleccion.ServicioNumeroSerie
-                Case tsgTipoSeleccion.Personal
-                Case tsgTipoSeleccion.ConclusionOrdenTrabajo_Fijo
-                Case tsgTipoSeleccion.TipoTicketAtencion_Fijo
-                Case tsgTipoSeleccion.TipoOrdenTrabajo_Fijo
-                Case tsgTipoSeleccion.ConclusionTicketAtencion_Fijo
-                Case tsgTipoSeleccion.VentasOrigen
-                Case tsgTipoSeleccion.VentasProceso
-                Case tsgTipoSeleccion.VentasConclusion
-                Case tsgTipoSeleccion.FormatoImpresion
-                Case tsgTipoSeleccion.Direcciones_Adicionales
-                Case tsgTipoSeleccion.Direcciones
-                Case tsgTipoSeleccion.FoliosFiscales
-                Case tsgTipoSeleccion.TipoCobertura_Fijo
-                Case tsgTipoSeleccion.MetodoPago
-                Case tsgTipoSeleccion.Empresa
-                Case tsgTipoSeleccion.ProductoCompetencia
-                Case tsgTipoSeleccion.TipoContacto
-                Case tsgTipoSeleccion.ZonaEstado
-                Case tsgTipoSeleccion.ZonaCiudad
-                Case tsgTipoSeleccion.ZonaColonia
-                Case tsgTipoSeleccion.ServicioNumeroSerie_Adicionales
-                Case tsgTipoSeleccion.TipoContadorNumeroSerie_Adicionales
-                Case tsgTipoSeleccion.TipoContadorNumeroSerie_Fijo
-                Case tsgTipoSeleccion.TipoCobertura
-                Case tsgTipoSeleccion.EstadoTicket
-                Case tsgTipoSeleccion.TipoTicketAtencion
-                Case tsgTipoSeleccion.TipoOrdenTrabajo
-                Case tsgTipoSeleccion.ConclusionOrdenTrabajo
-                Case tsgTipoSeleccion.ConclusionTicketAtencion
-                Case tsgTipoSeleccion.TipoPago
-                Case tsgTipoSeleccion.FormatoImpresion_Fijo
-                Case tsgTipoSeleccion.DocumentacionEmpresa_Fijo
-                Case tsgTipoSeleccion.ActividadesDocumento
-                Case tsgTipoSeleccion.ConclusionSeguimiento
-            End Select
-            If mSeleccionado Then
-                '
-                '   En este punto podemos tener información que se requiera retornar
-                '
-                addColl = New Collection
-                addColl.Add(ssgDatos)
-                RaiseEvent Seleccionados(IndiceOrigen, mIndex, addColl, mCancelado)
+            If mCodigo.Length > 0 Then
+                Dim ssgDatos As New celValores
+                mSeleccionado = False
+                Select Case mTipoSeleccion
+                    Case tsgTipoSeleccion.Proveedores
+                        If SeleccionGeneral_Proveedores(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
+                    Case tsgTipoSeleccion.FactorUnidad
+                        If SeleccionGeneral_FactorUnidad(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
+                    Case tsgTipoSeleccion.Productos
+                        If SeleccionGeneral_Producto(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
+                    Case tsgTipoSeleccion.Producto_FactorUnidad
+                        If SeleccionGeneral_Producto_Factores(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
+                    Case tsgTipoSeleccion.Almacen_Producto
+                        If SeleccionGeneral_AlmacenProducto(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
+                    Case tsgTipoSeleccion.ClasificacionClientes
+                        If SeleccionGeneral_Clasificacion(mCodigo.ToUpper, ssgDatos, dcTipoObjeto.Cliente) Then mSeleccionado = True
+                    Case tsgTipoSeleccion.ClasificacionProducto
+                        If SeleccionGeneral_Clasificacion(mCodigo.ToUpper, ssgDatos, dcTipoObjeto.Producto) Then mSeleccionado = True
+                    Case tsgTipoSeleccion.ClasificacionProveedores
+                        If SeleccionGeneral_Clasificacion(mCodigo.ToUpper, ssgDatos, dcTipoObjeto.Proveedor) Then mSeleccionado = True
+                    Case tsgTipoSeleccion.Almacenes
+                        If SeleccionGeneral_Almacen(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
+                    Case tsgTipoSeleccion.Ubicacion
+                        If SeleccionGeneral_ZonaColonia(mCodigo.ToUpper, ssgDatos) Then mSeleccionado = True
+                    Case tsgTipoSeleccion.TipoUnidad
+                    Case tsgTipoSeleccion.Monedas
+                    Case tsgTipoSeleccion.Clientes
+                    Case tsgTipoSeleccion.DoctosVentas
+                    Case tsgTipoSeleccion.FormaPago
+                    Case tsgTipoSeleccion.ConceptoDocumento
+                    Case tsgTipoSeleccion.TipoDocumento_Series
+                    Case tsgTipoSeleccion.DocumentosPendientes_Cliente
+                    Case tsgTipoSeleccion.DocumentosPendientes
+                    Case tsgTipoSeleccion.GruposTrabajo
+                    Case tsgTipoSeleccion.FlujosTrabajo
+                    Case tsgTipoSeleccion.Usuarios
+                    Case tsgTipoSeleccion.TipoContacto_Fijo
+                    Case tsgTipoSeleccion.ConclusionSeguimiento_Fijo
+                    Case tsgTipoSeleccion.CuentaCorreo
+                    Case tsgTipoSeleccion.CategoriasModelos
+                    Case tsgTipoSeleccion.ServicioNumeroSerie
+                    Case tsgTipoSeleccion.Personal
+                    Case tsgTipoSeleccion.ConclusionOrdenTrabajo_Fijo
+                    Case tsgTipoSeleccion.TipoTicketAtencion_Fijo
+                    Case tsgTipoSeleccion.TipoOrdenTrabajo_Fijo
+                    Case tsgTipoSeleccion.ConclusionTicketAtencion_Fijo
+                    Case tsgTipoSeleccion.VentasOrigen
+                    Case tsgTipoSeleccion.VentasProceso
+                    Case tsgTipoSeleccion.VentasConclusion
+                    Case tsgTipoSeleccion.FormatoImpresion
+                    Case tsgTipoSeleccion.Direcciones_Adicionales
+                    Case tsgTipoSeleccion.Direcciones
+                    Case tsgTipoSeleccion.FoliosFiscales
+                    Case tsgTipoSeleccion.TipoCobertura_Fijo
+                    Case tsgTipoSeleccion.MetodoPago
+                    Case tsgTipoSeleccion.Empresa
+                    Case tsgTipoSeleccion.ProductoCompetencia
+                    Case tsgTipoSeleccion.TipoContacto
+                    Case tsgTipoSeleccion.ZonaEstado
+                    Case tsgTipoSeleccion.ZonaCiudad
+                    Case tsgTipoSeleccion.ZonaColonia
+                    Case tsgTipoSeleccion.ServicioNumeroSerie_Adicionales
+                    Case tsgTipoSeleccion.TipoContadorNumeroSerie_Adicionales
+                    Case tsgTipoSeleccion.TipoContadorNumeroSerie_Fijo
+                    Case tsgTipoSeleccion.TipoCobertura
+                    Case tsgTipoSeleccion.EstadoTicket
+                    Case tsgTipoSeleccion.TipoTicketAtencion
+                    Case tsgTipoSeleccion.TipoOrdenTrabajo
+                    Case tsgTipoSeleccion.ConclusionOrdenTrabajo
+                    Case tsgTipoSeleccion.ConclusionTicketAtencion
+                    Case tsgTipoSeleccion.TipoPago
+                    Case tsgTipoSeleccion.FormatoImpresion_Fijo
+                    Case tsgTipoSeleccion.DocumentacionEmpresa_Fijo
+                    Case tsgTipoSeleccion.ActividadesDocumento
+                    Case tsgTipoSeleccion.ConclusionSeguimiento
+                End Select
+                If mSeleccionado Then
+                    '
+                    '   En este punto podemos tener información que se requiera retornar
+                    '
+                    addColl = New Collection
+                    addColl.Add(ssgDatos)
+                    RaiseEvent Seleccionados(IndiceOrigen, mIndex, addColl, mCancelado)
 
-                addColl.Clear()
-                addColl = Nothing
+                    addColl.Clear()
+                    addColl = Nothing
+
+                Else
+                    vlMostrar = True
+                End If
+
+                ssgDatos.Dispose()
+                ssgDatos = Nothing
 
             Else
                 vlMostrar = True
             End If
 
-            ssgDatos.Dispose()
-            ssgDatos = Nothing
-
-        Else
-            vlMostrar = True
-        End If
-
-        If vlMostrar Then
-            miDatos = New frmSeleccionGeneral
-            Try
-                With miDatos
-                    If Not (Adicionales Is Nothing) Then
-                        With .dgwDatos
-                            .BeginUpdate()
-                            For Each csValor As celValores In Adicionales
-                                .Items.Add(csValor)
-                            Next
-                            .EndUpdate()
-                        End With
-                    End If
-                    .Cargar(mTipoSeleccion, mEmpresa, IndiceOrigen, Seleccionado, mCerrar, mIndex, mFiltroGeneral, mDecimales, mTituloColumna, mCodigo, IndiceSaltar, MostrarInactivos, Nothing)
-
-                    AddHandler miDatos.Seleccionados, AddressOf miDatos_Seleccionados
-                    AddHandler miDatos.Cancelar, AddressOf miDatos_Cancelar
-                    AddHandler GeneralHabilitado, intEventoGeneralHabilitado
-                    If Not (intEventoGeneralHabilitado Is Nothing) Then
-                        AppUtilities.CenterFormOver(Modal, miDatos)
-                        miDatos.Show(Modal)
-                        RaiseEvent GeneralHabilitado(False)
-                        Do Until Not .Abierto
-                            Application.DoEvents()
-                            Threading.Thread.Sleep(AppUtilities.SessionNumber)
-                        Loop
-                        RaiseEvent GeneralHabilitado(True)
-                    Else
-                        miDatos.ShowDialog(Modal)
-                    End If
-                    If (Not (Modal Is Nothing)) Then
-                        If Not (Modal.ActiveControl Is Nothing) Then
-                            Modal.ActiveControl.Select()
+            If vlMostrar Then
+                miDatos = New frmSeleccionGeneral
+                Try
+                    With miDatos
+                        If Not (Adicionales Is Nothing) Then
+                            With .dgwDatos
+                                .BeginUpdate()
+                                For Each csValor As celValores In Adicionales
+                                    .Items.Add(csValor)
+                                Next
+                                .EndUpdate()
+                            End With
                         End If
-                    End If
-                    RemoveHandler GeneralHabilitado, intEventoGeneralHabilitado
-                    RemoveHandler miDatos.Seleccionados, AddressOf miDatos_Seleccionados
-                    RemoveHandler miDatos.Cancelar, AddressOf miDatos_Cancelar
-                End With
-            Finally
-                miDatos.Dispose()
-            End Try
+                        .Cargar(mTipoSeleccion, mEmpresa, IndiceOrigen, Seleccionado, mCerrar, mIndex, mFiltroGeneral, mDecimales, mTituloColumna, mCodigo, IndiceSaltar, MostrarInactivos, Nothing)
 
-        End If
+                        AddHandler miDatos.Seleccionados, AddressOf miDatos_Seleccionados
+                        AddHandler miDatos.Cancelar, AddressOf miDatos_Cancelar
+                        AddHandler GeneralHabilitado, intEventoGeneralHabilitado
+                        If Not (intEventoGeneralHabilitado Is Nothing) Then
+                            AppUtilities.CenterFormOver(Modal, miDatos)
+                            miDatos.Show(Modal)
+                            RaiseEvent GeneralHabilitado(False)
+                            Do Until Not .Abierto
+                                Application.DoEvents()
+                                Threading.Thread.Sleep(AppUtilities.SessionNumber)
+                            Loop
+                            RaiseEvent GeneralHabilitado(True)
+                        Else
+                            miDatos.ShowDialog(Modal)
+                        End If
+                        If (Not (Modal Is Nothing)) Then
+                            If Not (Modal.ActiveControl Is Nothing) Then
+                                Modal.ActiveControl.Select()
+                            End If
+                        End If
+                        RemoveHandler GeneralHabilitado, intEventoGeneralHabilitado
+                        RemoveHandler miDatos.Seleccionados, AddressOf miDatos_Seleccionados
+                        RemoveHandler miDatos.Cancelar, AddressOf miDatos_Cancelar
+                    End With
+                Finally
+                    miDatos.Dispose()
+                End Try
 
-        RemoveHandler Seleccionados, dSeleccionados
-        mCancelar = mCancelado
-        Abierto = False
+            End If
+
+        Finally
+            RemoveHandler Seleccionados, dSeleccionados
+            mCancelar = mCancelado
+            Abierto = False
+        End Try
     End Sub
 
 
