@@ -137,9 +137,9 @@ Partial Public Class clsLineaFlujoTrabajo
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo) = Me.IndiceProcesoLineaFlujoTrabajo
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.TipoObjetoSeguimiento) = Estructuras.dcTipoObjeto.PasoFlujoTrabajo
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.Bitacora) = Mid(DataQueries.FormatLongMessage(Me.TipoDocumentoModelo) & DocumentoModelo & Me.EtiquetaAgenda & vbTab & AppUtilities.FormatDuration(Tiempo, Estructuras.grTipoTiempo.HorasMinutos) & " mayor a " & AppUtilities.FormatDuration(Limite, Estructuras.grTipoTiempo.HorasMinutos), 1, 500)
-			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.TipoObjeto) = mIndiceUsuario
+			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.TipoObjeto) = CShort(-14)
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.Estado) = Estructuras.flEstadoPaso.SinEstado
-			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.IndiceObjeto) = SecurityProbe.CurrentUser.ID
+			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.IndiceObjeto) = mIndiceUsuario
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.NombreObjeto) = SecurityProbe.CurrentUser.Nombre
 			intRenglon(objEsquemas.flProcesoLineaFlujoTrabajo.IndiceUsuario) = mIndiceUsuario
 			intRenglon(ResourceStringDecoder.GetString(1884949393)) = SecurityProbe.CurrentUser.Nombre
@@ -237,7 +237,7 @@ Partial Public Class clsLineaFlujoTrabajo
 
 		' A failed schedule leaves the saved contract row and its code in place. The source update
 		' and the step save below are then skipped.
-		If Not GenerateInstallmentSchedule(HoraServidor, FechaFin, IndiceOrigen, IndiceContrato, CStr(Codigo), IndiceAsociado) Then Exit Sub
+		If Not GenerateInstallmentSchedule(HoraServidor, FechaFin, IndiceOrigen, IndiceContrato, CStr(Codigo), IndiceAsociado) Then LineaContrato.Dispose() : Exit Sub
 
 		intConexion.Ejecutar(ResourceStringDecoder.GetString(1884962250) & CByte(2) & ResourceStringDecoder.GetString(1884950910) & IndiceOrigen & ResourceStringDecoder.GetString(1884949452), False)
 		' Earlier processes are closed only when the contract line has a previous record.
@@ -254,6 +254,7 @@ Partial Public Class clsLineaFlujoTrabajo
 		LineaContrato.IndiceDocumentoModelo = IndiceContrato
 		LineaContrato.GuardarPaso(IndiceContrato, HoraServidor, SecurityProbe.CurrentUser.ID, Estructuras.flEstadoPaso.Revisado, 1, CStr(Codigo), True, True, 0, False, False, True)
 		intConexion.Ejecutar(ResourceStringDecoder.GetString(1884971970) & LineaContrato.IndiceLineaFlujoTrabajo & ResourceStringDecoder.GetString(1884950910) & IndiceContrato & ResourceStringDecoder.GetString(1884949452), False)
+		LineaContrato.Dispose()
 	End Sub
 	''' <summary>
 	''' Returns True when no schedule is needed or when it was written. Returns False only when an
@@ -277,6 +278,7 @@ Partial Public Class clsLineaFlujoTrabajo
 		Dim ImportePresupuesto As Decimal = 0
 		Dim TotalParcialidades As Integer
 
+		Try
 		FormaPago.Iniciar(intConexion, ServiceAccessors.Application.Info, Empresa, Estructuras.dcTipoObjeto.Cliente, Nothing)
 		' With IndiceOrigen 0 or less, ValorBase and ImporteTotal stay 0 and FormaPago keeps the
 		' values set by Iniciar.
@@ -429,13 +431,15 @@ Partial Public Class clsLineaFlujoTrabajo
 				Case Estructuras.grTipoPeriodo.Mensual
 					Fecha = DateAdd(DateInterval.Month, FormaPago.ValorPeriodo, Fecha)
 			End Select
-			If Not FormaPago.PagoAnticipado AndAlso Not RecordExcessRentEvent(Fecha, IndiceContrato, IndiceEvento, IndiceCalendario, Parcialidad, Parcialidad > 1, True) Then
+			If Not FormaPago.PagoAnticipado AndAlso Not RecordExcessRentEvent(Fecha, IndiceContrato, IndiceEvento, IndiceCalendario, Parcialidad, Parcialidad < TotalParcialidades + 1, Parcialidad > 1) Then
 				Return False
 			End If
 		Next
-		' Reached only when every event was recorded. The early returns above leave FormaPago
-		' undisposed.
-		FormaPago.Dispose()
+		' Reached only when every event was recorded. FormaPago is disposed in Finally on every
+		' path.
 		Return True
+		Finally
+			FormaPago.Dispose()
+		End Try
 	End Function
 End Class
