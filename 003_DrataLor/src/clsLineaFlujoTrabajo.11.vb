@@ -132,6 +132,7 @@ Partial Public Class clsLineaFlujoTrabajo
                                     xa = rsDoctos.Rows.Count - 1 : xf = 0 : xi = -1
                                 Case Else
                                     MsgBox(ResourceStringDecoder.GetString(1884956377), MsgBoxStyle.OkOnly)
+                                    xa = 0 : xf = -1 : xi = 1
                             End Select
 
                             For xc As Integer = xa To xf Step xi
