@@ -46,6 +46,7 @@ Partial Public Class clsLineaFlujoTrabajo
                 'si es automatico y no tiene el campo automatico activo o ya esta autorizado, no lo despachamos.
                 If (Auto And Ins.DespachoAutomatico = False) Or (CByte(.Item("Autorizado")) = 1) Then
                     intConexion.Guardar("Tabla", True)
+                    Ins.Dispose()
                     Return False
                 Else
                     '==Se cambia el lugar de la ficha
@@ -200,6 +201,7 @@ Partial Public Class clsLineaFlujoTrabajo
                 ' automatic call, or already authorized.
                 If (Auto And Ins.DespachoAutomatico = False) Or (CByte(.Item("Autorizado")) = 1) Then
                     intConexion.Guardar("Tabla", True)
+                    Ins.Dispose()
                     Exit Sub
                 End If
 
@@ -304,12 +306,12 @@ Partial Public Class clsLineaFlujoTrabajo
                                            " FROM stk09 st09, stk10 st10, stk04 t" & _
                                            " WHERE" & _
                                            " ( st09.Tipo_Documento" & _
-                                           " BETWEEN " & _
+                                           " IN (" & _
                                            201 & ResourceStringDecoder.GetString(1884949069) & _
                                            202 & ResourceStringDecoder.GetString(1884949069) & _
                                            211 & ResourceStringDecoder.GetString(1884949069) & _
                                            204 & _
-                                           ")" & _
+                                           "))" & _
                                            " AND st10.ID_Cabecera = st09.Indice_Operacion" & _
                                            " AND st10.Documento_Enlace = t.Indice_Operacion" & _
                                            " AND st10.Documento_Entrada = " & FlujoDestino.IndiceDocumentoModelo, True)
@@ -324,10 +326,12 @@ Partial Public Class clsLineaFlujoTrabajo
                                     If Servicio.Estado <> Estructuras.flEstadoPaso.Autorizado And Servicio.Estado <> Estructuras.flEstadoPaso.Suspendido _
                                            And Servicio.Estado <> Estructuras.flEstadoPaso.Cancelado And Servicio.Estado <> Estructuras.flEstadoPaso.Declinado Then
 
+                                        Servicio.Dispose()
                                         Estadop = 0
                                         Exit For
 
                                     End If
+                                    Servicio.Dispose()
 
                                 Next
                             End Using
@@ -336,7 +340,7 @@ Partial Public Class clsLineaFlujoTrabajo
 
                             If Estadop = 1 Then
                                 intConexion.Ejecutar("UPDATE stk04 SET Fecha_Concluido = '" & AppUtilities.FormatDateTime(HoraDespacho, True) & ResourceStringDecoder.GetString(1884950910) _
-                                                                & IndiceDocumentoModelo & ResourceStringDecoder.GetString(1884949452), False)
+                                                                & FlujoDestino.IndiceDocumentoModelo & ResourceStringDecoder.GetString(1884949452), False)
                                 FlujoDestino.GuardarPaso(FlujoDestino.IndiceDocumentoModelo, HoraDespacho, _
                                                            0, Estructuras.flEstadoPaso.Autorizado, 1, String.Empty, True, True, 0, False, False, True)
 
@@ -429,7 +433,7 @@ Partial Public Class clsLineaFlujoTrabajo
                 .Item("Operacion_enlace") = BuscaTicket
 
 
-                .Item("Fecha_Aplicado") = Estructuras.dcEstadoDocumento.Aplicado
+                .Item("Estado") = Estructuras.dcEstadoDocumento.Aplicado
 
                 .Item("Documento_enlace") = mIndiceTicket
 
@@ -492,8 +496,8 @@ Partial Public Class clsLineaFlujoTrabajo
                 .Item(ResourceStringDecoder.GetString(1884957476)) = BuscaTicket
 
                 .Item("Fecha_Concluido") = Fecha
-                .Item("Usuario_Concluyo") = Fecha.Date
-                .Item("Retraso_Porcentual") = AppUtilities.FormatShortDate(Fecha)
+                .Item(ResourceStringDecoder.GetString(1884949425)) = Fecha.Date
+                .Item("Usuario_Concluyo") = AppUtilities.FormatShortDate(Fecha)
 
 
                 .Item("Referencia_Cerrada") = 1
