@@ -730,6 +730,7 @@ Jump:
                             ConcludeTicket(lftGoAutorizados, lngIndiceTicketAsignado)
                         End If
 
+                        lftGoAutorizados.Dispose()
                         lftGoAutorizados = Nothing
                     End If
 #End Region
