@@ -59,8 +59,7 @@ Partial Public Class clsLineaFlujoTrabajo
 
     ''' <summary>
     ''' Finds the step by workflow index instead of by process, phase and stage, then reads those
-    ''' three values from the row. Formato and DiasVencimiento are not read here and keep their
-    ''' previous values.
+    ''' three values from the row. Formato and DiasVencimiento are read from the same row.
     ''' </summary>
     Public Sub AvanzarDocumento(ByVal mIndiceFlujoTrabajo As Long, ByVal mTipoDocumentoModelo As dcTipoObjeto)
 
@@ -90,6 +89,8 @@ Partial Public Class clsLineaFlujoTrabajo
                     Me._currentSection = tsSeccion.ActividadEjecutarPaso
 
                     Me.ProcesoAutomatico = (CByte(.Item("Automatico")) = 1)
+                    Me.IndiceFormato = .Item("Formato")
+                    Me.DiasVencimiento = .Item("DiasVencimiento")
                     Me.PedidoVenta = .Item("PedidoVenta")
 
 
@@ -225,7 +226,7 @@ Partial Public Class clsLineaFlujoTrabajo
                                 ' above zero.
                                 If CByte(dtTemp.Rows(0).Item("SurtioCompleto")) = 1 Then
                                     Using dtDevolucion As DataTable = intConexion.Consultar("Select ClaveFlujoTrabajo From DevolucionCliente Where PedidoProveedor=" & Me.IndiceDocumentoModelo & " and Estado = " & CInt(Estructuras.enEstadoDevolucionCliente.Autorizado), True)
-                                        If CLng(dtDevolucion.Rows(0).Item("ClaveFlujoTrabajo")) > 0 Then
+                                        If dtDevolucion.Rows.Count > 0 AndAlso CLng(dtDevolucion.Rows(0).Item("ClaveFlujoTrabajo")) > 0 Then
                                             intConexion.BorrarAgenda(Me.IndiceProcesoLineaFlujoTrabajo, Estructuras.dcTipoObjeto.PasoFlujoTrabajo)
                                             Return False
                                         End If
@@ -286,7 +287,7 @@ Partial Public Class clsLineaFlujoTrabajo
                 Case Estructuras.acTipoActividad.Aviso, Estructuras.acTipoActividad.AutorizarPrecio
                     Return True ''el aviso un no hay fase etapa siguiente;entonces no se deben de avanzar los documentos
                 Case Else
-                    Using dt As DataTable = intConexion.Consultar("Select 1 as Existe From Actividad Where PasoFlujoTrabajo=" & Me.IndicePasoFlujoTrabajo & " And TipoActividad=" & CInt(Estructuras.acTipoActividad.Aviso) & " and Asignar=" & CByte(Me._currentSection) & " and Actividad=" & Me.IndiceActividad, True)
+                    Using dt As DataTable = intConexion.Consultar("Select Count(*) as Existe From Actividad Where PasoFlujoTrabajo=" & Me.IndicePasoFlujoTrabajo & " And TipoActividad=" & CInt(Estructuras.acTipoActividad.Aviso) & " and Asignar=" & CByte(Me._currentSection) & " and Actividad=" & Me.IndiceActividad, True)
                         ' The step advances only when this check returns 0.
                         If CByte(dt.Rows(0).Item("Existe")) = 0 Then
                             ' Server time is read once so the advance uses a single timestamp for
