@@ -290,7 +290,7 @@ Partial Public Class clsLineaFlujoTrabajo
                                         mLineaBusca.Dispose()
                                         mLineaBusca = Nothing
                                     End If
-                                    If Not UsuariosProgramados.Contains("[" & mUsuarioEtapa & "]") Then
+                                    If mUsuarioEtapa > 0 And Not UsuariosProgramados.Contains("[" & mUsuarioEtapa & "]") Then
                                         If UsuariosProgramados.Length > 0 Then UsuariosProgramados &= "$"
                                         UsuariosProgramados &= "[" & mUsuarioEtapa & "]"
                                     End If
