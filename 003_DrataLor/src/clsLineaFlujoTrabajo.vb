@@ -77,7 +77,7 @@ Partial Public Class clsLineaFlujoTrabajo : Implements IDisposable
             If Resultado.Rows.Count > 0 Then
                 With Resultado.Rows(0)
                     IndicePasoFlujoTrabajo = .Item("Indice")
-                    IndiceFlujoTrabajo = .Item("ID")
+                    IndiceFlujoTrabajo = .Item("Flujo")
                     ' The flags are stored as bytes. Only 1 counts as True, and a null column
                     ' makes CByte throw.
                     ProcesoAutomatico = If(CByte(.Item("ProcesoAutomatico")) = 1, True, False)
@@ -144,7 +144,7 @@ Partial Public Class clsLineaFlujoTrabajo : Implements IDisposable
         SinProceso = False
 ReconsultarLFT:
 
-        Using Resultado = intConexion.Consultar("SELECT * FROM flProcesoLineaFlujoTrabajo plft WHERE plft.LineaFlujoTrabajo= " & IndiceLineaFlujoTrabajo & " AND plft.DocumentoModelo = " & IndiceDocumentoModelo & " AND plft.TipoDocumentoModelo = " & TipoDocumentoModelo & " ORDER BY plft.ID LIMIT 0,1", True)
+        Using Resultado = intConexion.Consultar("SELECT * FROM flProcesoLineaFlujoTrabajo plft WHERE plft.LineaFlujoTrabajo= " & IndiceLineaFlujoTrabajo & " AND plft.DocumentoModelo = " & IndiceDocumentoModelo & " AND plft.TipoDocumentoModelo = " & TipoDocumentoModelo & " ORDER BY plft.ID", True)
             If Resultado.Rows.Count > 1 Then
                 intConexion.Ejecutar("DELETE FROM flProcesoLineaFlujoTrabajo WHERE ID = " & CType(Resultado.Rows(0).Item("ID"), Long) & " LIMIT 1", False)
                 GoTo ReconsultarLFT
@@ -230,7 +230,7 @@ ReconsultarLFT:
                 End If
 
                 Renglon.Item("Cerrado") = 1
-                Renglon.Item("PasoConcluido") = 0
+                Renglon.Item("PasoConcluido") = 1
                 Renglon.Item("Actualizado") = 1
                 ' These instance fields change only if at least one record was found. Estado and
                 ' PasoProcesado below are set even when none was.
