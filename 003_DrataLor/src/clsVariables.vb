@@ -277,12 +277,14 @@ Public Class clsVariables
         Return ObtenerProductoFactorUnidadBasica(intConexion, mIndiceProducto, mCodigoFactor, mIndiceFactorUnidad)
     End Function
     ''' <summary>
-    ''' No row count check is made. A product with no matching row makes Rows(0) throw instead of
-    ''' returning 0, unlike MostrarProductoFactorUnidad.
+    ''' A product with no matching row returns 0, as MostrarProductoFactorUnidad does.
     ''' </summary>
     Private Function ObtenerProductoFactorUnidadBasica(ByVal intConexion As clsConexion, ByVal mIndiceProducto As Long, ByRef mCodigoFactor As String, ByRef mIndiceFactorUnidad As Long) As Long
         Using dtFactor As DataTable = intConexion.Consultar(ResourceStringDecoder.GetString(1884976410) & mIndiceProducto & _
                                                             ResourceStringDecoder.GetString(1884975737), True)
+            If dtFactor.Rows.Count = 0 Then
+                Return 0
+            End If
             With dtFactor.Rows(0)
                 mCodigoFactor = CStr(.Item(ResourceStringDecoder.GetString(1884975694)))
                 mIndiceFactorUnidad = CLng(.Item(ResourceStringDecoder.GetString(1884947148)))
@@ -416,9 +418,8 @@ Public Class clsVariables
             ' The returned handle is the only value RemoveFontMemResourceEx accepts. Because it is
             ' not kept, this registration stays until the process ends.
             Dim result As IntPtr = AddFontMemResourceEx(pointer, fontdatar.Length, 0, x)
-            ' The HGlobal block is freed right after both registrations, and nothing in this
-            ' method holds the pointer after this line.
-            Runtime.InteropServices.Marshal.FreeHGlobal(pointer)
+            ' The HGlobal block is kept for the life of the process, because the collection reads
+            ' the font data from it while drawing.
         Next
 
         Return pfc
