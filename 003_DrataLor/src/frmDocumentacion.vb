@@ -99,13 +99,14 @@ Public Class frmDocumentacion
             Exit Sub
         End If
         Me.ControlesPagina()
-        Dim img As Bitmap = New Bitmap(System.Drawing.Bitmap.FromFile(result))
+        Dim src As Drawing.Image = System.Drawing.Bitmap.FromFile(result)
+        Dim img As Bitmap = New Bitmap(src) : src.Dispose()
         Dim w As Integer
         ' Images narrower than 800 keep their width. The height keeps the ratio, so 1600x1200
         ' becomes 800x600.
         If img.Size.Width > 800 Then w = 800 Else w = img.Size.Width
         Dim h As Integer = ((w * img.Size.Height) / img.Size.Width)
-        img = New Bitmap(img, w, h) : Me.pctPagina.Image = img
+        Dim orig As Bitmap = img : img = New Bitmap(orig, w, h) : orig.Dispose() : Me.pctPagina.Image = img
         Me.pnlDocumento.Size = New Drawing.Size(img.Width, img.Height)
         Me.pnlDocumento.Location = New Drawing.Point(0, 0)
         Me.pnlDocumento.Visible = True
@@ -568,8 +569,7 @@ Public Class frmDocumentacion
         Select Case _documento.TipoContenido
             Case grTipoContenido.Ninguno : Exit Sub
             Case grTipoContenido.PDF : cmFileName = cmFileName.Replace(".tmp", ResourceStringDecoder.GetString(1884982720))
-            Case grTipoContenido.PNG : cmFileName = cmFileName.Replace(".tmp", ResourceStringDecoder.GetString(1884950207))
-            Case grTipoContenido.Escaneo : cmFileName = cmFileName.Replace(".tmp", ResourceStringDecoder.GetString(1884982720))
+            Case grTipoContenido.PNG, grTipoContenido.Escaneo : cmFileName = cmFileName.Replace(".tmp", ResourceStringDecoder.GetString(1884950207))
             Case grTipoContenido.Adjunto
         End Select
 
