@@ -79,10 +79,12 @@ Public Class frmFormatoImpresionEtiqueta
                     End If
             End Select
         End If
-        ' Every close reaching here is cancelled and the form only hidden, so the instance is kept
+        ' A user close reaching here is cancelled and the form only hidden, so the instance is kept
         ' for reuse.
-        e.Cancel = True
-        Me.Hide()
+        If e.CloseReason = System.Windows.Forms.CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
     Private Function Guardar_Click() As Boolean
         Dim Datos As DataRow
