@@ -131,9 +131,9 @@ Public Class frmPerfilReporteNombre
 		SQL(0) = "SELECT Indice FROM Perfil_Reportes_Personalizados WHERE Usuario="
 		SQL(1) = SecurityProbe.CurrentUser.ID
 		SQL(2) = " AND llave_reporte="
-		SQL(3) = MySqlHelper.EscapeString(llaveReporte)
+		SQL(3) = "'" & MySqlHelper.EscapeString(llaveReporte) & "'"
 		SQL(4) = " AND Lower(nombre)="
-		SQL(5) = MySqlHelper.EscapeString(Me.txNombre.Text.ToLower)
+		SQL(5) = "'" & MySqlHelper.EscapeString(Me.txNombre.Text.ToLower) & "'"
 		SQL(6) = " AND Empresa = "
 		SQL(7) = empresa
 		SQL(8) = " AND Indice<>"
