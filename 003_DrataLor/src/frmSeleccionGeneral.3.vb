@@ -344,7 +344,6 @@ Partial Public Class frmSeleccionGeneral
             Return 1
         End If
         Dim Valor As Byte
-        Dim contador As Integer = 0
         For Each Cad As String In Cadena
             Valor = 1
             For j As Integer = 0 To SubCadena.Length - 1
@@ -355,10 +354,7 @@ Partial Public Class frmSeleccionGeneral
                     Valor = 0
                 End If
             Next
-            contador += 1
-            If contador = 5 Then
-                Exit For
-            ElseIf Valor = 1 Then
+            If Valor = 1 Then
                 Return 1
             End If
         Next
