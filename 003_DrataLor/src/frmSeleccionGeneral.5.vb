@@ -220,10 +220,10 @@ Partial Public Class frmSeleccionGeneral
 
         'Localizamos el elemento dentro de la lista
         '------------------------------------------------------------
-        Dim _Cadena As String = AppUtilities.FormatLocationText(xRestFiltro).Replace(ResourceStringDecoder.GetString(1884985962), ResourceStringDecoder.GetString(1884985972))
+        Dim _Cadena As String = AppUtilities.FormatLocationText(xRestFiltro).Replace(ResourceStringDecoder.GetString(1884985962), ResourceStringDecoder.GetString(1884985972)).Replace("\", "\\").Replace("'", "''")
         If _Cadena.Length = 0 Then Exit Sub
 
-        Dim _Consulta As String = ResourceStringDecoder.GetString(1884985980) & Me._currentId & ResourceStringDecoder.GetString(1884986583) & _Cadena & ResourceStringDecoder.GetString(1884985869) & xRestFiltro.ToUpper().Trim() & ResourceStringDecoder.GetString(1884986339) & Me._cityFilter & ResourceStringDecoder.GetString(1884986322)
+        Dim _Consulta As String = ResourceStringDecoder.GetString(1884985980) & Me._currentId & ResourceStringDecoder.GetString(1884986583) & _Cadena & ResourceStringDecoder.GetString(1884985869) & xRestFiltro.ToUpper().Trim().Replace("\", "\\").Replace("'", "''") & ResourceStringDecoder.GetString(1884986339) & Me._cityFilter & ResourceStringDecoder.GetString(1884986322)
 
         Using _TablaElementos As DataTable = AppUtilities.Connection.Consultar(_Consulta, True)
 
