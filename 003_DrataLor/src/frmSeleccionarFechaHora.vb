@@ -174,7 +174,7 @@ Public Class frmSeleccionarFechaHora
         If Not Carga Then Exit Sub
         ' The calendar may hold a range of days, so it is collapsed to its start day.
         If Calendar.SelectionRange.Start <> Calendar.SelectionRange.End Then
-            Calendar.SelectionRange.End = Calendar.SelectionRange.Start
+            Calendar.SetSelectionRange(Calendar.SelectionRange.Start, Calendar.SelectionRange.Start)
         End If
         ' Assigning Fecha raises DateChanged again. That nested call stops because the value is
         ' now inside the limits. MaxFecha must be set by the caller, because if it is left at its
