@@ -177,7 +177,7 @@ Partial Public Class ocxBuscar
                         For Each cCol As DataGridViewColumn In mObjeto.Columns
                             If cCol.Visible = True Then
                                 Dim cCelda As DataGridViewCell = drg.Cells(cCol.Index)
-                                If cCelda.Value IsNot System.DBNull.Value AndAlso InStr(cCelda.Value, mBuscar, CompareMethod.Text) > 0 Then
+                                If cCelda.Value IsNot System.DBNull.Value AndAlso (TypeOf cCelda.Value Is Bitmap) = False AndAlso InStr(cCelda.Value, mBuscar, CompareMethod.Text) > 0 Then
                                     cPasa = 1
 
                                     drg.Visible = True
@@ -194,6 +194,8 @@ Partial Public Class ocxBuscar
             Else
                 MostrarTodo(mObjeto)
             End If
+
+            mObjeto.ResumeLayout()
         Else
             mDataGridViewBusqueda = Nothing
         End If
@@ -237,8 +239,8 @@ Partial Public Class ocxBuscar
                 .Maximum = mMaximo
             End With
 
-            Objeto.Items.Add(New ToolStripProgressBar("Progreso"))
-            Objeto.Items("Progreso").Visible = False
+            Objeto.Items.Add(BarraEstado)
+            Objeto.Items("Progreso").Visible = True
         Else
             BarraEstado = Objeto.Items("Progreso")
             BarraEstado.Value = 0
