@@ -434,10 +434,11 @@ Public Class ocxCodigoCliente
                 Case Keys.Return
                     mostrarSeleccion(True) : Return True
                 Case Keys.Tab
-                    ' Tab is intercepted while either the client or the address is still 0;
-                    ' otherwise focus moves on normally.
-                    If (CLng(registro.Tag) = 0 = True) Or (CLng(labeld.Tag) = 0 = True) Then
-                        mostrarSeleccion(True) : Return True
+                    ' Tab is intercepted while the client is still 0, or while the shown address
+                    ' box has focus with no address; after one address lookup focus moves on.
+                    If (CLng(registro.Tag) = 0 = True) Or (mostrarSeleccionDireccion And CStr(mmAcciones.Tag) = "labeld" And CLng(labeld.Tag) = 0 = True) Then
+                        mostrarSeleccion(True)
+                        If CLng(registro.Tag) = 0 Or CStr(mmAcciones.Tag) <> "labeld" Then Return True
                     End If
                 Case Keys.F3
                     ' F3 opens the list without validating, and the key still reaches the base
