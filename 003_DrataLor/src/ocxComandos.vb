@@ -183,11 +183,12 @@ Partial Public Class ocxComandos
 
     ''' <summary>
     ''' Nombre must be a registered key, because the Collection indexer throws for an unknown one.
-    ''' The entry itself stays in codListaComando.
+    ''' The entry is then removed from codListaComando.
     ''' </summary>
     Public Sub QuitarBoton(ByVal Nombre As String)
         With Me
             CType(.codListaComando(Nombre), celBotonComando).Dispose()
+            .codListaComando.Remove(Nombre)
         End With
     End Sub
 
