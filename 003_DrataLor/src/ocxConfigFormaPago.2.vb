@@ -203,6 +203,7 @@ Partial Public Class ocxConfigFormaPago
         ' Blocks change notifications until loading finishes.
         _dataLoaded = False
         _isLoadedB = True
+        Try
         ' New records get default selections and values, and the concept and list indexes start at
         ' 0.
         If Nuevo Then
@@ -304,9 +305,10 @@ Partial Public Class ocxConfigFormaPago
             End If
         End If
 
-        ' If any step above throws, both flags keep the values set at the start and later edits
-        ' raise no Modificado.
+        ' Both flags are reset even if a step above throws, so later edits still raise Modificado.
+        Finally
         _isLoadedB = False
         _dataLoaded = True
+        End Try
     End Sub
 End Class
