@@ -332,15 +332,15 @@ Public Class ocxDocumentacion
                     Documento.Dispose()
                 Next
                 Documentos.Clear()
-                ' LIMIT 1 means at most one stored document is loaded here.
-                Using mGuardados As DataTable = AppUtilities.Connection.Consultar("SELECT * FROM doc_objetosguardados WHERE id_objeto=" & CStr(IndiceEntidad) & " AND tipo_objeto=" & CStr(CInt(TipoObjeto)) & " LIMIT 1", True)
+                ' Every stored document of this entity is loaded here.
+                Using mGuardados As DataTable = AppUtilities.Connection.Consultar("SELECT * FROM doc_objetosguardados WHERE id_objeto=" & CStr(IndiceEntidad) & " AND tipo_objeto=" & CStr(CInt(TipoObjeto)), True)
                     For Each Registro As DataRow In mGuardados.Rows
                         Dim Documento As New celDocumento(Me)
                         Documento.NombreDocumento = CStr(Registro("nombre_archivo"))
                         Documento.IndiceObjetoPertenece = IndiceEntidad
                         Documento.TipoObjetoPertenece = TipoObjeto
                         Documento.Contenido = 2
-                        Documento.Indice = CLng(Registro("id_objeto_enlace"))
+                        Documento.Indice = CLng(Registro("id_objetodoc"))
                         Documento.TipoContenido = CType(Registro("tipo_contenido"), Estructuras.grTipoContenido)
                         Documento.Tabla = CStr(Registro("tabla"))
                         Documento.Fecha = CDate(Registro("fecha"))
@@ -462,7 +462,10 @@ Public Class ocxDocumentacion
 
             ' Validar si no ha sido cargado ----------------------------------------------
             nLinea = LineaSeleccionada
-            If nLinea = 0 Then Exit Sub
+            If nLinea = 0 Then
+                frStatus.Dispose()
+                Exit Sub
+            End If
             Documento = CType(Documentos(nLinea), celDocumento)
             ' Pages are read from the database only on the first open. Later opens reuse the pages
             ' held in memory, including unsaved edits.
@@ -677,7 +680,7 @@ Public Class ocxDocumentacion
                         mObjeto("id_objeto") = Documento.IndiceObjetoPertenece
                         mObjeto("tipo_contenido") = Documento.TipoContenido
                         mObjeto("fecha") = Now
-                        mObjeto("tipo_objetodoc") = Documento.TipoObjetoPertenece
+                        mObjeto("tipo_objeto") = Documento.TipoObjetoPertenece
                         mObjeto("nombre_archivo") = Documento.NombreArchivo
                         mObjeto("doblepagina") = Documento.TotalPaginas
                         mObjeto("tabla") = Documento.Tabla
@@ -744,7 +747,8 @@ Public Class ocxDocumentacion
                                             mObjeto("id_tipodocumento") = Documento.Indice
                                             mObjeto("datos") = DatosArchivo
                                             mObjeto("long") = DatosArchivo.Length
-                                            mObjeto("tipo_contenido") = cPaginaReal
+                                            mObjeto("tipo_contenido") = Documento.TipoContenido
+                                            mObjeto("paginadoc") = cPaginaReal
                                             AppUtilities.Connection.Guardar("contenido", False)
                                             cPaginaReal = cPaginaReal + 1
                                         End With
@@ -765,7 +769,8 @@ Public Class ocxDocumentacion
                                         mObjeto("id_tipodocumento") = Documento.Indice
                                         mObjeto("datos") = Pagina.Datos
                                         mObjeto("long") = Pagina.Datos.Length
-                                        mObjeto("tipo_contenido") = cPaginaReal
+                                        mObjeto("tipo_contenido") = Documento.TipoContenido
+                                        mObjeto("paginadoc") = cPaginaReal
                                         AppUtilities.Connection.Guardar("contenido", False)
                                         cPaginaReal = cPaginaReal + 1
                                     End With
