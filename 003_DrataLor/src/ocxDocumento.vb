@@ -152,7 +152,7 @@ Public Class ocxDocumento
             ' quoted LIKE literal.
             Dim mstrTextoConsulta As String = Replace(Replace(mstrTextoInicial, "\", "\\"), "'", "''")
 
-            Dim mEsclientes As DataTable = Nothing
+            Dim mEsclientes As DataTable = New DataTable
 
             'Se consultan los datos
             Select Case mTipoObjeto
@@ -164,7 +164,7 @@ Public Class ocxDocumento
                     mEsclientes = mConexion.Consultar("Select Cliente.* From Cliente WHERE Cliente.nmEmpresa = " & mlngIndiceEmpresa & ResourceStringDecoder.GetString(1884948619) & 303 & " and Cliente.dsCodigo like '%" & mstrTextoConsulta & "%' and Cliente.nuCodigo = " & mlngIndiceCliente2 & " and Cliente.nmIndice = " & IndiceCliente & " and Cliente.cdTipoRelacion = " & 3, True)
 
                 Case Estructuras.dcTipoObjeto.Accesorio
-                    mEsclientes = mConexion.Consultar("Select Accesorio.* From Accesorio WHERE Accesorio.nmEmpresa = " & mlngIndiceEmpresa & ResourceStringDecoder.GetString(1884948619) & 204 & " and Cliente.dsCodigo like '%" & mstrTextoConsulta & "%' and Cliente.nuCodigo = " & mlngIndiceCliente2, True)
+                    mEsclientes = mConexion.Consultar("Select Accesorio.* From Accesorio WHERE Accesorio.nmEmpresa = " & mlngIndiceEmpresa & ResourceStringDecoder.GetString(1884948619) & 204 & " and Accesorio.dsCodigo like '%" & mstrTextoConsulta & "%' and Accesorio.nuCodigo = " & mlngIndiceCliente2, True)
 
                 Case Estructuras.dcTipoObjeto.Personal
             End Select
@@ -175,6 +175,7 @@ Public Class ocxDocumento
                     IndiceDocumento = .Item("nmIndice")
 
                     RaiseEvent GeneralHabilitado(True)
+                    RaiseEvent Modificado(Me, True)
                     Exit Sub
                 End With
             End If
