@@ -111,9 +111,13 @@ Public Class ocxFolioDocumento
             Estructuras.dcTipoObjeto.AnticipoCliente, Estructuras.dcTipoObjeto.AplicacionAnticipoCliente
                 If mUtilizarSerie.Length = 0 Then
                     Using RsSerie As DataTable = Conexion.Consultar("SELECT IndiceSerie, Serie FROM cfgSeries WHERE IndiceEmpresa = " & Me.mEmpresa & " AND TipoDocumento = " & Me.mTipoDocumento, True)
-                        ' Requires at least one cfgSeries row for this company and document type,
-                        ' because Rows(0) is read without checking the count.
-                        Me.mSerieDefault = CStr(RsSerie.Rows(0).Item("Serie"))
+                        ' With no cfgSeries row for this company and document type, no default
+                        ' series is used.
+                        If RsSerie.Rows.Count > 0 Then
+                            Me.mSerieDefault = CStr(RsSerie.Rows(0).Item("Serie"))
+                        Else
+                            Me.mSerieDefault = String.Empty
+                        End If
                     End Using
                 Else
                     mSerieDefault = mUtilizarSerie
