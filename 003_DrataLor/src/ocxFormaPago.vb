@@ -513,6 +513,7 @@ Public Class ocxFormaPago
         Get
             If Me._Valido = False Then Return String.Empty
             ' A series containing either marker text is reported as having no series.
+            If Me.Serie2(CByte(DocumentoAplicado) - 1) Is Nothing Then Return String.Empty
             If Me.Serie2(CByte(DocumentoAplicado) - 1).Contains(ResourceStringDecoder.GetString(1884970578)) Or Me.Serie2(CByte(DocumentoAplicado) - 1).Contains(ResourceStringDecoder.GetString(1884951402)) Then Return String.Empty
             Return Me.Serie2(CByte(DocumentoAplicado) - 1)
         End Get
