@@ -135,10 +135,14 @@ Partial Public Class ocxFormatoImpresion
                 mAncho = 300
                 mAlto = mAncho * mBmp.Size.Width / mBmp.Size.Height
             End If
-            mBmp = New Bitmap(mBmp, mAlto, mAncho)
+            Dim mOriginal As Bitmap = mBmp
+            mBmp = New Bitmap(mOriginal, mAlto, mAncho)
+            mOriginal.Dispose()
         End If
         ' The returned image is decoded from the PNG bytes of mBmp, whether or not it was resized.
-        Return AppUtilities.BytesToImage(AppUtilities.ImageToPngBytes(mBmp))
+        Dim mResultado As System.Drawing.Image = AppUtilities.BytesToImage(AppUtilities.ImageToPngBytes(mBmp))
+        mBmp.Dispose()
+        Return mResultado
     End Function
 
     Private Sub GuardarImagenNueva()
@@ -176,6 +180,7 @@ Partial Public Class ocxFormatoImpresion
         End Try
 
         AgregarMiniatura(mId, mFoto)
+        mFoto.Dispose()
         ' Reloads the format only if one is loaded, so the page reflects the new logo.
         If FormatoCargado Then
             CargarFormato(FormatId, ObjectType, FolioType, PageWidth, PageHeight, GridSpacingX, GridSpacingY)
@@ -233,6 +238,7 @@ Partial Public Class ocxFormatoImpresion
         GetItemsListView().Items(ResourceStringDecoder.GetString(1884950503) & mId).Tag = mId
         mBmp.Dispose()
         mGr.Dispose()
+        mImagen.Dispose()
     End Sub
 
     Public Sub CargarLogos(ByVal mIndiceFormato As Long, ByVal mTipoObjeto As dcTipoObjeto)
@@ -248,6 +254,7 @@ Partial Public Class ocxFormatoImpresion
             For Each mRw As DataRow In mT.Rows
                 Dim mLogo As System.Drawing.Image = AppUtilities.BytesToImage(mRw(ResourceStringDecoder.GetString(1885015141)))
                 AgregarMiniatura(mRw(ResourceStringDecoder.GetString(1884948574)), mLogo)
+                mLogo.Dispose()
             Next
         End Using
         ' Set even when the query returns no rows.
