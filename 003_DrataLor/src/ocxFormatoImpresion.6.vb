@@ -135,7 +135,7 @@ Partial Public Class ocxFormatoImpresion
                 End If
                 If e.Cursor = Cursors.SizeNS Then
                     If Math.Round(AppUtilities.PixelsToMillimeters(GetStatusPanel().Height)) < 30 Then GetStatusPanel().Height = CInt(CDec(AppUtilities.MillimetersToPixels(30)))
-                    GetStatusPanel().Height = GetStatusPanel().Width
+                    GetStatusPanel().Width = GetStatusPanel().Height
                 End If
             End If
 
