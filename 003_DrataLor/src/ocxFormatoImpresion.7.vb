@@ -254,7 +254,7 @@ Partial Public Class ocxFormatoImpresion
                 ' and true after it.
                 While .Abierto
                     Application.DoEvents()
-                    System.Threading.Thread.Sleep(AppUtilities.SessionNumber)
+                    System.Threading.Thread.Sleep(10)
                 End While
 
                 RaiseEvent GeneralEnabledChanged(True)
