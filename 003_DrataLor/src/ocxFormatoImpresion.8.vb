@@ -314,9 +314,9 @@ Partial Public Class ocxFormatoImpresion
                         reader.Read()
                     End If
 
-                    ' Image elements are handled one at a time, with no loop, so at most two
-                    ' images are read before the objects container.
-                    If reader.Name = ResourceStringDecoder.GetString(1885022001) Then
+                    ' Any further image elements are handled in a loop, so every image is read
+                    ' before the objects container.
+                    Do While reader.Name = ResourceStringDecoder.GetString(1885022001)
                         Using images As DataTable = AppUtilities.Connection.Consultar(ResourceStringDecoder.GetString(1885015231), ResourceStringDecoder.GetString(1885021835), True, True)
                             Dim imageRow As DataRow = images.NewRow()
                             images.Rows.Add(imageRow)
@@ -330,7 +330,7 @@ Partial Public Class ocxFormatoImpresion
                         End Using
                         reader.Read()
                         reader.Read()
-                    End If
+                    Loop
 
                     ' Any element other than the objects container here takes the failure path,
                     ' even if some images were already saved.
@@ -403,10 +403,15 @@ Partial Public Class ocxFormatoImpresion
                         Exit Sub
                     End If
                 End If
+            Else
+                MsgBox(AppUtilities.GetMessage(Nombre, ResourceStringDecoder.GetString(1884982306), 5, String.Empty), MsgBoxStyle.Information, AppUtilities.CurrentUserName)
+                reader.Close()
+                Exit Sub
             End If
         Catch ex As Exception
             Me.FindForm().Cursor = Cursors.Default
             MsgBox(ResourceStringDecoder.GetString(1885021301), MsgBoxStyle.Information)
+            reader.Close()
             AppUtilities.Connection.Ejecutar(ResourceStringDecoder.GetString(1884954431), False)
             Exit Sub
         End Try
