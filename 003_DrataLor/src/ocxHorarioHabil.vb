@@ -159,13 +159,13 @@ Public Class ocxHorarioHabil
     Private Sub CargarInformacion()
         ' BeginUpdate and EndUpdate keep the list from redrawing once for every row added.
         lsvHorario.BeginUpdate()
-        lsvHorario.Items.Clear()
-
         Dim mIndice As Integer
 
         If Not lsvHorario.FocusedItem Is Nothing Then
             mIndice = lsvHorario.FocusedItem.Index
         End If
+
+        lsvHorario.Items.Clear()
 
         Using mDatos As DataTable = mConexion.Consultar(ResourceStringDecoder.GetString(1885027648) & _
                                                            mIdentificadorEmpresarial & _
@@ -195,7 +195,7 @@ Public Class ocxHorarioHabil
 
         lsvHorario.EndUpdate()
 
-        If lsvHorario.Items.Count > 0 Then
+        If lsvHorario.Items.Count > mIndice Then
             lsvHorario.Items.Item(mIndice).Selected = True
         End If
     End Sub
