@@ -126,9 +126,10 @@ Public Class ocxPersonal
             End If
 
         End If
-        ' Cleared before the list opens, so the list gets 0 as the current selection. If the list
-        ' closes with no pick it stays 0, while the typed text and name are kept.
-        Me.txtClave.Tag = 0
+        ' After a failed code lookup it is cleared before the list opens, so the list gets 0 as the
+        ' current selection. If the list closes with no pick it stays 0, while the typed text and
+        ' name are kept. Opened directly, the list gets the current selection.
+        If Buscar Then Me.txtClave.Tag = 0
 
         Dim mFormulario As New frmSeleccionGeneral
         Using (mFormulario)
