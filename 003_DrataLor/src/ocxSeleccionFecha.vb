@@ -332,7 +332,7 @@ rgRango.CheckedChanged
 
   Private Sub MostrarRango()
     If Not gGuardarSilenciosamente Then
-      lblTitulo.Text = "Del " & FechaIni & " al " & FechaFin & " (" & AppUtilities.GetTimeDifference(FechaIni, FechaFin, Estructuras.grTipoTiempo.DiasMeses)
+      lblTitulo.Text = "Del " & FechaIni & " al " & FechaFin & " (" & AppUtilities.GetTimeDifference(FechaIni, FechaFin, Estructuras.grTipoTiempo.DiasMeses) & ")"
     Else
       lblTitulo.Text = "Del " & FechaIni & " al " & FechaFin
     End If
