@@ -84,9 +84,8 @@ Public Class ocxSeleccionarHora
     End Property
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
-        ' While the control is read-only, every command key is consumed here and never reaches the
-        ' base class.
-        If Estilo = False Then Return True
+        ' While the control is read-only, command keys are passed straight to the base class.
+        If Estilo = False Then Return MyBase.ProcessCmdKey(msg, keyData)
 
         Select Case msg.Msg
             ' 256 and 260 are WM_KEYDOWN and WM_SYSKEYDOWN.
