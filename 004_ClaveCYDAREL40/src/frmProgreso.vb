@@ -41,7 +41,7 @@ Public Class frmProgreso
       End If
       Me.Progreso.Maximum = 100
       mModoPasos = False
-      mModoPaso = mPaso
+      mModoPaso = If(CInt(mPaso) = 0, 1, CInt(mPaso))
     End Set
   End Property
 
