@@ -163,7 +163,7 @@ Partial Public Class frmEmpresa
     If Not ValidateTab(2) Then Return False
     If Not ValidateTab(4) Then Return False
 
-    ' The caption shows a status message during the save and is put back after the commit.
+    ' The caption shows a status message during the save and is put back when the save ends.
     Dim sTexto As String = Text
     Text = AppGlobals.Variables.MostrarSistema(StringDecoder.Decode(-2072616734), 9)
 
@@ -175,12 +175,13 @@ Partial Public Class frmEmpresa
     ' database.
     If Not SaveTab(1) Then
       AppGlobals.Connection.Ejecutar(StringDecoder.Decode(-2072613399), False)
-
+      Text = sTexto
       Return False
     End If
 
     If Not SaveTab(4) Then
       AppGlobals.Connection.Ejecutar(StringDecoder.Decode(-2072613399), False)
+      Text = sTexto
       Return False
     End If
 
