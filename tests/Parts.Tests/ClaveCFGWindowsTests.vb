@@ -180,4 +180,25 @@ Public Class ClaveCFGWindowsTests
             Assert.Equal(alto, menu.ContentHeight)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' A classification whose subtype selection empties (a subtype picked, then deselected) hides its
+    ''' colour footer and keeps the subtype list on screen, so another subtype can be picked for the save.
+    ''' </summary>
+    <Fact>
+    Public Sub Classification_EmptySubtypeSelectionKeepsTheList()
+        Using clasificacion As New frmClasificacion
+            clasificacion.Opciones.StartSession(0)
+            clasificacion.Opciones.AddItem(1, "General", "General", 1)
+            clasificacion.Show()
+            ' Tab 1 of a level-2 classification shows the subtype panel.
+            clasificacion.SubtypePanel.Show()
+            clasificacion.SubtypeListBox.Items.Add(New DrataLor.Estructuras.celValores(7, "Tipo", "1"))
+            clasificacion.SubtypeListBox.SelectedIndex = 0
+            clasificacion.SubtypeListBox.SelectedIndex = -1
+            Assert.True(clasificacion.SubtypeListBox.Visible)
+            Assert.False(clasificacion.FooterPanel.Visible)
+        End Using
+    End Sub
+
 End Class
