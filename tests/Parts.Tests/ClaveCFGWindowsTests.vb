@@ -201,4 +201,15 @@ Public Class ClaveCFGWindowsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The mail account's server test sends each command as a line ending in CR LF, the end that an
+    ''' SMTP server waits for before it answers.
+    ''' </summary>
+    <Fact>
+    Public Sub MailAccountTest_SendsCommandsAsWholeLines()
+        Using cuenta As New frmCuentaCorreo
+            Dim bytes As Byte() = CType(GetType(frmCuentaCorreo).GetMethod("ConvertToByte", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cuenta, {"EHLO ana"}), Byte())
+            Assert.Equal("EHLO ana" & vbCrLf, System.Text.Encoding.ASCII.GetString(bytes))
+        End Using
+    End Sub
 End Class
