@@ -212,4 +212,21 @@ Public Class ClaveCFGWindowsTests
             Assert.Equal("EHLO ana" & vbCrLf, System.Text.Encoding.ASCII.GetString(bytes))
         End Using
     End Sub
+
+    ''' <summary>
+    ''' The payment plan trial with the term left empty shows the down payment row alone, with no
+    ''' instalments, instead of failing on the division by the term.
+    ''' </summary>
+    <Fact>
+    Public Sub PaymentTrial_EmptyTerm_ShowsTheDownPaymentAlone()
+        Using prueba As New frmFormaPagoPrueba, forma As New DrataLor.ocxConfigFormaPago
+            prueba.Cargar(forma)
+            prueba.AmountTextBox.Text = "1000"
+            forma.txtCampo_5.Text = "20"
+            forma.txtCampo_6.Text = String.Empty
+            forma.opcTipoInteres_1.Checked = True
+            Click(prueba.CalculateButton)
+            Assert.Equal(1, prueba.ScheduleGrid.RowCount)
+        End Using
+    End Sub
 End Class
