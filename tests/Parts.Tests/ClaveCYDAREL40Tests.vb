@@ -60,4 +60,17 @@ Public Class ClaveCYDAREL40Tests
         Assert.Equal({"1|16|150", "1|8|10", "2|16|5", "1|0|7"}, grupos)
     End Sub
 
+    ''' <summary>
+    ''' In percentage mode a step below one still advances the bar: a step of 0.4 over a total of 4
+    ''' fills a quarter with each call.
+    ''' </summary>
+    <Fact>
+    Public Sub Progress_PercentageWithFractionalStep_Advances()
+        Using progreso As New frmProgreso
+            progreso.PorPorcentaje(0.4) = 4
+            progreso.Avanzar()
+            Assert.Equal(25, progreso.Progreso.Value)
+        End Using
+    End Sub
+
 End Class
