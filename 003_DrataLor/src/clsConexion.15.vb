@@ -304,7 +304,7 @@ Partial Public Class clsConexion
                 ' swallowed: Finalizar is raised and Nothing is returned, which callers must
                 ' handle.
                 If Not _owner.GeneralAplicacionDetenida AndAlso throwOnError Then
-                    Throw New Exception(ex.ErrorCode & " - " & ex.Message, ex)
+                    Throw New Exception(ex.Number & " - " & ex.Message, ex)
                 End If
                 _owner.OnFinalizing(_owner)
                 Data = Nothing
@@ -326,7 +326,7 @@ Partial Public Class clsConexion
                         Return 2
                     End If
                     If Not _owner.GeneralAplicacionDetenida Then
-                        Throw New Exception(ex.ErrorCode & " - " & ex.Message, ex)
+                        Throw New Exception(ex.Number & " - " & ex.Message, ex)
                     End If
                     _owner.OnFinalizing(_owner)
                     Return 0

@@ -55,7 +55,7 @@ Partial Public Class clsConexion
                                 If ReintentarConexion() Then
                                     Continue While
                                 Else
-                                    Throw New Exception(CType(err, System.Runtime.InteropServices.ExternalException).ErrorCode & ResourceStringDecoder.GetString(1884948380) & err.Message, err)
+                                    Throw New Exception(err.Number & ResourceStringDecoder.GetString(1884948380) & err.Message, err)
                                 End If
                             Else
                                 Continue While
@@ -65,7 +65,7 @@ Partial Public Class clsConexion
                     ' With mConsultarPermisos set, any error that reaches here is thrown.
                     ' Otherwise Finalizar is raised and Nothing is returned.
                     If mConsultarPermisos Then
-                        Throw New Exception(CType(err, System.Runtime.InteropServices.ExternalException).ErrorCode & ResourceStringDecoder.GetString(1884948380) & err.Message, err)
+                        Throw New Exception(err.Number & ResourceStringDecoder.GetString(1884948380) & err.Message, err)
                     Else
                         RaiseEvent Finalizar(Me)
                         Return Nothing
@@ -296,7 +296,7 @@ Partial Public Class clsConexion
                             If ReintentarConexion() Then
                                 Continue While
                             Else
-                                Throw New Exception(CType(err, System.Runtime.InteropServices.ExternalException).ErrorCode & ResourceStringDecoder.GetString(1884948380) & err.Message, err)
+                                Throw New Exception(err.Number & ResourceStringDecoder.GetString(1884948380) & err.Message, err)
                             End If
                         Else
                             Continue While
@@ -309,7 +309,7 @@ Partial Public Class clsConexion
                         End While
                         Continue While
                     End If
-                    Throw New Exception(CType(err, System.Runtime.InteropServices.ExternalException).ErrorCode & ResourceStringDecoder.GetString(1884948380) & err.Message, err)
+                    Throw New Exception(err.Number & ResourceStringDecoder.GetString(1884948380) & err.Message, err)
                 Catch ex As Exception When _connection.State = ConnectionState.Open And Not mEjecutado
                     ' Only exceptions whose message contains this resource text are thrown,
                     ' with the message only. Any other exception while the connection is open
