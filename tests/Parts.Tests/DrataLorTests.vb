@@ -109,4 +109,17 @@ Public Class DrataLorTests
 
         Assert.Equal(New String() {"USER usuario", "PASS clave", "STAT", "LIST", "RETR 1", "QUIT"}, ordenes.ToArray())
     End Sub
+
+    ''' <summary>
+    ''' A window's e-mail field keeps the hyphens of the address the user typed.
+    ''' </summary>
+    <Fact>
+    Public Sub ValidarCampo_KeepsHyphensInEmail()
+        Dim conexion = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(clsConexion)), clsConexion)
+        Dim campo As New celCampo With {.Mensaje = New celMensaje With {.TipoCampo = tvTipoCampo.CorreoElectronico}}
+        Using caja As New Windows.Forms.TextBox With {.Name = "txtCorreo", .Text = "ana-luz@mi-empresa.com.mx"}
+            Assert.True(conexion.ValidarCampo(campo, CType(caja, Windows.Forms.Control), False, False).Valido)
+        End Using
+        Assert.Equal("ana-luz@mi-empresa.com.mx", CStr(campo.Valor))
+    End Sub
 End Class
