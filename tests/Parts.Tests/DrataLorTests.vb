@@ -122,4 +122,15 @@ Public Class DrataLorTests
         End Using
         Assert.Equal("ana-luz@mi-empresa.com.mx", CStr(campo.Valor))
     End Sub
+
+    ''' <summary>
+    ''' Each Windows line break in a text field becomes one break tag.
+    ''' </summary>
+    <Fact>
+    Public Sub ValidarCampo_OneBreakTagPerLine()
+        Dim conexion = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(clsConexion)), clsConexion)
+        Dim valor As Object = "uno" & vbCrLf & "dos"
+        Assert.True(conexion.ValidarCampo(valor, tvTipoCampo.CuadroTexto).Valido)
+        Assert.Equal("uno<br>dos", CStr(valor))
+    End Sub
 End Class
