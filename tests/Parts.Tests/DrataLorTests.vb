@@ -133,4 +133,14 @@ Public Class DrataLorTests
         Assert.True(conexion.ValidarCampo(valor, tvTipoCampo.CuadroTexto).Valido)
         Assert.Equal("uno<br>dos", CStr(valor))
     End Sub
+
+    ''' <summary>
+    ''' A typed whole number past the Long range is refused as invalid.
+    ''' </summary>
+    <Fact>
+    Public Sub ValidarCampo_RefusesNumberPastLongRange()
+        Dim conexion = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(clsConexion)), clsConexion)
+        Dim valor As Object = "99999999999999999999"
+        Assert.False(conexion.ValidarCampo(valor, tvTipoCampo.NumeroEnteroLargo).Valido)
+    End Sub
 End Class
