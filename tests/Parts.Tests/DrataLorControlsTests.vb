@@ -89,4 +89,30 @@ Public Class DrataLorControlsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Summing a column into a totals row resets to 0 the Tags of the ColumnasTag cells it writes,
+    ''' as it does for the Columnas cells, when the two lists name different columns.
+    ''' </summary>
+    <Fact>
+    Public Sub ProcesarColumnaSuma_ReiniciaElTagDeLasColumnasTag()
+        Dim idiomas As New clsIdiomas()
+        Dim funciones As New clsFunciones()
+        Using grid As New DataGridView With {.AllowUserToAddRows = False}
+            For Each nombre As String In {"Suma", "Subtipo_Objeto", "Cantidad", "Total"}
+                grid.Columns.Add(nombre, nombre)
+            Next
+            For Each total As Decimal In {5D, 7D}
+                Dim fila As Integer = grid.Rows.Add("", "", 1D, total)
+                grid.Rows(fila).Cells("Subtipo_Objeto").Tag = 1
+                grid.Rows(fila).Cells("Total").Tag = total
+            Next
+            funciones.AgregarLineaSuma(grid, "Suma", 2)
+
+            funciones.ProcesarColumnaSuma(grid, {"Cantidad"}, grid.RowCount - 1, "Subtipo_Objeto", 0, {"Total"})
+
+            Assert.Equal(12D, grid.Rows(2).Cells("Total").Value)
+            Assert.Equal(CObj(0), grid.Rows(2).Cells("Total").Tag)
+        End Using
+    End Sub
+
 End Class
