@@ -143,4 +143,12 @@ Public Class DrataLorTests
         Dim valor As Object = "99999999999999999999"
         Assert.False(conexion.ValidarCampo(valor, tvTipoCampo.NumeroEnteroLargo).Valido)
     End Sub
+
+    ''' <summary>
+    ''' The first proper-case formatting builds its list of exceptions instead of failing on it.
+    ''' </summary>
+    <Fact>
+    Public Sub ToProperName_FormatsOnFirstCall()
+        Assert.Equal("Juan Pérez", AppUtilities.ToProperName("juan pérez"))
+    End Sub
 End Class
