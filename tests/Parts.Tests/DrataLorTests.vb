@@ -151,4 +151,12 @@ Public Class DrataLorTests
     Public Sub ToProperName_FormatsOnFirstCall()
         Assert.Equal("Juan Pérez", AppUtilities.ToProperName("juan pérez"))
     End Sub
+
+    ''' <summary>
+    ''' A four-digit time on the full hour keeps its zero minutes.
+    ''' </summary>
+    <Fact>
+    Public Sub FormatFieldValue_KeepsFullHour()
+        Assert.Equal("0900", AppUtilities.FormatFieldValue("0900", tvTipoCampo.Hora, 0, True, False))
+    End Sub
 End Class
