@@ -159,4 +159,13 @@ Public Class DrataLorTests
     Public Sub FormatFieldValue_KeepsFullHour()
         Assert.Equal("0900", AppUtilities.FormatFieldValue("0900", tvTipoCampo.Hora, 0, True, False))
     End Sub
+
+    ''' <summary>
+    ''' A formatted amount shows the requested number of decimals.
+    ''' </summary>
+    <Fact>
+    Public Sub FormatFieldValue_ShowsCurrencyDecimals()
+        Dim separador As String = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+        Assert.Equal("$12" & separador & "50", AppUtilities.FormatFieldValue(12.5D, tvTipoCampo.Moneda, 2, True, False))
+    End Sub
 End Class
