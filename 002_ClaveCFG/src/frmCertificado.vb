@@ -461,6 +461,7 @@ Partial Public Class frmCertificado
             .CreateNoWindow = True
         End With
         proceso.Start()
+        proceso.BeginErrorReadLine()
 
         contenido = New Byte() {0}
         Dim salida As String = proceso.StandardOutput.ReadToEnd()
