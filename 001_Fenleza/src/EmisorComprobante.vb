@@ -480,6 +480,8 @@ Public NotInheritable Class EmisorComprobante
                 .UseShellExecute = False
             End With
             Proceso.Start()
+            Proceso.BeginOutputReadLine()
+            Proceso.BeginErrorReadLine()
             ' The output file is read only after the tool has exited.
             Do
             Loop Until Proceso.HasExited
