@@ -752,6 +752,8 @@ Public NotInheritable Class DocumentStamper
             End With
 
             signer.Start()
+            signer.BeginOutputReadLine()
+            signer.BeginErrorReadLine()
             While signer.HasExited = False
 
             End While
