@@ -115,4 +115,19 @@ Public Class DrataLorControlsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A row whose search terms match only its fifth string still shows in the selection.
+    ''' </summary>
+    <Fact>
+    Public Sub SeleccionGeneral_BuscaEnLaQuintaCadena()
+        Dim idiomas As New clsIdiomas()
+        Dim funciones As New clsFunciones()
+        Using picker As New frmSeleccionGeneral
+            Dim metodo = GetType(frmSeleccionGeneral).GetMethod("ContainsAllTerms", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Dim fila() As String = {"A01", "Tornillo", "3", "Ferreteria", "Grupo Norte"}
+
+            Assert.Equal(CByte(1), CByte(metodo.Invoke(picker, {fila, New String() {"norte"}})))
+        End Using
+    End Sub
+
 End Class
