@@ -130,4 +130,33 @@ Public Class DrataLorControlsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A filter search over a grid with a picture column keeps the rows whose text matches.
+    ''' </summary>
+    <Fact>
+    Public Sub Buscar_FiltraUnaRejillaConImagen()
+        Dim conexion As clsConexion = AppUtilities.Connection
+        AppUtilities.Connection = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(clsConexion)), clsConexion)
+        Try
+            Using buscar As New ocxBuscar, rejilla As New DataGridView With {.AllowUserToAddRows = False}, barra As New ToolStrip, imagen As New Bitmap(4, 4)
+                rejilla.Columns.Add(New DataGridViewImageColumn())
+                rejilla.Columns.Add("Nombre", "Nombre")
+                rejilla.Rows.Add(imagen, "Tornillo")
+                rejilla.Rows.Add(imagen, "Tuerca")
+                AddHandler buscar.Buscar, Sub(ByRef objeto As DataGridView, ByRef mBarra As ToolStrip)
+                                              objeto = rejilla
+                                              mBarra = barra
+                                          End Sub
+                buscar.Borrar("tornillo")
+
+                GetType(Timer).GetMethod("OnTick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(buscar.timEsperar, {EventArgs.Empty})
+
+                Assert.True(rejilla.Rows(0).Visible)
+                Assert.False(rejilla.Rows(1).Visible)
+            End Using
+        Finally
+            AppUtilities.Connection = conexion
+        End Try
+    End Sub
+
 End Class
