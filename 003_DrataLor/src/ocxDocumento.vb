@@ -210,7 +210,7 @@ Public Class ocxDocumento
 
                 Do While .Abierto
                     Application.DoEvents()
-                    Threading.Thread.Sleep(AppUtilities.SessionNumber)
+                    Threading.Thread.Sleep(10)
                 Loop
 
                 RaiseEvent GeneralHabilitado(True)
