@@ -160,7 +160,7 @@ Public Class ocxPersonal
 
                 Do While .Abierto
                     Application.DoEvents()
-                    Threading.Thread.Sleep(AppUtilities.SessionNumber)
+                    Threading.Thread.Sleep(10)
                 Loop
 
                 RaiseEvent GeneralHabilitado(True)
