@@ -111,7 +111,7 @@ Partial Public Class ocxMostrarMoneda
                     RaiseEvent GeneralHabilitado(False)
                     While .Abierto
                         Application.DoEvents()
-                        Threading.Thread.Sleep(AppUtilities.SessionNumber)
+                        Threading.Thread.Sleep(10)
                     End While
                     RaiseEvent GeneralHabilitado(True)
                     ' Detached after each use so repeated openings do not stack handlers.
