@@ -88,7 +88,7 @@ Public Class ocxConceptoDocumento
             RaiseEvent GeneralHabilitado(False)
             Do While cp.Abierto
                 Application.DoEvents()
-                Threading.Thread.Sleep(AppUtilities.SessionNumber)
+                Threading.Thread.Sleep(10)
             Loop
             RaiseEvent GeneralHabilitado(True)
             RemoveHandler cp.Seleccionados, AddressOf ConceptoSeleccionado
