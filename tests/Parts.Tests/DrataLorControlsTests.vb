@@ -159,4 +159,17 @@ Public Class DrataLorControlsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A read-only hour picker passes Tab on to its form instead of keeping it.
+    ''' </summary>
+    <Fact>
+    Public Sub SeleccionarHora_SoloLecturaDejaPasarTab()
+        Using hora As New ocxSeleccionarHora
+            Dim mensaje As Message = Message.Create(IntPtr.Zero, 256, New IntPtr(CInt(Keys.Tab)), IntPtr.Zero)
+            Dim procesada As Object = GetType(ocxSeleccionarHora).GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(hora, {mensaje, Keys.Tab})
+
+            Assert.False(CBool(procesada))
+        End Using
+    End Sub
+
 End Class
