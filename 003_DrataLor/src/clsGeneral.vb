@@ -159,7 +159,7 @@ Public Class clsGeneral
                             RaiseEvent GeneralHabilitado(False)
                             Do Until Not .Abierto
                                 Application.DoEvents()
-                                Threading.Thread.Sleep(AppUtilities.SessionNumber)
+                                Threading.Thread.Sleep(10)
                             Loop
                             RaiseEvent GeneralHabilitado(True)
                         Else

@@ -220,7 +220,7 @@ Public Class ocxCodigoCliente
                 RaiseEvent GeneralHabilitado(False)
                 Do While .Abierto
                     Application.DoEvents()
-                    System.Threading.Thread.Sleep(AppUtilities.SessionNumber)
+                    System.Threading.Thread.Sleep(10)
                 Loop
                 RaiseEvent GeneralHabilitado(True)
 
