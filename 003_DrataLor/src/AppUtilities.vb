@@ -423,19 +423,19 @@ Friend Module AppUtilities
                             valor = CDbl(valor)
                         Case Estructuras.tvTipoCampo.NumeroEnteroLargo
                             'Int32
-                            If CLng(valor) > 2147483647 Or CLng(valor) < -2147483648 Then Return Nothing
+                            If Math.Round(CDbl(valor)) > 2147483647 Or Math.Round(CDbl(valor)) < -2147483648 Then Return Nothing
                             valor = CInt(valor)
                         Case Estructuras.tvTipoCampo.NumeroEnteroMedio
                             'Int16
-                            If CLng(valor) > 32767 Or CLng(valor) < -32768 Then Return Nothing
+                            If Math.Round(CDbl(valor)) > 32767 Or Math.Round(CDbl(valor)) < -32768 Then Return Nothing
                             valor = CShort(valor)
                         Case Estructuras.tvTipoCampo.NumeroEnteroPequeño
                             'Byte
-                            If CLng(valor) > 255 Or CLng(valor) < 0 Then Return Nothing
+                            If Math.Round(CDbl(valor)) > 255 Or Math.Round(CDbl(valor)) < 0 Then Return Nothing
                             valor = CByte(valor)
                         Case Estructuras.tvTipoCampo.Moneda
                             'Decimal
-                            If CLng(valor) > Decimal.MaxValue Or CLng(valor) < Decimal.MinValue Then Return Nothing
+                            If Math.Round(CDbl(valor)) > Decimal.MaxValue Or Math.Round(CDbl(valor)) < Decimal.MinValue Then Return Nothing
                             valor = Decimal.Round(CDec(valor), 6)
                     End Select
             End Select
