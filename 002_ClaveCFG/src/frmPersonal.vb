@@ -450,10 +450,7 @@ Public Class frmPersonal
                     Me.cmdUsuario.Parent = .Parent
                     Me.cmdUsuario.Location = New Point(.Left + .Width + 6, .Top)
                 End With
-            Case StringResolver.Decode(-2072626303)
-            Case StringResolver.Decode(-2072626257)
-            Case StringResolver.Decode(-2072609712)
-            Case StringResolver.Decode(-2072578436)
+            Case StringResolver.Decode(-2072626303), StringResolver.Decode(-2072626257), StringResolver.Decode(-2072609712), StringResolver.Decode(-2072578436)
                 If mTextbox.Text.Length > 0 Then
                     With Me.cmdUsuario
                         .Parent = mTextbox.Parent
