@@ -381,17 +381,11 @@ Partial Public Class frmContacto
 #Region "YA MODIFICADO"
 
     Private Sub AgregarArchivo_Click(ByVal o As System.Object, ByVal e As System.EventArgs) Handles AddButton.Click
-        'Obtener el nombre del control que ha provocado el evento
-        Dim sTexto As String = DirectCast(o, Button).Name
-        'Obtener el digito en base a que tratamiento realizar
-        AgregarArchivos(CInt(sTexto.Substring(sTexto.Length - 1)))
+        AgregarArchivos(1)
     End Sub
 
     Private Sub EliminarArchivo_Click(ByVal o As System.Object, ByVal e As System.EventArgs) Handles RemoveButton.Click
-        'Obtener el nombre del control que ha provocado el evento
-        Dim sTexto As String = DirectCast(o, Button).Name
-        'Obtener el digito en base a que tratamiento realizar
-        QuitarArchivos(CInt(sTexto.Substring(sTexto.Length - 1)))
+        QuitarArchivos(1)
     End Sub
 
     'Agrega ficheros a la lista de ficheros adjuntos
