@@ -163,28 +163,35 @@ Partial Public Class frmEmpresa
     If Not ValidateTab(2) Then Return False
     If Not ValidateTab(4) Then Return False
 
-    ' The caption shows a status message during the save and is put back after the commit.
+    ' The caption shows a status message during the save and is put back when the save ends.
     Dim sTexto As String = Text
     Text = AppGlobals.Variables.MostrarSistema(StringDecoder.Decode(-2072616734), 9)
 
     'Inicar transaccion
     AppGlobals.Connection.Ejecutar(StringDecoder.Decode(-2072623896), False)
+    Try
 
     ' A failed tab rolls back the open transaction, so no partial company record stays in the
     ' database.
     If Not SaveTab(1) Then
       AppGlobals.Connection.Ejecutar(StringDecoder.Decode(-2072613399), False)
-
+      Text = sTexto
       Return False
     End If
 
     If Not SaveTab(4) Then
       AppGlobals.Connection.Ejecutar(StringDecoder.Decode(-2072613399), False)
+      Text = sTexto
       Return False
     End If
 
     '
     SaveTab(2)
+    Catch
+      AppGlobals.Connection.Ejecutar(StringDecoder.Decode(-2072613399), False)
+      Text = sTexto
+      Throw
+    End Try
     ' The commit is reached only after tabs 1 and 4 have both saved.
     AppGlobals.Connection.Ejecutar(StringDecoder.Decode(-2072623612), False)
 

@@ -180,4 +180,53 @@ Public Class ClaveCFGWindowsTests
             Assert.Equal(alto, menu.ContentHeight)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' A classification whose subtype selection empties (a subtype picked, then deselected) hides its
+    ''' colour footer and keeps the subtype list on screen, so another subtype can be picked for the save.
+    ''' </summary>
+    <Fact>
+    Public Sub Classification_EmptySubtypeSelectionKeepsTheList()
+        Using clasificacion As New frmClasificacion
+            clasificacion.Opciones.StartSession(0)
+            clasificacion.Opciones.AddItem(1, "General", "General", 1)
+            clasificacion.Show()
+            ' Tab 1 of a level-2 classification shows the subtype panel.
+            clasificacion.SubtypePanel.Show()
+            clasificacion.SubtypeListBox.Items.Add(New DrataLor.Estructuras.celValores(7, "Tipo", "1"))
+            clasificacion.SubtypeListBox.SelectedIndex = 0
+            clasificacion.SubtypeListBox.SelectedIndex = -1
+            Assert.True(clasificacion.SubtypeListBox.Visible)
+            Assert.False(clasificacion.FooterPanel.Visible)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The mail account's server test sends each command as a line ending in CR LF, the end that an
+    ''' SMTP server waits for before it answers.
+    ''' </summary>
+    <Fact>
+    Public Sub MailAccountTest_SendsCommandsAsWholeLines()
+        Using cuenta As New frmCuentaCorreo
+            Dim bytes As Byte() = CType(GetType(frmCuentaCorreo).GetMethod("ConvertToByte", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cuenta, {"EHLO ana"}), Byte())
+            Assert.Equal("EHLO ana" & vbCrLf, System.Text.Encoding.ASCII.GetString(bytes))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The payment plan trial with the term left empty shows the down payment row alone, with no
+    ''' instalments, instead of failing on the division by the term.
+    ''' </summary>
+    <Fact>
+    Public Sub PaymentTrial_EmptyTerm_ShowsTheDownPaymentAlone()
+        Using prueba As New frmFormaPagoPrueba, forma As New DrataLor.ocxConfigFormaPago
+            prueba.Cargar(forma)
+            prueba.AmountTextBox.Text = "1000"
+            forma.txtCampo_5.Text = "20"
+            forma.txtCampo_6.Text = String.Empty
+            forma.opcTipoInteres_1.Checked = True
+            Click(prueba.CalculateButton)
+            Assert.Equal(1, prueba.ScheduleGrid.RowCount)
+        End Using
+    End Sub
 End Class

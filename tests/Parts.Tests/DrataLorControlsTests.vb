@@ -89,4 +89,87 @@ Public Class DrataLorControlsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Summing a column into a totals row resets to 0 the Tags of the ColumnasTag cells it writes,
+    ''' as it does for the Columnas cells, when the two lists name different columns.
+    ''' </summary>
+    <Fact>
+    Public Sub ProcesarColumnaSuma_ReiniciaElTagDeLasColumnasTag()
+        Dim idiomas As New clsIdiomas()
+        Dim funciones As New clsFunciones()
+        Using grid As New DataGridView With {.AllowUserToAddRows = False}
+            For Each nombre As String In {"Suma", "Subtipo_Objeto", "Cantidad", "Total"}
+                grid.Columns.Add(nombre, nombre)
+            Next
+            For Each total As Decimal In {5D, 7D}
+                Dim fila As Integer = grid.Rows.Add("", "", 1D, total)
+                grid.Rows(fila).Cells("Subtipo_Objeto").Tag = 1
+                grid.Rows(fila).Cells("Total").Tag = total
+            Next
+            funciones.AgregarLineaSuma(grid, "Suma", 2)
+
+            funciones.ProcesarColumnaSuma(grid, {"Cantidad"}, grid.RowCount - 1, "Subtipo_Objeto", 0, {"Total"})
+
+            Assert.Equal(12D, grid.Rows(2).Cells("Total").Value)
+            Assert.Equal(CObj(0), grid.Rows(2).Cells("Total").Tag)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A row whose search terms match only its fifth string still shows in the selection.
+    ''' </summary>
+    <Fact>
+    Public Sub SeleccionGeneral_BuscaEnLaQuintaCadena()
+        Dim idiomas As New clsIdiomas()
+        Dim funciones As New clsFunciones()
+        Using picker As New frmSeleccionGeneral
+            Dim metodo = GetType(frmSeleccionGeneral).GetMethod("ContainsAllTerms", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Dim fila() As String = {"A01", "Tornillo", "3", "Ferreteria", "Grupo Norte"}
+
+            Assert.Equal(CByte(1), CByte(metodo.Invoke(picker, {fila, New String() {"norte"}})))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A filter search over a grid with a picture column keeps the rows whose text matches.
+    ''' </summary>
+    <Fact>
+    Public Sub Buscar_FiltraUnaRejillaConImagen()
+        Dim conexion As clsConexion = AppUtilities.Connection
+        AppUtilities.Connection = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(clsConexion)), clsConexion)
+        Try
+            Using buscar As New ocxBuscar, rejilla As New DataGridView With {.AllowUserToAddRows = False}, barra As New ToolStrip, imagen As New Bitmap(4, 4)
+                rejilla.Columns.Add(New DataGridViewImageColumn())
+                rejilla.Columns.Add("Nombre", "Nombre")
+                rejilla.Rows.Add(imagen, "Tornillo")
+                rejilla.Rows.Add(imagen, "Tuerca")
+                AddHandler buscar.Buscar, Sub(ByRef objeto As DataGridView, ByRef mBarra As ToolStrip)
+                                              objeto = rejilla
+                                              mBarra = barra
+                                          End Sub
+                buscar.Borrar("tornillo")
+
+                GetType(Timer).GetMethod("OnTick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(buscar.timEsperar, {EventArgs.Empty})
+
+                Assert.True(rejilla.Rows(0).Visible)
+                Assert.False(rejilla.Rows(1).Visible)
+            End Using
+        Finally
+            AppUtilities.Connection = conexion
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A read-only hour picker passes Tab on to its form instead of keeping it.
+    ''' </summary>
+    <Fact>
+    Public Sub SeleccionarHora_SoloLecturaDejaPasarTab()
+        Using hora As New ocxSeleccionarHora
+            Dim mensaje As Message = Message.Create(IntPtr.Zero, 256, New IntPtr(CInt(Keys.Tab)), IntPtr.Zero)
+            Dim procesada As Object = GetType(ocxSeleccionarHora).GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(hora, {mensaje, Keys.Tab})
+
+            Assert.False(CBool(procesada))
+        End Using
+    End Sub
+
 End Class

@@ -109,4 +109,63 @@ Public Class DrataLorTests
 
         Assert.Equal(New String() {"USER usuario", "PASS clave", "STAT", "LIST", "RETR 1", "QUIT"}, ordenes.ToArray())
     End Sub
+
+    ''' <summary>
+    ''' A window's e-mail field keeps the hyphens of the address the user typed.
+    ''' </summary>
+    <Fact>
+    Public Sub ValidarCampo_KeepsHyphensInEmail()
+        Dim conexion = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(clsConexion)), clsConexion)
+        Dim campo As New celCampo With {.Mensaje = New celMensaje With {.TipoCampo = tvTipoCampo.CorreoElectronico}}
+        Using caja As New Windows.Forms.TextBox With {.Name = "txtCorreo", .Text = "ana-luz@mi-empresa.com.mx"}
+            Assert.True(conexion.ValidarCampo(campo, CType(caja, Windows.Forms.Control), False, False).Valido)
+        End Using
+        Assert.Equal("ana-luz@mi-empresa.com.mx", CStr(campo.Valor))
+    End Sub
+
+    ''' <summary>
+    ''' Each Windows line break in a text field becomes one break tag.
+    ''' </summary>
+    <Fact>
+    Public Sub ValidarCampo_OneBreakTagPerLine()
+        Dim conexion = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(clsConexion)), clsConexion)
+        Dim valor As Object = "uno" & vbCrLf & "dos"
+        Assert.True(conexion.ValidarCampo(valor, tvTipoCampo.CuadroTexto).Valido)
+        Assert.Equal("uno<br>dos", CStr(valor))
+    End Sub
+
+    ''' <summary>
+    ''' A typed whole number past the Long range is refused as invalid.
+    ''' </summary>
+    <Fact>
+    Public Sub ValidarCampo_RefusesNumberPastLongRange()
+        Dim conexion = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(clsConexion)), clsConexion)
+        Dim valor As Object = "99999999999999999999"
+        Assert.False(conexion.ValidarCampo(valor, tvTipoCampo.NumeroEnteroLargo).Valido)
+    End Sub
+
+    ''' <summary>
+    ''' The first proper-case formatting builds its list of exceptions instead of failing on it.
+    ''' </summary>
+    <Fact>
+    Public Sub ToProperName_FormatsOnFirstCall()
+        Assert.Equal("Juan Pérez", AppUtilities.ToProperName("juan pérez"))
+    End Sub
+
+    ''' <summary>
+    ''' A four-digit time on the full hour keeps its zero minutes.
+    ''' </summary>
+    <Fact>
+    Public Sub FormatFieldValue_KeepsFullHour()
+        Assert.Equal("0900", AppUtilities.FormatFieldValue("0900", tvTipoCampo.Hora, 0, True, False))
+    End Sub
+
+    ''' <summary>
+    ''' A formatted amount shows the requested number of decimals.
+    ''' </summary>
+    <Fact>
+    Public Sub FormatFieldValue_ShowsCurrencyDecimals()
+        Dim separador As String = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+        Assert.Equal("$12" & separador & "50", AppUtilities.FormatFieldValue(12.5D, tvTipoCampo.Moneda, 2, True, False))
+    End Sub
 End Class
