@@ -78,7 +78,7 @@ Partial Friend NotInheritable Class AttachmentPanel
 
       For Each adjunto In tnef.Attachments
         Using dtbAdjunto As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943694094) & AttachmentTableName & StringDecoder.GetString(-943695114), StringDecoder.GetString(-943700710), True, True)
-          celAdjunto = New celArchivoAdjunto(adjunto.Name, New Byte() {}, CType(3, grTipoContenido), String.Empty)
+          celAdjunto = New celArchivoAdjunto(adjunto.Name, New Byte() {}, grTipoContenido.Adjunto, String.Empty)
           dtrNuevo = dtbAdjunto.NewRow()
           dtbAdjunto.Rows.Add(dtrNuevo)
           AppGlobals.Connection.ValoresPredeterminados(dtbAdjunto, dtrNuevo)
@@ -142,7 +142,7 @@ Partial Friend NotInheritable Class AttachmentPanel
         ObjectType = CType(CInt(.Item(StringDecoder.GetString(-943716869))), dcTipoObjeto)
         CreatedDate = CDate(.Item(StringDecoder.GetString(-943716328)))
         ItemStatus = CLng(.Item(StringDecoder.GetString(-943716875)))
-        GetNumberLabel().Text = AppGlobals.Functions.Formato(.Item(StringDecoder.GetString(-943715989)), CType(15, tvTipoCampo), 0, True, False)
+        GetNumberLabel().Text = AppGlobals.Functions.Formato(.Item(StringDecoder.GetString(-943715989)), tvTipoCampo.FechaHoraLargo, 0, True, False)
 
         'Empresa
         GetCompanyBox().Tag = CLng(.Item(StringDecoder.GetString(-943717296)))
@@ -337,7 +337,7 @@ Partial Friend NotInheritable Class AttachmentPanel
           bwAdjunto.Write(bytBloque)
         Next
       End Using
-      lviAdjunto.SubItems(1).Tag = New celArchivoAdjunto(lviAdjunto.Text, msAdjunto.ToArray(), CType(3, grTipoContenido), String.Empty)
+      lviAdjunto.SubItems(1).Tag = New celArchivoAdjunto(lviAdjunto.Text, msAdjunto.ToArray(), grTipoContenido.Adjunto, String.Empty)
       bwAdjunto.Close()
       msAdjunto.Close()
     Next

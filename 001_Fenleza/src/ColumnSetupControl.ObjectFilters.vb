@@ -74,9 +74,9 @@ Partial Public NotInheritable Class ColumnSetupControl
             ' but not the other.
             Select Case _objectType
                 Case 602, 30, dcTipoObjeto.Ficha, dcTipoObjeto.Archivo, 60, 601, 218, 221
-                    LoadRecords(CType(2, grTipoFiltro), String.Empty)
+                    LoadRecords(grTipoFiltro.Todo, String.Empty)
                 Case Else
-                    LoadRecords(CType(1, grTipoFiltro), String.Empty)
+                    LoadRecords(grTipoFiltro.Inicial, String.Empty)
             End Select
         Else
             ' Reopening always reloads with filter 0, whatever the object type.

@@ -110,7 +110,7 @@ Public NotInheritable Class DataEntryControl
     ''' <returns>Retorna el control con el campo erróneo.</returns>
     Public Function ValidateFields(ByVal SoloDevolverControlErroneo As Boolean) As Control
         ' The observations box is checked first; if it fails, the six fields are not checked.
-        Dim ResultadoVal = AppGlobals.Connection.ValidarCampo(Me.ObservationsBox.Text, CType(10, tvTipoCampo))
+        Dim ResultadoVal = AppGlobals.Connection.ValidarCampo(Me.ObservationsBox.Text, tvTipoCampo.CuadroTexto)
         If Not ResultadoVal.Valido Then
             ' With SoloDevolverControlErroneo set, no event, message or focus change happens; the
             ' failing control is only returned.
@@ -167,7 +167,7 @@ Public NotInheritable Class DataEntryControl
                 ' already has.
                 dr("TareaId") = _LineaFlujoTrabajo.Empresa
                 dr("Año") = _LineaFlujoTrabajo.IndiceLineaFlujoTrabajo
-                dr("TipoObjeto") = CType(19, dcTipoObjeto)
+                dr("TipoObjeto") = dcTipoObjeto.ReferenciaCliente
             Else
                 dr = dtx.Rows(0)
             End If
@@ -195,7 +195,7 @@ Public NotInheritable Class DataEntryControl
             Me._TareaId = CLng(dr("observacionid"))
 
             ' Object kind 23 matches the kind LoadRecord uses to read the observations back.
-            AppGlobals.Connection.GuardarObservaciones(CType(23, dcTipoObjeto), Me._TareaId, Me.ObservationsBox.Text)
+            AppGlobals.Connection.GuardarObservaciones(dcTipoObjeto.Contacto, Me._TareaId, Me.ObservationsBox.Text)
 
             dr = Nothing
         End Using
@@ -258,7 +258,7 @@ Public NotInheritable Class DataEntryControl
     Private Sub ObservationsBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ObservationsBox.TextChanged
         ' The box gets type 10 only for this formatting call. Putting back the empty tag makes
         ' Campo_Validar and Campo_TextModificado skip it.
-        ObservationsBox.Tag = CType(10, tvTipoCampo)
+        ObservationsBox.Tag = tvTipoCampo.CuadroTexto
         _Tareas.FormatTextField(sender, e)
         ObservationsBox.Tag = String.Empty
     End Sub
@@ -386,7 +386,7 @@ Public NotInheritable Class DataEntryControl
 
 
                     Select Case DirectCast(dr("txtTipoDato" & (i).ToString), tvTipoCampo)
-                        Case CType(0, tvTipoCampo)
+                        Case tvTipoCampo.CampoSistema
 
                             _ControlX.Hide()
 

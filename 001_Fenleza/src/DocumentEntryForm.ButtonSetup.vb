@@ -56,17 +56,17 @@ Partial Friend NotInheritable Class DocumentEntryForm
             GetCurrencyDisplayControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, _datosEmpresa.DecimalTipoCambio, False, True)
             ' The last argument comes from a permission check, so the customer control's behaviour
             ' can vary by user and company.
-            GetCustomerCodeControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(2, Estructuras.dcTipoObjeto), True, LicenseManager.HasPermission(StringDecoder.GetString(-943642999), Empresa))
-            GetClientCode().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(3, Estructuras.dcTipoObjeto), False, False)
+            GetCustomerCodeControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.Cliente, True, LicenseManager.HasPermission(StringDecoder.GetString(-943642999), Empresa))
+            GetClientCode().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.Proveedor, False, False)
             GetClientCode().MostrarRazonSocial = True
             GetClientCode().AplicarFiltroGeneral = StringDecoder.GetString(-943506157)
             GetDocumentFolioControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, _objectType)
             ' The work group control is limited to the current user's work group indices.
-            GetWorkGroupControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(2, Estructuras.dcTipoObjeto), LicenseManager.CurrentUser.IndicesGrupoTrabajo)
-            GetPersonalControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(25, Estructuras.dcTipoObjeto), True, False)
-            GetSecondPersonalControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(28, Estructuras.dcTipoObjeto), True, False)
-            GetPersonalControl2().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(26, Estructuras.dcTipoObjeto), True, False)
-            GetConceptDocument().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(209, Estructuras.dcTipoObjeto), 1, CType(1, Estructuras.dcTipoConcepto), CType(0, Estructuras.dcTipoObjeto))
+            GetWorkGroupControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.Cliente, LicenseManager.CurrentUser.IndicesGrupoTrabajo)
+            GetPersonalControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.RepresentanteVentas, True, False)
+            GetSecondPersonalControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.RepresentanteEmbarques, True, False)
+            GetPersonalControl2().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.RepresentanteServicio, True, False)
+            GetConceptDocument().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.DocumentoAbonoCliente, 1, Estructuras.dcTipoConcepto.Aplicacion, CType(0, Estructuras.dcTipoObjeto))
             GetFiscalCatalog().Iniciar(AppGlobals.Connection, StringDecoder.GetString(-943693350))
             GetCatalogControl().Iniciar(AppGlobals.Connection, StringDecoder.GetString(-943693368))
             ' The concept control is set up differently by document type. Types 205 and 219 use
@@ -74,13 +74,13 @@ Partial Friend NotInheritable Class DocumentEntryForm
             ' last argument. All other types use 208 with 0.
             Select Case _objectType
                 Case 205, 219
-                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(209, Estructuras.dcTipoObjeto), 0, CType(3, Estructuras.dcTipoConcepto), CType(0, Estructuras.dcTipoObjeto))
+                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.DocumentoAbonoCliente, 0, Estructuras.dcTipoConcepto.Devolucion, CType(0, Estructuras.dcTipoObjeto))
                 Case 214
-                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(214, Estructuras.dcTipoObjeto), 0, CType(1, Estructuras.dcTipoConcepto), CType(0, Estructuras.dcTipoObjeto))
+                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.Entrega, 0, Estructuras.dcTipoConcepto.Aplicacion, CType(0, Estructuras.dcTipoObjeto))
                 Case 204
-                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(208, Estructuras.dcTipoObjeto), 0, CType(1, Estructuras.dcTipoConcepto), CType(204, Estructuras.dcTipoObjeto))
+                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.DocumentoCargoCliente, 0, Estructuras.dcTipoConcepto.Aplicacion, Estructuras.dcTipoObjeto.Factura)
                 Case Else
-                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(208, Estructuras.dcTipoObjeto), 0, CType(1, Estructuras.dcTipoConcepto), CType(0, Estructuras.dcTipoObjeto))
+                    GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.DocumentoCargoCliente, 0, Estructuras.dcTipoConcepto.Aplicacion, CType(0, Estructuras.dcTipoObjeto))
             End Select
             'Gestion barra herramientas
             '---------------------------------
@@ -181,7 +181,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 Barra = GetToolBar()
                 AppGlobals.AddToolStripButton(Me.Nombre, Barra, StringDecoder.GetString(-943657877), 13, StringDecoder.GetString(-943671854), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                 SetToolBar(Barra)
-            ElseIf LineaFlujoTrabajo IsNot Nothing AndAlso LineaFlujoTrabajo.FlujoTrabajo = CType(7, Estructuras.flFlujoTrabajo) Then
+            ElseIf LineaFlujoTrabajo IsNot Nothing AndAlso LineaFlujoTrabajo.FlujoTrabajo = Estructuras.flFlujoTrabajo.AtencionCliente Then
                 Barra = GetToolBar()
                 AppGlobals.AddToolStripSeparator(Barra, StringDecoder.GetString(-943663200), String.Empty)
                 SetToolBar(Barra)

@@ -154,7 +154,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                         AppGlobals.Connection.ValoresPredeterminados(tablaDocumento, filaDocumento)
                         filaDocumento(StringDecoder.GetString(-943717296)) = Empresa
                         filaDocumento(StringDecoder.GetString(-943716875)) = GetCustomerCodeControl().IndiceCliente
-                        filaDocumento(StringDecoder.GetString(-943716869)) = CType(2, dcTipoObjeto)
+                        filaDocumento(StringDecoder.GetString(-943716869)) = dcTipoObjeto.Cliente
                         filaDocumento(StringDecoder.GetString(-943717850)) = _objectType
                         filaDocumento(StringDecoder.GetString(-943715989)) = GetDocumentFolioControl().Serie
                         filaDocumento(StringDecoder.GetString(-943715995)) = GetDocumentFolioControl().Folio
@@ -180,11 +180,11 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                 ' Types 201 and 202 start in state 2 and all others in state 3.
                                 ' _documentState mirrors the row so the folio control shows the
                                 ' same state.
-                                filaDocumento(StringDecoder.GetString(-943704759)) = CType(2, dcEstadoDocumento)
-                                _documentState = CType(2, dcEstadoDocumento)
+                                filaDocumento(StringDecoder.GetString(-943704759)) = dcEstadoDocumento.Pendiente
+                                _documentState = dcEstadoDocumento.Pendiente
                             Case Else
-                                filaDocumento(StringDecoder.GetString(-943704759)) = CType(3, dcEstadoDocumento)
-                                _documentState = CType(3, dcEstadoDocumento)
+                                filaDocumento(StringDecoder.GetString(-943704759)) = dcEstadoDocumento.Aplicado
+                                _documentState = dcEstadoDocumento.Aplicado
                         End Select
                         GetDocumentFolioControl().EstadoDocumento(_documentState, Date.MinValue)
                         filaDocumento(StringDecoder.GetString(-943677366)) = fechaServidor.Date
@@ -221,7 +221,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                         ' line filter and the discount rules below then see subtype 1 instead of
                         ' 0.
                         If GetPaymentFormControl().TipoCredito = 3 And SourceDocumentId = 0 And _objectSubType = 0 Then
-                            _objectSubType = CType(1, dcSubTipoObjeto)
+                            _objectSubType = dcSubTipoObjeto.PresupuestoArrendamiento
                         End If
                         filaDocumento(StringDecoder.GetString(-943714562)) = _objectSubType
                         filaDocumento(StringDecoder.GetString(-943699129)) = ContextKeyTwo
@@ -525,7 +525,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                 ' linea.ID.
                                 AppGlobals.Connection.Guardar(StringDecoder.GetString(-943681577), False)
                                 linea.ID = CLng(filaPartida(StringDecoder.GetString(-943717056)))
-                                AppGlobals.Connection.GuardarObservaciones(CType(49, dcTipoObjeto), linea.ID, CStr(linea.Valor(StringDecoder.GetString(-943654078))))
+                                AppGlobals.Connection.GuardarObservaciones(dcTipoObjeto.PartidaDocumento, linea.ID, CStr(linea.Valor(StringDecoder.GetString(-943654078))))
                                 ' Lines of product type 6 do not count as products. hayProductos
                                 ' later decides the workflow step, service tickets, serial lots
                                 ' and the final status.
@@ -664,7 +664,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                                     filaEvento(StringDecoder.GetString(-943717442)) = fechaServidor.Date
                                                     filaEvento(StringDecoder.GetString(-943714819)) = AppGlobals.FormatDateText(fechaServidor)
                                                     filaEvento(StringDecoder.GetString(-943716328)) = 1
-                                                    AppGlobals.Connection.BorrarAgenda(CLng(filaPartida(StringDecoder.GetString(-943676471))), CType(72, dcTipoObjeto))
+                                                    AppGlobals.Connection.BorrarAgenda(CLng(filaPartida(StringDecoder.GetString(-943676471))), dcTipoObjeto.EventoPedidoServicio)
                                                 End If
                                                 filaEvento = Nothing
                                             End If
@@ -765,7 +765,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                 ' other type generates installments. By the time this returns
                                 ' False, the document and its lines are already stored.
                                 If GetPaymentFormControl().TipoFormaPago = 1 Then
-                                    AppGlobals.Connection.AgregarCargo(Indice, GetCustomerCodeControl().IndiceCliente, CType(2, dcTipoObjeto), DocumentTotal * GetCurrencyDisplayControl().TipoCambio, fechaServidor, _objectType, fechaServidor, Empresa, True)
+                                    AppGlobals.Connection.AgregarCargo(Indice, GetCustomerCodeControl().IndiceCliente, dcTipoObjeto.Cliente, DocumentTotal * GetCurrencyDisplayControl().TipoCambio, fechaServidor, _objectType, fechaServidor, Empresa, True)
                                     AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943676657) & CStr(Indice) & StringDecoder.GetString(-943703518), False)
                                 ElseIf Not GenerateInstallments() Then
                                     Return False
@@ -798,17 +798,17 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                                 If CByte(filaEventoProgramado(StringDecoder.GetString(-943714825))) = 0 Then
                                                     Select Case CType(CByte(filaEventoProgramado(StringDecoder.GetString(-943717029))), srTipoEvento)
                                                         Case 2, 6, 7
-                                                            AppGlobals.Connection.ProgramarAgenda(Empresa, CLng(filaEventoProgramado(StringDecoder.GetString(-943717056))), CType(72, dcTipoObjeto), CDate(filaEventoProgramado(StringDecoder.GetString(-943718184))), String.Empty, String.Empty, 2, CType(72, dcTipoObjeto), CType(72, dcTipoObjeto), GetCustomerCodeControl().IndiceCliente)
+                                                            AppGlobals.Connection.ProgramarAgenda(Empresa, CLng(filaEventoProgramado(StringDecoder.GetString(-943717056))), dcTipoObjeto.EventoPedidoServicio, CDate(filaEventoProgramado(StringDecoder.GetString(-943718184))), String.Empty, String.Empty, 2, dcTipoObjeto.EventoPedidoServicio, dcTipoObjeto.EventoPedidoServicio, GetCustomerCodeControl().IndiceCliente)
                                                         Case 1
-                                                            AppGlobals.Connection.ProgramarAgenda(Empresa, CLng(filaEventoProgramado(StringDecoder.GetString(-943717056))), CType(61, dcTipoObjeto), CDate(filaEventoProgramado(StringDecoder.GetString(-943718184))), String.Empty, String.Empty, 2, CType(61, dcTipoObjeto), CType(61, dcTipoObjeto), GetCustomerCodeControl().IndiceCliente)
+                                                            AppGlobals.Connection.ProgramarAgenda(Empresa, CLng(filaEventoProgramado(StringDecoder.GetString(-943717056))), dcTipoObjeto.EventoTicketServicio, CDate(filaEventoProgramado(StringDecoder.GetString(-943718184))), String.Empty, String.Empty, 2, dcTipoObjeto.EventoTicketServicio, dcTipoObjeto.EventoTicketServicio, GetCustomerCodeControl().IndiceCliente)
                                                         Case 3
                                                             If CByte(filaCondicion(StringDecoder.GetString(-943718184))) = 1 Then
-                                                                AppGlobals.Connection.ProgramarAgenda(Empresa, CLng(filaEventoProgramado(StringDecoder.GetString(-943717056))), CType(61, dcTipoObjeto), CDate(filaEventoProgramado(StringDecoder.GetString(-943718184))), String.Empty, String.Empty, 2, CType(61, dcTipoObjeto), CType(61, dcTipoObjeto), GetCustomerCodeControl().IndiceCliente)
+                                                                AppGlobals.Connection.ProgramarAgenda(Empresa, CLng(filaEventoProgramado(StringDecoder.GetString(-943717056))), dcTipoObjeto.EventoTicketServicio, CDate(filaEventoProgramado(StringDecoder.GetString(-943718184))), String.Empty, String.Empty, 2, dcTipoObjeto.EventoTicketServicio, dcTipoObjeto.EventoTicketServicio, GetCustomerCodeControl().IndiceCliente)
                                                             Else
-                                                                AppGlobals.Connection.ProgramarAgenda(Empresa, CLng(filaEventoProgramado(StringDecoder.GetString(-943717056))), CType(72, dcTipoObjeto), CDate(filaEventoProgramado(StringDecoder.GetString(-943718184))), String.Empty, String.Empty, 2, CType(72, dcTipoObjeto), CType(72, dcTipoObjeto), GetCustomerCodeControl().IndiceCliente)
+                                                                AppGlobals.Connection.ProgramarAgenda(Empresa, CLng(filaEventoProgramado(StringDecoder.GetString(-943717056))), dcTipoObjeto.EventoPedidoServicio, CDate(filaEventoProgramado(StringDecoder.GetString(-943718184))), String.Empty, String.Empty, 2, dcTipoObjeto.EventoPedidoServicio, dcTipoObjeto.EventoPedidoServicio, GetCustomerCodeControl().IndiceCliente)
                                                             End If
                                                         Case 8
-                                                            AppGlobals.Connection.ProgramarAgenda(Empresa, CLng(filaEventoProgramado(StringDecoder.GetString(-943717056))), CType(61, dcTipoObjeto), CDate(filaEventoProgramado(StringDecoder.GetString(-943718184))), String.Empty, String.Empty, 2, CType(61, dcTipoObjeto), CType(61, dcTipoObjeto), GetCustomerCodeControl().IndiceCliente)
+                                                            AppGlobals.Connection.ProgramarAgenda(Empresa, CLng(filaEventoProgramado(StringDecoder.GetString(-943717056))), dcTipoObjeto.EventoTicketServicio, CDate(filaEventoProgramado(StringDecoder.GetString(-943718184))), String.Empty, String.Empty, 2, dcTipoObjeto.EventoTicketServicio, dcTipoObjeto.EventoTicketServicio, GetCustomerCodeControl().IndiceCliente)
                                                     End Select
                                                 End If
                                             Next

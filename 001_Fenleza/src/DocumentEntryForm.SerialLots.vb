@@ -71,7 +71,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
         cap.ColumnaEditable(StringDecoder.GetString(-943705297)) = CType(5, celEditable)
         cap.ColumnaEditable(StringDecoder.GetString(-943653927)) = CType(5, celEditable)
         Select Case _objectType
-            Case CType(205, dcTipoObjeto), CType(219, dcTipoObjeto)
+            Case dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                 ' Serial, lot and entry columns become editable only when ObjectSubType is 0. With
                 ' any other subtype they are set to 0, like the types in the next Case.
                 If partida.ManejaNumeroSerie = 1 And ObjectSubType = CType(0, dcTipoObjeto) Then
@@ -105,7 +105,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     cap.ColumnaEditable(StringDecoder.GetString(-943705297)) = CType(0, celEditable)
                     cap.ColumnaEditable(StringDecoder.GetString(-943653927)) = CType(0, celEditable)
                 End If
-            Case CType(202, dcTipoObjeto), CType(203, dcTipoObjeto), CType(204, dcTipoObjeto), CType(210, dcTipoObjeto)
+            Case dcTipoObjeto.Pedido, dcTipoObjeto.Remision, dcTipoObjeto.Factura, dcTipoObjeto.OrdenEmbarque
                 If partida.ManejaNumeroSerie = 1 Then
                     cap.ColumnaEditable(StringDecoder.GetString(-943654005)) = CType(0, celEditable)
                     cap.ColumnaEditable(StringDecoder.GetString(-943692287)) = CType(0, celEditable)
@@ -170,9 +170,9 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             Dim numeroLote, numeroPedimento As String
                             ' Values are formatted, upper-cased and trimmed before comparing, so
                             ' case and surrounding spaces do not make two entries different.
-                            Dim numeroSerie As String = AppGlobals.Functions.Formato(CStr(renglon.Valor(StringDecoder.GetString(-943692287))), CType(2, tvTipoCampo), 0, True, False).ToUpper().Trim()
-                            numeroLote = AppGlobals.Functions.Formato(CStr(renglon.Valor(StringDecoder.GetString(-943665291))), CType(2, tvTipoCampo), 0, True, False).ToUpper().Trim()
-                            numeroPedimento = AppGlobals.Functions.Formato(CStr(renglon.Valor(StringDecoder.GetString(-943708156))), CType(2, tvTipoCampo), 0, True, False).ToUpper().Trim()
+                            Dim numeroSerie As String = AppGlobals.Functions.Formato(CStr(renglon.Valor(StringDecoder.GetString(-943692287))), tvTipoCampo.Texto, 0, True, False).ToUpper().Trim()
+                            numeroLote = AppGlobals.Functions.Formato(CStr(renglon.Valor(StringDecoder.GetString(-943665291))), tvTipoCampo.Texto, 0, True, False).ToUpper().Trim()
+                            numeroPedimento = AppGlobals.Functions.Formato(CStr(renglon.Valor(StringDecoder.GetString(-943708156))), tvTipoCampo.Texto, 0, True, False).ToUpper().Trim()
                             ' Same rule as above, but an empty grid value never matches. A blank
                             ' serial, lot or entry number in the second grid cannot trigger a
                             ' duplicate on its own.
@@ -191,12 +191,12 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 If lineaSerie.Index <> GetSecondCapturaControl().LineaSeleccionada Then
                     partidaOtra = CType(lineaActual.Objeto, celPartida)
                     Dim loteSeleccionado, pedimentoOtro, serieSeleccionada, loteOtro, pedimentoSeleccionado As String
-                    Dim serieOtra As String = AppGlobals.Functions.Formato(CStr(lineaSerie.Valor(StringDecoder.GetString(-943692287))), CType(2, tvTipoCampo), 0, True, False).ToUpper().Trim()
-                    loteOtro = AppGlobals.Functions.Formato(CStr(lineaSerie.Valor(StringDecoder.GetString(-943665291))), CType(2, tvTipoCampo), 0, True, False).ToUpper().Trim()
-                    pedimentoSeleccionado = AppGlobals.Functions.Formato(CStr(GetSecondCapturaControl().Valor(StringDecoder.GetString(-943708156), GetSecondCapturaControl().LineaSeleccionada)), CType(2, tvTipoCampo), 0, True, False).ToUpper().Trim()
-                    serieSeleccionada = AppGlobals.Functions.Formato(CStr(GetSecondCapturaControl().Valor(StringDecoder.GetString(-943692287), GetSecondCapturaControl().LineaSeleccionada)), CType(2, tvTipoCampo), 0, True, False).ToUpper().Trim()
-                    loteSeleccionado = AppGlobals.Functions.Formato(CStr(GetSecondCapturaControl().Valor(StringDecoder.GetString(-943665291), GetSecondCapturaControl().LineaSeleccionada)), CType(2, tvTipoCampo), 0, True, False).ToUpper().Trim()
-                    pedimentoOtro = AppGlobals.Functions.Formato(CStr(lineaSerie.Valor(StringDecoder.GetString(-943708156))), CType(2, tvTipoCampo), 0, True, False).ToUpper().Trim()
+                    Dim serieOtra As String = AppGlobals.Functions.Formato(CStr(lineaSerie.Valor(StringDecoder.GetString(-943692287))), tvTipoCampo.Texto, 0, True, False).ToUpper().Trim()
+                    loteOtro = AppGlobals.Functions.Formato(CStr(lineaSerie.Valor(StringDecoder.GetString(-943665291))), tvTipoCampo.Texto, 0, True, False).ToUpper().Trim()
+                    pedimentoSeleccionado = AppGlobals.Functions.Formato(CStr(GetSecondCapturaControl().Valor(StringDecoder.GetString(-943708156), GetSecondCapturaControl().LineaSeleccionada)), tvTipoCampo.Texto, 0, True, False).ToUpper().Trim()
+                    serieSeleccionada = AppGlobals.Functions.Formato(CStr(GetSecondCapturaControl().Valor(StringDecoder.GetString(-943692287), GetSecondCapturaControl().LineaSeleccionada)), tvTipoCampo.Texto, 0, True, False).ToUpper().Trim()
+                    loteSeleccionado = AppGlobals.Functions.Formato(CStr(GetSecondCapturaControl().Valor(StringDecoder.GetString(-943665291), GetSecondCapturaControl().LineaSeleccionada)), tvTipoCampo.Texto, 0, True, False).ToUpper().Trim()
+                    pedimentoOtro = AppGlobals.Functions.Formato(CStr(lineaSerie.Valor(StringDecoder.GetString(-943708156))), tvTipoCampo.Texto, 0, True, False).ToUpper().Trim()
                     If (partidaOtra.ManejaNumeroSerie = 0 Or partidaOtra.ManejaNumeroSerie = 1 And serieSeleccionada.Length > 0 And serieOtra = serieSeleccionada) And (partidaOtra.ManejaLote = 0 Or partidaOtra.ManejaLote = 1 And loteSeleccionado.Length > 0 And loteOtro = loteSeleccionado) And (partidaOtra.ManejaPedimento = 0 Or partidaOtra.ManejaPedimento = 1 And pedimentoOtro.Length > 0 And pedimentoSeleccionado = pedimentoOtro) Then
                         Return False
                     End If
@@ -221,16 +221,16 @@ Partial Friend NotInheritable Class DocumentEntryForm
         If partida.ManejaNumeroSerie = 1 Then
             ' bloquear is only ever set to True here, never cleared, so the caller must initialise
             ' it. cancelar and valor are left unchanged.
-            If Not (AgreedPriceId > 0 And (_objectType = CType(205, dcTipoObjeto) Or _objectType = CType(219, dcTipoObjeto))) Then
+            If Not (AgreedPriceId > 0 And (_objectType = dcTipoObjeto.DevolucionCliente Or _objectType = dcTipoObjeto.DevolucionProductoIncluido)) Then
                 bloquear = True
             End If
         End If
         Select Case _objectType
-            Case CType(210, dcTipoObjeto)
-                If ObjectSubType = CType(204, dcTipoObjeto) Then
+            Case dcTipoObjeto.OrdenEmbarque
+                If ObjectSubType = dcTipoObjeto.Factura Then
                     bloquear = True
                 End If
-            Case CType(205, dcTipoObjeto), CType(219, dcTipoObjeto)
+            Case dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                 If ObjectSubType = CType(0, dcTipoObjeto) Then
                     bloquear = True
                 ElseIf cap.TotalLineas() = 1 Then
@@ -244,7 +244,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
         ' The second grid is always cleared. The line's stored serial/lot collection is cleared
         ' only for an existing document of type 202 when the permission is granted.
         ' ActualizarSeries and the save button let that change be persisted.
-        If Not Nuevo And _objectType = CType(202, dcTipoObjeto) And LicenseManager.HasPermission(StringDecoder.GetString(-943509811), Empresa) Then
+        If Not Nuevo And _objectType = dcTipoObjeto.Pedido And LicenseManager.HasPermission(StringDecoder.GetString(-943509811), Empresa) Then
             Dim partida As celPartida = CType(GetCapturaControl().Objeto(GetCapturaControl().LineaSeleccionada), celPartida)
             partida.LimpiarSerieLotePedimento()
             partida.ActualizarSeries = True
@@ -264,18 +264,18 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 If Not GuardarVisible Then
                     Exit Sub
                 End If
-                AppGlobals.Variables.MostrarContactosCliente(AppGlobals.Connection, valores, GetCustomerCodeControl().IndiceCliente, CType(2, dcTipoObjeto))
+                AppGlobals.Variables.MostrarContactosCliente(AppGlobals.Connection, valores, GetCustomerCodeControl().IndiceCliente, dcTipoObjeto.Cliente)
                 ' With no contacts found, focus moves on to the currency control instead of
                 ' opening an empty selection.
                 If valores.Count > 0 Then
-                    AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, CType(0, tsgTipoSeleccion), Empresa, 0, 0, AddressOf ApplyDocumentCell, True, 1, String.Empty, valores, 0, False, String.Empty, AppGlobals.Variables.MostrarTipoObjeto(CType(23, dcTipoObjeto)), Me.FindForm(), Nothing, False)
+                    AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.Ninguno, Empresa, 0, 0, AddressOf ApplyDocumentCell, True, 1, String.Empty, valores, 0, False, String.Empty, AppGlobals.Variables.MostrarTipoObjeto(dcTipoObjeto.Contacto), Me.FindForm(), Nothing, False)
                 Else
                     GetCurrencyDisplayControl().DarFoco()
                 End If
             Case StringDecoder.GetString(-943692235)
-                AppGlobals.Variables.MostrarContactosCliente(AppGlobals.Connection, valores, GetCustomerCodeControl().IndiceCliente, CType(2, dcTipoObjeto))
+                AppGlobals.Variables.MostrarContactosCliente(AppGlobals.Connection, valores, GetCustomerCodeControl().IndiceCliente, dcTipoObjeto.Cliente)
                 If valores.Count > 0 Then
-                    AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, CType(0, tsgTipoSeleccion), Empresa, 0, 0, AddressOf ApplyDocumentCell, True, 3, String.Empty, valores, 0, False, String.Empty, AppGlobals.Variables.MostrarTipoObjeto(CType(23, dcTipoObjeto)), Me.FindForm(), Nothing, False)
+                    AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.Ninguno, Empresa, 0, 0, AddressOf ApplyDocumentCell, True, 3, String.Empty, valores, 0, False, String.Empty, AppGlobals.Variables.MostrarTipoObjeto(dcTipoObjeto.Contacto), Me.FindForm(), Nothing, False)
                 End If
             Case StringDecoder.GetString(-943601081)
                 If Not GuardarVisible Then
@@ -287,7 +287,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     Exit Sub
                 End If
                 valores.Add(New celValores(-1, StringDecoder.GetString(-943590910), String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))
-                AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, CType(74, tsgTipoSeleccion), 0, 0, 0, AddressOf ApplyDocumentCell, True, 2, CStr(GetCustomerCodeControl().IndiceCliente), valores, 0, False, String.Empty, String.Empty, Me.FindForm(), Nothing, False)
+                AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.FormaPagoCliente, 0, 0, 0, AddressOf ApplyDocumentCell, True, 2, CStr(GetCustomerCodeControl().IndiceCliente), valores, 0, False, String.Empty, String.Empty, Me.FindForm(), Nothing, False)
         End Select
         ' Collection is 1-based. Disposing and removing from the last item avoids shifting
         ' indexes. This runs for every case, but early Exit Sub paths skip it. In those paths

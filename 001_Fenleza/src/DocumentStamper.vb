@@ -226,7 +226,7 @@ Public NotInheritable Class DocumentStamper
         Dim conceptDescription As String = String.Empty
         Dim exchangeRate As String = String.Empty
         Dim currency As String = String.Empty
-        Dim subType As DrataLor.Estructuras.dcSubTipoObjeto = CType(0, DrataLor.Estructuras.dcSubTipoObjeto)
+        Dim subType As DrataLor.Estructuras.dcSubTipoObjeto = DrataLor.Estructuras.dcSubTipoObjeto.DocumentoNormal
         Dim referenceFolio As String = String.Empty
         Dim originalUuid As String = String.Empty
         Dim originalFolio As String = String.Empty
@@ -793,7 +793,7 @@ Public NotInheritable Class DocumentStamper
         Dim exchangeRate As String = String.Empty
         Dim currency As String = String.Empty
         Dim conditions As String = String.Empty
-        Dim subType As DrataLor.Estructuras.dcSubTipoObjeto = CType(0, DrataLor.Estructuras.dcSubTipoObjeto)
+        Dim subType As DrataLor.Estructuras.dcSubTipoObjeto = DrataLor.Estructuras.dcSubTipoObjeto.DocumentoNormal
         Dim referenceFolio As String = String.Empty
         Dim originalUuid As String = String.Empty
         Dim originalFolio As String = String.Empty

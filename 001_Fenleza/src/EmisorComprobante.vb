@@ -82,7 +82,7 @@ Public NotInheritable Class EmisorComprobante
         End Using
 
         ' State 1 is refused before any document data is loaded; the message comes from entry 39.
-        If EstadoCFD = CType(1, dcEstadoDocumento) Then
+        If EstadoCFD = dcEstadoDocumento.Cancelado Then
             msgError = AppGlobals.Languages.MensajePantallaReferencia(StringDecoder.GetString(-943717432), StringDecoder.GetString(-943717423), 39, String.Empty)
             Return False
         End If
@@ -93,7 +93,7 @@ Public NotInheritable Class EmisorComprobante
             Dim clpf As New DrataLor.clsLineaFlujoTrabajo(CLng(dr.Item(StringDecoder.GetString(-943717844))), IDDocumento, CType(dr.Item(StringDecoder.GetString(-943717850)), dcTipoObjeto), AppGlobals.Connection)
 
             ' TimbrarPorConcepto is only ever set to True, never back to False.
-            If clpf.BuscarTipoDocumentoModeloAnterior(CType(201, dcTipoObjeto), True) AndAlso (clpf.FlujoTrabajo = CType(4, flFlujoTrabajo) Or clpf.FlujoTrabajo = CType(13, flFlujoTrabajo)) Then
+            If clpf.BuscarTipoDocumentoModeloAnterior(dcTipoObjeto.Cotizacion, True) AndAlso (clpf.FlujoTrabajo = flFlujoTrabajo.Poliza1 Or clpf.FlujoTrabajo = flFlujoTrabajo.Poliza2) Then
                 TimbrarPorConcepto = True
             End If
 
@@ -315,8 +315,8 @@ Public NotInheritable Class EmisorComprobante
                         ' none, a single payment and charge pair covers the whole applied amount.
                         Using dtCargos As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943703308) & CStr(IDDocumento) & StringDecoder.GetString(-943708889) & CStr(208) & StringDecoder.GetString(-943708855), True)
                             If dtCargos.Rows.Count = 0 Then
-                                AppGlobals.Connection.AgregarPago(IDDocumentoOrigen, IDDocumento, CType(204, dcTipoObjeto), ImporteAplicado, FechaServidor, CType(220, dcTipoObjeto), FechaServidor, IDEmpresa, False)
-                                AppGlobals.Connection.AgregarCargo(IDDocumento, IDDocumentoOrigen, CType(220, dcTipoObjeto), ImporteAplicado, FechaServidor, CType(204, dcTipoObjeto), FechaServidor, IDEmpresa, False)
+                                AppGlobals.Connection.AgregarPago(IDDocumentoOrigen, IDDocumento, dcTipoObjeto.Factura, ImporteAplicado, FechaServidor, dcTipoObjeto.AnticipoCliente, FechaServidor, IDEmpresa, False)
+                                AppGlobals.Connection.AgregarCargo(IDDocumento, IDDocumentoOrigen, dcTipoObjeto.AnticipoCliente, ImporteAplicado, FechaServidor, dcTipoObjeto.Factura, FechaServidor, IDEmpresa, False)
                                 ImporteRestante = 0
                             Else
                                 ' Charges are paid in the order the query returns them, each
@@ -330,8 +330,8 @@ Public NotInheritable Class EmisorComprobante
                                     If ImporteCargo > ImporteRestante Then
                                         ImporteCargo = ImporteRestante
                                     End If
-                                    AppGlobals.Connection.AgregarPago(IDDocumentoOrigen, IDCargo, TipoCargo, ImporteCargo, FechaServidor, CType(220, dcTipoObjeto), FechaServidor, IDEmpresa, False)
-                                    AppGlobals.Connection.AgregarCargo(IDCargo, IDDocumentoOrigen, CType(220, dcTipoObjeto), ImporteCargo, FechaServidor, TipoCargo, FechaServidor, IDEmpresa, False)
+                                    AppGlobals.Connection.AgregarPago(IDDocumentoOrigen, IDCargo, TipoCargo, ImporteCargo, FechaServidor, dcTipoObjeto.AnticipoCliente, FechaServidor, IDEmpresa, False)
+                                    AppGlobals.Connection.AgregarCargo(IDCargo, IDDocumentoOrigen, dcTipoObjeto.AnticipoCliente, ImporteCargo, FechaServidor, TipoCargo, FechaServidor, IDEmpresa, False)
                                     AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943703056) & CStr(ImporteCargo) & StringDecoder.GetString(-943703865) & CStr(IDCargo) & StringDecoder.GetString(-943703518), False)
                                     AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943703501) & CStr(IDCargo) & StringDecoder.GetString(-943703518), False)
                                     AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943703364) & CStr(IDCargo) & StringDecoder.GetString(-943703518), False)
@@ -368,7 +368,7 @@ Public NotInheritable Class EmisorComprobante
                             ' A literal False passed to the ByRef blPedirOrigen goes into a
                             ' temporary, so the nested call's value is discarded. EstadoCFD 3
                             ' avoids the early refusal for state 1.
-                            If Not EmisorNuevo.EmitirComprobante(IDNuevoDocumento, True, ReferenciaNuevo, CType(3, dcEstadoDocumento), frmPadre, UsarOC, False) Then
+                            If Not EmisorNuevo.EmitirComprobante(IDNuevoDocumento, True, ReferenciaNuevo, dcEstadoDocumento.Aplicado, frmPadre, UsarOC, False) Then
                                 MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 20) & StringDecoder.GetString(-943712813) & EmisorNuevo.MensajeError, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                                 Return False
                             End If
@@ -376,7 +376,7 @@ Public NotInheritable Class EmisorComprobante
 
                         ' Queued only after the nested issue returned True.
                         Dim Envio As New DocumentSender()
-                        Envio.QueueSend(IDNuevoDocumento, CType(221, dcTipoObjeto), False, False, 0, Nothing)
+                        Envio.QueueSend(IDNuevoDocumento, dcTipoObjeto.AplicacionAnticipoCliente, False, False, 0, Nothing)
                     End If
 
                     Return True
@@ -529,7 +529,7 @@ Public NotInheritable Class EmisorComprobante
         Dim Moneda As String = String.Empty
         Dim MonedaDR As String = String.Empty
         Dim CondicionesPago As String = String.Empty
-        Dim SubTipo As dcSubTipoObjeto = CType(0L, dcSubTipoObjeto)
+        Dim SubTipo As dcSubTipoObjeto = dcSubTipoObjeto.DocumentoNormal
         Dim IDSucursalExpedicion As Long = 0
         Dim ImportesNetos As Boolean = False
         Dim MostrarTodasPartidas As Boolean = False
@@ -582,14 +582,14 @@ Public NotInheritable Class EmisorComprobante
                 ' ComplementoRetencion. Each stays Nothing when absent, and its blocks below are
                 ' skipped.
                 Dim oTipoComplemento As clsTipoComplemento = clsTipoComplemento.ObtenerObjeto(CStr(drConfig.Item(StringDecoder.GetString(-943714704))))
-                If oTipoComplemento IsNot Nothing AndAlso oTipoComplemento.ExisteTipoComplemento(CType(1, dcTipoComplemento)) Then
-                    ComplementoINE = clsComplementoINE.ObtenerObjeto(oTipoComplemento.ObtenerCadenaComplemento(CType(1, dcTipoComplemento)))
+                If oTipoComplemento IsNot Nothing AndAlso oTipoComplemento.ExisteTipoComplemento(dcTipoComplemento.INE) Then
+                    ComplementoINE = clsComplementoINE.ObtenerObjeto(oTipoComplemento.ObtenerCadenaComplemento(dcTipoComplemento.INE))
                 End If
-                If oTipoComplemento IsNot Nothing AndAlso oTipoComplemento.ExisteTipoComplemento(CType(2, dcTipoComplemento)) Then
-                    ComplementoImpLocal = clsComplementoImpLocal.ObtenerObjeto(oTipoComplemento.ObtenerCadenaComplemento(CType(2, dcTipoComplemento)))
+                If oTipoComplemento IsNot Nothing AndAlso oTipoComplemento.ExisteTipoComplemento(dcTipoComplemento.ImpLocal) Then
+                    ComplementoImpLocal = clsComplementoImpLocal.ObtenerObjeto(oTipoComplemento.ObtenerCadenaComplemento(dcTipoComplemento.ImpLocal))
                 End If
-                If oTipoComplemento IsNot Nothing AndAlso oTipoComplemento.ExisteTipoComplemento(CType(3, dcTipoComplemento)) Then
-                    ComplementoRetencion = clsComplementoRetencionIVA6.ObtenerObjeto(oTipoComplemento.ObtenerCadenaComplemento(CType(3, dcTipoComplemento)))
+                If oTipoComplemento IsNot Nothing AndAlso oTipoComplemento.ExisteTipoComplemento(dcTipoComplemento.RetencionIVA6) Then
+                    ComplementoRetencion = clsComplementoRetencionIVA6.ObtenerObjeto(oTipoComplemento.ObtenerCadenaComplemento(dcTipoComplemento.RetencionIVA6))
                 End If
             End If
 
@@ -666,11 +666,11 @@ Public NotInheritable Class EmisorComprobante
             ' decimals. With ImportesNetos, Descuento stays empty and is omitted.
             Select Case CInt(TipoDocumento)
                 Case 206, 308, 220, 221
-                    SubTotal = AppGlobals.Functions.Formato(CDec(drConfig.Item(StringDecoder.GetString(-943714825))) / TipoCambio, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
-                    Total = AppGlobals.Functions.Formato(CDec(drConfig.Item(StringDecoder.GetString(-943715327))) / TipoCambio, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                    SubTotal = AppGlobals.Functions.Formato(CDec(drConfig.Item(StringDecoder.GetString(-943714825))) / TipoCambio, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                    Total = AppGlobals.Functions.Formato(CDec(drConfig.Item(StringDecoder.GetString(-943715327))) / TipoCambio, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                     ' BaseImpuesto is set only in this branch. A document of another type with no
                     ' lines and an active tax reaches CDec on an empty string, which throws.
-                    BaseImpuesto = AppGlobals.Functions.Formato(CDec(drConfig.Item(StringDecoder.GetString(-943714825))) / TipoCambio, CType(6, tvTipoCampo), 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                    BaseImpuesto = AppGlobals.Functions.Formato(CDec(drConfig.Item(StringDecoder.GetString(-943714825))) / TipoCambio, tvTipoCampo.Moneda, 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                     If Not drConfig.IsNull(StringDecoder.GetString(-943708541)) Then
                         CondicionesPago = CStr(drConfig.Item(StringDecoder.GetString(-943708541)))
                     End If
@@ -684,12 +684,12 @@ Public NotInheritable Class EmisorComprobante
                     MontoPago = CDec(drConfig.Item(StringDecoder.GetString(-943715327)))
                 Case Else
                     If Not ImportesNetos Then
-                        SubTotal = AppGlobals.Functions.Formato((CDec(drConfig.Item(StringDecoder.GetString(-943714825))) + CDec(drConfig.Item(StringDecoder.GetString(-943716328)))) / TipoCambio, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
-                        Descuento = AppGlobals.Functions.Formato(CDec(drConfig.Item(StringDecoder.GetString(-943716328))) / TipoCambio, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                        SubTotal = AppGlobals.Functions.Formato((CDec(drConfig.Item(StringDecoder.GetString(-943714825))) + CDec(drConfig.Item(StringDecoder.GetString(-943716328)))) / TipoCambio, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                        Descuento = AppGlobals.Functions.Formato(CDec(drConfig.Item(StringDecoder.GetString(-943716328))) / TipoCambio, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                     Else
-                        SubTotal = AppGlobals.Functions.Formato(CDec(drConfig.Item(StringDecoder.GetString(-943714825))) / TipoCambio, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                        SubTotal = AppGlobals.Functions.Formato(CDec(drConfig.Item(StringDecoder.GetString(-943714825))) / TipoCambio, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                     End If
-                    Total = AppGlobals.Functions.Formato(CDec(drConfig.Item(StringDecoder.GetString(-943715327))) / TipoCambio, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                    Total = AppGlobals.Functions.Formato(CDec(drConfig.Item(StringDecoder.GetString(-943715327))) / TipoCambio, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                     If Not drConfig.IsNull(StringDecoder.GetString(-943708541)) Then
                         CondicionesPago = CStr(drConfig.Item(StringDecoder.GetString(-943708541)))
                     End If
@@ -704,7 +704,7 @@ Public NotInheritable Class EmisorComprobante
             ' from the default code.
             If Not drConfig.IsNull(StringDecoder.GetString(-943708521)) Then
                 Moneda = CStr(drConfig.Item(StringDecoder.GetString(-943708521)))
-                TipoCambioTexto = AppGlobals.Functions.Formato(TipoCambio, CType(6, tvTipoCampo), 4, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                TipoCambioTexto = AppGlobals.Functions.Formato(TipoCambio, tvTipoCampo.Moneda, 4, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
             Else
                 Moneda = StringDecoder.GetString(-943708507)
             End If
@@ -712,9 +712,9 @@ Public NotInheritable Class EmisorComprobante
             If Not drConfig.IsNull(StringDecoder.GetString(-943708481)) Then
                 MonedaDR = CStr(drConfig.Item(StringDecoder.GetString(-943708481)))
                 If ComplementoFiscal.TipoCambioDR > 1D Then
-                    TipoCambioDR = AppGlobals.Functions.Formato(ComplementoFiscal.TipoCambioDR, CType(6, tvTipoCampo), 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                    TipoCambioDR = AppGlobals.Functions.Formato(ComplementoFiscal.TipoCambioDR, tvTipoCampo.Moneda, 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                 Else
-                    TipoCambioDR = AppGlobals.Functions.Formato(TipoCambioDR, CType(6, tvTipoCampo), 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                    TipoCambioDR = AppGlobals.Functions.Formato(TipoCambioDR, tvTipoCampo.Moneda, 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                 End If
             Else
                 MonedaDR = StringDecoder.GetString(-943708507)
@@ -1054,7 +1054,7 @@ Public NotInheritable Class EmisorComprobante
                         End If
 
                         With drPartida
-                            Cantidad = AppGlobals.Functions.Formato(CDec(.Item(StringDecoder.GetString(-943717442))), CType(6, tvTipoCampo), Empresa.DecimalCantidades, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                            Cantidad = AppGlobals.Functions.Formato(CDec(.Item(StringDecoder.GetString(-943717442))), tvTipoCampo.Moneda, Empresa.DecimalCantidades, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                             If CStr(.Item(StringDecoder.GetString(-943704759))).Length = 0 Then
                                 Unidad = StringDecoder.GetString(-943704765)
                             Else
@@ -1064,10 +1064,10 @@ Public NotInheritable Class EmisorComprobante
                             ' An empty description is replaced by the line's observations;
                             ' otherwise the observations are appended after a separator.
                             If CStr(drPartida.Item(StringDecoder.GetString(-943716328))) = String.Empty Then
-                                Descripcion = oConexion.LeerObservaciones(CType(49, dcTipoObjeto), CLng(drPartida.Item(StringDecoder.GetString(-943717056))))
+                                Descripcion = oConexion.LeerObservaciones(dcTipoObjeto.PartidaDocumento, CLng(drPartida.Item(StringDecoder.GetString(-943717056))))
                             Else
                                 Descripcion = CStr(drPartida.Item(StringDecoder.GetString(-943716328)))
-                                Dim Observaciones As String = oConexion.LeerObservaciones(CType(49, dcTipoObjeto), CLng(drPartida.Item(StringDecoder.GetString(-943717056))))
+                                Dim Observaciones As String = oConexion.LeerObservaciones(dcTipoObjeto.PartidaDocumento, CLng(drPartida.Item(StringDecoder.GetString(-943717056))))
                                 If Observaciones.Length > 0 Then
                                     Descripcion = Descripcion & StringDecoder.GetString(-943718069) & Observaciones
                                 End If
@@ -1103,9 +1103,9 @@ Public NotInheritable Class EmisorComprobante
                             ' 6) * 3, 2) = 1.50, and the base is round(15 - 1.50, 6) = 13.5.
                             If Not ImportesNetos Then
                                 ValorUnitario = AppGlobals.Functions.DecimalSinCero(CDec(.Item(StringDecoder.GetString(-943714819))) / TipoCambio)
-                                Importe = AppGlobals.Functions.Formato(Decimal.Round(CDec(.Item(StringDecoder.GetString(-943714819))) / TipoCambio, 6, MidpointRounding.AwayFromZero) * CDec(.Item(StringDecoder.GetString(-943717442))), CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                                Importe = AppGlobals.Functions.Formato(Decimal.Round(CDec(.Item(StringDecoder.GetString(-943714819))) / TipoCambio, 6, MidpointRounding.AwayFromZero) * CDec(.Item(StringDecoder.GetString(-943717442))), tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                                 Dim ImporteDescuento As Decimal = Decimal.Round(Decimal.Round(CDec(.Item(StringDecoder.GetString(-943704649))) / TipoCambio, 6, MidpointRounding.AwayFromZero) * CDec(.Item(StringDecoder.GetString(-943717442))), Empresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-                                DescuentoPartida = AppGlobals.Functions.Formato(ImporteDescuento, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                                DescuentoPartida = AppGlobals.Functions.Formato(ImporteDescuento, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                                 BaseTraslado = CStr(Decimal.Round(Decimal.Round(CDec(.Item(StringDecoder.GetString(-943714819))) / TipoCambio, 6, MidpointRounding.AwayFromZero) * CDec(.Item(StringDecoder.GetString(-943717442))) - ImporteDescuento, 6, MidpointRounding.AwayFromZero))
                             Else
                                 ' With ImportesNetos the discount is already taken out of the unit
@@ -1113,7 +1113,7 @@ Public NotInheritable Class EmisorComprobante
                                 ' and TipoCambio 1 give a unit value of 90. Importe and the base
                                 ' come from the stored line amount.
                                 ValorUnitario = AppGlobals.Functions.DecimalSinCero((CDec(.Item(StringDecoder.GetString(-943714819))) - CDec(.Item(StringDecoder.GetString(-943704649)))) / TipoCambio)
-                                Importe = AppGlobals.Functions.Formato(CDec(.Item(StringDecoder.GetString(-943714825))) / TipoCambio, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                                Importe = AppGlobals.Functions.Formato(CDec(.Item(StringDecoder.GetString(-943714825))) / TipoCambio, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                                 BaseTraslado = CStr(Decimal.Round(CDec(.Item(StringDecoder.GetString(-943714825))) / TipoCambio, 6, MidpointRounding.AwayFromZero))
                             End If
                         End With
@@ -1158,10 +1158,10 @@ Public NotInheritable Class EmisorComprobante
                                             Case 1
                                                 ' The rate is stored as a percentage and written as
                                                 ' a fraction with 6 decimals, so 16 becomes 0.16.
-                                                AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(CDec(drPartida.Item(StringDecoder.GetString(-943706927))) / 100, CType(6, tvTipoCampo), 6, True, False), False)
+                                                AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(CDec(drPartida.Item(StringDecoder.GetString(-943706927))) / 100, tvTipoCampo.Moneda, 6, True, False), False)
                                                 AgregarCampo(CadenaOriginal, AppGlobals.Functions.DecimalSinCero(CDec(drPartida.Item(StringDecoder.GetString(-943706905))) / TipoCambio), False)
                                             Case 2
-                                                AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(CDec(drPartida.Item(StringDecoder.GetString(-943706902))) / 100, CType(6, tvTipoCampo), 6, True, False), False)
+                                                AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(CDec(drPartida.Item(StringDecoder.GetString(-943706902))) / 100, tvTipoCampo.Moneda, 6, True, False), False)
                                                 AgregarCampo(CadenaOriginal, AppGlobals.Functions.DecimalSinCero(CDec(drPartida.Item(StringDecoder.GetString(-943706896))) / TipoCambio), False)
                                         End Select
                                     End If
@@ -1177,7 +1177,7 @@ Public NotInheritable Class EmisorComprobante
                                     AgregarCampo(CadenaOriginal, StringDecoder.GetString(-943706355), False)
                                     AgregarCampo(CadenaOriginal, StringDecoder.GetString(-943707064), False)
                                     ' A fixed rate of 0.06, whatever the complement holds.
-                                    AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(0.06, CType(6, tvTipoCampo), 6, True, False), False)
+                                    AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(0.06, tvTipoCampo.Moneda, 6, True, False), False)
                                     AgregarCampo(CadenaOriginal, AppGlobals.Functions.DecimalSinCero(CDec(CDec(BaseTraslado) * 0.06)), False)
                                 End If
                             End If
@@ -1276,7 +1276,7 @@ Public NotInheritable Class EmisorComprobante
             End If
             ' Rounded away from zero to the sale decimals, so 1160.005 with 2 decimals becomes
             ' 1160.01.
-            AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(Decimal.Round(MontoPago / TipoCambio, Empresa.DecimalImportesVenta, MidpointRounding.AwayFromZero), CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
+            AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(Decimal.Round(MontoPago / TipoCambio, Empresa.DecimalImportesVenta, MidpointRounding.AwayFromZero), tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
             AgregarCampo(CadenaOriginal, NumOperacion, True)
             ' The payer RFC and bank are written only when both are present and the payment form
             ' requires client data.
@@ -1308,13 +1308,13 @@ Public NotInheritable Class EmisorComprobante
                 ' The related exchange rate is written only when the related currency differs from
                 ' the payment currency.
                 If MonedaDR <> Moneda Then
-                    AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(ComplementoFiscal.TipoCambioDR, CType(6, tvTipoCampo), 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
+                    AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(ComplementoFiscal.TipoCambioDR, tvTipoCampo.Moneda, 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
                 End If
                 AgregarCampo(CadenaOriginal, ComplementoFiscal.MetodoPago, False)
                 AgregarCampo(CadenaOriginal, CStr(iNumParcialidad), False)
-                AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(ComplementoFiscal.SaldoAnterior, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), True)
-                AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(ComplementoFiscal.ImportePagado, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
-                AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(ComplementoFiscal.SaldoInsoluto, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
+                AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(ComplementoFiscal.SaldoAnterior, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), True)
+                AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(ComplementoFiscal.ImportePagado, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
+                AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(ComplementoFiscal.SaldoInsoluto, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
             Else
                 For Each Pagado As clsComplementoFiscal.CFDIPagado In ComplementoFiscal.CFDIPagados
                     AgregarCampo(CadenaOriginal, Pagado.IDDocumento, False)
@@ -1322,13 +1322,13 @@ Public NotInheritable Class EmisorComprobante
                     AgregarCampo(CadenaOriginal, Pagado.Folio, False)
                     AgregarCampo(CadenaOriginal, Pagado.MonedaDR, False)
                     If Pagado.MonedaDR <> Moneda Then
-                        AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(Pagado.TipoCambioDR, CType(6, tvTipoCampo), 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
+                        AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(Pagado.TipoCambioDR, tvTipoCampo.Moneda, 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
                     End If
                     AgregarCampo(CadenaOriginal, Pagado.MetodoDePagoDR, False)
                     AgregarCampo(CadenaOriginal, CStr(Pagado.NumParcialidad), False)
-                    AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(Pagado.ImpSaldoAnt, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), True)
-                    AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(Pagado.ImpPagado, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
-                    AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(Pagado.ImpSaldoInsoluto, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
+                    AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(Pagado.ImpSaldoAnt, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), True)
+                    AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(Pagado.ImpPagado, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
+                    AgregarCampo(CadenaOriginal, AppGlobals.Functions.Formato(Pagado.ImpSaldoInsoluto, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False)
                 Next
             End If
         End If
@@ -1533,7 +1533,7 @@ Public NotInheritable Class EmisorComprobante
                                 End If
 
                                 With drConcepto
-                                    Cantidad = AppGlobals.Functions.Formato(CDec(.Item(StringDecoder.GetString(-943717442))), CType(6, tvTipoCampo), Empresa.DecimalCantidades, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                                    Cantidad = AppGlobals.Functions.Formato(CDec(.Item(StringDecoder.GetString(-943717442))), tvTipoCampo.Moneda, Empresa.DecimalCantidades, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                                     If CStr(.Item(StringDecoder.GetString(-943704759))).Length = 0 Then
                                         Unidad = StringDecoder.GetString(-943704765)
                                     Else
@@ -1541,10 +1541,10 @@ Public NotInheritable Class EmisorComprobante
                                     End If
 
                                     If CStr(drConcepto.Item(StringDecoder.GetString(-943716328))) = String.Empty Then
-                                        Descripcion = oConexion.LeerObservaciones(CType(49, dcTipoObjeto), CLng(drConcepto.Item(StringDecoder.GetString(-943717056))))
+                                        Descripcion = oConexion.LeerObservaciones(dcTipoObjeto.PartidaDocumento, CLng(drConcepto.Item(StringDecoder.GetString(-943717056))))
                                     Else
                                         Descripcion = CStr(drConcepto.Item(StringDecoder.GetString(-943716328)))
-                                        Dim Observaciones As String = oConexion.LeerObservaciones(CType(49, dcTipoObjeto), CLng(drConcepto.Item(StringDecoder.GetString(-943717056))))
+                                        Dim Observaciones As String = oConexion.LeerObservaciones(dcTipoObjeto.PartidaDocumento, CLng(drConcepto.Item(StringDecoder.GetString(-943717056))))
                                         If Observaciones.Length > 0 Then
                                             Descripcion = Descripcion & StringDecoder.GetString(-943718069) & Observaciones
                                         End If
@@ -1574,13 +1574,13 @@ Public NotInheritable Class EmisorComprobante
 
                                     If Not ImportesNetos Then
                                         ValorUnitario = AppGlobals.Functions.DecimalSinCero(CDec(.Item(StringDecoder.GetString(-943714819))) / TipoCambio)
-                                        Importe = AppGlobals.Functions.Formato(Decimal.Round(CDec(.Item(StringDecoder.GetString(-943714819))) / TipoCambio, 6, MidpointRounding.AwayFromZero) * CDec(.Item(StringDecoder.GetString(-943717442))), CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                                        Importe = AppGlobals.Functions.Formato(Decimal.Round(CDec(.Item(StringDecoder.GetString(-943714819))) / TipoCambio, 6, MidpointRounding.AwayFromZero) * CDec(.Item(StringDecoder.GetString(-943717442))), tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                                         Dim ImporteDescuento As Decimal = Decimal.Round(Decimal.Round(CDec(.Item(StringDecoder.GetString(-943704649))) / TipoCambio, 6, MidpointRounding.AwayFromZero) * CDec(.Item(StringDecoder.GetString(-943717442))), Empresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
-                                        DescuentoPartida = AppGlobals.Functions.Formato(ImporteDescuento, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                                        DescuentoPartida = AppGlobals.Functions.Formato(ImporteDescuento, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                                         BaseTraslado = CStr(Decimal.Round(Decimal.Round(CDec(.Item(StringDecoder.GetString(-943714819))) / TipoCambio, 6, MidpointRounding.AwayFromZero) * CDec(.Item(StringDecoder.GetString(-943717442))) - ImporteDescuento, 6, MidpointRounding.AwayFromZero))
                                     Else
                                         ValorUnitario = AppGlobals.Functions.DecimalSinCero((CDec(.Item(StringDecoder.GetString(-943714819))) - CDec(.Item(StringDecoder.GetString(-943704649)))) / TipoCambio)
-                                        Importe = AppGlobals.Functions.Formato(CDec(.Item(StringDecoder.GetString(-943714825))) / TipoCambio, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
+                                        Importe = AppGlobals.Functions.Formato(CDec(.Item(StringDecoder.GetString(-943714825))) / TipoCambio, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty)
                                         BaseTraslado = CStr(Decimal.Round(CDec(.Item(StringDecoder.GetString(-943714825))) / TipoCambio, 6, MidpointRounding.AwayFromZero))
                                     End If
                                 End With
@@ -1628,10 +1628,10 @@ Public NotInheritable Class EmisorComprobante
                                                 AgregarAtributo(Escritor, StringDecoder.GetString(-943707732), StringDecoder.GetString(-943707064), False, False)
                                                 Select Case Impuesto.NumeroImpuesto
                                                     Case 1
-                                                        AgregarAtributo(Escritor, StringDecoder.GetString(-943707713), AppGlobals.Functions.Formato(CDec(drConcepto.Item(StringDecoder.GetString(-943706927))) / 100, CType(6, tvTipoCampo), 6, True, False), False, False)
+                                                        AgregarAtributo(Escritor, StringDecoder.GetString(-943707713), AppGlobals.Functions.Formato(CDec(drConcepto.Item(StringDecoder.GetString(-943706927))) / 100, tvTipoCampo.Moneda, 6, True, False), False, False)
                                                         AgregarAtributo(Escritor, StringDecoder.GetString(-943702302), AppGlobals.Functions.DecimalSinCero(CDec(drConcepto.Item(StringDecoder.GetString(-943706905))) / TipoCambio), False, False)
                                                     Case 2
-                                                        AgregarAtributo(Escritor, StringDecoder.GetString(-943707713), AppGlobals.Functions.Formato(CDec(drConcepto.Item(StringDecoder.GetString(-943706902))) / 100, CType(6, tvTipoCampo), 6, True, False), False, False)
+                                                        AgregarAtributo(Escritor, StringDecoder.GetString(-943707713), AppGlobals.Functions.Formato(CDec(drConcepto.Item(StringDecoder.GetString(-943706902))) / 100, tvTipoCampo.Moneda, 6, True, False), False, False)
                                                         AgregarAtributo(Escritor, StringDecoder.GetString(-943702302), AppGlobals.Functions.DecimalSinCero(CDec(drConcepto.Item(StringDecoder.GetString(-943706896))) / TipoCambio), False, False)
                                                 End Select
                                                 .WriteEndElement()
@@ -1650,7 +1650,7 @@ Public NotInheritable Class EmisorComprobante
                                             AgregarAtributo(Escritor, StringDecoder.GetString(-943707774), AppGlobals.Functions.DecimalSinCero(CDec(BaseTraslado)), False, False)
                                             AgregarAtributo(Escritor, StringDecoder.GetString(-943707745), StringDecoder.GetString(-943706355), False, False)
                                             AgregarAtributo(Escritor, StringDecoder.GetString(-943707732), StringDecoder.GetString(-943707064), False, False)
-                                            AgregarAtributo(Escritor, StringDecoder.GetString(-943707713), AppGlobals.Functions.Formato(0.06, CType(6, tvTipoCampo), 6, True, False), False, False)
+                                            AgregarAtributo(Escritor, StringDecoder.GetString(-943707713), AppGlobals.Functions.Formato(0.06, tvTipoCampo.Moneda, 6, True, False), False, False)
                                             AgregarAtributo(Escritor, StringDecoder.GetString(-943702302), AppGlobals.Functions.DecimalSinCero(CDec(CDec(BaseTraslado) * 0.06)), False, False)
                                             .WriteEndElement()
                                             .WriteEndElement()
@@ -1798,7 +1798,7 @@ Public NotInheritable Class EmisorComprobante
                     If Moneda <> StringDecoder.GetString(-943708507) Then
                         AgregarAtributo(Escritor, StringDecoder.GetString(-943707964), TipoCambioTexto, True, False)
                     End If
-                    AgregarAtributo(Escritor, StringDecoder.GetString(-943707946), AppGlobals.Functions.Formato(Decimal.Round(MontoPago / TipoCambio, Empresa.DecimalImportesVenta, MidpointRounding.AwayFromZero), CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
+                    AgregarAtributo(Escritor, StringDecoder.GetString(-943707946), AppGlobals.Functions.Formato(Decimal.Round(MontoPago / TipoCambio, Empresa.DecimalImportesVenta, MidpointRounding.AwayFromZero), tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
                     AgregarAtributo(Escritor, StringDecoder.GetString(-943707934), NumOperacion, True, False)
                     If ComplementoFiscal.BancoEmisor IsNot Nothing AndAlso ComplementoFiscal.BancoEmisor.Length > 0 AndAlso ComplementoFiscal.RFCEmisor IsNot Nothing AndAlso ComplementoFiscal.RFCEmisor.Length > 0 AndAlso clsComplementoFiscal.RequierePagoCliente(ComplementoFiscal.FormaPago) Then
                         AgregarAtributo(Escritor, StringDecoder.GetString(-943707913), ComplementoFiscal.RFCEmisor, True, False)
@@ -1825,13 +1825,13 @@ Public NotInheritable Class EmisorComprobante
                         AgregarAtributo(Escritor, StringDecoder.GetString(-943706135), ComplementoFiscal.Folio, False, False)
                         AgregarAtributo(Escritor, StringDecoder.GetString(-943707175), MonedaDR, False, False)
                         If MonedaDR <> Moneda Then
-                            AgregarAtributo(Escritor, StringDecoder.GetString(-943707178), AppGlobals.Functions.Formato(ComplementoFiscal.TipoCambioDR, CType(6, tvTipoCampo), 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
+                            AgregarAtributo(Escritor, StringDecoder.GetString(-943707178), AppGlobals.Functions.Formato(ComplementoFiscal.TipoCambioDR, tvTipoCampo.Moneda, 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
                         End If
                         AgregarAtributo(Escritor, StringDecoder.GetString(-943707141), ComplementoFiscal.MetodoPago, False, False)
                         AgregarAtributo(Escritor, StringDecoder.GetString(-943707634), CStr(iNumParcialidad), False, False)
-                        AgregarAtributo(Escritor, StringDecoder.GetString(-943707627), AppGlobals.Functions.Formato(ComplementoFiscal.SaldoAnterior, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), True, False)
-                        AgregarAtributo(Escritor, StringDecoder.GetString(-943707609), AppGlobals.Functions.Formato(ComplementoFiscal.ImportePagado, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
-                        AgregarAtributo(Escritor, StringDecoder.GetString(-943707593), AppGlobals.Functions.Formato(ComplementoFiscal.SaldoInsoluto, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
+                        AgregarAtributo(Escritor, StringDecoder.GetString(-943707627), AppGlobals.Functions.Formato(ComplementoFiscal.SaldoAnterior, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), True, False)
+                        AgregarAtributo(Escritor, StringDecoder.GetString(-943707609), AppGlobals.Functions.Formato(ComplementoFiscal.ImportePagado, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
+                        AgregarAtributo(Escritor, StringDecoder.GetString(-943707593), AppGlobals.Functions.Formato(ComplementoFiscal.SaldoInsoluto, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
                         .WriteEndElement()
                     Else
                         For Each Pagado As clsComplementoFiscal.CFDIPagado In ComplementoFiscal.CFDIPagados
@@ -1841,13 +1841,13 @@ Public NotInheritable Class EmisorComprobante
                             AgregarAtributo(Escritor, StringDecoder.GetString(-943706135), Pagado.Folio, False, False)
                             AgregarAtributo(Escritor, StringDecoder.GetString(-943707175), Pagado.MonedaDR, False, False)
                             If Pagado.MonedaDR <> Moneda Then
-                                AgregarAtributo(Escritor, StringDecoder.GetString(-943707178), AppGlobals.Functions.Formato(Pagado.TipoCambioDR, CType(6, tvTipoCampo), 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
+                                AgregarAtributo(Escritor, StringDecoder.GetString(-943707178), AppGlobals.Functions.Formato(Pagado.TipoCambioDR, tvTipoCampo.Moneda, 6, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
                             End If
                             AgregarAtributo(Escritor, StringDecoder.GetString(-943707141), Pagado.MetodoDePagoDR, False, False)
                             AgregarAtributo(Escritor, StringDecoder.GetString(-943707634), CStr(Pagado.NumParcialidad), False, False)
-                            AgregarAtributo(Escritor, StringDecoder.GetString(-943707627), AppGlobals.Functions.Formato(Pagado.ImpSaldoAnt, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), True, False)
-                            AgregarAtributo(Escritor, StringDecoder.GetString(-943707609), AppGlobals.Functions.Formato(Pagado.ImpPagado, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
-                            AgregarAtributo(Escritor, StringDecoder.GetString(-943707593), AppGlobals.Functions.Formato(Pagado.ImpSaldoInsoluto, CType(6, tvTipoCampo), Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
+                            AgregarAtributo(Escritor, StringDecoder.GetString(-943707627), AppGlobals.Functions.Formato(Pagado.ImpSaldoAnt, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), True, False)
+                            AgregarAtributo(Escritor, StringDecoder.GetString(-943707609), AppGlobals.Functions.Formato(Pagado.ImpPagado, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
+                            AgregarAtributo(Escritor, StringDecoder.GetString(-943707593), AppGlobals.Functions.Formato(Pagado.ImpSaldoInsoluto, tvTipoCampo.Moneda, Empresa.DecimalImportesVenta, True, False).Replace(StringDecoder.GetString(-943717017), String.Empty), False, False)
                             .WriteEndElement()
                         Next
                     End If
@@ -1992,7 +1992,7 @@ Public NotInheritable Class EmisorComprobante
                     If Texto.Contains(StringDecoder.GetString(-943703613)) Then
                         ' dTipoCambio holds a Date read from the same document column as the XML
                         ' date.
-                        Texto = Texto.Replace(StringDecoder.GetString(-943703613), AppGlobals.Functions.Formato(dTipoCambio, CType(13, tvTipoCampo), 0, True, False))
+                        Texto = Texto.Replace(StringDecoder.GetString(-943703613), AppGlobals.Functions.Formato(dTipoCambio, tvTipoCampo.FechaHora, 0, True, False))
                         Reemplazado = True
                     End If
 
