@@ -261,7 +261,7 @@ Partial Public NotInheritable Class ActivityDetailControl
                 If Not PickDateTime(GetButtonSecondary()) Then Return False
         End Select
         If _activityType = acTipoActividad.acDiagnostico Then
-            If CBool(Not _productTracking Is Nothing) Then
+            If Not _productTracking Is Nothing Then
                 ' Only product tracking that was modified and also fails its check blocks the
                 ' save.
                 If Not _productTracking.ComprobarDatos() And _productTracking.Modificado Then : MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943717423), 5, ""), MsgBoxStyle.Information, StringDecoder.GetString(-943712925)) : ShowProductTracking() : Return False : End If

@@ -1129,19 +1129,19 @@ Friend Module AppGlobals
 
         If actualizar = True Then
 
-            AddToolStripButton(String.Empty, tc, "BTRefrescar", 27, "Actualizar", String.Empty, 0, CType(mnContextual, EventHandler), "BTAbrirFicha", 3)
+            AddToolStripButton(String.Empty, tc, "BTRefrescar", 27, "Actualizar", String.Empty, 0, mnContextual, "BTAbrirFicha", 3)
 
         End If
 
         If actualizar = True Then
 
-            AddToolStripButton(String.Empty, tc, "BTEditar", 32, "Editar", String.Empty, 0, CType(mnContextual, EventHandler), "BTAbrirFicha", 3)
+            AddToolStripButton(String.Empty, tc, "BTEditar", 32, "Editar", String.Empty, 0, mnContextual, "BTAbrirFicha", 3)
 
         End If
 
         If nuevo = True Then
 
-            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943710420), 38, StringDecoder.GetString(-943710420), String.Empty, 0, CType(mnContextual, EventHandler), "BTAbrirFicha", 3)
+            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943710420), 38, StringDecoder.GetString(-943710420), String.Empty, 0, mnContextual, "BTAbrirFicha", 3)
 
         End If
 
@@ -1154,14 +1154,14 @@ Friend Module AppGlobals
 
             End If
 
-            AddToolStripButton(String.Empty, tc, "BTBloqueado", 44, String.Empty, String.Empty, 0, CType(mnContextual, EventHandler), "BTAbrirFicha", 3)
+            AddToolStripButton(String.Empty, tc, "BTBloqueado", 44, String.Empty, String.Empty, 0, mnContextual, "BTAbrirFicha", 3)
 
         End If
 
 
         If eliminar = True Then
 
-            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943643917), 53, StringDecoder.GetString(-943643917), String.Empty, 0, CType(mnContextual, EventHandler), "BTAbrirFicha", 3)
+            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943643917), 53, StringDecoder.GetString(-943643917), String.Empty, 0, mnContextual, "BTAbrirFicha", 3)
 
         End If
 
@@ -1169,20 +1169,20 @@ Friend Module AppGlobals
 
             AddToolStripSeparator(tc, "SNVistaPrevia", "BTAbrirFicha")
 
-            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943657894), 16, StringDecoder.GetString(-943657894), String.Empty, 0, CType(mnContextual, EventHandler), "BTAbrirFicha", 3)
-            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943657810), 52, StringDecoder.GetString(-943657810), String.Empty, 0, CType(mnContextual, EventHandler), "BTAbrirFicha", 3)
+            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943657894), 16, StringDecoder.GetString(-943657894), String.Empty, 0, mnContextual, "BTAbrirFicha", 3)
+            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943657810), 52, StringDecoder.GetString(-943657810), String.Empty, 0, mnContextual, "BTAbrirFicha", 3)
 
         End If
 
         ' These items also require MainForm.AccountVerified.
         If vistaPrevia And MainForm.AccountVerified Then
 
-            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943657808), 20, StringDecoder.GetString(-943657808), String.Empty, 0, CType(mnContextual, EventHandler), "BTAbrirFicha", 3)
+            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943657808), 20, StringDecoder.GetString(-943657808), String.Empty, 0, mnContextual, "BTAbrirFicha", 3)
 
         End If
         If adjuntos And MainForm.AccountVerified Then
 
-            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943663356), 28, StringDecoder.GetString(-943663356), String.Empty, 0, CType(mnContextual, EventHandler), "BTAbrirFicha", 3)
+            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943663356), 28, StringDecoder.GetString(-943663356), String.Empty, 0, mnContextual, "BTAbrirFicha", 3)
 
         End If
 
@@ -1190,13 +1190,13 @@ Friend Module AppGlobals
 
             AddToolStripSeparator(tc, "SNAlerta", "BTAbrirFicha")
 
-            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943589832), 29, StringDecoder.GetString(-943589832), String.Empty, 0, CType(mnContextual, EventHandler), "BTAbrirFicha", 3)
+            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943589832), 29, StringDecoder.GetString(-943589832), String.Empty, 0, mnContextual, "BTAbrirFicha", 3)
 
         End If
 
         If imprimir Then
 
-            AddToolStripButton(String.Empty, tc, "BTImprimir", 54, "Imprimir", String.Empty, 0, CType(mnContextual, EventHandler), "BTAbrirFicha", 3)
+            AddToolStripButton(String.Empty, tc, "BTImprimir", 54, "Imprimir", String.Empty, 0, mnContextual, "BTAbrirFicha", 3)
 
         End If
 
@@ -1204,7 +1204,7 @@ Friend Module AppGlobals
 
             AddToolStripSeparator(tc, StringDecoder.GetString(-943492939), "BTAbrirFicha")
 
-            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943591298), 55, StringDecoder.GetString(-943524563), String.Empty, 0, CType(mnContextual, EventHandler), "BTAbrirFicha", 3)
+            AddToolStripButton(String.Empty, tc, StringDecoder.GetString(-943591298), 55, StringDecoder.GetString(-943524563), String.Empty, 0, mnContextual, "BTAbrirFicha", 3)
 
         End If
 
@@ -1812,9 +1812,9 @@ Friend Module AppGlobals
 
         If Not tc.Items.ContainsKey("BTListaAsocicada" & nombrePadre) Then
 
-            AddToolStripButton(String.Empty, tc, "BTListaAsocicada" & nombrePadre, 19, "BTListaAsocicada", String.Empty, 0, CType(eventoClick, EventHandler), String.Empty, 4)
-            AddToolStripButton(String.Empty, tc, "MNAsociarDocumentoLista" & nombrePadre, 49, String.Empty, String.Empty, 0, CType(eventoClick, EventHandler), "BTListaAsocicada" & nombrePadre, 5)
-            AddToolStripButton(String.Empty, tc, "MNQuitarDocumentoLista" & nombrePadre, 50, String.Empty, String.Empty, 0, CType(eventoClick, EventHandler), "BTListaAsocicada" & nombrePadre, 5)
+            AddToolStripButton(String.Empty, tc, "BTListaAsocicada" & nombrePadre, 19, "BTListaAsocicada", String.Empty, 0, eventoClick, String.Empty, 4)
+            AddToolStripButton(String.Empty, tc, "MNAsociarDocumentoLista" & nombrePadre, 49, String.Empty, String.Empty, 0, eventoClick, "BTListaAsocicada" & nombrePadre, 5)
+            AddToolStripButton(String.Empty, tc, "MNQuitarDocumentoLista" & nombrePadre, 50, String.Empty, String.Empty, 0, eventoClick, "BTListaAsocicada" & nombrePadre, 5)
 
         End If
 

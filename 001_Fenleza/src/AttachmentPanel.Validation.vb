@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class AttachmentPanel
             AppGlobals.Functions.DarFoco(a, True)
             Return False
         End If
-        If CType(a.Text, String).Length = 0 Then
+        If a.Text.Length = 0 Then
             MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), 2), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
             AppGlobals.Functions.DarFoco(a, True)
             Return False

@@ -62,8 +62,8 @@ Partial Public NotInheritable Class CaptureDashboard
 
                 LoadLineColumns(indiceLinea)
 
-                RefreshLineFlags(DirectCast(capSeries.Lineas(indiceLinea), capLinea))
-                UpdateEditableCells(DirectCast(capSeries.Lineas(indiceLinea), capLinea))
+                RefreshLineFlags(capSeries.Lineas(indiceLinea))
+                UpdateEditableCells(capSeries.Lineas(indiceLinea))
 
                 GetTotalLinesLabel().Text = capSeries.TotalLineas
 
@@ -86,7 +86,7 @@ Partial Public NotInheritable Class CaptureDashboard
 
         Using tDatos As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943415498) & capSeries.LineaID(indiceLinea), True)
             If tDatos.Rows.Count > 0 Then
-                Dim lineaSerie As capLinea = DirectCast(capSeries.Lineas(indiceLinea), capLinea)
+                Dim lineaSerie As capLinea = capSeries.Lineas(indiceLinea)
                 Dim fila As DataRow = tDatos.Rows(0)
                 With lineaSerie
                     ' The ByRef serie is replaced with the stored spelling, so the caller writes
@@ -374,7 +374,7 @@ Partial Public NotInheritable Class CaptureDashboard
     ''' <param name="indiceLinea">Posicion de la linea.</param>
     '''----------------------------------------------------------------
     Private Sub LoadLineColumns(ByVal indiceLinea As Integer)
-        Dim Partida As capLinea = DirectCast(capSeries.Lineas(indiceLinea), capLinea)
+        Dim Partida As capLinea = capSeries.Lineas(indiceLinea)
         For Each Col As objCaptura.Captura.capColumna In capSeries.Columnas
             If Col.ID > 0 Then
                 ' There is one reading query per counter column per line. A missing reading shows

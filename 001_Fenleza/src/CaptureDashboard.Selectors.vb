@@ -171,7 +171,7 @@ Partial Public NotInheritable Class CaptureDashboard
 
             Case 4
                 Dim intIdx As Integer = CInt(lineIndex)
-                Me.LoadProductLine(cel.Indice, 0, System.Decimal.Zero, CType(GetCapture().Lineas(intIdx), capLinea), False)
+                Me.LoadProductLine(cel.Indice, 0, System.Decimal.Zero, GetCapture().Lineas(intIdx), False)
             Case 5
                 intTemp = CInt(lineIndex)
                 capTemp = Me.capSeries

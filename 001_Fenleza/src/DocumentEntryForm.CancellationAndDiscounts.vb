@@ -303,20 +303,20 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 ' The minimum price is cost / (1 - margin / 100), compared with the net list price
                 ' in local currency. With cost 80 and margin 20 the minimum is 100, so a net of 95
                 ' at exchange rate 1 gives perdida. Margen must stay below 100.
-                If partida.MinimoMargen = 1 AndAlso (CDec(partida.CostoActual) / (1 - CDec(partida.Margen / 100))) > ((precioLista - descuentoImporte) * GetCurrencyDisplayControl().TipoCambio) Then
+                If partida.MinimoMargen = 1 AndAlso (partida.CostoActual / (1 - partida.Margen / 100)) > ((precioLista - descuentoImporte) * GetCurrencyDisplayControl().TipoCambio) Then
                     Return Estructuras.dcDescuentoValido.perdida
                 End If
         End Select
 
-        If CDec(descuento) = CDec(0) Then Return Estructuras.dcDescuentoValido.Correcto
+        If descuento = CDec(0) Then Return Estructuras.dcDescuentoValido.Correcto
 
         'Verificando que el descuento se pueda aplicar
         descuentoReal = 0
         ' When the list price is above the line price, the requested discount is restated against
         ' the line price.
-        If CDec(precioLista) > CDec(partida.Precio) Then
+        If precioLista > partida.Precio Then
             descuentoReal = precioLista * (1 - (descuento / 100))
-            If CDec(descuentoReal) >= CDec(partida.Precio) Then
+            If descuentoReal >= partida.Precio Then
                 Return Estructuras.dcDescuentoValido.Correcto
             Else
                 ' For example, list 120 with 25% off gives 90. Against a line price of 100 that is
@@ -372,9 +372,9 @@ Partial Friend NotInheritable Class DocumentEntryForm
         'Verificando que el descuento se pueda aplicar
         Dim descuentoReal As Decimal
         descuentoReal = 0
-        If CDec(precioLista) > CDec(partida.Precio) Then
+        If precioLista > partida.Precio Then
             descuentoReal = precioLista * (1 - (descuento / 100))
-            If CDec(descuentoReal) >= CDec(partida.Precio) Then
+            If descuentoReal >= partida.Precio Then
                 descuentoReal = 0
             Else
                 descuentoReal = Decimal.Round(CDec(((1 - (descuentoReal / partida.Precio)) * 100)), 6)

@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
         Dim objPartida As celPartida = CType(GetCapturaControl().Objeto(indice), celPartida)
         ' An empty row has nothing to compute.
         If objPartida Is Nothing Then Exit Sub
-        Dim lin As Captura.capLinea = CType(GetCapturaControl().Lineas(indice), Captura.capLinea)
+        Dim lin As Captura.capLinea = GetCapturaControl().Lineas(indice)
 
         Dim aiv As Decimal = 0
         Dim intPartida As Integer

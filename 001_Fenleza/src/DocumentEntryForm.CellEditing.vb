@@ -67,7 +67,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
         Dim spart As celPartida = CType(Me.GetCapturaControl().Objeto(Me.GetCapturaControl().LineaSeleccionada), celPartida)
         If spart Is Nothing Then Exit Sub
 
-        Dim lin As Captura.capLinea = CType(Me.GetCapturaControl().Lineas(Me.GetCapturaControl().LineaSeleccionada), Captura.capLinea)
+        Dim lin As Captura.capLinea = Me.GetCapturaControl().Lineas(Me.GetCapturaControl().LineaSeleccionada)
 
         Using frm As New Fenleza.frm_alSerieLotePedimento
             With frm

@@ -235,7 +235,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
         ' and the count is read again on each pass.
         Do While i < GetCapturaControl().TotalLineas()
             i += 1
-            LoadItemLines(CType(GetCapturaControl().Lineas(i), capLinea), i)
+            LoadItemLines(GetCapturaControl().Lineas(i), i)
         Loop
 
         ' After reloading, the first line is removed on invoice-per-payment documents that come

@@ -160,7 +160,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
         ' collections are compared.
         If linea > 0 Then
             Dim partidaActual, partidaOtra As celPartida
-            Dim lineaActual As capLinea = CType(GetCapturaControl().Lineas(linea), capLinea)
+            Dim lineaActual As capLinea = GetCapturaControl().Lineas(linea)
             Dim lineaSerie As capLinea
             For Each otraLinea As capLinea In GetCapturaControl().Lineas
                 If otraLinea.Index <> lineaActual.Index AndAlso CStr(otraLinea.Valor(StringDecoder.GetString(-943692747))) = CStr(lineaActual.Valor(StringDecoder.GetString(-943692747))) Then

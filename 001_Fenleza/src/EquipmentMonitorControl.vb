@@ -541,6 +541,6 @@ TodosLosRegistros:
         ' 0 means the row has no linked record.
         If klClaveMonitor = 0 Then Exit Sub
 
-        AppGlobals.OpenFormByName(StringDecoder.GetString(-943669760), CType(idPadre, Long), CType(klClaveMonitor, Long), CType(0, Long), 0, 0, 0, Estructuras.dcTipoObjeto.No_Definido, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+        AppGlobals.OpenFormByName(StringDecoder.GetString(-943669760), idPadre, klClaveMonitor, CType(0, Long), 0, 0, 0, Estructuras.dcTipoObjeto.No_Definido, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
 End Class

@@ -326,10 +326,10 @@ Public Class frm_acSeguimientoProducto
         ' unit search.
         Select Case Opcion
             Case 1
-                Me.AgregarPartida(Seleccion.Indice, 0, 0D, CType(Me.fraPartidas.Lineas(NumeroLinea), objCaptura.Captura.capLinea), False)
+                Me.AgregarPartida(Seleccion.Indice, 0, 0D, Me.fraPartidas.Lineas(NumeroLinea), False)
 
             Case 2
-                objLinea = CType(Me.fraPartidas.Lineas(NumeroLinea), objCaptura.Captura.capLinea)
+                objLinea = Me.fraPartidas.Lineas(NumeroLinea)
 
                 Using dtDatos As DataTable = AppGlobals.Connection.Consultar("select pr.pr_indice, pr.uni_indice, prd.pro_unidades " &
                  "from productos pr, productos_datos prd where pr.pro_indice = prd.pro_indice and pr.pr_indice = " &

@@ -680,7 +680,7 @@ Public Class frm_alCategoriaModelo
         ' Only the first selected record is used; Collection indices start at 1.
         Dim mValores As DrataLor.Estructuras.celValores = DirectCast(Registros(1), DrataLor.Estructuras.celValores)
         Dim mIndice As Integer = CInt(Opcional)
-        Dim mLinea As objCaptura.Captura.capLinea = DirectCast(CaptureControl.Lineas(mIndice), objCaptura.Captura.capLinea)
+        Dim mLinea As objCaptura.Captura.capLinea = CaptureControl.Lineas(mIndice)
         Select Case Campo
             Case 1
                 Using mDatos As DataTable = AppGlobals.Connection.Consultar(String.Concat(StringTable.GetString(-943668940), CStr(mValores.Indice)), True)

@@ -5,7 +5,7 @@ Partial Public Class frm_alMovimiento
   Inherits frmDatos
 
   Private Sub UpdateLineCost(ByVal indiceUbicacion As Long, ByVal linea As Integer)
-    With CType(GetCaptureInput().Lineas(linea), capLinea)
+    With GetCaptureInput().Lineas(linea)
       .Valor(StringDecoder.GetString(-943654059)) = AppGlobals.Variables.MostrarUbicacion(AppGlobals.Connection, indiceUbicacion)
       .Adicional(StringDecoder.GetString(-943654059)) = indiceUbicacion
 
@@ -267,7 +267,7 @@ Partial Public Class frm_alMovimiento
     ' A line with no product gets no total.
     If partida Is Nothing Then Exit Sub
 
-    With CType(GetCaptureInput().Lineas(Linea), capLinea)
+    With GetCaptureInput().Lineas(Linea)
       ' The cost column already includes CantidadUnidades, so a cost of 50 and a quantity of 3
       ' give a line total of 150.
       clVT = CType(.Valor(StringDecoder.GetString(-943681066)), Decimal) * CType(.Valor(StringDecoder.GetString(-943707827)), Decimal)

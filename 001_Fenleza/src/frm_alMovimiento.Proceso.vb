@@ -49,7 +49,7 @@ Partial Public Class frm_alMovimiento
 
         If mLinea > 0 Then
             'Verificar antes de almacenar (Cuando cambia de linea se valida con anteriores.
-            Dim linea As objCaptura.Captura.capLinea = CType(GetCaptureInput().Lineas(mLinea), objCaptura.Captura.capLinea)
+            Dim linea As objCaptura.Captura.capLinea = GetCaptureInput().Lineas(mLinea)
             For Each objL As objCaptura.Captura.capLinea In GetCaptureInput().Lineas
                 If (Not objL Is Nothing) Then
                     If objL.Index <> linea.Index Then
