@@ -21,12 +21,12 @@ Partial Public NotInheritable Class ActivityReviewControl
 
 #Region "Funciones y Sub..."
 
-    Public Function ValidarActividad(ByVal a As acRevisionActividad) As Boolean
+    Public Function ValidarActividad(ByVal actividad As acRevisionActividad) As Boolean
 
         Dim vcp As ValidacionCampo
 
         ' Only the Servicio review validates fields. Every other activity returns True.
-        Select Case a
+        Select Case actividad
             Case acRevisionActividad.Servicio
                 vcp = Connection.ValidarCamposVentana(Me, _cellFields, StringDecoder.GetString(-943621153), False)
                 If Not vcp.Valido Then
@@ -123,28 +123,28 @@ Partial Public NotInheritable Class ActivityReviewControl
 
     Private Sub DeclinarFlujo()
 
-        Dim bx As String = String.Empty
-        Dim bz As DrataLor.clsLineaFlujoTrabajo
-        Dim ca As ActivityChangedHandler
+        Dim motivo As String = String.Empty
+        Dim lineaFlujo As DrataLor.clsLineaFlujoTrabajo
+        Dim manejador As ActivityChangedHandler
 
         Select Case ReviewState
 
             Case acRevisionActividad.Servicio
-                bx = Functions.FormatoValor(TitleTextBox, tvTipoCampo.Memo, 0)
+                motivo = Functions.FormatoValor(TitleTextBox, tvTipoCampo.Memo, 0)
 
             Case acRevisionActividad.Refaccion
-                bx = Functions.FormatoValor(DescriptionTextBox, tvTipoCampo.Memo, 0)
+                motivo = Functions.FormatoValor(DescriptionTextBox, tvTipoCampo.Memo, 0)
 
             Case acRevisionActividad.Refacturacion
                 ' The observations of every DataEntryControl are joined with a separator. Empty
                 ' boxes still add a separator after the first text.
                 For Each m As DataEntryControl In ToolPanel.Controls
-                    If bx.Length > 0 Then bx &= StringDecoder.GetString(-943712826)
-                    bx &= m.ObservationsBox.Text
+                    If motivo.Length > 0 Then motivo &= StringDecoder.GetString(-943712826)
+                    motivo &= m.ObservationsBox.Text
                 Next
 
             Case acRevisionActividad.FacturacionTrabajo
-                bx = Functions.FormatoValor(NoteTextBox, tvTipoCampo.Memo, 0)
+                motivo = Functions.FormatoValor(NoteTextBox, tvTipoCampo.Memo, 0)
 
             ' Traslado leaves the reason empty, so declining from it always stops at the
             ' empty-reason message.
@@ -153,7 +153,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         End Select
 
         ' A decline reason is required. An empty text shows a message and changes nothing.
-        If bx.Length = 0 Then
+        If motivo.Length = 0 Then
             MsgBox(Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 2, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
             Exit Sub
         End If
@@ -163,17 +163,17 @@ Partial Public NotInheritable Class ActivityReviewControl
 
         SaveActivityReview()
 
-        bz = New clsLineaFlujoTrabajo(_workflowLine.IndiceProcesoLineaFlujoTrabajo, Connection)
-        bz.DeclinarFlujoTrabajo(StringDecoder.GetString(-943457039) & bx)
-        bz.Dispose()
-        bz = Nothing
+        lineaFlujo = New clsLineaFlujoTrabajo(_workflowLine.IndiceProcesoLineaFlujoTrabajo, Connection)
+        lineaFlujo.DeclinarFlujoTrabajo(StringDecoder.GetString(-943457039) & motivo)
+        lineaFlujo.Dispose()
+        lineaFlujo = Nothing
 
         ResetMainSession()
 
         ' The handler is copied to a local first, so it is tested and invoked on the same
         ' reference.
-        ca = ActivityChangedEvent
-        If Not ca Is Nothing Then ca(False)
+        manejador = ActivityChangedEvent
+        If Not manejador Is Nothing Then manejador(False)
         ' The form closes last, after the line is declined and the session is reset.
         FindForm.Close()
 
@@ -210,88 +210,88 @@ Partial Public NotInheritable Class ActivityReviewControl
 
     Private Sub InicializarCamposControladoresVisuales()
 
-        Dim bx As Integer
-        Dim by As String = String.Empty
+        Dim indice As Integer
+        Dim consulta As String = String.Empty
 
-        Dim bm As ActivityOption
+        Dim opcion As ActivityOption
 
         _activityItems = New Collection
         _cellFields = New Collection
 
-        Dim cb As celMensaje
+        Dim mensaje As celMensaje
 
-        Using bz As DataTable = Connection.Consultar(StringDecoder.GetString(-943456496) & _workflowLine.IndiceProcesoLineaFlujoTrabajo & StringDecoder.GetString(-943669785) & CByte(1), True)
+        Using estados As DataTable = Connection.Consultar(StringDecoder.GetString(-943456496) & _workflowLine.IndiceProcesoLineaFlujoTrabajo & StringDecoder.GetString(-943669785) & CByte(1), True)
 
             ' A _linkedDocumentId of 0 selects fields by the current workflow step (code 11). Any
             ' other value selects them by the linked document (code 21).
             Select Case _linkedDocumentId
 
                 Case 0
-                    by = StringDecoder.GetString(-943456407) & 11 & _
+                    consulta = StringDecoder.GetString(-943456407) & 11 & _
                         StringDecoder.GetString(-943682064) & _workflowLine.Empresa & _
                         StringDecoder.GetString(-943664463) & _workflowLine.IndicePasoFlujoTrabajo & _
                         StringDecoder.GetString(-943660373)
 
                 Case Else
-                    by = StringDecoder.GetString(-943456407) & 21 & _
+                    consulta = StringDecoder.GetString(-943456407) & 21 & _
                         StringDecoder.GetString(-943682064) & _workflowLine.Empresa & _
                         StringDecoder.GetString(-943664463) & _linkedDocumentId & _
                         StringDecoder.GetString(-943660373)
 
             End Select
 
-            Using dtCampos As DataTable = Connection.Consultar(by, True)
+            Using dtCampos As DataTable = Connection.Consultar(consulta, True)
 
                 ' Collection is 1-based, so this walks from Count down to 1. The loop index is
-                ' passed to ActivityOption as bx.
-                For bx = (Languages.ColeccionMensajes().Count) To 1 Step -1
+                ' passed to ActivityOption as indice.
+                For indice = (Languages.ColeccionMensajes().Count) To 1 Step -1
 
-                    cb = Languages.ColeccionMensajes()(bx)
+                    mensaje = Languages.ColeccionMensajes()(indice)
 
-                    Select Case cb.TipoCampo
+                    Select Case mensaje.TipoCampo
                         ' Only memo, multi-value, text and numeric fields become review items.
                         Case tvTipoCampo.Memo, tvTipoCampo.Multiples_Valores, tvTipoCampo.Textbox, tvTipoCampo.Numerico
-                            If (cb.Tabla = StringDecoder.GetString(-943621153) And _
-                                cb.Campo <> StringDecoder.GetString(-943456361) And _
-                                cb.Campo <> StringDecoder.GetString(-943456351)) Or _
-                               (cb.Tabla = StringDecoder.GetString(-943457073) And _
-                                cb.Campo <> StringDecoder.GetString(-943717029)) Then
+                            If (mensaje.Tabla = StringDecoder.GetString(-943621153) And _
+                                mensaje.Campo <> StringDecoder.GetString(-943456361) And _
+                                mensaje.Campo <> StringDecoder.GetString(-943456351)) Or _
+                               (mensaje.Tabla = StringDecoder.GetString(-943457073) And _
+                                mensaje.Campo <> StringDecoder.GetString(-943717029)) Then
 
 
-                                Dim bf As Boolean = dtCampos.Select(StringDecoder.GetString(-943605089) & cb.Tabla & StringDecoder.GetString(-943716936) & cb.Campo & StringDecoder.GetString(-943716401)).Length > 0
+                                Dim configurado As Boolean = dtCampos.Select(StringDecoder.GetString(-943605089) & mensaje.Tabla & StringDecoder.GetString(-943716936) & mensaje.Campo & StringDecoder.GetString(-943716401)).Length > 0
 
-                                ' If bz has no row for the field, dp keeps the enum default. It is
-                                ' applied only when the field is configured (bf).
-                                Dim dp As flEstadoPaso = Nothing
-                                If bz.Select(StringDecoder.GetString(-943456325) & cb.Tabla & cb.Campo & StringDecoder.GetString(-943716401)).Length > 0 Then
-                                    With bz.Select(StringDecoder.GetString(-943456325) & cb.Tabla & cb.Campo & StringDecoder.GetString(-943716401))(0)
-                                        dp = .Item(StringDecoder.GetString(-943717850))
+                                ' If estados has no row for the field, estado keeps the enum default. It is
+                                ' applied only when the field is configured (configurado).
+                                Dim estado As flEstadoPaso = Nothing
+                                If estados.Select(StringDecoder.GetString(-943456325) & mensaje.Tabla & mensaje.Campo & StringDecoder.GetString(-943716401)).Length > 0 Then
+                                    With estados.Select(StringDecoder.GetString(-943456325) & mensaje.Tabla & mensaje.Campo & StringDecoder.GetString(-943716401))(0)
+                                        estado = .Item(StringDecoder.GetString(-943717850))
                                     End With
                                 End If
 
 
-                                Dim cd As New DrataLor.Estructuras.celCampo
-                                With cd
+                                Dim campo As New DrataLor.Estructuras.celCampo
+                                With campo
                                     .Valor = Nothing
-                                    .Mensaje = cb
+                                    .Mensaje = mensaje
                                 End With
                                 ' Collection keys must be unique, so a repeated Tabla/Campo pair
                                 ' raises an error on Add.
-                                _cellFields.Add(cd, StringDecoder.GetString(-943681951) & cb.Tabla & cb.Campo)
-                                cd = Nothing
+                                _cellFields.Add(campo, StringDecoder.GetString(-943681951) & mensaje.Tabla & mensaje.Campo)
+                                campo = Nothing
 
-                                bm = New ActivityOption(Me, Nothing, cb, bx, bf, 1, String.Empty, Nothing, 0L)
+                                opcion = New ActivityOption(Me, Nothing, mensaje, indice, configurado, 1, String.Empty, Nothing, 0L)
 
-                                If bf Then
-                                    bm.MostrarEstado = dp
+                                If configurado Then
+                                    opcion.MostrarEstado = estado
                                 End If
 
-                                _activityItems.Add(bm, cb.Tabla & cb.Campo)
-                                bm = Nothing
+                                _activityItems.Add(opcion, mensaje.Tabla & mensaje.Campo)
+                                opcion = Nothing
 
                             End If
 
-                            cb = Nothing
+                            mensaje = Nothing
 
                     End Select
 
@@ -312,7 +312,7 @@ Partial Public NotInheritable Class ActivityReviewControl
         ' formatted. This keeps programmatic checkbox updates from recomputing the flow.
         If Not _isConfigured Then Exit Sub
 
-        Dim bj As ActivityOption = Nothing
+        Dim opcion As ActivityOption = Nothing
 
         If _formatting Then
             Exit Sub
@@ -321,26 +321,26 @@ Partial Public NotInheritable Class ActivityReviewControl
         Select Case ReviewState
             Case acRevisionActividad.Servicio
                 ' The CheckBox Name must equal the Tabla & Campo key used when the item was added
-                ' to _activityItems, or this lookup fails. Only the Servicio review assigns bj
+                ' to _activityItems, or this lookup fails. Only the Servicio review assigns opcion
                 ' here.
-                bj = _activityItems(CType(sender, System.Windows.Forms.CheckBox).Name)
+                opcion = _activityItems(CType(sender, System.Windows.Forms.CheckBox).Name)
         End Select
 
-        Dim estadoold As flEstadoPaso = bj.MostrarEstado
+        Dim estadoold As flEstadoPaso = opcion.MostrarEstado
 
         ' Checked means Revisado and unchecked means Con_Defecto. The flow is recomputed only when
         ' the state actually changes.
         If CType(sender, System.Windows.Forms.CheckBox).Checked Then
-            bj.MostrarEstado = flEstadoPaso.Revisado
+            opcion.MostrarEstado = flEstadoPaso.Revisado
         Else
-            bj.MostrarEstado = flEstadoPaso.Con_Defecto
+            opcion.MostrarEstado = flEstadoPaso.Con_Defecto
         End If
 
-        If bj.MostrarEstado <> estadoold Then CalcularEstadoFlujo()
+        If opcion.MostrarEstado <> estadoold Then CalcularEstadoFlujo()
 
     End Sub
 
-    Public Sub CambiarEstadoPaso(ByVal a As acRevisionActividad, ByVal e As flEstadoPaso)
+    Public Sub CambiarEstadoPaso(ByVal actividad As acRevisionActividad, ByVal estado As flEstadoPaso)
 
         Dim dr As DataRow = Nothing
 
@@ -350,7 +350,7 @@ Partial Public NotInheritable Class ActivityReviewControl
 
         Dim segemp As String = StringDecoder.GetString(-943456311) & _workflowLine.IndiceProcesoLineaFlujoTrabajo & _
                                StringDecoder.GetString(-943669785) & 9 & _
-                               StringDecoder.GetString(-943664463) & CByte(a)
+                               StringDecoder.GetString(-943664463) & CByte(actividad)
 
         Using dt As DataTable = Connection.Consultar(segemp, StringDecoder.GetString(-943456894), False, True)
             ' With no row yet for this line and activity, a new one is added, given defaults, then
@@ -362,14 +362,14 @@ Partial Public NotInheritable Class ActivityReviewControl
                 Connection.ValoresPredeterminados(dt, dr)
                 dr.Item(StringDecoder.GetString(-943717296)) = _workflowLine.IndiceProcesoLineaFlujoTrabajo
                 dr.Item(StringDecoder.GetString(-943717029)) = dcTipoObjeto.Servicio_Reportado
-                dr.Item(StringDecoder.GetString(-943652484)) = a
+                dr.Item(StringDecoder.GetString(-943652484)) = actividad
             Else
                 dr = dt.Rows(0)
             End If
 
             ' Only these three activities write the text column. Other activities keep the value
             ' already stored.
-            Select Case a
+            Select Case actividad
                 Case acRevisionActividad.Servicio
                     With dr
                         .Item(StringDecoder.GetString(-943716409)) = Functions.FormatoValor(TitleTextBox, tvTipoCampo.Textbox, 0)
@@ -384,7 +384,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                     End With
             End Select
 
-            dr(StringDecoder.GetString(-943717850)) = e
+            dr(StringDecoder.GetString(-943717850)) = estado
             dr(StringDecoder.GetString(-943717558)) = LicenseManager.CurrentUser.ID
             dr(StringDecoder.GetString(-943703060)) = LicenseManager.CurrentUser.ID
             dr(StringDecoder.GetString(-943717442)) = On_s
@@ -403,18 +403,18 @@ Partial Public NotInheritable Class ActivityReviewControl
 
     Private Sub CalcularEstadoFlujo()
 
-        Dim bo As Boolean = False
+        Dim mostrarDeclinar As Boolean = False
 
-        ' When the flag for this review state is set, bo stays False and the decline buttons are
+        ' When the flag for this review state is set, mostrarDeclinar stays False and the decline buttons are
         ' hidden.
-        If Not _unused(ReviewState) Then
+        If Not _editingEnabled(ReviewState) Then
             Select Case _objectType
                 Case dcTipoObjeto.Servicio_Reportado
                     If ComputeStepState(ReviewState) = flEstadoPaso.Revisado Then
                         ' Refacturacion never shows the decline button for a reported service,
                         ' even when reviewed.
                         If ReviewState <> acRevisionActividad.Refacturacion Then
-                            bo = True
+                            mostrarDeclinar = True
                         End If
                     End If
 
@@ -425,21 +425,21 @@ Partial Public NotInheritable Class ActivityReviewControl
                         TaskList._buttons.Contains(StringDecoder.GetString(-943668181)) Then
                         If ComputeStepState(acRevisionActividad.Servicio) = flEstadoPaso.Revisado And _
                             ComputeStepState(acRevisionActividad.Refaccion) = flEstadoPaso.Revisado Then
-                            bo = True
+                            mostrarDeclinar = True
                         End If
                     ElseIf TaskList._buttons.Contains(StringDecoder.GetString(-943457242)) Then
                         If ComputeStepState(acRevisionActividad.Servicio) = flEstadoPaso.Revisado Then
-                            bo = True
+                            mostrarDeclinar = True
                         End If
                     ElseIf TaskList._buttons.Contains(StringDecoder.GetString(-943668181)) Then
                         If ComputeStepState(acRevisionActividad.Refaccion) = flEstadoPaso.Revisado Then
-                            bo = True
+                            mostrarDeclinar = True
                         End If
                     End If
 
                 Case dcTipoObjeto.Traslado
                     If ComputeStepState(acRevisionActividad.Refacturacion) = flEstadoPaso.Revisado Then
-                        bo = True
+                        mostrarDeclinar = True
                     End If
             End Select
         End If
@@ -450,17 +450,17 @@ Partial Public NotInheritable Class ActivityReviewControl
             Case dcTipoObjeto.Servicio_Reportado
                 Select Case ReviewState
                     Case acRevisionActividad.Servicio
-                        Functions.BotonVisible(MainToolbar, StringDecoder.GetString(-943457009), bo, False)
+                        Functions.BotonVisible(MainToolbar, StringDecoder.GetString(-943457009), mostrarDeclinar, False)
                     Case acRevisionActividad.Refaccion
-                        Functions.BotonVisible(DocumentationControl.BarraBotones, StringDecoder.GetString(-943457009), bo, False)
+                        Functions.BotonVisible(DocumentationControl.BarraBotones, StringDecoder.GetString(-943457009), mostrarDeclinar, False)
                 End Select
 
             Case dcTipoObjeto.Servicio
-                Functions.BotonVisible(MainToolbar, StringDecoder.GetString(-943457009), bo, False)
-                Functions.BotonVisible(DocumentationControl.BarraBotones, StringDecoder.GetString(-943457009), bo, False)
+                Functions.BotonVisible(MainToolbar, StringDecoder.GetString(-943457009), mostrarDeclinar, False)
+                Functions.BotonVisible(DocumentationControl.BarraBotones, StringDecoder.GetString(-943457009), mostrarDeclinar, False)
 
             Case dcTipoObjeto.Traslado
-                Functions.BotonVisible(FooterToolbar, StringDecoder.GetString(-943457009), bo, False)
+                Functions.BotonVisible(FooterToolbar, StringDecoder.GetString(-943457009), mostrarDeclinar, False)
 
         End Select
 

@@ -310,7 +310,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                         GetMainToolbar().Visible = False
                 End Select
 
-                _unused(ReviewState) = enabled
+                _editingEnabled(ReviewState) = enabled
                 AppGlobals.Functions.BotonVisible(GetMainToolbar(), StringDecoder.GetString(-943459631), enabled, False)
                 AppGlobals.Functions.BotonVisible(GetMainToolbar(), StringDecoder.GetString(-943459638), enabled, False)
                 AppGlobals.Functions.BotonVisible(GetMainToolbar(), StringDecoder.GetString(-943459591), enabled, False)
@@ -335,7 +335,7 @@ Partial Public NotInheritable Class ActivityReviewControl
             Case acRevisionActividad.ListaContactos
 
             Case acRevisionActividad.Correo
-                _unused(ReviewState) = enabled
+                _editingEnabled(ReviewState) = enabled
                 AppGlobals.Functions.BotonVisible(GetFooterToolbar(), StringDecoder.GetString(-943456980), Not enabled, False)
 
                 AppGlobals.Functions.BotonVisible(GetFooterToolbar(), StringDecoder.GetString(-943456930), enabled, False)

@@ -242,7 +242,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                     stepControl.LoadRecord(0)
                 End If
                 stepControl.Name = StringDecoder.GetString(-943692385) & CLng(row(StringDecoder.GetString(-943463163)))
-                stepControl.SetReadOnly(_unused(4))
+                stepControl.SetReadOnly(_editingEnabled(4))
                 stepControl.AddStateChangedHandler(AddressOf ApplyChildEditState)
                 stepControl.AddValidationFailedHandler(AddressOf NotifyDiagramControl)
                 stepControl.Dock = DockStyle.Fill

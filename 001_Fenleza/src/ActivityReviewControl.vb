@@ -5,7 +5,7 @@ Partial Public NotInheritable Class ActivityReviewControl
     'Requerido por el Diseñador de Windows Forms
     Private _components As System.ComponentModel.IContainer
 
-    Private _unused(5) As Boolean
+    Private _editingEnabled(5) As Boolean
     Dim _formatting As Boolean = False
     Private _isDirty As Boolean = False
     Private _isConfigured As Boolean = False

@@ -128,7 +128,7 @@ Partial Class DocumentEntryForm
         End Using
     End Sub
 
-    Private Sub ApplyPayment(ByVal eaa As Estructuras.dcTipoObjeto)
+    Private Sub ApplyPayment(ByVal tipoDocumento As Estructuras.dcTipoObjeto)
 
         ' 0 means the document has not been saved, so there is nothing to apply a payment to.
         If Indice = 0 Then Exit Sub
@@ -138,7 +138,7 @@ Partial Class DocumentEntryForm
 
         Using frmPago As New Fenleza.frm_dcPagoAplicar
             With frmPago
-                .Cargar(0, Empresa, CLng(eaa), Indice, 0, 0, dcTipoObjeto.Ninguno, LineaFlujoTrabajo)
+                .Cargar(0, Empresa, CLng(tipoDocumento), Indice, 0, 0, dcTipoObjeto.Ninguno, LineaFlujoTrabajo)
                 AppGlobals.Functions.CentrarForma(Me, frmPago)
                 .ShowInTaskbar = False
                 .Show(Me)
@@ -166,14 +166,14 @@ Partial Class DocumentEntryForm
 
     End Sub
 
-    Private Function UndoInboundLots(ByVal eab As Long) As Boolean
+    Private Function UndoInboundLots(ByVal idLinea As Long) As Boolean
         Dim dtEncabezado As DataTable
         Dim drEncabezado As DataRow
         Dim colDescargar As Collection
         Dim celInventario As celSerieLotePedimento
         Dim drCostoRetiros As DataRow
 
-        dtEncabezado = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943502860) & eab, True)
+        dtEncabezado = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943502860) & idLinea, True)
         Using dtEncabezado
             If dtEncabezado.Rows.Count = 0 Then Return False
 
@@ -282,7 +282,7 @@ Partial Class DocumentEntryForm
         ObtenerFichas().BotonModificando(1) = True
     End Sub
 
-    Private Sub LoadProductCost(ByVal ebo As celPartida)
+    Private Sub LoadProductCost(ByVal partida As celPartida)
 
         ' Reset first, so a product with no row or an unlisted product type leaves the rate at 0.
         InterestRate = 0
@@ -290,9 +290,9 @@ Partial Class DocumentEntryForm
         Dim drProducto As DataRow
 
 
-        Select Case ebo.TipoProducto
+        Select Case partida.TipoProducto
             Case dcTipoObjeto.Producto
-                dtProducto = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943502587) & ebo.IndiceProducto, True)
+                dtProducto = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943502587) & partida.IndiceProducto, True)
                 Using dtProducto
                     If dtProducto.Rows.Count > 0 Then
                         With dtProducto
@@ -304,7 +304,7 @@ Partial Class DocumentEntryForm
                 End Using
 
             Case dcTipoObjeto.Producto_Empresa
-                Dim dtProducto_Empresa As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943502534) & ebo.IndiceProducto & StringDecoder.GetString(-943666717) & dcTipoObjeto.Producto_Empresa & StringDecoder.GetString(-943682064) & Empresa, True)
+                Dim dtProducto_Empresa As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943502534) & partida.IndiceProducto & StringDecoder.GetString(-943666717) & dcTipoObjeto.Producto_Empresa & StringDecoder.GetString(-943682064) & Empresa, True)
                 Using dtProducto_Empresa
                     If dtProducto_Empresa.Rows.Count > 0 Then
                         Dim drProducto_Empresa As DataRow
@@ -322,16 +322,16 @@ Partial Class DocumentEntryForm
         SelectDateTime(CType(sender, Button))
     End Sub
 
-    Private Sub SelectDateTime(ByVal eca As Button)
+    Private Sub SelectDateTime(ByVal boton As Button)
         Dim strSeleccionado As String
         If GuardarVisible = False Then Exit Sub
         Using frm As New DrataLor.frmSeleccionarFechaHora
             With frm
                 AddHandler .Seleccionados, AddressOf Me.OnDateSelected
                 ' The button's Tag must convert to a date or CDate throws.
-                .Fecha = CDate(eca.Tag)
+                .Fecha = CDate(boton.Tag)
 
-                strSeleccionado = eca.Name
+                strSeleccionado = boton.Name
 
                 ' The button name chooses mode 5 or 6. A button with any other name opens the
                 ' picker without calling Cargar.
