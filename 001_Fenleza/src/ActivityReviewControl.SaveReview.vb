@@ -102,55 +102,55 @@ Partial Public NotInheritable Class ActivityReviewControl
         AppGlobals.Connection.Ejecutar("Call spIUFP_FlujoTrabajoTransaccion()", False)
     End Sub
 
-    Private Function ComputeStepState(ByVal a As acRevisionActividad) As flEstadoPaso
+    Private Function ComputeStepState(ByVal actividad As acRevisionActividad) As flEstadoPaso
         ' The result starts as Aceptado. Any counted item in Rechazado wins at once and stops the
         ' scan. Any other non-accepted state gives Abierto. For example, selected items Aceptado
         ' and Abierto give Abierto, while Aceptado and Rechazado give Rechazado.
-        Dim b As flEstadoPaso = flEstadoPaso.Aceptado
-        Dim c As Boolean = False
-        Select Case a
+        Dim estado As flEstadoPaso = flEstadoPaso.Aceptado
+        Dim contado As Boolean = False
+        Select Case actividad
             Case acRevisionActividad.JuntaPreviaPrincipal
                 For Each ajp As ActivityOption In _activityItems
                     ' Only selected meeting items take part in the result. Unselected ones are
                     ' ignored whatever their state.
-                    If ajp._isSelected Then c = True
+                    If ajp._isSelected Then contado = True
                     If ajp._isSelected Then
                         If ajp.MostrarEstado = flEstadoPaso.Rechazado Then
-                            b = flEstadoPaso.Rechazado
+                            estado = flEstadoPaso.Rechazado
                             Exit For
                         ElseIf ajp.MostrarEstado <> flEstadoPaso.Aceptado Then
-                            b = flEstadoPaso.Abierto
+                            estado = flEstadoPaso.Abierto
                         End If
                     End If
                 Next
             Case acRevisionActividad.Documentacion
                 If GetDocumentationControl().Documentos Is Nothing Then Exit Select
-                c = True
+                contado = True
                 For Each elemento As celDocumento In GetDocumentationControl().Documentos
                     If elemento.MostrarEstado = flEstadoPaso.Rechazado Then
-                        b = flEstadoPaso.Rechazado
+                        estado = flEstadoPaso.Rechazado
                         Exit For
                     ElseIf elemento.MostrarEstado <> flEstadoPaso.Aceptado Then
-                        b = flEstadoPaso.Abierto
+                        estado = flEstadoPaso.Abierto
                     End If
                 Next
             Case acRevisionActividad.Asamblea
-                b = flEstadoPaso.Aceptado
+                estado = flEstadoPaso.Aceptado
                 For Each ctl As DataEntryControl In GetToolPanel().Controls
                     If ctl.ValidateFields(True) Is Nothing Then
                     Else
-                        b = flEstadoPaso.Abierto
+                        estado = flEstadoPaso.Abierto
                     End If
                 Next
         End Select
         ' If no item was selected and no document list was found, nothing counted, and the step is
         ' treated as Aceptado.
-        If c = False Then b = flEstadoPaso.Aceptado
-        Return b
+        If contado = False Then estado = flEstadoPaso.Aceptado
+        Return estado
     End Function
 
-    Public Sub SelectTextOnEnter(ByVal a As Object, ByVal e As System.EventArgs)
-        Dim obb As TextBox = CType(a, TextBox)
+    Public Sub SelectTextOnEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim obb As TextBox = CType(sender, TextBox)
         ' A read-only box gets its caret at 0 with nothing selected. An editable box selects all
         ' its text, so typing replaces it.
         If obb.ReadOnly Then
@@ -160,8 +160,8 @@ Partial Public NotInheritable Class ActivityReviewControl
         End If
     End Sub
 
-    Public Sub ValidateField(ByVal a As Object, ByVal e As System.EventArgs)
-        Dim octl As Control = CType(a, Control)
+    Public Sub ValidateField(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim octl As Control = CType(sender, Control)
         Dim ocf As celCampo
         Dim ovc As ValidacionCampo
         If octl.Tag Is Nothing Then Exit Sub
@@ -179,8 +179,8 @@ Partial Public NotInheritable Class ActivityReviewControl
         End Try
     End Sub
 
-    Public Sub FormatTextField(ByVal a As Object, ByVal e As System.EventArgs)
-        Dim obb As TextBox = CType(a, TextBox)
+    Public Sub FormatTextField(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim obb As TextBox = CType(sender, TextBox)
         ' This guard stops re-entry from text changes made while FormatoTexto runs.
         If _formatting Then Exit Sub
         If obb.ReadOnly Then Exit Sub

@@ -300,7 +300,7 @@ Partial Friend NotInheritable Class AttachmentPanel
     ''' Splits the contact label the same way LoadEditor does and passes the entries to
     ''' PopulateItems for lookup.
     ''' </summary>
-    Private Sub ExtractEntries(ByVal a As Object, ByVal e As System.EventArgs)
+    Private Sub ExtractEntries(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.IsDisposed Then Exit Sub
         ' Stopping the timer first makes this run once for each time the timer is started.
         Me.GetRefreshTimer().Stop()
@@ -368,7 +368,7 @@ Partial Friend NotInheritable Class AttachmentPanel
     End Sub
 
 
-    Private Sub DoBackgroundWork(ByVal a As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles LoadWorker.DoWork
+    Private Sub DoBackgroundWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles LoadWorker.DoWork
         ' Runs on the worker thread. PopulateItems waits on FetchTask._status, not on this result.
         e.Result = Me.FetchTask.FetchItems()
     End Sub

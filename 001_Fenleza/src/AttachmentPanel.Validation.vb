@@ -3,11 +3,11 @@ Imports DrataLor.Estructuras
 Partial Friend NotInheritable Class AttachmentPanel
     Inherits System.Windows.Forms.UserControl
 
-    Private Sub OnToolbarClick(a As Object, e As System.EventArgs)
-        If TypeOf (a) Is System.Windows.Forms.ToolStripButton Then
+    Private Sub OnToolbarClick(sender As Object, e As System.EventArgs)
+        If TypeOf (sender) Is System.Windows.Forms.ToolStripButton Then
             ' Dispatch goes by control name, so renaming a toolbar button silently drops its
             ' action.
-            Select Case CType(a, System.Windows.Forms.ToolStripItem).Name
+            Select Case CType(sender, System.Windows.Forms.ToolStripItem).Name
                 Case "BotonNuevo"
                     If Not ResultViewStateEvent Is Nothing Then
                         ResultViewStateEvent(True)
@@ -40,8 +40,8 @@ Partial Friend NotInheritable Class AttachmentPanel
                     PrintDocument()
             End Select
         End If
-        If TypeOf (a) Is System.Windows.Forms.ToolStripMenuItem Then
-            With CType(a, System.Windows.Forms.ToolStripMenuItem)
+        If TypeOf (sender) Is System.Windows.Forms.ToolStripMenuItem Then
+            With CType(sender, System.Windows.Forms.ToolStripMenuItem)
                 ' Items named with "Guid" carry a parent id in Tag and a client index in the rest
                 ' of the name. All other items carry a folder id in Tag.
                 If Not .Name.Contains("Guid") Then
@@ -57,20 +57,20 @@ Partial Friend NotInheritable Class AttachmentPanel
             End With
         End If
     End Sub
-    Private Sub OpenDataForm(a As Long, e As Long)
-        Dim c As Fenleza.frmDatos = AppGlobals.OpenFormByName(StringDecoder.GetString(-943669383), a, e, 2, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+    Private Sub OpenDataForm(idRegistro As Long, idSubRegistro As Long)
+        Dim c As Fenleza.frmDatos = AppGlobals.OpenFormByName(StringDecoder.GetString(-943669383), idRegistro, idSubRegistro, 2, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
     Private Sub OpenLinkedDataForm()
         Dim c As Fenleza.frmDatos = AppGlobals.OpenFormByName(StringDecoder.GetString(-943663171), ParentId, OwnerId, 30, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
-    Private Sub OnBrowserNavigating(a As System.Object, e As System.Windows.Forms.WebBrowserNavigatingEventArgs) Handles WebBrowser1.Navigating
+    Private Sub OnBrowserNavigating(sender As System.Object, e As System.Windows.Forms.WebBrowserNavigatingEventArgs) Handles WebBrowser1.Navigating
         ' Navigation is allowed only when IsRenderingHtml was set just before it. The flag is
         ' cleared on every call, so one set lets exactly one navigation through, and any later
         ' one, such as a clicked link, is cancelled.
         If IsRenderingHtml = False Then e.Cancel = True
         IsRenderingHtml = False
     End Sub
-    Private Sub OnAutoSaveTick(a As System.Object, e As System.EventArgs) Handles tmr_aviso_pdf_correo.Tick
+    Private Sub OnAutoSaveTick(sender As System.Object, e As System.EventArgs) Handles tmr_aviso_pdf_correo.Tick
         ' Nothing is written while the application is stopped. The timer is left running in that
         ' case.
         If AppGlobals.Connection.GeneralAplicacionDetenida = True Then Exit Sub
@@ -88,15 +88,15 @@ Partial Friend NotInheritable Class AttachmentPanel
     Public Function ValidateInput() As Boolean
         ' Fails without a message when no folder has been picked from the menu.
         If SelectedFolderId = 0 Then Return False
-        Dim b() As String
+        Dim telefonos() As String
         ' In VB, And binds tighter than Or. An empty contact list therefore passes only when the
         ' "all" filter is checked and the search box holds text.
         If Me.ListaContactos.Items.Count = 0 And (Me.GetFilterAllRadio().Checked = True And Me.GetSearchBox().Text.Length = 0 Or Me.GetFilterAllRadio().Checked = False) Then
             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "ValidarTelefonos", 4, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
             Return False
         End If
-        Dim d As ValidacionCampo = New ValidacionCampo
-        Dim e As Integer, ItemLista As ListViewItem
+        Dim validacion As ValidacionCampo = New ValidacionCampo
+        Dim i As Integer, ItemLista As ListViewItem
         For Each Item As ListViewItem In Me.ListaContactos.Items
             ItemLista = Item
             Dim arrLista() As String = New String() {}
@@ -107,9 +107,9 @@ Partial Friend NotInheritable Class AttachmentPanel
             If arrLista.Length = 0 Then arrLista = New String() {ItemLista.SubItems(1).Text}
             For lvTel As Integer = 0 To arrLista.Length - 1
                 arrLista(lvTel) = arrLista(lvTel).Trim
-                d = AppGlobals.Connection.ValidarCampo(arrLista(lvTel), tvTipoCampo.Telefono_999_999_99_99)
-                If Not d.Valido Then
-                    MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), d.MensajeError), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
+                validacion = AppGlobals.Connection.ValidarCampo(arrLista(lvTel), tvTipoCampo.Telefono_999_999_99_99)
+                If Not validacion.Valido Then
+                    MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), validacion.MensajeError), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                     AppGlobals.Functions.DarFoco(Me.ListaContactos, False)
                     Return False
                 End If
@@ -122,20 +122,20 @@ Partial Friend NotInheritable Class AttachmentPanel
             ' Commas become semicolons before splitting, so comma-separated numbers are split and
             ' validated too.
             Me.GetSearchBox().Text = Me.GetSearchBox().Text.Replace(Chr(44), ";"c)
-            b = New String() {}
-            If Me.GetSearchBox().Text.Contains(StringDecoder.GetString(-943695554)) = True Then b = Split(Me.GetSearchBox().Text, StringDecoder.GetString(-943695554))
-            If Me.GetSearchBox().Text.Contains(StringDecoder.GetString(-943717017)) = True Then b = Split(Me.GetSearchBox().Text, StringDecoder.GetString(-943717017))
-            If b.Length = 0 Then b = New String() {Me.GetSearchBox().Text}
-            For e = 0 To b.Length - 1
-                b(e) = b(e).Trim
-                d = AppGlobals.Connection.ValidarCampo(b(e), tvTipoCampo.Telefono_999_999_99_99)
-                If Not d.Valido Then
-                    MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), d.MensajeError), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
+            telefonos = New String() {}
+            If Me.GetSearchBox().Text.Contains(StringDecoder.GetString(-943695554)) = True Then telefonos = Split(Me.GetSearchBox().Text, StringDecoder.GetString(-943695554))
+            If Me.GetSearchBox().Text.Contains(StringDecoder.GetString(-943717017)) = True Then telefonos = Split(Me.GetSearchBox().Text, StringDecoder.GetString(-943717017))
+            If telefonos.Length = 0 Then telefonos = New String() {Me.GetSearchBox().Text}
+            For i = 0 To telefonos.Length - 1
+                telefonos(i) = telefonos(i).Trim
+                validacion = AppGlobals.Connection.ValidarCampo(telefonos(i), tvTipoCampo.Telefono_999_999_99_99)
+                If Not validacion.Valido Then
+                    MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), validacion.MensajeError), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
                     AppGlobals.Functions.DarFoco(Me.GetSearchBox(), False)
                     Return False
                 End If
             Next
-            Me.GetSearchBox().Text = Join(b, StringDecoder.GetString(-943695554))
+            Me.GetSearchBox().Text = Join(telefonos, StringDecoder.GetString(-943695554))
         End If
 
 
@@ -148,27 +148,27 @@ Partial Friend NotInheritable Class AttachmentPanel
         End If
         Return True
     End Function
-    Private Function ValidateTextBox(a As System.Windows.Forms.TextBox, e As tvTipoCampo) As Boolean
+    Private Function ValidateTextBox(caja As System.Windows.Forms.TextBox, tipoCampo As tvTipoCampo) As Boolean
         ' The check runs on the untrimmed text. The empty-length test after trimming rejects input
         ' that is only whitespace.
-        Dim d As ValidacionCampo = AppGlobals.Connection.ValidarCampo((a.Text), e)
-        a.Text = a.Text.Trim
-        If Not d.Valido Then
-            MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), d.MensajeError), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
-            AppGlobals.Functions.DarFoco(a, True)
+        Dim validacion As ValidacionCampo = AppGlobals.Connection.ValidarCampo((caja.Text), tipoCampo)
+        caja.Text = caja.Text.Trim
+        If Not validacion.Valido Then
+            MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), validacion.MensajeError), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
+            AppGlobals.Functions.DarFoco(caja, True)
             Return False
         End If
-        If a.Text.Length = 0 Then
+        If caja.Text.Length = 0 Then
             MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), 2), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
-            AppGlobals.Functions.DarFoco(a, True)
+            AppGlobals.Functions.DarFoco(caja, True)
             Return False
 
         End If
         Return True
     End Function
 
-    Private Sub OnRadioCheckedChanged(a As Object, e As System.EventArgs) Handles FilterAllRadio.CheckedChanged, FilterActiveRadio.CheckedChanged, FilterInactiveRadio.CheckedChanged
-        With CType(a, System.Windows.Forms.RadioButton)
+    Private Sub OnRadioCheckedChanged(sender As Object, e As System.EventArgs) Handles FilterAllRadio.CheckedChanged, FilterActiveRadio.CheckedChanged, FilterInactiveRadio.CheckedChanged
+        With CType(sender, System.Windows.Forms.RadioButton)
             If .Checked = True Then
                 .ForeColor = Color.White
             Else
@@ -186,7 +186,7 @@ Partial Friend NotInheritable Class AttachmentPanel
         End If
         If Not Me.IdChangedCallbackEvent Is Nothing Then Me.IdChangedCallbackEvent(CLng(Me.TipoDireccion.Tag))
     End Sub
-    Private Sub OnActivated(a As System.Object, e As System.EventArgs)
+    Private Sub OnActivated(sender As System.Object, e As System.EventArgs)
         If Not Me.ResultViewStateEvent Is Nothing Then Me.ResultViewStateEvent(True)
     End Sub
     Private Sub UpdateControlVisibility()
@@ -199,22 +199,22 @@ Partial Friend NotInheritable Class AttachmentPanel
         Me.GetFooterPanel().Visible = Me.GetFilterAllRadio().Checked And IsLocked
         Me.DatosGestorClienteEtiqueta.Visible = ParentId > 0
     End Sub
-    Private Sub OpenSelector(a As String)
+    Private Sub OpenSelector(nombre As String)
         ' Selectors open only while IsLocked is True.
         If IsLocked = False Then Exit Sub
-        Dim d As New Collection
-        Dim c() As Long = New Long() {}
-        Select Case a
+        Dim valores As New Collection
+        Dim excluidos() As Long = New Long() {}
+        Select Case nombre
             Case "CampánaContacto"
                 ' A campaign can be picked only for a record that is not yet saved.
                 If _recordId > 0 Then Exit Sub
                 AppGlobals.General.SeleccionGeneral(AddressOf OnGeneralEnabledChanged, tsgTipoSeleccion.CampanaVendedor, 0, 0, CType(Me.TipoDireccion.Tag, Long), AddressOf ProcessCommand, True, 1, String.Empty, Nothing, 0, False, String.Empty, String.Empty, Me.FindForm, Nothing, False)
             Case "NuevoContacto"
                 If Me.GetFilterAllRadio().Checked Then
-                    Using b As New Fenleza.frm_crContactoSeleccion
-                        With b
+                    Using frmSeleccion As New Fenleza.frm_crContactoSeleccion
+                        With frmSeleccion
                             .Cargar(ParentId, ContainerType, _includeInactive)
-                            AppGlobals.Functions.CentrarForma(Me.FindForm, b)
+                            AppGlobals.Functions.CentrarForma(Me.FindForm, frmSeleccion)
                             ' The selector is shown modeless. The loop below blocks this method,
                             ' pumps messages while it is open, and sleeps between checks so it
                             ' does not spin. The host is disabled through Updater for that time.
@@ -235,38 +235,38 @@ Partial Friend NotInheritable Class AttachmentPanel
                 End If
                 ' For Long, comparing with Nothing means comparing with zero.
                 If CType(Me.TipoDireccion.Tag, Long) = Nothing Or Me.GetFilterAllRadio().Checked = True Or ClientIndex = Nothing Then Exit Sub
-                AppGlobals.Variables.MostrarContactosCliente(AppGlobals.Connection, d, ClientIndex, Me.SeleccionTipoCliente)
-                Dim e As Integer, f As Integer, g As Long
-                For e = 1 To d.Count
-                    For f = LBound(c) To UBound(c)
-                        g = c(f)
-                        If g = CType(d.Item(e), celValores).Indice Then
-                            d.Remove(e)
-                            e = e - 1
+                AppGlobals.Variables.MostrarContactosCliente(AppGlobals.Connection, valores, ClientIndex, Me.SeleccionTipoCliente)
+                Dim i As Integer, j As Integer, excluido As Long
+                For i = 1 To valores.Count
+                    For j = LBound(excluidos) To UBound(excluidos)
+                        excluido = excluidos(j)
+                        If excluido = CType(valores.Item(i), celValores).Indice Then
+                            valores.Remove(i)
+                            i = i - 1
                             Exit For
                         End If
                     Next
                 Next
-                AppGlobals.General.SeleccionGeneral(AddressOf OnGeneralEnabledChanged, tsgTipoSeleccion.DireccionesContacto, ParentId, 0, 0, AddressOf ProcessCommand, True, 2, String.Empty, d, 0, False, String.Empty, AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "ContactoNuevoAgregar", 1, String.Empty), Me.FindForm, c, False)
+                AppGlobals.General.SeleccionGeneral(AddressOf OnGeneralEnabledChanged, tsgTipoSeleccion.DireccionesContacto, ParentId, 0, 0, AddressOf ProcessCommand, True, 2, String.Empty, valores, 0, False, String.Empty, AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "ContactoNuevoAgregar", 1, String.Empty), Me.FindForm, excluidos, False)
             Case "Contacto"
                 ' Builds the five phone entries with ids 1 to 5 and texts from the language table.
                 For lvItem As Integer = 1 To 5
-                    d.Add(New celValores(lvItem, AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "ContactoTelefono", lvItem, String.Empty), String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))
+                    valores.Add(New celValores(lvItem, AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "ContactoTelefono", lvItem, String.Empty), String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))
                 Next
-                AppGlobals.General.SeleccionGeneral(AddressOf OnGeneralEnabledChanged, tsgTipoSeleccion.DireccionesContacto, ParentId, 0, 0, AddressOf ProcessCommand, True, 3, String.Empty, d, 0, False, String.Empty, Me.FindForm.Text, Me.FindForm, Nothing, False)
+                AppGlobals.General.SeleccionGeneral(AddressOf OnGeneralEnabledChanged, tsgTipoSeleccion.DireccionesContacto, ParentId, 0, 0, AddressOf ProcessCommand, True, 3, String.Empty, valores, 0, False, String.Empty, Me.FindForm.Text, Me.FindForm, Nothing, False)
         End Select
         ' Items are disposed and removed from the end, so the 1-based indices stay valid while the
         ' collection shrinks.
-        Do While d.Count > 0
-            CType(d.Item(d.Count), celValores).Dispose()
-            d.Remove(d.Count)
+        Do While valores.Count > 0
+            CType(valores.Item(valores.Count), celValores).Dispose()
+            valores.Remove(valores.Count)
         Loop
     End Sub
-    Private Sub OnGeneralEnabledChanged(a As Boolean)
-        If Not UpdaterEvent Is Nothing Then UpdaterEvent(a)
+    Private Sub OnGeneralEnabledChanged(habilitado As Boolean)
+        If Not UpdaterEvent Is Nothing Then UpdaterEvent(habilitado)
     End Sub
-    Private Sub FillSelectedItems(a As Collection)
-        For Each ItemContacto As celValores In a
+    Private Sub FillSelectedItems(seleccionados As Collection)
+        For Each ItemContacto As celValores In seleccionados
             ' Each contact adds one row for column 2 even when it is empty. Columns 3 and 4 add
             ' extra rows only when non-empty. All rows share the contact's Indice as Tag.
             Dim lvContacto As New ListViewItem With {.Tag = ItemContacto.Indice, .Text = ItemContacto.ColN(1)}

@@ -112,8 +112,8 @@ Partial Public Class EquipmentMonitorControl
     ''' <summary>
     ''' The Case values must match the item names used when the buttons were created.
     ''' </summary>
-    Private Sub ToolStripItem_Click(ByVal a As Object, ByVal e As EventArgs)
-        Select Case DirectCast(a, ToolStripItem).Name
+    Private Sub ToolStripItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Select Case DirectCast(sender, ToolStripItem).Name
             Case StringDecoder.GetString(-943684645)
                 ShowCaptureForm(False, Estructuras.dcTipoObjeto.No_Definido)
             Case StringDecoder.GetString(-943481311)
@@ -132,7 +132,7 @@ Partial Public Class EquipmentMonitorControl
 #End Region
 
 #Region "Eventos Controles"
-    Private Sub ResultsGrid_CellDoubleClick(ByVal a As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ResultsGrid.CellDoubleClick
+    Private Sub ResultsGrid_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ResultsGrid.CellDoubleClick
         ' RowIndex -1 is the column header.
         If e.RowIndex >= 0 Then
             If AppGlobals.Functions.ItemID(Me.ResultsGrid, StringDecoder.GetString(-943482779)) = 0 Then
@@ -143,7 +143,7 @@ Partial Public Class EquipmentMonitorControl
         End If
     End Sub
 
-    Private Sub ResultsGrid_KeyDown(ByVal a As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ResultsGrid.KeyDown
+    Private Sub ResultsGrid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ResultsGrid.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
                 Me.ShowCaptureForm(False, Estructuras.dcTipoObjeto.No_Definido)
@@ -152,7 +152,7 @@ Partial Public Class EquipmentMonitorControl
         End Select
     End Sub
 
-    Private Sub ResultsGrid_KeyPress(ByVal a As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ResultsGrid.KeyPress
+    Private Sub ResultsGrid_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ResultsGrid.KeyPress
         ' Only ASCII letters and digits go to the search box, for example "a" = 97 and "7" = 55.
         ' Accented letters and symbols stay with the grid.
         Dim yVal As Integer = Asc(e.KeyChar)
