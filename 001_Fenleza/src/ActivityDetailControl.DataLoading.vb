@@ -197,11 +197,11 @@ Partial Public NotInheritable Class ActivityDetailControl
 
     End Sub
 
-    Public Sub SetEditMode(ByVal b As Boolean)
+    Public Sub SetEditMode(ByVal editing As Boolean)
         ' Entering edit mode unlocks the window; leaving it locks it.
-        AppGlobals.Functions.BloquearVentana(Me, Not b)
+        AppGlobals.Functions.BloquearVentana(Me, Not editing)
 
-        If b = True Then
+        If editing = True Then
             ResetForm()
             Me.Padding = New Padding(0)
         Else
@@ -215,15 +215,15 @@ Partial Public NotInheritable Class ActivityDetailControl
 
         End If
 
-        GetPanelTop().Visible = b
-        GetToolStripMain().Visible = b
+        GetPanelTop().Visible = editing
+        GetToolStripMain().Visible = editing
 
-        GetFollowUpControl().Visible = (Not b)
-        AppGlobals.Functions.BotonVisible(GetToolStripMain(), StringDecoder.GetString(-943681577), b, False)
-        AppGlobals.Functions.BotonVisible(GetToolStripMain(), StringDecoder.GetString(-943441186), b, False)
-        AppGlobals.Functions.BotonVisible(GetToolStripMain(), StringDecoder.GetString(-943441202), b, False)
-        AppGlobals.Functions.BotonVisible(GetToolStripMain(), StringDecoder.GetString(-943441220), b, False)
-        _initialized = b
+        GetFollowUpControl().Visible = (Not editing)
+        AppGlobals.Functions.BotonVisible(GetToolStripMain(), StringDecoder.GetString(-943681577), editing, False)
+        AppGlobals.Functions.BotonVisible(GetToolStripMain(), StringDecoder.GetString(-943441186), editing, False)
+        AppGlobals.Functions.BotonVisible(GetToolStripMain(), StringDecoder.GetString(-943441202), editing, False)
+        AppGlobals.Functions.BotonVisible(GetToolStripMain(), StringDecoder.GetString(-943441220), editing, False)
+        _initialized = editing
 
         GetButtonPrimary().Visible = False
 

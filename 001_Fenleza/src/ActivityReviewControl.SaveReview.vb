@@ -303,13 +303,13 @@ Partial Public NotInheritable Class ActivityReviewControl
         End Select
     End Sub
 
-    Private Sub ResetDocumentState(ByVal a As Long, ByVal e As flEstadoPaso)
+    Private Sub ResetDocumentState(ByVal idDocumento As Long, ByVal estado As flEstadoPaso)
         ' Changes made before the control is configured are ignored.
         If _isConfigured = False Then Exit Sub
-        ' Only a reset to Pendiente removes the stored entry for document a. Every change then
+        ' Only a reset to Pendiente removes the stored entry for document idDocumento. Every change then
         ' reloads the activity.
-        If e = flEstadoPaso.Pendiente Then
-            AppGlobals.Connection.Ejecutar("Call spIUFP_EliminarFlujoTrabajoTransaccionDocumento(" & _workflowLine.IndiceProcesoLineaFlujoTrabajo & " And IndiceTipoDocumento=" & 2 & " And IndiceDocumento=" & a, False)
+        If estado = flEstadoPaso.Pendiente Then
+            AppGlobals.Connection.Ejecutar("Call spIUFP_EliminarFlujoTrabajoTransaccionDocumento(" & _workflowLine.IndiceProcesoLineaFlujoTrabajo & " And IndiceTipoDocumento=" & 2 & " And IndiceDocumento=" & idDocumento, False)
         End If
         Me.ResetRevision(True)
     End Sub
@@ -321,10 +321,10 @@ Partial Public NotInheritable Class ActivityReviewControl
         Return "'" & value.Replace("\", "\\").Replace("'", "''") & "'"
     End Function
 
-    Private Sub RaiseVisibilityChanged(ByVal a As Boolean)
+    Private Sub RaiseVisibilityChanged(ByVal valor As Boolean)
         ' The callback is copied to a local before the null check so that it cannot be cleared
         ' between the check and the call.
         Dim closed As ClosedHandler = DataLoadedEvent
-        If closed IsNot Nothing Then closed.Invoke(a)
+        If closed IsNot Nothing Then closed.Invoke(valor)
     End Sub
 End Class

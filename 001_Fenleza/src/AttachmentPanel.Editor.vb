@@ -332,10 +332,10 @@ Partial Friend NotInheritable Class AttachmentPanel
     ''' Waits for the background lookup while pumping messages, so the UI keeps responding and other
     ''' events can run during the wait. The loop also ends if the panel is disposed.
     ''' </summary>
-    Private Sub PopulateItems(ByVal a As String())
+    Private Sub PopulateItems(ByVal claves As String())
         ' FetchTask must be assigned before RunWorkerAsync, because DoBackgroundWork reads the
         ' field rather than the worker argument.
-        Me.FetchTask = New LookupFetcher(a)
+        Me.FetchTask = New LookupFetcher(claves)
         Me.GetLoadWorker().RunWorkerAsync(Me.FetchTask)
         While Me.FetchTask._status = 0 And Not Me.IsDisposed
             Application.DoEvents()
@@ -352,14 +352,14 @@ Partial Friend NotInheritable Class AttachmentPanel
                 AppGlobals.AddToolStripButton(String.Empty, tsOpcion, StringDecoder.GetString(-943437380), 14, StringDecoder.GetString(-943663214), String.Empty, 0, AddressOf Me.OnToolbarClick, String.Empty, 2)
                 Me.SetOptionsToolStrip(tsOpcion)
                 For Each rc As Object In Me.FetchTask._items
-                    Dim c As LookupEntry = rc
+                    Dim entrada As LookupEntry = rc
                     tsOpcion = Me.GetOptionsToolStrip()
                     ' Each button is named from the prefix plus _parentId and placed under the
                     ' parent button added above. Find then locates it by that name, searching
                     ' nested items too, to store _objectId in its Tag.
-                    AppGlobals.AddToolStripButton(String.Empty, tsOpcion, StringDecoder.GetString(-943663214) & c._parentId, 0, String.Empty, c._objectName, 0, AddressOf Me.OnToolbarClick, StringDecoder.GetString(-943437380), 3)
+                    AppGlobals.AddToolStripButton(String.Empty, tsOpcion, StringDecoder.GetString(-943663214) & entrada._parentId, 0, String.Empty, entrada._objectName, 0, AddressOf Me.OnToolbarClick, StringDecoder.GetString(-943437380), 3)
                     Me.SetOptionsToolStrip(tsOpcion)
-                    Me.GetOptionsToolStrip().Items.Find(StringDecoder.GetString(-943663214) & c._parentId, True)(0).Tag = c._objectId
+                    Me.GetOptionsToolStrip().Items.Find(StringDecoder.GetString(-943663214) & entrada._parentId, True)(0).Tag = entrada._objectId
                 Next
             End If
         End If

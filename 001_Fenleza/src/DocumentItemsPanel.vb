@@ -318,10 +318,10 @@ Public NotInheritable Class DocumentItemsPanel
     ''' Only the new, open and delete buttons are toggled. Buttons that were never added are not
     ''' affected.
     ''' </summary>
-    Public Sub SetButtonsVisible(b As Boolean)
-        AppGlobals.Functions.BotonVisible(tsLista, StringDecoder.GetString(-943642693), b, False)
-        AppGlobals.Functions.BotonVisible(tsLista, StringDecoder.GetString(-943684645), b, False)
-        AppGlobals.Functions.BotonVisible(tsLista, StringDecoder.GetString(-943684690), b, False)
+    Public Sub SetButtonsVisible(visible As Boolean)
+        AppGlobals.Functions.BotonVisible(tsLista, StringDecoder.GetString(-943642693), visible, False)
+        AppGlobals.Functions.BotonVisible(tsLista, StringDecoder.GetString(-943684645), visible, False)
+        AppGlobals.Functions.BotonVisible(tsLista, StringDecoder.GetString(-943684690), visible, False)
     End Sub
 
     Private Sub eliminar_objeto()

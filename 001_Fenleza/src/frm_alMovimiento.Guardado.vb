@@ -372,11 +372,11 @@ Partial Public Class frm_alMovimiento
     End Sub
 
     '------------------------------------------------------------------------------------
-    Private Sub HandleButtonClick(ByVal a As Object, ByVal e As Boolean)
+    Private Sub HandleButtonClick(ByVal sender As Object, ByVal valor As Boolean)
         '----------------------------------------------------------------------------------------
         ObtenerFichas().BotonModificando(1) = True
         '----------------------------------------------------------------------------------------
-        Dim m_Objeto As String = CType(a, Control).Name
+        Dim m_Objeto As String = CType(sender, Control).Name
         Select Case m_Objeto
             Case "stbConcepto"
                 ActualizarBotones()
