@@ -1,7 +1,7 @@
 Partial Public NotInheritable Class ActivityDetailControl
     Inherits UserControl
 
-    Public Delegate Sub FifthEventHandler(ByRef Cancelar As Boolean)
+    Public Delegate Sub SaveValidatingHandler(ByRef Cancelar As Boolean)
     Public Delegate Sub BoolValueHandler(MostrarVistaPrevia As Boolean)
     Public Delegate Sub BoolStateHandler(estado As Boolean)
     Public Delegate Sub IdAssignedCallback(ByRef id As Long, valor As Long)

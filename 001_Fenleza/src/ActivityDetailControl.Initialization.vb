@@ -28,7 +28,7 @@ Partial Public NotInheritable Class ActivityDetailControl
     Public Event ActivityProvider As ActivitySource
     Public Event DateRequester As DateHandler
     Public Event BusyCallback As BoolValueHandler
-    Public Event FifthEvent As FifthEventHandler
+    Public Event SaveValidating As SaveValidatingHandler
     Public Event IdCallback As IdAssignedCallback
     Public Event OptionsProvider As OptionSource
 

@@ -215,7 +215,7 @@ Partial Public NotInheritable Class ActivityDetailControl
         If Not vcr.Valido Then : MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), CInt(vcr.MensajeError)), MsgBoxStyle.Information, StringDecoder.GetString(-943712925)) : AppGlobals.Functions.DarFoco(vcr.Objeto, True) : Return False : End If
         Dim cancel As Boolean
         cancel = False
-        If FifthEventEvent IsNot Nothing Then FifthEventEvent.Invoke(cancel)
+        If SaveValidatingEvent IsNot Nothing Then SaveValidatingEvent.Invoke(cancel)
         ' Exit Function here returns False, because no value was assigned, so a cancelling handler
         ' stops the save without a message.
         If cancel Then Exit Function

@@ -128,7 +128,7 @@ Partial Public NotInheritable Class ActivityDetailControl
     Private _activityProvider As ActivitySource
     Private _dateRequester As DateHandler
     Private _busyCallback As BoolValueHandler
-    Private _fifthEvent As FifthEventHandler
+    Private _saveValidating As SaveValidatingHandler
     Private _idCallback As IdAssignedCallback
     Private _optionsProvider As OptionSource
 

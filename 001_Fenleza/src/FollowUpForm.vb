@@ -339,7 +339,7 @@ Partial Friend NotInheritable Class FollowUpForm
     ''' <summary>
     ''' Cancels the control's action when the user answers No or is a read-only consultant.
     ''' </summary>
-    Private Sub ComprobarCambiosPendientes(ByRef Cancelado As Boolean) Handles FollowUpControl.FifthEvent
+    Private Sub ComprobarCambiosPendientes(ByRef Cancelado As Boolean) Handles FollowUpControl.SaveValidating
         If Not Me.ComprobarPasoGuardar(1) Then
             Cancelado = True
         End If
