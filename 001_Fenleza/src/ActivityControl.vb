@@ -60,12 +60,12 @@ Public NotInheritable Class ActivityControl
     ''' </summary>
     Private Sub FillResults(ByRef byRes() As Byte)
         Select Case _activityType
-            Case 6, 19, 21, 24, 26, 27, 28, 29
+            Case acTipoActividad.Notas, acTipoActividad.CancelacionDocumento, acTipoActividad.MensajeCorreoManual, acTipoActividad.PosponerActividad, acTipoActividad.Reprogramacion, acTipoActividad.DespachadoOrdenEmbarque, acTipoActividad.DespachadoOrdenTrabajo, acTipoActividad.DespachadoTicketAtencion
                 byRes(0) = 1
-            Case 1, 3, 4, 8, 18, 22, 25
+            Case acTipoActividad.Seguimiento, acTipoActividad.Aviso, acTipoActividad.Autorizacion, acTipoActividad.AdquirirDocumentos, acTipoActividad.AutorizarPrecio, acTipoActividad.ImpresionDocumento, acTipoActividad.Visita
                 byRes(1) = 1
 
-            Case 5, 20
+            Case acTipoActividad.Mensaje, acTipoActividad.TipVenta
                 byRes(0) = 1
                 byRes(1) = 1
         End Select
@@ -129,7 +129,7 @@ Public NotInheritable Class ActivityControl
                 by = 1
                 Select Case _activityType
 
-                    Case 4
+                    Case acTipoActividad.Autorizacion
                         ' Type 4 opens only when at least one workflow line names this activity as
                         ' its previous line.
                         dt = AppGlobals.Connection.Consultar("SELECT COUNT(1) FROM tblLineaFlujoTrabajo WHERE IndiceLineaFlujoTrabajoAnterior=" & ActivityId & " AND EmpresaFlujo=" & _parentForm.EmpresaFlujo, True)
@@ -142,7 +142,7 @@ Public NotInheritable Class ActivityControl
                         End Try
 
                     ' These types never open on double-click.
-                    Case 19, 24, 27, 28, 29
+                    Case acTipoActividad.CancelacionDocumento, acTipoActividad.PosponerActividad, acTipoActividad.DespachadoOrdenEmbarque, acTipoActividad.DespachadoOrdenTrabajo, acTipoActividad.DespachadoTicketAtencion
                         by = 0
 
                     Case Else

@@ -54,9 +54,9 @@ Partial Public NotInheritable Class ColumnSetupControl
             ' listed here leaves _filterType at its previous value.
             Case dcTipoObjeto.Ubicacion
                 Select Case _documentType
-                    Case 201, 202, 204, 205, 208, 209, 210, 211, 214, 219, 220
+                    Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura, dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DocumentoCargoCliente, dcTipoObjeto.DocumentoAbonoCliente, dcTipoObjeto.OrdenEmbarque, dcTipoObjeto.PresupuestoDocumento, dcTipoObjeto.Entrega, dcTipoObjeto.DevolucionProductoIncluido, dcTipoObjeto.AnticipoCliente
                         _filterType = dcTipoObjeto.Ficha
-                    Case 301, 303, 304, 306, 307
+                    Case dcTipoObjeto.OrdenCompra, dcTipoObjeto.Compra, dcTipoObjeto.DevolucionProveedor, dcTipoObjeto.DocumentoCargoProveedor, dcTipoObjeto.DocumentoAbonoProveedor
                         _filterType = dcTipoObjeto.Archivo
                 End Select
         End Select

@@ -665,7 +665,7 @@ Public NotInheritable Class ContactEditor
                 Dim tipoControl As tvTipoCampo = DirectCast(nDrTabla(Tablas.TiposContacto.CampoTipoCampo & CStr(Indice)), tvTipoCampo)
                 ' A slot of type 0 is hidden. With Dock Top, each BringToFront docks the panel
                 ' below those already placed, so visible slots stack in order 1 to 6.
-                If tipoControl = 0 Then
+                If tipoControl = tvTipoCampo.CampoSistema Then
                     pnlCampo.Hide()
 
                 Else

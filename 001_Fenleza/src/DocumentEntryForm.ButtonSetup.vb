@@ -27,7 +27,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 EstablecerFichas(fchRegistro)
                 Me.AgregarMenuConfig(StringDecoder.GetString(-943674868), 1)
                 Select Case _objectType
-                    Case 201, 202, 204
+                    Case Estructuras.dcTipoObjeto.Cotizacion, Estructuras.dcTipoObjeto.Pedido, Estructuras.dcTipoObjeto.Factura
                         fchRegistro = ObtenerFichas()
                         AppGlobals.AddToolStripButtonFor(Me.Nombre, fchRegistro, StringDecoder.GetString(-943715930), 3, StringDecoder.GetString(-943674868), String.Empty, 3, Nothing, Nothing, 1)
                         EstablecerFichas(fchRegistro)
@@ -37,7 +37,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 If Me.Nuevo Then
                 Else
                     Select Case _objectType
-                        Case 204, 205
+                        Case Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.DevolucionCliente
                             fchRegistro = ObtenerFichas()
                             AppGlobals.AddToolStripButtonFor(Me.Nombre, fchRegistro, StringDecoder.GetString(-943604721), 4, StringDecoder.GetString(-943674868), String.Empty, 4, Nothing, Nothing, 1)
                             EstablecerFichas(fchRegistro)
@@ -73,11 +73,11 @@ Partial Friend NotInheritable Class DocumentEntryForm
             ' object 209 with concept kind 3, type 214 uses 214, and type 204 passes 204 as the
             ' last argument. All other types use 208 with 0.
             Select Case _objectType
-                Case 205, 219
+                Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                     GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.DocumentoAbonoCliente, 0, Estructuras.dcTipoConcepto.Devolucion, CType(0, Estructuras.dcTipoObjeto))
-                Case 214
+                Case Estructuras.dcTipoObjeto.Entrega
                     GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.Entrega, 0, Estructuras.dcTipoConcepto.Aplicacion, CType(0, Estructuras.dcTipoObjeto))
-                Case 204
+                Case Estructuras.dcTipoObjeto.Factura
                     GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.DocumentoCargoCliente, 0, Estructuras.dcTipoConcepto.Aplicacion, Estructuras.dcTipoObjeto.Factura)
                 Case Else
                     GetDocumentConceptControl().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, Estructuras.dcTipoObjeto.DocumentoCargoCliente, 0, Estructuras.dcTipoConcepto.Aplicacion, CType(0, Estructuras.dcTipoObjeto))
@@ -98,25 +98,25 @@ Partial Friend NotInheritable Class DocumentEntryForm
             ' 214, keep False. The flag is passed to BuildToolbar below.
             Dim Devolucion As Boolean = False
             Select Case _objectType
-                Case 211
+                Case Estructuras.dcTipoObjeto.PresupuestoDocumento
                     If LicenseManager.HasPermission(StringDecoder.GetString(-943513152), Empresa) Then Devolucion = True
-                Case 201
+                Case Estructuras.dcTipoObjeto.Cotizacion
                     If LicenseManager.HasPermission(StringDecoder.GetString(-943513108), Empresa) Then Devolucion = True
-                Case 202
+                Case Estructuras.dcTipoObjeto.Pedido
                     If LicenseManager.HasPermission(StringDecoder.GetString(-943513592), Empresa) Then Devolucion = True
-                Case 203
+                Case Estructuras.dcTipoObjeto.Remision
                     If LicenseManager.HasPermission(StringDecoder.GetString(-943513583), Empresa) Then Devolucion = True
-                Case 204
+                Case Estructuras.dcTipoObjeto.Factura
                     If LicenseManager.HasPermission(StringDecoder.GetString(-943513541), Empresa) Then Devolucion = True
-                Case 210
+                Case Estructuras.dcTipoObjeto.OrdenEmbarque
                     If LicenseManager.HasPermission(StringDecoder.GetString(-943513533), Empresa) Then Devolucion = True
-                Case 205, 219
+                Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                     If LicenseManager.HasPermission(StringDecoder.GetString(-943513504), Empresa) Then Devolucion = True
             End Select
             'Si tiene forma de pago
             Dim FormasPago As Boolean = False
             Select Case _objectType
-                Case 204, 205
+                Case Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.DevolucionCliente
                     If LicenseManager.HasPermission(StringDecoder.GetString(-943590378), Empresa) Then FormasPago = True
             End Select
             'Carga de opciones de configuracion
@@ -125,7 +125,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
             SetToolBar(Barra)
             ' Type 201 gets two buttons. The first depends on a permission and the second is
             ' always added.
-            If _objectType = 201 Then
+            If _objectType = Estructuras.dcTipoObjeto.Cotizacion Then
                 If LicenseManager.HasPermission(StringDecoder.GetString(-943643334), Empresa) Then
                     Barra = GetToolBar()
                     AppGlobals.AddToolStripButton(Me.Nombre, Barra, StringDecoder.GetString(-943661133), 17, StringDecoder.GetString(-943661118), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
@@ -136,7 +136,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 SetToolBar(Barra)
             End If
             'Info de Impuestos actual
-            If _objectType = 202 Or _objectType = 203 Then
+            If _objectType = Estructuras.dcTipoObjeto.Pedido Or _objectType = Estructuras.dcTipoObjeto.Remision Then
                 If LicenseManager.HasPermission(StringDecoder.GetString(-943513467), Empresa) Then
                     Barra = GetToolBar()
                     AppGlobals.AddToolStripButton(Me.Nombre, Barra, StringDecoder.GetString(-943620107), 8, StringDecoder.GetString(-943661118), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
@@ -149,7 +149,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 End If
                 AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943513420), False, True)
             End If
-            If _objectType = 204 Then
+            If _objectType = Estructuras.dcTipoObjeto.Factura Then
                 If LicenseManager.HasPermission(StringDecoder.GetString(-943513432), Empresa) Then
                     Barra = GetToolBar()
                     AppGlobals.AddToolStripButton(Me.Nombre, Barra, StringDecoder.GetString(-943620569), 11, StringDecoder.GetString(-943661118), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
@@ -159,14 +159,14 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 AppGlobals.AddToolStripButton(Me.Nombre, Barra, StringDecoder.GetString(-943604574), 5, StringDecoder.GetString(-943604574), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                 SetToolBar(Barra)
             End If
-            If _objectType = 205 Then
+            If _objectType = Estructuras.dcTipoObjeto.DevolucionCliente Then
                 If LicenseManager.HasPermission(StringDecoder.GetString(-943596946), Empresa) Then
                     Barra = GetToolBar()
                     AppGlobals.AddToolStripButton(Me.Nombre, Barra, StringDecoder.GetString(-943604592), 28, StringDecoder.GetString(-943604574), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
                     SetToolBar(Barra)
                 End If
             End If
-            If _objectType = 210 Then
+            If _objectType = Estructuras.dcTipoObjeto.OrdenEmbarque Then
                 If LicenseManager.HasPermission(StringDecoder.GetString(-943513378), Empresa) Then
                     Barra = GetToolBar()
                     AppGlobals.AddToolStripButton(Me.Nombre, Barra, StringDecoder.GetString(-943620522), 12, StringDecoder.GetString(-943661118), String.Empty, 0, AddressOf BarraBotonClick, String.Empty, 1)
@@ -174,7 +174,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 End If
             End If
             'Separador contextual Operaciones Entidades
-            If _objectType <> 201 Then
+            If _objectType <> Estructuras.dcTipoObjeto.Cotizacion Then
                 Barra = GetToolBar()
                 AppGlobals.AddToolStripSeparator(Barra, StringDecoder.GetString(-943663200), String.Empty)
                 SetToolBar(Barra)
@@ -213,13 +213,13 @@ Partial Friend NotInheritable Class DocumentEntryForm
             End If
             'Cabecera condicionada
             Select Case _objectType
-                Case 205, 219 'Albaranes
+                Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.DevolucionProductoIncluido 'Albaranes
                     GetActionPanel().Visible = True
                     GetActionPanel().Tag = 1
                     GetVisibilityPanel().Visible = False
                     PaymentFormChanged = False
                     GetPanel04().Visible = False
-                Case 204 'Estimacion
+                Case Estructuras.dcTipoObjeto.Factura 'Estimacion
                     GetActionPanel().Visible = True
                     GetActionPanel().Tag = 1
                 Case Else
@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
             End Select
             ' Only type 210 shows the contact, Panel08 and filter panels. Other types leave them
             ' as they were.
-            If _objectType = 210 Then
+            If _objectType = Estructuras.dcTipoObjeto.OrdenEmbarque Then
                 GetContactPanel().Show()
                 GetPanel08().Show()
                 GetFilterPanel().Show()
@@ -239,7 +239,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
             ' Types 201, 202 and 210 get their own separator and a button that has no group
             ' argument.
             Select Case _objectType
-                Case 201, 202, 210
+                Case Estructuras.dcTipoObjeto.Cotizacion, Estructuras.dcTipoObjeto.Pedido, Estructuras.dcTipoObjeto.OrdenEmbarque
                     Barra = GetToolBar()
                     AppGlobals.AddToolStripSeparator(Barra, StringDecoder.GetString(-943513371), String.Empty)
                     SetToolBar(Barra)
@@ -253,11 +253,11 @@ Partial Friend NotInheritable Class DocumentEntryForm
             'Asistentes
             Dim CreaAsistenteValor As Boolean = False
             Select Case _objectType
-                Case 202
+                Case Estructuras.dcTipoObjeto.Pedido
                     ' The wizard flag is set only for 202 and 204. For every other type it stays
                     ' False.
                     CreaAsistenteValor = LicenseManager.HasPermission(StringDecoder.GetString(-943512823), Empresa)
-                Case 204
+                Case Estructuras.dcTipoObjeto.Factura
                     CreaAsistenteValor = LicenseManager.HasPermission(StringDecoder.GetString(-943512790), Empresa)
             End Select
             ' BuildToolbar receives the Devolucion, FormasPago and CreaAsistenteValor flags
@@ -276,16 +276,16 @@ Partial Friend NotInheritable Class DocumentEntryForm
             Select Case _objectType
                 ' _flagThree is assigned only for 210, 205 and 219. Other types keep the value it
                 ' already had. MostrarPosponer is called only for 210.
-                Case 210
+                Case Estructuras.dcTipoObjeto.OrdenEmbarque
                     _flagThree = LicenseManager.HasPermission(StringDecoder.GetString(-943512754), Empresa)
                     MostrarPosponer(GetToolBar())
-                Case 219, 205
+                Case Estructuras.dcTipoObjeto.DevolucionProductoIncluido, Estructuras.dcTipoObjeto.DevolucionCliente
                     _flagThree = LicenseManager.HasPermission(StringDecoder.GetString(-943512722), Empresa)
             End Select
             ' The series object-type panel is shown for 201, 202, 204 and 205 and hidden for all
             ' others.
             Select Case _objectType
-                Case 201, 202, 204, 205
+                Case Estructuras.dcTipoObjeto.Cotizacion, Estructuras.dcTipoObjeto.Pedido, Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.DevolucionCliente
                     GetPanel17().Visible = True 'Tipo objeto Serie
                 Case Else
                     GetPanel17().Visible = False 'Tipo objeto Serie
@@ -297,7 +297,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
             _isReady = (LicenseManager.HasPermission(StringDecoder.GetString(-943508630), Empresa) Or LicenseManager.HasPermission(StringDecoder.GetString(-943508596), Empresa) Or LicenseManager.HasPermission(StringDecoder.GetString(-943508544), Empresa)) And LicenseManager.MaxWorkGroups > 14
             'Gestionamos la barra de herramientas especial para pagos
             If AppGlobals.Connection.SerieEspecial Then
-                If _objectType = 210 Then
+                If _objectType = Estructuras.dcTipoObjeto.OrdenEmbarque Then
                     If LicenseManager.HasPermission(StringDecoder.GetString(-943513378), Empresa) Then
                         Barra = GetToolBar()
                         AppGlobals.AddToolStripSeparator(Barra, StringDecoder.GetString(-943512702), StringDecoder.GetString(-943681953))
@@ -332,7 +332,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             .Dibujar = False
                             .AgregarColumna(StringDecoder.GetString(-943692747), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 1, String.Empty), 150, CType(2, objCaptura.Captura.celTipoCampo), CType(3, objCaptura.Captura.celEditable), 50, HorizontalAlignment.Left, CType(1, objCaptura.Captura.celOpcional), 0)
                             Select Case _objectType
-                                Case 201, 202, 204
+                                Case Estructuras.dcTipoObjeto.Cotizacion, Estructuras.dcTipoObjeto.Pedido, Estructuras.dcTipoObjeto.Factura
                                     .AgregarColumna(StringDecoder.GetString(-943512682), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 24, String.Empty), 0, CType(2, objCaptura.Captura.celTipoCampo), CType(4, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Left, CType(0, objCaptura.Captura.celOpcional), 0) 'Tallaje
                             End Select
                             .AgregarColumna(StringDecoder.GetString(-943661157), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 2, String.Empty), 200, CType(2, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Left, CType(1, objCaptura.Captura.celOpcional), 0) 'Producto Nombre
@@ -340,14 +340,14 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             .AgregarColumna(StringDecoder.GetString(-943661138), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 12, String.Empty), 80, CType(2, objCaptura.Captura.celTipoCampo), CType(3, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Center, CType(1, objCaptura.Captura.celOpcional), 0)
                             .AgregarColumna(StringDecoder.GetString(-943654078), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 15, String.Empty), 0, CType(2, objCaptura.Captura.celTipoCampo), CType(4, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Left, CType(0, objCaptura.Captura.celOpcional), 0) 'Orden Linea
                             Select Case _objectType
-                                Case 202, 203, 204, 205, 210, 219
+                                Case Estructuras.dcTipoObjeto.Pedido, Estructuras.dcTipoObjeto.Remision, Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.OrdenEmbarque, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                                     .AgregarColumna(StringDecoder.GetString(-943669230), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 7, String.Empty), 80, CType(2, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Center, CType(1, objCaptura.Captura.celOpcional), 0) 'Requiere Serie
-                                Case 201
+                                Case Estructuras.dcTipoObjeto.Cotizacion
                                     If LicenseManager.HasPermission(StringDecoder.GetString(-943598997), Empresa) Then
                                         .AgregarColumna(StringDecoder.GetString(-943669230), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 7, String.Empty), 80, CType(2, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Center, CType(1, objCaptura.Captura.celOpcional), 0) 'Requiere Serie
                                     End If
                             End Select
-                            If Not _objectType = 201 Then
+                            If Not _objectType = Estructuras.dcTipoObjeto.Cotizacion Then
                                 .AgregarColumna(StringDecoder.GetString(-943678879), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 18, String.Empty), 80, CType(6, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, CType(1, objCaptura.Captura.celOpcional), 0) 'Cantidad Pendiente
                             End If
                             ' Column positions are not fixed across document types. Type 201 has
@@ -355,11 +355,11 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             ' permission. Types 201, 202 and 204 add Tallaje ahead of Producto
                             ' Nombre.
                             .AgregarColumna(StringDecoder.GetString(-943707827), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 3, String.Empty), 80, CType(6, objCaptura.Captura.celTipoCampo), CType(2, objCaptura.Captura.celEditable), _datosEmpresa.DecimalCantidades, HorizontalAlignment.Right, CType(3, objCaptura.Captura.celOpcional), 0) 'Cantidad
-                            If Not _objectType = 201 Then
+                            If Not _objectType = Estructuras.dcTipoObjeto.Cotizacion Then
                                 .AgregarColumna(StringDecoder.GetString(-943692287), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 17, String.Empty), 32, CType(2, objCaptura.Captura.celTipoCampo), CType(4, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Left, CType(0, objCaptura.Captura.celOpcional), 0) 'Un
                             End If
                             Select Case _objectType
-                                Case 205, 219 'Presupuesto
+                                Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.DevolucionProductoIncluido 'Presupuesto
                                     .AgregarColumna(StringDecoder.GetString(-943681066), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 9, String.Empty), 100, CType(6, objCaptura.Captura.celTipoCampo), CType(2, objCaptura.Captura.celEditable), 6, HorizontalAlignment.Right, CType(0, objCaptura.Captura.celOpcional), 0) 'Precio dia
                                     .AgregarColumna(StringDecoder.GetString(-943655350), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 4, String.Empty), 100, CType(6, objCaptura.Captura.celTipoCampo), CType(2, objCaptura.Captura.celEditable), 6, HorizontalAlignment.Right, CType(0, objCaptura.Captura.celOpcional), 0) 'Precio Total
                                 Case Else
@@ -375,7 +375,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             '-------
                             .AgregarColumna(StringDecoder.GetString(-943706520), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 6, String.Empty), 100, CType(6, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), _datosEmpresa.DecimalImportesVenta, HorizontalAlignment.Right, CType(1, objCaptura.Captura.celOpcional), 0) 'Total Precio-Venta
                             Select Case _objectType
-                                Case 202, 204, 205, 210, 219
+                                Case Estructuras.dcTipoObjeto.Pedido, Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.OrdenEmbarque, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                                     GetCapturaControl().AgregarColumna(StringDecoder.GetString(-943512647), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 20, String.Empty), 200, CType(2, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Left, CType(1, objCaptura.Captura.celOpcional), 0) 'Serie Informacion
                                     GetCapturaControl().AgregarColumna(StringDecoder.GetString(-943692250), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 21, String.Empty), 180, CType(2, objCaptura.Captura.celTipoCampo), CType(0, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Left, CType(1, objCaptura.Captura.celOpcional), 0) 'Serie Empresa
                                     GetCapturaControl().AgregarColumna(StringDecoder.GetString(-943640565), AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943661261), 22, String.Empty), 100, CType(2, objCaptura.Captura.celTipoCampo), CType(3, objCaptura.Captura.celEditable), 0, HorizontalAlignment.Left, CType(1, objCaptura.Captura.celOpcional), 0) 'Serie Proveedor
@@ -385,7 +385,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             End Select
                             '-------
                             If AppGlobals.Connection.SerieEspecial Then
-                                If _objectType = 202 Then
+                                If _objectType = Estructuras.dcTipoObjeto.Pedido Then
                                     ' These two columns exist only for type 202 on a SerieEspecial
                                     ' connection. Like the series columns above, they are added
                                     ' with mode 0 and then set to 5.
@@ -396,7 +396,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                 End If
                             End If
                             '-------
-                            If _objectType = 219 Then
+                            If _objectType = Estructuras.dcTipoObjeto.DevolucionProductoIncluido Then
                                 GetCapturaControl().ColumnaEditable(StringDecoder.GetString(-943655350)) = CType(5, objCaptura.Captura.celEditable)
                             End If
                             .Dibujar = True

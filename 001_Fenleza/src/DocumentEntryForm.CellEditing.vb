@@ -145,7 +145,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         ' least one row was stored.
                         If spart.ColeccionSerieLotePedimento.Count > 0 Then Me._currentSerieLote = spart.SerieLotePedimento(spart.ColeccionSerieLotePedimento.Count)
                         ' Set only when editing an existing document of type 202.
-                        If Not Me.Nuevo And Me._objectType = 202 Then spart.ActualizarSeries = True
+                        If Not Me.Nuevo And Me._objectType = dcTipoObjeto.Pedido Then spart.ActualizarSeries = True
                     End If
 
                 End If

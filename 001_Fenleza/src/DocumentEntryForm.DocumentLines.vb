@@ -24,7 +24,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     Dim partida As celPartida = CType(linea.Objeto, celPartida)
                     partida.IndiceProducto_FactorUnidad = 0
                     partida.IndiceTipoUnidad = 0
-                    partida.TipoProducto = 211
+                    partida.TipoProducto = dcTipoObjeto.PresupuestoDocumento
                     partida.CantidadUnidades = 1
                     partida.IndiceMonedaPrecio = CLng(fila(StringDecoder.GetString(-943703060)))
                     ' The exchange rate is looked up from the price currency, not read from the
@@ -50,7 +50,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     End Using
                     linea.Valor(StringDecoder.GetString(-943692747)) = AppGlobals.Variables.MostrarTipoObjeto(211) & StringDecoder.GetString(-943718328) & CStr(fila(StringDecoder.GetString(-943715989))) & CStr(fila(StringDecoder.GetString(-943715995)))
                     Select Case _objectType
-                        Case 201, 202, 204
+                        Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                             linea.Valor(StringDecoder.GetString(-943512682)) = String.Empty
                     End Select
                     ' Mid keeps at most the first 255 characters, and shorter text is kept whole.
@@ -90,7 +90,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
             Case 602
             Case Else
                 GetCapturaControl().Dibujar = False
-                If ObjectSubType = 201 And _objectType = 201 Then
+                If ObjectSubType = 201 And _objectType = dcTipoObjeto.Cotizacion Then
                     SetGridState(True, True)
                     ' Drawing is turned off again after SetGridState so the loaded lines are not
                     ' drawn one by one.
@@ -194,7 +194,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                     End Select
                                 End If
                                 Select Case _objectType
-                                    Case 203, 204, 210
+                                    Case dcTipoObjeto.Remision, dcTipoObjeto.Factura, dcTipoObjeto.OrdenEmbarque
                                         partida.AlmacenProcesado = CByte(movimiento(StringDecoder.GetString(-943694227)))
                                 End Select
                                 For Each impuesto As celImpuesto In _impuestos
@@ -213,7 +213,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                             ' For type 202 with a source subtype, the tracking
                                             ' flags read from the movement are replaced by the
                                             ' product's.
-                                            If _objectType = 202 And ObjectSubType > 0 Then
+                                            If _objectType = dcTipoObjeto.Pedido And ObjectSubType > 0 Then
                                                 partida.ManejaNumeroSerie = CByte(.Item(StringDecoder.GetString(-943715989)))
                                                 partida.ManejaPedimento = CByte(.Item(StringDecoder.GetString(-943718184)))
                                                 partida.ManejaLote = CByte(.Item(StringDecoder.GetString(-943714849)))
@@ -277,7 +277,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                 End Using
                                 lineaMovimiento.Valor(StringDecoder.GetString(-943692747)) = movimiento(StringDecoder.GetString(-943706937))
                                 Select Case _objectType
-                                    Case 201, 202, 204
+                                    Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                                         lineaMovimiento.Valor(StringDecoder.GetString(-943512682)) = String.Empty
                                 End Select
                                 lineaMovimiento.Valor(StringDecoder.GetString(-943661157)) = movimiento(StringDecoder.GetString(-943716328))
@@ -302,7 +302,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                 ' but 201, or for 201 with the permission. Warehouse, stock and
                                 ' series handling only happens inside this block.
                                 If Not _objectType = 201 Or LicenseManager.HasPermission(StringDecoder.GetString(-943598997), Empresa) And _objectType = 201 Then
-                                    If partida.TipoProducto = 5 Then
+                                    If partida.TipoProducto = dcTipoObjeto.Producto Then
                                         Dim serieAlmacen As String = String.Empty
                                         ' A movement with no warehouse takes the product's main
                                         ' warehouse for the current staff member. Otherwise the
@@ -324,16 +324,16 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                             partida.Serie = serieAlmacen
                                         End If
                                         Select Case _objectType
-                                            Case 202, 205, 219
+                                            Case dcTipoObjeto.Pedido, dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                                                 ' Types 202, 205 and 219 show on-hand stock less
                                                 ' reservations. Types 204 and 210 show only what is
                                                 ' reserved for this movement. Other types leave
                                                 ' Existencia untouched.
                                                 partida.Existencia = AppGlobals.Connection.VerificarExistencia(partida.IndiceProducto, partida.IndiceAlmacen) - AppGlobals.Connection.VerificarApartados(partida.IndiceProducto, partida.IndiceAlmacen)
-                                            Case 204, 210
+                                            Case dcTipoObjeto.Factura, dcTipoObjeto.OrdenEmbarque
                                                 partida.Existencia = AppGlobals.Connection.VerificarApartadosPartida(ObjectSubType, CLng(movimiento(StringDecoder.GetString(-943717056))), False)
                                         End Select
-                                        If _objectType <> 201 Then
+                                        If _objectType <> dcTipoObjeto.Cotizacion Then
                                             ' Stock is shown in this line's units. Example: 24 in
                                             ' stock with 12 per unit shows 2. This relies on
                                             ' CantidadUnidades never being zero (see 114).
@@ -364,7 +364,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                                     End Using
                                                 End Using
                                                 Select Case _objectType
-                                                    Case 205, 219
+                                                    Case dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                                                         lineaMovimiento.CeldaEditable(StringDecoder.GetString(-943707827)) = 0
                                                 End Select
                                             Else
@@ -376,7 +376,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                         End If
                                     Else
                                         lineaMovimiento.Valor(StringDecoder.GetString(-943669230)) = String.Empty
-                                        If _objectType <> 201 Then
+                                        If _objectType <> dcTipoObjeto.Cotizacion Then
                                             lineaMovimiento.Valor(StringDecoder.GetString(-943692287)) = String.Empty
                                             lineaMovimiento.CeldaEditable(StringDecoder.GetString(-943692287)) = 5
                                         End If
@@ -387,47 +387,47 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                     partida.Serie = StringDecoder.GetString(-943499670)
                                 End If
                                 Select Case partida.TipoProducto
-                                    Case 211, 37
+                                    Case dcTipoObjeto.PresupuestoDocumento, dcTipoObjeto.PresupuestoPlantilla
                                         LoadProductCost(partida)
                                         ' Not binds looser than =, so the panel is hidden and
                                         ' PaymentFormChanged reset for every type except 201, and
                                         ' for 201 only when the document is new.
-                                        If Not _objectType = 201 Or Nuevo Then
+                                        If Not _objectType = dcTipoObjeto.Cotizacion Or Nuevo Then
                                             GetVisibilityPanel().Visible = False
                                             PaymentFormChanged = False
                                         End If
                                         ' Except for type 210, the price column is locked for the
                                         ' whole grid, not just this line.
-                                        If _objectType <> 210 Then
+                                        If _objectType <> dcTipoObjeto.OrdenEmbarque Then
                                             GetCapturaControl().ColumnaEditable(StringDecoder.GetString(-943655350)) = 0
                                             Select Case _objectType
-                                                Case 202, 203, 204
+                                                Case dcTipoObjeto.Pedido, dcTipoObjeto.Remision, dcTipoObjeto.Factura
                                                     lineaMovimiento.CeldaEditable(StringDecoder.GetString(-943707827)) = 0
                                                     lineaMovimiento.CeldaEditable(StringDecoder.GetString(-943655350)) = 0
                                             End Select
                                         End If
                                         ocultarBotones = False
-                                    Case 5
+                                    Case dcTipoObjeto.Producto
                                         ocultarBotones = False
                                 End Select
                                 ' When converting, the target type decides which cells of this
                                 ' line are locked.
                                 If _objectType <> ObjectSubType Then
                                     Select Case _objectType
-                                        Case 204
+                                        Case dcTipoObjeto.Factura
                                             If ObjectSubType = 203 Then
                                                 lineaMovimiento.CeldaEditable(StringDecoder.GetString(-943707827)) = 0
                                             End If
                                             lineaMovimiento.CeldaEditable(StringDecoder.GetString(-943655350)) = 0
-                                        Case 202
+                                        Case dcTipoObjeto.Pedido
                                             lineaMovimiento.CeldaEditable(StringDecoder.GetString(-943707827)) = 0
                                             lineaMovimiento.CeldaEditable(StringDecoder.GetString(-943655350)) = 0
-                                        Case 210
+                                        Case dcTipoObjeto.OrdenEmbarque
                                             If ObjectSubType = 204 Then
                                                 lineaMovimiento.CeldaEditable(StringDecoder.GetString(-943707827)) = 0
                                             End If
                                             lineaMovimiento.CeldaEditable(StringDecoder.GetString(-943655350)) = 0
-                                        Case 205, 219
+                                        Case dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                                             ' For types 205 and 219 the price is also stored on
                                             ' the line object in display currency.
                                             lineaMovimiento.Valor(StringDecoder.GetString(-943681066)) = CDec(movimiento(StringDecoder.GetString(-943677366))) / GetCurrencyDisplayControl().TipoCambio
@@ -439,7 +439,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                             If AgreedPriceId > 0 Then
                                                 lineaMovimiento.CeldaEditable(StringDecoder.GetString(-943681066)) = 0
                                             End If
-                                            If partida.TipoProducto = 5 Then
+                                            If partida.TipoProducto = dcTipoObjeto.Producto Then
                                                 lineaMovimiento.CeldaEditable(StringDecoder.GetString(-943669230)) = 3
                                             End If
                                     End Select
@@ -473,11 +473,11 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     ' conversion to 204 refreshes unless the source is 202.
                     If _objectType <> ObjectSubType Then
                         Select Case _objectType
-                            Case 202
+                            Case dcTipoObjeto.Pedido
                                 SumLinesBySerie(String.Empty, False, 0)
                                 BuildPaymentLines()
                                 RefreshLines()
-                            Case 204
+                            Case dcTipoObjeto.Factura
                                 If ObjectSubType <> 202 Then
                                     RefreshLines()
                                 End If

@@ -15,7 +15,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
         ' Only product types 37, 7 and 211 produce lines. Any other type returns without adding
         ' anything or changing noLinea.
         Select Case partidaOrigen.TipoProducto
-            Case 37, 7
+            Case dcTipoObjeto.PresupuestoPlantilla, dcTipoObjeto.Paquete
                 ' For types 37 and 7 the product index is read from the first row of this query.
                 ' It expects at least one row, since Rows.Item(0) throws on an empty table.
                 Using tablaViaje As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943666779) & CStr(partidaOrigen.IndiceProducto) & StringDecoder.GetString(-943666717) & CStr(CInt(partidaOrigen.TipoProducto)) & StringDecoder.GetString(-943682064) & CStr(Empresa), True)
@@ -23,7 +23,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         indProducto = CLng(.Item(StringDecoder.GetString(-943717056)))
                     End With
                 End Using
-            Case 211
+            Case dcTipoObjeto.PresupuestoDocumento
                 ' Type 211 uses the source line's own product index directly.
                 indProducto = partidaOrigen.IndiceProducto
             Case Else
@@ -39,15 +39,15 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 ' Reset for every row so one row's decision never carries over to the next.
                 agregar = 0
                 Select Case partidaOrigen.TipoProducto
-                    Case 211, 37
+                    Case dcTipoObjeto.PresupuestoDocumento, dcTipoObjeto.PresupuestoPlantilla
                         If CInt(rowMovimiento.Item(StringDecoder.GetString(-943718184))) = 5 And CByte(rowMovimiento.Item(StringDecoder.GetString(-943694197))) = 1 Then
                             agregar = 1
                         End If
-                    Case 7
+                    Case dcTipoObjeto.Paquete
                         ' For type 7 under object type 201, only rows whose commission type is 3
                         ' qualify. Otherwise rows with commission type 0 qualify, or every row
                         ' when ObjectSubType is 0.
-                        If _objectType = 201 Then
+                        If _objectType = dcTipoObjeto.Cotizacion Then
                             If CByte(rowMovimiento.Item(StringDecoder.GetString(-943694233))) = 3 Then
                                 agregar = 1
                             End If
@@ -109,7 +109,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                 ' And ObjectSubType > 0) Or ObjectSubType = 0. Only then do the
                                 ' tracking flags from the cost row replace the ones copied from
                                 ' the movement.
-                                If _objectType = 202 And ObjectSubType > 0 Or ObjectSubType = 0 Then
+                                If _objectType = dcTipoObjeto.Pedido And ObjectSubType > 0 Or ObjectSubType = 0 Then
                                     .ManejaNumeroSerie = CByte(rowCapas.Item(StringDecoder.GetString(-943715989)))
                                     .ManejaPedimento = CByte(rowCapas.Item(StringDecoder.GetString(-943718184)))
                                     .ManejaLote = CByte(rowCapas.Item(StringDecoder.GetString(-943714849)))
@@ -172,7 +172,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         End Using
                         partidaAgregada.Valor(StringDecoder.GetString(-943692747)) = rowMovimiento.Item(StringDecoder.GetString(-943706937))
                         Select Case _objectType
-                            Case 201, 202, 204
+                            Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                                 partidaAgregada.Valor(StringDecoder.GetString(-943512682)) = String.Empty
                         End Select
                         partidaAgregada.Valor(StringDecoder.GetString(-943661157)) = rowMovimiento.Item(StringDecoder.GetString(-943716328))
@@ -209,7 +209,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         ' Object type 201 gets warehouse, stock and serial handling only with the
                         ' permission checked here.
                         If Not (_objectType = 201) Or LicenseManager.HasPermission(StringDecoder.GetString(-943598997), Empresa) Then
-                            If .TipoProducto = 5 Then
+                            If .TipoProducto = dcTipoObjeto.Producto Then
                                 ' Groups as _objectSubType = 0, or (202 with the first
                                 ' permission), or (second permission with 201). And and Or do not
                                 ' short-circuit, so every HasPermission call runs whichever branch
@@ -241,12 +241,12 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                 End If
 
                                 Select Case _objectType
-                                    Case 202, 205, 219
+                                    Case dcTipoObjeto.Pedido, dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                                         ' Available stock is stock on hand minus reserved
                                         ' quantities in the line's warehouse. The other object
                                         ' types not listed leave Existencia unset.
                                         .Existencia = AppGlobals.Connection.VerificarExistencia(.IndiceProducto, .IndiceAlmacen) - AppGlobals.Connection.VerificarApartados(.IndiceProducto, .IndiceAlmacen)
-                                    Case 204
+                                    Case dcTipoObjeto.Factura
                                         If ObjectSubType = 0 Then
                                             .Existencia = AppGlobals.Connection.VerificarExistencia(.IndiceProducto, .IndiceAlmacen) - AppGlobals.Connection.VerificarApartados(.IndiceProducto, .IndiceAlmacen)
                                         Else
@@ -254,15 +254,15 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                             ' this movement, not the warehouse balance.
                                             .Existencia = AppGlobals.Connection.VerificarApartadosPartida(ObjectSubType, CLng(rowMovimiento.Item(StringDecoder.GetString(-943717056))), False)
                                         End If
-                                    Case 210
+                                    Case dcTipoObjeto.OrdenEmbarque
                                         .Existencia = AppGlobals.Connection.VerificarApartadosPartida(ObjectSubType, CLng(rowMovimiento.Item(StringDecoder.GetString(-943717056))), False)
                                 End Select
-                                If _objectType <> 201 Then
+                                If _objectType <> dcTipoObjeto.Cotizacion Then
                                     ' This shows stock in the line's own unit. For example,
                                     ' Existencia 24 with CantidadUnidades 12 shows 2.
                                     partidaAgregada.Valor(StringDecoder.GetString(-943678879)) = .Existencia / .CantidadUnidades
                                     If .ManejaNumeroSerie = 1 Or .ManejaLote = 1 Or .ManejaPedimento = 1 Then
-                                        If SourceDocumentId > 0 And _objectType = 202 Then
+                                        If SourceDocumentId > 0 And _objectType = dcTipoObjeto.Pedido Then
                                             ' For 202 with a source document, each transfer row is
                                             ' looked up in this warehouse for this product. Only
                                             ' the first match per row is added, with quantity 1.
@@ -323,7 +323,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                 ' Products that are not type 5 get no warehouse. Outside 201 they
                                 ' also get an empty tracking cell.
                                 partidaAgregada.Valor(StringDecoder.GetString(-943669230)) = String.Empty
-                                If _objectType <> 201 Then
+                                If _objectType <> dcTipoObjeto.Cotizacion Then
                                     partidaAgregada.Valor(StringDecoder.GetString(-943692287)) = String.Empty
                                     partidaAgregada.CeldaEditable(StringDecoder.GetString(-943692287)) = 5
                                 End If

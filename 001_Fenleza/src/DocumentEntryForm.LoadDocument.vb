@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
             ' Only tab 1 has loading logic for a new document. Other tab indices are never marked
             ' loaded here, but the two panel visibility checks at the end still run for them.
             If indiceBoton = 1 Then
-                If _objectType = 204 Then
+                If _objectType = dcTipoObjeto.Factura Then
                     ' A 204 loads its folio here with no series. The folio step further down skips
                     ' 204 unless the retention subtype applies, in which case CargarNuevo is
                     ' called a second time with the retention series.
@@ -99,17 +99,17 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                 _objectSubType = 6
                             End If
                         ElseIf ObjectSubType = 602 Then
-                            If _objectType = 202 Then
+                            If _objectType = dcTipoObjeto.Pedido Then
                                 _objectSubType = 3
-                            ElseIf _objectType = 201 Then
+                            ElseIf _objectType = dcTipoObjeto.Cotizacion Then
                                 _objectSubType = 11
                             End If
-                        ElseIf _objectType = 219 And CLng(xRow(StringDecoder.GetString(-943714562))) = 2 Then
+                        ElseIf _objectType = dcTipoObjeto.DevolucionProductoIncluido And CLng(xRow(StringDecoder.GetString(-943714562))) = 2 Then
                             Dim xProcSinCaptura As New clsLineaFlujoTrabajo(LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo, AppGlobals.Connection)
 
                             If Not xProcSinCaptura.BuscarTipoDocumentoModeloAnterior(204, True) Then
                                 _objectSubType = 5
-                                _objectType = 219
+                                _objectType = dcTipoObjeto.DevolucionProductoIncluido
                             Else
                                 _objectSubType = CType(xRow(StringDecoder.GetString(-943714562)), dcSubTipoObjeto)
                             End If
@@ -126,7 +126,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
                         '*************** ORIGEN ***************
                         Select Case _objectType
-                            Case 202
+                            Case dcTipoObjeto.Pedido
                                 If ObjectSubType = 201 Then
                                     IsModifying = True
                                 End If
@@ -135,12 +135,12 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                     IsModifying = True
                                 End If
 
-                            Case 204
+                            Case dcTipoObjeto.Factura
                                 If ObjectSubType = 202 Then
                                     IsModifying = True
                                 End If
 
-                            Case 210
+                            Case dcTipoObjeto.OrdenEmbarque
                                 If ObjectSubType = 202 Then
                                     IsModifying = True
                                 End If
@@ -167,12 +167,12 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                 xTipoCambioAnterior = CDec(xRow(StringDecoder.GetString(-943717442)))
                         End Select
 
-                        If _objectType = 211 Then
+                        If _objectType = dcTipoObjeto.PresupuestoDocumento Then
                             GetVisibilityPanel().Visible = False
                             PaymentFormChanged = False
                         End If
 
-                        If ObjectSubType = 202 And Not _objectType = 202 Then
+                        If ObjectSubType = 202 And Not _objectType = dcTipoObjeto.Pedido Then
                             GetCapturaControl().TituloColumna(StringDecoder.GetString(-943678879)) = AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943661261), 19, String.Empty)
                         End If
 
@@ -194,7 +194,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         GetCheckBox01().Checked = CBool(IIf(CByte(xRow(StringDecoder.GetString(-943714613))) = 1, True, False))
 
                         Select Case _objectType
-                            Case 201, 202, 204
+                            Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                                 ' When the complement-type column is null, _complementType stays
                                 ' the empty instance created above and _retentionComplement is
                                 ' left as it was.
@@ -249,7 +249,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
                             ' A 205 takes its fiscal complement from the earlier 204 in its
                             ' workflow, not from the source row.
-                            Case 205
+                            Case dcTipoObjeto.DevolucionCliente
                                 Dim xProcSinCaptura As New clsLineaFlujoTrabajo(LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo, AppGlobals.Connection)
 
                                 If xProcSinCaptura.BuscarTipoDocumentoModeloAnterior(204, True) Then
@@ -288,7 +288,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         End Select
 
                         Select Case _objectType
-                            Case 201, 202, 204
+                            Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                                 GetCapturaControl().ColumnaEditable(StringDecoder.GetString(-943512682)) = 5
                         End Select
 
@@ -313,7 +313,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     GetPaymentFormControl().IndiceFormaPago = 0
 
                     Select Case _objectType
-                        Case 201, 211 ' Nota de credito
+                        Case dcTipoObjeto.Cotizacion, dcTipoObjeto.PresupuestoDocumento ' Nota de credito
                             GetPersonalControl().IndicePersonal = LicenseManager.CurrentUser.IndicePersonal(Empresa)
                         Case Else
                             GetPersonalControl().IndicePersonal = 0
@@ -335,7 +335,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 ' Tag mirrors Visible as 1 or 0. The extras panel check below reads the Tags,
                 ' because Visible reports False while a parent control is hidden.
                 Select Case _objectType
-                    Case 201, 202, 204, 205 ' clientes, proveedores, proveedores servicios
+                    Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura, dcTipoObjeto.DevolucionCliente ' clientes, proveedores, proveedores servicios
                         GetPanel13().Visible = _isReady
                         GetPanel13().Tag = CByte(IIf(_isReady, 1, 0))
                     Case Else
@@ -360,7 +360,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     ' asigno el folio de documento
                     GetDocumentFolioControl().CargarNuevo(DocumentoEnlace, String.Empty, GetPaymentFormControl().SerieDocumento(7))
                 Else
-                    If Not _objectType = 204 Then
+                    If Not _objectType = dcTipoObjeto.Factura Then
                         GetDocumentFolioControl().CargarNuevo(DocumentoEnlace, String.Empty, String.Empty)
                     End If
                     GetDocumentConceptControl().IndiceConceptoDocumento = 0
@@ -387,27 +387,27 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     DocumentTotal = 0
                 End If
 
-                _documentState = 2
+                _documentState = dcEstadoDocumento.Pendiente
                 ' With no usable workflow, a new one is built. Types 205 and 219 pass 2 in the
                 ' fourth position and all other types pass 1, the same split as in the advance
                 ' calls below.
                 If LineaFlujoTrabajo Is Nothing OrElse LineaFlujoTrabajo.SinProceso Then
                     Select Case _objectType
-                        Case 205, 219
+                        Case dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                             LineaFlujoTrabajo = New clsLineaFlujoTrabajo(Empresa, 1, 2, 2, _objectType, GetCustomerCodeControl().IndiceCliente, AppGlobals.Connection)
                         Case Else
                             LineaFlujoTrabajo = New clsLineaFlujoTrabajo(Empresa, 1, 2, 1, _objectType, GetCustomerCodeControl().IndiceCliente, AppGlobals.Connection)
                     End Select
                 Else
                     Select Case _objectType
-                        Case 201
+                        Case dcTipoObjeto.Cotizacion
                             LineaFlujoTrabajo.AvanzarDocumento(201)
-                        Case 202
+                        Case dcTipoObjeto.Pedido
                             ' xAvanzar decides whether the generic advance still runs after a
                             ' type-specific one.
                             Dim xAvanzar As Byte = 1
 
-                            If _objectType = 202 And ObjectSubType = 202 Then
+                            If _objectType = dcTipoObjeto.Pedido And ObjectSubType = 202 Then
                                 LineaFlujoTrabajo.AvanzarDocumento(202)
                                 xAvanzar = 0
                             ElseIf _objectSubType = 11 Then
@@ -418,11 +418,11 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                         xAvanzar = 0
                                     End If
                                 End If
-                            ElseIf LineaFlujoTrabajo.FlujoTrabajo = 7 Then
+                            ElseIf LineaFlujoTrabajo.FlujoTrabajo = flFlujoTrabajo.AtencionCliente Then
                                 ' In workflow 7 the 202 advance is skipped when the source is a
                                 ' 201 or the model type is 604. In that case the generic advance
                                 ' runs instead.
-                                If Not (ObjectSubType = 201 Or LineaFlujoTrabajo.TipoDocumentoModelo = 604) Then
+                                If Not (ObjectSubType = 201 Or LineaFlujoTrabajo.TipoDocumentoModelo = dcTipoObjeto.ConclusionTicketAtencion) Then
                                     LineaFlujoTrabajo.AvanzarDocumento(202)
                                     xAvanzar = 0
                                 End If
@@ -431,10 +431,10 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                 LineaFlujoTrabajo.AvanzarDocumento(1, 2, 1, _objectType)
                             End If
 
-                        Case 203, 204
+                        Case dcTipoObjeto.Remision, dcTipoObjeto.Factura
                             LineaFlujoTrabajo.AvanzarDocumento(1, 2, 1, _objectType)
 
-                        Case 205, 210, 219
+                        Case dcTipoObjeto.DevolucionCliente, dcTipoObjeto.OrdenEmbarque, dcTipoObjeto.DevolucionProductoIncluido
                             LineaFlujoTrabajo.AvanzarDocumento(1, 2, 2, _objectType)
 
                         Case Else
@@ -447,12 +447,12 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 ' needs any one of three permissions and a 201 needs one. Every other type always
                 ' hides them.
                 Select Case _objectType
-                    Case 202
+                    Case dcTipoObjeto.Pedido
                         If Not LicenseManager.HasPermission(StringDecoder.GetString(-943509900), Empresa) And Not LicenseManager.HasPermission(StringDecoder.GetString(-943509867), Empresa) And Not LicenseManager.HasPermission(StringDecoder.GetString(-943509811), Empresa) Then
                             AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943682002), False, True)
                             AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943684645), False, True)
                         End If
-                    Case 201
+                    Case dcTipoObjeto.Cotizacion
                         If Not LicenseManager.HasPermission(StringDecoder.GetString(-943509780), Empresa) Then
                             AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943682002), False, True)
                             AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943684645), False, True)
@@ -466,7 +466,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 ' a 202). Only a same-type copy lands here. The source id and type are kept in
                 ' _numberFour and _objectTypeThird, then ObjectSubType and AgreedPriceId are
                 ' cleared so the code after this point sees no source document.
-                If ObjectSubType = 201 And _objectType = 201 Or ObjectSubType = 202 And _objectType = 202 Then
+                If ObjectSubType = 201 And _objectType = dcTipoObjeto.Cotizacion Or ObjectSubType = 202 And _objectType = dcTipoObjeto.Pedido Then
                     _numberFour = AgreedPriceId
                     _objectTypeThird = ObjectSubType
                     ObjectSubType = 0
@@ -481,7 +481,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
                 ' The toolbar item must exist under this key. Items(key) returns Nothing for a
                 ' missing key, and setting Text on it then throws.
-                If _objectType = 201 Then
+                If _objectType = dcTipoObjeto.Cotizacion Then
                     Dim xProcPedido As New clsLineaFlujoTrabajo(LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo, AppGlobals.Connection)
                     If xProcPedido.BuscarTipoDocumentoModeloAnterior(30, False) Then
                         GetToolBar().Items(StringDecoder.GetString(-943711011)).Text = AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943681590), 29, String.Empty)
@@ -493,7 +493,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 ' SourceDocumentId is set only from a 212 source. In that case a 202 takes its
                 ' contact from the earlier 201 in the workflow, which replaces the contact read
                 ' from the source row.
-                If SourceDocumentId > 0 And _objectType = 202 Then
+                If SourceDocumentId > 0 And _objectType = dcTipoObjeto.Pedido Then
                     Dim xProcCartaPorte As New clsLineaFlujoTrabajo(LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo, AppGlobals.Connection)
                     If xProcCartaPorte.BuscarTipoDocumentoModeloAnterior(201, True) Then
                         Using xRsCartaPorte As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943511285) & CStr(xProcCartaPorte.IndiceDocumentoModelo), True)
@@ -515,9 +515,9 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 ' a 202 or 204 always shows it. Other types keep their current state.
                 If _objectSubType = 0 Or _objectSubType = 11 Then
                     Select Case _objectType
-                        Case 201
+                        Case dcTipoObjeto.Cotizacion
                             GetCheckBox01().Visible = LicenseManager.HasPermission(StringDecoder.GetString(-943511264), Empresa)
-                        Case 202, 204
+                        Case dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                             GetCheckBox01().Visible = True
                     End Select
                 Else
@@ -525,7 +525,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 End If
 
                 Select Case _objectType
-                    Case 201, 202, 204
+                    Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                         GetPanel11().Show()
                         GetPanel11().Tag = 1
                     Case Else
@@ -545,7 +545,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                 ' Only a 205 built from a 210 relates its complement to the earlier 204, using
                 ' that document's stored amount. Every other new document has its relations
                 ' cleared.
-                If ObjectSubType = 210 And _objectType = 205 Then
+                If ObjectSubType = 210 And _objectType = dcTipoObjeto.DevolucionCliente Then
                     Dim xProcAnterior As New clsLineaFlujoTrabajo(LineaFlujoTrabajo.IndiceRegistroAnterior, AppGlobals.Connection)
                     If xProcAnterior.BuscarTipoDocumentoModeloAnterior(204, True) Then
                         Using xRsRelacion As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943511228) & CStr(xProcAnterior.IndiceDocumentoModelo), True)
@@ -605,7 +605,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         End If
 
                         Select Case _objectType
-                            Case 201, 202, 204, 205
+                            Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura, dcTipoObjeto.DevolucionCliente
                                 ' The complement panel needs a complement-type value, one of types
                                 ' 201/202/204/205, and a license with more than 14 work groups.
                                 GetPanel13().Visible = LicenseManager.MaxWorkGroups > 14
@@ -702,7 +702,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             If GetDocumentFolioControl().TipoFolio = 4 Then
                                 GetConceptDocument().MostrarNoAplica = True
                                 GetConceptDocument().IndiceConceptoDocumento = -2
-                            ElseIf _objectType = 201 Or _objectType = 202 Then
+                            ElseIf _objectType = dcTipoObjeto.Cotizacion Or _objectType = dcTipoObjeto.Pedido Then
                                 GetConceptDocument().MostrarNoAplica = True
                                 GetConceptDocument().IndiceConceptoDocumento = -2
                             Else
@@ -743,9 +743,9 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     GetDocumentFolioControl().EstadoDocumento(_documentState, Date.MinValue)
 
                     Select Case _objectType
-                        Case 202, 204
+                        Case dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                             GetDocumentFolioControl().EstadoSurtido = CByte(xRow(StringDecoder.GetString(-943677323)))
-                        Case 210
+                        Case dcTipoObjeto.OrdenEmbarque
                             ' The stored value is shifted by two. For example, 0 gives
                             ' EstadoSurtido 2 and 1 gives 3. A stored value above 253 overflows
                             ' CByte and throws.
@@ -786,21 +786,21 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     End If
 
                     Select Case _objectType
-                        Case 202, 204, 210
+                        Case dcTipoObjeto.Pedido, dcTipoObjeto.Factura, dcTipoObjeto.OrdenEmbarque
                             If CByte(xRow(StringDecoder.GetString(-943694223))) = 1 Or LineaFlujoTrabajo.SinProceso Then
                                 AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943620569), False, True)
                                 AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943513420), False, True)
                                 AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943620522), False, True)
                                 AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943620107), False, True)
                             End If
-                        Case 201
+                        Case dcTipoObjeto.Cotizacion
                             ' The earlier type-30 document must exist, because Rows(0) is read
                             ' without a count check. State 1 there hides two buttons; any other
                             ' state records three user ids, and the series one only when its flag
                             ' is 1.
                             If LineaFlujoTrabajo.IndiceProcesoDocumentoModeloAnterior > 0 Then
                                 Dim iProcesoFacturar As New clsLineaFlujoTrabajo(LineaFlujoTrabajo.IndiceProcesoDocumentoModeloAnterior, AppGlobals.Connection)
-                                If Not iProcesoFacturar.SinProceso AndAlso iProcesoFacturar.TipoDocumentoModelo = 30 Then
+                                If Not iProcesoFacturar.SinProceso AndAlso iProcesoFacturar.TipoDocumentoModelo = dcTipoObjeto.LaborVenta Then
                                     AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943620107), False, True)
                                 End If
 
@@ -830,11 +830,11 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943639440), True, True)
                     End If
 
-                    If _objectType = 210 Then
+                    If _objectType = dcTipoObjeto.OrdenEmbarque Then
                         ShowCustomerData()
                     End If
 
-                    If _objectType = 204 Or _objectType = 205 Then
+                    If _objectType = dcTipoObjeto.Factura Or _objectType = dcTipoObjeto.DevolucionCliente Then
                         AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943639449), True, True)
                         AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943589832), True, True)
                     End If
@@ -847,22 +847,22 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     Dim permiteEnlazar As Boolean = False
 
                     Select Case _objectType
-                        Case 201
+                        Case dcTipoObjeto.Cotizacion
                             ' A 201 can be cancelled with the permission, by its own staff member,
                             ' or by the user whose id matches _numberTwo.
                             permiteCancelar = LicenseManager.HasPermission(StringDecoder.GetString(-943510710), Empresa) Or GetPersonalControl().IndicePersonal = LicenseManager.CurrentUser.IndicePersonal(Empresa) Or _numberTwo = LicenseManager.CurrentUser.ID
-                        Case 202
+                        Case dcTipoObjeto.Pedido
                             permiteCancelar = LicenseManager.HasPermission(StringDecoder.GetString(-943510698), Empresa)
-                        Case 204
+                        Case dcTipoObjeto.Factura
                             permiteCancelar = LicenseManager.HasPermission(StringDecoder.GetString(-943510657), Empresa)
                             permiteEnlazar = False
-                        Case 210
+                        Case dcTipoObjeto.OrdenEmbarque
                             permiteCancelar = LicenseManager.HasPermission(StringDecoder.GetString(-943510649), Empresa)
                             permiteValidar = LicenseManager.HasPermission(StringDecoder.GetString(-943510620), Empresa)
-                        Case 205
+                        Case dcTipoObjeto.DevolucionCliente
                             permiteCancelar = LicenseManager.HasPermission(StringDecoder.GetString(-943510587), Empresa)
                             permiteEnlazar = False
-                        Case 219
+                        Case dcTipoObjeto.DevolucionProductoIncluido
                             permiteCancelar = LicenseManager.HasPermission(StringDecoder.GetString(-943510587), Empresa)
                     End Select
 
@@ -880,7 +880,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         ' And binds before Or: (no links And type not 202/204/205/219) Or state 1.
                         ' A document in state 1 loses every permission whatever its type or link
                         ' count.
-                        If CLng(xRsEnlaces.Rows(0)(StringDecoder.GetString(-943711212))) = 0 And Not _objectType = 202 And Not _objectType = 204 And Not _objectType = 205 And Not _objectType = 219 Or _documentState = 1 Then
+                        If CLng(xRsEnlaces.Rows(0)(StringDecoder.GetString(-943711212))) = 0 And Not _objectType = dcTipoObjeto.Pedido And Not _objectType = dcTipoObjeto.Factura And Not _objectType = dcTipoObjeto.DevolucionCliente And Not _objectType = dcTipoObjeto.DevolucionProductoIncluido Or _documentState = dcEstadoDocumento.Cancelado Then
                             permiteCancelar = False
                             permiteValidar = False
                             permiteModificar = False
@@ -890,7 +890,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         ' Read as (no links And type not 204) Or state 1 Or workflow Estado 3. Any
                         ' of the three hides the five action buttons. Otherwise the per-type block
                         ' below may show the two buttons that were hidden earlier.
-                        If CLng(xRsEnlaces.Rows(0)(StringDecoder.GetString(-943711212))) = 0 And Not _objectType = 204 Or _documentState = 1 Or LineaFlujoTrabajo.Estado = 3 Then
+                        If CLng(xRsEnlaces.Rows(0)(StringDecoder.GetString(-943711212))) = 0 And Not _objectType = dcTipoObjeto.Factura Or _documentState = dcEstadoDocumento.Cancelado Or LineaFlujoTrabajo.Estado = 3 Then
                             AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943620107), False, True)
                             AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943711011), False, True)
                             AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943620569), False, True)
@@ -898,7 +898,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943620522), False, True)
                         Else
                             Select Case _objectType
-                                Case 201
+                                Case dcTipoObjeto.Cotizacion
                                     If LicenseManager.HasPermission(StringDecoder.GetString(-943509780), Empresa) Or GetPersonalControl().IndicePersonal = LicenseManager.CurrentUser.IndicePersonal(Empresa) Or _numberTwo = LicenseManager.CurrentUser.ID Then
                                         AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943682002), True, True)
                                         AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943684645), True, True)
@@ -909,7 +909,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                             AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943711011), False, True)
                                         End If
                                     End Using
-                                Case 202
+                                Case dcTipoObjeto.Pedido
                                     ' A separate workflow object is advanced to see what the next
                                     ' step would be, so LineaFlujoTrabajo itself is not moved.
                                     ' Subtypes 3 and 5 look ahead to a 210 and all others to a
@@ -940,13 +940,13 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         ' A 210 or 204 that already has linked 205 or 219 documents cannot be
                         ' cancelled. A 204 also cannot be linked.
                         Select Case _objectType
-                            Case 210
+                            Case dcTipoObjeto.OrdenEmbarque
                                 Using xRsCobranza As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943593944) & CStr(Indice) & StringDecoder.GetString(-943593898) & CStr(205) & StringDecoder.GetString(-943717017) & CStr(219) & StringDecoder.GetString(-943593862) & CStr(CByte(1)) & StringDecoder.GetString(-943703518), True)
                                     If xRsCobranza.Rows.Count > 0 Then
                                         permiteCancelar = False
                                     End If
                                 End Using
-                            Case 204
+                            Case dcTipoObjeto.Factura
                                 Using xRsCobranza As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943510931) & CStr(205) & StringDecoder.GetString(-943717017) & CStr(219) & StringDecoder.GetString(-943510802) & CStr(CByte(1)) & StringDecoder.GetString(-943510796) & CStr(Indice) & StringDecoder.GetString(-943703518), True)
                                     If xRsCobranza.Rows.Count > 0 Then
                                         permiteCancelar = False
@@ -958,7 +958,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
                     ' An unvalidated 210 hides validation. Users listed in the workflow's
                     ' scheduled users, or holders of the permission, get an extra button instead.
-                    If _objectType = 210 And permiteModificar Then
+                    If _objectType = dcTipoObjeto.OrdenEmbarque And permiteModificar Then
                         If CByte(xRow(StringDecoder.GetString(-943561381))) = 0 Then
                             IsValidated = False
                             permiteValidar = False
@@ -980,7 +980,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             End If
                         End If
                     Else
-                        If _objectType = 210 Then
+                        If _objectType = dcTipoObjeto.OrdenEmbarque Then
                             IsValidated = True
                         End If
                         If GetSecondPersonalControl().IndicePersonal = 0 Then
@@ -991,7 +991,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         End If
                     End If
 
-                    If _objectType = 201 Then
+                    If _objectType = dcTipoObjeto.Cotizacion Then
                         IsValidated = CByte(xRow(StringDecoder.GetString(-943561381))) > 0
                     End If
 
@@ -1025,12 +1025,12 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
                     If permiteCancelar Then
                         Select Case _objectType
-                            Case 201, 202, 204, 205, 210, 219
+                            Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura, dcTipoObjeto.DevolucionCliente, dcTipoObjeto.OrdenEmbarque, dcTipoObjeto.DevolucionProductoIncluido
                                 MostrarCancelar(GetToolBar())
                         End Select
                     Else
                         Select Case _objectType
-                            Case 202, 204
+                            Case dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                                 GetCapturaControl().ColumnaEditable(StringDecoder.GetString(-943678879)) = 5
                         End Select
                     End If
@@ -1038,7 +1038,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     ' ContainsKey keeps the validate button from being added twice.
                     If permiteValidar And Not GetToolBar().Items.ContainsKey(StringDecoder.GetString(-943603936)) Then
                         Select Case _objectType
-                            Case 210
+                            Case dcTipoObjeto.OrdenEmbarque
                                 barra = GetToolBar()
                                 AppGlobals.AddToolStripSeparator(barra, StringDecoder.GetString(-943603938), String.Empty)
                                 SetToolBar(barra)
@@ -1072,12 +1072,12 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             Case 0, 3, 11
                                 Dim permiteSurtir As Boolean = False
                                 Select Case _objectType
-                                    Case 202
+                                    Case dcTipoObjeto.Pedido
                                         permiteSurtir = LicenseManager.HasPermission(StringDecoder.GetString(-943499943), Empresa)
                                 End Select
 
                                 Using xRsEnlaces As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943605385) & CStr(Indice) & StringDecoder.GetString(-943605310), True)
-                                    If CLng(xRsEnlaces.Rows(0)(StringDecoder.GetString(-943711212))) = 0 And Not _objectType = 204 Or _documentState = 1 Then
+                                    If CLng(xRsEnlaces.Rows(0)(StringDecoder.GetString(-943711212))) = 0 And Not _objectType = dcTipoObjeto.Factura Or _documentState = dcEstadoDocumento.Cancelado Then
                                         permiteSurtir = False
                                     End If
                                 End Using
@@ -1103,7 +1103,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         End Select
                     End If
 
-                    If _objectType = 204 Then
+                    If _objectType = dcTipoObjeto.Factura Then
                         If permiteEnlazar AndAlso GetToolBar().Items.ContainsKey(StringDecoder.GetString(-943681953)) AndAlso GetToolBar().Items.Find(StringDecoder.GetString(-943499862), True).Length = 0 Then
                             barra = GetToolBar()
                             AppGlobals.AddToolStripSeparator(barra, StringDecoder.GetString(-943499831), StringDecoder.GetString(-943681953))
@@ -1115,7 +1115,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     End If
 
                     ' A validated 210 that is not in state 1 shows both buttons.
-                    If _objectType = 210 AndAlso IsValidated AndAlso _documentState <> 1 Then
+                    If _objectType = dcTipoObjeto.OrdenEmbarque AndAlso IsValidated AndAlso _documentState <> dcEstadoDocumento.Cancelado Then
                         AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943512702), True, True)
                         AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943507127), True, True)
                     End If
@@ -1143,7 +1143,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         ' In a special series with subtype 5 on a 202, both stored values are
                         ' shown one lower. For example, 3 shows as 2. A stored 0 leaves the cell
                         ' unset rather than showing -1.
-                        If _objectType = 202 AndAlso AppGlobals.Connection.SerieEspecial AndAlso SubTipoObjeto = 5 Then
+                        If _objectType = dcTipoObjeto.Pedido AndAlso AppGlobals.Connection.SerieEspecial AndAlso SubTipoObjeto = dcSubTipoObjeto.ProductoIncluido Then
                             If CDbl(xRowPartida(StringDecoder.GetString(-943561078))) > 0 Then
                                 linea.Valor(StringDecoder.GetString(-943560837)) = CDbl(xRowPartida(StringDecoder.GetString(-943561078))) - 1
                             End If
@@ -1197,7 +1197,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
                         ' Any type 5 line with a maximum quantity above 0 counts as pending, which
                         ' blocks the write to the database below.
-                        If partida.CantidadMaxima > 0 And partida.TipoProducto = 5 Then
+                        If partida.CantidadMaxima > 0 And partida.TipoProducto = dcTipoObjeto.Producto Then
                             sinPendientes = False
                         End If
 
@@ -1216,7 +1216,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             If xRsProducto.Rows.Count > 0 Then
                                 Dim xRowProducto As DataRow = xRsProducto.Rows(0)
                                 Select Case _objectType
-                                    Case 205, 219
+                                    Case dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                                     Case Else
                                         If CByte(xRowProducto(StringDecoder.GetString(-943695329))) = 1 Then
                                             linea.CeldaEditable(StringDecoder.GetString(-943655350)) = 2
@@ -1248,7 +1248,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         ' Only a 201 recomputes Precio, and only for products that do not allow
                         ' negative prices. All other lines keep whatever Precio the line object
                         ' already holds.
-                        If _objectType = 201 And partida.PermitirPrecioNegativo = 0 Then
+                        If _objectType = dcTipoObjeto.Cotizacion And partida.PermitirPrecioNegativo = 0 Then
                             Dim descuento As Decimal = 0
                             Using xRsDescuento As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943500145) & CStr(GetCustomerCodeControl().IndiceCliente) & StringDecoder.GetString(-943500083) & CStr(partida.IndiceClasificacion), True)
                                 If xRsDescuento.Rows.Count > 0 Then
@@ -1268,7 +1268,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         linea.Valor(StringDecoder.GetString(-943692747)) = xRowPartida(StringDecoder.GetString(-943706937))
 
                         Select Case _objectType
-                            Case 201, 202, 204
+                            Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                                 linea.Valor(StringDecoder.GetString(-943512682)) = String.Empty
                         End Select
 
@@ -1297,7 +1297,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         End If
 
                         Select Case _objectType
-                            Case 205, 219
+                            Case dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                                 linea.Valor(StringDecoder.GetString(-943681066)) = CDec(xRowPartida(StringDecoder.GetString(-943677366))) / GetCurrencyDisplayControl().TipoCambio
                         End Select
 
@@ -1305,10 +1305,10 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         ' always gets the warehouse column. A 201 gets it only with the
                         ' permission.
                         If Not _objectType = 201 Or LicenseManager.HasPermission(StringDecoder.GetString(-943598997), Empresa) And _objectType = 201 Then
-                            If partida.TipoProducto = 5 Then
+                            If partida.TipoProducto = dcTipoObjeto.Producto Then
                                 linea.Valor(StringDecoder.GetString(-943669230)) = AppGlobals.Variables.MostrarCodigoAlmacen(AppGlobals.Connection, CLng(xRowPartida(StringDecoder.GetString(-943714588))), String.Empty)
                                 linea.Adicional(StringDecoder.GetString(-943669230)) = -1
-                                If _objectType = 202 Or _objectType = 204 Then
+                                If _objectType = dcTipoObjeto.Pedido Or _objectType = dcTipoObjeto.Factura Then
                                     partida.Existencia = AppGlobals.Connection.VerificarApartadosPartida(_objectType, CLng(xRowPartida(StringDecoder.GetString(-943717056))), False)
                                     ' Stock is shown in units of the line's factor. For example,
                                     ' 24 pieces in stock with 12 units per line shows 2.
@@ -1325,7 +1325,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                             End If
                         End If
 
-                        If _objectType <> 201 Then
+                        If _objectType <> dcTipoObjeto.Cotizacion Then
                             If partida.ManejaNumeroSerie = 1 Or partida.ManejaLote = 1 Or partida.ManejaPedimento = 1 Then
                                 Using xRsSeries As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943654206) & CStr(xRowPartida(StringDecoder.GetString(-943717056))), True)
                                     For Each xRowSerie As DataRow In xRsSeries.Rows
@@ -1338,7 +1338,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                                         linea.Valor(StringDecoder.GetString(-943692287)) = StringDecoder.GetString(-943659762)
                                     Else
                                         linea.Valor(StringDecoder.GetString(-943692287)) = String.Empty
-                                        If _documentState = 1 Then
+                                        If _documentState = dcEstadoDocumento.Cancelado Then
                                             linea.CeldaEditable(StringDecoder.GetString(-943692287)) = 5
                                         End If
                                     End If
@@ -1350,24 +1350,24 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         End If
 
                         Select Case partida.TipoProducto
-                            Case 211, 37
+                            Case dcTipoObjeto.PresupuestoDocumento, dcTipoObjeto.PresupuestoPlantilla
                                 LoadProductCost(partida)
                                 ' In this saved-document branch Nuevo is False, so only a 201
                                 ' keeps its visibility panel. Every other type hides it and resets
                                 ' PaymentFormChanged.
-                                If Not _objectType = 201 Or Nuevo Then
+                                If Not _objectType = dcTipoObjeto.Cotizacion Or Nuevo Then
                                     GetVisibilityPanel().Visible = False
                                     PaymentFormChanged = False
                                 End If
                                 sinProductos = False
-                            Case 5
+                            Case dcTipoObjeto.Producto
                                 sinProductos = False
                         End Select
 
                         ' Only visible, non-commission lines on an open document with subtype 0,
                         ' 11 or 1 are checked. Results 3, 2 and 4 set the denied, review and
                         ' authorized colours; any other result leaves the cell as it is.
-                        If (partida.TipoComisionInteres = 0 And partida.Visible = 1) AndAlso (_documentState = 2 And (_objectSubType = 0 Or _objectSubType = 11 Or _objectSubType = 1)) Then
+                        If (partida.TipoComisionInteres = 0 And partida.Visible = 1) AndAlso (_documentState = dcEstadoDocumento.Pendiente And (_objectSubType = 0 Or _objectSubType = 11 Or _objectSubType = 1)) Then
                             Select Case ValidateDiscount(CDec(linea.Valor(StringDecoder.GetString(-943603841))), String.Empty, 0, partida, CDec(linea.Valor(StringDecoder.GetString(-943500053))), CDec(linea.Valor(StringDecoder.GetString(-943706536))))
                                 Case 3
                                     linea.ColorFondoCelda(StringDecoder.GetString(-943603841)) = AppGlobals.ColorPalette.ProcesoDenegado(False)
@@ -1383,17 +1383,17 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         Select Case partida.Visible
                             Case 0, 1
                                 Select Case _objectType
-                                    Case 202, 204
-                                        If partida.TipoProducto = 5 And Not _documentState = 1 And GetDocumentFolioControl().EstadoSurtido = 0 Then
+                                    Case dcTipoObjeto.Pedido, dcTipoObjeto.Factura
+                                        If partida.TipoProducto = dcTipoObjeto.Producto And Not _documentState = dcEstadoDocumento.Cancelado And GetDocumentFolioControl().EstadoSurtido = 0 Then
                                             ' A 202 line whose stock is below its quantity, with
                                             ' workflow state 0 or 1, is marked denied. Otherwise a
                                             ' line with the pending flag is marked for review.
-                                            If _objectType = 202 And partida.Existencia < CDec(linea.Valor(StringDecoder.GetString(-943707827))) And (LineaFlujoTrabajo.Estado = 1 Or LineaFlujoTrabajo.Estado = 0) Then
+                                            If _objectType = dcTipoObjeto.Pedido And partida.Existencia < CDec(linea.Valor(StringDecoder.GetString(-943707827))) And (LineaFlujoTrabajo.Estado = 1 Or LineaFlujoTrabajo.Estado = 0) Then
                                                 linea.ColorFondoCelda(StringDecoder.GetString(-943692747)) = AppGlobals.ColorPalette.ProcesoDenegado(False)
                                             ElseIf CByte(xRowPartida(StringDecoder.GetString(-943700917))) = 1 Then
                                                 linea.ColorFondoCelda(StringDecoder.GetString(-943692747)) = AppGlobals.ColorPalette.ProcesoEnRevision(False)
                                             End If
-                                        ElseIf _documentState = 1 Then
+                                        ElseIf _documentState = dcEstadoDocumento.Cancelado Then
                                             linea.ColorFondoCelda(StringDecoder.GetString(-943692747)) = Color.Gray
                                         End If
                                 End Select
@@ -1440,7 +1440,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
                     ' Loading a 202 with no pending lines and supply state 0 writes to the
                     ' database.
-                    If _objectType = 202 Then
+                    If _objectType = dcTipoObjeto.Pedido Then
                         If sinPendientes AndAlso GetDocumentFolioControl().EstadoSurtido = 0 Then
                             AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943605520) & CStr(CByte(1)) & StringDecoder.GetString(-943703865) & CStr(Indice), False)
                         End If
@@ -1484,8 +1484,8 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943513420), False, True)
                 End If
 
-                If _objectType = 201 Then
-                    If LineaFlujoTrabajo.FlujoTrabajo <> 7 Then
+                If _objectType = dcTipoObjeto.Cotizacion Then
+                    If LineaFlujoTrabajo.FlujoTrabajo <> flFlujoTrabajo.AtencionCliente Then
                         GetToolBar().Items(StringDecoder.GetString(-943711011)).Text = AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943681590), 29, String.Empty)
                     Else
                         Dim xProcPedido As New clsLineaFlujoTrabajo(LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo, AppGlobals.Connection)
@@ -1497,29 +1497,29 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     End If
                 End If
 
-                If _objectType = 201 AndAlso LineaFlujoTrabajo.FlujoTrabajo = 7 AndAlso IsValidated Then
+                If _objectType = dcTipoObjeto.Cotizacion AndAlso LineaFlujoTrabajo.FlujoTrabajo = flFlujoTrabajo.AtencionCliente AndAlso IsValidated Then
                     AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943711011), False, True)
                 End If
 
                 ' Read as sinProductos Or (EstadoSurtido neither 2 nor 0) Or state 1. For example,
                 ' EstadoSurtido 3 hides both buttons even when the document has products.
-                If sinProductos Or Not GetDocumentFolioControl().EstadoSurtido = 2 And Not GetDocumentFolioControl().EstadoSurtido = 0 Or _documentState = 1 Then
+                If sinProductos Or Not GetDocumentFolioControl().EstadoSurtido = 2 And Not GetDocumentFolioControl().EstadoSurtido = 0 Or _documentState = dcEstadoDocumento.Cancelado Then
                     AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943513371), False, True)
                     AppGlobals.Functions.BotonVisible(GetToolBar(), StringDecoder.GetString(-943512487), False, True)
                 End If
 
                 ' asigno los nombres de las columnas para captura de códigos
                 Select Case _objectType
-                    Case 201, 202, 204
+                    Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                         GetCapturaControl().ColumnaEditable(StringDecoder.GetString(-943512682)) = 5
                 End Select
 
                 If _objectSubType = 0 Or _objectSubType = 11 Then
                     Select Case _objectType
-                        Case 201
+                        Case dcTipoObjeto.Cotizacion
                             ' A checked box stays visible even when the user lacks the permission.
                             GetCheckBox01().Visible = LicenseManager.HasPermission(StringDecoder.GetString(-943511264), Empresa) Or GetCheckBox01().Checked
-                        Case 202, 204
+                        Case dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                             GetCheckBox01().Visible = GetCheckBox01().Checked
                     End Select
                 Else
@@ -1544,7 +1544,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
 
         ' The complement panel always shows for a 205, and otherwise only when there is a
         ' complement or the payment form changed.
-        GetPanel16().Visible = _hasComplement Or PaymentFormChanged Or _objectType = 205
+        GetPanel16().Visible = _hasComplement Or PaymentFormChanged Or _objectType = dcTipoObjeto.DevolucionCliente
 
         ' VB gives And and AndAlso the same precedence and reads them left to right, so this is
         ' ((Not _hasComplement) And (either retention subtype)) AndAlso (the method-of-payment

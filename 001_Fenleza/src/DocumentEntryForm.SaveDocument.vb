@@ -68,7 +68,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
 
                     If AppGlobals.Connection.GuardarCodigoEntidad(_objectType, Empresa, GetDocumentFolioControl().Serie, GetDocumentFolioControl().Folio) Then
                         Select Case _objectType
-                            Case 201, 202, 204
+                            Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                                 ' The concept, issuer account and bank are remembered per customer
                                 ' only while the current date is before the cut-off in this
                                 ' condition. The fiscal codes below are written regardless. And
@@ -84,7 +84,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                 If GetCatalogControl().CodigoFiscal.Length > 0 Then
                                     AppGlobals.WriteKeyValue(StringDecoder.GetString(-943501223) & CStr(GetCustomerCodeControl().IndiceCliente), GetCatalogControl().CodigoFiscal)
                                 End If
-                            Case 205
+                            Case dcTipoObjeto.DevolucionCliente
                                 AppGlobals.WriteKeyValue(StringDecoder.GetString(-943501215) & CStr(GetCustomerCodeControl().IndiceCliente), GetFiscalCatalog().CodigoFiscal)
                         End Select
                         Exit Do
@@ -95,7 +95,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                 Loop
 
                 Select Case _objectType
-                    Case 204
+                    Case dcTipoObjeto.Factura
                         _fiscalComplement.UsoCFDI = GetFiscalCatalog().CodigoFiscal
                         _fiscalComplement.MetodoPago = GetPaymentFormControl().MetodoPago
                         _fiscalComplement.Configurado = True
@@ -117,14 +117,14 @@ Friend NotInheritable Partial Class DocumentEntryForm
                             End If
                             _fiscalComplement.FormaPago = GetConceptDocument().Codigo
                         End If
-                    Case 205
+                    Case dcTipoObjeto.DevolucionCliente
                         If DrataLor.clsIdiomas.MostrarCatalogoFiscal(AppGlobals.Connection, StringDecoder.GetString(-943693368), _fiscalComplement.FormaPago, String.Empty, False).Length = 0 Then
                             _fiscalComplement.FormaPago = StringDecoder.GetString(-943501183)
                         End If
                         _fiscalComplement.UsoCFDI = GetFiscalCatalog().CodigoFiscal
                         _fiscalComplement.MetodoPago = StringDecoder.GetString(-943703077)
                         _fiscalComplement.Configurado = True
-                    Case 201, 202
+                    Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido
                         _fiscalComplement.Configurado = True
                         _fiscalComplement.FormaPago = GetConceptDocument().Codigo
                         _fiscalComplement.UsoCFDI = GetFiscalCatalog().CodigoFiscal
@@ -166,17 +166,17 @@ Friend NotInheritable Partial Class DocumentEntryForm
                         filaDocumento(StringDecoder.GetString(-943703060)) = GetCurrencyDisplayControl().IndiceMoneda(0)
                         filaDocumento(StringDecoder.GetString(-943717442)) = GetCurrencyDisplayControl().TipoCambio
                         Select Case _objectType
-                            Case 204
+                            Case dcTipoObjeto.Factura
                                 ' Amounts are stored in base currency, rounded to 6 places. For
                                 ' example, 100 × 17.123456789 gives 1712.345679.
                                 filaDocumento(StringDecoder.GetString(-943703114)) = Decimal.Round(DocumentTotal * GetCurrencyDisplayControl().TipoCambio, 6)
-                            Case 205
+                            Case dcTipoObjeto.DevolucionCliente
                                 If ObjectSubType <> 203 Then
                                     filaDocumento(StringDecoder.GetString(-943703114)) = Decimal.Round(DocumentTotal * GetCurrencyDisplayControl().TipoCambio, 6)
                                 End If
                         End Select
                         Select Case _objectType
-                            Case 201, 202
+                            Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido
                                 ' Types 201 and 202 start in state 2 and all others in state 3.
                                 ' _documentState mirrors the row so the folio control shows the
                                 ' same state.
@@ -277,7 +277,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                     filaDocumento(StringDecoder.GetString(-943509991)) = _rateTwo
                     filaDocumento(StringDecoder.GetString(-943603601)) = GetConceptDocument().IndiceConceptoDocumento
                     Select Case _objectType
-                        Case 201, 202, 204, 205
+                        Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura, dcTipoObjeto.DevolucionCliente
                             If _fiscalComplement IsNot Nothing AndAlso _fiscalComplement.Configurado Then
                                 filaDocumento(StringDecoder.GetString(-943714727)) = clsComplementoFiscal.ObtenerCadena(_fiscalComplement)
                             End If
@@ -332,7 +332,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                             partida = CType(linea.Objeto, celPartida)
                             incluir = 0
 
-                            If Nuevo And _objectType = 204 And (_objectSubType = 0 Or _objectSubType = 11) Then
+                            If Nuevo And _objectType = dcTipoObjeto.Factura And (_objectSubType = 0 Or _objectSubType = 11) Then
                                 ' And binds tighter than Or, so a line is included when any of
                                 ' these holds: its series matches and it is visible, no series was
                                 ' given, or it is hidden and unassigned lines were asked for.
@@ -385,9 +385,9 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                         ' Type 210 always stores 0 and types 203, 205 and 219
                                         ' always store 1. All other types take the line's own
                                         ' value.
-                                        Case 210
+                                        Case dcTipoObjeto.OrdenEmbarque
                                             filaPartida(StringDecoder.GetString(-943694227)) = 0
-                                        Case 203, 205, 219
+                                        Case dcTipoObjeto.Remision, dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                                             filaPartida(StringDecoder.GetString(-943694227)) = 1
                                         Case Else
                                             filaPartida(StringDecoder.GetString(-943694227)) = partida.AlmacenProcesado
@@ -444,7 +444,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                 actualizarSeries = esNueva
 
                                 Select Case _objectType
-                                    Case 202
+                                    Case dcTipoObjeto.Pedido
                                         ' This applies to a type 202 line that was already saved
                                         ' and whose warehouse changed: the line's inbound lots are
                                         ' undone and it is reserved in the new warehouse. The
@@ -485,7 +485,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                 ' the line's own criterion is kept.
                                 If _objectSubType = 0 Or _objectSubType = 11 Or _objectSubType = 1 Then
                                     Select Case _objectType
-                                        Case 201, 202, 204
+                                        Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Factura
                                             If AgreedPriceId = 0 Then
                                                 filaPartida(StringDecoder.GetString(-943699579)) = GetDiscountId(CDec(linea.Valor(StringDecoder.GetString(-943603841))), partida.IndiceClasificacion, partida, CDec(linea.Valor(StringDecoder.GetString(-943655350))))
                                             Else
@@ -515,9 +515,9 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                 filaPartida(StringDecoder.GetString(-943704649)) = Decimal.Round(CDec(linea.Valor(StringDecoder.GetString(-943706536))) * GetCurrencyDisplayControl().TipoCambio, 6)
                                 ' Types not listed here leave the cost column unchanged.
                                 Select Case _objectType
-                                    Case 201, 202, 203, 204, 210
+                                    Case dcTipoObjeto.Cotizacion, dcTipoObjeto.Pedido, dcTipoObjeto.Remision, dcTipoObjeto.Factura, dcTipoObjeto.OrdenEmbarque
                                         filaPartida(StringDecoder.GetString(-943677366)) = partida.CostoActual
-                                    Case 205, 219
+                                    Case dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                                         filaPartida(StringDecoder.GetString(-943677366)) = Decimal.Round(CDec(linea.Valor(StringDecoder.GetString(-943681066))) * GetCurrencyDisplayControl().TipoCambio, 6)
                                 End Select
                                 ' The row must be saved before its ID is read. Serial rows,
@@ -529,7 +529,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                 ' Lines of product type 6 do not count as products. hayProductos
                                 ' later decides the workflow step, service tickets, serial lots
                                 ' and the final status.
-                                If partida.TipoProducto <> 6 Then
+                                If partida.TipoProducto <> dcTipoObjeto.Servicio Then
                                     hayProductos = True
                                 End If
 
@@ -564,7 +564,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                         AppGlobals.Connection.Guardar(StringDecoder.GetString(-943665387), True)
                                     End Using
                                     Select Case _objectType
-                                        Case 204, 210
+                                        Case dcTipoObjeto.Factura, dcTipoObjeto.OrdenEmbarque
                                             ' Missing lots are recorded against the origin line's
                                             ' document and movement only for subtype 202.
                                             If ObjectSubType = 202 Then
@@ -579,7 +579,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                     cantidadTotal = CDec(filaPartida(StringDecoder.GetString(-943717442))) * CDec(filaPartida(StringDecoder.GetString(-943714849)))
                                     ' The origin movement is updated only with an agreed price,
                                     ' for types other than 201 and subtypes other than 602.
-                                    If AgreedPriceId > 0 And Not _objectType = 201 And Not ObjectSubType = 602 Then
+                                    If AgreedPriceId > 0 And Not _objectType = dcTipoObjeto.Cotizacion And Not ObjectSubType = 602 Then
                                         If CLng(filaPartida(StringDecoder.GetString(-943656568))) > 0 Then
                                             Using tablaOrigen As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943605751) & CStr(filaPartida(StringDecoder.GetString(-943656568))), StringDecoder.GetString(-943605703), True, True)
                                                 If tablaOrigen.Rows.Count > 0 Then
@@ -602,9 +602,9 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                             End Using
                                             AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943590437) & CStr(CByte(3)) & StringDecoder.GetString(-943703865) & CStr(filaPartida(StringDecoder.GetString(-943654200))) & StringDecoder.GetString(-943703518), False)
                                         End If
-                                        If partida.TipoProducto = 5 Then
+                                        If partida.TipoProducto = dcTipoObjeto.Producto Then
                                             Select Case _objectType
-                                                Case 204
+                                                Case dcTipoObjeto.Factura
                                                     If ObjectSubType = 202 Then
                                                         AppGlobals.Connection.ApartarExistencia(_objectType, Empresa, partida.IndiceAlmacen, Indice, partida.IndiceProducto, GetCustomerCodeControl().IndiceCliente, linea.ID, cantidadTotal, partida.Existencia, partida.ColeccionSerieLotePedimento, fechaServidor, partida.IndiceMovimientoOrigen, cantidadTotal, Decimal.Zero, Nothing, partida.ManejaNumeroSerie, Decimal.Zero, Date.MinValue, 0)
                                                     End If
@@ -612,13 +612,13 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                         End If
                                     End If
 
-                                    If partida.TipoProducto = 5 Then
+                                    If partida.TipoProducto = dcTipoObjeto.Producto Then
                                         Select Case _objectType
-                                            Case 203, 205, 219
+                                            Case dcTipoObjeto.Remision, dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                                                 If partida.AlmacenProcesado = 0 Then
                                                     identificadores = New Collection()
                                                     Select Case _objectType
-                                                        Case 205, 219
+                                                        Case dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                                                             ' The unit cost is the base-currency line cost
                                                             ' divided by the units, with negatives clamped to 0.
                                                             ' For example, 120 / 12 gives 10.
@@ -627,7 +627,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                                                 costoUnitario = 0
                                                             End If
                                                             AppGlobals.Connection.AgregarExistencia(Indice, GetDocumentConceptControl().IndiceConceptoDocumento, partida.IndiceProducto, partida.IndiceAlmacen, costoUnitario, cantidadTotal, linea.ID, fechaServidor, _objectType, partida.ColeccionSerieLotePedimento, partida.ManejaUbicacion, identificadores, Empresa, False, False, True)
-                                                        Case 203
+                                                        Case dcTipoObjeto.Remision
                                                             ApplyStockMovement(partida, linea.ID, cantidadTotal, fechaServidor, CLng(filaPartida(StringDecoder.GetString(-943656568))))
                                                     End Select
                                                     ' Stock is added only once per line. Marking the
@@ -635,14 +635,14 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                                     ' it again.
                                                     partida.AlmacenProcesado = 1
                                                 End If
-                                            Case 202
+                                            Case dcTipoObjeto.Pedido
                                                 ' A relocated type 202 line is reserved again only
                                                 ' when undoing its earlier lots succeeded.
                                                 If reubicada And revertida Then
                                                     AppGlobals.Connection.ApartarExistencia(_objectType, Empresa, partida.IndiceAlmacen, Indice, partida.IndiceProducto, GetCustomerCodeControl().IndiceCliente, linea.ID, cantidadTotal, partida.Existencia, partida.ColeccionSerieLotePedimento, fechaServidor, 0, Decimal.Zero, Decimal.Zero, Nothing, 0, Decimal.Zero, Date.MinValue, 0)
                                                     reservoActualizada = True
                                                 End If
-                                            Case 204
+                                            Case dcTipoObjeto.Factura
                                                 ' Other subtypes reserve with -1 as the origin
                                                 ' movement.
                                                 If ObjectSubType <> 202 Then
@@ -673,7 +673,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                     End If
 
                                     Select Case _objectType
-                                        Case 205, 219
+                                        Case dcTipoObjeto.DevolucionCliente, dcTipoObjeto.DevolucionProductoIncluido
                                             If partida.ManejaUbicacion = 1 And _flagThree Then
                                                 _flagTwo = True
                                             End If
@@ -714,9 +714,9 @@ Friend NotInheritable Partial Class DocumentEntryForm
                         ' origin for update only when nothing is left pending, and type 210 always
                         ' does.
                         Select Case _objectType
-                            Case 201
+                            Case dcTipoObjeto.Cotizacion
                                 AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943590437) & CStr(CByte(3)) & StringDecoder.GetString(-943703865) & CStr(AgreedPriceId) & StringDecoder.GetString(-943703518), False)
-                            Case 202, 203, 204
+                            Case dcTipoObjeto.Pedido, dcTipoObjeto.Remision, dcTipoObjeto.Factura
                                 Using tablaPartidasPendientes As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943605625) & CStr(AgreedPriceId) & StringDecoder.GetString(-943605310), True)
                                     If tablaPartidasPendientes.Rows.Count > 0 Then
                                         If CLng(tablaPartidasPendientes.Rows(0)(StringDecoder.GetString(-943711212))) = 0 Then
@@ -726,7 +726,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                         actualizarOrigen = True
                                     End If
                                 End Using
-                            Case 210
+                            Case dcTipoObjeto.OrdenEmbarque
                                 actualizarOrigen = True
                         End Select
                     ElseIf SourceDocumentId > 0 Then
@@ -734,7 +734,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                     End If
 
                     Select Case _objectType
-                        Case 204
+                        Case dcTipoObjeto.Factura
                             ' A positive total is charged against the document itself. A zero or
                             ' negative total runs the statement instead.
                             If DocumentTotal > 0 Then
@@ -742,7 +742,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                             Else
                                 AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943677222) & CStr(Indice) & StringDecoder.GetString(-943703518), False)
                             End If
-                        Case 210
+                        Case dcTipoObjeto.OrdenEmbarque
                             If ObjectSubType = 202 Or ObjectSubType = 204 Then
                                 Using tablaSurtido As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943500520) & CStr(AgreedPriceId) & StringDecoder.GetString(-943605310), True)
                                     If tablaSurtido.Rows.Count > 0 Then
@@ -759,7 +759,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                     ProcessWorkflowStep(actualizarOrigen, procesarFlujo, hayProductos)
 
                     Select Case _objectType
-                        Case 204
+                        Case dcTipoObjeto.Factura
                             If DocumentTotal > 0 Then
                                 ' Payment type 1 produces a single charge to the customer; any
                                 ' other type generates installments. By the time this returns
@@ -771,7 +771,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
                                     Return False
                                 End If
                             End If
-                        Case 205
+                        Case dcTipoObjeto.DevolucionCliente
                             ' A payment is registered except for subtype 203, and only for the
                             ' listed subtypes.
                             If ObjectSubType <> 203 Then
@@ -823,9 +823,9 @@ Friend NotInheritable Partial Class DocumentEntryForm
                     ' A type 204 document with no product lines gets service tickets instead.
                     ' Serial lots are registered only for the special series with type 210,
                     ' subtype 3 and product lines.
-                    If _objectType = 204 And Not hayProductos Then
+                    If _objectType = dcTipoObjeto.Factura And Not hayProductos Then
                         CreateServiceTickets()
-                    ElseIf AppGlobals.Connection.SerieEspecial AndAlso _objectType = 210 AndAlso SubTipoObjeto = 3 Then
+                    ElseIf AppGlobals.Connection.SerieEspecial AndAlso _objectType = dcTipoObjeto.OrdenEmbarque AndAlso SubTipoObjeto = dcSubTipoObjeto.Partes Then
                         If hayProductos Then
                             RegisterSerialLots()
                         End If
@@ -840,7 +840,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
 
                 ' The status is 0 when there are product lines or the type is 201 or 202, and 1
                 ' otherwise.
-                If hayProductos Or (_objectType = 202 Or _objectType = 201) Then
+                If hayProductos Or (_objectType = dcTipoObjeto.Pedido Or _objectType = dcTipoObjeto.Cotizacion) Then
                     AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943605520) & CStr(CByte(0)) & StringDecoder.GetString(-943703865) & CStr(Indice) & StringDecoder.GetString(-943703518), False)
                 Else
                     AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943605520) & CStr(CByte(1)) & StringDecoder.GetString(-943703865) & CStr(Indice) & StringDecoder.GetString(-943703518), False)
@@ -848,7 +848,7 @@ Friend NotInheritable Partial Class DocumentEntryForm
         End Select
 
         ' This runs only when an existing type 202 document is saved again.
-        If _objectType = 202 And Indice > 0 And Not Nuevo Then
+        If _objectType = dcTipoObjeto.Pedido And Indice > 0 And Not Nuevo Then
             AppGlobals.DisposeTrackersNamed(StringDecoder.GetString(-943581786))
         End If
 
