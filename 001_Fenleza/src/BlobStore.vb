@@ -42,7 +42,7 @@ Public NotInheritable Class BlobStore
 
     End Function
 
-    Protected Sub Dispose5(ByVal disposing As Boolean)
+    Protected Sub Dispose(ByVal disposing As Boolean)
         Me.disposed = True
     End Sub
 
@@ -50,7 +50,7 @@ Public NotInheritable Class BlobStore
 
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dispose5(True)
+        Dispose(True)
         System.GC.SuppressFinalize(Me)
     End Sub
 

@@ -697,7 +697,7 @@ Public NotInheritable Class CfdiStamper
 #End Region
 
 #Region "Implementaciones IDisposable"
-    Protected Sub Dispose6(ByVal disposing As Boolean)
+    Protected Sub Dispose(ByVal disposing As Boolean)
         If Not Me.blnDisposed Then
             Me.frmAvisos = Nothing
         End If
@@ -708,7 +708,7 @@ Public NotInheritable Class CfdiStamper
     ''' Destruye el objeto actual.
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dispose6(True)
+        Dispose(True)
         GC.SuppressFinalize(Me)
     End Sub
 #End Region

@@ -1291,12 +1291,12 @@ Public NotInheritable Class DocumentStamper
     ''' <summary>
     ''' Only records disposal. No resources are released, and the connection stays with the caller.
     ''' </summary>
-    Protected Sub Dispose8(ByVal disposing As Boolean)
+    Protected Sub Dispose(ByVal disposing As Boolean)
         _disposed = True
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dispose8(True)
+        Dispose(True)
         GC.SuppressFinalize(Me)
     End Sub
 
