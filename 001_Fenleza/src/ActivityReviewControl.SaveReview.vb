@@ -6,47 +6,47 @@ Partial Public NotInheritable Class ActivityReviewControl
 
     Private Sub SaveActivityReview()
         AppGlobals.Connection.Ejecutar("Call spIUFP_FlujoTrabajoIndiceActividad()", False)
-        Dim msg As DataTable
-        Dim cic As DataTable
+        Dim elementos As DataTable
+        Dim tabla As DataTable
         Dim obs As DataRow
-        Dim lt As DataTable
+        Dim documentos As DataTable
         Dim gs As DataRow
-        Dim pgb As flEstadoPaso
+        Dim estadoElemento As flEstadoPaso
         ' One server time stamps every row written by this save, so all decisions from one save
         ' carry the same Fecha, FechaDia and FechaHora.
-        Dim hra As Date = AppGlobals.Connection.HoraServidor
-        Dim act As Boolean = True
+        Dim horaServidor As Date = AppGlobals.Connection.HoraServidor
+        Dim notificar As Boolean = True
         Select Case ReviewState
             Case acRevisionActividad.JuntaPreviaPrincipal
                 CambiarEstadoPaso(acRevisionActividad.JuntaPreviaPrincipal, ComputeStepState(acRevisionActividad.JuntaPreviaPrincipal))
                 For Each ajp As ActivityOption In _activityItems
-                    pgb = ajp.MostrarEstado
-                    msg = AppGlobals.Connection.Consultar("Select * From FlujoTrabajoTransaccionDocumento Where IndiceFlujoTrabajoTransaccion=" & _workflowLine.IndiceProcesoLineaFlujoTrabajo & " And IndiceTipoDocumento=1 And Contenido=" & QuoteSqlText(CStr(ajp._stepTitle)), "FlujoTrabajoTransaccionDocumento", True, True)
+                    estadoElemento = ajp.MostrarEstado
+                    elementos = AppGlobals.Connection.Consultar("Select * From FlujoTrabajoTransaccionDocumento Where IndiceFlujoTrabajoTransaccion=" & _workflowLine.IndiceProcesoLineaFlujoTrabajo & " And IndiceTipoDocumento=1 And Contenido=" & QuoteSqlText(CStr(ajp._stepTitle)), "FlujoTrabajoTransaccionDocumento", True, True)
                     Try
                         ' This is an upsert per item: a new row is added when none matches,
                         ' otherwise the first match is updated in place.
-                        If msg.Rows.Count = 0 Then
-                            obs = msg.NewRow
-                            msg.Rows.Add(obs)
-                            cic = msg
+                        If elementos.Rows.Count = 0 Then
+                            obs = elementos.NewRow
+                            elementos.Rows.Add(obs)
+                            tabla = elementos
                             ' Defaults are applied before the key columns are set, so they cannot
                             ' overwrite the values assigned below.
-                            AppGlobals.Connection.ValoresPredeterminados(cic, obs)
+                            AppGlobals.Connection.ValoresPredeterminados(tabla, obs)
                             obs.Item("IndiceFlujoTrabajoTransaccion") = _workflowLine.IndiceProcesoLineaFlujoTrabajo
                             obs.Item("IndiceTipoTransaccionFlujoTrabajo") = acRevisionActividad.JuntaPreviaPrincipal
                             obs.Item("Contenido") = ajp._stepTitle
                         Else
-                            obs = msg.Rows(0)
+                            obs = elementos.Rows(0)
                         End If
-                        obs.Item("Estado") = pgb
+                        obs.Item("Estado") = estadoElemento
                         obs.Item("Persona") = LicenseManager.CurrentUser.ID
-                        obs.Item("Fecha") = hra
-                        obs.Item("FechaDia") = hra.Date
-                        obs.Item("FechaHora") = AppGlobals.FormatDateText(hra)
+                        obs.Item("Fecha") = horaServidor
+                        obs.Item("FechaDia") = horaServidor.Date
+                        obs.Item("FechaHora") = AppGlobals.FormatDateText(horaServidor)
                         obs.Item("NombreCompleto") = LicenseManager.CurrentUser.Nombre
                         AppGlobals.Connection.Guardar("FlujoTrabajoTransaccionDocumento", True)
                     Finally
-                        If msg IsNot Nothing Then msg.Dispose()
+                        If elementos IsNot Nothing Then elementos.Dispose()
                     End Try
                 Next
             Case acRevisionActividad.Documentacion
@@ -56,37 +56,37 @@ Partial Public NotInheritable Class ActivityReviewControl
                     ' Only documents whose Contenido is 2 get a stored decision row. All documents
                     ' still count in ComputeStepState.
                     If elemento.Contenido = 2 Then
-                        pgb = elemento.MostrarEstado
-                        lt = AppGlobals.Connection.Consultar("Select * From FlujoTrabajoTransaccionDocumento Where IndiceFlujoTrabajoTransaccion=" & _workflowLine.IndiceProcesoLineaFlujoTrabajo & " And IndiceTipoDocumento=2 And IndiceDocumento=" & elemento.Indice, "FlujoTrabajoTransaccionDocumento", True, True)
+                        estadoElemento = elemento.MostrarEstado
+                        documentos = AppGlobals.Connection.Consultar("Select * From FlujoTrabajoTransaccionDocumento Where IndiceFlujoTrabajoTransaccion=" & _workflowLine.IndiceProcesoLineaFlujoTrabajo & " And IndiceTipoDocumento=2 And IndiceDocumento=" & elemento.Indice, "FlujoTrabajoTransaccionDocumento", True, True)
                         Try
-                            If lt.Rows.Count = 0 Then
-                                gs = lt.NewRow
-                                lt.Rows.Add(gs)
-                                cic = lt
-                                AppGlobals.Connection.ValoresPredeterminados(cic, gs)
+                            If documentos.Rows.Count = 0 Then
+                                gs = documentos.NewRow
+                                documentos.Rows.Add(gs)
+                                tabla = documentos
+                                AppGlobals.Connection.ValoresPredeterminados(tabla, gs)
                                 gs.Item("IndiceFlujoTrabajoTransaccion") = _workflowLine.IndiceProcesoLineaFlujoTrabajo
                                 gs.Item("IndiceTipoTransaccionFlujoTrabajo") = acRevisionActividad.Documentacion
                                 gs.Item("IndiceDocumento") = elemento.Indice
                             Else
-                                gs = lt.Rows(0)
+                                gs = documentos.Rows(0)
                             End If
-                            gs.Item("Estado") = pgb
+                            gs.Item("Estado") = estadoElemento
                             gs.Item("Persona") = LicenseManager.CurrentUser.ID
-                            gs.Item("Fecha") = hra
-                            gs.Item("FechaDia") = hra.Date
-                            gs.Item("FechaHora") = AppGlobals.FormatDateText(hra)
+                            gs.Item("Fecha") = horaServidor
+                            gs.Item("FechaDia") = horaServidor.Date
+                            gs.Item("FechaHora") = AppGlobals.FormatDateText(horaServidor)
                             gs.Item("NombreCompleto") = LicenseManager.CurrentUser.Nombre
                             AppGlobals.Connection.Guardar("FlujoTrabajoTransaccionDocumento", True)
                             gs = Nothing
                         Finally
-                            If lt IsNot Nothing Then lt.Dispose()
+                            If documentos IsNot Nothing Then documentos.Dispose()
                         End Try
                     End If
                 Next
             Case acRevisionActividad.Asamblea
                 ' This flag is passed to the activity handler. The Asamblea section is the only
                 ' one that clears it.
-                act = False
+                notificar = False
             Case acRevisionActividad.Registro
                 CambiarEstadoPaso(acRevisionActividad.Registro, ComputeStepState(acRevisionActividad.Registro))
             Case acRevisionActividad.Cierre
@@ -97,7 +97,7 @@ Partial Public NotInheritable Class ActivityReviewControl
             ' The delegate is copied to a local first, so clearing the field between the check and
             ' the call cannot cause a null call.
             Dim handler As ActivityHandler = ReviewChangedEvent
-            If handler IsNot Nothing Then handler.Invoke(0, flEstadoPaso.Abierto, hra, act)
+            If handler IsNot Nothing Then handler.Invoke(0, flEstadoPaso.Abierto, horaServidor, notificar)
         End If
         AppGlobals.Connection.Ejecutar("Call spIUFP_FlujoTrabajoTransaccion()", False)
     End Sub
