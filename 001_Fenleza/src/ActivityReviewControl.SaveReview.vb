@@ -21,7 +21,7 @@ Partial Public NotInheritable Class ActivityReviewControl
                 CambiarEstadoPaso(acRevisionActividad.JuntaPreviaPrincipal, ComputeStepState(acRevisionActividad.JuntaPreviaPrincipal))
                 For Each ajp As ActivityOption In _activityItems
                     estadoElemento = ajp.MostrarEstado
-                    elementos = AppGlobals.Connection.Consultar("Select * From FlujoTrabajoTransaccionDocumento Where IndiceFlujoTrabajoTransaccion=" & _workflowLine.IndiceProcesoLineaFlujoTrabajo & " And IndiceTipoDocumento=1 And Contenido=" & QuoteSqlText(CStr(ajp._stepTitle)), "FlujoTrabajoTransaccionDocumento", True, True)
+                    elementos = AppGlobals.Connection.Consultar("Select * From FlujoTrabajoTransaccionDocumento Where IndiceFlujoTrabajoTransaccion=" & _workflowLine.IndiceProcesoLineaFlujoTrabajo & " And IndiceTipoDocumento=1 And Contenido=" & QuoteSqlText(ajp._stepTitle), "FlujoTrabajoTransaccionDocumento", True, True)
                     Try
                         ' This is an upsert per item: a new row is added when none matches,
                         ' otherwise the first match is updated in place.
