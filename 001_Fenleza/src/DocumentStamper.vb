@@ -226,7 +226,7 @@ Public NotInheritable Class DocumentStamper
         Dim conceptDescription As String = String.Empty
         Dim exchangeRate As String = String.Empty
         Dim currency As String = String.Empty
-        Dim subType As DrataLor.Estructuras.dcSubTipoObjeto = CType(0, DrataLor.Estructuras.dcSubTipoObjeto)
+        Dim subType As DrataLor.Estructuras.dcSubTipoObjeto = DrataLor.Estructuras.dcSubTipoObjeto.DocumentoNormal
         Dim referenceFolio As String = String.Empty
         Dim originalUuid As String = String.Empty
         Dim originalFolio As String = String.Empty
@@ -793,7 +793,7 @@ Public NotInheritable Class DocumentStamper
         Dim exchangeRate As String = String.Empty
         Dim currency As String = String.Empty
         Dim conditions As String = String.Empty
-        Dim subType As DrataLor.Estructuras.dcSubTipoObjeto = CType(0, DrataLor.Estructuras.dcSubTipoObjeto)
+        Dim subType As DrataLor.Estructuras.dcSubTipoObjeto = DrataLor.Estructuras.dcSubTipoObjeto.DocumentoNormal
         Dim referenceFolio As String = String.Empty
         Dim originalUuid As String = String.Empty
         Dim originalFolio As String = String.Empty
@@ -1291,12 +1291,12 @@ Public NotInheritable Class DocumentStamper
     ''' <summary>
     ''' Only records disposal. No resources are released, and the connection stays with the caller.
     ''' </summary>
-    Protected Sub Dispose8(ByVal disposing As Boolean)
+    Protected Sub Dispose(ByVal disposing As Boolean)
         _disposed = True
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dispose8(True)
+        Dispose(True)
         GC.SuppressFinalize(Me)
     End Sub
 

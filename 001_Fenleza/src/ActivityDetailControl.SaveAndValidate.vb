@@ -215,7 +215,7 @@ Partial Public NotInheritable Class ActivityDetailControl
         If Not vcr.Valido Then : MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943667312), CInt(vcr.MensajeError)), MsgBoxStyle.Information, StringDecoder.GetString(-943712925)) : AppGlobals.Functions.DarFoco(vcr.Objeto, True) : Return False : End If
         Dim cancel As Boolean
         cancel = False
-        If FifthEventEvent IsNot Nothing Then FifthEventEvent.Invoke(cancel)
+        If SaveValidatingEvent IsNot Nothing Then SaveValidatingEvent.Invoke(cancel)
         ' Exit Function here returns False, because no value was assigned, so a cancelling handler
         ' stops the save without a message.
         If cancel Then Exit Function
@@ -261,7 +261,7 @@ Partial Public NotInheritable Class ActivityDetailControl
                 If Not PickDateTime(GetButtonSecondary()) Then Return False
         End Select
         If _activityType = acTipoActividad.acDiagnostico Then
-            If CBool(Not _productTracking Is Nothing) Then
+            If Not _productTracking Is Nothing Then
                 ' Only product tracking that was modified and also fails its check blocks the
                 ' save.
                 If Not _productTracking.ComprobarDatos() And _productTracking.Modificado Then : MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943717423), 5, ""), MsgBoxStyle.Information, StringDecoder.GetString(-943712925)) : ShowProductTracking() : Return False : End If

@@ -67,7 +67,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
         Dim spart As celPartida = CType(Me.GetCapturaControl().Objeto(Me.GetCapturaControl().LineaSeleccionada), celPartida)
         If spart Is Nothing Then Exit Sub
 
-        Dim lin As Captura.capLinea = CType(Me.GetCapturaControl().Lineas(Me.GetCapturaControl().LineaSeleccionada), Captura.capLinea)
+        Dim lin As Captura.capLinea = Me.GetCapturaControl().Lineas(Me.GetCapturaControl().LineaSeleccionada)
 
         Using frm As New Fenleza.frm_alSerieLotePedimento
             With frm
@@ -145,7 +145,7 @@ Partial Friend NotInheritable Class DocumentEntryForm
                         ' least one row was stored.
                         If spart.ColeccionSerieLotePedimento.Count > 0 Then Me._currentSerieLote = spart.SerieLotePedimento(spart.ColeccionSerieLotePedimento.Count)
                         ' Set only when editing an existing document of type 202.
-                        If Not Me.Nuevo And Me._objectType = 202 Then spart.ActualizarSeries = True
+                        If Not Me.Nuevo And Me._objectType = dcTipoObjeto.Pedido Then spart.ActualizarSeries = True
                     End If
 
                 End If
