@@ -83,7 +83,7 @@ Partial Public Class frm_alProducto
     End Sub
     Private Sub ApplySelectedItems(ByVal IndiceLinea As Long, ByVal Opcion As Integer, ByVal Seleccionados As Collection, ByRef Cancelar As Boolean)
         ' Only the first selected item is used, so Seleccionados must hold at least one entry.
-        Dim x As celValores = Seleccionados.Item(1)
+        Dim Seleccionado As celValores = Seleccionados.Item(1)
         Dim oCaptura As Captura
         Dim oLinea As Captura.capLinea
         Select Case Opcion
@@ -93,7 +93,7 @@ Partial Public Class frm_alProducto
                     ' A value already used on another line is rejected, and Cancelar cancels the
                     ' choice. The line being edited is skipped, so picking its current value again
                     ' is allowed.
-                    If oLinea.Adicional(mCnsPer) = x.Indice And IndiceLinea <> oLinea.Index Then
+                    If oLinea.Adicional(mCnsPer) = Seleccionado.Indice And IndiceLinea <> oLinea.Index Then
                         MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, mnsPers_Duplicado, 5, String.Empty), MsgBoxStyle.Information, mnsAtencion)
                         Cancelar = True : Exit Sub
                     End If
@@ -101,17 +101,17 @@ Partial Public Class frm_alProducto
                 With oCaptura
                     ' Row and column indexes are Long here, and CInt overflows above
                     ' Integer.MaxValue.
-                    .Valor(mCnsPer, CInt(IndiceLinea)) = x.ColN(1)
-                    .Valor(mCnsPersona, CInt(IndiceLinea)) = x.ColN(2)
-                    .Adicional(mCnsPer, CInt(IndiceLinea)) = x.Indice
+                    .Valor(mCnsPer, CInt(IndiceLinea)) = Seleccionado.ColN(1)
+                    .Valor(mCnsPersona, CInt(IndiceLinea)) = Seleccionado.ColN(2)
+                    .Adicional(mCnsPer, CInt(IndiceLinea)) = Seleccionado.Indice
                 End With
                 ' Marks the detail tab as modified so the save state follows.
                 ObtenerFichas().BotonModificando(1) = True
             Case 2
                 ' The two unit tags below are read from IndiceFactorUnidadBasica after
                 ' CargarFactorUnidadBasica has run for the new type, so this call must come first.
-                CargarFactorUnidadBasica(GetSecondaryCaptureControl(), GetTextBox03().Text, x.Indice)
-                GetAmountTextBox().Tag = x.Indice
+                CargarFactorUnidadBasica(GetSecondaryCaptureControl(), GetTextBox03().Text, Seleccionado.Indice)
+                GetAmountTextBox().Tag = Seleccionado.Indice
                 GetCodeTextBox().Tag = IndiceFactorUnidadBasica
                 GetNameTextBox2().Tag = IndiceFactorUnidadBasica
 
@@ -119,53 +119,53 @@ Partial Public Class frm_alProducto
                 LeerTipoUnidad(GetAmountTextBox(), GetCodeTextBox(), GetNameTextBox2(), Nothing)
                 ObtenerFichas().BotonModificando(1) = True
             Case 3
-                GetCodeTextBox().Tag = x.Indice : GetCodeTextBox().Text = x.ColN(1)
+                GetCodeTextBox().Tag = Seleccionado.Indice : GetCodeTextBox().Text = Seleccionado.ColN(1)
                 ObtenerFichas().BotonModificando(1) = True
             Case 4
-                GetNameTextBox2().Tag = x.Indice : GetNameTextBox2().Text = x.ColN(1)
+                GetNameTextBox2().Tag = Seleccionado.Indice : GetNameTextBox2().Text = Seleccionado.ColN(1)
                 ObtenerFichas().BotonModificando(1) = True
             Case 5
                 Dim oCapt As Captura = GetSecondaryCaptureControl()
                 For Each oLinea In oCapt.Lineas
-                    If oLinea.Adicional(mCnsEmp) = x.Indice And IndiceLinea <> oLinea.Index Then
+                    If oLinea.Adicional(mCnsEmp) = Seleccionado.Indice And IndiceLinea <> oLinea.Index Then
                         MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, mnsPers_Duplicado, 5, String.Empty), MsgBoxStyle.Information, mnsAtencion)
                         Cancelar = True : Exit Sub
                     End If
                 Next
                 With oCapt
-                    .Valor(mCnsEmp, CInt(IndiceLinea)) = x.ColN(1)
-                    .Adicional(mCnsEmp, CInt(IndiceLinea)) = x.Indice
+                    .Valor(mCnsEmp, CInt(IndiceLinea)) = Seleccionado.ColN(1)
+                    .Adicional(mCnsEmp, CInt(IndiceLinea)) = Seleccionado.Indice
                 End With
                 ObtenerFichas().BotonModificando(1) = True
             Case 6
                 ' Shown as "code - name", for example "C1 - Box". Only the Tag holds the selected
                 ' index.
-                GetTextBox04().Tag = x.Indice : GetTextBox04().Text = x.ColN(1) & " - " & x.ColN(2)
+                GetTextBox04().Tag = Seleccionado.Indice : GetTextBox04().Text = Seleccionado.ColN(1) & " - " & Seleccionado.ColN(2)
                 ObtenerFichas().BotonModificando(1) = True
             Case 7
-                GetTextBox07().Tag = x.Indice : GetTextBox07().Text = x.ColN(1) & " - " & x.ColN(2)
+                GetTextBox07().Tag = Seleccionado.Indice : GetTextBox07().Text = Seleccionado.ColN(1) & " - " & Seleccionado.ColN(2)
                 ObtenerFichas().BotonModificando(1) = True
             Case 8
-                GetTextBox06().Tag = x.Indice : GetTextBox06().Text = x.ColN(1) & " - " & x.ColN(2)
+                GetTextBox06().Tag = Seleccionado.Indice : GetTextBox06().Text = Seleccionado.ColN(1) & " - " & Seleccionado.ColN(2)
                 ObtenerFichas().BotonModificando(1) = True
             Case 9
                 ' Only the text is kept; no index is stored in the Tag for this choice.
-                GetTextBox10().Text = x.ColN(1)
+                GetTextBox10().Text = Seleccionado.ColN(1)
                 ObtenerFichas().BotonModificando(1) = True
             Case 10
-                GetTextBox11().Tag = x.Indice : GetTextBox11().Text = x.ColN(1)
+                GetTextBox11().Tag = Seleccionado.Indice : GetTextBox11().Text = Seleccionado.ColN(1)
                 ObtenerFichas().BotonModificando(1) = True
             Case 11
-                GetButton01().Text = x.ColN(1)
-                GetButton01().Tag = x.Indice
+                GetButton01().Text = Seleccionado.ColN(1)
+                GetButton01().Tag = Seleccionado.Indice
                 AppGlobals.Functions.DarFoco(GetTextBox11(), False)
                 ObtenerFichas().BotonModificando(1) = True
             Case 12
-                GetNameTextBox().Text = x.ColN(1)
-                GetNameTextBox().Tag = x.Indice
+                GetNameTextBox().Text = Seleccionado.ColN(1)
+                GetNameTextBox().Tag = Seleccionado.Indice
                 ObtenerFichas().BotonModificando(1) = True
         End Select
-        x = Nothing
+        Seleccionado = Nothing
     End Sub
 #End Region
 
@@ -209,7 +209,7 @@ Partial Public Class frm_alProducto
     End Function
 
     Private Sub ShowTabPanel(ByVal mNombre As String, ByVal mIndice As Long, ByVal mIndiceContenido As Long)
-        Dim psu As WorkflowLinesPanel
+        Dim PanelFlujo As WorkflowLinesPanel
         Select Case mNombre
             Case mTomId
                 Dim ogrid As ObjectBrowserControl
@@ -228,16 +228,16 @@ Partial Public Class frm_alProducto
                 ogrid.FocusGrid() : ogrid = Nothing
             Case mImg
                 If Not GetWorkflowPanel().Controls.ContainsKey(mImg) Then
-                    psu = New WorkflowLinesPanel
-                    With psu
+                    PanelFlujo = New WorkflowLinesPanel
+                    With PanelFlujo
                         .Visible = True : .Name = mImg : .Dock = DockStyle.Fill
                     End With
-                    GetWorkflowPanel().Controls.Add(psu)
+                    GetWorkflowPanel().Controls.Add(PanelFlujo)
                 Else
-                    psu = GetWorkflowPanel().Controls(mImg)
+                    PanelFlujo = GetWorkflowPanel().Controls(mImg)
                 End If
-                psu.LoadDocument(Empresa, Indice)
-                psu.FocusGrid() : psu = Nothing
+                PanelFlujo.LoadDocument(Empresa, Indice)
+                PanelFlujo.FocusGrid() : PanelFlujo = Nothing
             Case objFacturacion.mCnsOt
                 Dim ogrid As MovementDetailControl
                 If Not GetPanel06().Controls.ContainsKey(mCnsOtCtl) Then

@@ -5,14 +5,14 @@ Imports objCaptura.Captura
 Partial Public Class frm_atConclusionOrdenTrabajo
     Inherits frmDatos
     ''' <summary>
-    ''' Loads tab a only once: BotonCargado guards against reloading. Only tab 1 has content. For a
+    ''' Loads tab IndiceFicha only once: BotonCargado guards against reloading. Only tab 1 has content. For a
     ''' new order the tab is flagged as loaded before loading begins; for an existing one, only
     ''' after loading finishes.
     ''' </summary>
-    Private Sub LoadFormState(ByVal a As Long)
-        If ObtenerFichas().BotonCargado(a) Then Exit Sub
+    Private Sub LoadFormState(ByVal IndiceFicha As Long)
+        If ObtenerFichas().BotonCargado(IndiceFicha) Then Exit Sub
         If Nuevo Then
-            Select Case a
+            Select Case IndiceFicha
                 Case 1
                     HasConditions = False
                     CanShowDetails = False
@@ -118,7 +118,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                 Case Else
             End Select
         Else
-            Select Case a
+            Select Case IndiceFicha
                 Case 1
                     Dim dtr As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943640396) & Indice, True)
                     Try
@@ -204,8 +204,8 @@ Partial Public Class frm_atConclusionOrdenTrabajo
             End Select
             ' An existing order is left unmodified and loaded, so Guardar and ValidateForm treat
             ' it as untouched until edited.
-            ObtenerFichas().BotonModificando(a) = False
-            ObtenerFichas().BotonCargado(a) = True
+            ObtenerFichas().BotonModificando(IndiceFicha) = False
+            ObtenerFichas().BotonCargado(IndiceFicha) = True
         End If
     End Sub
     ''' <summary>

@@ -15,7 +15,7 @@ Partial Public Class frm_atTicketAtencion
     ''' saved.
     ''' </summary>
     Private Function SaveTicket(ByVal IndiceBoton As Long) As Boolean
-        Dim x As Long, y As Byte
+        Dim IdLinea As Long, EstadoLineas As Byte
 
         ' A tab that is not being edited has nothing to save, so it counts as success.
         If Not ObtenerFichas().BotonModificando(IndiceBoton) Then Return True
@@ -136,33 +136,33 @@ Partial Public Class frm_atTicketAtencion
 
                 SaveStepAndAdvance()
 
-                ' y records the line outcome: 0 means there are no lines, 1 means every line has a
+                ' EstadoLineas records the line outcome: 0 means there are no lines, 1 means every line has a
                 ' sub-problem, and 2 means at least one line lacks one. Once set to 2 it never
                 ' returns to 1.
-                y = 0
+                EstadoLineas = 0
                 For Each Linea As objCaptura.Captura.capLinea In GetCaptureControl().Lineas
-                    If y = 0 Then y = 1
-                    ' x is passed ByRef, so a line without a positive ID gets the ID SaveLine
+                    If EstadoLineas = 0 Then EstadoLineas = 1
+                    ' IdLinea is passed ByRef, so a line without a positive ID gets the ID SaveLine
                     ' creates, and that ID becomes the detail's characteristic index.
-                    x = Linea.ID
-                    SaveLine(x, CStr(Linea.Valor(StringDecoder.GetString(-943692287))), Linea.Adicional(StringDecoder.GetString(-943692250)))
+                    IdLinea = Linea.ID
+                    SaveLine(IdLinea, CStr(Linea.Valor(StringDecoder.GetString(-943692287))), Linea.Adicional(StringDecoder.GetString(-943692250)))
 
                     Dim IndiceSubProblema As Long = 0
                     If GetCaptureControl().Columnas.Contains(StringDecoder.GetString(-943642174)) Then IndiceSubProblema = Linea.Adicional(StringDecoder.GetString(-943642174))
-                    If IndiceSubProblema = 0 Then y = 2
+                    If IndiceSubProblema = 0 Then EstadoLineas = 2
 
                     ' The service promise is stored only when either permission is held; otherwise
                     ' an empty string is saved.
                     If LicenseManager.HasPermission(StringDecoder.GetString(-943642325), Empresa) Or LicenseManager.HasPermission(StringDecoder.GetString(-943643032), Empresa) Then
-                        If Not SaveDetail(CStr(Linea.Valor(StringDecoder.GetString(-943654078))), Linea.Adicional(StringDecoder.GetString(-943692113)), x, Linea.Adicional(StringDecoder.GetString(-943692250)), IndiceSubProblema, CStr(Linea.Valor(StringDecoder.GetString(-943693522))), Linea.Adicional(StringDecoder.GetString(-943692643))) Then Return False
+                        If Not SaveDetail(CStr(Linea.Valor(StringDecoder.GetString(-943654078))), Linea.Adicional(StringDecoder.GetString(-943692113)), IdLinea, Linea.Adicional(StringDecoder.GetString(-943692250)), IndiceSubProblema, CStr(Linea.Valor(StringDecoder.GetString(-943693522))), Linea.Adicional(StringDecoder.GetString(-943692643))) Then Return False
                     Else
-                        If Not SaveDetail(CStr(Linea.Valor(StringDecoder.GetString(-943654078))), Linea.Adicional(StringDecoder.GetString(-943692113)), x, Linea.Adicional(StringDecoder.GetString(-943692250)), IndiceSubProblema, String.Empty, Linea.Adicional(StringDecoder.GetString(-943692643))) Then Return False
+                        If Not SaveDetail(CStr(Linea.Valor(StringDecoder.GetString(-943654078))), Linea.Adicional(StringDecoder.GetString(-943692113)), IdLinea, Linea.Adicional(StringDecoder.GetString(-943692250)), IndiceSubProblema, String.Empty, Linea.Adicional(StringDecoder.GetString(-943692643))) Then Return False
                     End If
                 Next
 
                 ' Dispatch happens when there are no lines, or when all lines have a sub-problem
-                ' and the step is ObjetoEnviando. With y = 2 the ticket is not dispatched here.
-                If y = 0 Or (y = 1 And _workflowLine.Estado = Estructuras.flEstadoPaso.ObjetoEnviando) Then _workflowLine.DespacharTicketAtencion(Indice, True)
+                ' and the step is ObjetoEnviando. With EstadoLineas = 2 the ticket is not dispatched here.
+                If EstadoLineas = 0 Or (EstadoLineas = 1 And _workflowLine.Estado = Estructuras.flEstadoPaso.ObjetoEnviando) Then _workflowLine.DespacharTicketAtencion(Indice, True)
 
                 Select Case _subType
                     Case Estructuras.dcSubTipoObjeto.EquipoSoporteTecnico

@@ -114,7 +114,7 @@ Partial Public Class frm_atTicketAtencion
 
         miControl = Nothing
     End Sub
-    Private Sub ProcesarAccion(ByVal miCaptura As objCaptura.Captura, ByVal strNombreColumna As String, ByVal k As Integer, ByVal strValor As Object, ByRef Cancelar As Boolean, ByRef MostrarSeleccion As Boolean, ByVal Texto As Boolean) Handles captureControl.BotonAplicado
+    Private Sub ProcesarAccion(ByVal miCaptura As objCaptura.Captura, ByVal strNombreColumna As String, ByVal NumeroLinea As Integer, ByVal strValor As Object, ByRef Cancelar As Boolean, ByRef MostrarSeleccion As Boolean, ByVal Texto As Boolean) Handles captureControl.BotonAplicado
         Dim lngAccesorios() As Long
         Dim miLinea As objCaptura.Captura.capLinea
         Dim NombreColumnaSeleccionada As String = strNombreColumna
@@ -132,13 +132,13 @@ Partial Public Class frm_atTicketAtencion
                     lngAccesorios(lngAccesorios.Length - 1I) = miLinea.ID
                 Next miLinea
 
-                Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.DocumentoConfirmacion, Empresa, k, 0, AddressOf OnSelectionMade, True, 6I, StringTable.GetString(-943638423) & GetTicketHeader().IndiceCliente, Nothing, 0I, Cancelar, strValor, String.Empty, Me, lngAccesorios, False)
+                Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.DocumentoConfirmacion, Empresa, NumeroLinea, 0, AddressOf OnSelectionMade, True, 6I, StringTable.GetString(-943638423) & GetTicketHeader().IndiceCliente, Nothing, 0I, Cancelar, strValor, String.Empty, Me, lngAccesorios, False)
                 If Cancelar Then MostrarSeleccion = False
             Case StringTable.GetString(-943692250)
                 ' An unbound line must resolve its serial first. On failure the cursor returns to
                 ' column 1 and the edit is cancelled.
-                If GetCaptureControl().LineaID(k) = 0 Then
-                    If Not Me.AgregarSerie(0, CStr(GetCaptureControl().Valor(StringTable.GetString(-943692287), k)), k) Then
+                If GetCaptureControl().LineaID(NumeroLinea) = 0 Then
+                    If Not Me.AgregarSerie(0, CStr(GetCaptureControl().Valor(StringTable.GetString(-943692287), NumeroLinea)), NumeroLinea) Then
                         GetCaptureControl().ColumnaSeleccionada = 1I
                         Cancelar = True
                         Exit Sub
@@ -146,12 +146,12 @@ Partial Public Class frm_atTicketAtencion
                     ObtenerFichas().BotonModificando(1I) = True
                     ' Once the serial matches existing equipment the model cell is locked, so no
                     ' selection is offered.
-                    If GetCaptureControl().CeldaEditable(StringTable.GetString(-943692250), k) = objCaptura.Captura.celEditable.[ReadOnly] Then Exit Sub
+                    If GetCaptureControl().CeldaEditable(StringTable.GetString(-943692250), NumeroLinea) = objCaptura.Captura.celEditable.[ReadOnly] Then Exit Sub
                 End If
-                Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.Serie, Empresa, k, miCaptura.Adicional(StringTable.GetString(-943692250), k), AddressOf OnSelectionMade, True, 5I, String.Empty, Nothing, 0I, Cancelar, strValor, String.Empty, Me, Nothing, False)
+                Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.Serie, Empresa, NumeroLinea, miCaptura.Adicional(StringTable.GetString(-943692250), NumeroLinea), AddressOf OnSelectionMade, True, 5I, String.Empty, Nothing, 0I, Cancelar, strValor, String.Empty, Me, Nothing, False)
             Case StringTable.GetString(-943654078)
                 ' The panel opens only when the model column already has a value.
-                If GetCaptureControl().Valor(StringTable.GetString(-943692250), k) Is Nothing Then
+                If GetCaptureControl().Valor(StringTable.GetString(-943692250), NumeroLinea) Is Nothing Then
                     Cancelar = True
                     Exit Sub
                 End If
@@ -183,10 +183,10 @@ Partial Public Class frm_atTicketAtencion
 
                 strPresu += StringTable.GetString(-943695351)
 
-                Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.Presupuesto, Empresa, k, miCaptura.Adicional(StringTable.GetString(-943642174), k), AddressOf OnSelectionMade, True, 7I, strPresu, Nothing, 0I, False, String.Empty, String.Empty, Me, Nothing, False)
+                Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.Presupuesto, Empresa, NumeroLinea, miCaptura.Adicional(StringTable.GetString(-943642174), NumeroLinea), AddressOf OnSelectionMade, True, 7I, strPresu, Nothing, 0I, False, String.Empty, String.Empty, Me, Nothing, False)
 
             Case StringTable.GetString(-943692643)
-                Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.TipoFiltro, Empresa, k, 0, AddressOf OnSelectionMade, True, 8I, StringTable.GetString(-943645482) & GetTicketHeader().IndiceCliente, Nothing, 0I, False, String.Empty, String.Empty, Me.FindForm(), Nothing, False)
+                Call AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.TipoFiltro, Empresa, NumeroLinea, 0, AddressOf OnSelectionMade, True, 8I, StringTable.GetString(-943645482) & GetTicketHeader().IndiceCliente, Nothing, 0I, False, String.Empty, String.Empty, Me.FindForm(), Nothing, False)
 
         End Select
     End Sub

@@ -185,11 +185,11 @@ Partial Public Class frm_clHerramientas
                     Case 5
                         lv = GetNotifyList()
                 End Select
-                For Each a1 As celValores In seleccionados
+                For Each Seleccionado As celValores In seleccionados
                     ' The item Name is the prefix plus Indice. It must be built the same way as in
                     ' the Add below, or duplicates will no longer be skipped.
-                    If lv.Items.ContainsKey(StringDecoder.GetString(-943694192) & CStr(a1.Indice)) Then Continue For
-                    lv.Items.Add(New ListViewItem With {.Text = a1.ColN(1), .Tag = a1.Indice, .Name = StringDecoder.GetString(-943694192) & CStr(a1.Indice)})
+                    If lv.Items.ContainsKey(StringDecoder.GetString(-943694192) & CStr(Seleccionado.Indice)) Then Continue For
+                    lv.Items.Add(New ListViewItem With {.Text = Seleccionado.ColN(1), .Tag = Seleccionado.Indice, .Name = StringDecoder.GetString(-943694192) & CStr(Seleccionado.Indice)})
                 Next
                 AppGlobals.Functions.DarFoco(lv, False)
             Case 10

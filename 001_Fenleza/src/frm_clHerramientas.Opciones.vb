@@ -100,7 +100,7 @@ Partial Public Class frm_clHerramientas
     ''' pass.
     ''' </summary>
     Private Function ValidateOption(ByVal xIDGrupoBotones As Long) As Boolean
-        Dim x As Byte
+        Dim Encontrado As Byte
         ' Both hour selectors are validated first for every group, including group 1, which always
         ' fails.
         Me.GetSecondaryHourSelector().ValidarHora() : Me.GetPrimaryHourSelector().ValidarHora()
@@ -127,16 +127,16 @@ Partial Public Class frm_clHerramientas
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, "MSGSELOPCIONES", 5), MsgBoxStyle.Information, pMensajeCaption)
                     Return False
                 End If
-                ' x is a found flag, set to 1 as soon as any item in the checked reports list is
+                ' Encontrado is a found flag, set to 1 as soon as any item in the checked reports list is
                 ' ticked.
-                x = 0
+                Encontrado = 0
                 For Each xItems As System.Windows.Forms.ListViewItem In Me.GetCheckedReportsListView().Items
                     If xItems.Checked Then
-                        x = 1
+                        Encontrado = 1
                         Exit For
                     End If
                 Next
-                If x = 0 Then
+                If Encontrado = 0 Then
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, "MSGSELOPCIONES", 8), MsgBoxStyle.Information, pMensajeCaption)
                     Return False
                 End If
@@ -187,14 +187,14 @@ Partial Public Class frm_clHerramientas
                     Return False
                 End If
 
-                x = 0
+                Encontrado = 0
                 For Each xItems As System.Windows.Forms.ListViewItem In Me.GetCheckedReportsListView().Items
                     If xItems.Checked Then
-                        x = 1
+                        Encontrado = 1
                         Exit For
                     End If
                 Next
-                If x = 0 Then
+                If Encontrado = 0 Then
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, "MSGSELOPCIONES", 8), MsgBoxStyle.Information, pMensajeCaption)
                     Return False
                 End If
@@ -259,14 +259,14 @@ Partial Public Class frm_clHerramientas
                         Return False
                     End If
 
-                    x = 0
+                    Encontrado = 0
                     For Each xItems As System.Windows.Forms.ListViewItem In Me.GetCheckedReportsListView().Items
                         If xItems.Checked Then
-                            x = 1
+                            Encontrado = 1
                             Exit For
                         End If
                     Next
-                    If x = 0 Then
+                    If Encontrado = 0 Then
                         MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, "MSGSELOPCIONES", 8), MsgBoxStyle.Information, pMensajeCaption)
                         Return False
                     End If

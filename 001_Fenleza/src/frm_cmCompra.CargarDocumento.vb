@@ -6,10 +6,10 @@ Imports objCaptura.Captura
 Partial Public Class frm_cmCompra
     Inherits frmDatos
 
-    Private Sub LoadDocument(ByVal a As Long)
+    Private Sub LoadDocument(ByVal IndiceFicha As Long)
         Dim rwE As DataRow
         ' A tab that is already loaded is not loaded again.
-        If ObtenerFichas().BotonCargado(a) Then Exit Sub
+        If ObtenerFichas().BotonCargado(IndiceFicha) Then Exit Sub
         Dim hoy As Date = AppGlobals.Connection.HoraServidor
         If Nuevo Then 'NUEVO
             ' A positive index means the new document is copied from an existing one. Zero starts
@@ -121,7 +121,7 @@ Partial Public Class frm_cmCompra
             Me.MostrarGuardar(True)
         Else
             ' Only tab 1 loads data. Any other tab is just marked loaded below.
-            Select Case a
+            Select Case IndiceFicha
                 Case 1 'ABRIR
                     Using dtC As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943604222) & Me.Indice, True)
                         AppGlobals.Connection.CargarCamposVentana(Me, Campos, dtC, StringTable.GetString(-943654285), False)
@@ -455,9 +455,9 @@ Partial Public Class frm_cmCompra
             End Select
             ' After loading, the tab is marked loaded and not being modified, and saving is hidden
             ' until an edit.
-            ObtenerFichas().BotonModificando(a) = False
+            ObtenerFichas().BotonModificando(IndiceFicha) = False
 
-            ObtenerFichas().BotonCargado(a) = True
+            ObtenerFichas().BotonCargado(IndiceFicha) = True
             Me.MostrarGuardar(False)
         End If
     End Sub

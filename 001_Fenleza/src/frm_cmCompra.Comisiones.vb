@@ -30,15 +30,15 @@ Partial Public Class frm_cmCompra
         ' A zero commission percentage counts as success with no line added, so callers can go on.
         If GetPaymentMethodControl().PorcentajeComision = 0 Then Return True
 
-        Dim km As Long = AppGlobals.Variables.BuscarCodigoProducto(AppGlobals.Connection, Empresa, GetPaymentMethodControl().CodigoComision)
+        Dim IndiceProducto As Long = AppGlobals.Variables.BuscarCodigoProducto(AppGlobals.Connection, Empresa, GetPaymentMethodControl().CodigoComision)
         ' When the product code is not found, a message is shown and no line is added.
-        If km = 0 Then
+        If IndiceProducto = 0 Then
             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943717423), 11, ""), MsgBoxStyle.Information, StringTable.GetString(-943712925))
             Return False
         End If
 
         Dim cl As objCaptura.Captura.capLinea = GetCaptureControl().AgregarLinea(0, True, Nothing, False, 0)
-        AgregarPartida(km, 0, 1, cl, False)
+        AgregarPartida(IndiceProducto, 0, 1, cl, False)
         Dim cp As DrataLor.Estructuras.celPartida = DirectCast(cl.Objeto, DrataLor.Estructuras.celPartida)
         Dim c As Decimal = GetPaymentMethodControl().ValorComision(importe)
         ' The price comes from the commission value and the document taxes, and C6 mirrors it
@@ -69,14 +69,14 @@ Partial Public Class frm_cmCompra
     ''' </summary>
     Private Function AddInterestLine(importe As Decimal, serie As String) As Boolean
 
-        Dim km As Long = AppGlobals.Variables.BuscarCodigoProducto(AppGlobals.Connection, Empresa, GetPaymentMethodControl().CodigoInteres)
-        If km = 0 Then
+        Dim IndiceProducto As Long = AppGlobals.Variables.BuscarCodigoProducto(AppGlobals.Connection, Empresa, GetPaymentMethodControl().CodigoInteres)
+        If IndiceProducto = 0 Then
             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943717423), 26, ""), MsgBoxStyle.Information, StringTable.GetString(-943712925))
             Return False
         End If
 
         Dim cl As objCaptura.Captura.capLinea = GetCaptureControl().AgregarLinea(0, True, Nothing, False, 0)
-        AgregarPartida(km, 0, 1, cl, False)
+        AgregarPartida(IndiceProducto, 0, 1, cl, False)
         Dim cp As DrataLor.Estructuras.celPartida = DirectCast(cl.Objeto, DrataLor.Estructuras.celPartida)
         Dim c As Decimal = GetPaymentMethodControl().ValorIntereses(importe, 0)
         cp.Precio = DocumentOperations.ComputeNetAmount(c, _taxes)

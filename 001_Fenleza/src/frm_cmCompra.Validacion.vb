@@ -221,14 +221,14 @@ Partial Public Class frm_cmCompra
 
                 ' Commission and interest lines are not counted as captured lines. A document
                 ' holding only those two lines gives 2 - 2 = 0 and is rejected.
-                Dim x = GetCaptureControl().TotalLineas()
+                Dim NumeroLineas = GetCaptureControl().TotalLineas()
 
                 If _objectType = dcTipoObjeto.CuentaxProveedor Or _objectType = dcTipoObjeto.RecepcionProductos Then
-                    If FindInterestLine() IsNot Nothing Then x -= 1
-                    If FindCommissionLine() IsNot Nothing Then x -= 1
+                    If FindInterestLine() IsNot Nothing Then NumeroLineas -= 1
+                    If FindCommissionLine() IsNot Nothing Then NumeroLineas -= 1
                 End If
 
-                If x <= 0 Then
+                If NumeroLineas <= 0 Then
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943681577), 4, String.Empty), MsgBoxStyle.Information, StringTable.GetString(-943712925))
                     ObtenerFichas().BotonSeleccionado(False, False) = 1
                     Return False
