@@ -187,13 +187,13 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                         Case dcTipoObjeto.ComReparacion
                             Me.GetPanel14().Show()
                     End Select
-                    CType(Me.GetButton01(), Button).Text = .ColN(1)
+                    Me.GetButton01().Text = .ColN(1)
                     ' The Tag holds the chosen index and is fed back into the next origin lookup.
                     Me.GetButton01().Tag = .Indice
                     AppGlobals.Functions.DarFoco(Me.GetButton03(), False)
 
                 Case 5 'Usuarios de mantenimiento
-                    CType(Me.GetButton02(), Button).Text = .ColN(1)
+                    Me.GetButton02().Text = .ColN(1)
                     Me.GetButton02().Tag = .Indice
                     AppGlobals.Functions.DarFoco(Me.GetButton03(), False)
 
