@@ -316,10 +316,10 @@ Public Class frm_alSerieLotePedimento
   ''' checks are skipped.
   ''' </summary>
   Public Sub AplicarCambios(ByVal Forzar As Boolean)
-    ' A total below the target is accepted without Forzar only for document type 202. A total
+    ' A total below the target is accepted without Forzar only for document type Pedido. A total
     ' above the target always needs Forzar.
     If CDec(LblCantidadObjetivo.Text) > CDec(LblCantidadSeleccionada.Text) And _
-      Not (mTipoDocumento = 202) AndAlso Not Forzar Then
+      Not (mTipoDocumento = DrataLor.Estructuras.dcTipoObjeto.Pedido) AndAlso Not Forzar Then
       Call MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 18, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
       Return
     End If

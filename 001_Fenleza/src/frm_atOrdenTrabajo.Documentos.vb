@@ -151,7 +151,7 @@ Partial Public Class frm_atOrdenTrabajo
 
         ' Reception finished, billed, and this order's line not yet started: the order's own
         ' workflow step is opened here.
-        If Me.LineaFlujoTrabajo.Estado = 2 And xFacturado And Me._workflowLine.IndiceProcesoLineaFlujoTrabajo = 0 Then
+        If Me.LineaFlujoTrabajo.Estado = flEstadoPaso.Autorizado And xFacturado And Me._workflowLine.IndiceProcesoLineaFlujoTrabajo = 0 Then
             AppGlobals.Connection.BorrarAgenda(Me.LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo, dcTipoObjeto.Proceso)
             Dim xAhora As Date = AppGlobals.Connection.HoraServidor
             Me._workflowLine.IndiceCliente = Me._clientIndex
@@ -173,7 +173,7 @@ Partial Public Class frm_atOrdenTrabajo
                 Case Else
                     Me._mode = 1
             End Select
-        ElseIf Me.LineaFlujoTrabajo.Estado = 2 And Me.LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo > 0 And Me._workflowLine.Estado = 2 And xFacturado And Me.IsReadOnly And Not Me.StepCompleted Then
+        ElseIf Me.LineaFlujoTrabajo.Estado = flEstadoPaso.Autorizado And Me.LineaFlujoTrabajo.IndiceProcesoLineaFlujoTrabajo > 0 And Me._workflowLine.Estado = flEstadoPaso.Autorizado And xFacturado And Me.IsReadOnly And Not Me.StepCompleted Then
             Me._workflowLine.GuardarPaso(0, Me.GetFechaPromesa().Tag, 0, 2, 1, Me.GetFolioDocumento().Serie & Me.GetFolioDocumento().Folio, True, True, 0, False, False, True)
 
             Me._mode = 1
@@ -259,7 +259,7 @@ Partial Public Class frm_atOrdenTrabajo
         Try
             For Each xRow As DataRow In xTabla.Rows
                 xLinea = New clsLineaFlujoTrabajo(CLng(xRow(StringTable.GetString(-943717844))), CLng(xRow(StringTable.GetString(-943717056))), CType(xRow(StringTable.GetString(-943717850)), dcTipoObjeto), AppGlobals.Connection)
-                If Not (xLinea.Estado = 2) And Not (xLinea.Estado = 4) And Not (xLinea.Estado = 3) And Not xLinea.SinProceso Then
+                If Not (xLinea.Estado = flEstadoPaso.Autorizado) And Not (xLinea.Estado = flEstadoPaso.Cancelado) And Not (xLinea.Estado = flEstadoPaso.Declinado) And Not xLinea.SinProceso Then
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "CTX36", 10, String.Empty), MsgBoxStyle.Information, StringTable.GetString(-943712925))
                     Return False
                 End If

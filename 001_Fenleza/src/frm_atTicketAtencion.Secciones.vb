@@ -125,9 +125,9 @@ Partial Public Class frm_atTicketAtencion
                 If Not registro.IsNull(StringDecoder.GetString(-943631114)) Then
                     Campos(StringDecoder.GetString(-943689727)).Value = registro(StringDecoder.GetString(-943689727))
                     Campos(StringDecoder.GetString(-943631114)).Value = registro(StringDecoder.GetString(-943631114))
-                    ' Status colouring is applied only in document states 2 and 5; the returned
+                    ' Status colouring is applied only in document states Pendiente and Abierto; the returned
                     ' ForeColor is not used and the text stays black.
-                    If Me._documentState = 2 Or Me._documentState = 5 Then
+                    If Me._documentState = dcEstadoDocumento.Pendiente Or Me._documentState = dcEstadoDocumento.Abierto Then
                         Dim BackColor As Color = Nothing
                         Dim ForeColor As Color = Nothing
                         Dim StatusDescripcion As String = String.Empty
@@ -159,9 +159,9 @@ Partial Public Class frm_atTicketAtencion
                 Campos = Nothing
                 RenglonActual += 1
             Next
-            ' Toolbar visibility is adjusted only when the document state is not 1, and only for
+            ' Toolbar visibility is adjusted only when the document state is not Cancelado, and only for
             ' the listed ticket subtypes.
-            If Me._documentState <> 1 Then
+            If Me._documentState <> dcEstadoDocumento.Cancelado Then
                 Select Case Me._subType
                     Case Estructuras.dcSubTipoObjeto.scTicketsPedidoClientes, Estructuras.dcSubTipoObjeto.scTicketsAtencionClientes, Estructuras.dcSubTipoObjeto.scTicketsSatisfaccion, Estructuras.dcSubTipoObjeto.scTicketsCambioContrato, Estructuras.dcSubTipoObjeto.scTicketsReparaciones
 
@@ -372,9 +372,9 @@ Partial Public Class frm_atTicketAtencion
                     Me.ObtenerFichas().BotonSeleccionado(False, False) = 1
                     Return False
                 End If
-                ' Subtype 14 is exempt from the line checks; every other finalized ticket needs at
+                ' Subtype TicketProveedorServicio is exempt from the line checks; every other finalized ticket needs at
                 ' least one line.
-                If Me.IsFinalized And Not Me._subType = 14 Then
+                If Me.IsFinalized And Not Me._subType = dcSubTipoObjeto.TicketProveedorServicio Then
                     If Me.GetCaptureControl().TotalLineas() = 0 Then
                         Mensaje = Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943681577), 4, String.Empty)
                         MsgBox(Mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
@@ -406,9 +406,9 @@ Partial Public Class frm_atTicketAtencion
                         Next
                     End If
                 End If
-                ' Only a new subtype-14 ticket that is processed must have both a schedule and a
+                ' Only a new TicketProveedorServicio ticket that is processed must have both a schedule and a
                 ' calendar.
-                If Me.Nuevo And Me._subType = 14 Then
+                If Me.Nuevo And Me._subType = dcSubTipoObjeto.TicketProveedorServicio Then
                     If Me.IndiceHorario = 0 And Me.IsProcessed Then
                         Mensaje = Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.GetString(-943717423), 3, String.Empty)
                         MsgBox(Mensaje, MsgBoxStyle.Information, StringDecoder.GetString(-943712925))

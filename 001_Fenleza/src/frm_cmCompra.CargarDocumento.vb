@@ -360,8 +360,8 @@ Partial Public Class frm_cmCompra
                             If lnP.TipoProducto = dcTipoObjeto.ProductoCodigo Then
                                 ln.Valor(StringTable.GetString(-943669230)) = AppGlobals.Variables.MostrarCodigoAlmacen(AppGlobals.Connection, rwD(StringTable.GetString(-943714588)), String.Empty)
                                 ln.Adicional(StringTable.GetString(-943669230)) = -1
-                                ' Reserved stock is read only for object types 202 and 204.
-                                If _objectType = 202 Or _objectType = 204 Then
+                                ' Reserved stock is read only for object types Pedido and Factura.
+                                If _objectType = dcTipoObjeto.Pedido Or _objectType = dcTipoObjeto.Factura Then
                                     lnP.Existencia = AppGlobals.Connection.VerificarApartadosPartida(_objectType, rwD(StringTable.GetString(-943717056)), False)
                                     ' The reserved quantity is shown per unit of the line. For
                                     ' example, 12 reserved with 4 units per line shows 3.
