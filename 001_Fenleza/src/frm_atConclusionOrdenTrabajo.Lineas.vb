@@ -363,7 +363,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
 
         ' Panel 14 is visible only for closing type 602.
         Select Case Me.ObjectType
-            Case CType(602, Estructuras.dcTipoObjeto)
+            Case Estructuras.dcTipoObjeto.OrdenTrabajo
                 Me.GetPanel14().Show()
         End Select
 

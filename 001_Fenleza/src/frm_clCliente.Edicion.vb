@@ -103,10 +103,10 @@ Partial Public Class frm_clCliente
                         ' Only object types 2 and 3 open a list. Any other type opens nothing for
                         ' this field.
                         Select Case _objectType
-                            Case CType(2, dcTipoObjeto)
-                                AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, CType(15, tsgTipoSeleccion), Empresa, Fila, objPantallaCaptura.Adicional(StringTable.GetString(-943692747), Fila), AddressOf HandleSelectionResult, True, 6, String.Empty, Nothing, 0, Actualizar, CStr(SeleccionMultiple), String.Empty, Me, arrIndices, False)
-                            Case CType(3, dcTipoObjeto)
-                                AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, CType(41, tsgTipoSeleccion), Empresa, Fila, objPantallaCaptura.Adicional(StringTable.GetString(-943692747), Fila), AddressOf HandleSelectionResult, True, 6, String.Empty, Nothing, 0, Actualizar, CStr(SeleccionMultiple), String.Empty, Me, arrIndices, False)
+                            Case dcTipoObjeto.Cliente
+                                AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.ClasificacionClientes, Empresa, Fila, objPantallaCaptura.Adicional(StringTable.GetString(-943692747), Fila), AddressOf HandleSelectionResult, True, 6, String.Empty, Nothing, 0, Actualizar, CStr(SeleccionMultiple), String.Empty, Me, arrIndices, False)
+                            Case dcTipoObjeto.Proveedor
+                                AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.ClasificacionProveedores, Empresa, Fila, objPantallaCaptura.Adicional(StringTable.GetString(-943692747), Fila), AddressOf HandleSelectionResult, True, 6, String.Empty, Nothing, 0, Actualizar, CStr(SeleccionMultiple), String.Empty, Me, arrIndices, False)
                         End Select
                 End Select
             Case StringTable.GetString(-943635990)
@@ -116,7 +116,7 @@ Partial Public Class frm_clCliente
                         ' And value = 0): a new line always opens the list, and an existing line
                         ' opens it only while its stored marker is still zero.
                         If Not Modificando Or Modificando And objPantallaCaptura.Adicional(StringTable.GetString(-943692518), Fila) = 0 Then
-                            AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, CType(75, tsgTipoSeleccion), Empresa, Fila, 0, AddressOf HandleSelectionResult, True, 8, String.Empty, Nothing, 0, Actualizar, CStr(SeleccionMultiple), String.Empty, Me, Nothing, False)
+                            AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.RFCBancos, Empresa, Fila, 0, AddressOf HandleSelectionResult, True, 8, String.Empty, Nothing, 0, Actualizar, CStr(SeleccionMultiple), String.Empty, Me, Nothing, False)
                         End If
                     Case StringTable.GetString(-943692747)
                         ' Same precedence as above. The marker becomes 1 once Case 9 of
@@ -132,7 +132,7 @@ Partial Public Class frm_clCliente
                                     AddFiscalEntry(Entradas, cv.ColN(1), cv.ColN(2))
                                 End If
                             Next
-                            AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, CType(0, tsgTipoSeleccion), Empresa, Fila, 0, AddressOf HandleSelectionResult, True, 9, String.Empty, Entradas, 0, Actualizar, CStr(SeleccionMultiple), String.Empty, Me, Nothing, False)
+                            AppGlobals.General.SeleccionGeneral(AddressOf GeneralHabilitado, tsgTipoSeleccion.Ninguno, Empresa, Fila, 0, AddressOf HandleSelectionResult, True, 9, String.Empty, Entradas, 0, Actualizar, CStr(SeleccionMultiple), String.Empty, Me, Nothing, False)
                         End If
                 End Select
         End Select

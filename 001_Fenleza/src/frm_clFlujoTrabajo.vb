@@ -61,7 +61,7 @@ Public Class frm_clFlujoTrabajo
     Private Function SeleccionarFlujoTrabajo() As Boolean
         Dim mCancelado As Boolean = False
         ' Reference type 2 is the value Seleccionados uses to store the chosen client.
-        AppGlobals.General.SeleccionGeneral(AddressOf Habilitar, CType(8, DrataLor.Estructuras.tsgTipoSeleccion), mEmpresaActual, 0, mClienteActual, AddressOf Seleccionados, _
+        AppGlobals.General.SeleccionGeneral(AddressOf Habilitar, DrataLor.Estructuras.tsgTipoSeleccion.Clientes, mEmpresaActual, 0, mClienteActual, AddressOf Seleccionados, _
                                 True, 2, String.Empty, Nothing, 0, _
                                 mCancelado, String.Empty, String.Empty, _
                                 AppGlobals.MainForm, Nothing, False)
@@ -127,12 +127,12 @@ Public Class frm_clFlujoTrabajo
 
         Dim mSQLTipos As String = String.Concat(mSQLObjetos)
 
-        Dim mTipos() As DrataLor.Estructuras.flFlujoTrabajo = {CType(2, DrataLor.Estructuras.flFlujoTrabajo), CType(8, DrataLor.Estructuras.flFlujoTrabajo), _
-                                                              CType(3, DrataLor.Estructuras.flFlujoTrabajo), CType(4, DrataLor.Estructuras.flFlujoTrabajo), _
-                                                              CType(5, DrataLor.Estructuras.flFlujoTrabajo), CType(6, DrataLor.Estructuras.flFlujoTrabajo), _
-                                                              CType(10, DrataLor.Estructuras.flFlujoTrabajo), CType(11, DrataLor.Estructuras.flFlujoTrabajo), _
-                                                              CType(12, DrataLor.Estructuras.flFlujoTrabajo), CType(13, DrataLor.Estructuras.flFlujoTrabajo), _
-                                                              CType(14, DrataLor.Estructuras.flFlujoTrabajo), CType(15, DrataLor.Estructuras.flFlujoTrabajo)}
+        Dim mTipos() As DrataLor.Estructuras.flFlujoTrabajo = {DrataLor.Estructuras.flFlujoTrabajo.VentaGeneral1, DrataLor.Estructuras.flFlujoTrabajo.VentaGeneral2, _
+                                                              DrataLor.Estructuras.flFlujoTrabajo.Arrendamiento1, DrataLor.Estructuras.flFlujoTrabajo.Poliza1, _
+                                                              DrataLor.Estructuras.flFlujoTrabajo.Partes1, DrataLor.Estructuras.flFlujoTrabajo.Eventual1, _
+                                                              DrataLor.Estructuras.flFlujoTrabajo.VentaGeneral3, DrataLor.Estructuras.flFlujoTrabajo.VentaGeneral4, _
+                                                              DrataLor.Estructuras.flFlujoTrabajo.Arrendamiento2, DrataLor.Estructuras.flFlujoTrabajo.Poliza2, _
+                                                              DrataLor.Estructuras.flFlujoTrabajo.Partes2, DrataLor.Estructuras.flFlujoTrabajo.Eventual2}
 
         Dim mTablaObjetos As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943615561) & CStr(mEmpresaActual) & _
                                                                          StringTable.GetString(-943691163) & CStr(mClienteActual) & _
@@ -269,7 +269,7 @@ Public Class frm_clFlujoTrabajo
         End If
 
         AlertPanel.Hide()
-        CargarPreimpresiones(CType(30, DrataLor.Estructuras.dcTipoObjeto))
+        CargarPreimpresiones(DrataLor.Estructuras.dcTipoObjeto.LaborVenta)
     End Sub
 
 
@@ -322,7 +322,7 @@ Public Class frm_clFlujoTrabajo
         'Preguntar Algo
         Using mfAccion As New frm_acAccionSeguimiento
             With mfAccion
-                .Cargar(mClienteActual, mEmpresaActual, 20, mClienteActual, 0, 0, CType(2, DrataLor.Estructuras.dcTipoObjeto), Nothing)
+                .Cargar(mClienteActual, mEmpresaActual, 20, mClienteActual, 0, 0, DrataLor.Estructuras.dcTipoObjeto.Cliente, Nothing)
                 .FormBorderStyle = Windows.Forms.FormBorderStyle.Fixed3D
                 .MaximizeBox = False
                 .MinimizeBox = False
@@ -364,7 +364,7 @@ Public Class frm_clFlujoTrabajo
         'historial
         Using mfSeguimientoHistorial As New frm_acSeguimientoHistorial
             With mfSeguimientoHistorial
-                .Cargar(mEmpresaActual, mClienteActual, mClienteActual, CType(2, DrataLor.Estructuras.dcTipoObjeto))
+                .Cargar(mEmpresaActual, mClienteActual, mClienteActual, DrataLor.Estructuras.dcTipoObjeto.Cliente)
                 AppGlobals.Functions.CentrarForma(Me, mfSeguimientoHistorial)
                 .ShowInTaskbar = False
                 .Show(Me)
@@ -382,7 +382,7 @@ Public Class frm_clFlujoTrabajo
         'historial
         Using mfSeguimientoHistorial As New frm_acSeguimientoHistorial
             With mfSeguimientoHistorial
-                .Cargar(mEmpresaActual, 0, mSeguimientoInicio, CType(77, DrataLor.Estructuras.dcTipoObjeto))
+                .Cargar(mEmpresaActual, 0, mSeguimientoInicio, DrataLor.Estructuras.dcTipoObjeto.TipVenta)
                 AppGlobals.Functions.CentrarForma(Me, mfSeguimientoHistorial)
                 .ShowInTaskbar = False
                 .Show(Me)
@@ -439,7 +439,7 @@ Public Class frm_clFlujoTrabajo
 
                 ' Reference type 1 makes Seleccionados write the chosen step's text and index
                 ' into SelectStepButton. ProcesarCaptura and CapturarPaso read that Tag later.
-                AppGlobals.General.SeleccionGeneral(AddressOf Habilitar, CType(32, DrataLor.Estructuras.tsgTipoSeleccion), mEmpresaActual, 0, CLng(SelectStepButton.Tag), AddressOf Seleccionados, _
+                AppGlobals.General.SeleccionGeneral(AddressOf Habilitar, DrataLor.Estructuras.tsgTipoSeleccion.VentasOrigen, mEmpresaActual, 0, CLng(SelectStepButton.Tag), AddressOf Seleccionados, _
                                        True, 1, mSQLFlujoTrabajo1, Nothing, 0, _
                                        False, String.Empty, String.Empty, _
                                        Me, Nothing, False)
@@ -538,7 +538,7 @@ Public Class frm_clFlujoTrabajo
             AlertPanel.Show()
             ' A new line starts at phase 1, stage 1. The step picker then opens at once
             ' through SeleccionarOpcion.
-            mLineaFlujo = New DrataLor.clsLineaFlujoTrabajo(mEmpresaActual, mTipoFlujo, CType(1, DrataLor.Estructuras.flFase), CType(1, DrataLor.Estructuras.flEtapa), CType(2, DrataLor.Estructuras.dcTipoObjeto), mClienteActual, AppGlobals.Connection)
+            mLineaFlujo = New DrataLor.clsLineaFlujoTrabajo(mEmpresaActual, mTipoFlujo, DrataLor.Estructuras.flFase.EsfuerzoVentas, DrataLor.Estructuras.flEtapa.Inicio, DrataLor.Estructuras.dcTipoObjeto.Cliente, mClienteActual, AppGlobals.Connection)
             SeleccionarOpcion(SelectStepButton.Name)
         Else
             SelectStepButton.Text = String.Empty
@@ -575,7 +575,7 @@ Public Class frm_clFlujoTrabajo
         ' dialog. Closing that dialog without Reintentar returns False before any record is
         ' written. An empty message leaves the loop through Exit Do.
         Do
-            mMensaje = AppGlobals.Connection.ValidarCamposRequeridosProceso(mEmpresaActual, CType(11, DrataLor.Estructuras.dcTipoObjeto), mLineaFlujo.IndicePasoFlujoTrabajo, mClienteActual, 0)
+            mMensaje = AppGlobals.Connection.ValidarCamposRequeridosProceso(mEmpresaActual, DrataLor.Estructuras.dcTipoObjeto.PasoFlujoTrabajo, mLineaFlujo.IndicePasoFlujoTrabajo, mClienteActual, 0)
 
             If mMensaje.Length > 0 Then
                 Using mfCamposFaltantes As New frm_clCampoFaltante
@@ -676,7 +676,7 @@ Public Class frm_clFlujoTrabajo
 
         CancelarAlertas()
 
-        ClientRotationService.AsignarRotacionCliente(mEmpresaActual, mTipoFlujo, CType(4, DrataLor.Estructuras.grRotacionCliente), mClienteActual, 0, AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, mEmpresaActual, mTipoFlujo), AppGlobals.Connection)
+        ClientRotationService.AsignarRotacionCliente(mEmpresaActual, mTipoFlujo, DrataLor.Estructuras.grRotacionCliente.PorInicio, mClienteActual, 0, AppGlobals.Variables.MostrarNombreFlujoTrabajo(AppGlobals.Connection, mEmpresaActual, mTipoFlujo), AppGlobals.Connection)
 
         AppGlobals.Connection.Ejecutar("COMMIT TRANSACTION", False)
         Catch
@@ -715,7 +715,7 @@ Public Class frm_clFlujoTrabajo
                 mFila = mTablaCliente.Rows(0)
                 If mCancelarAgenda = False Then
                     mFila.Item(StringTable.GetString(-943700982)) = mIndiceDocumento
-                    mFila.Item("TipoObjeto") = CType(30, DrataLor.Estructuras.dcTipoObjeto)
+                    mFila.Item("TipoObjeto") = DrataLor.Estructuras.dcTipoObjeto.LaborVenta
                     mFila.Item(StringTable.GetString(-943715301)) = 1
                 End If
 
@@ -724,7 +724,7 @@ Public Class frm_clFlujoTrabajo
                 AppGlobals.Connection.Guardar("Cancelar", True)
             End Using
 
-            AppGlobals.Connection.BorrarAgenda(mSeguimientoInicio, CType(8, DrataLor.Estructuras.dcTipoObjeto))
+            AppGlobals.Connection.BorrarAgenda(mSeguimientoInicio, DrataLor.Estructuras.dcTipoObjeto.Seguimiento)
         End If
 
     End Sub
@@ -740,7 +740,7 @@ Public Class frm_clFlujoTrabajo
             If CLng(mTablaAlerta.Rows(0)("TotalRegistro")) > 0 Then
                 Using mTablaDocumento As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943612616) & CStr(mEmpresaActual) & StringTable.GetString(-943703643) & CStr(mClienteActual) & " And IndiceProcesoLineaFlujoTrabajo=" & CStr(mClienteActual) & StringTable.GetString(-943708889) & CStr(2) & " And EstadoBase = " & CStr(LicenseManager.CurrentUser.ID), "Cancelar", True, True)
                     For Each mRowDocumento As DataRow In mTablaDocumento.Rows
-                        AppGlobals.Connection.BorrarAgenda(CLng(mRowDocumento(StringTable.GetString(-943717056))), CType(8, DrataLor.Estructuras.dcTipoObjeto))
+                        AppGlobals.Connection.BorrarAgenda(CLng(mRowDocumento(StringTable.GetString(-943717056))), DrataLor.Estructuras.dcTipoObjeto.Seguimiento)
                         mRowDocumento(StringTable.GetString(-943715301)) = 1
                     Next
 
@@ -762,7 +762,7 @@ Public Class frm_clFlujoTrabajo
             mLineaFlujo.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo = 0
             mLineaFlujo.IndiceCliente = mClienteActual
             mLineaFlujo.IndiceDocumentoModelo = mDocumentoModelo
-            mLineaFlujo.GuardarPaso(mDocumentoModelo, mFechaCaptura, LicenseManager.CurrentUser.ID, CType(1, DrataLor.Estructuras.flEstadoPaso), 1, String.Empty, True, False, 0, False, False, True)
+            mLineaFlujo.GuardarPaso(mDocumentoModelo, mFechaCaptura, LicenseManager.CurrentUser.ID, DrataLor.Estructuras.flEstadoPaso.Revisado, 1, String.Empty, True, False, 0, False, False, True)
             AppGlobals.Connection.Ejecutar(StringTable.GetString(-943612550) & CStr(mLineaFlujo.IndiceLineaFlujoTrabajo) _
                             & StringTable.GetString(-943703865) & CStr(mDocumentoModelo) & StringTable.GetString(-943703518), False)
             mLineaFlujo.AvanzarProceso(True, mFechaCaptura, False, 0, False, False)
@@ -777,11 +777,11 @@ Public Class frm_clFlujoTrabajo
                 mFila.Item("IndiceEmpresa") = mEmpresaActual
                 mFila.Item(StringTable.GetString(-943716875)) = mClienteActual
                 mFila.Item(StringTable.GetString(-943700982)) = mDocumentoModelo
-                mFila.Item("TipoObjeto") = CType(30, DrataLor.Estructuras.dcTipoObjeto)
+                mFila.Item("TipoObjeto") = DrataLor.Estructuras.dcTipoObjeto.LaborVenta
                 mFila.Item(StringTable.GetString(-943714825)) = LicenseManager.CurrentUser.ID
                 mFila.Item(StringTable.GetString(-943715301)) = 1
                 mFila.Item(StringTable.GetString(-943700953)) = CLng(SelectStepButton.Tag)
-                mFila.Item(StringTable.GetString(-943700943)) = CType(40, DrataLor.Estructuras.acTipoActividad)
+                mFila.Item(StringTable.GetString(-943700943)) = DrataLor.Estructuras.acTipoActividad.InicioLaborVenta
                 mFila.Item("IndiceSubLineaFlujoTrabajo") = mLineaFlujo.IndiceSubLinea
                 AppGlobals.Connection.Guardar("Cancelar", True)
 
@@ -849,8 +849,8 @@ Public Class frm_clFlujoTrabajo
             Dim mFila As DataRow = mTable.Rows(0)
 
             UserNameLabel.Text = AppGlobals.Variables.MostrarNombreUsuario(AppGlobals.Connection, CLng(mFila(StringTable.GetString(-943714825))))
-            DateLabel.Text = AppGlobals.Functions.Formato(CDate(mFila(StringTable.GetString(-943714845))), CType(15, DrataLor.Estructuras.tvTipoCampo), 0, True, False)
-            ModifiedDateLabel.Text = AppGlobals.Functions.Formato(CDate(mFila("TerminoInicio")), CType(15, DrataLor.Estructuras.tvTipoCampo), 0, True, False)
+            DateLabel.Text = AppGlobals.Functions.Formato(CDate(mFila(StringTable.GetString(-943714845))), DrataLor.Estructuras.tvTipoCampo.FechaHoraLargo, 0, True, False)
+            ModifiedDateLabel.Text = AppGlobals.Functions.Formato(CDate(mFila("TerminoInicio")), DrataLor.Estructuras.tvTipoCampo.FechaHoraLargo, 0, True, False)
             FirstInfoTextBox.Text = CStr(mFila(StringTable.GetString(-943704649)))
             SecondInfoTextBox.Text = CStr(mFila("Etapa"))
             DescriptionTextBox.Text = CStr(mFila("Tema"))
@@ -859,7 +859,7 @@ Public Class frm_clFlujoTrabajo
             ' CByte throws if the stored activity type is above 255.
             Dim mActividadTipo As Byte = CByte(mFila(StringTable.GetString(-943700943)))
             Select Case CType(mActividadTipo, DrataLor.Estructuras.acTipoActividad)
-                Case CType(20, DrataLor.Estructuras.acTipoActividad)
+                Case DrataLor.Estructuras.acTipoActividad.TipVenta
 
                     DetailsTitleLabel.Show()
 

@@ -145,7 +145,7 @@ Partial Public Class frm_clHerramientas
                                 ' The old value must be read before the next line clears it.
                                 ' Agenda entries are deleted only for documents where it was 1.
                                 If CByte(rDocumento(StringTable.GetString(-943677366))) = 1 Then
-                                    AppGlobals.Connection.BorrarAgenda(CLng(Renglon(StringTable.GetString(-943616251))), CType(83, Estructuras.dcTipoObjeto))
+                                    AppGlobals.Connection.BorrarAgenda(CLng(Renglon(StringTable.GetString(-943616251))), Estructuras.dcTipoObjeto.LaborVentaAsistente)
                                 End If
                                 rDocumento(StringTable.GetString(-943677366)) = 0
                                 AppGlobals.Connection.Guardar(StringTable.GetString(-943681577), True)
@@ -179,13 +179,13 @@ Partial Public Class frm_clHerramientas
                                 rPaso(StringTable.GetString(-943715327)) = vlUsuarioAsignado
                                 rPaso(StringTable.GetString(-943700953)) = CLng(GetStepButton().Tag)
                                 rPaso(StringTable.GetString(-943717840)) = LicenseManager.CurrentUser.Nombre
-                                rPaso(StringTable.GetString(-943700943)) = CType(1, Estructuras.acTipoActividad)
+                                rPaso(StringTable.GetString(-943700943)) = Estructuras.acTipoActividad.Seguimiento
                                 rPaso(StringTable.GetString(-943704795)) = 1
                                 AppGlobals.Connection.Guardar(StringTable.GetString(-943681577), True)
                             End Using
                             ' Saved after the document and step rows above, with the same date and
                             ' agent as the inserted step row.
-                            Documento.GuardarPaso(0, vlFecha, LicenseManager.CurrentUser.ID, CType(2, Estructuras.flEstadoPaso), 1, String.Empty, True, True, vlUsuarioAsignado, False, False, False)
+                            Documento.GuardarPaso(0, vlFecha, LicenseManager.CurrentUser.ID, Estructuras.flEstadoPaso.Autorizado, 1, String.Empty, True, True, vlUsuarioAsignado, False, False, False)
                             Documento.Dispose()
                             iAsignado += 1
                             ' On wrap-around every agent has received one document. Only then does
@@ -266,7 +266,7 @@ Partial Public Class frm_clHerramientas
                             DocumentoNuevo.IndiceProcesoLineaFlujoTrabajoInicioDocumentoModelo = 0
                             DocumentoNuevo.IndiceCliente = CLng(RenglonCliente(StringTable.GetString(-943616018)))
                             DocumentoNuevo.IndiceDocumentoModelo = vlIndiceDocumentoModelo
-                            DocumentoNuevo.GuardarPaso(vlIndiceDocumentoModelo, vlFecha, LicenseManager.CurrentUser.ID, CType(1, Estructuras.flEstadoPaso), 1, String.Empty, True, False, vlAgenteAsignado, False, False, False)
+                            DocumentoNuevo.GuardarPaso(vlIndiceDocumentoModelo, vlFecha, LicenseManager.CurrentUser.ID, Estructuras.flEstadoPaso.Revisado, 1, String.Empty, True, False, vlAgenteAsignado, False, False, False)
                             ' Uses IndiceLineaFlujoTrabajo as it stands after GuardarPaso. It ties
                             ' that line to the new model document before the process is advanced.
                             AppGlobals.Connection.Ejecutar(StringTable.GetString(-943612550) & CStr(DocumentoNuevo.IndiceLineaFlujoTrabajo) & StringTable.GetString(-943703865) & CStr(vlIndiceDocumentoModelo) & StringTable.GetString(-943703518), False)
@@ -283,7 +283,7 @@ Partial Public Class frm_clHerramientas
                                 rActividad(StringTable.GetString(-943715301)) = 1
                                 rActividad(StringTable.GetString(-943700953)) = CLng(GetSecondStepButton().Tag)
                                 ' Activity record of type 40, tied to the workflow's sub-line.
-                                rActividad(StringTable.GetString(-943700943)) = CType(40, Estructuras.acTipoActividad)
+                                rActividad(StringTable.GetString(-943700943)) = Estructuras.acTipoActividad.InicioLaborVenta
                                 rActividad(StringTable.GetString(-943677366)) = Me.LineaFlujoTrabajo.IndiceSubLinea
                                 AppGlobals.Connection.Guardar(StringTable.GetString(-943681577), True)
                             End Using
@@ -301,7 +301,7 @@ Partial Public Class frm_clHerramientas
                                 rPasoNuevo(StringTable.GetString(-943715327)) = vlAgenteAsignado
                                 rPasoNuevo(StringTable.GetString(-943700953)) = CLng(GetSecondButton().Tag)
                                 rPasoNuevo(StringTable.GetString(-943717840)) = LicenseManager.CurrentUser.Nombre
-                                rPasoNuevo(StringTable.GetString(-943700943)) = CType(1, Estructuras.acTipoActividad)
+                                rPasoNuevo(StringTable.GetString(-943700943)) = Estructuras.acTipoActividad.Seguimiento
                                 rPasoNuevo(StringTable.GetString(-943704795)) = 1
                                 AppGlobals.Connection.Guardar(StringTable.GetString(-943681577), True)
                             End Using
@@ -350,22 +350,22 @@ Partial Public Class frm_clHerramientas
                             ' following numbers are tried until one is accepted. Example: current
                             ' 120; 121 is taken, so 122 is stored. The loop ends only when
                             ' GuardarCodigoEntidad returns True.
-                            vlFolio = AppGlobals.Connection.CodigoEntidad(CType(217, Estructuras.dcTipoObjeto), Me.Empresa, False, String.Empty, String.Empty, vlIndiceSerie, CType(0, Estructuras.dcTipoFolio), 0) + 1
-                            Do While Not AppGlobals.Connection.GuardarCodigoEntidad(CType(217, Estructuras.dcTipoObjeto), Me.Empresa, String.Empty, vlFolio)
+                            vlFolio = AppGlobals.Connection.CodigoEntidad(Estructuras.dcTipoObjeto.ConclusionVentas, Me.Empresa, False, String.Empty, String.Empty, vlIndiceSerie, CType(0, Estructuras.dcTipoFolio), 0) + 1
+                            Do While Not AppGlobals.Connection.GuardarCodigoEntidad(Estructuras.dcTipoObjeto.ConclusionVentas, Me.Empresa, String.Empty, vlFolio)
                                 vlFolio += 1
                             Loop
                             DocumentoActual = New clsLineaFlujoTrabajo(CLng(RenglonPendiente(StringTable.GetString(-943616171))), CLng(RenglonPendiente(StringTable.GetString(-943616251))), Estructuras.dcTipoObjeto.Documento_Modelo, AppGlobals.Connection)
                             DocumentoActual.DesactivarProcesosAnteriores(Estructuras.flEstadoPaso.Emulado)
                             ' The document is advanced to type 217 before the folio row is
                             ' created, and the folio row stores the document's line index.
-                            DocumentoActual.AvanzarDocumento(DocumentoActual.FlujoTrabajo, Estructuras.flFase.Atencion, CType(3, Estructuras.flEtapa), CType(217, Estructuras.dcTipoObjeto))
+                            DocumentoActual.AvanzarDocumento(DocumentoActual.FlujoTrabajo, Estructuras.flFase.Atencion, Estructuras.flEtapa.Conclusion, Estructuras.dcTipoObjeto.ConclusionVentas)
                             Using dtFolio As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943617653), StringTable.GetString(-943681577), True, True)
                                 rFolio = dtFolio.NewRow()
                                 dtFolio.Rows.Add(rFolio)
                                 AppGlobals.Connection.ValoresPredeterminados(dtFolio, rFolio)
                                 rFolio(StringTable.GetString(-943717296)) = Me.Empresa
                                 rFolio(StringTable.GetString(-943716875)) = CLng(RenglonPendiente(StringTable.GetString(-943616018)))
-                                rFolio(StringTable.GetString(-943717850)) = CType(217, Estructuras.dcTipoObjeto)
+                                rFolio(StringTable.GetString(-943717850)) = Estructuras.dcTipoObjeto.ConclusionVentas
                                 rFolio(StringTable.GetString(-943715995)) = vlFolio
                                 rFolio(StringTable.GetString(-943714849)) = Estructuras.dcTipoObjeto.Cliente
                                 rFolio(StringTable.GetString(-943714839)) = StringTable.GetString(-943617631) & GetCommentTextBox().Text
@@ -373,7 +373,7 @@ Partial Public Class frm_clHerramientas
                                 rFolio(StringTable.GetString(-943715327)) = LicenseManager.CurrentUser.Nombre
                                 rFolio(StringTable.GetString(-943685348)) = CLng(GetThirdStepButton().Tag)
                                 rFolio(StringTable.GetString(-943700953)) = DocumentoActual.IndiceLineaFlujoTrabajo
-                                rFolio(StringTable.GetString(-943716328)) = CType(3, Estructuras.dcEstadoDocumento)
+                                rFolio(StringTable.GetString(-943716328)) = Estructuras.dcEstadoDocumento.Aplicado
                                 rFolio(StringTable.GetString(-943665061)) = CLng(RenglonPendiente(StringTable.GetString(-943616251)))
                                 rFolio(StringTable.GetString(-943703114)) = Estructuras.dcTipoObjeto.Documento_Modelo
                                 ' The series value written here is whatever vlIndiceSerie holds
@@ -397,7 +397,7 @@ Partial Public Class frm_clHerramientas
                                 rInstancia(StringTable.GetString(-943704759)) = 1
                                 ' Read before clearing, as in case 2.
                                 If CByte(rInstancia(StringTable.GetString(-943677366))) = 1 Then
-                                    AppGlobals.Connection.BorrarAgenda(CLng(RenglonPendiente(StringTable.GetString(-943616251))), CType(83, Estructuras.dcTipoObjeto))
+                                    AppGlobals.Connection.BorrarAgenda(CLng(RenglonPendiente(StringTable.GetString(-943616251))), Estructuras.dcTipoObjeto.LaborVentaAsistente)
                                 End If
                                 rInstancia(StringTable.GetString(-943677366)) = 0
                                 AppGlobals.Connection.Guardar(StringTable.GetString(-943681577), True)
@@ -434,7 +434,7 @@ Partial Public Class frm_clHerramientas
                                         rAccion(StringTable.GetString(-943717840)) = LicenseManager.CurrentUser.Nombre
                                         rAccion(StringTable.GetString(-943715301)) = 1
                                         rAccion(StringTable.GetString(-943700953)) = CLng(GetThirdStepButton().Tag)
-                                        rAccion(StringTable.GetString(-943700943)) = CType(41, Estructuras.acTipoActividad)
+                                        rAccion(StringTable.GetString(-943700943)) = Estructuras.acTipoActividad.ConclusionLaborVenta
                                         rAccion(StringTable.GetString(-943699599)) = vlIndiceFolio
                                         AppGlobals.Connection.Guardar(StringTable.GetString(-943617992), True)
                                     End Using
@@ -491,7 +491,7 @@ Partial Public Class frm_clHerramientas
                         End Using
                         ' The step goes to the id held in the action button's Tag rather than to
                         ' an agent from the list. The grid shows the button's text.
-                        DocumentoReasignado.GuardarPaso(0, vlFecha, LicenseManager.CurrentUser.ID, CType(2, Estructuras.flEstadoPaso), 1, String.Empty, True, True, CLng(GetActionButton().Tag), False, False, False)
+                        DocumentoReasignado.GuardarPaso(0, vlFecha, LicenseManager.CurrentUser.ID, Estructuras.flEstadoPaso.Autorizado, 1, String.Empty, True, True, CLng(GetActionButton().Tag), False, False, False)
                         DocumentoReasignado.Dispose()
                         sAccion = GetActionButton().Text
                         FillGridRow(iContador, CLng(RenglonReasignado(StringTable.GetString(-943616018))), LicenseManager.DecodeCipherText(CStr(RenglonReasignado(StringTable.GetString(-943673070)))), sAccion, 6)

@@ -126,7 +126,7 @@ Public Class frm_flCancelarDocumento
     ''' Runs on every change, including text set from code as in the nested cancellation.
     ''' </summary>
     Private Sub ReasonBox_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ReasonBox.TextChanged
-        AppGlobals.Functions.FormatoTexto(ReasonBox, CType(10, Estructuras.tvTipoCampo), 1000, False)
+        AppGlobals.Functions.FormatoTexto(ReasonBox, Estructuras.tvTipoCampo.CuadroTexto, 1000, False)
     End Sub
 
     Private Sub MenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
@@ -177,7 +177,7 @@ Public Class frm_flCancelarDocumento
 
         ' The reason is required: a value rejected by FormatoValor or an empty box stops here
         ' before anything is written.
-        If AppGlobals.Functions.FormatoValor(ReasonBox, CType(2, Estructuras.tvTipoCampo), 1000) Is Nothing Then Return False
+        If AppGlobals.Functions.FormatoValor(ReasonBox, Estructuras.tvTipoCampo.Texto, 1000) Is Nothing Then Return False
         If ReasonBox.Text.Length = 0 Then Return False
 
         'Verificamos que haya seleccionado un concepto.
@@ -849,7 +849,7 @@ Public Class frm_flCancelarDocumento
                                     GenerarPagoCancelacion(TipoPago, Relacionado, TipoCancelacion)
                                     Relacionado.Item(StringTable.GetString(-943591689)) = _fechaCancelacion
                                     Relacionado.Item(StringTable.GetString(-943704759)) = Estructuras.dcEstadoDocumento.Cancelada
-                                    Relacionado.Item(StringTable.GetString(-943677323)) = CType(5, Estructuras.dcEstadoSurtido)
+                                    Relacionado.Item(StringTable.GetString(-943677323)) = Estructuras.dcEstadoSurtido.Cancelado
                                     Relacionado.Item(StringTable.GetString(-943703114)) = 0D
                                     Relacionado.Item(StringTable.GetString(-943700917)) = 1
                                     Relacionado.Item(StringTable.GetString(-943676874)) = 1
@@ -898,9 +898,9 @@ Public Class frm_flCancelarDocumento
                         ' the branch but not here leaves TipoCargo at 0.
                         Select Case _tipoDocumento
                             Case 209, 206, 205, 220
-                                TipoCargo = CType(208, Estructuras.dcTipoObjeto)
+                                TipoCargo = Estructuras.dcTipoObjeto.DocumentoCargoCliente
                             Case 307, 305, 304
-                                TipoCargo = CType(306, Estructuras.dcTipoObjeto)
+                                TipoCargo = Estructuras.dcTipoObjeto.DocumentoCargoProveedor
                         End Select
 
                         Using oDatosDocumento As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943659660) & _indiceDocumento, True)
@@ -925,7 +925,7 @@ Public Class frm_flCancelarDocumento
                     ' 201. With _sinCancelarDocumento, another column is set to 2 instead and
                     ' the status is left as it was.
                     With oDatosDoc.Rows(0)
-                        .Item(StringTable.GetString(-943677323)) = CType(5, Estructuras.dcEstadoSurtido)
+                        .Item(StringTable.GetString(-943677323)) = Estructuras.dcEstadoSurtido.Cancelado
                         If bEjecutarFactura Or _tipoDocumento = 201 Then
                             If Not _sinCancelarDocumento Then
                                 .Item(StringTable.GetString(-943704759)) = Estructuras.dcEstadoDocumento.Cancelada
@@ -1061,7 +1061,7 @@ Public Class frm_flCancelarDocumento
                 ' Only subtype 15 creates a service provider event carrying the reason.
                 If SubTipoDocumento = 15 Then
                     Dim Mensaje As String = StringTable.GetString(-943592791) & ReasonBox.Text
-                    AppGlobals.Connection.CrearEventoProveedorServicio(_indiceDocumento, 601, 0, CType(3, Estructuras.srTipoProceso), CType(3, Estructuras.acTipoActividad), Mensaje)
+                    AppGlobals.Connection.CrearEventoProveedorServicio(_indiceDocumento, 601, 0, Estructuras.srTipoProceso.EnviarACliente, Estructuras.acTipoActividad.Aviso, Mensaje)
                 End If
             Case 602
                 Dim FolioMantenimiento As Long = 0
@@ -1143,7 +1143,7 @@ Public Class frm_flCancelarDocumento
                 If bFinalizarInforme Then
                     Dim ULFT As New DrataLor.clsLineaFlujoTrabajo(_lineaFlujo.IndiceLineaFlujoTrabajo, FolioRec, 601, AppGlobals.Connection)
                     If ULFT.SinProceso = False Then
-                        ULFT.GuardarPaso(0, _fechaCancelacion, 0, CType(2, Estructuras.flEstadoPaso), 1, String.Empty, True, True, 0, False, False, True)
+                        ULFT.GuardarPaso(0, _fechaCancelacion, 0, Estructuras.flEstadoPaso.Autorizado, 1, String.Empty, True, True, 0, False, False, True)
                     End If
 
                     ULFT = Nothing
