@@ -287,7 +287,7 @@ Partial Public Class frm_dcPagoPagar
                     If tConsTipoPAC.Rows.Count > 0 Then
                         PacType = CType(CByte(tConsTipoPAC.Rows(0).Item(StringTable.GetString(-943717029))), dcTipoPAC)
                     Else
-                        PacType = 0
+                        PacType = dcTipoPAC.Ninguno
                     End If
                 Finally
                     If tConsTipoPAC IsNot Nothing Then

@@ -69,7 +69,7 @@ Partial Public Class frm_dcPagoPagar
     Private CurrencyFactor As Decimal = 0
     Private CompanyCurrencyIndex As Long = 0
     Private _creditAmount As Decimal = 0
-    Private PacType As dcTipoPAC = 0
+    Private PacType As dcTipoPAC = dcTipoPAC.Ninguno
 #End Region
 
 #Region " Windows Form Designer generated code "

@@ -235,7 +235,7 @@ Public Class frm_flCancelarDocumento
                     Next
                 End Using
 
-                If _tipoDocumento = 220 Then AppGlobals.Connection.Ejecutar(StringTable.GetString(-943593540) & _indiceDocumento, False)
+                If _tipoDocumento = Estructuras.dcTipoObjeto.AnticipoCliente Then AppGlobals.Connection.Ejecutar(StringTable.GetString(-943593540) & _indiceDocumento, False)
             Case 209
                 Using oDatosDC2 As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593520) & _indiceDocumento, True)
                     For Each oDataRowDC As DataRow In oDatosDC2.Rows
@@ -246,7 +246,7 @@ Public Class frm_flCancelarDocumento
 
         ' If this query, built with types 205 and 219 and the value 1, returns any row, type
         ' 210 is refused with message 3 before any change.
-        If _tipoDocumento = 210 Then
+        If _tipoDocumento = Estructuras.dcTipoObjeto.OrdenEmbarque Then
             Using oDataTableDC As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593944) & _indiceDocumento & StringTable.GetString(-943593898) & 205 & StringTable.GetString(-943717017) & 219 & StringTable.GetString(-943593862) & CByte(1) & StringTable.GetString(-943703518), True)
                 If oDataTableDC.Rows.Count > 0 Then
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943717423), 3, String.Empty), MsgBoxStyle.Information, StringTable.GetString(-943712925))
@@ -261,7 +261,7 @@ Public Class frm_flCancelarDocumento
         ' closing statements, so it finishes before this form opens its transaction. The first
         ' child that fails makes this Guardar return False, and children already cancelled
         ' stay cancelled.
-        If _tipoDocumento = 204 Then
+        If _tipoDocumento = Estructuras.dcTipoObjeto.Factura Then
             Using oDatosDC As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593842) & _indiceDocumento & StringTable.GetString(-943593817) & 204 & StringTable.GetString(-943708889) & 210 & StringTable.GetString(-943593783) & CByte(1), True)
                 If oDatosDC.Rows.Count > 0 Then
                     For Each oDataRowDC As DataRow In oDatosDC.Rows
@@ -326,7 +326,7 @@ Public Class frm_flCancelarDocumento
                             ' Type 201 never adjusts source lines or stock here. The Else
                             ' clears bEjecutarFactura for it, which is why the final marking
                             ' step lets type 201 through separately.
-                            If _tipoDocumento <> 201 Then
+                            If _tipoDocumento <> Estructuras.dcTipoObjeto.Cotizacion Then
                                 ' The source line gets this line's amount added back, rounded
                                 ' to six decimals, and its flag set to 1 again. For example,
                                 ' 4.5 already recorded plus 1.25 from this line gives 5.75.
@@ -378,7 +378,7 @@ Public Class frm_flCancelarDocumento
                                 ' when the type 202 step below finds nothing left and sets
                                 ' bCancelarDocumento.
                                 If ManejoExistencia Then
-                                    If _tipoDocumento = 202 Then
+                                    If _tipoDocumento = Estructuras.dcTipoObjeto.Pedido Then
                                         Using oDatosAUX As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943595025) & CLng(Fila.Item(StringTable.GetString(-943717056))), StringTable.GetString(-943648223), True, True)
                                             If oDatosAUX.Rows.Count > 0 Then
                                                 With oDatosAUX.Rows(0)
@@ -420,7 +420,7 @@ Public Class frm_flCancelarDocumento
                                 ' − 7 gives 0. The entry movement row is read without a row
                                 ' count check, so a missing one throws. The inner Exit For
                                 ' leaves only the origin loop.
-                                If _tipoDocumento = 210 AndAlso (CByte(Fila.Item(StringTable.GetString(-943704795))) = 1 Or CByte(Fila.Item(StringTable.GetString(-943704769))) = 1 Or CByte(Fila.Item(StringTable.GetString(-943715924))) = 1) Then
+                                If _tipoDocumento = Estructuras.dcTipoObjeto.OrdenEmbarque AndAlso (CByte(Fila.Item(StringTable.GetString(-943704795))) = 1 Or CByte(Fila.Item(StringTable.GetString(-943704769))) = 1 Or CByte(Fila.Item(StringTable.GetString(-943715924))) = 1) Then
                                     Dim oColSeriesOrigen As Collection = AppGlobals.Connection.CargarSerieLotePedimento(CLng(Fila.Item(StringTable.GetString(-943656568))))
                                     Dim oColSeriesDestino As Collection = AppGlobals.Connection.CargarSerieLotePedimento(CLng(Fila.Item(StringTable.GetString(-943717056))))
                                     Dim bExisteMovimiento As Byte
@@ -451,7 +451,7 @@ Public Class frm_flCancelarDocumento
                                 ' do not. Only types 202 and 204 compute it. For every other
                                 ' type it stays False.
                                 bSurtidoParcial = False
-                                If _tipoDocumento = 202 Or _tipoDocumento = 204 Then
+                                If _tipoDocumento = Estructuras.dcTipoObjeto.Pedido Or _tipoDocumento = Estructuras.dcTipoObjeto.Factura Then
                                     Dim sCampos As String = String.Empty
                                     Select Case _tipoDocumento
                                         Case 202 : sCampos = StringTable.GetString(-943595421) & CLng(Fila.Item(StringTable.GetString(-943717056)))
@@ -657,7 +657,7 @@ Public Class frm_flCancelarDocumento
                                         ' points at the Salida and the Envio is looked up from
                                         ' it. Otherwise the line points at the Envio directly,
                                         ' and FolioSalida stays 0.
-                                        If _tipoReferencia = 204 Then
+                                        If _tipoReferencia = Estructuras.dcTipoObjeto.Factura Then
                                             MovimientoSalida = CLng(Fila.Item(StringTable.GetString(-943654200)))
                                             FolioSalida = CLng(Fila.Item(StringTable.GetString(-943656568)))
                                             Using oDatosRef As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943591982) & CLng(Fila.Item(StringTable.GetString(-943656568))), True)
@@ -819,8 +819,8 @@ Public Class frm_flCancelarDocumento
                         End Using
 
                         ' The pairs are fixed: 204 uses 209 and 208, and 303 uses 307 and 306.
-                        Dim TipoPago As Estructuras.dcTipoObjeto = CType(IIf(_tipoDocumento = 204, 209, 307), Estructuras.dcTipoObjeto)
-                        Dim TipoContraPago As Estructuras.dcTipoObjeto = CType(IIf(_tipoDocumento = 204, 208, 306), Estructuras.dcTipoObjeto)
+                        Dim TipoPago As Estructuras.dcTipoObjeto = CType(IIf(_tipoDocumento = Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.DocumentoAbonoCliente, Estructuras.dcTipoObjeto.DocumentoAbonoProveedor), Estructuras.dcTipoObjeto)
+                        Dim TipoContraPago As Estructuras.dcTipoObjeto = CType(IIf(_tipoDocumento = Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.DocumentoCargoCliente, Estructuras.dcTipoObjeto.DocumentoCargoProveedor), Estructuras.dcTipoObjeto)
 
                         ' With 1, the document's own payments are applied back, and one
                         ' cancellation document of TipoPago is generated from the document
@@ -926,7 +926,7 @@ Public Class frm_flCancelarDocumento
                     ' the status is left as it was.
                     With oDatosDoc.Rows(0)
                         .Item(StringTable.GetString(-943677323)) = Estructuras.dcEstadoSurtido.Cancelado
-                        If bEjecutarFactura Or _tipoDocumento = 201 Then
+                        If bEjecutarFactura Or _tipoDocumento = Estructuras.dcTipoObjeto.Cotizacion Then
                             If Not _sinCancelarDocumento Then
                                 .Item(StringTable.GetString(-943704759)) = Estructuras.dcEstadoDocumento.Cancelada
                             Else
@@ -1059,7 +1059,7 @@ Public Class frm_flCancelarDocumento
                 End Using
 
                 ' Only subtype 15 creates a service provider event carrying the reason.
-                If SubTipoDocumento = 15 Then
+                If SubTipoDocumento = Estructuras.dcSubTipoObjeto.TicketClienteServicio Then
                     Dim Mensaje As String = StringTable.GetString(-943592791) & ReasonBox.Text
                     AppGlobals.Connection.CrearEventoProveedorServicio(_indiceDocumento, 601, 0, Estructuras.srTipoProceso.EnviarACliente, Estructuras.acTipoActividad.Aviso, Mensaje)
                 End If
@@ -1277,7 +1277,7 @@ Public Class frm_flCancelarDocumento
 
         ' Documento's workflow is cancelled only for TipoDocumento 209 with a TipoCancelacion
         ' other than 1. For 307 it is never cancelled here.
-        If Capturando <> 1 And TipoDocumento = 209 Then
+        If Capturando <> 1 And TipoDocumento = Estructuras.dcTipoObjeto.DocumentoAbonoCliente Then
             'Cancelamos el flujo de trabajo del documento.
             Dim lfFactura As New DrataLor.clsLineaFlujoTrabajo(CLng(Documento.Item(StringTable.GetString(-943717844))), CLng(Documento.Item(StringTable.GetString(-943717056))), CType(Documento.Item(StringTable.GetString(-943717850)), Estructuras.dcTipoObjeto), AppGlobals.Connection)
             If Not lfFactura.SinProceso Then lfFactura.CancelarFlujoTrabajo(ReasonBox.Text)
@@ -1360,7 +1360,7 @@ Public Class frm_flCancelarDocumento
         AppGlobals.Connection.AgregarPago(CLng(Documento.Item(StringTable.GetString(-943717056))), lIDNCXC, TipoDocumento, CDec(Documento.Item(StringTable.GetString(-943715327))), _fechaCancelacion, CType(Documento.Item(StringTable.GetString(-943717850)), Estructuras.dcTipoObjeto), _fechaCancelacion, _indiceEmpresa, True)
 
         ' Only TipoCargo 208 cancels Documento's workflow.
-        If TipoDocumento = 208 Then
+        If TipoDocumento = Estructuras.dcTipoObjeto.DocumentoCargoCliente Then
             Dim lfFactura As New DrataLor.clsLineaFlujoTrabajo(CLng(Documento.Item(StringTable.GetString(-943717844))), CLng(Documento.Item(StringTable.GetString(-943717056))), CType(Documento.Item(StringTable.GetString(-943717850)), Estructuras.dcTipoObjeto), AppGlobals.Connection)
             If Not lfFactura.SinProceso Then lfFactura.CancelarFlujoTrabajo(ReasonBox.Text)
             lfFactura.Dispose()
