@@ -84,15 +84,15 @@ Public Class frm_flCancelarDocumento
 
         'Iniciamos el objeto con conceptos de pagos.
         Select Case _tipoDocumento
-            Case 204
+            Case Estructuras.dcTipoObjeto.Factura
                 ConceptControl.Iniciar(AppGlobals.Connection, My.Application.Info, _indiceEmpresa, 209, 0, 2, 0)
-            Case 303
+            Case Estructuras.dcTipoObjeto.Compra
                 ConceptControl.Iniciar(AppGlobals.Connection, My.Application.Info, _indiceEmpresa, 307, 0, 2, 0)
-            Case 209, 206, 205, 220
+            Case Estructuras.dcTipoObjeto.DocumentoAbonoCliente, Estructuras.dcTipoObjeto.NotaCreditoCliente, Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.AnticipoCliente
                 ConceptControl.Iniciar(AppGlobals.Connection, My.Application.Info, _indiceEmpresa, 208, 0, 2, 0)
-            Case 307, 305, 304
+            Case Estructuras.dcTipoObjeto.DocumentoAbonoProveedor, Estructuras.dcTipoObjeto.NotaCreditoProveedor, Estructuras.dcTipoObjeto.DevolucionProveedor
                 ConceptControl.Iniciar(AppGlobals.Connection, My.Application.Info, _indiceEmpresa, 306, 0, 2, 0)
-            Case 210
+            Case Estructuras.dcTipoObjeto.OrdenEmbarque
                 ConceptControl.Iniciar(AppGlobals.Connection, My.Application.Info, _indiceEmpresa, 401, 0, 1, 0)
             Case Else
                 ConceptPanel.Hide()
@@ -104,7 +104,7 @@ Public Class frm_flCancelarDocumento
     ''' </summary>
     Private Sub CargarInformacionAdicional()
         Select Case _tipoDocumento
-            Case 211, 201, 203, 204, 210, 214, 202, 303, 301
+            Case Estructuras.dcTipoObjeto.PresupuestoDocumento, Estructuras.dcTipoObjeto.Cotizacion, Estructuras.dcTipoObjeto.Remision, Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.OrdenEmbarque, Estructuras.dcTipoObjeto.Entrega, Estructuras.dcTipoObjeto.Pedido, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.OrdenCompra
                 Using oDatos As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593640) & _indiceDocumento, True)
                     With oDatos.Rows(0)
                         _tipoReferencia = CType(.Item(StringTable.GetString(-943704769)), Estructuras.dcTipoObjeto)
@@ -184,7 +184,7 @@ Public Class frm_flCancelarDocumento
         Select Case _tipoDocumento
             ' Types 204 and 303 need a concept. Without one, focus goes to the concept control
             ' and nothing is saved.
-            Case 204, 303
+            Case Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.Compra
                 If ConceptControl.IndiceConceptoDocumento = 0 Then
                     ConceptControl.DarFoco(True)
                     Return False
@@ -195,7 +195,7 @@ Public Class frm_flCancelarDocumento
         Select Case _tipoDocumento
             ' Stock availability is checked only for 205, 303 and 219. The message has a
             ' placeholder that is replaced with the failing product code.
-            Case 205, 303, 219
+            Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                 Dim sCodigo As String = String.Empty
                 If Not VerificarExistencias(sCodigo) Then
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943717423), 1, String.Empty).Replace(StringTable.GetString(-943704606), sCodigo), MsgBoxStyle.Information, StringTable.GetString(-943712925))
@@ -207,12 +207,12 @@ Public Class frm_flCancelarDocumento
         ' document unchanged. Type 209 or 307 asks only with _sinCancelarDocumento, and type
         ' 204 asks only with _cancelarLocal.
         Select Case _tipoDocumento
-            Case 209, 307
+            Case Estructuras.dcTipoObjeto.DocumentoAbonoCliente, Estructuras.dcTipoObjeto.DocumentoAbonoProveedor
                 If _sinCancelarDocumento Then
                     AppGlobals.LastMsgBoxResult = MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943717423), 2, String.Empty), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, StringTable.GetString(-943712925))
                     If AppGlobals.LastMsgBoxResult = MsgBoxResult.No Then Return False
                 End If
-            Case 204
+            Case Estructuras.dcTipoObjeto.Factura
                 If _cancelarLocal Then
                     AppGlobals.LastMsgBoxResult = MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943717423), 4, String.Empty), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, StringTable.GetString(-943712925))
                     If AppGlobals.LastMsgBoxResult = MsgBoxResult.No Then Return False
@@ -226,7 +226,7 @@ Public Class frm_flCancelarDocumento
             ' receipt is handled first, then those of its related type 218 documents, one by
             ' one. A failure on a later one returns False after the earlier ones have already
             ' been processed.
-            Case 204, 205, 206, 207, 220
+            Case Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.NotaCreditoCliente, Estructuras.dcTipoObjeto.NotaCargoCliente, Estructuras.dcTipoObjeto.AnticipoCliente
                 If CancelarComprobanteFiscal(_indiceDocumento, _cancelarLocal) = False Then Return False
 
                 Using oDatosDC As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593615) & _indiceDocumento & StringTable.GetString(-943708889) & 218, True)
@@ -236,7 +236,7 @@ Public Class frm_flCancelarDocumento
                 End Using
 
                 If _tipoDocumento = Estructuras.dcTipoObjeto.AnticipoCliente Then AppGlobals.Connection.Ejecutar(StringTable.GetString(-943593540) & _indiceDocumento, False)
-            Case 209
+            Case Estructuras.dcTipoObjeto.DocumentoAbonoCliente
                 Using oDatosDC2 As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593520) & _indiceDocumento, True)
                     For Each oDataRowDC As DataRow In oDatosDC2.Rows
                         If CancelarComprobanteFiscal(CLng(oDataRowDC.Item(StringTable.GetString(-943717056))), _cancelarLocal) = False Then Return False
@@ -314,7 +314,7 @@ Public Class frm_flCancelarDocumento
             ' Types in this list go through line-level reversal. Types 212, 601, 602 and 217
             ' have their own branches. Any other type changes nothing but still runs the
             ' closing statement and tracker refresh.
-            Case 211, 201, 203, 204, 210, 214, 202, 303, 301, 209, 307, 206, 305, 205, 220, 304, 219, 215, 309, 216, 310
+            Case Estructuras.dcTipoObjeto.PresupuestoDocumento, Estructuras.dcTipoObjeto.Cotizacion, Estructuras.dcTipoObjeto.Remision, Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.OrdenEmbarque, Estructuras.dcTipoObjeto.Entrega, Estructuras.dcTipoObjeto.Pedido, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.OrdenCompra, Estructuras.dcTipoObjeto.DocumentoAbonoCliente, Estructuras.dcTipoObjeto.DocumentoAbonoProveedor, Estructuras.dcTipoObjeto.NotaCreditoCliente, Estructuras.dcTipoObjeto.NotaCreditoProveedor, Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.AnticipoCliente, Estructuras.dcTipoObjeto.DevolucionProveedor, Estructuras.dcTipoObjeto.DevolucionProductoIncluido, Estructuras.dcTipoObjeto.UtilidadCambiariaCliente, Estructuras.dcTipoObjeto.UtilidadCambiariaProveedor, Estructuras.dcTipoObjeto.PerdidaCambiariaCliente, Estructuras.dcTipoObjeto.PerdidaCambiariaProveedor
                 ' Tables read with a table name are edited in place and written back by
                 ' Guardar with the same name. Here, one save follows the loop.
                 Using oDatosLF As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593733) & _indiceDocumento, StringTable.GetString(-943681577), True, True)
@@ -494,9 +494,9 @@ Public Class frm_flCancelarDocumento
                                 ' supplied. The statement differs between 202 and 204.
                                 If bCancelarDocumento And bSurtidoParcial Then
                                     Select Case _tipoDocumento
-                                        Case 202
+                                        Case Estructuras.dcTipoObjeto.Pedido
                                             AppGlobals.Connection.Ejecutar(StringTable.GetString(-943595271) & CLng(Fila.Item(StringTable.GetString(-943717056))) & StringTable.GetString(-943703518), False)
-                                        Case 204
+                                        Case Estructuras.dcTipoObjeto.Factura
                                             AppGlobals.Connection.Ejecutar(StringTable.GetString(-943594723) & CLng(Fila.Item(StringTable.GetString(-943717056))) & StringTable.GetString(-943703518), False)
                                     End Select
                                 End If
@@ -803,7 +803,7 @@ Public Class frm_flCancelarDocumento
                 End Select
 
                 Select Case _tipoDocumento
-                    Case 204, 303
+                    Case Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.Compra
                         Dim IndiceLinea As Long = 0
                         Dim TipoCancelacion As Byte = 2
                         Using oDatosDoc As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943591891) & _indiceDocumento, True)
@@ -867,7 +867,7 @@ Public Class frm_flCancelarDocumento
                             Next
                             AppGlobals.Connection.Guardar(StringTable.GetString(-943681577), True)
                         End Using
-                    Case 215, 309
+                    Case Estructuras.dcTipoObjeto.UtilidadCambiariaCliente, Estructuras.dcTipoObjeto.UtilidadCambiariaProveedor
                         ' Types 215 and 309 register each payment again against this document,
                         ' dated now.
                         Using oDatosPagos As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593146) & _indiceDocumento & StringTable.GetString(-943593067) & _tipoDocumento & StringTable.GetString(-943591788) & _indiceEmpresa & StringTable.GetString(-943593049), True)
@@ -875,7 +875,7 @@ Public Class frm_flCancelarDocumento
                                 AppGlobals.Connection.AgregarPago(_indiceDocumento, CLng(Pago.Item(StringTable.GetString(-943700982))), CType(Pago.Item(StringTable.GetString(-943717850)), Estructuras.dcTipoObjeto), CDec(Pago.Item(StringTable.GetString(-943715989))), _fechaCancelacion, _tipoDocumento, _fechaCancelacion, _indiceEmpresa, True)
                             Next
                         End Using
-                    Case 216, 310
+                    Case Estructuras.dcTipoObjeto.PerdidaCambiariaCliente, Estructuras.dcTipoObjeto.PerdidaCambiariaProveedor
                         ' Types 216 and 310 register each charge again against this document,
                         ' dated now.
                         Using oDatosCargos As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593146) & _indiceDocumento & StringTable.GetString(-943593067) & _tipoDocumento & StringTable.GetString(-943591788) & _indiceEmpresa & StringTable.GetString(-943591770), True)
@@ -883,7 +883,7 @@ Public Class frm_flCancelarDocumento
                                 AppGlobals.Connection.AgregarCargo(_indiceDocumento, CLng(Cargo.Item(StringTable.GetString(-943700982))), CType(Cargo.Item(StringTable.GetString(-943717850)), Estructuras.dcTipoObjeto), CDec(Cargo.Item(StringTable.GetString(-943715989))), _fechaCancelacion, _tipoDocumento, _fechaCancelacion, _indiceEmpresa, True)
                             Next
                         End Using
-                    Case 209, 307, 206, 305, 205, 304, 220 'Pagos
+                    Case Estructuras.dcTipoObjeto.DocumentoAbonoCliente, Estructuras.dcTipoObjeto.DocumentoAbonoProveedor, Estructuras.dcTipoObjeto.NotaCreditoCliente, Estructuras.dcTipoObjeto.NotaCreditoProveedor, Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.DevolucionProveedor, Estructuras.dcTipoObjeto.AnticipoCliente 'Pagos
                         Using oDatosCargos As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593016) & _indiceDocumento & StringTable.GetString(-943708889) & _tipoDocumento & StringTable.GetString(-943591788) & _indiceEmpresa & StringTable.GetString(-943593049), True)
                             For Each Cargo As DataRow In oDatosCargos.Rows
                                 ' Charges are applied back first, then one cancellation
@@ -897,9 +897,9 @@ Public Class frm_flCancelarDocumento
                         ' Every type of this branch maps to 208 or 306 here. A type added to
                         ' the branch but not here leaves TipoCargo at 0.
                         Select Case _tipoDocumento
-                            Case 209, 206, 205, 220
+                            Case Estructuras.dcTipoObjeto.DocumentoAbonoCliente, Estructuras.dcTipoObjeto.NotaCreditoCliente, Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.AnticipoCliente
                                 TipoCargo = Estructuras.dcTipoObjeto.DocumentoCargoCliente
-                            Case 307, 305, 304
+                            Case Estructuras.dcTipoObjeto.DocumentoAbonoProveedor, Estructuras.dcTipoObjeto.NotaCreditoProveedor, Estructuras.dcTipoObjeto.DevolucionProveedor
                                 TipoCargo = Estructuras.dcTipoObjeto.DocumentoCargoProveedor
                         End Select
 
@@ -959,7 +959,7 @@ Public Class frm_flCancelarDocumento
                 For Each IDMovimiento As Long In IDsImpuestosCancelar
                     AppGlobals.Connection.Ejecutar(StringTable.GetString(-943593343) & IDMovimiento, False)
                 Next
-            Case 212
+            Case Estructuras.dcTipoObjeto.Contrato
                 ' Type 212 marks its row Cancelada and dated, then deletes the agenda entries
                 ' with value 0 reached through its Salidas and their items.
                 Using oDatosRemision As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593307) & _indiceDocumento, StringTable.GetString(-943681577), True, True)
@@ -991,7 +991,7 @@ Public Class frm_flCancelarDocumento
                 If _lineaFlujo IsNot Nothing AndAlso Not _lineaFlujo.SinProceso Then
                     _lineaFlujo.CancelarFlujoTrabajo(ReasonBox.Text)
                 End If
-            Case 601
+            Case Estructuras.dcTipoObjeto.TicketAtencion
                 Dim SubTipoDocumento As Estructuras.dcSubTipoObjeto
                 ' The document row must exist. Its subtype is kept for the provider event at
                 ' the end.
@@ -1063,7 +1063,7 @@ Public Class frm_flCancelarDocumento
                     Dim Mensaje As String = StringTable.GetString(-943592791) & ReasonBox.Text
                     AppGlobals.Connection.CrearEventoProveedorServicio(_indiceDocumento, 601, 0, Estructuras.srTipoProceso.EnviarACliente, Estructuras.acTipoActividad.Aviso, Mensaje)
                 End If
-            Case 602
+            Case Estructuras.dcTipoObjeto.OrdenTrabajo
                 Dim FolioMantenimiento As Long = 0
                 Dim FolioRec As Long
 
@@ -1148,7 +1148,7 @@ Public Class frm_flCancelarDocumento
 
                     ULFT = Nothing
                 End If
-            Case 217
+            Case Estructuras.dcTipoObjeto.ConclusionVentas
                 'Actualizamos el recibo como cancelado.
                 Using oDatosRecibo As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943581837) & _indiceDocumento, StringTable.GetString(-943681577), True, True)
                     With oDatosRecibo.Rows(0)
@@ -1171,9 +1171,9 @@ Public Class frm_flCancelarDocumento
         ' The tracker groups refreshed depend on the type. This runs only after the whole
         ' sequence succeeded.
         Select Case _tipoDocumento
-            Case 603, 602, 601
+            Case Estructuras.dcTipoObjeto.ConclusionOrdenTrabajo, Estructuras.dcTipoObjeto.OrdenTrabajo, Estructuras.dcTipoObjeto.TicketAtencion
                 AppGlobals.DisposeTrackersNamed(StringTable.GetString(-943639994))
-            Case 217, 604
+            Case Estructuras.dcTipoObjeto.ConclusionVentas, Estructuras.dcTipoObjeto.ConclusionTicketAtencion
                 AppGlobals.DisposeTrackersNamed(StringTable.GetString(-943620165))
             Case Else
                 AppGlobals.DisposeTrackersNamed(StringTable.GetString(-943708812))
@@ -1514,7 +1514,7 @@ Public Class frm_flCancelarDocumento
                         End Using
 
                         Select Case _tipoDocumento
-                            Case 205, 303, 219
+                            Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                                 If Not bEncontrado Then
                                     sCodigo = AppGlobals.Variables.MostrarCodigoProducto(AppGlobals.Connection, IndiceProducto)
                                     Return False
@@ -1523,7 +1523,7 @@ Public Class frm_flCancelarDocumento
                     Next
 
                     Select Case _tipoDocumento
-                        Case 205, 303, 219
+                        Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                             ' The series quantities must add up exactly to the line quantity:
                             ' 2 + 3 against 5 passes, and 2 + 3 against 6 fails.
                             If TotalSeries <> dExistencia Then
@@ -1534,7 +1534,7 @@ Public Class frm_flCancelarDocumento
                 End If
 
                 Select Case _tipoDocumento
-                    Case 205, 303, 219
+                    Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                         ' Lines with the same product and index share one key, so their
                         ' quantities add up before the availability check.
                         Dim lLlave As String = StringTable.GetString(-943708533) & IndiceProducto & StringTable.GetString(-943581656) & IndiceDocumento
@@ -1562,7 +1562,7 @@ Public Class frm_flCancelarDocumento
                 ' For any type other than 205, 303 and 219, dDisponible stays 0, and any
                 ' positive quantity fails.
                 Select Case _tipoDocumento
-                    Case 205, 303, 219
+                    Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                         ' Available means stock minus reservations: with stock 10,
                         ' reservations 4 and lines of 3 and 4, 6 < 7 fails.
                         dDisponible = AppGlobals.Connection.VerificarExistencia(oRow.ProductIndex, oRow.DocumentIndex) - AppGlobals.Connection.VerificarApartados(oRow.ProductIndex, oRow.DocumentIndex)
