@@ -202,9 +202,9 @@ Public Class frm_clDocumentacionGeneral
                         ElseIf Not tFila.IsNull("IdExpediente") Then
                             ' Expects IdExpediente in the form "number-text". "12-A" gives Tag 12
                             ' and value "A". A value without "-" has no second element and throws.
-                            Dim TatuajeDocumento() As String = Split(CStr(tFila("IdExpediente")), "-")
-                            .Item("colDescripcion").Tag = CLng(TatuajeDocumento(0))
-                            .Item("colNDias").Value = TatuajeDocumento(1)
+                            Dim PartesExpediente() As String = Split(CStr(tFila("IdExpediente")), "-")
+                            .Item("colDescripcion").Tag = CLng(PartesExpediente(0))
+                            .Item("colNDias").Value = PartesExpediente(1)
                         End If
 
                         .Item("colNDias").Tag = CLng(tFila("IdTbLineaFlujoTrabajo"))

@@ -123,9 +123,9 @@ Public Class frm_dcPago
 
 #Region " Configuracion "
 
-    Private Sub CargarFicha(ByVal Escalera As Long)
+    Private Sub CargarFicha(ByVal IndiceFicha As Long)
         'Controla que solo se ejecute la sub una sola vez.
-        If Escalera = 0 Then
+        If IndiceFicha = 0 Then
 
             'cargar solo una vez las configuraciones
             If ObtenerFichas().TotalBotones = 0 Then
@@ -150,12 +150,12 @@ Public Class frm_dcPago
 
             OcultarConfig()
 
-        ElseIf Not ObtenerFichas().BotonPreparado(Escalera) Then
+        ElseIf Not ObtenerFichas().BotonPreparado(IndiceFicha) Then
             ' The flag is set before the tab is built, so a re-entrant call does not add columns
             ' or buttons twice.
-            ObtenerFichas().BotonPreparado(Escalera) = True
+            ObtenerFichas().BotonPreparado(IndiceFicha) = True
 
-            Select Case Escalera
+            Select Case IndiceFicha
 
                 Case 1
 
@@ -248,15 +248,15 @@ Public Class frm_dcPago
 
     End Sub
 
-    Private Sub MostrarFicha(ByVal Escalera As Long)
+    Private Sub MostrarFicha(ByVal IndiceFicha As Long)
 
         ' Each tab loads once. AccesoBotonesModificados resets the flag to force a reload when the
         ' document changes.
-        If ObtenerFichas().BotonCargado(Escalera) Then
+        If ObtenerFichas().BotonCargado(IndiceFicha) Then
             Exit Sub
         End If
 
-        Select Case Escalera
+        Select Case IndiceFicha
             Case 1
                 CargarFicha(1)
                 ObtenerFichas().BotonCargado(1) = True
@@ -395,7 +395,7 @@ Public Class frm_dcPago
 
         End Select
 
-        ObtenerFichas().BotonCargado(Escalera) = True
+        ObtenerFichas().BotonCargado(IndiceFicha) = True
 
         'Cambio tema y logotipo del formulario.
         LogoTipoObjeto(mTipoDocumento, 1)

@@ -605,10 +605,10 @@ Partial Public Class frm_dcPagoAplicar
 									AppGlobals.Connection.Ejecutar("UPDATE MovimientosCXCCXP SET Fecha=" & AppGlobals.Functions.FechaHoraMySQL(CDate(btFecha.Tag), True) & " WHERE Indice=" & CLng(dgvRow.Tag) & " AND Estado<>6", False)
 
 									If CInt(dgvRow.Cells("colTipo").Tag) <> dcTipoObjeto.DocumentoPagoIndividual Then
-										Dim ligolf As New clsLineaFlujoTrabajo(CLng(.Item("EncabezadoDocumento")), CLng(dgvRow.Tag), CType(dgvRow.Cells("colTipo").Tag, dcTipoObjeto), AppGlobals.Connection)
-										ligolf.DesactivarProcesosAnteriores(flEstadoPaso.Completado)
-										ligolf.Dispose()
-										ligolf = Nothing
+										Dim lineaFlujo As New clsLineaFlujoTrabajo(CLng(.Item("EncabezadoDocumento")), CLng(dgvRow.Tag), CType(dgvRow.Cells("colTipo").Tag, dcTipoObjeto), AppGlobals.Connection)
+										lineaFlujo.DesactivarProcesosAnteriores(flEstadoPaso.Completado)
+										lineaFlujo.Dispose()
+										lineaFlujo = Nothing
 
 
 									End If

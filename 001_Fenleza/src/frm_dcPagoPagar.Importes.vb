@@ -362,9 +362,9 @@ Partial Public Class frm_dcPagoPagar
 
 
             ' Proceso de eliminar el documento
-            Dim applier As New DocumentSender
+            Dim documentSender As New DocumentSender
             ' When validation is not skipped, both flags are True.
-            applier.QueueSend(contentIndex, CType(row.Item(StringTable.GetString(-943717850)), dcTipoObjeto), Not skipValidation, Not skipValidation, 0, Nothing)
+            documentSender.QueueSend(contentIndex, CType(row.Item(StringTable.GetString(-943717850)), dcTipoObjeto), Not skipValidation, Not skipValidation, 0, Nothing)
             row = Nothing
             Return True
         Finally

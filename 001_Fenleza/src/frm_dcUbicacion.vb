@@ -356,13 +356,13 @@ Public Class frm_dcUbicacion
     Private Function ConfirmarTotalUbicado() As Boolean
         Select Case Me.mTipoLinea
             Case Estructuras.dcTipoObjeto.DevolucionEntradaDetalle, Estructuras.dcTipoObjeto.FacturaVentasDetalle
-                For Each mRegalaDetalle As Captura.capLinea In Me.Captura1.Lineas
+                For Each mLineaCaptura As Captura.capLinea In Me.Captura1.Lineas
                     ' Every row needs a chosen concept before saving. A zero Adicional means none
                     ' was picked.
-                    If mRegalaDetalle.Adicional(sConcepto) = 0 Then
+                    If mLineaCaptura.Adicional(sConcepto) = 0 Then
                         'Faltan Ubicaciones
                         MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943717423), 2, String.Empty), MsgBoxStyle.Information, sSistema)
-                        Me.Captura1.LineaSeleccionada = mRegalaDetalle.Index
+                        Me.Captura1.LineaSeleccionada = mLineaCaptura.Index
                         Me.Captura1.Select()
                         ' ConfirmarGuardado_Linea leaves the grid locked, so each failure path
                         ' unlocks it for the user to correct.
@@ -626,8 +626,8 @@ Public Class frm_dcUbicacion
 
         mLineas.Bloqueado = True
 
-        For Each mRegalaDetalle As Captura.capLinea In mLineas.Lineas
-            If mLineas.ValidarLinea(mRegalaDetalle, True) = Captura.celEstadoLinea.Err Then
+        For Each mLineaCaptura As Captura.capLinea In mLineas.Lineas
+            If mLineas.ValidarLinea(mLineaCaptura, True) = Captura.celEstadoLinea.Err Then
                 Return False
             End If
         Next
