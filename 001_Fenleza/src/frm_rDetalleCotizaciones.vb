@@ -1148,10 +1148,10 @@ Public Class frm_rDetalleCotizaciones
     ''' Clave is the column index stored at 799. The change is applied to every existing tab; tabs
     ''' created later read the list state in AgregarColumnas.
     ''' </summary>
-    Private Sub CambiaColumna(ByVal a As ocxListaComando, ByVal Clave As Long, ByVal Seleccion As Boolean, ByVal Texto As String)
+    Private Sub CambiaColumna(ByVal lista As ocxListaComando, ByVal Clave As Long, ByVal Seleccion As Boolean, ByVal Texto As String)
         Dim objCelTotFil As Estructuras.celTotalFiltro
 
-        Select Case a.Name
+        Select Case lista.Name
             Case "Clasificación"
                 For Each objCelTotFil In mcolCelTotales
                     With objCelTotFil.Filtro.Columns(CInt(Clave))

@@ -35,10 +35,10 @@ Partial Public Class frm_rDetallePedidos
 
         Dim iFila As Integer = -1
         Dim iRowc As DataGridViewRow
-        For Each pop As DrataLor.Estructuras.celTotalFiltro In _filterTotals
+        For Each totalFiltro As DrataLor.Estructuras.celTotalFiltro In _filterTotals
             ' The KT.Venta entry holds the combined grid, so it is skipped and never copied into
             ' itself.
-            If pop.NombreFiltro = KT.Venta Then Continue For
+            If totalFiltro.NombreFiltro = KT.Venta Then Continue For
 
             iFila += 1
 
@@ -50,16 +50,16 @@ Partial Public Class frm_rDetallePedidos
             lTotalFiltro.Filtro.Rows(iFila).DefaultCellStyle = rTotal
 
             With lTotalFiltro.Filtro.Rows(iFila).Cells
-                For c As Integer = 0 To pop.Filtro.ColumnCount - 1
+                For c As Integer = 0 To totalFiltro.Filtro.ColumnCount - 1
                     .Item(c).Style = rTotal
                     .Item(c).Value = String.Empty
                 Next
-                .Item(KT.fCR_Caption).Value = pop.Tab.Text
+                .Item(KT.fCR_Caption).Value = totalFiltro.Tab.Text
             End With
 
             ' Rows for the whole group are added in one step before they are copied.
-            lTotalFiltro.Filtro.RowCount += pop.Filtro.RowCount
-            For Each row As DataGridViewRow In pop.Filtro.Rows
+            lTotalFiltro.Filtro.RowCount += totalFiltro.Filtro.RowCount
+            For Each row As DataGridViewRow In totalFiltro.Filtro.Rows
                 AppGlobals.Functions.Avanzar()
                 iFila += 1
                 iRowc = lTotalFiltro.Filtro.Rows(iFila)
@@ -69,7 +69,7 @@ Partial Public Class frm_rDetallePedidos
                     iRowc.Cells(c).Tag = row.Cells(c).Tag
                 Next
                 ' Only the last row of each group keeps its source cell styles.
-                If row.Index = pop.Filtro.RowCount - 1 Then
+                If row.Index = totalFiltro.Filtro.RowCount - 1 Then
                     For c As Integer = 0 To row.Cells.Count - 1
                         iRowc.Cells(c).Style = row.Cells(c).Style
                     Next
@@ -101,7 +101,7 @@ Partial Public Class frm_rDetallePedidos
     End Sub
 
 
-    Private Sub SaveClientIndex(ByVal a As Object, ByVal e As Boolean) Handles CustomerCodeControl.Modificado
+    Private Sub SaveClientIndex(ByVal sender As Object, ByVal accionTeclado As Boolean) Handles CustomerCodeControl.Modificado
         _reportProfile.GuardarValor(_N_indice_de_cliente, Me.GetClientSelector().IndiceCliente)
 
     End Sub

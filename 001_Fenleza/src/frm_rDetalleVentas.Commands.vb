@@ -78,7 +78,7 @@ Partial Public Class frm_rDetalleVentas
         '
     End Sub
     '
-    Private Sub OnResultCellClick(ByVal a As Object, ByVal e As DataGridViewCellEventArgs)
+    Private Sub OnResultCellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
         '01. Validamos
         If e.RowIndex < 0 Then
             ' A header cell click has a row index of -1 and opens nothing.
@@ -87,7 +87,7 @@ Partial Public Class frm_rDetalleVentas
         '
         '02. Objetivos
 
-        Select Case DirectCast(a, DataGridView).Columns(e.ColumnIndex).Name
+        Select Case DirectCast(sender, DataGridView).Columns(e.ColumnIndex).Name
             ' These two columns always view the selected record, whatever the grid Tag holds.
             Case (StringTable.GetString(-943692287)), (StringTable.GetString(-943692250))
                 Call Me.ViewSelectedRecord(Me.GetSelectedGrid(False))
@@ -118,7 +118,7 @@ Partial Public Class frm_rDetalleVentas
 
     End Sub
     '
-    Private Sub OnKeyDownReturn(ByVal a As Object, ByVal e As KeyEventArgs)
+    Private Sub OnKeyDownReturn(ByVal sender As Object, ByVal e As KeyEventArgs)
         '01. Identificamos
         Select Case e.KeyCode
             Case System.Windows.Forms.Keys.Enter

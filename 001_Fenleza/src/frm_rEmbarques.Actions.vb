@@ -9,117 +9,117 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
 
 #Region "Menu"
 
-    Private Sub OpenOwnerRecord(ByVal a As DataGridView)
+    Private Sub OpenOwnerRecord(ByVal grid As DataGridView)
         ' An ID of 0 from ItemID means there is nothing to open.
-        If a.SelectedRows.Count = 0 Then
+        If grid.SelectedRows.Count = 0 Then
             Exit Sub
         End If
-        Dim i As Long = Functions.ItemID(a, "RVID")
-        If i = 0 Then
+        Dim id As Long = Functions.ItemID(grid, "RVID")
+        If id = 0 Then
             Exit Sub
         End If
 
-        OpenFormByName("Ver_Remision", Empresa, i, 202, 0, 0, 0, TipoObjetoPropietario, Nothing, Nothing, Nothing, AddressOf MoveSelection, False, 0, 0, 0)
+        OpenFormByName("Ver_Remision", Empresa, id, 202, 0, 0, 0, TipoObjetoPropietario, Nothing, Nothing, Nothing, AddressOf MoveSelection, False, 0, 0, 0)
     End Sub
 
-    Private Sub OpenNewRecord(ByVal a As DataGridView)
-        If a.SelectedRows.Count = 0 Then
+    Private Sub OpenNewRecord(ByVal grid As DataGridView)
+        If grid.SelectedRows.Count = 0 Then
             Exit Sub
         End If
-        Dim i As Long = Functions.ItemID(a, "Folio~EMBARQUE")
-        If i = 0 Then
+        Dim id As Long = Functions.ItemID(grid, "Folio~EMBARQUE")
+        If id = 0 Then
             Exit Sub
         End If
 
-        OpenFormByName("Ver_Embarque", Empresa, i, 0, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+        OpenFormByName("Ver_Embarque", Empresa, id, 0, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
 
-    Private Sub OpenItemByType(ByVal a As DataGridView)
-        Dim x As dcTipoObjeto
-        Dim i As Long = Functions.ItemID(a)
-        If i = 0 Then
+    Private Sub OpenItemByType(ByVal grid As DataGridView)
+        Dim tipo As dcTipoObjeto
+        Dim id As Long = Functions.ItemID(grid)
+        If id = 0 Then
             Exit Sub
         End If
 
         ' dt.Rows(0) assumes the ID exists; an empty result throws here.
-        Using dt As DataTable = Connection.Consultar("select tipo from Datos_Factura_Encabezado where ID=" & i, True)
+        Using dt As DataTable = Connection.Consultar("select tipo from Datos_Factura_Encabezado where ID=" & id, True)
             With dt.Rows(0)
-                x = CType(.Item("tipo"), dcTipoObjeto)
+                tipo = CType(.Item("tipo"), dcTipoObjeto)
             End With
         End Using
         ' Types other than these three open nothing.
-        Select Case x
+        Select Case tipo
             Case dcTipoObjeto.frFacturaDirectos
-                OpenFormByName("Ver_Factura", Empresa, i, x, 0, 0, 0, TipoObjetoPropietario, Nothing, Nothing, Nothing, AddressOf MoveSelection, False, 0, 0, 0)
+                OpenFormByName("Ver_Factura", Empresa, id, tipo, 0, 0, 0, TipoObjetoPropietario, Nothing, Nothing, Nothing, AddressOf MoveSelection, False, 0, 0, 0)
 
             Case dcTipoObjeto.frFacturaGlobal
-                OpenFormByName("Ver_Factura_Global", Empresa, i, x, 0, 0, 0, TipoObjetoPropietario, Nothing, Nothing, Nothing, AddressOf MoveSelection, False, 0, 0, 0)
+                OpenFormByName("Ver_Factura_Global", Empresa, id, tipo, 0, 0, 0, TipoObjetoPropietario, Nothing, Nothing, Nothing, AddressOf MoveSelection, False, 0, 0, 0)
 
             Case dcTipoObjeto.frNotaDeCredito
-                OpenFormByName("Ver_NotaCredito", Empresa, i, x, 0, 0, 0, TipoObjetoPropietario, Nothing, Nothing, Nothing, AddressOf MoveSelection, False, 0, 0, 0)
+                OpenFormByName("Ver_NotaCredito", Empresa, id, tipo, 0, 0, 0, TipoObjetoPropietario, Nothing, Nothing, Nothing, AddressOf MoveSelection, False, 0, 0, 0)
         End Select
     End Sub
 
     ''' <summary>
-    ''' a = 1 moves to the previous row and a = 2 to the next; any other value reselects the same
+    ''' direccion = 1 moves to the previous row and direccion = 2 to the next; any other value reselects the same
     ''' row and reopens it.
     ''' </summary>
-    Private Sub MoveSelection(ByVal a As Byte, ByRef e As Boolean)
-        ' e stays True on every early exit, whether there is no taggable grid, no selection or the
+    Private Sub MoveSelection(ByVal direccion As Byte, ByRef cancelado As Boolean)
+        ' cancelado stays True on every early exit, whether there is no taggable grid, no selection or the
         ' move hits an edge; it becomes False only after a row was opened.
-        e = True
+        cancelado = True
         If GetActiveGrid(True) Is Nothing Then
             Exit Sub
         End If
         If GetActiveGrid(True).SelectedRows.Count = 0 Then
             Exit Sub
         End If
-        Dim x As Integer
-        x = GetActiveGrid(True).SelectedRows(0).Index
-        Select Case a
+        Dim fila As Integer
+        fila = GetActiveGrid(True).SelectedRows(0).Index
+        Select Case direccion
             Case 1
-                If x - 1 < 0 Then
+                If fila - 1 < 0 Then
                     Exit Sub
                 End If
-                x -= 1
+                fila -= 1
             Case 2
-                ' RowCount - 1 is the last index: with 10 rows, x = 9 cannot move forward.
-                If x + 1 > GetActiveGrid(True).RowCount - 1 Then
+                ' RowCount - 1 is the last index: with 10 rows, fila = 9 cannot move forward.
+                If fila + 1 > GetActiveGrid(True).RowCount - 1 Then
                     Exit Sub
                 End If
-                x += 1
+                fila += 1
         End Select
         GetActiveGrid(True).SelectedRows(0).Selected = False
-        GetActiveGrid(True).Rows(x).Selected = True
+        GetActiveGrid(True).Rows(fila).Selected = True
         OpenItemByType(GetActiveGrid(True))
-        e = False
+        cancelado = False
     End Sub
 
-    Private Sub OpenRecordOfType(ByVal a As DataGridView)
-        Dim i As Long = Functions.ItemID(a, "Folio_Remision")
-        If i = 0 Then
+    Private Sub OpenRecordOfType(ByVal grid As DataGridView)
+        Dim id As Long = Functions.ItemID(grid, "Folio_Remision")
+        If id = 0 Then
             Exit Sub
         End If
 
-        OpenFormByName("Ver_Nota_Interna", Empresa, i, _objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+        OpenFormByName("Ver_Nota_Interna", Empresa, id, _objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
 
 #End Region
 
 #Region "Columnas calculadas"
 
-    Private Sub RemoveFilterTabs(ByVal a As Boolean)
-        Dim a1 As celTotalFiltro
+    Private Sub RemoveFilterTabs(ByVal todos As Boolean)
+        Dim totalFiltro As celTotalFiltro
 
         Dim n As Integer = 1
         ' VB Collection indexes start at 1, and Remove shifts later items down, so n is stepped
         ' back after each removal to recheck the item that moved into slot n.
         While n <= _filterTabs.Count
-            a1 = _filterTabs.Item(n)
-            ' When a is True every tab is disposed; otherwise only tabs not marked Revisado since
+            totalFiltro = _filterTabs.Item(n)
+            ' When todos is True every tab is disposed; otherwise only tabs not marked Revisado since
             ' the last pass, so tabs touched by EnsureFilterTab survive.
-            If Not a1.Revisado Or a Then
-                With a1
+            If Not totalFiltro.Revisado Or todos Then
+                With totalFiltro
                     ' Handlers are detached before Dispose so the form keeps no references to the
                     ' disposed grid.
                     RemoveHandler .Filtro.CellDoubleClick, AddressOf OnGridCellClick
@@ -132,29 +132,29 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
             n += 1
         End While
         ' A full reset also empties the collection and the main shipments grid.
-        If a Then
+        If todos Then
             _filterTabs.Clear()
             GetShipmentsGrid().Rows.Clear()
         End If
         Functions.LimpiarMemoria()
     End Sub
 
-    Private Function EnsureFilterTab(ByVal a As String, ByVal e As String, ByVal i As Estructuras.dcTipoObjeto) As celTotalFiltro
-        ' Empty tab names fall back to the same system caption for both a and e.
-        If a.Length = 0 Then
-            a = Variables.MostrarSistema("Factura", 40)
+    Private Function EnsureFilterTab(ByVal nombreFiltro As String, ByVal titulo As String, ByVal tipoObjeto As Estructuras.dcTipoObjeto) As celTotalFiltro
+        ' Empty tab names fall back to the same system caption for both nombreFiltro and titulo.
+        If nombreFiltro.Length = 0 Then
+            nombreFiltro = Variables.MostrarSistema("Factura", 40)
         End If
-        If e.Length = 0 Then
-            e = Variables.MostrarSistema("Factura", 40)
+        If titulo.Length = 0 Then
+            titulo = Variables.MostrarSistema("Factura", 40)
         End If
 
-        a = a.Replace(" "c, "_"c)
+        nombreFiltro = nombreFiltro.Replace(" "c, "_"c)
         Dim celTotal As celTotalFiltro
-        ' a already has spaces replaced, so names differing only by space versus underscore share
+        ' nombreFiltro already has spaces replaced, so names differing only by space versus underscore share
         ' one tab, and this key must match the one used in Add.
-        If Not _filterTabs.Contains(a.Replace(" "c, "_"c)) Then
+        If Not _filterTabs.Contains(nombreFiltro.Replace(" "c, "_"c)) Then
 
-            celTotal = New celTotalFiltro(GetTabControl(), GetShipmentsGrid(), a, e, -1)
+            celTotal = New celTotalFiltro(GetTabControl(), GetShipmentsGrid(), nombreFiltro, titulo, -1)
             With celTotal
                 .Filtro.Name = "dg_Calculada~"
                 AddGridColumn(Nombre, .Filtro, "Artículo", 2, 80)
@@ -187,7 +187,7 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
                 ' The shipment columns are added only for special series, and never for credit
                 ' notes.
                 If Connection.SerieEspecial Then
-                    If i <> dcTipoObjeto.frNotaDeCredito Then
+                    If tipoObjeto <> dcTipoObjeto.frNotaDeCredito Then
                         AddGridColumn(Nombre, .Filtro, "Almacén~UBICACION", 34, 150, , Estructuras.tvTipoCampo.tvtLargo)
                         AddGridColumn(Nombre, .Filtro, "Almacén~EMBARQUE", 35, 150, , Estructuras.tvTipoCampo.tvtLargo)
                         AddGridColumn(Nombre, .Filtro, "Nombre~EMBARQUE", 37, 100)
@@ -198,7 +198,7 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
 
                 ' Every name here must match a column added above; Columns(name) returns Nothing
                 ' for an unknown name and setting Tag then throws.
-                Select Case i
+                Select Case tipoObjeto
                     Case dcTipoObjeto.frFacturaDirectos
                         .Filtro.Columns("Cantidad_Pedida_Fecha").Tag = -1
                         .Filtro.Columns("Almacen_Regimen").Tag = -1
@@ -228,7 +228,7 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
 
                 ' The final Name is also the collection key, so lookups by tab name find this
                 ' grid.
-                .Filtro.Name = a
+                .Filtro.Name = nombreFiltro
                 AddHandler .Filtro.CellDoubleClick, AddressOf OnGridCellClick
                 AddHandler .Filtro.KeyDown, AddressOf OnEnterKey
 
@@ -247,9 +247,9 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
                 Next
             End With
 
-            _filterTabs.Add(celTotal, a, , )
+            _filterTabs.Add(celTotal, nombreFiltro, , )
         Else
-            celTotal = _filterTabs.Item(a)
+            celTotal = _filterTabs.Item(nombreFiltro)
         End If
         ' Set on both the new and the existing path; this is what keeps the tab through the next
         ' RemoveFilterTabs(False).
@@ -257,31 +257,31 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
         Return celTotal
     End Function
 
-    Private Function GetActiveGrid(ByVal a As Boolean) As DataGridView
+    Private Function GetActiveGrid(ByVal soloMarcado As Boolean) As DataGridView
         If GetTabControl().SelectedTab.Controls.Count = 0 Then
             Exit Function
         End If
-        Dim e As DataGridView
-        e = CType(GetTabControl().SelectedTab.Controls.Item(0), DataGridView)
-        ' With a True, only a grid whose Tag is 1 is returned; otherwise the result is Nothing, as
+        Dim grid As DataGridView
+        grid = CType(GetTabControl().SelectedTab.Controls.Item(0), DataGridView)
+        ' With soloMarcado True, only a grid whose Tag is 1 is returned; otherwise the result is Nothing, as
         ' it is when the tab holds no controls.
-        If (CByte(e.Tag) = 1) Or Not a Then
-            GetActiveGrid = e
+        If (CByte(grid.Tag) = 1) Or Not soloMarcado Then
+            GetActiveGrid = grid
         End If
     End Function
 
     ''' <summary>
-    ''' a = 1 suspends layout and any other value resumes it, so calls must come in pairs.
+    ''' modo = 1 suspends layout and any other value resumes it, so calls must come in pairs.
     ''' </summary>
-    Private Sub SetTabsLayout(ByVal a As Byte)
+    Private Sub SetTabsLayout(ByVal modo As Byte)
         Dim cel As celTotalFiltro
-        If a = 1 Then
+        If modo = 1 Then
             GetShipmentsGrid().SuspendLayout()
         Else
             GetShipmentsGrid().ResumeLayout()
         End If
         For Each cel In _filterTabs
-            If a = 1 Then
+            If modo = 1 Then
                 cel.Filtro.SuspendLayout()
             Else
                 cel.Filtro.ResumeLayout()
@@ -289,10 +289,10 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
         Next
     End Sub
 
-    Private Sub AddSummaryRows(ByVal a As Estructuras.dcTipoObjeto)
+    Private Sub AddSummaryRows(ByVal tipoObjeto As Estructuras.dcTipoObjeto)
         Dim cel As celTotalFiltro
         ' Other document types get no total rows.
-        Select Case a
+        Select Case tipoObjeto
             Case Estructuras.dcTipoObjeto.frFacturaGlobal
                 Dim celdas() As String = {"Cantidad_Devuelta", "Cantidad_Regimen", StringDecoder.GetString(-943558044), "Pedimento", StringDecoder.GetString(-943558013), StringDecoder.GetString(-943558000)}
                 ' RowCount - 1 is read after AgregarLineaSuma, so the sum is written to whatever
@@ -327,11 +327,11 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
         End Select
     End Sub
 
-    Private Sub PrintReport(ByVal a As DataGridView)
-        ' a.Parent must be a TabPage or the cast throws; the title joins profile name, form text,
+    Private Sub PrintReport(ByVal grid As DataGridView)
+        ' grid.Parent must be a TabPage or the cast throws; the title joins profile name, form text,
         ' date range and tab text.
-        Using rbx As New GridPrinter(a, _reportProfile.NombreReporte & " " & Text & " " & GetDateRangeSelector().RangoFecha & " " & CType(a.Parent, TabPage).Text, Empresa, True, New String() {"Folio_Remision"}, New String() {}, False)
-            With rbx
+        Using impresion As New GridPrinter(grid, _reportProfile.NombreReporte & " " & Text & " " & GetDateRangeSelector().RangoFecha & " " & CType(grid.Parent, TabPage).Text, Empresa, True, New String() {"Folio_Remision"}, New String() {}, False)
+            With impresion
                 .PrintOrPreview(AddressOf GeneralHabilitado, Me)
             End With
         End Using
@@ -350,8 +350,8 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
         Next
     End Sub
 
-    Private Sub HandleReportResult(ByVal a As Boolean, ByVal e As Long)
-        If a = False Then
+    Private Sub HandleReportResult(ByVal abrirFicha As Boolean, ByVal indice As Long)
+        If abrirFicha = False Then
             SetPanelValue(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), _reportProfile.NombreReporte, 0)
             RefreshLists()
             ' The shipments grid is reloaded only once a profile name is set.
@@ -359,25 +359,25 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
                 RefreshShipmentGrid()
             End If
         Else
-            OpenFormByName("Ver_NotaInterna", Empresa, -e, Me._objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+            OpenFormByName("Ver_NotaInterna", Empresa, -indice, Me._objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
         End If
     End Sub
 
-    Private Sub SetToolbarEnabled(ByVal a As Boolean)
-        Functions.BotonEnabled(GetToolStrip(), "Embarque", a)
+    Private Sub SetToolbarEnabled(ByVal habilitar As Boolean)
+        Functions.BotonEnabled(GetToolStrip(), "Embarque", habilitar)
     End Sub
 
-    Private Sub GetActiveControls(ByRef ag As DataGridView, ByRef cr As ToolStrip) Handles scBuscar.Buscar
-        ag = GetActiveGrid(False)
-        cr = GetToolStrip()
+    Private Sub GetActiveControls(ByRef grid As DataGridView, ByRef barra As ToolStrip) Handles scBuscar.Buscar
+        grid = GetActiveGrid(False)
+        barra = GetToolStrip()
     End Sub
 
 #End Region
 
 #Region "Eventos"
 
-    Private Sub OnTabChanged(ByVal a As Object, ByVal e As System.EventArgs) Handles tabConsulta.Click
-        Dim ag As DataGridView
+    Private Sub OnTabChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabConsulta.Click
+        Dim grid As DataGridView
 
         Functions.DarFoco(GetTabControl().SelectedTab.Controls(0), False)
         GetGridSearch().Borrar(String.Empty)
@@ -391,13 +391,13 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
             .ScrollBars = ScrollBars.Both
         End With
 
-        ag = GetActiveGrid(False)
-        If ag.SelectedRows.Count > 0 Then
-            For cl As Integer = 0 To ag.ColumnCount - 1
+        grid = GetActiveGrid(False)
+        If grid.SelectedRows.Count > 0 Then
+            For cl As Integer = 0 To grid.ColumnCount - 1
                 ' FirstDisplayedCell accepts only a visible cell, so the first visible cell of the
                 ' selected row is used.
-                If ag.SelectedRows(0).Cells(cl).Visible Then
-                    ag.FirstDisplayedCell = ag.SelectedRows(0).Cells(cl)
+                If grid.SelectedRows(0).Cells(cl).Visible Then
+                    grid.FirstDisplayedCell = grid.SelectedRows(0).Cells(cl)
                     Exit For
                 End If
             Next

@@ -161,7 +161,7 @@ Partial Public Class frm_rEmbarques
         AppGlobals.Functions.TerminarProgreso()
     End Sub
 
-    Private Sub SaveClientIndex(ByVal sender As Object, ByVal e As Boolean) Handles scodClientes.Modificado
+    Private Sub SaveClientIndex(ByVal sender As Object, ByVal accionTeclado As Boolean) Handles scodClientes.Modificado
         ' Stores the current customer index in the report profile.
         Me._reportProfile.GuardarValor(StringTable.GetString(-943586348), Me.GetCustomerCodeControl().IndiceCliente)
     End Sub

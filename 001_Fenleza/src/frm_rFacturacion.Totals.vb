@@ -166,7 +166,7 @@ Partial Public Class frm_rFacturacion
 
     End Sub
 
-    Private Sub SaveClientIndex(ByVal sender As Object, ByVal e As Boolean) Handles CustomerCode.Modificado
+    Private Sub SaveClientIndex(ByVal sender As Object, ByVal accionTeclado As Boolean) Handles CustomerCode.Modificado
         _reportProfile.GuardarValor(StringTable.GetString(-943586348), Me.GetCustomerCode().IndiceCliente)
     End Sub
 

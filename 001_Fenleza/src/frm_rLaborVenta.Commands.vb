@@ -54,7 +54,7 @@ Partial Public Class frm_rLaborVenta
     End Sub
 #End Region
 
-    Private Sub HandleGridCellClick(ByVal a As Object, _
+    Private Sub HandleGridCellClick(ByVal sender As Object, _
                     ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
 
         ' Header clicks report RowIndex -1 and are ignored.
@@ -82,7 +82,7 @@ Partial Public Class frm_rLaborVenta
     End Sub
 
 
-    Private Sub HandleEnterKey(ByVal a As Object, _
+    Private Sub HandleEnterKey(ByVal sender As Object, _
                     ByVal e As System.Windows.Forms.KeyEventArgs)
         Select Case e.KeyCode
             Case Keys.Enter

@@ -856,11 +856,11 @@ Public Class frm_rPagos
 
     End Sub
 
-    Private Sub DetallesCXC(ByVal a As DataGridView)
+    Private Sub DetallesCXC(ByVal mGrid As DataGridView)
         Dim mRelacionado As Long
         Dim mTipoRelacionado As Integer
         Dim mDocumento As Long
-        Dim mID As Long = AppGlobals.Functions.ItemID(a)
+        Dim mID As Long = AppGlobals.Functions.ItemID(mGrid)
         ' An id of 0 means nothing usable is selected.
         If mID = 0 Then Exit Sub
         Using mTabla As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943662008) & CStr(mID), True)
@@ -907,16 +907,16 @@ Public Class frm_rPagos
         End Select
     End Sub
 
-    Private Sub WalkInFichaTraspaso(ByVal a As Byte, ByRef e As Boolean)
-        ' e starts True, so every early exit tells the caller that no move happened; it is cleared
-        ' only after the next row is opened. a = 1 moves up, 2 moves down, and any other value
+    Private Sub WalkInFichaTraspaso(ByVal mDireccion As Byte, ByRef mCancelado As Boolean)
+        ' mCancelado starts True, so every early exit tells the caller that no move happened; it is cleared
+        ' only after the next row is opened. mDireccion = 1 moves up, 2 moves down, and any other value
         ' reopens the same row.
-        e = True
+        mCancelado = True
 
         If tcfLista(True) Is Nothing Then Exit Sub
         If tcfLista(True).SelectedRows.Count = 0 Then Exit Sub
         Dim mSelected As Integer = tcfLista(True).SelectedRows(0).Index
-        Select Case a
+        Select Case mDireccion
             Case 1
                 If mSelected - 1 < 0 Then Exit Sub
                 mSelected = mSelected - 1
@@ -927,11 +927,11 @@ Public Class frm_rPagos
         tcfLista(True).SelectedRows(0).Selected = False
         tcfLista(True).Rows(mSelected).Selected = True
         DetallesCXC(tcfLista(True))
-        e = False
+        mCancelado = False
     End Sub
 
-    Private Sub AbrirDocumentoRelacionado(ByVal a As DataGridView)
-        Dim mID As Long = AppGlobals.Functions.ItemID(a, StringTable.GetString(-943686942))
+    Private Sub AbrirDocumentoRelacionado(ByVal mGrid As DataGridView)
+        Dim mID As Long = AppGlobals.Functions.ItemID(mGrid, StringTable.GetString(-943686942))
         If mID = 0 Then Exit Sub
         AppGlobals.OpenFormByName(StringTable.GetString(-943669383), Empresa, mID, 2, 0, 0, 0, Estructuras.dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
@@ -1067,12 +1067,12 @@ Public Class frm_rPagos
         Next
     End Sub
 
-    Private Sub ImprimirListado(ByVal a As DataGridView)
+    Private Sub ImprimirListado(ByVal mGrid As DataGridView)
         Dim mColumnasImpresion As String() = New String() {StringTable.GetString(-943706484), StringTable.GetString(-943686942)}
         Dim mColumnasVacias As String() = New String() {}
         ' The tab caption goes into the title, so the grid must sit directly in a TabPage.
-        Dim mTitulo As String = mReporte.NombreReporte & StringTable.GetString(-943718069) & Text & StringTable.GetString(-943584916) & SeleccionFecha.RangoFecha & StringTable.GetString(-943711179) & CType(a.Parent, TabPage).Text
-        Dim mImpresion As GridPrinter = New GridPrinter(a, mTitulo, Empresa, True, mColumnasImpresion, mColumnasVacias, False)
+        Dim mTitulo As String = mReporte.NombreReporte & StringTable.GetString(-943718069) & Text & StringTable.GetString(-943584916) & SeleccionFecha.RangoFecha & StringTable.GetString(-943711179) & CType(mGrid.Parent, TabPage).Text
+        Dim mImpresion As GridPrinter = New GridPrinter(mGrid, mTitulo, Empresa, True, mColumnasImpresion, mColumnasVacias, False)
         Try
             mImpresion.PrintOrPreview(AddressOf GeneralHabilitado, Me)
         Finally

@@ -334,12 +334,12 @@ Public Class frm_srContrato
     ''' <summary>
     ''' Returns True without any checks when the tab is not being modified.
     ''' </summary>
-    Private Function GuardarGeneral(ByVal a As Long) As Boolean
+    Private Function GuardarGeneral(ByVal indiceBoton As Long) As Boolean
         Dim ValidacionBoton As ValidacionCampo
 
-        If ObtenerFichas().BotonModificando(a) = False Then Return True
+        If ObtenerFichas().BotonModificando(indiceBoton) = False Then Return True
 
-        Select Case a
+        Select Case indiceBoton
             Case 1
                 ValidacionBoton = Connection.ValidarCamposVentana(Me, Campos, "Documento", False)
                 If ValidacionBoton.Valido = False Then
@@ -368,12 +368,12 @@ Public Class frm_srContrato
         Return True
 
     End Function
-    Private Function GuardarComplementos(ByVal a As Long) As Boolean
+    Private Function GuardarComplementos(ByVal indiceBoton As Long) As Boolean
         Dim row As DataRow
 
-        If ObtenerFichas().BotonModificando(a) = False Then Return True
+        If ObtenerFichas().BotonModificando(indiceBoton) = False Then Return True
 
-        Select Case a
+        Select Case indiceBoton
             Case 1
                 Connection.HoraServidor()
 
@@ -549,9 +549,9 @@ Public Class frm_srContrato
 
             ValorCredito = 0
             Using dtDocumentoObtenido As DataTable = Connection.Consultar(StringDecoder.GetString(-943513996) & Me.IndiceDocumentoAnterior, True)
-                Dim driew As DataRow() = dtDocumentoObtenido.Select(StringDecoder.GetString(-943513911))
-                If driew.Length > 0 Then
-                    ValorCredito = driew(0).Item(StringDecoder.GetString(-943714825))
+                Dim filas As DataRow() = dtDocumentoObtenido.Select(StringDecoder.GetString(-943513911))
+                If filas.Length > 0 Then
+                    ValorCredito = filas(0).Item(StringDecoder.GetString(-943714825))
 
                 End If
             End Using
