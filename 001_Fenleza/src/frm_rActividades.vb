@@ -98,13 +98,13 @@ Partial Public Class frm_rActividades
                 ' moves into this index. The Ctr -= 1 below cancels the increment so that control
                 ' is not skipped.
                 While Ctr <= Controls.Count - 1
-                    Dim lpa As Control = Controls(Ctr)
-                    If TypeOf lpa Is Panel Then
-                        If lpa.Name.Contains("pnlFiltro") Then
-                            lpa.BackColor = AppGlobals.ColorPalette.FondoMarco
-                            lpa.Parent = MainPanel
-                            lpa.Hide()
-                            lpa.BringToFront()
+                    Dim ctl As Control = Controls(Ctr)
+                    If TypeOf ctl Is Panel Then
+                        If ctl.Name.Contains("pnlFiltro") Then
+                            ctl.BackColor = AppGlobals.ColorPalette.FondoMarco
+                            ctl.Parent = MainPanel
+                            ctl.Hide()
+                            ctl.BringToFront()
                             Ctr -= 1
                         End If
                     End If
@@ -158,10 +158,10 @@ Partial Public Class frm_rActividades
                     'Agrega una linea manual por cada columna con titulo: el indice y el nombre visible
                     .IniciarCargaManual()
                     Dim Total As Estructuras.celTotalFiltro = AgregarFiltro(gbSuperior, String.Empty)
-                    For Each lpa As DataGridViewColumn In Total.Filtro.Columns
-                        Dim Key As String = lpa.HeaderText
+                    For Each columna As DataGridViewColumn In Total.Filtro.Columns
+                        Dim Key As String = columna.HeaderText
                         If Key.Length > 0 Then
-                            .AgregarElementoManual(lpa.Index, Key, 0)
+                            .AgregarElementoManual(columna.Index, Key, 0)
                         End If
                     Next
                     BorrarListado(True)
@@ -209,34 +209,34 @@ Partial Public Class frm_rActividades
     End Sub
     Private Sub CargarValoresRadios()
         'Carrga las opciones seleccionadas del ultimo reporte guardado para identificar cual fue la última.
-        For Each lpa As Control In PeriodsPanel.Controls
-            If TypeOf (lpa) Is RadioButton Then
+        For Each ctl As Control In PeriodsPanel.Controls
+            If TypeOf (ctl) Is RadioButton Then
                 ' Each radio is checked when its Tag equals the value stored under its panel's
                 ' profile key, which defaults to 1. Labels in the panels are skipped by the type
                 ' check.
-                If CInt(frmPerfil.LeerValor("Empleados", 1)) = CInt(lpa.Tag) Then
-                    CType(lpa, RadioButton).Checked = True
+                If CInt(frmPerfil.LeerValor("Empleados", 1)) = CInt(ctl.Tag) Then
+                    CType(ctl, RadioButton).Checked = True
                 End If
             End If
         Next
-        For Each lpa As Control In SortOrderPanel.Controls
-            If TypeOf (lpa) Is RadioButton Then
-                If CInt(frmPerfil.LeerValor("Resumir", 1)) = CInt(lpa.Tag) Then
-                    CType(lpa, RadioButton).Checked = True
+        For Each ctl As Control In SortOrderPanel.Controls
+            If TypeOf (ctl) Is RadioButton Then
+                If CInt(frmPerfil.LeerValor("Resumir", 1)) = CInt(ctl.Tag) Then
+                    CType(ctl, RadioButton).Checked = True
                 End If
             End If
         Next
-        For Each lpa As Control In AmountsPanel.Controls
-            If TypeOf (lpa) Is RadioButton Then
-                If CInt(frmPerfil.LeerValor("Actividades", 1)) = CInt(lpa.Tag) Then
-                    CType(lpa, RadioButton).Checked = True
+        For Each ctl As Control In AmountsPanel.Controls
+            If TypeOf (ctl) Is RadioButton Then
+                If CInt(frmPerfil.LeerValor("Actividades", 1)) = CInt(ctl.Tag) Then
+                    CType(ctl, RadioButton).Checked = True
                 End If
             End If
         Next
-        For Each lpa As Control In ClientOptionsPanel.Controls
-            If TypeOf (lpa) Is RadioButton Then
-                If CInt(frmPerfil.LeerValor("Resumen", 1)) = CInt(lpa.Tag) Then
-                    CType(lpa, RadioButton).Checked = True
+        For Each ctl As Control In ClientOptionsPanel.Controls
+            If TypeOf (ctl) Is RadioButton Then
+                If CInt(frmPerfil.LeerValor("Resumen", 1)) = CInt(ctl.Tag) Then
+                    CType(ctl, RadioButton).Checked = True
                 End If
             End If
         Next
@@ -369,11 +369,11 @@ Partial Public Class frm_rActividades
     ''' </summary>
     Private Sub CerrarFiltroComando(ByVal RecuperarUltimo As Boolean)
         For Each Ctr As Control In MainPanel.Controls
-            Dim lpa As Control = Ctr
-            If TypeOf lpa Is Panel Then
+            Dim ctl As Control = Ctr
+            If TypeOf ctl Is Panel Then
                 'Verificamos que los paneles tengan el prefijo de filtro para evitar cerrar otros paneles.
-                If lpa.Name.Contains("pnlFiltro") Then
-                    lpa.Hide()
+                If ctl.Name.Contains("pnlFiltro") Then
+                    ctl.Hide()
                 End If
             End If
         Next
@@ -419,9 +419,9 @@ Partial Public Class frm_rActividades
                 Dim Tabla As DataTable = AppGlobals.Connection.Consultar("SELECT Transporte,Nombre,Tipo FROM sn_e.mensajero order by Nombre;", True)
                 Try
                     Dim Ids() As String = {}
-                    For Each ITr As DataRow In Tabla.Rows
+                    For Each fila As DataRow In Tabla.Rows
                         ReDim Preserve Ids(Ids.Length)
-                        Ids(Ids.Length - 1) = LicenseManager.DecodeCipherText(CStr(ITr.Item("Nombre")))
+                        Ids(Ids.Length - 1) = LicenseManager.DecodeCipherText(CStr(fila.Item("Nombre")))
                     Next
                     Array.Sort(Ids)
                     For Each Nombre As String In Ids
@@ -436,9 +436,9 @@ Partial Public Class frm_rActividades
                 Dim Tabla As DataTable = AppGlobals.Connection.Consultar("SELECT distinct Relacion_Primaria from sn_e.actividad where Empresa=" & CStr(Empresa), True)
                 Try
                     Dim Ids() As String = {}
-                    For Each ITr As DataRow In Tabla.Rows
+                    For Each fila As DataRow In Tabla.Rows
                         ReDim Preserve Ids(Ids.Length)
-                        Ids(Ids.Length - 1) = LicenseManager.DecodeCipherText(CStr(ITr.Item("Relacion_Primaria")))
+                        Ids(Ids.Length - 1) = LicenseManager.DecodeCipherText(CStr(fila.Item("Relacion_Primaria")))
                     Next
                     Array.Sort(Ids)
                     For Each Nombre As String In Ids
@@ -567,29 +567,29 @@ Partial Public Class frm_rActividades
             AppGlobals.Functions.IniciarProgreso(1, True, CInt(Int(Eventos.Rows.Count / 200)), Me.FindForm())
             AppGlobals.Functions.MostrarMensajeAvance("Cargando registros!")
             Dim Contador As Int32 = 0
-            For Each ITr As DataRow In Eventos.Rows
+            For Each fila As DataRow In Eventos.Rows
                 Contador += 1
                 If Contador Mod 200 = 0 Then AppGlobals.Functions.Avanzar()
                 Dim vEvento As celTotalFiltro = Nothing
-                Dim vTitulo As String = LicenseManager.DecodeCipherText(CStr(ITr.Item(gbGrupoCampo)))
-                Dim vLinea As String = LicenseManager.DecodeCipherText(CStr(ITr.Item("Tipo")))
+                Dim vTitulo As String = LicenseManager.DecodeCipherText(CStr(fila.Item(gbGrupoCampo)))
+                Dim vLinea As String = LicenseManager.DecodeCipherText(CStr(fila.Item("Tipo")))
                 Dim mTipoFlujo As String = String.Empty
                 Dim mClases As String = String.Empty
                 ' CLng and CByte throw on DBNull, so Tiempo, Estado and Tipo_Actividad must not be
                 ' null in any row.
-                Dim TotalTiempo As Int64 = CLng(ITr.Item("Tiempo"))
+                Dim TotalTiempo As Int64 = CLng(fila.Item("Tiempo"))
                 Dim xvEstadoAct As String = String.Empty
                 Dim mResultado As String = String.Empty
-                Dim mTipoActividad As String = AppGlobals.Variables.MostrarTipoActividad(CInt(ITr.Item("Tipo_Actividad")))
+                Dim mTipoActividad As String = AppGlobals.Variables.MostrarTipoActividad(CInt(fila.Item("Tipo_Actividad")))
                 '
-                If Not ITr.IsNull("Elemento") Then mClases = CStr(ITr.Item("Elemento"))
-                If Not ITr.IsNull(gbResultado) Then mResultado = LicenseManager.DecodeCipherText(CStr(ITr.Item(gbResultado)))
-                If Not ITr.IsNull("Tipo") Then
-                    mTipoFlujo = LicenseManager.DecodeCipherText(CStr(ITr.Item("Tipo")))
+                If Not fila.IsNull("Elemento") Then mClases = CStr(fila.Item("Elemento"))
+                If Not fila.IsNull(gbResultado) Then mResultado = LicenseManager.DecodeCipherText(CStr(fila.Item(gbResultado)))
+                If Not fila.IsNull("Tipo") Then
+                    mTipoFlujo = LicenseManager.DecodeCipherText(CStr(fila.Item("Tipo")))
                 End If
                 ' Estado values 0 to 3 map to system texts. Any other value leaves the text empty,
                 ' and AgregarFiltro turns an empty group key into system text 40.
-                Select Case CByte(ITr.Item("Estado"))
+                Select Case CByte(fila.Item("Estado"))
                     Case 0
                         xvEstadoAct = AppGlobals.Variables.MostrarSistema(gbEstatus, 50)
                     Case 1
@@ -613,11 +613,11 @@ Partial Public Class frm_rActividades
                         Dim xvDiario As Date = Nothing
                         Select Case mAcumular
                             Case 1 'Anual
-                                xvDiario = CDate(ITr.Item("Fecha_Entrada"))
+                                xvDiario = CDate(fila.Item("Fecha_Entrada"))
                             Case 2 'Mensual
-                                xvDiario = CDate(ITr.Item("fecha_vencimiento"))
+                                xvDiario = CDate(fila.Item("fecha_vencimiento"))
                             Case 3 'Diario
-                                xvDiario = CDate(ITr.Item("Recepcion"))
+                                xvDiario = CDate(fila.Item("Recepcion"))
                         End Select
                         Select Case mActividad
                             Case 4
@@ -630,7 +630,7 @@ Partial Public Class frm_rActividades
                     Case 6
                         vEvento = AgregarFiltro(xvEstadoAct, xvEstadoAct)
                     Case 7
-                        vEvento = AgregarFiltro(CStr(ITr.Item(gbGrupo)) & vTitulo, CStr(ITr.Item(gbGrupo)) & " - " & vTitulo)
+                        vEvento = AgregarFiltro(CStr(fila.Item(gbGrupo)) & vTitulo, CStr(fila.Item(gbGrupo)) & " - " & vTitulo)
                     Case 8
                         vEvento = AgregarFiltro(mResultado, mResultado)
                     Case 9
@@ -646,18 +646,18 @@ Partial Public Class frm_rActividades
                     With .Filtro.Rows(.Filtro.Rows.Count - 1).Cells
                         'Agregar información de la tabla
                         .Item(gbGrupo).Tag = 1
-                        .Item(gbGrupo).Value = ITr.Item(gbGrupo)
+                        .Item(gbGrupo).Value = fila.Item(gbGrupo)
                         .Item(gbGrupoCampo).Value = vTitulo
-                        .Item(gbGrupoCampo).Tag = CLng(ITr.Item("Indice"))
+                        .Item(gbGrupoCampo).Tag = CLng(fila.Item("Indice"))
                         .Item(gbActividad).Value = vLinea
-                        .Item(gbRecepcion).Value = ITr.Item("Fecha_Entrada")
-                        .Item(gbPlaneacion).Value = ITr.Item("fecha_vencimiento")
-                        .Item(gbEntrada).Value = ITr.Item("Recepcion")
+                        .Item(gbRecepcion).Value = fila.Item("Fecha_Entrada")
+                        .Item(gbPlaneacion).Value = fila.Item("fecha_vencimiento")
+                        .Item(gbEntrada).Value = fila.Item("Recepcion")
                         ' Holds the raw seconds. Tag 1 marks the cell for conversion to time text
                         ' after the totals are done.
                         .Item("Consecutivo").Value = TotalTiempo
                         .Item("Consecutivo").Tag = 1
-                        .Item(gbCodigo).Value = ITr.Item("Referencia")
+                        .Item(gbCodigo).Value = fila.Item("Referencia")
                         .Item(gbCliente).Value = mClases
                         .Item(gbTipoActividad).Value = mTipoActividad
                         .Item(gbDetalle).Value = xvEstadoAct
@@ -671,8 +671,8 @@ Partial Public Class frm_rActividades
                         .Item("Numero de Caja").Value = CLng(.Item("Numero de Caja").Value) + TotalTiempo
                         .Item("Consecutivo").Tag = 1
                     End With
-                    'Rescatar la pertenencia del campo ITr.Item("Indice")
-                    .Filtro.Rows(.Filtro.RowCount - 1).Tag = CLng(ITr.Item("Acumulador"))
+                    'Rescatar la pertenencia del campo fila.Item("Indice")
+                    .Filtro.Rows(.Filtro.RowCount - 1).Tag = CLng(fila.Item("Acumulador"))
                 End With
             Next
         Finally
@@ -697,14 +697,14 @@ Partial Public Class frm_rActividades
         ' loops below turn the seconds into time text.
         TotalesGrupo()
         If mActividad <> 1 Then CerrarLineas()
-        For Each pdf As celTotalFiltro In Lineas
-            For Each pql As DataGridViewRow In pdf.Filtro.Rows
-                With pql.Cells
+        For Each totalFiltro As celTotalFiltro In Lineas
+            For Each fila As DataGridViewRow In totalFiltro.Filtro.Rows
+                With fila.Cells
                     ' Cells whose Consecutivo Tag is 1 hold raw seconds. The last row of each
                     ' group grid is the sum line, which is matched by position as well. Rows
                     ' copied by CerrarLineas carry the same Tag, so "Sistema" is formatted here
                     ' too.
-                    If CByte(.Item("Consecutivo").Tag) = 1 Or (pql.Index = pdf.Filtro.RowCount - 1) Then
+                    If CByte(.Item("Consecutivo").Tag) = 1 Or (fila.Index = totalFiltro.Filtro.RowCount - 1) Then
                         .Item("Consecutivo").Value = AppGlobals.Functions.MostrarTiempo(CLng(Val(.Item("Consecutivo").Value)), Estructuras.grTipoTiempo.SegundosMinutos)
                     End If
                 End With
@@ -712,8 +712,8 @@ Partial Public Class frm_rActividades
         Next
         ' Runs last because it replaces the summary numbers with time text. Any sum or average
         ' done after this point would read text.
-        For Each pqn As DataGridViewRow In ReportGrid.Rows
-            With pqn.Cells
+        For Each fila As DataGridViewRow In ReportGrid.Rows
+            With fila.Cells
                 .Item(gbCuyaSon).Value = AppGlobals.Functions.MostrarTiempo(CLng(Val(.Item(gbCuyaSon).Value)), Estructuras.grTipoTiempo.SegundosHoras)
                 .Item("Consecutivo").Value = AppGlobals.Functions.MostrarTiempo(CLng(Val(.Item("Consecutivo").Value)), Estructuras.grTipoTiempo.SegundosHoras)
             End With
@@ -822,9 +822,9 @@ Partial Public Class frm_rActividades
                 For Each ICl As DataGridViewColumn In .Filtro.Columns
                     If CType(ICl.Tag, Int32) = -1 Then ICl.Visible = False
                 Next
-                Dim ITr As ListViewItem
-                For Each ITr In cmdActividadGrupo.Lista.Items
-                    .Filtro.Columns(CType(ITr.Tag, Int32)).Visible = ITr.Checked And CType(.Filtro.Columns(CType(ITr.Tag, Int32)).Tag, Int32) > -1
+                Dim elemento As ListViewItem
+                For Each elemento In cmdActividadGrupo.Lista.Items
+                    .Filtro.Columns(CType(elemento.Tag, Int32)).Visible = elemento.Checked And CType(.Filtro.Columns(CType(elemento.Tag, Int32)).Tag, Int32) > -1
                 Next
             End With
             Lineas.Add(Total, Relacion, Nothing, Nothing)

@@ -1120,18 +1120,18 @@ Public Class frm_rAgenda
         Next
 
         Dim lImagenPasada As Image = AppGlobals.Functions.IconosEstado.Images("repadelante")
-        Dim lstlToufueno As DataGridViewCellStyle = New DataGridViewCellStyle
-        Dim lstlToufuedos As DataGridViewCellStyle = New DataGridViewCellStyle
+        Dim lstlPasada As DataGridViewCellStyle = New DataGridViewCellStyle
+        Dim lstlNegrita As DataGridViewCellStyle = New DataGridViewCellStyle
 
         'Dar formato a las lineas que muestran las pasadas
-        With lstlToufueno
+        With lstlPasada
             .Font = New Font(dgvDetallado.ColumnHeadersDefaultCellStyle.Font, FontStyle.Bold)
             .BackColor = AppGlobals.ColorPalette.FondoPrincipal
             .ForeColor = AppGlobals.ColorPalette.TextoPrincipal
             .SelectionBackColor = AppGlobals.ColorPalette.FondoPrincipal
             .SelectionForeColor = AppGlobals.ColorPalette.TextoPrincipal
         End With
-        With lstlToufuedos
+        With lstlNegrita
             .Font = New Font(dgvDetallado.ColumnHeadersDefaultCellStyle.Font, FontStyle.Bold)
         End With
 
@@ -1152,7 +1152,7 @@ Public Class frm_rAgenda
                 ' plus its sum uses rows 0 to 4, and the next group starts at row 5.
                 Pasada.Filtro.RowCount = lIndice + 1
 
-                Pasada.Filtro.Rows(lIndice).DefaultCellStyle = lstlToufueno
+                Pasada.Filtro.Rows(lIndice).DefaultCellStyle = lstlPasada
 
                 With Pasada.Filtro.Rows(lIndice).Cells
 
@@ -1160,7 +1160,7 @@ Public Class frm_rAgenda
                     For iConte = 0 To clsColumna.Filtro.ColumnCount - 1
                         ' Indexing this row by the group's column count relies on every group
                         ' being built by TotalFiltro with the same column set.
-                        .Item(iConte).Style = lstlToufueno
+                        .Item(iConte).Style = lstlPasada
                         .Item(iConte).Value = String.Empty
                     Next
 
@@ -1214,7 +1214,7 @@ Public Class frm_rAgenda
         Next
 
         'Configurar totales para las pasadas
-        AppGlobals.Functions.AgregarLineaSuma(Pasada.Filtro, "cabDescripcion", 0, lstlToufueno)
+        AppGlobals.Functions.AgregarLineaSuma(Pasada.Filtro, "cabDescripcion", 0, lstlPasada)
 
         Dim cComparacionPasada(-1) As String
 

@@ -19,8 +19,8 @@ Partial Public Class frm_rEmbarques
 
         ' Every control in the footer panel must be a RadioButton; any other type fails the cast
         ' in this loop.
-        For Each dd As System.Windows.Forms.RadioButton In Me.GetFooterPanel().Controls
-            RemoveHandler dd.CheckedChanged, AddressOf UpdateButtonStates
+        For Each radio As System.Windows.Forms.RadioButton In Me.GetFooterPanel().Controls
+            RemoveHandler radio.CheckedChanged, AddressOf UpdateButtonStates
         Next
 
         AppGlobals.Functions.DescargarObjetos(Me.GetFooterPanel())
@@ -116,8 +116,8 @@ Partial Public Class frm_rEmbarques
     ''' </summary>
     Private Sub HideControlPanels(StateAfter As Boolean)
         Dim ControlR As Control
-        For Each dd As Control In Me.GetResultsPanel().Controls
-            ControlR = dd
+        For Each elemento As Control In Me.GetResultsPanel().Controls
+            ControlR = elemento
             If TypeOf ControlR Is Panel Then
                 If ControlR.Name.Contains("mvw") Then
                     ControlR.Hide()

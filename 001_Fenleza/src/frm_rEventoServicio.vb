@@ -644,18 +644,18 @@ Public Class frm_rEventoServicio
         Functions.LimpiarMemoria()
     End Sub
 
-    Private Function NuevoFiltro(ByVal Referencia As String, ByVal taba As String) As Estructuras.celTotalFiltro
+    Private Function NuevoFiltro(ByVal Referencia As String, ByVal titulo As String) As Estructuras.celTotalFiltro
         If Referencia.Length = 0 Then Referencia = Variables.MostrarSistema("Texto", 40)
-        If taba.Length = 0 Then taba = Variables.MostrarSistema("Texto", 40)
+        If titulo.Length = 0 Then titulo = Variables.MostrarSistema("Texto", 40)
         Referencia = Referencia.Replace(Chr(32), Chr(95))
 
         Dim itmNuevo As Estructuras.celTotalFiltro
         Dim itmMenuGV As ListViewItem
         ' A key that already exists returns the existing tab, so rows for a repeated key collect
-        ' in one tab. The caption (taba) is shown as given, while the key has spaces turned into
+        ' in one tab. The caption (titulo) is shown as given, while the key has spaces turned into
         ' underscores.
         If Not colFiltros.Contains(Referencia.Replace(Chr(32), Chr(95))) Then
-            itmNuevo = New Estructuras.celTotalFiltro(ResultTabs, ResultGrid, Referencia, taba, -1)
+            itmNuevo = New Estructuras.celTotalFiltro(ResultTabs, ResultGrid, Referencia, titulo, -1)
             With itmNuevo
 
                 .Filtro.Name = "dgvListado"

@@ -78,7 +78,7 @@ Public Class frm_rInventarioResumen
     Private Sub CargarFicha(ByVal IndiceContenido As Long)
         Dim msg As String
         Dim ctl As System.Windows.Forms.Control
-        Dim Cmr As Integer
+        Dim indiceControl As Integer
         Dim rw As DataRow
         Dim rb As RadioButton
         Dim Listado As DrataLor.Estructuras.celTotalFiltro
@@ -119,10 +119,10 @@ Public Class frm_rInventarioResumen
                 ' Setting Parent moves a control out of Me.Controls, so the collection shrinks.
                 ' The index is stepped back so the control that slides into the same slot is not
                 ' skipped. A For Each over Controls could not survive the move.
-                Cmr = 0
-                While Cmr <= Controls.Count - 1
+                indiceControl = 0
+                While indiceControl <= Controls.Count - 1
 
-                    ctl = Controls(Cmr)
+                    ctl = Controls(indiceControl)
 
                     If TypeOf (ctl) Is Panel AndAlso ctl.Name.Contains("pnlCampos") Then
 
@@ -132,11 +132,11 @@ Public Class frm_rInventarioResumen
                         ctl.Hide()
                         ctl.BringToFront()
 
-                        Cmr -= 1
+                        indiceControl -= 1
 
                     End If
 
-                    Cmr += 1
+                    indiceControl += 1
 
                 End While
 
@@ -923,14 +923,14 @@ Public Class frm_rInventarioResumen
 
         While k <= celdatos.Count
 
-            Dim anyador As DrataLor.Estructuras.celTotalFiltro = CType(celdatos.Item(k), DrataLor.Estructuras.celTotalFiltro)
+            Dim celTotal As DrataLor.Estructuras.celTotalFiltro = CType(celdatos.Item(k), DrataLor.Estructuras.celTotalFiltro)
 
-            If anyador.Revisado = False Or Xdefecto Then
+            If celTotal.Revisado = False Or Xdefecto Then
 
-                RemoveHandler anyador.Filtro.CellDoubleClick, AddressOf dgFiltro_CellDoubleClick
-                RemoveHandler anyador.Filtro.KeyDown, AddressOf dgFiltro_KeyDown
+                RemoveHandler celTotal.Filtro.CellDoubleClick, AddressOf dgFiltro_CellDoubleClick
+                RemoveHandler celTotal.Filtro.KeyDown, AddressOf dgFiltro_KeyDown
 
-                anyador.Dispose()
+                celTotal.Dispose()
 
                 celdatos.Remove(k)
 
@@ -955,7 +955,7 @@ Public Class frm_rInventarioResumen
     End Sub
 
     Private Function AgregarResumenFiltro(ByVal NombreFiltro As String, ByVal Cabecera As String) As DrataLor.Estructuras.celTotalFiltro
-        Dim anyador As DrataLor.Estructuras.celTotalFiltro
+        Dim celTotal As DrataLor.Estructuras.celTotalFiltro
 
         If NombreFiltro.Length = 0 Then NombreFiltro = AppGlobals.Variables.MostrarSistema("26", 40)
         If Cabecera.Length = 0 Then Cabecera = AppGlobals.Variables.MostrarSistema("26", 40)
@@ -967,9 +967,9 @@ Public Class frm_rInventarioResumen
 
         If celdatos.Contains(NombreFiltro.Replace(" "c, "_"c)) = False Then
 
-            anyador = New DrataLor.Estructuras.celTotalFiltro(TabControl1, dgRango, NombreFiltro, Cabecera, -1)
+            celTotal = New DrataLor.Estructuras.celTotalFiltro(TabControl1, dgRango, NombreFiltro, Cabecera, -1)
 
-            With anyador
+            With celTotal
 
                 .Filtro.Name = "dgRango"
 
@@ -1008,16 +1008,16 @@ Public Class frm_rInventarioResumen
 
             End With
 
-            Me.celdatos.Add(anyador, NombreFiltro)
+            Me.celdatos.Add(celTotal, NombreFiltro)
 
         Else
-            anyador = CType(celdatos.Item(NombreFiltro), DrataLor.Estructuras.celTotalFiltro)
+            celTotal = CType(celdatos.Item(NombreFiltro), DrataLor.Estructuras.celTotalFiltro)
         End If
 
         ' Revisado is set for both new and reused grids. Any grid touched in this run therefore
         ' outlives MarcarOpcionesColumnas(False).
-        anyador.Revisado = True
-        Return anyador
+        celTotal.Revisado = True
+        Return celTotal
 
     End Function
 

@@ -412,7 +412,7 @@ Public Class frm_rMovimientos
         Call Me.OcultarPaneles(True)
         Dim Fila As System.Data.DataRow
         Dim latotal As celTotalFiltro
-        Dim kst As Integer
+        Dim contador As Integer
         Dim aTipoReporte As Integer
 
         Dim xTitulo As String
@@ -518,10 +518,10 @@ Public Class frm_rMovimientos
             ' maximum is 5, and Avanzar fires at rows 200, 400, 600, 800 and 1000.
             Call AppGlobals.Functions.IniciarProgreso(1, True, CInt(Int(mRegistros.Rows.Count / 200)), Me.FindForm)
             Call AppGlobals.Functions.MostrarMensajeAvance("Procesando {valor1} de {valor2,Mostrar,Millar}")
-            kst = 0
+            contador = 0
             For Each Fila In mRegistros.Rows
-                kst = kst + 1
-                If (kst Mod 200) = 0 Then
+                contador = contador + 1
+                If (contador Mod 200) = 0 Then
                     Call AppGlobals.Functions.Avanzar()
                 End If
                 Dim Proceso1 As Byte
@@ -693,10 +693,10 @@ Public Class frm_rMovimientos
     ''' grid rows.
     ''' </summary>
     Private Sub AbrirIdentificador(ByVal obj As System.Windows.Forms.DataGridView)
-        Dim FimportesVenta As Long = AppGlobals.Functions.ItemID(obj, "P9")
-        If FimportesVenta = 0 Then Exit Sub
+        Dim idContenido As Long = AppGlobals.Functions.ItemID(obj, "P9")
+        If idContenido = 0 Then Exit Sub
 
-        Call AppGlobals.OpenFormByName(StringTable.GetString(-943669363), Me.Empresa, FimportesVenta, 5, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+        Call AppGlobals.OpenFormByName(StringTable.GetString(-943669363), Me.Empresa, idContenido, 5, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
     End Sub
 
     ''' <summary>
@@ -706,10 +706,10 @@ Public Class frm_rMovimientos
     Private Sub AbrirContenido(ByVal obj As System.Windows.Forms.DataGridView)
         Dim Db As DataTable
         Dim r As DataRow
-        Dim FimportesVenta As Long = AppGlobals.Functions.ItemID(obj, StringTable.GetString(-943706135))
-        If FimportesVenta = 0 Then Exit Sub
+        Dim idContenido As Long = AppGlobals.Functions.ItemID(obj, StringTable.GetString(-943706135))
+        If idContenido = 0 Then Exit Sub
 
-        Db = AppGlobals.Connection.Consultar("SELECT FiNivel34, NavFicha34, FiNivel40, NavFicha40 FROM contenidos WHERE FiNomCon = " & CStr(FimportesVenta), True)
+        Db = AppGlobals.Connection.Consultar("SELECT FiNivel34, NavFicha34, FiNivel40, NavFicha40 FROM contenidos WHERE FiNomCon = " & CStr(idContenido), True)
         Dim Tipo As DrataLor.Estructuras.dcTipoObjeto
         Dim NodoPadre As Long
         Dim ObjetoPropietario As Long
@@ -725,19 +725,19 @@ Public Class frm_rMovimientos
 
         Select Case Tipo
             Case 210
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943663119), Me.Empresa, FimportesVenta, Tipo, 0, NodoPadre, 0, CType(2, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943663119), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(2, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
             Case 205
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943663459), Me.Empresa, FimportesVenta, Tipo, 0, NodoPadre, 0, CType(2, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943663459), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(2, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
             Case 303
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943664848), Me.Empresa, FimportesVenta, Tipo, 0, NodoPadre, 0, CType(3, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943664848), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(3, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
             Case 304
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943664827), Me.Empresa, FimportesVenta, Tipo, 0, NodoPadre, 0, CType(3, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943664827), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(3, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
             Case 401
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943661954), Me.Empresa, FimportesVenta, Tipo, 0, NodoPadre, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943661954), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
             Case 402
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943661950), Me.Empresa, FimportesVenta, Tipo, 0, NodoPadre, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943661950), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
             Case 403
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943661929), Me.Empresa, FimportesVenta, Tipo, 0, NodoPadre, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943661929), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
         End Select
 
     End Sub
@@ -810,10 +810,10 @@ Public Class frm_rMovimientos
         If Clave.Length = 0 Then Clave = AppGlobals.Variables.MostrarSistema(StringTable.GetString(-943710376), 40)
         If Descripcion.Length = 0 Then Descripcion = AppGlobals.Variables.MostrarSistema(StringTable.GetString(-943710376), 40)
         Clave = Clave.Replace(" "c, "_"c)
-        Dim bject As celTotalFiltro
+        Dim celTotal As celTotalFiltro
         If Not Me.Totales.Contains(Clave.Replace(" "c, "_"c)) Then
-            bject = New celTotalFiltro(Me.TabMain, Me.GridMovements, Clave, Descripcion, -1)
-            With bject
+            celTotal = New celTotalFiltro(Me.TabMain, Me.GridMovements, Clave, Descripcion, -1)
+            With celTotal
                 ' Columns are added while the grid carries the name "dgvgrupo". The grid is
                 ' renamed to the group key afterwards.
                 .Filtro.Name = "dgvgrupo"
@@ -849,12 +849,12 @@ Public Class frm_rMovimientos
                     .Filtro.Columns(CInt(li.Tag)).Visible = (li.Checked And CInt(.Filtro.Columns(CInt(li.Tag)).Tag) > -1)
                 Next
             End With
-            Me.Totales.Add(bject, Clave)
+            Me.Totales.Add(celTotal, Clave)
         Else
-            bject = CType(Me.Totales.Item(Clave), celTotalFiltro)
+            celTotal = CType(Me.Totales.Item(Clave), celTotalFiltro)
         End If
-        bject.Revisado = True
-        Return bject
+        celTotal.Revisado = True
+        Return celTotal
     End Function
 
     ''' <summary>
@@ -899,20 +899,20 @@ Public Class frm_rMovimientos
         Dim latotal As celTotalFiltro
 
         Call AppGlobals.Functions.AgregarLineaSuma(Me.GridMovements, "dgc1", Me._datosEmpresa.DecimalImportesVenta)
-        Dim ncv(2) As String
-        ncv(0) = "dgc2"
-        ncv(1) = "dgc3"
-        ncv(2) = "dgc4"
-        Call AppGlobals.Functions.ProcesarColumnaSuma(Me.GridMovements, ncv, Me.GridMovements.RowCount - 1, "dgc1", 0, Nothing)
+        Dim columnasSuma(2) As String
+        columnasSuma(0) = "dgc2"
+        columnasSuma(1) = "dgc3"
+        columnasSuma(2) = "dgc4"
+        Call AppGlobals.Functions.ProcesarColumnaSuma(Me.GridMovements, columnasSuma, Me.GridMovements.RowCount - 1, "dgc1", 0, Nothing)
 
         For Each latotal In Me.Totales
             If Not latotal.NombreFiltro = StringTable.GetString(-943586312) Then
                 Call AppGlobals.Functions.AgregarLineaSuma(latotal.Filtro, "P1", Me._datosEmpresa.DecimalImportesVenta)
-                ReDim ncv(2)
-                ncv(0) = "dgc2"
-                ncv(1) = "dgc3"
-                ncv(2) = "dgc4"
-                Call AppGlobals.Functions.ProcesarColumnaSuma(latotal.Filtro, ncv, latotal.Filtro.RowCount - 1, StringTable.GetString(-943681066), 0, Nothing)
+                ReDim columnasSuma(2)
+                columnasSuma(0) = "dgc2"
+                columnasSuma(1) = "dgc3"
+                columnasSuma(2) = "dgc4"
+                Call AppGlobals.Functions.ProcesarColumnaSuma(latotal.Filtro, columnasSuma, latotal.Filtro.RowCount - 1, StringTable.GetString(-943681066), 0, Nothing)
             End If
         Next
 
@@ -996,10 +996,10 @@ Public Class frm_rMovimientos
 
         Dim dgv As Windows.Forms.DataGridView = GridActual(False)
         If dgv.SelectedRows.Count > 0 Then
-            Dim ncd As Integer
-            For ncd = 0 To dgv.ColumnCount - 1
-                If dgv.SelectedRows.Item(0).Cells.Item(ncd).Visible Then
-                    dgv.FirstDisplayedCell = dgv.SelectedRows.Item(0).Cells.Item(ncd)
+            Dim indiceColumna As Integer
+            For indiceColumna = 0 To dgv.ColumnCount - 1
+                If dgv.SelectedRows.Item(0).Cells.Item(indiceColumna).Visible Then
+                    dgv.FirstDisplayedCell = dgv.SelectedRows.Item(0).Cells.Item(indiceColumna)
                     Exit For
                 End If
             Next
@@ -1114,11 +1114,11 @@ Public Class frm_rMovimientos
         Next
 
         Call AppGlobals.Functions.AgregarLineaSuma(lastotal.Filtro, "P1", Me._datosEmpresa.DecimalImportesVenta, nsStlGrupo)
-        Dim ncv(2) As String
-        ncv(0) = "dgc2"
-        ncv(1) = "dgc3"
-        ncv(2) = "dgc4"
-        Call AppGlobals.Functions.ProcesarColumnaSuma(lastotal.Filtro, ncv, lastotal.Filtro.RowCount - 1, StringTable.GetString(-943681066), filGrupoTotal, Nothing)
+        Dim columnasSuma(2) As String
+        columnasSuma(0) = "dgc2"
+        columnasSuma(1) = "dgc3"
+        columnasSuma(2) = "dgc4"
+        Call AppGlobals.Functions.ProcesarColumnaSuma(lastotal.Filtro, columnasSuma, lastotal.Filtro.RowCount - 1, StringTable.GetString(-943681066), filGrupoTotal, Nothing)
 
         Call AppGlobals.Functions.TerminarProgreso()
 

@@ -13,23 +13,23 @@ Partial Public Class frm_rOrdenesTrabajo
                                    StringTable.GetString(-943717017) & 214 & StringTable.GetString(-943536364) & 202 &
                                    StringTable.GetString(-943536323) & Filtro & StringTable.GetString(-943549632) & 1, True)
                 Dim Reg As DataRow
-                Dim XY As OrderLineTimes
+                Dim tiempos As OrderLineTimes
                 For Each Reg In drs.Rows
                     If Not Colecta.Contains(Reg(StringTable.GetString(-943699129))) Then
                         Dim x As New OrderLineTimes
-                        XY = x
-                        Colecta.Add(XY, Reg(StringTable.GetString(-943699129)))
+                        tiempos = x
+                        Colecta.Add(tiempos, Reg(StringTable.GetString(-943699129)))
                     Else
-                        XY = Colecta.Item(CStr(Reg(StringTable.GetString(-943699129))))
+                        tiempos = Colecta.Item(CStr(Reg(StringTable.GetString(-943699129))))
                     End If
                     If Not Reg.IsNull(StringTable.GetString(-943561274)) AndAlso CInt(Reg(StringTable.GetString(-943561274))) = 214 Then
-                        XY.RecordTimeSpan(CLng(Reg(StringTable.GetString(-943717056))), CDate(Reg(StringTable.GetString(-943717819))), CDate(Reg(StringTable.GetString(-943561221))), False)
+                        tiempos.RecordTimeSpan(CLng(Reg(StringTable.GetString(-943717056))), CDate(Reg(StringTable.GetString(-943717819))), CDate(Reg(StringTable.GetString(-943561221))), False)
                     ElseIf Not Reg.IsNull(StringTable.GetString(-943561709)) AndAlso CInt(Reg(StringTable.GetString(-943561709))) = 214 Then
-                        XY.RecordTimeSpan(CLng(Reg(StringTable.GetString(-943717056))), CDate(Reg(StringTable.GetString(-943717819))), CDate(Reg(StringTable.GetString(-943561676))), False)
+                        tiempos.RecordTimeSpan(CLng(Reg(StringTable.GetString(-943717056))), CDate(Reg(StringTable.GetString(-943717819))), CDate(Reg(StringTable.GetString(-943561676))), False)
                     Else
-                        XY.RecordTimeSpan(CLng(Reg(StringTable.GetString(-943717056))), CDate(Reg(StringTable.GetString(-943717819))), Date.MinValue, True)
+                        tiempos.RecordTimeSpan(CLng(Reg(StringTable.GetString(-943717056))), CDate(Reg(StringTable.GetString(-943717819))), Date.MinValue, True)
                     End If
-                    XY = Nothing
+                    tiempos = Nothing
                 Next
             End Using
         Else
@@ -42,22 +42,22 @@ Partial Public Class frm_rOrdenesTrabajo
                                    StringTable.GetString(-943717017) & 214 & StringTable.GetString(-943536590) & Filtro &
                                    StringTable.GetString(-943709555) & 202 & StringTable.GetString(-943549632) & 1, True)
                 Dim Reg As DataRow
-                Dim XY As OrderLineTimes
+                Dim tiempos As OrderLineTimes
                 For Each Reg In drs.Rows
                     If Not Colecta.Contains(Reg(StringTable.GetString(-943536550))) Then
-                        XY = New OrderLineTimes
-                        Colecta.Add(XY, Reg(StringTable.GetString(-943536550)))
+                        tiempos = New OrderLineTimes
+                        Colecta.Add(tiempos, Reg(StringTable.GetString(-943536550)))
                     Else
-                        XY = Colecta.Item(CStr(Reg(StringTable.GetString(-943536550))))
+                        tiempos = Colecta.Item(CStr(Reg(StringTable.GetString(-943536550))))
                     End If
                     If Not Reg.IsNull(StringTable.GetString(-943561274)) AndAlso CInt(Reg(StringTable.GetString(-943561274))) = 214 Then
-                        XY.RecordTimeSpan(CLng(Reg(StringTable.GetString(-943717056))), CDate(Reg(StringTable.GetString(-943717819))), CDate(Reg(StringTable.GetString(-943561221))), False)
+                        tiempos.RecordTimeSpan(CLng(Reg(StringTable.GetString(-943717056))), CDate(Reg(StringTable.GetString(-943717819))), CDate(Reg(StringTable.GetString(-943561221))), False)
                     ElseIf Not Reg.IsNull(StringTable.GetString(-943561709)) AndAlso CInt(Reg(StringTable.GetString(-943561709))) = 214 Then
-                        XY.RecordTimeSpan(CLng(Reg(StringTable.GetString(-943717056))), CDate(Reg(StringTable.GetString(-943717819))), CDate(Reg(StringTable.GetString(-943561676))), False)
+                        tiempos.RecordTimeSpan(CLng(Reg(StringTable.GetString(-943717056))), CDate(Reg(StringTable.GetString(-943717819))), CDate(Reg(StringTable.GetString(-943561676))), False)
                     Else
-                        XY.RecordTimeSpan(CLng(Reg(StringTable.GetString(-943717056))), CDate(Reg(StringTable.GetString(-943717819))), Date.MinValue, True)
+                        tiempos.RecordTimeSpan(CLng(Reg(StringTable.GetString(-943717056))), CDate(Reg(StringTable.GetString(-943717819))), Date.MinValue, True)
                     End If
-                    XY = Nothing
+                    tiempos = Nothing
                 Next
             End Using
         End If

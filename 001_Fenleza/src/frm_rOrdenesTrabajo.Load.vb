@@ -74,9 +74,9 @@ Partial Public Class frm_rOrdenesTrabajo
     ''' <summary>
     ''' Only case 0 does any work. Any other value leaves the screen unchanged.
     ''' </summary>
-    Private Sub BuildScreen(ByVal xx As Long)
+    Private Sub BuildScreen(ByVal etapa As Long)
 
-        Select Case xx
+        Select Case etapa
 
             Case 0
 
@@ -131,15 +131,15 @@ Partial Public Class frm_rOrdenesTrabajo
                 End If
 
 
-                Dim fxx As Integer = 0
+                Dim indiceControl As Integer = 0
 
                 ' Moving a panel to Panel02 removes it from Me.Controls and shifts the later
-                ' controls down one index. Stepping fxx back keeps the next control from being
+                ' controls down one index. Stepping indiceControl back keeps the next control from being
                 ' skipped. A While loop is used because it reads Controls.Count again on every
                 ' pass, and a For bound would not.
-                While fxx <= Me.Controls.Count - 1
+                While indiceControl <= Me.Controls.Count - 1
 
-                    Dim objObjeto As Control = Me.Controls(fxx)
+                    Dim objObjeto As Control = Me.Controls(indiceControl)
 
                     If (TypeOf objObjeto Is Panel AndAlso objObjeto.Name.Contains(cns_ficha)) Then
 
@@ -147,10 +147,10 @@ Partial Public Class frm_rOrdenesTrabajo
                         objObjeto.Parent = GetPanel02()
                         objObjeto.Hide()
                         objObjeto.BringToFront()
-                        fxx -= 1
+                        indiceControl -= 1
                     End If
 
-                    fxx += 1
+                    indiceControl += 1
                 End While
 
                 ' The list is rebuilt on every call. It must be filled before the per-field grid

@@ -77,7 +77,7 @@ Public Class frm_rPronosticoPartes
         Dim clTablas As objFichas.Fichas
         Dim NumControles As Integer
         Dim oControl As Control
-        Dim rtm As DataRow
+        Dim fila As DataRow
         Dim cMesesFiltro As Estructuras.celTotalFiltro
         Dim oColumna As DataGridViewColumn
         Dim strTexto As String
@@ -137,9 +137,9 @@ Public Class frm_rPronosticoPartes
                 ' If several rows come back the last one wins. With none, mReporteDefault
                 ' stays 0 and mNombreReporteDefault stays Nothing.
                 Using occ As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943572742) & Empresa & StringTable.GetString(-943534183), True)
-                    For Each rtm In occ.Rows
-                        mReporteDefault = CLng(rtm(StringTable.GetString(-943717056)))
-                        mNombreReporteDefault = CStr(rtm(StringTable.GetString(-943717029)))
+                    For Each fila In occ.Rows
+                        mReporteDefault = CLng(fila(StringTable.GetString(-943717056)))
+                        mNombreReporteDefault = CStr(fila(StringTable.GetString(-943717029)))
                     Next
                 End Using
 
@@ -764,15 +764,15 @@ Public Class frm_rPronosticoPartes
         ' Unless entry -1 is selected in the list, extra clauses built from its selection go
         ' into cliProveedor and cliRegistro.
         If Not rgcOpcionMostrarPropuestos.Seleccionado(-1) Then
-            Dim orcap(6) As String
-            orcap(0) = StringTable.GetString(-943534411)
-            orcap(1) = CStr(2)
-            orcap(2) = StringTable.GetString(-943542834)
-            orcap(3) = CStr(Empresa)
-            orcap(4) = StringTable.GetString(-943584243)
-            orcap(5) = rgcOpcionMostrarPropuestos.FiltroSeleccionado(StringTable.GetString(-943542807))
-            orcap(6) = StringTable.GetString(-943584240)
-            cliProveedor = String.Concat(orcap)
+            Dim partesFiltro(6) As String
+            partesFiltro(0) = StringTable.GetString(-943534411)
+            partesFiltro(1) = CStr(2)
+            partesFiltro(2) = StringTable.GetString(-943542834)
+            partesFiltro(3) = CStr(Empresa)
+            partesFiltro(4) = StringTable.GetString(-943584243)
+            partesFiltro(5) = rgcOpcionMostrarPropuestos.FiltroSeleccionado(StringTable.GetString(-943542807))
+            partesFiltro(6) = StringTable.GetString(-943584240)
+            cliProveedor = String.Concat(partesFiltro)
             cliRegistro = StringTable.GetString(-943584197)
         End If
 

@@ -358,23 +358,23 @@ Public Class frm_rRutaTrabajo
                                         Case Estructuras.dcTipoObjeto.BitacoraAsociada
                                             Using Modelo As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943523040) & LFT.IndiceDocumentoModelo, True)
                                                 If Modelo.Rows.Count > 0 Then
-                                                    Dim Pdc As DataRow = Modelo.Rows(0)
-                                                    If CByte(Pdc(StringDecoder.GetString(-943704769))) = 1 Then
+                                                    Dim filaModelo As DataRow = Modelo.Rows(0)
+                                                    If CByte(filaModelo(StringDecoder.GetString(-943704769))) = 1 Then
                                                         TieneM4 = 1
-                                                        LineaDocumento = CLng(Pdc(StringDecoder.GetString(-943700982)))
+                                                        LineaDocumento = CLng(filaModelo(StringDecoder.GetString(-943700982)))
                                                     End If
-                                                    Pdc = Nothing
+                                                    filaModelo = Nothing
                                                 End If
                                             End Using
                                         Case Estructuras.dcTipoObjeto.Estimacion
                                             Using Modelo As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943522989) & LFT.IndiceDocumentoModelo, True)
                                                 If Modelo.Rows.Count > 0 Then
-                                                    Dim Pdc As DataRow = Modelo.Rows(0)
-                                                    If CByte(Pdc(StringDecoder.GetString(-943561381))) = 1 Then
+                                                    Dim filaModelo As DataRow = Modelo.Rows(0)
+                                                    If CByte(filaModelo(StringDecoder.GetString(-943561381))) = 1 Then
                                                         TieneM4 = 1
-                                                        LineaDocumento = CLng(Pdc(StringDecoder.GetString(-943700982)))
+                                                        LineaDocumento = CLng(filaModelo(StringDecoder.GetString(-943700982)))
                                                     End If
-                                                    Pdc = Nothing
+                                                    filaModelo = Nothing
                                                 End If
                                             End Using
                                     End Select
@@ -387,17 +387,17 @@ Public Class frm_rRutaTrabajo
                     End Select
 
                     If TieneM4 = 1 Then
-                        Dim Hrh As Double = 0.0
-                        Dim Hrx As Double = 0.0
+                        Dim cantidad As Double = 0.0
+                        Dim importe As Double = 0.0
                         'Tomar la información de la línea del documento
                         Using Linea As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943522929) & LineaDocumento & StringDecoder.GetString(-943669785) & Estructuras.dcTipoObjeto.LineaDocumento, True)
-                            ' When the document line is not found, Hrh and Hrx stay 0.0. The entry
+                            ' When the document line is not found, cantidad and importe stay 0.0. The entry
                             ' is then not charted and is greyed in the detail grid.
                             If Linea.Rows.Count > 0 Then
-                                Dim Pdx As DataRow = Linea.Rows(0)
-                                Hrh = CDbl(Pdx(StringDecoder.GetString(-943716409)))
-                                Hrx = CDbl(Pdx(StringDecoder.GetString(-943717850)))
-                                Pdx = Nothing
+                                Dim filaLinea As DataRow = Linea.Rows(0)
+                                cantidad = CDbl(filaLinea(StringDecoder.GetString(-943716409)))
+                                importe = CDbl(filaLinea(StringDecoder.GetString(-943717850)))
+                                filaLinea = Nothing
                             End If
                         End Using
 
@@ -409,8 +409,8 @@ Public Class frm_rRutaTrabajo
                             .[Date] = CDate(fila(StringDecoder.GetString(-943716409))),
                             .ObjectId = LineaFlujoTrabajo.IndiceDocumentoModelo,
                             .ObjectType = LineaFlujoTrabajo.TipoDocumentoModelo,
-                            .Quantity = Hrh,
-                            .Amount = Hrx,
+                            .Quantity = cantidad,
+                            .Amount = importe,
                             .Description = CStr(fila(StringDecoder.GetString(-943714839))),
                             .Timestamp = CDate(fila(StringDecoder.GetString(-943716409))),
                             .WorkflowLineId = CLng(fila(StringDecoder.GetString(-943703060))),

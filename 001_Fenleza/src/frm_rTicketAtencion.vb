@@ -803,9 +803,9 @@ Public Class frm_rTicketAtencion
         End If
     End Sub
 
-    Private Sub UnSeleccionado(ByVal Ox As ocxListaComando, ByVal Columna As Long, ByVal Expresión As Boolean, ByVal mNombre As String)
+    Private Sub UnSeleccionado(ByVal lista As ocxListaComando, ByVal Columna As Long, ByVal Expresión As Boolean, ByVal mNombre As String)
         Dim uTotal As celTotalFiltro
-        Dim mNombreLista As String = Ox.Name
+        Dim mNombreLista As String = lista.Name
         Select Case mNombreLista
             Case StringDecoder.GetString(-943586388)          'V4.0000
                 For Each uTotal In Me.TotalFiltros
