@@ -363,7 +363,7 @@ Public Class frm_rDetalleVentasComision
         End Function
 
         ' IDisposable
-        Protected Sub Dispose2(ByVal disposing As Boolean)
+        Protected Sub Dispose(ByVal disposing As Boolean)
             ' disposedValue makes repeated calls do nothing.
             If Not Me.disposedValue Then
                 If Not Me.Lines Is Nothing Then Me.Lines.Clear()
@@ -375,8 +375,8 @@ Public Class frm_rDetalleVentasComision
 #Region " IDisposable Support "
         ' Visual Basic agregó este código para implementar de forma adecuada el modelo Dispose para aceptar inmediatamente un objeto desechable.
         Public Sub Dispose() Implements IDisposable.Dispose
-            ' No cambie este código.  Ponga el código de limpieza en Dispose2(ByVal disposing As Boolean) arriba.
-            Dispose2(True)
+            ' No cambie este código.  Ponga el código de limpieza en Dispose(ByVal disposing As Boolean) arriba.
+            Dispose(True)
             GC.SuppressFinalize(Me)
         End Sub
 #End Region

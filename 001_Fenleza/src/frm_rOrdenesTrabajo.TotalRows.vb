@@ -343,7 +343,7 @@ Partial Public Class frm_rOrdenesTrabajo
 
         End Sub
 
-        Protected Sub Dispose3(ByVal disposing As Boolean)
+        Protected Sub Dispose(ByVal disposing As Boolean)
             ' Repeat calls do nothing once the entries are cleared and released.
             If Not Me._disposed Then
                 If Not (Me._entries Is Nothing) Then
@@ -355,7 +355,7 @@ Partial Public Class frm_rOrdenesTrabajo
         End Sub
 
         Public Sub Dispose() Implements System.IDisposable.Dispose
-            Me.Dispose3(True)
+            Me.Dispose(True)
             System.GC.SuppressFinalize(Me)
         End Sub
 
