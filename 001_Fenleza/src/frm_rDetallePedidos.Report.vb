@@ -149,7 +149,7 @@ Partial Public Class frm_rDetallePedidos
         ' The cached grouping, date range and format from the previous run are compared here. A
         ' change in any of them resets the filters fully, because tabs built for the old grouping
         ' or range no longer match. These cached values are only updated after this comparison.
-        If _pageIndex <> miAgrupar Or CDate(mFecha1) <> CDate(_previousStartDate) Or CDate(mFecha2) <> CDate(_endDate) Or mIcEnc <> _previousFormat Then
+        If _pageIndex <> miAgrupar Or mFecha1 <> _previousStartDate Or mFecha2 <> _endDate Or mIcEnc <> _previousFormat Then
             ClearFilters(True)
         End If
 

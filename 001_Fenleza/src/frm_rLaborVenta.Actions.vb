@@ -75,7 +75,7 @@ Partial Public Class frm_rLaborVenta
       ' After the loop the collection is already empty here. Clearing it again also removes the
       ' main grid's rows.
       _totalFilters.Clear()
-      CType(GetDataGridView(), DataGridView).Rows.Clear()
+      GetDataGridView().Rows.Clear()
     End If
 
     AppGlobals.Functions.LimpiarMemoria()
@@ -181,7 +181,7 @@ Partial Public Class frm_rLaborVenta
   Private Sub AddTotalLines()
     Dim sColumnasTexto() As String
 
-    AppGlobals.Functions.AgregarLineaSuma(CType(GetDataGridView(), DataGridView), "Fecha", _datosEmpresa.DecimalImportesVenta)
+    AppGlobals.Functions.AgregarLineaSuma(GetDataGridView(), "Fecha", _datosEmpresa.DecimalImportesVenta)
 
     ReDim sColumnasTexto(11)
     sColumnasTexto(0) = "Corrida"
@@ -197,7 +197,7 @@ Partial Public Class frm_rLaborVenta
     sColumnasTexto(10) = "% Iva"
     sColumnasTexto(11) = "Cliente"
     ' RowCount - 1 is the totals row just appended by AgregarLineaSuma.
-    AppGlobals.Functions.ProcesarColumnaSuma(CType(GetDataGridView(), DataGridView), sColumnasTexto, CType(GetDataGridView(), DataGridView).RowCount - 1, "Fecha", 0, Nothing)
+    AppGlobals.Functions.ProcesarColumnaSuma(GetDataGridView(), sColumnasTexto, GetDataGridView().RowCount - 1, "Fecha", 0, Nothing)
 
     Dim clTotal As DrataLor.Estructuras.celTotalFiltro
 
@@ -251,7 +251,7 @@ Partial Public Class frm_rLaborVenta
   Private Sub ResetTotals()
     ' Drops the last row, which holds the totals line added by AddTotalLines, so totals are not
     ' summed into themselves on the next pass.
-    If GetDataGridView().RowCount > 0 Then CType(GetDataGridView(), DataGridView).RowCount -= 1
+    If GetDataGridView().RowCount > 0 Then GetDataGridView().RowCount -= 1
 
     Dim objCelTotal As celTotalFiltro
     For Each objCelTotal In _totalFilters
@@ -263,7 +263,7 @@ Partial Public Class frm_rLaborVenta
   Private Sub SetColumnVisible(ByVal objListaComando As DrataLor.ocxListaComando, ByVal nColumna As Long, ByVal bMarcado As Boolean, ByVal sClave As String)
     ' Only the list named "lstClientesVisibles" is handled. nColumna is applied as a column index
     ' to every tab grid.
-    Select Case CType(objListaComando, DrataLor.ocxListaComando).Name
+    Select Case objListaComando.Name
       Case "lstClientesVisibles"
         Dim objFiltro As DrataLor.Estructuras.celTotalFiltro
         Dim objColumna As DataGridViewColumn
@@ -362,17 +362,17 @@ Partial Public Class frm_rLaborVenta
   Private Sub RefreshGrid(ByVal sender As Object, ByVal e As EventArgs) Handles TabControl.Click
     AppGlobals.Functions.DarFoco(GetTabControl().SelectedTab.Controls(0), False)
     GetSearchControl().Borrar(String.Empty)
-    GetSearchControl().MostrarTodo(CType(GetCurrentGrid(False), DataGridView))
+    GetSearchControl().MostrarTodo(GetCurrentGrid(False))
 
     ' desplazar a la derecha
-    With CType(GetCurrentGrid(False), DataGridView)
+    With GetCurrentGrid(False)
       ' Toggling ScrollBars off and on makes the grid recompute its scroll range after the content
       ' changes.
       .ScrollBars = System.Windows.Forms.ScrollBars.None
       .ScrollBars = System.Windows.Forms.ScrollBars.Both
     End With
 
-    With CType(GetCurrentGrid(False), DataGridView)
+    With GetCurrentGrid(False)
       If .SelectedRows.Count > 0 Then
         Dim nColumna As Integer
 
