@@ -16,8 +16,7 @@ Partial Public Class frm_rOrdenesTrabajo
                 Dim tiempos As OrderLineTimes
                 For Each Reg In drs.Rows
                     If Not Colecta.Contains(Reg(StringTable.GetString(-943699129))) Then
-                        Dim x As New OrderLineTimes
-                        tiempos = x
+                        tiempos = New OrderLineTimes
                         Colecta.Add(tiempos, Reg(StringTable.GetString(-943699129)))
                     Else
                         tiempos = Colecta.Item(CStr(Reg(StringTable.GetString(-943699129))))

@@ -683,8 +683,7 @@ Public Class frm_rRutaTrabajo
     Private Function LineaJava(ByVal Instruccion As String) As String
         ' ToString fails when the script returns nothing. CargarResumen wraps its calls in Try for
         ' this case.
-        Dim Salida As String = wbJava.Document.InvokeScript(StringDecoder.GetString(-943674493), New Object() {Instruccion}).ToString()
-        Return Salida
+        Return wbJava.Document.InvokeScript(StringDecoder.GetString(-943674493), New Object() {Instruccion}).ToString()
     End Function
 
 
@@ -727,8 +726,7 @@ Public Class frm_rRutaTrabajo
             ' range.
             Dim bytes(CInt(Longitud) - 1) As Byte
             mStream.Read(bytes, 0, bytes.Length)
-            Dim Html As String = System.Text.Encoding.UTF8.GetString(bytes)
-            wbJava.DocumentText = Html
+            wbJava.DocumentText = System.Text.Encoding.UTF8.GetString(bytes)
 
         End Using
     End Sub
