@@ -620,7 +620,7 @@ Public Class frm_rClientes
 
         If mItemID = 0 Then Exit Sub
 
-        Call AppGlobals.OpenFormByName(StringTable.GetString(-943669383), Empresa, mItemID, TipoObjeto, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+        Call AppGlobals.OpenFormByName(StringTable.GetString(-943669383), Empresa, mItemID, TipoObjeto, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
 
     End Sub
 
@@ -904,9 +904,9 @@ Public Class frm_rClientes
         Else
             Select Case TipoObjeto
                 Case dcTipoObjeto.Documento
-                    AppGlobals.OpenFormByName(StringTable.GetString(-943574290), Empresa, -IndiceReporte, 0, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName(StringTable.GetString(-943574290), Empresa, -IndiceReporte, 0, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
                 Case dcTipoObjeto.Documento + 1
-                    AppGlobals.OpenFormByName(StringTable.GetString(-943572572), Empresa, -IndiceReporte, 0, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName(StringTable.GetString(-943572572), Empresa, -IndiceReporte, 0, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
             End Select
         End If
 

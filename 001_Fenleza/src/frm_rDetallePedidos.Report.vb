@@ -521,13 +521,13 @@ Partial Public Class frm_rDetallePedidos
                     End If
 
                     Select Case _selectedObjectType
-                        Case CType(202, dcTipoObjeto)
+                        Case dcTipoObjeto.Pedido
                             If miEstado = 1 Then
                                 If mDR.IsNull(StringTable.GetString(-943566228)) = False Then
                                     mceC(StringTable.GetString(-943566220)).Value = mDR(StringTable.GetString(-943566228))
                                 End If
                             End If
-                        Case CType(301, dcTipoObjeto)
+                        Case dcTipoObjeto.OrdenCompra
                             mceC(StringTable.GetString(-943566220)).Value = mDR(StringTable.GetString(-943604006))
                     End Select
 
@@ -538,7 +538,7 @@ Partial Public Class frm_rDetallePedidos
                         mceC(StringTable.GetString(-943707745) & mcelImp.Numero).Value = CDec(mceC(StringTable.GetString(-943707745) & mcelImp.Numero).Value) + CDec(mDR(StringTable.GetString(-943577006) & mcelImp.Numero))
                     Next
 
-                    If _objectType = CType(2, dcTipoObjeto) Then
+                    If _objectType = dcTipoObjeto.Clientes Then
                         mceC(StringTable.GetString(-943578974)).Value = mclave
                         mceC(StringTable.GetString(-943578935)).Value = mReferencia
                         mceC(StringTable.GetString(-943678895)).Value = mDR(StringTable.GetString(-943678895))

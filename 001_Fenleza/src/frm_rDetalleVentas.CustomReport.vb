@@ -40,9 +40,9 @@ Partial Public Class frm_rDetalleVentas
       Select Case Me._objectType
         Case dcTipoObjeto.Cliente
           ' The line number is passed negated.
-          AppGlobals.OpenFormByName(dgrCamposTablasELDETOR.Personas_Clientes_Ocultos.ToString, Me.Empresa, -vLineaPadre, CInt(Me._objectType), 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+          AppGlobals.OpenFormByName(dgrCamposTablasELDETOR.Personas_Clientes_Ocultos.ToString, Me.Empresa, -vLineaPadre, CInt(Me._objectType), 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
         Case dcTipoObjeto.Recepción
-          AppGlobals.OpenFormByName(dgrCamposTablasELDETOR.Personas_Recepciones_Traslados_Filtros.ToString, Me.Empresa, -vLineaPadre, CInt(Me._objectType), 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+          AppGlobals.OpenFormByName(dgrCamposTablasELDETOR.Personas_Recepciones_Traslados_Filtros.ToString, Me.Empresa, -vLineaPadre, CInt(Me._objectType), 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
       End Select
     End If
 

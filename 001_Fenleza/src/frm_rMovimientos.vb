@@ -696,7 +696,7 @@ Public Class frm_rMovimientos
         Dim idContenido As Long = AppGlobals.Functions.ItemID(obj, "P9")
         If idContenido = 0 Then Exit Sub
 
-        Call AppGlobals.OpenFormByName(StringTable.GetString(-943669363), Me.Empresa, idContenido, 5, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+        Call AppGlobals.OpenFormByName(StringTable.GetString(-943669363), Me.Empresa, idContenido, 5, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
     End Sub
 
     ''' <summary>
@@ -725,19 +725,19 @@ Public Class frm_rMovimientos
 
         Select Case Tipo
             Case 210
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943663119), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(2, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943663119), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, dcTipoObjeto.Cliente, Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
             Case 205
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943663459), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(2, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943663459), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, dcTipoObjeto.Cliente, Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
             Case 303
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943664848), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(3, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943664848), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, dcTipoObjeto.Proveedor, Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
             Case 304
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943664827), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(3, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943664827), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, dcTipoObjeto.Proveedor, Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
             Case 401
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943661954), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943661954), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
             Case 402
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943661950), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943661950), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
             Case 403
-                Call AppGlobals.OpenFormByName(StringTable.GetString(-943661929), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+                Call AppGlobals.OpenFormByName(StringTable.GetString(-943661929), Me.Empresa, idContenido, Tipo, 0, NodoPadre, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
         End Select
 
     End Sub
@@ -967,7 +967,7 @@ Public Class frm_rMovimientos
                 Call Me.GenerarReporte()
             End If
         Else
-            Call AppGlobals.OpenFormByName("frm_rMovimientos", Me.Empresa, -nuevo, 0, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+            Call AppGlobals.OpenFormByName("frm_rMovimientos", Me.Empresa, -nuevo, 0, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
         End If
     End Sub
 

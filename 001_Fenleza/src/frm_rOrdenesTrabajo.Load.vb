@@ -264,7 +264,7 @@ Partial Public Class frm_rOrdenesTrabajo
                 GetGrid().ColumnHeadersHeight = 45
 
 
-                GetClientCodeEditor().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, CType(2, DrataLor.Estructuras.dcTipoObjeto), False, False)
+                GetClientCodeEditor().Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, DrataLor.Estructuras.dcTipoObjeto.Cliente, False, False)
                 GetClientCodeEditor().MostrarRazonSocial = True
 
                 LoadRadioButtonStates()

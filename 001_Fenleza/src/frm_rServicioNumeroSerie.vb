@@ -593,7 +593,7 @@ Public Class frm_rServicioNumeroSerie
 
         ' The business hours collection opened here is released with TerminarHorariosHabil at the
         ' end of the load.
-        mHorarios = AppGlobals.Functions.IniciarHorariosHabil(AppGlobals.Connection, Empresa, CType(0, dcTipoObjeto), 0)
+        mHorarios = AppGlobals.Functions.IniciarHorariosHabil(AppGlobals.Connection, Empresa, dcTipoObjeto.Ninguno, 0)
 
         mFiltroCliente = StringDecoder.GetString(-943718069)
         mFiltroTabla = StringDecoder.GetString(-943718069)
@@ -966,7 +966,7 @@ Public Class frm_rServicioNumeroSerie
 
         ' bonNavegar is passed in so the opened form can step to the previous or next row of this
         ' grid.
-        AppGlobals.OpenFormByName(StringDecoder.GetString(-943669760), Empresa, mIndice, 0, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, AddressOf bonNavegar, False, 0, 0, 0)
+        AppGlobals.OpenFormByName(StringDecoder.GetString(-943669760), Empresa, mIndice, 0, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, AddressOf bonNavegar, False, 0, 0, 0)
     End Sub
 
     Private Sub bonNavegar(ByVal mDireccion As Byte, ByRef Cancelar As Boolean)
@@ -998,7 +998,7 @@ Public Class frm_rServicioNumeroSerie
         Dim mIndice As Long = AppGlobals.Functions.ItemID(Tabla, StringDecoder.GetString(-943686942))
         If mIndice = 0 Then Exit Sub
 
-        AppGlobals.OpenFormByName(StringDecoder.GetString(-943669383), Empresa, mIndice, 2, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+        AppGlobals.OpenFormByName(StringDecoder.GetString(-943669383), Empresa, mIndice, 2, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
 
     Private Sub bonGuardar(ByVal Tabla As DataGridView)
@@ -1006,7 +1006,7 @@ Public Class frm_rServicioNumeroSerie
         Dim mIndice As Long = AppGlobals.Functions.ItemID(Tabla, StringDecoder.GetString(-943692113))
         If mIndice = 0 Then Exit Sub
 
-        AppGlobals.OpenFormByName(StringDecoder.GetString(-943574408), Empresa, mIndice, 0, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+        AppGlobals.OpenFormByName(StringDecoder.GetString(-943574408), Empresa, mIndice, 0, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
 
     Private Sub bonLimpiarTotales(ByVal mVaciar As Boolean)
@@ -1231,7 +1231,7 @@ Public Class frm_rServicioNumeroSerie
         Else
             ' A default profile opens a new instance with the index negated, and that instance's
             ' Cargar negates it again. For example, 7 is opened as -7 and CargarReporte gets 7.
-            AppGlobals.OpenFormByName(StringDecoder.GetString(-943529881), Empresa, -Indice, 0, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+            AppGlobals.OpenFormByName(StringDecoder.GetString(-943529881), Empresa, -Indice, 0, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
         End If
     End Sub
     Private Sub PerfilModificado(ByVal Nuevo As Boolean)

@@ -121,7 +121,7 @@ Public Class frm_rTicketAtencion
                 AppGlobals.AddGridColumn(Me.Nombre, Me.DataGrid, StringDecoder.GetString(-943546221), 13, 100, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.Objeto, 0, String.Empty)
                 AppGlobals.AddGridColumn(Me.Nombre, Me.DataGrid, StringDecoder.GetString(-943642124), 8, 100, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.Objeto, 0, String.Empty)
                 AppGlobals.AddGridColumn(Me.Nombre, Me.DataGrid, StringDecoder.GetString(-943570796), 13, 100, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.Objeto, 0, String.Empty)
-                Me.CustomerCodeControl.Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, CType(2, dcTipoObjeto), False, False)
+                Me.CustomerCodeControl.Iniciar(AppGlobals.Connection, My.Application.Info, Me.Empresa, dcTipoObjeto.Cliente, False, False)
                 Me.CustomerCodeControl.MostrarRazonSocial = True
                 Me.CambiarPeriodo()
                 Me.TotalFiltros = New Collection
@@ -389,7 +389,7 @@ Public Class frm_rTicketAtencion
             mPrioridades = StringDecoder.GetString(-943527044)               'V4.1000
             mIngeniero = StringDecoder.GetString(-943526984)         'V4.1000
         End If
-        Dim mHorarioHabil As Collection = AppGlobals.Functions.IniciarHorariosHabil(AppGlobals.Connection, Me.Empresa, CType(15, dcTipoObjeto), 0)
+        Dim mHorarioHabil As Collection = AppGlobals.Functions.IniciarHorariosHabil(AppGlobals.Connection, Me.Empresa, dcTipoObjeto.Empresa, 0)
         'V4.0000
         Dim SQL As String = StringDecoder.GetString(-943527369) &
             mPrioridades & mSubconsulta & StringDecoder.GetString(-943527182) & CStr(602) &
@@ -605,7 +605,7 @@ Public Class frm_rTicketAtencion
         If mTabla.SelectedRows.Count = 0 Then Exit Sub
         Dim mIndice As Long = AppGlobals.Functions.ItemID(mTabla) 'V4.1000
         If mIndice = 0 Then Exit Sub
-        AppGlobals.OpenFormByName(StringDecoder.GetString(-943717178), Me.Empresa, mIndice, 0, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+        AppGlobals.OpenFormByName(StringDecoder.GetString(-943717178), Me.Empresa, mIndice, 0, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
 
     Private Sub FiguraDesliza(ByVal mDirección As Byte, ByRef Cancelar As Boolean)      'V4.1000
@@ -630,7 +630,7 @@ Public Class frm_rTicketAtencion
     Private Sub AtiendeSeguimiento(ByVal mTabla As DataGridView)
         Dim mIndice As Long = AppGlobals.Functions.ItemID(mTabla, StringDecoder.GetString(-943686942))
         If mIndice = 0 Then Exit Sub
-        AppGlobals.OpenFormByName(StringDecoder.GetString(-943669383), Me.Empresa, mIndice, 2, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)      'V4.0000
+        AppGlobals.OpenFormByName(StringDecoder.GetString(-943669383), Me.Empresa, mIndice, 2, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)      'V4.0000
     End Sub
 
     Private Sub QuitarTotales(ByVal TodosConQuitar As Boolean)
@@ -769,7 +769,7 @@ Public Class frm_rTicketAtencion
                 ClimpiarFiltro()
             End If
         Else
-            AppGlobals.OpenFormByName(StringDecoder.GetString(-943527803), Me.Empresa, -lPerfil, 0, 0, 0, 0, CType(0, dcTipoObjeto), Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+            AppGlobals.OpenFormByName(StringDecoder.GetString(-943527803), Me.Empresa, -lPerfil, 0, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
         End If
     End Sub
 
