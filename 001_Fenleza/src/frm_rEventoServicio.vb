@@ -27,7 +27,7 @@ Public Class frm_rEventoServicio
 
         ' This must run before the header text is set below, because PerfilReporte is only created
         ' inside it.
-        NoTablasRelacin(0)
+        PrepararPantalla(0)
         TerminarCarga(False)
         ObtenerPanelCabecera().Height = 65
         BuildSidebarPanel(ObtenerPanelCabecera(), 1)
@@ -50,7 +50,7 @@ Public Class frm_rEventoServicio
         End If
         MyBase.FichaClick(mBoton, IndiceContenido, Cancelar)
     End Sub
-    Private Sub NoTablasRelacin(ByVal Iniciado As Long)
+    Private Sub PrepararPantalla(ByVal Iniciado As Long)
         'Inicialización
         If Iniciado = 0 Then
             Dim Frm As Fichas = ObtenerFichas()
@@ -224,7 +224,7 @@ Public Class frm_rEventoServicio
                 End If
             Case "Nuevo"
                 If GrillaSeleccionada(True) IsNot Nothing Then
-                    Duplicar(GrillaSeleccionada(True))
+                    AbrirEvento(GrillaSeleccionada(True))
                 End If
             Case "CopiarCabeceras"
                 If GrillaSeleccionada(False) IsNot Nothing Then
@@ -576,7 +576,7 @@ Public Class frm_rEventoServicio
         If Not Orden = 1 Then
             ' The Total tab copies the sum lines written by TotalFiltro, so it must be built after
             ' them.
-            DesplazarColor()
+            GenerarTotal()
         End If
         RecorrerQueries(2)
     End Sub
@@ -605,7 +605,7 @@ Public Class frm_rEventoServicio
         Ir_Campo(GrillaSeleccionada(True))
         Cancelar = False
     End Sub
-    Private Sub Duplicar(ByVal dgvFiltro As DataGridView)
+    Private Sub AbrirEvento(ByVal dgvFiltro As DataGridView)
         Dim _Referencia As Long = Functions.ItemID(dgvFiltro, "Marca")
         ' ItemID returning 0 means no row is chosen, so nothing is opened.
         If _Referencia = 0 Then Exit Sub
@@ -736,7 +736,7 @@ Public Class frm_rEventoServicio
         Importe1(0) = "Imp.Venta"
         Functions.ProcesarColumnaSuma(ResultGrid, Importe1, ResultGrid.RowCount - 1, "Referencia", 0, Nothing)
         For Each itmListView In colFiltros
-            ' The Total tab is skipped here because DesplazarColor writes its own sum line.
+            ' The Total tab is skipped here because GenerarTotal writes its own sum line.
             If Not itmListView.NombreFiltro = "Total" Then
                 Functions.AgregarLineaSuma(itmListView.Filtro, "Marca", 0)
                 Dim Importes2(-1) As String
@@ -839,7 +839,7 @@ Public Class frm_rEventoServicio
     ''' a copy of the group's rows, then a blank row with the group icon. Groups of 3 and 2 rows
     ''' give 9 rows (0 to 8) before the final sum line.
     ''' </summary>
-    Private Sub DesplazarColor()
+    Private Sub GenerarTotal()
         Dim GrupoFiltro As Estructuras.celTotalFiltro
         Dim Conteo As Integer = 0
         For Each itmFiltro As Estructuras.celTotalFiltro In colFiltros

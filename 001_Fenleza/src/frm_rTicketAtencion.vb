@@ -127,7 +127,7 @@ Public Class frm_rTicketAtencion
                 Me.TotalFiltros = New Collection
                 With Me.oopResultado
                     .IniciarCargaManual()
-                    Dim mTotal As celTotalFiltro = FiltroDeArchivo(StringDecoder.GetString(-943587137), String.Empty)
+                    Dim mTotal As celTotalFiltro = ObtenerTotalFiltro(StringDecoder.GetString(-943587137), String.Empty)
                     For Each mColumna As DataGridViewColumn In mTotal.Filtro.Columns
                         Dim mNombre As String = mColumna.HeaderText
                         If mNombre.Length > 0 Then .AgregarElementoManual(mColumna.Index, mNombre, 0)
@@ -217,7 +217,7 @@ Public Class frm_rTicketAtencion
                 End If
             Case StringDecoder.GetString(-943657894)
                 If Filtro(False) IsNot Nothing Then
-                    Seguimiento(Me.Filtro(False))
+                    ImprimirListado(Me.Filtro(False))
                 End If
             Case StringDecoder.GetString(-943587137)
                 Me.DetailTabs.SelectedTab = Me.DetailTabs.TabPages.Item(0)
@@ -230,7 +230,7 @@ Public Class frm_rTicketAtencion
         End Select
     End Sub
 
-    Private Sub Colocar(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DataGrid.CellDoubleClick
+    Private Sub DataGrid_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DataGrid.CellDoubleClick
         If e.RowIndex < 0 Then Exit Sub
         If CByte(Filtro(False).Tag) = 1 Then
             Ir(Me.Filtro(False))
@@ -244,7 +244,7 @@ Public Class frm_rTicketAtencion
         End If
     End Sub
 
-    Private Sub ColocarKey(ByVal sender As Object, ByVal e As KeyEventArgs) Handles DataGrid.KeyDown
+    Private Sub DataGrid_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles DataGrid.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
                 If Filtro(True) IsNot Nothing Then
@@ -281,7 +281,7 @@ Public Class frm_rTicketAtencion
         MyBase.BorrarPrincipal()
     End Sub
 
-    Private Sub OpcionVálvula(ByVal mNombre As String) Handles CommandsControl.BotonAplicado
+    Private Sub MostrarPanelFiltro(ByVal mNombre As String) Handles CommandsControl.BotonAplicado
         Dim mControl As Control = Me.DetailPanel.Controls.Find(StringDecoder.GetString(-943599054) & mNombre, False)(0)
         mControl.Select()
         Dim Loc As Point = Me.CommandsControl.Posicion(mNombre, mControl.Width)
@@ -295,17 +295,17 @@ Public Class frm_rTicketAtencion
     Protected Overrides Function AplicacionTecla(ByVal mControl As Control, ByVal keydata As System.Windows.Forms.Keys) As Boolean
         Select Case keydata
             Case Keys.Escape
-                OcultarVálvula(True)
+                OcultarPanelesFiltro(True)
                 Return True
         End Select
         Return MyBase.AplicacionTecla(mControl, keydata)
     End Function
 
-    Private Sub OcultarVálvula() Handles CommandsControl.OcultarTodo
-        Me.OcultarVálvula(False)
+    Private Sub OcultarPanelesFiltro() Handles CommandsControl.OcultarTodo
+        Me.OcultarPanelesFiltro(False)
     End Sub
 
-    Private Sub OcultarVálvula(ByVal mTodos As Boolean)
+    Private Sub OcultarPanelesFiltro(ByVal mTodos As Boolean)
         Dim mControl As Control
         For Each mControl In Me.DetailPanel.Controls
             If TypeOf mControl Is Panel Then
@@ -318,7 +318,7 @@ Public Class frm_rTicketAtencion
     End Sub
 
     Private Sub ClimpiarFiltro()
-        OcultarVálvula(True)
+        OcultarPanelesFiltro(True)
         Dim mPeriodo As Integer = CInt(frmPerfil.LeerValor(StringDecoder.GetString(-943572923), 2))
         Dim mEvaluacion As Integer = CInt(frmPerfil.LeerValor(StringDecoder.GetString(-943585778), 1))
         Dim mOpcionCliente As Integer = CInt(frmPerfil.LeerValor(StringDecoder.GetString(-943585393), 1))
@@ -335,7 +335,7 @@ Public Class frm_rTicketAtencion
         Me.Periodo = mPeriodo
         ReiniciarTotales()
         If mEvaluacion <> 1 Then
-            FiltroDeArchivo(StringDecoder.GetString(-943586312), AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 54))
+            ObtenerTotalFiltro(StringDecoder.GetString(-943586312), AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 54))
         End If
         Dim mfiltroObjeto As String = String.Empty
         Dim cImagenEnCola As Image = AppGlobals.Functions.IconosEstado.Images(StringDecoder.GetString(-943572164))
@@ -444,7 +444,7 @@ Public Class frm_rTicketAtencion
                 'V4.0000
                 Select Case mEvaluacion
                     Case 1
-                        TotalFiltro = FiltroDeArchivo(StringDecoder.GetString(-943586371), AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 36))
+                        TotalFiltro = ObtenerTotalFiltro(StringDecoder.GetString(-943586371), AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 36))
                     Case 2
                         Dim FechaF As Date = Nothing
                         Select Case mPeriodo         'V4.2002
@@ -455,15 +455,15 @@ Public Class frm_rTicketAtencion
                             Case 3
                                 FechaF = CDate(dtLinea.Item(StringDecoder.GetString(-943706937)))
                         End Select
-                        TotalFiltro = FiltroDeArchivo(AppGlobals.Functions.Formato(FechaF, CType(7, tvTipoCampo), 0, True, False), AppGlobals.Functions.Formato(FechaF, CType(16, tvTipoCampo), 0, True, False))
+                        TotalFiltro = ObtenerTotalFiltro(AppGlobals.Functions.Formato(FechaF, CType(7, tvTipoCampo), 0, True, False), AppGlobals.Functions.Formato(FechaF, CType(16, tvTipoCampo), 0, True, False))
                     Case 3
-                        TotalFiltro = FiltroDeArchivo(CStr(dtLinea.Item(StringDecoder.GetString(-943545565))), CStr(dtLinea.Item(StringDecoder.GetString(-943545565))))
+                        TotalFiltro = ObtenerTotalFiltro(CStr(dtLinea.Item(StringDecoder.GetString(-943545565))), CStr(dtLinea.Item(StringDecoder.GetString(-943545565))))
                     Case 4
-                        TotalFiltro = FiltroDeArchivo(mCliente, mCliente)
+                        TotalFiltro = ObtenerTotalFiltro(mCliente, mCliente)
                     Case 5
-                        TotalFiltro = FiltroDeArchivo(mTabObjeto, mTabObjeto)
+                        TotalFiltro = ObtenerTotalFiltro(mTabObjeto, mTabObjeto)
                     Case 6
-                        TotalFiltro = FiltroDeArchivo(CStr(dtLinea.Item(StringDecoder.GetString(-943697091))) & mObjeto, mObjeto)
+                        TotalFiltro = ObtenerTotalFiltro(CStr(dtLinea.Item(StringDecoder.GetString(-943697091))) & mObjeto, mObjeto)
                     Case 7
                         Dim FechaF As Date = Nothing
                         Select Case mPeriodo         'V4.2002
@@ -474,7 +474,7 @@ Public Class frm_rTicketAtencion
                             Case 3
                                 FechaF = CDate(dtLinea.Item(StringDecoder.GetString(-943706937)))
                         End Select
-                        TotalFiltro = FiltroDeArchivo(CStr(FechaF.Month) & CStr(FechaF.Year), Format(FechaF, StringDecoder.GetString(-943583559)))
+                        TotalFiltro = ObtenerTotalFiltro(CStr(FechaF.Month) & CStr(FechaF.Year), Format(FechaF, StringDecoder.GetString(-943583559)))
                 End Select
                 'Lineas
                 With TotalFiltro
@@ -608,7 +608,7 @@ Public Class frm_rTicketAtencion
         AppGlobals.OpenFormByName(StringDecoder.GetString(-943717178), Me.Empresa, mIndice, 0, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
 
-    Private Sub FiguraDesliza(ByVal mDirección As Byte, ByRef Cancelar As Boolean)      'V4.1000
+    Private Sub MoverSeleccion(ByVal mDirección As Byte, ByRef Cancelar As Boolean)      'V4.1000
         Cancelar = True
         If Filtro(True) Is Nothing Then Exit Sub
         If Me.Filtro(True).SelectedRows.Count = 0 Then Exit Sub
@@ -638,8 +638,8 @@ Public Class frm_rTicketAtencion
         Do While lCiclo <= Me.TotalFiltros.Count
             Dim Obj As celTotalFiltro = CType(Me.TotalFiltros(lCiclo), celTotalFiltro)
             If Obj.Revisado = False Or TodosConQuitar = True Then
-                RemoveHandler Obj.Filtro.CellDoubleClick, AddressOf Me.Colocar           'V4.1020
-                RemoveHandler Obj.Filtro.KeyDown, AddressOf Me.ColocarKey           'V4.1020
+                RemoveHandler Obj.Filtro.CellDoubleClick, AddressOf Me.DataGrid_CellDoubleClick           'V4.1020
+                RemoveHandler Obj.Filtro.KeyDown, AddressOf Me.DataGrid_KeyDown           'V4.1020
                 Obj.Dispose()
                 Me.TotalFiltros.Remove(lCiclo)
                 lCiclo -= 1
@@ -653,13 +653,13 @@ Public Class frm_rTicketAtencion
         AppGlobals.Functions.LimpiarMemoria()
     End Sub
 
-    Private Function FiltroDeArchivo(ByVal uTítulo As String, ByVal uColumnas As String) As celTotalFiltro
-        If uTítulo.Length = 0 Then uTítulo = AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 40)
-        If uColumnas.Length = 0 Then uColumnas = AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 40)
-        uTítulo = uTítulo.Replace(" "c, "_"c)
+    Private Function ObtenerTotalFiltro(ByVal mClave As String, ByVal mTitulo As String) As celTotalFiltro
+        If mClave.Length = 0 Then mClave = AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 40)
+        If mTitulo.Length = 0 Then mTitulo = AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 40)
+        mClave = mClave.Replace(" "c, "_"c)
         Dim mTotal As celTotalFiltro
-        If Me.TotalFiltros.Contains(uTítulo.Replace(" "c, "_"c)) = False Then
-            mTotal = New celTotalFiltro(Me.DetailTabs, Me.DataGrid, uTítulo, uColumnas, -1)      'V4.0012'V4.1003
+        If Me.TotalFiltros.Contains(mClave.Replace(" "c, "_"c)) = False Then
+            mTotal = New celTotalFiltro(Me.DetailTabs, Me.DataGrid, mClave, mTitulo, -1)      'V4.0012'V4.1003
             With mTotal 'V4.0012
                 .Filtro.Name = StringDecoder.GetString(-943585506)
                 AppGlobals.AddGridColumn(Me.Nombre, .Filtro, StringDecoder.GetString(-943577612), 0, 16, DataGridViewContentAlignment.NotSet, CType(21, tvTipoCampo), 0, String.Empty)                    'V4.0000 'V4.2002
@@ -683,8 +683,8 @@ Public Class frm_rTicketAtencion
                     AppGlobals.AddGridColumn(Me.Nombre, .Filtro, StringDecoder.GetString(-943515944), 20, 100, DataGridViewContentAlignment.NotSet, tvTipoCampo.Objeto, 0, String.Empty)
                     AppGlobals.AddGridColumn(Me.Nombre, .Filtro, StringDecoder.GetString(-943692287), 21, 120, DataGridViewContentAlignment.NotSet, tvTipoCampo.Objeto, 0, String.Empty)
                 End If
-                AddHandler .Filtro.CellDoubleClick, AddressOf Me.Colocar           'V4.1020
-                AddHandler .Filtro.KeyDown, AddressOf Me.ColocarKey           'V4.1020
+                AddHandler .Filtro.CellDoubleClick, AddressOf Me.DataGrid_CellDoubleClick           'V4.1020
+                AddHandler .Filtro.KeyDown, AddressOf Me.DataGrid_KeyDown           'V4.1020
                 Dim mFiltro As System.Windows.Forms.ListViewItem        'V2.0002
                 For Each Columna As DataGridViewColumn In .Filtro.Columns        'V2.0002
                     If CInt(Columna.Tag) = -1 Then        'V2.0002
@@ -695,9 +695,9 @@ Public Class frm_rTicketAtencion
                     .Filtro.Columns(CInt(mFiltro.Tag)).Visible = mFiltro.Checked And CInt(.Filtro.Columns(CInt(mFiltro.Tag)).Tag) > -1  'V2.0006
                 Next
             End With
-            Me.TotalFiltros.Add(mTotal, uTítulo)     'V4.0012
+            Me.TotalFiltros.Add(mTotal, mClave)     'V4.0012
         Else
-            mTotal = CType(Me.TotalFiltros.Item(uTítulo), celTotalFiltro)
+            mTotal = CType(Me.TotalFiltros.Item(mClave), celTotalFiltro)
         End If
         mTotal.Revisado = True
         Return mTotal
@@ -740,7 +740,7 @@ Public Class frm_rTicketAtencion
         Next
     End Sub
 
-    Private Sub Seguimiento(ByVal mTabla As DataGridView)
+    Private Sub ImprimirListado(ByVal mTabla As DataGridView)
         Dim mDatos As String() = New String() {StringDecoder.GetString(-943686942), StringDecoder.GetString(-943578080), StringDecoder.GetString(-943584975), StringDecoder.GetString(-943536405), StringDecoder.GetString(-943642124)}
         Dim mValores As String() = New String() {StringDecoder.GetString(-943577612)}     'V4.0000
         Dim mTitulo As String = Me.frmPerfil.NombreReporte & StringDecoder.GetString(-943718069) & Me.Text &
@@ -843,7 +843,7 @@ Public Class frm_rTicketAtencion
             .Font = New Font(Me.DataGrid.ColumnHeadersDefaultCellStyle.Font, FontStyle.Bold)
         End With
         AppGlobals.Functions.IniciarProgreso(1, True, mTotalFilas, Me.FindForm())
-        Dim mConsolidado As celTotalFiltro = FiltroDeArchivo(StringDecoder.GetString(-943586312), AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 54))
+        Dim mConsolidado As celTotalFiltro = ObtenerTotalFiltro(StringDecoder.GetString(-943586312), AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 54))
         Dim mFila As Integer = -1
         For Each uTotal As celTotalFiltro In Me.TotalFiltros
             If uTotal.NombreFiltro <> StringDecoder.GetString(-943586312) Then
