@@ -803,7 +803,7 @@ Public Class frm_rTicketAtencion
         End If
     End Sub
 
-    Private Sub UnSeleccionado(ByVal lista As ocxListaComando, ByVal Columna As Long, ByVal Expresión As Boolean, ByVal mNombre As String)
+    Private Sub UnSeleccionado(ByVal lista As ocxListaComando, ByVal Columna As Long, ByVal Seleccionado As Boolean, ByVal mNombre As String)
         Dim uTotal As celTotalFiltro
         Dim mNombreLista As String = lista.Name
         Select Case mNombreLista
@@ -811,10 +811,10 @@ Public Class frm_rTicketAtencion
                 For Each uTotal In Me.TotalFiltros
                     Dim lColumna As DataGridViewColumn
                     lColumna = uTotal.Filtro.Columns(CInt(Columna))
-                    If lColumna.Visible <> Expresión Then
-                        lColumna.Visible = Expresión
+                    If lColumna.Visible <> Seleccionado Then
+                        lColumna.Visible = Seleccionado
                         If lColumna.Name = StringDecoder.GetString(-943578082) Then   'V4.0000
-                            uTotal.Filtro.Columns(StringDecoder.GetString(-943578080)).Visible = Expresión   'V4.0000
+                            uTotal.Filtro.Columns(StringDecoder.GetString(-943578080)).Visible = Seleccionado   'V4.0000
                         End If
                     End If
                     lColumna = Nothing
