@@ -956,8 +956,7 @@ Partial Public Class frm_rActividades
     ''' named "Mensajero".
     ''' </summary>
     Private Sub cmdActividadGrupo_UnSeleccionado(ByVal cmdGrupo As ocxListaComando, ByVal IndiceContenido As Int64, ByVal Estado As Boolean, ByVal Texto As String)
-        Dim xvNombre As String = cmdGrupo.Name
-        Select Case xvNombre
+        Select Case cmdGrupo.Name
             Case "Mensajero"
                 For Each Total As celTotalFiltro In Lineas
                     With Total.Filtro.Columns(CInt(IndiceContenido))

@@ -477,8 +477,7 @@ Partial Public Class frm_rDetallePedidos
 
         ' A header click has RowIndex -1 and is ignored.
         If e.RowIndex >= 0 Then
-            Dim NombreColumn As String = CType(sender, DataGridView).Columns(e.ColumnIndex).Name
-            Select Case NombreColumn
+            Select Case CType(sender, DataGridView).Columns(e.ColumnIndex).Name
                 Case StringTable.GetString(-943692287), StringTable.GetString(-943692250)
                     Call ProcessSelected(GetCurrentGrid(False))
                 Case Else

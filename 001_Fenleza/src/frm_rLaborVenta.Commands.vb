@@ -74,8 +74,7 @@ Partial Public Class frm_rLaborVenta
 
                 ' The key must exist in _totalFilters, since Collection lookup by a missing key
                 ' throws.
-                Dim mTotal = CType(_totalFilters(mClave), celTotalFiltro)
-                Me.TabControl.SelectedTab = mTotal.Tab
+                Me.TabControl.SelectedTab = CType(_totalFilters(mClave), celTotalFiltro).Tab
             End If
         End If
 

@@ -142,8 +142,7 @@ Public Class frm_rTicketAtencion
                 frmPerfil.AgregarEventos(Me.CheckOptionsPanel)
                 'Perfil Modificado
                 frmPerfil.EstadoGuardar(False)
-                Dim lConexion As clsConexion = AppGlobals.Connection
-                Using lDatos As DataTable = lConexion.Consultar(StringDecoder.GetString(-943527756) & CStr(Me.Empresa) & StringDecoder.GetString(-943708889) & CStr(CByte(2)) & StringDecoder.GetString(-943660867), True)
+                Using lDatos As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943527756) & CStr(Me.Empresa) & StringDecoder.GetString(-943708889) & CStr(CByte(2)) & StringDecoder.GetString(-943660867), True)
                     If CLng(lDatos.Rows(0).Item(StringDecoder.GetString(-943711212))) > 0 Then PermisoPrioridad = 1
                 End Using
         End Select
@@ -805,8 +804,7 @@ Public Class frm_rTicketAtencion
 
     Private Sub UnSeleccionado(ByVal lista As ocxListaComando, ByVal Columna As Long, ByVal Seleccionado As Boolean, ByVal mNombre As String)
         Dim uTotal As celTotalFiltro
-        Dim mNombreLista As String = lista.Name
-        Select Case mNombreLista
+        Select Case lista.Name
             Case StringDecoder.GetString(-943586388)          'V4.0000
                 For Each uTotal In Me.TotalFiltros
                     Dim lColumna As DataGridViewColumn

@@ -70,8 +70,7 @@ Partial Public Class frm_srReiniciarContador
     Private Sub Menu_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Dispatches on the item Name, which must match the names given to the buttons added in
         ' CargarTraduccion.
-        Dim arg As String = DirectCast(sender, ToolStripItem).Name
-        Select Case arg
+        Select Case DirectCast(sender, ToolStripItem).Name
             Case "Aceptar"
                 Aceptar()
             Case "Cancelar"

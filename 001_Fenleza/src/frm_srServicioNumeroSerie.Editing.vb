@@ -217,8 +217,7 @@ Partial Public Class frm_srServicioNumeroSerie
     Protected Overrides Sub Texto_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         MyBase.Texto_GotFocus(sender, e)
 
-        Dim mTxt As System.Windows.Forms.TextBox = CType(sender, System.Windows.Forms.TextBox)
-        Select Case mTxt.Name
+        Select Case CType(sender, System.Windows.Forms.TextBox).Name
             Case StringDecoder.GetString(-943671023)
                 With CType(sender, System.Windows.Forms.TextBox)
                     ' The button is shown only in edit mode. Tag carries the field name that
