@@ -202,7 +202,7 @@ Public Class frm_flConclusion
 
                     ' A Tag of 0 means no activity is chosen yet. ValidarCampos checks for it.
                     ActionButton.Tag = 0
-                    CType(ActionButton, ButtonBase).Text = String.Empty
+                    ActionButton.Text = String.Empty
 
                     FolioControl.Iniciar(AppGlobals.Connection, My.Application.Info, Empresa, mTipoObjeto)
 
@@ -307,7 +307,7 @@ Public Class frm_flConclusion
 
                         'Datos del botón
                         ActionButton.Tag = CLng(.Item(StringDecoder.GetString(-943685348)))
-                        CType(ActionButton, ButtonBase).Text = AppGlobals.Variables.MostrarActividadNombre(AppGlobals.Connection, CLng(.Item(StringDecoder.GetString(-943685348))))
+                        ActionButton.Text = AppGlobals.Variables.MostrarActividadNombre(AppGlobals.Connection, CLng(.Item(StringDecoder.GetString(-943685348))))
 
                         ' Inhabilitar el boton de cambiar documento de partida
                         Call AppGlobals.Functions.BotonVisible(MainToolStrip, StringDecoder.GetString(-943684645), False, True)
@@ -1187,11 +1187,11 @@ Public Class frm_flConclusion
                     End If
                 End Using
 
-                CType(ActionButton, ButtonBase).Text = cv.ColN(1)
+                ActionButton.Text = cv.ColN(1)
                 ActionButton.Tag = cv.Indice
                 Call AppGlobals.Functions.DarFoco(NotesTextBox, False)
             Case 2
-                CType(ActionButton, ButtonBase).Text = cv.ColN(1)
+                ActionButton.Text = cv.ColN(1)
                 ActionButton.Tag = cv.Indice
                 Call AppGlobals.Functions.DarFoco(NotesTextBox, False)
         End Select

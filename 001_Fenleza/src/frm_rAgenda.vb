@@ -1018,7 +1018,7 @@ Public Class frm_rAgenda
     End Sub
     Private Sub ComandoUnSeleccionado(ByVal pnlOpciones As DrataLor.ocxListaComando, ByVal lIndice As Long, ByVal lSeleccionado As Boolean, ByVal lNombre As String)
 
-        Dim Contexto As String = CType(pnlOpciones, Control).Name
+        Dim Contexto As String = pnlOpciones.Name
 
         Select Case Contexto
 

@@ -829,7 +829,7 @@ Partial Public Class frm_rBitacora
     Private Sub ListaColumnas_UnSeleccionado(ByVal mLista As DrataLor.ocxListaComando, ByVal mIndice As Long, ByVal Selected As Boolean, ByVal Valor As String)
         ' Only the columns list is handled here, and mIndice is the column index stored when the
         ' list was built.
-        Select Case CType(mLista, Control).Name
+        Select Case mLista.Name
             Case "5610"
                 Dim mFiltro As celTotalFiltro
                 For Each mFiltro In Me.mFiltros
