@@ -1016,9 +1016,9 @@ Public Class frm_rAgenda
         Next
 
     End Sub
-    Private Sub ComandoUnSeleccionado(ByVal pnlOpciones As DrataLor.ocxListaComando, ByVal lIndice As Long, ByVal lSeleccionado As Boolean, ByVal lNombre As String)
+    Private Sub ComandoUnSeleccionado(ByVal lista As DrataLor.ocxListaComando, ByVal lIndice As Long, ByVal lSeleccionado As Boolean, ByVal lNombre As String)
 
-        Dim Contexto As String = pnlOpciones.Name
+        Dim Contexto As String = lista.Name
 
         Select Case Contexto
 
@@ -1037,11 +1037,11 @@ Public Class frm_rAgenda
 
         End Select
     End Sub
-    Private Sub CambioReporte(ByVal pNombreMenu As Boolean, ByVal Indice As Long)
+    Private Sub CambioReporte(ByVal pNuevaVentana As Boolean, ByVal Indice As Long)
 
         ' False reloads this form, and fetches data only when the report has a name. True opens
         ' the profile in a new form.
-        If pNombreMenu = False Then
+        If pNuevaVentana = False Then
 
             AppGlobals.SetPanelValue(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), ReporteActivo.NombreReporte, 0)
             ActualizarComandos()
