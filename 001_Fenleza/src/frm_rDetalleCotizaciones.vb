@@ -811,8 +811,8 @@ Public Class frm_rDetalleCotizaciones
 
                 With objCelTotFil
                     .Filtro.RowCount += 1
-                    Dim mng As DataGridViewRow = .Filtro.Rows(.Filtro.Rows.Count - 1)
-                    With mng.Cells
+                    Dim mFilaNueva As DataGridViewRow = .Filtro.Rows(.Filtro.Rows.Count - 1)
+                    With mFilaNueva.Cells
                         ' The value joins client index, product index and "*" when the price is
                         ' editable. Example: 12, 7, editable gives "127*". The Tag keeps the
                         ' document index.

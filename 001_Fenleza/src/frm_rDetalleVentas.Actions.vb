@@ -44,7 +44,7 @@ Partial Public Class frm_rDetalleVentas
     End Sub
 
     Private Sub NavigateRow(ByVal direccion As Byte, ByRef cancelar As Boolean)
-        Dim cx As Integer
+        Dim fila As Integer
 
         ' Starts as cancelled so every early exit reports failure. It is cleared only after the
         ' new row is selected and opened.
@@ -52,21 +52,21 @@ Partial Public Class frm_rDetalleVentas
         If GetSelectedGrid(True) Is Nothing Then Exit Sub
         If GetSelectedGrid(True).SelectedRows.Count = 0 Then Exit Sub
 
-        cx = GetSelectedGrid(True).SelectedRows(0).Index
+        fila = GetSelectedGrid(True).SelectedRows(0).Index
         ' Direction 1 moves up one row and 2 moves down one. Any other value reselects and reopens
         ' the same row.
         Select Case direccion
             Case 1
-                If cx - 1 < 0 Then Exit Sub
-                cx = cx - 1
+                If fila - 1 < 0 Then Exit Sub
+                fila = fila - 1
 
             Case 2
-                If cx + 1 > GetSelectedGrid(True).RowCount - 1 Then Exit Sub
-                cx = cx + 1
+                If fila + 1 > GetSelectedGrid(True).RowCount - 1 Then Exit Sub
+                fila = fila + 1
 
         End Select
         GetSelectedGrid(True).SelectedRows(0).Selected = False
-        GetSelectedGrid(True).Rows(cx).Selected = True
+        GetSelectedGrid(True).Rows(fila).Selected = True
         OpenDetail(GetSelectedGrid(True))
         cancelar = False
     End Sub

@@ -378,10 +378,10 @@ Partial Public Class frm_rDetalleVentas
 
 
                     ' There is one tax column per entry in _taxes. Both the grid column and the
-                    ' source column are named from a prefix followed by ics.Numero.
-                    For Each ics As celImpuesto In _taxes
-                        .Item(StringTable.GetString(-943707745) & ics.Numero).Value = CDec(.Item(StringTable.GetString(-943707745) & ics.Numero).Value) + _
-                                                                CDec(dr(StringTable.GetString(-943577006) & ics.Numero))
+                    ' source column are named from a prefix followed by impuesto.Numero.
+                    For Each impuesto As celImpuesto In _taxes
+                        .Item(StringTable.GetString(-943707745) & impuesto.Numero).Value = CDec(.Item(StringTable.GetString(-943707745) & impuesto.Numero).Value) + _
+                                                                CDec(dr(StringTable.GetString(-943577006) & impuesto.Numero))
                     Next
 
                     ' Account, modifying user and payment date are shown only when the
@@ -439,9 +439,9 @@ Partial Public Class frm_rDetalleVentas
                     .Item(StringTable.GetString(-943678907)).Value = CDec(.Item(StringTable.GetString(-943678907)).Value) + CDec(dr(StringTable.GetString(-943678907)))
                     .Item(StringTable.GetString(-943705313)).Value = CDec(.Item(StringTable.GetString(-943705313)).Value) + CDec(dr(StringTable.GetString(-943705313)))
                     .Item(StringTable.GetString(-943711212)).Value = CDec(.Item(StringTable.GetString(-943711212)).Value) + (CDec(dr(StringTable.GetString(-943711212))) - decRetencionIVA)
-                    For Each ics As celImpuesto In _taxes
-                        .Item(StringTable.GetString(-943707745) & ics.Numero).Value = CDec(.Item(StringTable.GetString(-943707745) & ics.Numero).Value) + _
-                                                                CDec(dr(StringTable.GetString(-943577006) & ics.Numero))
+                    For Each impuesto As celImpuesto In _taxes
+                        .Item(StringTable.GetString(-943707745) & impuesto.Numero).Value = CDec(.Item(StringTable.GetString(-943707745) & impuesto.Numero).Value) + _
+                                                                CDec(dr(StringTable.GetString(-943577006) & impuesto.Numero))
                     Next
                     If _objectType = dcTipoObjeto.Cliente Then
                         .Item(StringTable.GetString(-943564113)).Value = CDec(.Item(StringTable.GetString(-943564113)).Value) + CDec(dr(StringTable.GetString(-943564113)))

@@ -59,15 +59,15 @@ Partial Public Class frm_rEmbarques
     ''' </summary>
     Private Sub ShowPositionedPanel(Grupo As String) Handles scmdComandos2.BotonAplicado
         Dim mPanel As Control
-        Dim mnew As Point
+        Dim mPosicion As Point
 
 
         mPanel = Me.GetResultsPanel().Controls.Find("mvw" + Grupo, False)(0)
         mPanel.Select()
-        mnew = Me.GetSecondCommandsControl().Posicion(Grupo, mPanel.Width)
+        mPosicion = Me.GetSecondCommandsControl().Posicion(Grupo, mPanel.Width)
 
         If mPanel IsNot Nothing Then
-            mPanel.Location = mnew
+            mPanel.Location = mPosicion
             mPanel.Show()
             mPanel.BringToFront()
         End If
@@ -78,15 +78,15 @@ Partial Public Class frm_rEmbarques
     ''' </summary>
     Private Sub ShowAlternatePanel(Grupo As String) Handles scmdComandos1.BotonAplicado
         Dim mPanel As Control
-        Dim mnew As Point
+        Dim mPosicion As Point
 
 
         mPanel = Me.GetResultsPanel().Controls.Find("mvw" + Grupo, False)(0)
         mPanel.Select()
-        mnew = Me.GetFirstCommandsControl().Posicion(Grupo, mPanel.Width)
+        mPosicion = Me.GetFirstCommandsControl().Posicion(Grupo, mPanel.Width)
 
         If mPanel IsNot Nothing Then
-            mPanel.Location = mnew
+            mPanel.Location = mPosicion
             mPanel.Show()
             mPanel.BringToFront()
         End If
