@@ -19,8 +19,8 @@ Partial Public Class frm_rEmbarques
 
         ' Every control in the footer panel must be a RadioButton; any other type fails the cast
         ' in this loop.
-        For Each dd As System.Windows.Forms.RadioButton In Me.GetFooterPanel().Controls
-            RemoveHandler dd.CheckedChanged, AddressOf UpdateButtonStates
+        For Each radio As System.Windows.Forms.RadioButton In Me.GetFooterPanel().Controls
+            RemoveHandler radio.CheckedChanged, AddressOf UpdateButtonStates
         Next
 
         AppGlobals.Functions.DescargarObjetos(Me.GetFooterPanel())
@@ -59,15 +59,15 @@ Partial Public Class frm_rEmbarques
     ''' </summary>
     Private Sub ShowPositionedPanel(Grupo As String) Handles scmdComandos2.BotonAplicado
         Dim mPanel As Control
-        Dim mnew As Point
+        Dim mPosicion As Point
 
 
         mPanel = Me.GetResultsPanel().Controls.Find("mvw" + Grupo, False)(0)
         mPanel.Select()
-        mnew = Me.GetSecondCommandsControl().Posicion(Grupo, mPanel.Width)
+        mPosicion = Me.GetSecondCommandsControl().Posicion(Grupo, mPanel.Width)
 
         If mPanel IsNot Nothing Then
-            mPanel.Location = mnew
+            mPanel.Location = mPosicion
             mPanel.Show()
             mPanel.BringToFront()
         End If
@@ -78,15 +78,15 @@ Partial Public Class frm_rEmbarques
     ''' </summary>
     Private Sub ShowAlternatePanel(Grupo As String) Handles scmdComandos1.BotonAplicado
         Dim mPanel As Control
-        Dim mnew As Point
+        Dim mPosicion As Point
 
 
         mPanel = Me.GetResultsPanel().Controls.Find("mvw" + Grupo, False)(0)
         mPanel.Select()
-        mnew = Me.GetFirstCommandsControl().Posicion(Grupo, mPanel.Width)
+        mPosicion = Me.GetFirstCommandsControl().Posicion(Grupo, mPanel.Width)
 
         If mPanel IsNot Nothing Then
-            mPanel.Location = mnew
+            mPanel.Location = mPosicion
             mPanel.Show()
             mPanel.BringToFront()
         End If
@@ -116,8 +116,8 @@ Partial Public Class frm_rEmbarques
     ''' </summary>
     Private Sub HideControlPanels(StateAfter As Boolean)
         Dim ControlR As Control
-        For Each dd As Control In Me.GetResultsPanel().Controls
-            ControlR = dd
+        For Each elemento As Control In Me.GetResultsPanel().Controls
+            ControlR = elemento
             If TypeOf ControlR Is Panel Then
                 If ControlR.Name.Contains("mvw") Then
                     ControlR.Hide()

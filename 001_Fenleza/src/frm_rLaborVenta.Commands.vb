@@ -54,7 +54,7 @@ Partial Public Class frm_rLaborVenta
     End Sub
 #End Region
 
-    Private Sub HandleGridCellClick(ByVal a As Object, _
+    Private Sub HandleGridCellClick(ByVal sender As Object, _
                     ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
 
         ' Header clicks report RowIndex -1 and are ignored.
@@ -74,15 +74,14 @@ Partial Public Class frm_rLaborVenta
 
                 ' The key must exist in _totalFilters, since Collection lookup by a missing key
                 ' throws.
-                Dim mTotal = CType(_totalFilters(mClave), celTotalFiltro)
-                Me.TabControl.SelectedTab = mTotal.Tab
+                Me.TabControl.SelectedTab = CType(_totalFilters(mClave), celTotalFiltro).Tab
             End If
         End If
 
     End Sub
 
 
-    Private Sub HandleEnterKey(ByVal a As Object, _
+    Private Sub HandleEnterKey(ByVal sender As Object, _
                     ByVal e As System.Windows.Forms.KeyEventArgs)
         Select Case e.KeyCode
             Case Keys.Enter
