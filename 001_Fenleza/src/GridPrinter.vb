@@ -66,7 +66,7 @@ Public NotInheritable Class GridPrinter
 			' The first paper named A4 or Carta is used. Otherwise the printer's default size is
 			' kept.
 			For Each paper As Printing.PaperSize In pd.PrinterSettings.PaperSizes
-				If (CType(paper, Printing.PaperSize)).PaperName = "A4" Or (CType(paper, Printing.PaperSize)).PaperName = "Carta" Then
+				If paper.PaperName = "A4" Or paper.PaperName = "Carta" Then
 					pd.DefaultPageSettings.PaperSize = paper
 					Exit For
 				End If

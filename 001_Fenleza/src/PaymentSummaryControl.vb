@@ -36,7 +36,7 @@ Public NotInheritable Class PaymentSummaryControl
         oDgv.Columns.Clear()
 
         AppGlobals.AddGridColumn(Nombre, oDgv, 9854, 1, 80, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.N, 0, String.Empty)
-        DataGrid = CType(oDgv, DataGridView)
+        DataGrid = oDgv
 
         AppGlobals.AddGridColumn(Nombre, DataGrid, 9845, 2, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimal, iNoDecimalesEnPrecios, String.Empty)
         AppGlobals.AddGridColumn(Nombre, DataGrid, 9846, 3, 100, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.Decimal, iNoDecimalesEnPrecios, String.Empty)

@@ -245,7 +245,7 @@ inicio:
 
                 ' For warehouse 3 this appends ", SUM(dep_entrada3) AS entrada3, SUM(dep_salida3)
                 ' AS salida_3".
-                lvCadenaCampos = lvCadenaCampos & ", SUM(" & CStr(lcCampoEntradaAlmacen) & ") AS " & CStr(lcAliasCampoEntradaAlmacen) & ", SUM(" & CStr(lcCampoSalidaAlmacen) & ") AS " & CStr(lcAliasCampoSalidaAlmacen)
+                lvCadenaCampos = lvCadenaCampos & ", SUM(" & lcCampoEntradaAlmacen & ") AS " & lcAliasCampoEntradaAlmacen & ", SUM(" & lcCampoSalidaAlmacen & ") AS " & lcAliasCampoSalidaAlmacen
                 ReDim Preserve larCamposAlmacen(larCamposAlmacen.Length)
                 larCamposAlmacen(larCamposAlmacen.Length - 1) = lcAliasCampoEntradaAlmacen
                 ReDim Preserve larValoresAlmacen(larValoresAlmacen.Length)
