@@ -585,8 +585,7 @@ Module MailParser
         Try
             Dim encoding As System.Text.Encoding = System.Text.Encoding.Default
             Dim bytesBuf As Byte() = Convert.FromBase64String(texto.Replace(StringDecoder.GetString(-943712813), String.Empty).Replace(StringDecoder.GetString(-943624781), String.Empty).Trim)
-            Dim codi As String = encoding.GetString(bytesBuf)
-            Return codi
+            Return encoding.GetString(bytesBuf)
         Catch
             Return texto
         End Try
@@ -656,8 +655,7 @@ Module MailParser
                         Case StringDecoder.GetString(-943492005)
                             Return System.Text.Encoding.Default.GetString(Byte_ArrayDecode(texto))
                         Case StringDecoder.GetString(-943492020)
-                            Dim buf As String = System.Text.Encoding.Default.GetString(System.Convert.FromBase64String(texto.Replace(StringDecoder.GetString(-943712813), String.Empty).Replace(StringDecoder.GetString(-943624781), String.Empty).Trim))
-                            Return buf
+                            Return System.Text.Encoding.Default.GetString(System.Convert.FromBase64String(texto.Replace(StringDecoder.GetString(-943712813), String.Empty).Replace(StringDecoder.GetString(-943624781), String.Empty).Trim))
                     End Select
                 Case StringDecoder.GetString(-943492000)
                     Select Case toEncoding.ToLower

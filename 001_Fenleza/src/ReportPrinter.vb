@@ -399,11 +399,9 @@ Public NotInheritable Class ReportPrinter
     End Sub
 
     Private Function CreateFont(ByVal _size As Single, ByVal isbold As Boolean, Optional ByVal isitalic As Boolean = False, Optional ByVal isunderline As Boolean = False) As Font
-        Dim nFont As Font
         ' IIf returns Object, so each style flag is converted with CInt and ORed before casting
         ' back to FontStyle. For example, Bold (1) Or Italic (2) gives 3.
-        nFont = New Font(StringDecoder.GetString(-943713689), _size, CType(CInt(IIf(isbold = True, System.Drawing.FontStyle.Bold, 0)) Or CInt(IIf(isitalic = True, System.Drawing.FontStyle.Italic, 0)) Or CInt(IIf(isunderline = True, System.Drawing.FontStyle.Underline, 0)), FontStyle), GraphicsUnit.Point, 0)
-        Return nFont
+        Return New Font(StringDecoder.GetString(-943713689), _size, CType(CInt(IIf(isbold = True, System.Drawing.FontStyle.Bold, 0)) Or CInt(IIf(isitalic = True, System.Drawing.FontStyle.Italic, 0)) Or CInt(IIf(isunderline = True, System.Drawing.FontStyle.Underline, 0)), FontStyle), GraphicsUnit.Point, 0)
     End Function
 
 End Class

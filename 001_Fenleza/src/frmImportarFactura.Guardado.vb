@@ -521,8 +521,7 @@ Partial Public Class frmImportarFactura
         _Codificador.QRCodeEncodeMode = 2
         ' Version 8 fixes the symbol at 49 modules per side. At scale 3 that is 147 pixels.
         _Codificador.QRCodeVersion = 8
-        Dim _Imagen As Byte() = AppGlobals.Functions.ImagenBytes(_Codificador.Encode(_DatosAImprimir))
-        Return _Imagen
+        Return AppGlobals.Functions.ImagenBytes(_Codificador.Encode(_DatosAImprimir))
     End Function
 
     ''' <summary>
