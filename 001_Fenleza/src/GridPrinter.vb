@@ -305,7 +305,7 @@ Public NotInheritable Class GridPrinter
 
 	End Sub
 
-	Public Sub PrintOrPreview(ByVal idaCof As DrataLor.clsGeneral.GeneralHabilitadoEventHandler, ByVal frm As Form)
+	Public Sub PrintOrPreview(ByVal enabledHandler As DrataLor.clsGeneral.GeneralHabilitadoEventHandler, ByVal frm As Form)
 		'si se canceló la configuración de la impresora no se hace nada
 		If PrintCancelled Then
 			Return
@@ -314,7 +314,7 @@ Public NotInheritable Class GridPrinter
 		If Not visualizacion Then
 			pd.Print()
 		Else
-			AppGlobals.General.VistaPrevia(idaCof, pd, frm)
+			AppGlobals.General.VistaPrevia(enabledHandler, pd, frm)
 		End If
 	End Sub
 

@@ -295,14 +295,14 @@ Partial Public NotInheritable Class InvoiceRenderer
                 grphs.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
                 grphs.SmoothingMode = Drawing.Drawing2D.SmoothingMode.HighQuality
 
-                Dim Mtmp As Byte = Me.DrawPage(grphs, objgr)
+                Dim pageResult As Byte = Me.DrawPage(grphs, objgr)
                 grphs.Dispose()
 
                 'Si hubo inconveniente al construir el pdf, salir de la impresión
-                If Mtmp = 100 Then
+                If pageResult = 100 Then
                     Me._cancelled = True
                     Return Nothing
-                ElseIf Mtmp = 1 Then
+                ElseIf pageResult = 1 Then
                     'La impresión ha terminado
 
                     'reinicio de variables
@@ -322,7 +322,7 @@ Partial Public NotInheritable Class InvoiceRenderer
                     Me._pageOverflowed = False
 
                     Exit While
-                ElseIf Mtmp = 2 Then
+                ElseIf pageResult = 2 Then
                     'aumenta el número de página
 
 
@@ -511,7 +511,7 @@ Partial Public NotInheritable Class InvoiceRenderer
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.ClearTypeGridFit
         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
 
-        Dim Mtmp As Byte = Me.DrawPage(e.Graphics, objTmp)
+        Dim pageResult As Byte = Me.DrawPage(e.Graphics, objTmp)
 
         ' _cancelled is checked before the result code, so a cancel wins over any result.
         If Me._cancelled = True Then
@@ -521,14 +521,14 @@ Partial Public NotInheritable Class InvoiceRenderer
 
 
         ' Code 0 ends the job.
-        If Mtmp = 0 Then
+        If pageResult = 0 Then
             e.Cancel = True
             Return
-        ElseIf Mtmp = 100 Then
+        ElseIf pageResult = 100 Then
             e.Cancel = True
             Me._cancelled = True
             Return
-        ElseIf Mtmp = 1 Then
+        ElseIf pageResult = 1 Then
             'La impresión ha terminado
 
             'reinicio de variables
@@ -556,7 +556,7 @@ Partial Public NotInheritable Class InvoiceRenderer
 
         ' Code 2 means the page is full. The separator is drawn and another page is requested for
         ' the same item.
-        If Mtmp = 2 Then
+        If pageResult = 2 Then
             If Not Me._separatorFormat Is Nothing Then
                 ' The line goes 1 unit below _currentY when content ran past the separator box,
                 ' otherwise at the box bottom. With Y = 100 and Alto = 20 it is drawn at 120

@@ -133,8 +133,8 @@ Friend NotInheritable Class MailSyncSession
                 ' Side 2 or 3 queues a send item (kind 2) and side 1 or 3 queues a download item
                 ' (kind 1). With side 3, each account's send item comes before its download item.
                 If side = 2 Or side = 3 Then
-                    Dim pbss As New MailSyncSession.MailQueueItem(Me, CLng(drFila("ID")), 2)
-                    With pbss
+                    Dim sendItem As New MailSyncSession.MailQueueItem(Me, CLng(drFila("ID")), 2)
+                    With sendItem
                         ._host = LicenseManager.DecodeCipherText(drFila("Asunto"))
                         ._recipient = LicenseManager.DecodeCipherText(drFila("Descripcion"))
                         ._port = drFila("Puerto")
@@ -147,11 +147,11 @@ Friend NotInheritable Class MailSyncSession
                     End With
                     ' The key is the label, e.g. "CORREO_ENV_DIF_2_57" for kind 2 and ID 57.
                     ' Adding a second item with the same kind and ID throws an ArgumentException.
-                    _queue.Add(pbss, pbss._label)
+                    _queue.Add(sendItem, sendItem._label)
                 End If
                 If side = 1 Or side = 3 Then
-                    Dim pug As New MailSyncSession.MailQueueItem(Me, CLng(drFila("ID")), 1)
-                    With pug
+                    Dim downloadItem As New MailSyncSession.MailQueueItem(Me, CLng(drFila("ID")), 1)
+                    With downloadItem
                         ._host = LicenseManager.DecodeCipherText(drFila("Asunto"))
                         ._port = drFila("Puerto")
                         ._userName = LicenseManager.DecodeCipherText(drFila("Usuario"))
@@ -161,7 +161,7 @@ Friend NotInheritable Class MailSyncSession
                         ._deleteAfterDownload = drFila("NoBorrarCorreos")
                         ._useSecureConnection = drFila("UsarTLS")
                     End With
-                    _queue.Add(pug, pug._label)
+                    _queue.Add(downloadItem, downloadItem._label)
                 End If
             Next
         End Using
@@ -320,50 +320,50 @@ Friend NotInheritable Class MailSyncSession
     Private Sub CreateControlTable()
 
         'Generamos la tabla
-        Dim pnm As String = String.Empty
+        Dim sql As String = String.Empty
 
-        pnm = "CREATE TABLE " & Me._controlTable & " ("
+        sql = "CREATE TABLE " & Me._controlTable & " ("
 
-        pnm = pnm & "ID BIGINT NOT NULL AUTO_INCREMENT, "
-        pnm = pnm & "PRIMARY KEY (ID) )"
+        sql = sql & "ID BIGINT NOT NULL AUTO_INCREMENT, "
+        sql = sql & "PRIMARY KEY (ID) )"
 
-        pnm = pnm & " ENGINE = InnoDB CHARACTER SET latin1 COLLATE latin1_swedish_ci;"
+        sql = sql & " ENGINE = InnoDB CHARACTER SET latin1 COLLATE latin1_swedish_ci;"
 
-        AppGlobals.Connection.EjecutarSilencioso(pnm)
+        AppGlobals.Connection.EjecutarSilencioso(sql)
         AppGlobals.Connection.EjecutarSilencioso("ALTER TABLE " & Me._controlTable & " ADD UNIQUE INDEX xID (ID) ;")
 
     End Sub
 
     Private Sub CreateInfoTable()
         'Generamos la tabla
-        Dim pnm As String = String.Empty
+        Dim sql As String = String.Empty
 
-        pnm = "CREATE TABLE " & Me._infoTable & " ("
+        sql = "CREATE TABLE " & Me._infoTable & " ("
 
-        pnm = pnm & "ID BIGINT NOT NULL AUTO_INCREMENT, "
+        sql = sql & "ID BIGINT NOT NULL AUTO_INCREMENT, "
 
-        pnm = pnm & "PRIMARY KEY (ID) )"
+        sql = sql & "PRIMARY KEY (ID) )"
 
-        pnm = pnm & " ENGINE = InnoDB CHARACTER SET latin1 COLLATE latin1_swedish_ci;"
+        sql = sql & " ENGINE = InnoDB CHARACTER SET latin1 COLLATE latin1_swedish_ci;"
 
-        AppGlobals.Connection.EjecutarSilencioso(pnm)
+        AppGlobals.Connection.EjecutarSilencioso(sql)
         AppGlobals.Connection.EjecutarSilencioso("ALTER TABLE " & Me._infoTable & " ADD UNIQUE INDEX xID (ID) ;")
 
     End Sub
 
     Private Sub CreateAttachmentTable()
         'Generamos la tabla
-        Dim pnm As String = String.Empty
+        Dim sql As String = String.Empty
 
-        pnm = "CREATE TABLE " & Me._attachmentTable & " ("
+        sql = "CREATE TABLE " & Me._attachmentTable & " ("
 
-        pnm = pnm & "ID BIGINT NOT NULL AUTO_INCREMENT, "
+        sql = sql & "ID BIGINT NOT NULL AUTO_INCREMENT, "
 
-        pnm = pnm & "PRIMARY KEY (ID) )"
+        sql = sql & "PRIMARY KEY (ID) )"
 
-        pnm = pnm & " ENGINE = InnoDB CHARACTER SET latin1 COLLATE latin1_swedish_ci;"
+        sql = sql & " ENGINE = InnoDB CHARACTER SET latin1 COLLATE latin1_swedish_ci;"
 
-        AppGlobals.Connection.EjecutarSilencioso(pnm)
+        AppGlobals.Connection.EjecutarSilencioso(sql)
         AppGlobals.Connection.EjecutarSilencioso("ALTER TABLE " & Me._attachmentTable & " ADD UNIQUE INDEX xID (ID) ;")
 
     End Sub
@@ -373,14 +373,14 @@ Friend NotInheritable Class MailSyncSession
     ''' hash is always 28 characters of Base64.
     ''' </summary>
     Private Function HashMessage(ByVal text As String) As String
-        Dim CAS As System.Security.Cryptography.SHA1CryptoServiceProvider
-        Dim EPB() As Byte
+        Dim sha1Provider As System.Security.Cryptography.SHA1CryptoServiceProvider
+        Dim textBytes() As Byte
 
-        EPB = System.Text.Encoding.ASCII.GetBytes(text)
-        CAS = New System.Security.Cryptography.SHA1CryptoServiceProvider()
+        textBytes = System.Text.Encoding.ASCII.GetBytes(text)
+        sha1Provider = New System.Security.Cryptography.SHA1CryptoServiceProvider()
 
-        Call CAS.ComputeHash(EPB)
-        Return Convert.ToBase64String(CAS.Hash)
+        Call sha1Provider.ComputeHash(textBytes)
+        Return Convert.ToBase64String(sha1Provider.Hash)
 
     End Function
 
@@ -439,7 +439,7 @@ Friend NotInheritable Class MailSyncSession
 
             ' Server time is used, so the AplicarA comparison follows the database clock and not
             ' the local one.
-            Dim pxx As DateTime = _session._connection.HoraServidor
+            Dim serverTime As DateTime = _session._connection.HoraServidor
 
             _item.ShowAccount(_item._statusCaption)
             _item.ShowStatus(GetMessage(1) & _item._recipient)
@@ -532,7 +532,7 @@ Friend NotInheritable Class MailSyncSession
                                                                  "TipoActividad=" & CStr(12) & " AND " & _
                                                                  "ID=" & CStr(plCorreoID) & " AND " & _
                                                                  "Estado=" & CStr(CByte(3)) & " AND " & _
-                                                                 "AplicarA=" & AppGlobals.Functions.FechaMySQL(pxx, True), True)
+                                                                 "AplicarA=" & AppGlobals.Functions.FechaMySQL(serverTime, True), True)
 
                     ' A pending note for today is appended to both bodies. It is then set to
                     ' Estado 4, so the same note is not appended to a later message.
@@ -787,7 +787,7 @@ Friend NotInheritable Class MailSyncSession
         Public Function Execute() As Boolean
 
             Dim pbResultado As Boolean
-            Dim pml As DrataLor.clsPop3
+            Dim pop3Client As DrataLor.clsPop3
 
             _item.ShowAccount(_item._statusCaption)
             _item.ShowStatus(GetJobMessage(1) & _item._host)
@@ -797,36 +797,36 @@ Friend NotInheritable Class MailSyncSession
             ' repeated.
             While True 'Para poder regresar a conectarse si hay error de conexión
 
-                pml = New DrataLor.clsPop3
+                pop3Client = New DrataLor.clsPop3
                 Try
 
                     ' A flag value of 1 selects TLS for the POP3 connection.
-                    pml.Connect(_item._host, _item._password, _item._userName, _item._port, (_item._useSecureConnection = 1), 0)
+                    pop3Client.Connect(_item._host, _item._password, _item._userName, _item._port, (_item._useSecureConnection = 1), 0)
 
-                    If Not pml.IsConnected(False) Then
-                        _item.ShowStatus(GetJobMessage(2) & vbCrLf & pml.LastLineRead)
+                    If Not pop3Client.IsConnected(False) Then
+                        _item.ShowStatus(GetJobMessage(2) & vbCrLf & pop3Client.LastLineRead)
                         _session._hasErrors = True
-                        _item.NotifyError(True, _item._label & vbCrLf & pml.LastLineRead)
+                        _item.NotifyError(True, _item._label & vbCrLf & pop3Client.LastLineRead)
                         Return False
                     End If
 
                 Catch ex As Exception
-                    _item.ShowStatus(GetJobMessage(2) & vbCrLf & pml.LastLineRead)
+                    _item.ShowStatus(GetJobMessage(2) & vbCrLf & pop3Client.LastLineRead)
                     _session._hasErrors = True
-                    _item.NotifyError(True, _item._label & vbCrLf & pml.LastLineRead)
+                    _item.NotifyError(True, _item._label & vbCrLf & pop3Client.LastLineRead)
                     Return False
                 End Try
 
                 Try
-                    Dim miV() As Integer = pml.Statistics()
+                    Dim miV() As Integer = pop3Client.Statistics()
                     Me._messageCount = miV(0)
                     Me._totalBytes = miV(1)
                 Catch ex As Exception
-                    _item.ShowStatus(GetJobMessage(2) & vbCrLf & pml.LastLineRead)
+                    _item.ShowStatus(GetJobMessage(2) & vbCrLf & pop3Client.LastLineRead)
                     _session._hasErrors = True
-                    _item.NotifyError(True, _item._label & vbCrLf & pml.LastLineRead)
+                    _item.NotifyError(True, _item._label & vbCrLf & pop3Client.LastLineRead)
                     Try
-                        pml.Disconnect()
+                        pop3Client.Disconnect()
                     Catch
                     End Try
                     Return False
@@ -839,7 +839,7 @@ Friend NotInheritable Class MailSyncSession
 
                 If Me._messageCount > 0 Then
 
-                    Dim pUIDL As ArrayList = pml.UIDL()
+                    Dim pUIDL As ArrayList = pop3Client.UIDL()
                     Dim sNextIds As String = String.Empty
 
                     For i = 0 To pUIDL.Count - 1
@@ -866,7 +866,7 @@ Friend NotInheritable Class MailSyncSession
                                 If drFila.Length > 0 Then
                                     If CByte(drFila(0).Item("Borrar")) = 1 Then
                                         Try
-                                            pml.Delete(pmsg)
+                                            pop3Client.Delete(pmsg)
                                             _session._connection.Ejecutar("DELETE FROM " & _session._controlTable & " WHERE ID=" & CStr(CLng(drFila(0).Item("ID"))), False)
                                         Catch ex As Exception
                                         End Try
@@ -879,7 +879,7 @@ Friend NotInheritable Class MailSyncSession
                         End Using
                     End If
 
-                    Dim Header As ArrayList = pml.List()
+                    Dim Header As ArrayList = pop3Client.List()
                     Dim msg As DrataLor.POP3Message
 
                     i = 0
@@ -924,14 +924,14 @@ Friend NotInheritable Class MailSyncSession
                             Try
 
                                 ' Determinamos si el correo ya ha sido leido, para obtener sólo el encabezado
-                                msg = pml.GetHeader(msg, 0)
+                                msg = pop3Client.GetHeader(msg, 0)
 
                                 ' Hay casos en que el servidor está "pesado" y se cae el mensaje de respuesta
                                 If Not msg Is Nothing AndAlso msg.Message <> Nothing Then
                                     ' The hash of the header text is the key that DownloadMessage
                                     ' looks up as the control-table ID.
                                     Dim pRawID As String = _session.HashMessage(msg.Message)
-                                    Dim pNewRawMsg As DrataLor.POP3Message = DownloadMessage(i, pRawID, pml, msg)
+                                    Dim pNewRawMsg As DrataLor.POP3Message = DownloadMessage(i, pRawID, pop3Client, msg)
 
                                     ' Nothing together with _retrieveFailed means the retrieval failed.
                                     ' The whole account stops here with a False result, and the
@@ -952,7 +952,7 @@ Friend NotInheritable Class MailSyncSession
                                             'COR-1669
                                             If SaveMessage(pMsgID) And (_item._deleteAfterDownload = 1) Then
                                                 Try
-                                                    pml.Delete(msg)
+                                                    pop3Client.Delete(msg)
                                                 Catch
                                                 End Try
                                             End If
@@ -961,14 +961,14 @@ Friend NotInheritable Class MailSyncSession
                                             ' A message the parser cannot read is removed from the
                                             ' server whatever _deleteAfterDownload holds.
                                             Try
-                                                pml.Delete(msg)
+                                                pop3Client.Delete(msg)
                                             Catch
                                             End Try
                                         End If
                                     ElseIf (Not msg Is Nothing) And (_item._deleteAfterDownload = 1) Then
 
                                         Try
-                                            pml.Delete(msg)
+                                            pop3Client.Delete(msg)
                                         Catch
 
                                         End Try
@@ -985,9 +985,9 @@ Friend NotInheritable Class MailSyncSession
                                 ' connected, leads to a reconnect. Continue While starts again
                                 ' from Connect with a new clsPop3 and rereads the list. Any other
                                 ' exception is shown and the loop moves on to the next message.
-                                If ex.Message.Contains("connection") And pml.YaConectado Then
+                                If ex.Message.Contains("connection") And pop3Client.YaConectado Then
                                     Try
-                                        pml.Disconnect()
+                                        pop3Client.Disconnect()
                                     Catch
                                     End Try
                                     Continue While
@@ -1021,8 +1021,8 @@ Friend NotInheritable Class MailSyncSession
 
             End While
 
-            pml.Disconnect()
-            pml = Nothing
+            pop3Client.Disconnect()
+            pop3Client = Nothing
 
             ' This deletes the control row keyed by the request ID, even when the download
             ' returned False.

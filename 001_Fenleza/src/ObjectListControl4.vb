@@ -19,7 +19,7 @@ Partial Public NotInheritable Class ObjectListControl4
 
     Public Sub CargarOpcionesVentana()
         Dim bcl As clsIdiomas = AppGlobals.Languages
-        Call bcl.CargarOpcionesVentana(Me, Astronave.enCapa.Presentacion, Me.Nombre, False, True, Nothing, True, Nothing)
+        Call bcl.CargarOpcionesVentana(Me, Capas.enCapa.Presentacion, Me.Nombre, False, True, Nothing, True, Nothing)
 
         Me.ConfigurarControles(AddressOf Boton_Click)
     End Sub

@@ -466,7 +466,7 @@ Friend Enum dcEstado
     Agotado = 0
 End Enum
 ' The layer number CargarOpcionesVentana takes: 2 is the one the other user controls pass.
-Friend NotInheritable Class Astronave
+Friend NotInheritable Class Capas
     Friend Enum enCapa As Byte
         Presentacion = 2
     End Enum
