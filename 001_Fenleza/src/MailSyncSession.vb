@@ -1288,7 +1288,7 @@ Friend NotInheritable Class MailSyncSession
 
             Dim psAsunto As String = mailMessage._Subject
             Dim piPaciente As Long
-            Dim pcTipoContenido As dcTipoObjeto = CType(0, dcTipoObjeto)
+            Dim pcTipoContenido As dcTipoObjeto = dcTipoObjeto.Ninguno
 
             If psAsunto.Contains("[REF:") Then
 

@@ -205,26 +205,26 @@ Partial Public Class PrincipalPRIROLIX
                 End With
             ElseIf TypeOf xyObjeto Is ObjectGridControl Then
                 With DirectCast(xyObjeto, ObjectGridControl)
-                    .Open(False, idUsuario, CType(bmModulo, dcTipoObjeto), CType(0, dcTipoObjeto))
+                    .Open(False, idUsuario, CType(bmModulo, dcTipoObjeto), dcTipoObjeto.Ninguno)
                     .FocusGrid()
                 End With
             ElseIf TypeOf xyObjeto Is ObjectListControl3 Then
                 With DirectCast(xyObjeto, ObjectListControl3)
-                    .ShowForCompany(idUsuario, CType(bmModulo, dcTipoObjeto), CType(0, dcTipoObjeto))
+                    .ShowForCompany(idUsuario, CType(bmModulo, dcTipoObjeto), dcTipoObjeto.Ninguno)
                     .FocusGridView()
                 End With
             ElseIf TypeOf xyObjeto Is ColumnSetupControl Then
                 With DirectCast(xyObjeto, ColumnSetupControl)
-                    .SetObjectFilters(idUsuario, CType(bmModulo, dcTipoObjeto), 0, CType(0, dcTipoObjeto), 0, CType(0, dcTipoObjeto))
+                    .SetObjectFilters(idUsuario, CType(bmModulo, dcTipoObjeto), 0, dcTipoObjeto.Ninguno, 0, dcTipoObjeto.Ninguno)
                 End With
             ElseIf TypeOf xyObjeto Is RecordBrowserControl Then
                 With DirectCast(xyObjeto, RecordBrowserControl)
-                    .Iniciar(idUsuario, 0, 0, CType(bmModulo, dcTipoObjeto), CType(0, dcTipoObjeto))
+                    .Iniciar(idUsuario, 0, 0, CType(bmModulo, dcTipoObjeto), dcTipoObjeto.Ninguno)
                     .DarFocoLista()
                 End With
             ElseIf TypeOf xyObjeto Is ObjectListControl2 Then
                 With DirectCast(xyObjeto, ObjectListControl2)
-                    .LoadForObject(idUsuario, 0, CType(0, dcTipoObjeto))
+                    .LoadForObject(idUsuario, 0, dcTipoObjeto.Ninguno)
                     .FocusGrid()
                 End With
             ElseIf TypeOf xyObjeto Is ConsumableForm Then
@@ -234,19 +234,19 @@ Partial Public Class PrincipalPRIROLIX
                 End With
             ElseIf TypeOf xyObjeto Is DocumentListControl Then
                 With DirectCast(xyObjeto, DocumentListControl)
-                    .Iniciar(idUsuario, 0, CType(0, dcTipoObjeto))
+                    .Iniciar(idUsuario, 0, dcTipoObjeto.Ninguno)
                     .DarFocoLista()
                 End With
             ElseIf TypeOf xyObjeto Is WorkflowLinePanel Then
                 With DirectCast(xyObjeto, WorkflowLinePanel)
-                    .Load(False, idUsuario, CType(0, dcTipoObjeto))
+                    .Load(False, idUsuario, dcTipoObjeto.Ninguno)
                     .FocusGrid()
                 End With
             ElseIf TypeOf xyObjeto Is ReportFilterControl Then
                 ' This control takes the record id as its second argument, while the other Open
                 ' calls take it first.
                 With DirectCast(xyObjeto, ReportFilterControl)
-                    .Open(0, idUsuario, CType(bmModulo, dcTipoObjeto), 0, CType(0, dcTipoObjeto), Nothing, False)
+                    .Open(0, idUsuario, CType(bmModulo, dcTipoObjeto), 0, dcTipoObjeto.Ninguno, Nothing, False)
                     .FocusGrid()
                 End With
             ElseIf TypeOf xyObjeto Is CategoryBrowserControl Then
@@ -272,12 +272,12 @@ Partial Public Class PrincipalPRIROLIX
                 End With
             ElseIf TypeOf xyObjeto Is WorkflowListControl Then
                 With DirectCast(xyObjeto, WorkflowListControl)
-                    .LoadWorkflow(idUsuario, CType(0, dcTipoObjeto))
+                    .LoadWorkflow(idUsuario, dcTipoObjeto.Ninguno)
                     .FocusGridView()
                 End With
             ElseIf TypeOf xyObjeto Is ObjectBrowser Then
                 With DirectCast(xyObjeto, ObjectBrowser)
-                    .LoadView(idUsuario, CType(217, dcTipoObjeto), 0, CType(0, dcTipoObjeto))
+                    .LoadView(idUsuario, CType(217, dcTipoObjeto), 0, dcTipoObjeto.Ninguno)
                     .FocusGrid()
                 End With
             ElseIf TypeOf xyObjeto Is RecordGridControl Then
@@ -289,7 +289,7 @@ Partial Public Class PrincipalPRIROLIX
                 MenuPanel2 = DirectCast(xyObjeto, RecordGridControl)
             Else
                 With DirectCast(xyObjeto, ObjectListControl4)
-                    .inicializar(False, idUsuario, bmModulo, 0, CType(0, dcTipoObjeto))
+                    .inicializar(False, idUsuario, bmModulo, 0, dcTipoObjeto.Ninguno)
                     .EnfocarListado()
                 End With
             End If

@@ -70,7 +70,7 @@ Public NotInheritable Class RecordBrowserControl
             ' second load. The filter call below runs the one query.
             blnCargado = True
 
-            If tzTipoDetalle <> 0 Then
+            If tzTipoDetalle <> Estructuras.dcTipoObjeto.Ninguno Then
 
                 CambiarTipoFiltro(Estructuras.grTipoFiltro.Segmentos)
             Else
@@ -169,7 +169,7 @@ Public NotInheritable Class RecordBrowserControl
 
             AppGlobals.AddToolStripButton(String.Empty, tsComandos, "ctpCopiarTodos", 2, StringDecoder.GetString(-943682526), String.Empty, 0, AddressOf BotonEvaluado, String.Empty, 1)
 
-            If tzTipoDetalle = 0 Then
+            If tzTipoDetalle = Estructuras.dcTipoObjeto.Ninguno Then
                 AppGlobals.AddToolStripButton(String.Empty, tsComandos, "ctpMasRecientes", 14, StringDecoder.GetString(-943663214), String.Empty, 0, AddressOf BotonEvaluado, String.Empty, 1)
             End If
 
@@ -642,7 +642,7 @@ LoopOriginal:
                 ' The extra tables and the customer condition are added only when there is no
                 ' detail type or the text is longer than 2 characters. "ab" with a detail type
                 ' skips them.
-                If tzTipoDetalle = 0 Or ocxBuscador.CadenaOriginal.Length > 2 Then
+                If tzTipoDetalle = Estructuras.dcTipoObjeto.Ninguno Or ocxBuscador.CadenaOriginal.Length > 2 Then
 
                     strTablasAdicionales = StringDecoder.GetString(-943473115)
                     If strBuscaClienteTemp.Length > 0 Then strFiltroEventos = strFiltroEventos & StringDecoder.GetString(-943573812) & strBuscaClienteTemp

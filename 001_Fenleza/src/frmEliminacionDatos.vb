@@ -215,7 +215,7 @@ Public Class frmEliminacionDatos
             objTipoObjeto = CType(.Rows(e.RowIndex).Cells("columnaitemtipo").Tag, dcTipoObjeto)
             lngClaveValor = CType(.Rows(e.RowIndex).Cells("columnaitemnombre").Tag, Long)
             lngClaveValorMeta = CType(.Rows(e.RowIndex).Tag, Long)
-            If objTipoObjeto = 0 Or lngClaveValor = 0 Then Exit Sub
+            If objTipoObjeto = dcTipoObjeto.Ninguno Or lngClaveValor = 0 Then Exit Sub
             Select Case .Columns(e.ColumnIndex).Name
                 Case "columnaNumeroMetadatos"
                     ' DefaultButton2 makes No the default, so pressing Enter cancels the deletion.
@@ -378,7 +378,7 @@ Public Class frmEliminacionDatos
         dgvrActual = Me.dgvListadoDatos.SelectedRows(0)
         objTipoObjeto = CType(dgvrActual.Cells("columnaitemtipo").Tag, dcTipoObjeto)
         lngClave = CType(dgvrActual.Cells("columnaitemnombre").Tag, Long)
-        If objTipoObjeto = 0 Or lngClave = 0 Then Exit Sub
+        If objTipoObjeto = dcTipoObjeto.Ninguno Or lngClave = 0 Then Exit Sub
         Dim lngMeta As Long
         lngMeta = CType(dgvrActual.Cells("columnaclaveitem").Tag, Long)
         Select Case objTipoObjeto

@@ -12,7 +12,7 @@ Partial Public Class frmImportarFactura
         Dim strContenidoDocumento As String     'Contiene el XML del CFDI
         Dim strNSXML As String      'Prefijo de los nodos del CFDI
         Dim colNodos As XmlNodeList 'colección de los nodos
-        Const lgCodigoTipoFacturaCFDI As dcTipoObjeto = CType(204, dcTipoObjeto)
+        Const lgCodigoTipoFacturaCFDI As dcTipoObjeto = dcTipoObjeto.Factura
         Dim fdFecha As Date
         Dim fdFechaCFDI As Date
         Dim dcCantidad As Decimal
