@@ -316,15 +316,15 @@ Public NotInheritable Class ReportFilterControl
     ''' is gone. Inside frmDatos the host form does the enabling; otherwise the control enables
     ''' itself.
     ''' </summary>
-    Private Sub SetGeneralEnabled(ByVal a As Boolean)
+    Private Sub SetGeneralEnabled(ByVal enabled As Boolean)
         If IsDisposed Then
             Exit Sub
         End If
 
         If TypeOf Me.FindForm Is Fenleza.frmDatos Then
-            DirectCast(Me.FindForm, Fenleza.frmDatos).GeneralHabilitado(a)
+            DirectCast(Me.FindForm, Fenleza.frmDatos).GeneralHabilitado(enabled)
         Else
-            Me.Enabled = a
+            Me.Enabled = enabled
         End If
     End Sub
     ''' <summary>
@@ -332,8 +332,8 @@ Public NotInheritable Class ReportFilterControl
     ''' actions use GetActiveGrid(True), which returns detail grids only; copy and print accept any
     ''' grid.
     ''' </summary>
-    Private Sub ToolbarItem_Click(ByVal a As Object, ByVal e As EventArgs)
-        Select Case CType(a, ToolStripItem).Name
+    Private Sub ToolbarItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Select Case CType(sender, ToolStripItem).Name
             Case StringDecoder.GetString(-943648226)
                 Search()
             Case StringDecoder.GetString(-943671854)
@@ -378,7 +378,7 @@ Public NotInheritable Class ReportFilterControl
     ''' This handles ResultGrid and every filter grid. The sender is ignored, and the active tab's
     ''' grid decides the action. Row -1 is the header.
     ''' </summary>
-    Private Sub Grid_CellDoubleClick(ByVal a As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ResultGrid.CellDoubleClick
+    Private Sub Grid_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ResultGrid.CellDoubleClick
         If e.RowIndex < 0 Then
             Exit Sub
         End If
@@ -391,14 +391,14 @@ Public NotInheritable Class ReportFilterControl
             Else
                 ' On a summary row the Tag holds a filter key, and the matching tab is selected. A
                 ' null or empty Tag does nothing.
-                Dim df As String = CStr(Me.ResultGrid.Rows.Item(e.RowIndex).Tag)
+                Dim filterKey As String = CStr(Me.ResultGrid.Rows.Item(e.RowIndex).Tag)
 
-                If df IsNot Nothing Then
-                    If df.Length = 0 Then
+                If filterKey IsNot Nothing Then
+                    If filterKey.Length = 0 Then
                         Exit Sub
                     End If
 
-                    Me.ResultTabs.SelectedTab = (CType(Me._filters.Item(df), Estructuras.celTotalFiltro)).Tab
+                    Me.ResultTabs.SelectedTab = (CType(Me._filters.Item(filterKey), Estructuras.celTotalFiltro)).Tab
                 End If
             End If
         End If
@@ -407,7 +407,7 @@ Public NotInheritable Class ReportFilterControl
     ''' SuppressKeyPress stops the grid's default Enter move to the next row. It applies even when
     ''' nothing was opened.
     ''' </summary>
-    Private Sub Grid_KeyDown(ByVal a As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ResultGrid.KeyDown
+    Private Sub Grid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ResultGrid.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
                 If Me.GetActiveGrid(True) IsNot Nothing Then
@@ -476,23 +476,23 @@ Public NotInheritable Class ReportFilterControl
     End Property
 
     ''' <summary>
-    ''' a is the command name. The panel is looked up as marker plus name among direct children
+    ''' buttonName is the command name. The panel is looked up as marker plus name among direct children
     ''' only, so each command that opens a panel needs a matching top-level panel, such as DatePanel
     ''' or SectionPanel.
     ''' </summary>
-    Private Sub CommandBar_BotonAplicado(ByVal a As String) Handles CommandBar.BotonAplicado
-        Dim fc As Control = Me.Controls.Find(StringDecoder.GetString(-943599054) & a, False)(0)
-        Dim fd As Point
+    Private Sub CommandBar_BotonAplicado(ByVal buttonName As String) Handles CommandBar.BotonAplicado
+        Dim panel As Control = Me.Controls.Find(StringDecoder.GetString(-943599054) & buttonName, False)(0)
+        Dim panelLocation As Point
 
-        fc.Select()
+        panel.Select()
 
         ' The position depends on the panel's width, so the panel has to be found first.
-        fd = Me.CommandBar.Posicion(a, fc.Width)
+        panelLocation = Me.CommandBar.Posicion(buttonName, panel.Width)
 
-        If fc IsNot Nothing Then
-            fc.Location = fd
-            fc.Show()
-            fc.BringToFront()
+        If panel IsNot Nothing Then
+            panel.Location = panelLocation
+            panel.Show()
+            panel.BringToFront()
         End If
     End Sub
 
@@ -517,7 +517,7 @@ Public NotInheritable Class ReportFilterControl
     ''' HidePanels(True) also clears CommandBar.UltimoMostrado. OcultarTodo, raised by the command
     ''' bar itself, passes False and leaves that value alone.
     ''' </summary>
-    Private Sub HidePanels(ByVal a As Boolean)
+    Private Sub HidePanels(ByVal clearLastShown As Boolean)
         Dim ct As Control
 
         For Each ct In Me.Controls
@@ -528,7 +528,7 @@ Public NotInheritable Class ReportFilterControl
             End If
         Next
 
-        If a Then
+        If clearLastShown Then
             Me.CommandBar.UltimoMostrado = String.Empty
         End If
     End Sub
@@ -720,21 +720,21 @@ Public NotInheritable Class ReportFilterControl
                         AppGlobals.Functions.Avanzar()
                     End If
 
-                    Dim fk As String = LicenseManager.DecodeCipherText(CStr(Fila.Item(StringDecoder.GetString(-943673070))))
-                    Dim ez As Decimal = 0
+                    Dim objectName As String = LicenseManager.DecodeCipherText(CStr(Fila.Item(StringDecoder.GetString(-943673070))))
+                    Dim fifthTotal As Decimal = 0
 
                     If Fila.IsNull(StringDecoder.GetString(-943426722)) = False Then
-                        ez = CDec(Fila.Item(StringDecoder.GetString(-943426722)))
+                        fifthTotal = CDec(Fila.Item(StringDecoder.GetString(-943426722)))
                     End If
 
                     'Insertar valores
                     With Me.ResultGrid
                         .RowCount += 1
                         With .Rows.Item(.Rows.Count - 1).Cells
-                            .Item(StringDecoder.GetString(-943424082)).Value = CStr(Fila.Item(StringDecoder.GetString(-943697091))) & StringDecoder.GetString(-943711179) & fk
+                            .Item(StringDecoder.GetString(-943424082)).Value = CStr(Fila.Item(StringDecoder.GetString(-943697091))) & StringDecoder.GetString(-943711179) & objectName
                             .Item(StringDecoder.GetString(-943424082)).Tag = 1
 
-                            .Item(StringDecoder.GetString(-943426722)).Value = ez
+                            .Item(StringDecoder.GetString(-943426722)).Value = fifthTotal
                             .Item(StringDecoder.GetString(-943547180)).Tag = CLng(Fila.Item(StringDecoder.GetString(-943616018)))
                         End With
                         .Rows.Item(.RowCount - 1).Tag = 0
@@ -782,74 +782,74 @@ Public NotInheritable Class ReportFilterControl
                         AppGlobals.Functions.Avanzar()
                     End If
 
-                    ' groupOption must be 1 to 7 here. Any other value leaves fo as Nothing before
+                    ' groupOption must be 1 to 7 here. Any other value leaves totalFilter as Nothing before
                     ' the With block.
-                    Dim fo As Estructuras.celTotalFiltro = Nothing
-                    Dim fl As String = LicenseManager.DecodeCipherText(CStr(Fila.Item(StringDecoder.GetString(-943673070))))
-                    Dim fm As String = String.Empty
-                    Dim fn As String = String.Empty
+                    Dim totalFilter As Estructuras.celTotalFiltro = Nothing
+                    Dim objectName As String = LicenseManager.DecodeCipherText(CStr(Fila.Item(StringDecoder.GetString(-943673070))))
+                    Dim typeTitle As String = String.Empty
+                    Dim groupName As String = String.Empty
 
                     If Fila.IsNull(StringDecoder.GetString(-943583576)) = False Then
-                        fn = LicenseManager.DecodeCipherText(CStr(Fila.Item(StringDecoder.GetString(-943583576))))
+                        groupName = LicenseManager.DecodeCipherText(CStr(Fila.Item(StringDecoder.GetString(-943583576))))
                     End If
 
                     ' When the row has no value in this column, the object type name is used for
                     ' both the tab and the cell.
                     If Fila.IsNull(StringDecoder.GetString(-943716088)) = False Then
-                        fm = CStr(Fila.Item(StringDecoder.GetString(-943716088)))
+                        typeTitle = CStr(Fila.Item(StringDecoder.GetString(-943716088)))
                     Else
-                        fm = AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850))))
+                        typeTitle = AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850))))
                     End If
 
                     Select Case typeOption
                         Case 1, 4
                             Select Case groupOption
                                 Case 1
-                                    fo = GetTotalFilter(StringDecoder.GetString(-943586371), AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 36))
+                                    totalFilter = GetTotalFilter(StringDecoder.GetString(-943586371), AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 36))
                                 Case 2
-                                    fo = GetTotalFilter(fm, fm)
+                                    totalFilter = GetTotalFilter(typeTitle, typeTitle)
                                 Case 3
-                                    Dim fp As Date = Nothing
+                                    Dim rowDate As Date = Nothing
 
                                     Select Case dateOption
                                         Case 1
-                                            fp = CDate(Fila.Item(StringDecoder.GetString(-943677366)))
+                                            rowDate = CDate(Fila.Item(StringDecoder.GetString(-943677366)))
                                         Case 2
-                                            fp = CDate(Fila.Item(StringDecoder.GetString(-943677372)))
+                                            rowDate = CDate(Fila.Item(StringDecoder.GetString(-943677372)))
                                     End Select
 
-                                    fo = GetTotalFilter(AppGlobals.Functions.Formato(fp, Estructuras.tvTipoCampo.Fecha, 0, True, False), AppGlobals.Functions.Formato(fp, Estructuras.tvTipoCampo.Mes, 0, True, False))
+                                    totalFilter = GetTotalFilter(AppGlobals.Functions.Formato(rowDate, Estructuras.tvTipoCampo.Fecha, 0, True, False), AppGlobals.Functions.Formato(rowDate, Estructuras.tvTipoCampo.Mes, 0, True, False))
                                 Case 4
-                                    fo = GetTotalFilter(AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850)))), AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850)))))
+                                    totalFilter = GetTotalFilter(AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850)))), AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850)))))
                                 Case 5
                                     ' The key joins the two fields without a separator, while the
                                     ' title inserts one between them.
-                                    fo = GetTotalFilter(CStr(Fila.Item(StringDecoder.GetString(-943697091))) & fl, CStr(Fila.Item(StringDecoder.GetString(-943697091))) & StringDecoder.GetString(-943711179) & fl)
+                                    totalFilter = GetTotalFilter(CStr(Fila.Item(StringDecoder.GetString(-943697091))) & objectName, CStr(Fila.Item(StringDecoder.GetString(-943697091))) & StringDecoder.GetString(-943711179) & objectName)
                                 Case 6
-                                    Dim fp As Date = Nothing
+                                    Dim rowDate As Date = Nothing
 
                                     Select Case dateOption
                                         Case 1
-                                            fp = CDate(Fila.Item(StringDecoder.GetString(-943677366)))
+                                            rowDate = CDate(Fila.Item(StringDecoder.GetString(-943677366)))
                                         Case 2
-                                            fp = CDate(Fila.Item(StringDecoder.GetString(-943677372)))
+                                            rowDate = CDate(Fila.Item(StringDecoder.GetString(-943677372)))
                                     End Select
 
                                     ' The key is month followed by year with no separator, for
                                     ' example March 2024 gives "32024". The four-digit year keeps
                                     ' keys such as 1/2024 and 11/2024 distinct.
-                                    fo = GetTotalFilter(CStr(fp.Month) & CStr(fp.Year), Format(fp, StringDecoder.GetString(-943583559)))
+                                    totalFilter = GetTotalFilter(CStr(rowDate.Month) & CStr(rowDate.Year), Format(rowDate, StringDecoder.GetString(-943583559)))
                                 Case 7
-                                    fo = GetTotalFilter(fn, fn)
+                                    totalFilter = GetTotalFilter(groupName, groupName)
                             End Select
                         ' For type 3 this first query puts every row into a single tab titled
                         ' generalTitle. Grouping by groupOption happens in the second query.
                         Case 3
-                            fo = GetTotalFilter(generalTitle, generalTitle)
+                            totalFilter = GetTotalFilter(generalTitle, generalTitle)
                     End Select
 
                     'Insertar valores
-                    With fo
+                    With totalFilter
                         .Filtro.RowCount += 1
                         With .Filtro.Rows.Item(.Filtro.Rows.Count - 1).Cells
                             .Item(StringDecoder.GetString(-943423909)).Value = Fila.Item(StringDecoder.GetString(-943717819))
@@ -864,7 +864,7 @@ Public NotInheritable Class ReportFilterControl
 
                             .Item(StringDecoder.GetString(-943547180)).Value = Fila.Item(StringDecoder.GetString(-943703114))
 
-                            .Item(StringDecoder.GetString(-943716088)).Value = fm
+                            .Item(StringDecoder.GetString(-943716088)).Value = typeTitle
                             .Item(StringDecoder.GetString(-943716088)).Tag = CLng(Fila.Item(StringDecoder.GetString(-943717850)))
 
                             .Item(StringDecoder.GetString(-943626180)).Value = AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850))))
@@ -935,62 +935,62 @@ Public NotInheritable Class ReportFilterControl
                         AppGlobals.Functions.Avanzar()
                     End If
 
-                    Dim ft As Estructuras.celTotalFiltro = Nothing
-                    Dim fq As String = LicenseManager.DecodeCipherText(CStr(Fila.Item(StringDecoder.GetString(-943673070))))
-                    Dim fr As String = String.Empty
-                    Dim fs As String = String.Empty
+                    Dim totalFilter As Estructuras.celTotalFiltro = Nothing
+                    Dim objectName As String = LicenseManager.DecodeCipherText(CStr(Fila.Item(StringDecoder.GetString(-943673070))))
+                    Dim typeTitle As String = String.Empty
+                    Dim groupName As String = String.Empty
 
                     If Fila.IsNull(StringDecoder.GetString(-943583576)) = False Then
-                        fs = LicenseManager.DecodeCipherText(CStr(Fila.Item(StringDecoder.GetString(-943583576))))
+                        groupName = LicenseManager.DecodeCipherText(CStr(Fila.Item(StringDecoder.GetString(-943583576))))
                     End If
 
                     If Fila.IsNull(StringDecoder.GetString(-943716088)) = False Then
-                        fr = CStr(Fila.Item(StringDecoder.GetString(-943716088)))
+                        typeTitle = CStr(Fila.Item(StringDecoder.GetString(-943716088)))
                     Else
-                        fr = AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850))))
+                        typeTitle = AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850))))
                     End If
 
                     Select Case groupOption
                         Case 1
                             If _objectType = Estructuras.dcTipoObjeto.Pedidos Then
-                                ft = GetTotalFilter(StringDecoder.GetString(-943586371), AppGlobals.Variables.MostrarTipoObjeto(Estructuras.dcTipoObjeto.PedidoCliente))
+                                totalFilter = GetTotalFilter(StringDecoder.GetString(-943586371), AppGlobals.Variables.MostrarTipoObjeto(Estructuras.dcTipoObjeto.PedidoCliente))
                             Else
-                                ft = GetTotalFilter(StringDecoder.GetString(-943586371), AppGlobals.Variables.MostrarTipoObjeto(Estructuras.dcTipoObjeto.PedidoProveedor))
+                                totalFilter = GetTotalFilter(StringDecoder.GetString(-943586371), AppGlobals.Variables.MostrarTipoObjeto(Estructuras.dcTipoObjeto.PedidoProveedor))
                             End If
                         Case 2
-                            ft = GetTotalFilter(fr, fr)
+                            totalFilter = GetTotalFilter(typeTitle, typeTitle)
                         Case 3
-                            Dim fu As Date = Nothing
+                            Dim rowDate As Date = Nothing
 
                             Select Case dateOption
                                 Case 1
-                                    fu = CDate(Fila.Item(StringDecoder.GetString(-943677366)))
+                                    rowDate = CDate(Fila.Item(StringDecoder.GetString(-943677366)))
                                 Case 2
-                                    fu = CDate(Fila.Item(StringDecoder.GetString(-943677372)))
+                                    rowDate = CDate(Fila.Item(StringDecoder.GetString(-943677372)))
                             End Select
 
-                            ft = GetTotalFilter(AppGlobals.Functions.Formato(fu, Estructuras.tvTipoCampo.Fecha, 0, True, False), AppGlobals.Functions.Formato(fu, Estructuras.tvTipoCampo.Mes, 0, True, False))
+                            totalFilter = GetTotalFilter(AppGlobals.Functions.Formato(rowDate, Estructuras.tvTipoCampo.Fecha, 0, True, False), AppGlobals.Functions.Formato(rowDate, Estructuras.tvTipoCampo.Mes, 0, True, False))
                         Case 4
-                            ft = GetTotalFilter(AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850)))), AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850)))))
+                            totalFilter = GetTotalFilter(AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850)))), AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850)))))
                         Case 5
-                            ft = GetTotalFilter(CStr(Fila.Item(StringDecoder.GetString(-943697091))) & fq, CStr(Fila.Item(StringDecoder.GetString(-943697091))) & StringDecoder.GetString(-943711179) & fq)
+                            totalFilter = GetTotalFilter(CStr(Fila.Item(StringDecoder.GetString(-943697091))) & objectName, CStr(Fila.Item(StringDecoder.GetString(-943697091))) & StringDecoder.GetString(-943711179) & objectName)
                         Case 6
-                            Dim fu As Date = Nothing
+                            Dim rowDate As Date = Nothing
 
                             Select Case dateOption
                                 Case 1
-                                    fu = CDate(Fila.Item(StringDecoder.GetString(-943677366)))
+                                    rowDate = CDate(Fila.Item(StringDecoder.GetString(-943677366)))
                                 Case 2
-                                    fu = CDate(Fila.Item(StringDecoder.GetString(-943677372)))
+                                    rowDate = CDate(Fila.Item(StringDecoder.GetString(-943677372)))
                             End Select
 
-                            ft = GetTotalFilter(fu.Month & fu.Year, Format(fu, StringDecoder.GetString(-943583559)))
+                            totalFilter = GetTotalFilter(rowDate.Month & rowDate.Year, Format(rowDate, StringDecoder.GetString(-943583559)))
                         Case 7
-                            ft = GetTotalFilter(fs, fs)
+                            totalFilter = GetTotalFilter(groupName, groupName)
                     End Select
 
                     'Insertar valores
-                    With ft
+                    With totalFilter
                         .Filtro.RowCount += 1
                         With .Filtro.Rows.Item(.Filtro.Rows.Count - 1).Cells
                             .Item(StringDecoder.GetString(-943423909)).Value = Fila.Item(StringDecoder.GetString(-943717819))
@@ -1005,7 +1005,7 @@ Public NotInheritable Class ReportFilterControl
 
                             .Item(StringDecoder.GetString(-943547180)).Value = Fila.Item(StringDecoder.GetString(-943703114))
 
-                            .Item(StringDecoder.GetString(-943716088)).Value = fr
+                            .Item(StringDecoder.GetString(-943716088)).Value = typeTitle
                             .Item(StringDecoder.GetString(-943716088)).Tag = CLng(Fila.Item(StringDecoder.GetString(-943717850)))
 
                             .Item(StringDecoder.GetString(-943626180)).Value = AppGlobals.Variables.MostrarTipoObjeto(CLng(Fila.Item(StringDecoder.GetString(-943717850))))
@@ -1058,21 +1058,21 @@ Public NotInheritable Class ReportFilterControl
     ''' <summary>
     ''' An id of 0 means no row is selected. Types not listed below open nothing.
     ''' </summary>
-    Private Sub OpenDocument(ByVal a As DataGridView)
-        Dim gr As Long = AppGlobals.Functions.ItemID(a)
+    Private Sub OpenDocument(ByVal grid As DataGridView)
+        Dim documentId As Long = AppGlobals.Functions.ItemID(grid)
 
-        If gr = 0 Then
+        If documentId = 0 Then
             Exit Sub
         End If
 
-        Dim gs As Estructuras.dcTipoObjeto
+        Dim documentType As Estructuras.dcTipoObjeto
         Dim gu As Long
         Dim gv As Long
         Dim gw As Long
 
-        Using tabla As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943662008) & gr, True)
+        Using tabla As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943662008) & documentId, True)
             With tabla.Rows.Item(0)
-                gs = CType(.Item(StringDecoder.GetString(-943717850)), Estructuras.dcTipoObjeto)
+                documentType = CType(.Item(StringDecoder.GetString(-943717850)), Estructuras.dcTipoObjeto)
                 gu = CLng(.Item(StringDecoder.GetString(-943714588)))
 
                 gv = CLng(.Item(StringDecoder.GetString(-943703066)))
@@ -1080,55 +1080,55 @@ Public NotInheritable Class ReportFilterControl
             End With
         End Using
 
-        Select Case gs
+        Select Case documentType
             Case Estructuras.dcTipoObjeto.PedidoCliente
                 ' With gu at 0 the document opens in its own form. Otherwise it opens through the
                 ' Pedidos (mode 2) or Albaranes (mode 3) form with gu passed along.
                 If gu = 0 Then
-                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943674845), _companyId, gr, gs, 0, gw, 0, _objectType, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943674845), _companyId, documentId, documentType, 0, gw, 0, _objectType, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
                 Else
-                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943663568), _companyId, gr, 2, gu, 0, 0, Estructuras.dcTipoObjeto.Pedidos, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943663568), _companyId, documentId, 2, gu, 0, 0, Estructuras.dcTipoObjeto.Pedidos, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
                 End If
 
             Case Estructuras.dcTipoObjeto.AlbaranVenta, Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.FacturaRectificativa
 
                 If gu > 0 Then
-                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943663568), _companyId, gr, 2, gu, gw, 0, Estructuras.dcTipoObjeto.Pedidos, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943663568), _companyId, documentId, 2, gu, gw, 0, Estructuras.dcTipoObjeto.Pedidos, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
                 Else
-                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943663528), _companyId, gr, gs, 0, 0, 0, _objectType, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943663528), _companyId, documentId, documentType, 0, 0, 0, _objectType, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
                 End If
 
             Case Estructuras.dcTipoObjeto.TicketRegalo, Estructuras.dcTipoObjeto.Ticket
-                AppGlobals.OpenFormByName(StringDecoder.GetString(-943663528), _companyId, gr, gs, 0, 0, 0, _objectType, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
+                AppGlobals.OpenFormByName(StringDecoder.GetString(-943663528), _companyId, documentId, documentType, 0, 0, 0, _objectType, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
             Case Estructuras.dcTipoObjeto.PedidoProveedor
 
                 If gu = 0 Then
-                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943664848), _companyId, gr, gs, 0, gw, 0, _objectType, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943664848), _companyId, documentId, documentType, 0, gw, 0, _objectType, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
                 Else
-                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943664790), _companyId, gr, 3, gu, 0, 0, Estructuras.dcTipoObjeto.Albaranes, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943664790), _companyId, documentId, 3, gu, 0, 0, Estructuras.dcTipoObjeto.Albaranes, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
                 End If
 
             Case Estructuras.dcTipoObjeto.RecepcionMercancia, Estructuras.dcTipoObjeto.FacturaProveedor, Estructuras.dcTipoObjeto.DocumentoGasto
 
                 If gu > 0 Then
-                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943664790), _companyId, gr, 3, gu, 0, 0, Estructuras.dcTipoObjeto.Albaranes, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943664790), _companyId, documentId, 3, gu, 0, 0, Estructuras.dcTipoObjeto.Albaranes, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
                 Else
-                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943663528), _companyId, gr, gs, 0, 0, 0, _objectType, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943663528), _companyId, documentId, documentType, 0, 0, 0, _objectType, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
                 End If
 
             Case Estructuras.dcTipoObjeto.AlbaranCompra
 
-                AppGlobals.OpenFormByName(StringDecoder.GetString(-943663528), _companyId, gr, gs, 0, 0, 0, _objectType, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
+                AppGlobals.OpenFormByName(StringDecoder.GetString(-943663528), _companyId, documentId, documentType, 0, 0, 0, _objectType, Nothing, Nothing, Nothing, AddressOf NavigateDocument, False, 0, 0, 0)
 
         End Select
     End Sub
     ''' <summary>
-    ''' a is 1 for the previous row and 2 for the next; any other value reopens the current row. b
+    ''' direction is 1 for the previous row and 2 for the next; any other value reopens the current row. cancel
     ''' is True on every early exit, for example at index 9 of 10 rows when moving next, and becomes
     ''' False only after a document opens.
     ''' </summary>
-    Private Sub NavigateDocument(ByVal a As Byte, ByRef b As Boolean)
-        b = True
+    Private Sub NavigateDocument(ByVal direction As Byte, ByRef cancel As Boolean)
+        cancel = True
 
         If GetActiveGrid(True) Is Nothing Then
             Exit Sub
@@ -1138,41 +1138,41 @@ Public NotInheritable Class ReportFilterControl
             Exit Sub
         End If
 
-        Dim c As Integer = GetActiveGrid(True).SelectedRows.Item(0).Index
+        Dim rowIndex As Integer = GetActiveGrid(True).SelectedRows.Item(0).Index
 
-        Select Case a
+        Select Case direction
             Case 1
-                If c - 1 < 0 Then
+                If rowIndex - 1 < 0 Then
                     Exit Sub
                 End If
 
-                c = c - 1
+                rowIndex = rowIndex - 1
             Case 2
-                If c + 1 > GetActiveGrid(True).RowCount - 1 Then
+                If rowIndex + 1 > GetActiveGrid(True).RowCount - 1 Then
                     Exit Sub
                 End If
 
-                c = c + 1
+                rowIndex = rowIndex + 1
         End Select
 
         GetActiveGrid(True).SelectedRows.Item(0).Selected = False
-        GetActiveGrid(True).Rows.Item(c).Selected = True
+        GetActiveGrid(True).Rows.Item(rowIndex).Selected = True
 
         OpenDocument(GetActiveGrid(True))
 
-        b = False
+        cancel = False
     End Sub
     ''' <summary>
     ''' This reads the id from a different column than OpenDocument. An id of 0 opens nothing.
     ''' </summary>
-    Private Sub OpenRelatedDocument(ByVal a As DataGridView)
-        Dim gv As Long = AppGlobals.Functions.ItemID(a, StringDecoder.GetString(-943686942))
+    Private Sub OpenRelatedDocument(ByVal grid As DataGridView)
+        Dim relatedId As Long = AppGlobals.Functions.ItemID(grid, StringDecoder.GetString(-943686942))
 
-        If gv = 0 Then
+        If relatedId = 0 Then
             Exit Sub
         End If
 
-        AppGlobals.OpenFormByName(StringDecoder.GetString(-943669383), _companyId, gv, _objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+        AppGlobals.OpenFormByName(StringDecoder.GetString(-943669383), _companyId, relatedId, _objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
 
     Private Sub OpenSelectedTotal()
@@ -1181,31 +1181,31 @@ Public NotInheritable Class ReportFilterControl
         End If
 
         ' A Tag that was never set converts to 0, which exits without opening anything.
-        Dim gt As Long = CLng(Me.ResultGrid.SelectedRows.Item(0).Cells.Item(StringDecoder.GetString(-943547180)).Tag)
+        Dim totalId As Long = CLng(Me.ResultGrid.SelectedRows.Item(0).Cells.Item(StringDecoder.GetString(-943547180)).Tag)
 
-        If gt = 0 Then
+        If totalId = 0 Then
             Exit Sub
         End If
 
-        AppGlobals.OpenFormByName(StringDecoder.GetString(-943669383), _companyId, gt, _objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+        AppGlobals.OpenFormByName(StringDecoder.GetString(-943669383), _companyId, totalId, _objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
     End Sub
     ''' <summary>
-    ''' ClearFilters(a) with a True disposes every filter and clears ResultGrid's rows. With a False
+    ''' ClearFilters(clearAll) with clearAll True disposes every filter and clears ResultGrid's rows. With clearAll False
     ''' it disposes only filters whose Revisado is False, meaning those that no GetTotalFilter call
     ''' marked during the current Search.
     ''' </summary>
-    Private Sub ClearFilters(ByVal a As Boolean)
+    Private Sub ClearFilters(ByVal clearAll As Boolean)
         Dim i As Integer = 1
 
         Do While i <= Me._filters.Count
-            Dim fc As Estructuras.celTotalFiltro = CType(_filters.Item(i), Estructuras.celTotalFiltro)
+            Dim filter As Estructuras.celTotalFiltro = CType(_filters.Item(i), Estructuras.celTotalFiltro)
 
-            If fc.Revisado = False Or a Then
+            If filter.Revisado = False Or clearAll Then
                 ' Handlers are detached before Dispose because GetTotalFilter attached them to
                 ' each filter grid.
-                RemoveHandler fc.Filtro.CellDoubleClick, AddressOf Grid_CellDoubleClick
-                RemoveHandler fc.Filtro.KeyDown, AddressOf Grid_KeyDown
-                fc.Dispose()
+                RemoveHandler filter.Filtro.CellDoubleClick, AddressOf Grid_CellDoubleClick
+                RemoveHandler filter.Filtro.KeyDown, AddressOf Grid_KeyDown
+                filter.Dispose()
 
                 ' Collection indexes are 1-based and later items shift down after Remove, so i
                 ' steps back to examine the item that moved into slot i. For example, removing
@@ -1218,7 +1218,7 @@ Public NotInheritable Class ReportFilterControl
             i = i + 1
         Loop
 
-        If a Then
+        If clearAll Then
             Me._filters.Clear()
             Me.ResultGrid.Rows.Clear()
         End If
@@ -1226,28 +1226,28 @@ Public NotInheritable Class ReportFilterControl
         AppGlobals.Functions.LimpiarMemoria()
     End Sub
     ''' <summary>
-    ''' GetTotalFilter returns the filter for key a, creating it and its tab with title b on first
+    ''' GetTotalFilter returns the filter for key, creating it and its tab with title on first
     ''' use. An empty key or title becomes system text 40. Spaces in the key become underscores
     ''' because the key is both the Collection key and the grid Name. Collection keys ignore case,
     ''' so keys that differ only in case share one filter.
     ''' </summary>
-    Private Function GetTotalFilter(ByVal a As String, ByVal b As String) As Estructuras.celTotalFiltro
-        If a.Length = 0 Then
-            a = AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 40)
+    Private Function GetTotalFilter(ByVal key As String, ByVal title As String) As Estructuras.celTotalFiltro
+        If key.Length = 0 Then
+            key = AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 40)
         End If
 
-        If b.Length = 0 Then
-            b = AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 40)
+        If title.Length = 0 Then
+            title = AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 40)
         End If
 
-        a = a.Replace(" "c, "_"c)
+        key = key.Replace(" "c, "_"c)
 
-        Dim fg As Estructuras.celTotalFiltro
+        Dim filter As Estructuras.celTotalFiltro
 
-        If _filters.Contains((a).Replace(" "c, "_"c)) = False Then
-            fg = New Estructuras.celTotalFiltro(Me.ResultTabs, Me.ResultGrid, a, b, -1)
+        If _filters.Contains((key).Replace(" "c, "_"c)) = False Then
+            filter = New Estructuras.celTotalFiltro(Me.ResultTabs, Me.ResultGrid, key, title, -1)
 
-            With fg
+            With filter
                 .Filtro.Name = StringDecoder.GetString(-943585506)
 
                 ' Columns are added in a fixed order, and their indexes are what _columnList
@@ -1272,7 +1272,7 @@ Public NotInheritable Class ReportFilterControl
 
                 ' AddGridColumn runs while the grid still carries ResultGrid's name. The rename to
                 ' the key comes only after all columns exist.
-                .Filtro.Name = a
+                .Filtro.Name = key
                 AddHandler .Filtro.CellDoubleClick, AddressOf Grid_CellDoubleClick
                 AddHandler .Filtro.KeyDown, AddressOf Grid_KeyDown
 
@@ -1289,29 +1289,29 @@ Public NotInheritable Class ReportFilterControl
                 Next
             End With
 
-            Me._filters.Add(fg, a)
+            Me._filters.Add(filter, key)
         Else
-            fg = CType(_filters.Item(a), Estructuras.celTotalFiltro)
+            filter = CType(_filters.Item(key), Estructuras.celTotalFiltro)
         End If
 
         ' Both new and existing filters are marked Revisado here, which is what keeps them through
         ' ClearFilters(False).
-        fg.Revisado = True
+        filter.Revisado = True
 
-        Return fg
+        Return filter
     End Function
     ''' <summary>
-    ''' The first control of the selected tab is its grid. With a True it is returned only when its
+    ''' The first control of the selected tab is its grid. With detailOnly True it is returned only when its
     ''' Tag is 1, which marks a detail grid; a Tag of Nothing converts to 0.
     ''' </summary>
-    Private Function GetActiveGrid(ByVal a As Boolean) As DataGridView
+    Private Function GetActiveGrid(ByVal detailOnly As Boolean) As DataGridView
         If Me.ResultTabs.SelectedTab.Controls.Count = 0 Then
             Return Nothing
         End If
 
         Dim ctl As Control = Me.ResultTabs.SelectedTab.Controls.Item(0)
 
-        If CByte(CType(ctl, DataGridView).Tag) = 1 Or a = False Then
+        If CByte(CType(ctl, DataGridView).Tag) = 1 Or detailOnly = False Then
             Return CType(ctl, DataGridView)
         End If
 
@@ -1320,20 +1320,20 @@ Public NotInheritable Class ReportFilterControl
     ''' <summary>
     ''' 1 suspends layout and any other value resumes it. Calls must be made in pairs.
     ''' </summary>
-    Private Sub SetLayoutState(ByVal a As Byte)
-        If a = 1 Then
+    Private Sub SetLayoutState(ByVal state As Byte)
+        If state = 1 Then
             Me.ResultGrid.SuspendLayout()
         Else
             Me.ResultGrid.ResumeLayout()
         End If
 
-        Dim fc As Estructuras.celTotalFiltro
+        Dim filter As Estructuras.celTotalFiltro
 
-        For Each fc In _filters
-            If a = 1 Then
-                fc.Filtro.SuspendLayout()
+        For Each filter In _filters
+            If state = 1 Then
+                filter.Filtro.SuspendLayout()
             Else
-                fc.Filtro.ResumeLayout()
+                filter.Filtro.ResumeLayout()
             End If
         Next
     End Sub
@@ -1344,26 +1344,26 @@ Public NotInheritable Class ReportFilterControl
     Private Sub AddTotalRows()
         AppGlobals.Functions.AgregarLineaSuma(Me.ResultGrid, StringDecoder.GetString(-943586371), _company.DecimalImportesVenta)
 
-        Dim fd() As String = {StringDecoder.GetString(-943706520), StringDecoder.GetString(-943702805), StringDecoder.GetString(-943710164), StringDecoder.GetString(-943426779)}
+        Dim sumColumns() As String = {StringDecoder.GetString(-943706520), StringDecoder.GetString(-943702805), StringDecoder.GetString(-943710164), StringDecoder.GetString(-943426779)}
 
-        AppGlobals.Functions.ProcesarColumnaSuma(Me.ResultGrid, fd, Me.ResultGrid.RowCount - 1, StringDecoder.GetString(-943586371), 0, Nothing)
+        AppGlobals.Functions.ProcesarColumnaSuma(Me.ResultGrid, sumColumns, Me.ResultGrid.RowCount - 1, StringDecoder.GetString(-943586371), 0, Nothing)
 
-        Dim fc As Estructuras.celTotalFiltro
+        Dim filter As Estructuras.celTotalFiltro
 
-        For Each fc In Me._filters
-            AppGlobals.Functions.AgregarLineaSuma(fc.Filtro, StringDecoder.GetString(-943702983), _company.DecimalImportesVenta)
-            fd = {StringDecoder.GetString(-943706520), StringDecoder.GetString(-943702805), StringDecoder.GetString(-943710164)}
+        For Each filter In Me._filters
+            AppGlobals.Functions.AgregarLineaSuma(filter.Filtro, StringDecoder.GetString(-943702983), _company.DecimalImportesVenta)
+            sumColumns = {StringDecoder.GetString(-943706520), StringDecoder.GetString(-943702805), StringDecoder.GetString(-943710164)}
 
-            AppGlobals.Functions.ProcesarColumnaSuma(fc.Filtro, fd, fc.Filtro.RowCount - 1, StringDecoder.GetString(-943706135), 0, Nothing)
+            AppGlobals.Functions.ProcesarColumnaSuma(filter.Filtro, sumColumns, filter.Filtro.RowCount - 1, StringDecoder.GetString(-943706135), 0, Nothing)
         Next
     End Sub
-    Private Sub PrintGrid(ByVal a As DataGridView)
+    Private Sub PrintGrid(ByVal grid As DataGridView)
         Dim columns() As String = {StringDecoder.GetString(-943686942)}
         Dim hiddenColumns() As String = {}
-        ' a.Parent must be a TabPage, because its text ends the print title.
-        Dim title As String = _report.NombreReporte & StringDecoder.GetString(-943718069) & Text & StringDecoder.GetString(-943584916) & Me.DateSelector.RangoFecha & StringDecoder.GetString(-943711179) & CType(a.Parent, TabPage).Text
+        ' grid.Parent must be a TabPage, because its text ends the print title.
+        Dim title As String = _report.NombreReporte & StringDecoder.GetString(-943718069) & Text & StringDecoder.GetString(-943584916) & Me.DateSelector.RangoFecha & StringDecoder.GetString(-943711179) & CType(grid.Parent, TabPage).Text
 
-        Using printer As New GridPrinter(a, title, _companyId, True, columns, hiddenColumns, False)
+        Using printer As New GridPrinter(grid, title, _companyId, True, columns, hiddenColumns, False)
             printer.PrintOrPreview(AddressOf SetGeneralEnabled, Me.FindForm)
         End Using
     End Sub
@@ -1374,11 +1374,11 @@ Public NotInheritable Class ReportFilterControl
     ''' PeriodOptionFour and StateAll. The appointment and period commands are disabled only for
     ''' StateAll.
     ''' </summary>
-    Private Sub Option_CheckedChanged(ByVal a As Object, ByVal e As EventArgs) Handles OptionPending.CheckedChanged, OptionConfirmed.CheckedChanged, OptionCancelled.CheckedChanged, PeriodOptionFour.CheckedChanged, StateAll.CheckedChanged
-        Dim fc As Boolean = Me.OptionConfirmed.Checked
-        Dim fd As Boolean = fc Or Me.PeriodOptionFour.Checked
+    Private Sub Option_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles OptionPending.CheckedChanged, OptionConfirmed.CheckedChanged, OptionCancelled.CheckedChanged, PeriodOptionFour.CheckedChanged, StateAll.CheckedChanged
+        Dim confirmedChecked As Boolean = Me.OptionConfirmed.Checked
+        Dim disableDate As Boolean = confirmedChecked Or Me.PeriodOptionFour.Checked
 
-        If fd Or Me.StateAll.Checked Then
+        If disableDate Or Me.StateAll.Checked Then
             Me.CommandBar.BotonHabilitado(StringDecoder.GetString(-943587173), False)
         Else
             Me.CommandBar.BotonHabilitado(StringDecoder.GetString(-943587173), True)
@@ -1402,20 +1402,20 @@ Public NotInheritable Class ReportFilterControl
             Me.ResultGrid.RowCount = Me.ResultGrid.RowCount - 1
         End If
 
-        Dim fc As Estructuras.celTotalFiltro
+        Dim filter As Estructuras.celTotalFiltro
 
-        For Each fc In Me._filters
-            fc.Reiniciar()
+        For Each filter In Me._filters
+            filter.Reiniciar()
         Next
     End Sub
 
     ''' <summary>
-    ''' When a is False, the profile was switched: selections are reloaded, and a search runs only
-    ''' if the profile has a name. This branch requires a frmDatos host. When a is True, a form
-    ''' opens with the id b negated.
+    ''' When newWindow is False, the profile was switched: selections are reloaded, and a search runs only
+    ''' if the profile has a name. This branch requires a frmDatos host. When newWindow is True, a form
+    ''' opens with the id reportId negated.
     ''' </summary>
-    Private Sub Report_CambiarReporte(ByVal a As Boolean, ByVal b As Long)
-        If a = False Then
+    Private Sub Report_CambiarReporte(ByVal newWindow As Boolean, ByVal reportId As Long)
+        If newWindow = False Then
             'ID Menu
             AppGlobals.SetPanelValue(DirectCast(Me.FindForm, Fenleza.frmDatos).ObtenerPanelCabecera().Controls.Item(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), _report.NombreReporte, 0)
 
@@ -1427,20 +1427,20 @@ Public NotInheritable Class ReportFilterControl
         Else
             Select Case _objectType
                 Case Estructuras.dcTipoObjeto.Pedidos
-                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943492643), _companyId, -b, _objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943492643), _companyId, -reportId, _objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
                 Case Estructuras.dcTipoObjeto.Albaranes
-                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943492634), _companyId, -b, _objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+                    AppGlobals.OpenFormByName(StringDecoder.GetString(-943492634), _companyId, -reportId, _objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
             End Select
         End If
     End Sub
-    Private Sub Report_Modificado(ByVal a As Boolean)
-        AppGlobals.Functions.BotonEnabled(Me.Toolbar, StringDecoder.GetString(-943586538), a)
+    Private Sub Report_Modificado(ByVal modified As Boolean)
+        AppGlobals.Functions.BotonEnabled(Me.Toolbar, StringDecoder.GetString(-943586538), modified)
     End Sub
-    Private Sub SearchBox_Buscar(ByRef a As DataGridView, ByRef b As ToolStrip) Handles SearchBox.Buscar
-        a = GetActiveGrid(False)
-        b = Me.Toolbar
+    Private Sub SearchBox_Buscar(ByRef grid As DataGridView, ByRef toolbar As ToolStrip) Handles SearchBox.Buscar
+        grid = GetActiveGrid(False)
+        toolbar = Me.Toolbar
     End Sub
-    Private Sub ResultTabs_Click(ByVal a As Object, ByVal e As EventArgs) Handles ResultTabs.Click
+    Private Sub ResultTabs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ResultTabs.Click
         AppGlobals.Functions.DarFoco(Me.ResultTabs.SelectedTab.Controls.Item(0), False)
 
         Me.SearchBox.Borrar(String.Empty)
@@ -1467,19 +1467,19 @@ Public NotInheritable Class ReportFilterControl
         End With
     End Sub
     ''' <summary>
-    ''' b is the column index and c the desired visibility. This applies to every filter grid but
+    ''' columnIndex is the column index and makeVisible the desired visibility. This applies to every filter grid but
     ''' not to ResultGrid.
     ''' </summary>
-    Private Sub ColumnList_UnSeleccionado(ByVal a As ocxListaComando, ByVal b As Long, ByVal c As Boolean, ByVal d As String)
-        Select Case CType(a, Control).Name
+    Private Sub ColumnList_UnSeleccionado(ByVal sender As ocxListaComando, ByVal columnIndex As Long, ByVal makeVisible As Boolean, ByVal itemName As String)
+        Select Case CType(sender, Control).Name
             Case StringDecoder.GetString(-943586388)
-                For Each fc As Estructuras.celTotalFiltro In _filters
-                    With fc.Filtro.Columns.Item(CInt(b))
-                        If .Visible = c Then
+                For Each filter As Estructuras.celTotalFiltro In _filters
+                    With filter.Filtro.Columns.Item(CInt(columnIndex))
+                        If .Visible = makeVisible Then
                             Continue For
                         End If
 
-                        .Visible = c
+                        .Visible = makeVisible
                     End With
                 Next
         End Select
@@ -1495,21 +1495,21 @@ Public NotInheritable Class ReportFilterControl
     ''' example, tabs of 3 and 4 rows produce 5 + 6 = 11 rows before the sum line.
     ''' </summary>
     Private Sub BuildSummary()
-        Dim fc As Integer = 0
-        Dim fd As Estructuras.celTotalFiltro
+        Dim copiedRows As Integer = 0
+        Dim filter As Estructuras.celTotalFiltro
 
-        For Each fd In _filters
-            If fd.NombreFiltro <> StringDecoder.GetString(-943586312) Then
-                ' fc counts rows without each tab's own sum line. In the example above, 2 + 3 = 5.
+        For Each filter In _filters
+            If filter.NombreFiltro <> StringDecoder.GetString(-943586312) Then
+                ' copiedRows counts rows without each tab's own sum line. In the example above, 2 + 3 = 5.
                 ' It sets the progress range and is passed to ProcesarColumnaSuma.
-                fc += fd.Filtro.RowCount - 1
+                copiedRows += filter.Filtro.RowCount - 1
             End If
         Next
 
-        Dim fe = AppGlobals.Functions.IconosEstado.Images.Item(StringDecoder.GetString(-943584922))
-        Dim ff As New DataGridViewCellStyle
+        Dim statusIcon = AppGlobals.Functions.IconosEstado.Images.Item(StringDecoder.GetString(-943584922))
+        Dim headerStyle As New DataGridViewCellStyle
 
-        With ff
+        With headerStyle
             .Font = New Font(Me.ResultGrid.ColumnHeadersDefaultCellStyle.Font, FontStyle.Bold)
             .BackColor = AppGlobals.ColorPalette.FondoPrincipal
             .ForeColor = AppGlobals.ColorPalette.TextoPrincipal
@@ -1517,70 +1517,70 @@ Public NotInheritable Class ReportFilterControl
             .SelectionForeColor = AppGlobals.ColorPalette.TextoPrincipal
         End With
 
-        Dim fh As New DataGridViewCellStyle
+        Dim boldStyle As New DataGridViewCellStyle
 
-        With fh
+        With boldStyle
             .Font = New Font(Me.ResultGrid.ColumnHeadersDefaultCellStyle.Font, FontStyle.Bold)
         End With
 
-        AppGlobals.Functions.IniciarProgreso(1, True, fc, Me.FindForm)
-        Dim fi As Estructuras.celTotalFiltro = GetTotalFilter(StringDecoder.GetString(-943586312), AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 54))
-        Dim fj As Integer = -1
+        AppGlobals.Functions.IniciarProgreso(1, True, copiedRows, Me.FindForm)
+        Dim summaryFilter As Estructuras.celTotalFiltro = GetTotalFilter(StringDecoder.GetString(-943586312), AppGlobals.Variables.MostrarSistema(StringDecoder.GetString(-943710376), 54))
+        Dim rowIndex As Integer = -1
 
-        For Each fd In _filters
-            If fd.NombreFiltro = StringDecoder.GetString(-943586312) Then
+        For Each filter In _filters
+            If filter.NombreFiltro = StringDecoder.GetString(-943586312) Then
                 Continue For
             End If
 
-            fj += 1
+            rowIndex += 1
 
-            ' On the first tab, fj + 1 is 1, so this also truncates any rows left in the summary
+            ' On the first tab, rowIndex + 1 is 1, so this also truncates any rows left in the summary
             ' from the previous search.
-            fi.Filtro.RowCount = fj + 1
-            fi.Filtro.Rows.Item(fj).DefaultCellStyle = ff
-            With fi.Filtro.Rows.Item(fj).Cells
-                For k2 As Integer = 0 To fd.Filtro.ColumnCount - 1
-                    .Item(k2).Style = ff
+            summaryFilter.Filtro.RowCount = rowIndex + 1
+            summaryFilter.Filtro.Rows.Item(rowIndex).DefaultCellStyle = headerStyle
+            With summaryFilter.Filtro.Rows.Item(rowIndex).Cells
+                For k2 As Integer = 0 To filter.Filtro.ColumnCount - 1
+                    .Item(k2).Style = headerStyle
                     .Item(k2).Value = String.Empty
                 Next
 
-                .Item(StringDecoder.GetString(-943673070)).Value = fd.Tab.Text
+                .Item(StringDecoder.GetString(-943673070)).Value = filter.Tab.Text
             End With
 
-            fi.Filtro.RowCount += fd.Filtro.RowCount
-            For Each fm As DataGridViewRow In fd.Filtro.Rows
+            summaryFilter.Filtro.RowCount += filter.Filtro.RowCount
+            For Each sourceRow As DataGridViewRow In filter.Filtro.Rows
                 AppGlobals.Functions.Avanzar()
-                fj += 1
-                With fi.Filtro.Rows.Item(fj)
-                    .Tag = fm.Tag
+                rowIndex += 1
+                With summaryFilter.Filtro.Rows.Item(rowIndex)
+                    .Tag = sourceRow.Tag
 
-                    For k2 As Integer = 0 To fm.Cells.Count - 1
-                        .Cells.Item(k2).Value = fm.Cells.Item(k2).Value
-                        .Cells.Item(k2).Tag = fm.Cells.Item(k2).Tag
+                    For k2 As Integer = 0 To sourceRow.Cells.Count - 1
+                        .Cells.Item(k2).Value = sourceRow.Cells.Item(k2).Value
+                        .Cells.Item(k2).Tag = sourceRow.Cells.Item(k2).Tag
                     Next
 
                     ' Only the tab's last row, its sum line, carries its cell styles across. Every
                     ' other copied row takes the summary grid's default style.
-                    If fm.Index = fd.Filtro.RowCount - 1 Then
-                        For k2 As Integer = 0 To fm.Cells.Count - 1
-                            .Cells.Item(k2).Style = fm.Cells.Item(k2).Style
+                    If sourceRow.Index = filter.Filtro.RowCount - 1 Then
+                        For k2 As Integer = 0 To sourceRow.Cells.Count - 1
+                            .Cells.Item(k2).Style = sourceRow.Cells.Item(k2).Style
                         Next
                     End If
                 End With
             Next
 
             ' This adds the empty spacer row that separates one tab's block from the next.
-            fj += 1
+            rowIndex += 1
 
-            fi.Filtro.RowCount = fj + 1
-            Dim fl As DataGridViewCellCollection = fi.Filtro.Rows.Item(fj).Cells
+            summaryFilter.Filtro.RowCount = rowIndex + 1
+            Dim spacerCells As DataGridViewCellCollection = summaryFilter.Filtro.Rows.Item(rowIndex).Cells
         Next
 
-        AppGlobals.Functions.AgregarLineaSuma(fi.Filtro, StringDecoder.GetString(-943702983), _company.DecimalImportesVenta, ff)
+        AppGlobals.Functions.AgregarLineaSuma(summaryFilter.Filtro, StringDecoder.GetString(-943702983), _company.DecimalImportesVenta, headerStyle)
 
-        Dim fn() As String = {StringDecoder.GetString(-943706520), StringDecoder.GetString(-943702805), StringDecoder.GetString(-943710164)}
+        Dim sumColumns() As String = {StringDecoder.GetString(-943706520), StringDecoder.GetString(-943702805), StringDecoder.GetString(-943710164)}
 
-        AppGlobals.Functions.ProcesarColumnaSuma(fi.Filtro, fn, fi.Filtro.RowCount - 1, StringDecoder.GetString(-943706135), fc, Nothing)
+        AppGlobals.Functions.ProcesarColumnaSuma(summaryFilter.Filtro, sumColumns, summaryFilter.Filtro.RowCount - 1, StringDecoder.GetString(-943706135), copiedRows, Nothing)
         AppGlobals.Functions.TerminarProgreso()
     End Sub
 
@@ -1588,7 +1588,7 @@ Public NotInheritable Class ReportFilterControl
     ''' The customer is written to the profile as soon as it changes, so Search and the saved
     ''' profile both see it.
     ''' </summary>
-    Private Sub CustomerSelector_Modificado(ByVal a As Object, ByVal e As Boolean) Handles CustomerSelector.Modificado
+    Private Sub CustomerSelector_Modificado(ByVal sender As Object, ByVal e As Boolean) Handles CustomerSelector.Modificado
         _report.GuardarValor(StringDecoder.GetString(-943586348), Me.CustomerSelector.IndiceCliente)
     End Sub
 
