@@ -197,7 +197,7 @@ Partial Public NotInheritable Class WorkflowControl
     ''' <summary>
     ''' Sincronización de datos por timer
     ''' </summary>
-    Private Sub OnMainTimerTick(ByVal a As Object, ByVal e As System.EventArgs) Handles _mainTimer.Tick
+    Private Sub OnMainTimerTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles _mainTimer.Tick
         ' While the application is flagged as stopped, no counter advances, so no job falls due
         ' during the pause.
         If (AppGlobals.Connection.GeneralAplicacionDetenida) Then Exit Sub
@@ -280,8 +280,8 @@ Partial Public NotInheritable Class WorkflowControl
 
     End Sub
     ''Transforma el ID String en Long
-    Private Function ParseKeyId(ByVal a As String) As Long
-        Dim Resultado As String = a
+    Private Function ParseKeyId(ByVal keyText As String) As Long
+        Dim Resultado As String = keyText
         ' The first character is dropped and Val reads the leading digits; for example, "|42;"
         ' gives "42;" and then 42. A one-character string gives Val("") = 0.
         Return CLng(Val(Resultado.Substring(1)))
@@ -466,18 +466,18 @@ Partial Public NotInheritable Class WorkflowControl
         ' 0.
         If _lastNotifyCount < 0 Then _lastNotifyCount = 0
     End Sub
-    Private Sub OnNotificationClick(ByVal a As Object, ByVal e As EventArgs)
+    Private Sub OnNotificationClick(ByVal sender As Object, ByVal e As EventArgs)
         ' The sender's Tag carries the message key string.
-        ProcessItemByKey(CStr(CType(a, Control).Tag))
+        ProcessItemByKey(CStr(CType(sender, Control).Tag))
     End Sub
     ''' <summary>
     ''' Resalta el cuadro del mensaje indicado
     ''' </summary>
-    Private Sub HighlightNotification(ByVal a As String)
+    Private Sub HighlightNotification(ByVal title As String)
         ' At most one panel stays marked; all others are reset. If no title matches, every panel
         ' is reset.
         For Each inst As NavigationEntry In _activePanels
-            If inst.Title = a Then
+            If inst.Title = title Then
                 inst.ContentPanel.BackColor = AppGlobals.ColorPalette.FondoMarco
                 inst.ContentPanel.ForeColor = AppGlobals.ColorPalette.TextoMarco
                 inst.IsMarked = True
@@ -490,6 +490,6 @@ Partial Public NotInheritable Class WorkflowControl
             End If
         Next
     End Sub
-    Private Sub OnPlaceholderEvent(ByVal a As Object, ByVal e As System.EventArgs)
+    Private Sub OnPlaceholderEvent(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
 End Class

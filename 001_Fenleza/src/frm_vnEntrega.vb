@@ -91,9 +91,9 @@ Public Class frm_vnEntrega
     ''' Index 0 builds the toolbar and initialises the controls. Any other index only marks that tab
     ''' as prepared, once.
     ''' </summary>
-    Private Sub PrepararFicha(ByVal a As Long)
+    Private Sub PrepararFicha(ByVal indiceFicha As Long)
         'Barra de botones
-        If a = 0 Then
+        If indiceFicha = 0 Then
             BotonGeneral()
 
             AppGlobals.AddToolStripSeparator(MainToolStrip, StringTable.GetString(-943671815), String.Empty)
@@ -132,19 +132,19 @@ Public Class frm_vnEntrega
             ClienteControl.MostrarRazonSocial = True
             ClienteControl.AplicarFiltroGeneral = StringTable.GetString(-943506157)
         Else
-            If ObtenerFichas().BotonPreparado(a) Then Exit Sub
-            ObtenerFichas().BotonPreparado(a) = True
+            If ObtenerFichas().BotonPreparado(indiceFicha) Then Exit Sub
+            ObtenerFichas().BotonPreparado(indiceFicha) = True
         End If
     End Sub
 
-    Private Sub CargarFicha(ByVal a As Long)
+    Private Sub CargarFicha(ByVal indiceFicha As Long)
         ' Once a tab is loaded, it is not reloaded. Cancelar clears this flag to force a reload.
-        If ObtenerFichas().BotonCargado(a) Then Exit Sub
+        If ObtenerFichas().BotonCargado(indiceFicha) Then Exit Sub
 
-        Dim e As DataRow
+        Dim fila As DataRow
 
         If Nuevo Then
-            Select Case a
+            Select Case indiceFicha
                 Case 1
                     'Datos Generales
                     If IndiceDocumentoOrigen > 0 Then
@@ -152,19 +152,19 @@ Public Class frm_vnEntrega
                         Using tabla As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943506119) & IndiceDocumentoOrigen, True)
                             ' The query must return a row. Rows(0) throws on an empty table, for
                             ' both the source lookup and the saved document.
-                            e = tabla.Rows(0)
-                            Referencia5 = CLng(e(StringTable.GetString(-943700982)))
-                            ContactoButton.Tag = CLng(e(StringTable.GetString(-943506005)))
-                            ContactoButton.Text = AppGlobals.Variables.MostrarNombreContacto(AppGlobals.Connection, CLng(e(StringTable.GetString(-943506005))))
-                            IndiceClienteActual = CLng(e(StringTable.GetString(-943716875)))
-                            ClienteControl.IndiceCliente = CLng(e(StringTable.GetString(-943677317)))
-                            TipoDocumentoOrigen = CType(CInt(e(StringTable.GetString(-943717850))), dcTipoObjeto)
-                            IndiceRelacion = CLng(e(StringTable.GetString(-943699405)))
-                            Referencia1 = CLng(e(StringTable.GetString(-943636718)))
-                            SubTipoOrigen = CType(CLng(e(StringTable.GetString(-943714562))), dcSubTipoObjeto)
-                            Referencia2 = CLng(e(StringTable.GetString(-943699129)))
-                            Referencia3 = CLng(e(StringTable.GetString(-943536550)))
-                            Referencia4 = CLng(e(StringTable.GetString(-943636990)))
+                            fila = tabla.Rows(0)
+                            Referencia5 = CLng(fila(StringTable.GetString(-943700982)))
+                            ContactoButton.Tag = CLng(fila(StringTable.GetString(-943506005)))
+                            ContactoButton.Text = AppGlobals.Variables.MostrarNombreContacto(AppGlobals.Connection, CLng(fila(StringTable.GetString(-943506005))))
+                            IndiceClienteActual = CLng(fila(StringTable.GetString(-943716875)))
+                            ClienteControl.IndiceCliente = CLng(fila(StringTable.GetString(-943677317)))
+                            TipoDocumentoOrigen = CType(CInt(fila(StringTable.GetString(-943717850))), dcTipoObjeto)
+                            IndiceRelacion = CLng(fila(StringTable.GetString(-943699405)))
+                            Referencia1 = CLng(fila(StringTable.GetString(-943636718)))
+                            SubTipoOrigen = CType(CLng(fila(StringTable.GetString(-943714562))), dcSubTipoObjeto)
+                            Referencia2 = CLng(fila(StringTable.GetString(-943699129)))
+                            Referencia3 = CLng(fila(StringTable.GetString(-943536550)))
+                            Referencia4 = CLng(fila(StringTable.GetString(-943636990)))
 
                             ' A purchase order clears the staff member and a sales order copies it
                             ' from the source. Any other source type leaves the control as it is.
@@ -172,7 +172,7 @@ Public Class frm_vnEntrega
                                 Case dcTipoObjeto.PedidoCompra
                                     PersonalControl.IndicePersonal = 0
                                 Case dcTipoObjeto.PedidoVenta
-                                    PersonalControl.IndicePersonal = CLng(e(StringTable.GetString(-943506011)))
+                                    PersonalControl.IndicePersonal = CLng(fila(StringTable.GetString(-943506011)))
                             End Select
 
                             ' The workflow line is replaced only when one was passed to Cargar.
@@ -182,22 +182,22 @@ Public Class frm_vnEntrega
                             If Not LineaFlujoTrabajo Is Nothing Then
                                 LineaFlujoTrabajo.Dispose()
                                 LineaFlujoTrabajo = Nothing
-                                LineaFlujoTrabajo = New clsLineaFlujoTrabajo(CLng(e(StringTable.GetString(-943717844))), IndiceDocumentoOrigen, TipoDocumentoOrigen, AppGlobals.Connection)
+                                LineaFlujoTrabajo = New clsLineaFlujoTrabajo(CLng(fila(StringTable.GetString(-943717844))), IndiceDocumentoOrigen, TipoDocumentoOrigen, AppGlobals.Connection)
                                 LineaFlujoTrabajo.AvanzarDocumento(flFlujoTrabajo.Ventas, flFase.Entrega, flEtapa.Surtido, dcTipoObjeto.Entrega)
                             End If
 
                             FechaButton.Tag = Now
                             FechaButton.Text = AppGlobals.Functions.Formato(Now, tvTipoCampo.FechaHoraMinutos, 0, True, False)
-                            FechaMinima = CDate(e(StringTable.GetString(-943706937)))
-                            FechaOrigen = CDate(e(StringTable.GetString(-943685829)))
+                            FechaMinima = CDate(fila(StringTable.GetString(-943706937)))
+                            FechaOrigen = CDate(fila(StringTable.GetString(-943685829)))
                             ' When the current time is at or after the minimum, the maximum is
                             ' the current time. Otherwise it is one hour after the minimum.
                             If Now >= FechaMinima Then
                                 FechaMaxima = Now
                             Else
-                                FechaMaxima = CDate(e(StringTable.GetString(-943706937))).AddHours(1)
+                                FechaMaxima = CDate(fila(StringTable.GetString(-943706937))).AddHours(1)
                             End If
-                            e = Nothing
+                            fila = Nothing
                         End Using
                     Else
                         ' Without a source document only a message is shown. The tab still loads,
@@ -224,34 +224,34 @@ Public Class frm_vnEntrega
             End Select
 
         Else
-            Select Case a
+            Select Case indiceFicha
                 Case 1
                     Using tabla As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943505946) & dcTipoObjeto.Entrega & StringTable.GetString(-943644048) & Indice, True)
                         AppGlobals.Connection.CargarCamposVentana(Me, Campos, tabla, StringTable.GetString(-943654285), False)
-                        e = tabla.Rows(0)
+                        fila = tabla.Rows(0)
 
-                        ContactoButton.Tag = CLng(e(StringTable.GetString(-943506005)))
-                        ContactoButton.Text = AppGlobals.Variables.MostrarNombreContacto(AppGlobals.Connection, CLng(e(StringTable.GetString(-943506005))))
+                        ContactoButton.Tag = CLng(fila(StringTable.GetString(-943506005)))
+                        ContactoButton.Text = AppGlobals.Variables.MostrarNombreContacto(AppGlobals.Connection, CLng(fila(StringTable.GetString(-943506005))))
 
-                        IndiceClienteActual = CLng(e(StringTable.GetString(-943716875)))
+                        IndiceClienteActual = CLng(fila(StringTable.GetString(-943716875)))
                         ' When editing, the saved row's source index replaces the value passed to
                         ' Cargar.
-                        IndiceDocumentoOrigen = CLng(e(StringTable.GetString(-943676471)))
-                        Referencia1 = CLng(e(StringTable.GetString(-943636718)))
-                        Me.FolioControl.IndiceFolio = CLng(e(StringTable.GetString(-943694072)))
-                        Me.FolioControl.Serie = CStr(e(StringTable.GetString(-943715989)))
-                        Me.FolioControl.Folio = CLng(e(StringTable.GetString(-943715995)))
-                        FechaButton.Tag = CDate(e(StringTable.GetString(-943706937)))
-                        Referencia2 = CLng(e(StringTable.GetString(-943699129)))
-                        Referencia3 = CLng(e(StringTable.GetString(-943536550)))
-                        Referencia4 = CLng(e(StringTable.GetString(-943636990)))
-                        FechaButton.Text = AppGlobals.Functions.Formato(CDate(e(StringTable.GetString(-943706937))), tvTipoCampo.FechaHoraMinutos, 0, True, False)
-                        IndiceRelacion = CLng(e(StringTable.GetString(-943699405)))
-                        PersonalControl.IndicePersonal = CLng(e(StringTable.GetString(-943506011)))
+                        IndiceDocumentoOrigen = CLng(fila(StringTable.GetString(-943676471)))
+                        Referencia1 = CLng(fila(StringTable.GetString(-943636718)))
+                        Me.FolioControl.IndiceFolio = CLng(fila(StringTable.GetString(-943694072)))
+                        Me.FolioControl.Serie = CStr(fila(StringTable.GetString(-943715989)))
+                        Me.FolioControl.Folio = CLng(fila(StringTable.GetString(-943715995)))
+                        FechaButton.Tag = CDate(fila(StringTable.GetString(-943706937)))
+                        Referencia2 = CLng(fila(StringTable.GetString(-943699129)))
+                        Referencia3 = CLng(fila(StringTable.GetString(-943536550)))
+                        Referencia4 = CLng(fila(StringTable.GetString(-943636990)))
+                        FechaButton.Text = AppGlobals.Functions.Formato(CDate(fila(StringTable.GetString(-943706937))), tvTipoCampo.FechaHoraMinutos, 0, True, False)
+                        IndiceRelacion = CLng(fila(StringTable.GetString(-943699405)))
+                        PersonalControl.IndicePersonal = CLng(fila(StringTable.GetString(-943506011)))
 
-                        EstadoActual = CType(CByte(e(StringTable.GetString(-943704759))), dcEstadoDocumento)
+                        EstadoActual = CType(CByte(fila(StringTable.GetString(-943704759))), dcEstadoDocumento)
                         FolioControl.EstadoDocumento(EstadoActual, Date.MinValue)
-                        ConceptoControl.IndiceConceptoDocumento = CLng(e(StringTable.GetString(-943703066)))
+                        ConceptoControl.IndiceConceptoDocumento = CLng(fila(StringTable.GetString(-943703066)))
 
                         'Estado del documento
                         AppGlobals.Functions.BotonVisible(MainToolStrip, StringTable.GetString(-943684645), False, True)
@@ -264,16 +264,16 @@ Public Class frm_vnEntrega
 
                         ' When editing, the workflow line is built on this document, not the
                         ' source. EstadoPaso below depends on it, so this line must come first.
-                        LineaFlujoTrabajo = New clsLineaFlujoTrabajo(CLng(e(StringTable.GetString(-943717844))), Indice, TipoDocumentoActual, AppGlobals.Connection)
+                        LineaFlujoTrabajo = New clsLineaFlujoTrabajo(CLng(fila(StringTable.GetString(-943717844))), Indice, TipoDocumentoActual, AppGlobals.Connection)
 
                         'Estado del proceso
-                        ClienteControl.IndiceCliente = CLng(e(StringTable.GetString(-943677317)))
+                        ClienteControl.IndiceCliente = CLng(fila(StringTable.GetString(-943677317)))
 
                         FolioControl.EstadoPaso(LineaFlujoTrabajo)
 
                         FechaControl.Show()
 
-                        FechaControl.SetValue(CDate(e(StringTable.GetString(-943717819))), tvTipoCampo.FechaHoraMinutos, CStr(e(StringTable.GetString(-943686608))))
+                        FechaControl.SetValue(CDate(fila(StringTable.GetString(-943717819))), tvTipoCampo.FechaHoraMinutos, CStr(fila(StringTable.GetString(-943686608))))
 
                         MostrarDireccionCliente()
 
@@ -281,12 +281,12 @@ Public Class frm_vnEntrega
                         NotesTextBox.Text = AppGlobals.Connection.LeerObservaciones(TipoDocumentoActual, Indice)
 
                         'Geolocalizacion
-                        If Not e.IsNull(StringTable.GetString(-943644025)) Then
-                            Latitud = CDbl(e(StringTable.GetString(-943644025)))
-                            Longitud = CDbl(e(StringTable.GetString(-943644011)))
+                        If Not fila.IsNull(StringTable.GetString(-943644025)) Then
+                            Latitud = CDbl(fila(StringTable.GetString(-943644025)))
+                            Longitud = CDbl(fila(StringTable.GetString(-943644011)))
                             MostrarUbicacion(BarraPrincipal)
                         End If
-                        e = Nothing
+                        fila = Nothing
                     End Using
 
                     ' AbrirDocumentoOrigen needs the source type, so it is read from the source
@@ -297,8 +297,8 @@ Public Class frm_vnEntrega
             End Select
 
             ' The edit path sets these flags for any index. The new path sets them only for tab 1.
-            ObtenerFichas().BotonModificando(a) = False
-            ObtenerFichas().BotonCargado(a) = True
+            ObtenerFichas().BotonModificando(indiceFicha) = False
+            ObtenerFichas().BotonCargado(indiceFicha) = True
         End If
     End Sub
 
@@ -343,12 +343,12 @@ Public Class frm_vnEntrega
 
     End Function
 
-    Private Function ValidarFicha(ByVal a As Long) As Boolean
+    Private Function ValidarFicha(ByVal indiceFicha As Long) As Boolean
         ' A tab with no changes passes validation without checks.
-        If Not ObtenerFichas().BotonModificando(a) Then Return True
+        If Not ObtenerFichas().BotonModificando(indiceFicha) Then Return True
 
         Dim validacion As ValidacionCampo
-        Select Case a
+        Select Case indiceFicha
             Case 1
                 validacion = AppGlobals.Connection.ValidarCamposVentana(Me, Campos, StringTable.GetString(-943654285), False)
                 If Not validacion.Valido Then
@@ -374,10 +374,10 @@ Public Class frm_vnEntrega
         Return True
     End Function
 
-    Private Function GuardarFicha(ByVal a As Long) As Boolean
-        If Not ObtenerFichas().BotonModificando(a) Then Return True
+    Private Function GuardarFicha(ByVal indiceFicha As Long) As Boolean
+        If Not ObtenerFichas().BotonModificando(indiceFicha) Then Return True
 
-        Select Case a
+        Select Case indiceFicha
             Case 1
                 'Generar un codigo consecutivo
                 Dim fecha As Date = CDate(FechaButton.Tag)
@@ -505,8 +505,8 @@ Public Class frm_vnEntrega
         Text = Text.Substring(0, InStr(Text, StringTable.GetString(-943711179)) - 1) & StringTable.GetString(-943711179) & FolioControl.SerieFolio & StringTable.GetString(-943680817) & DatosCliente.RazonSocial
     End Sub
 
-    Private Sub ocx_GeneralHabilitado(ByVal a As Boolean) Handles ConceptoControl.GeneralHabilitado, ClienteControl.GeneralHabilitado, ClienteControl.GeneralHabilitado
-        GeneralHabilitado(a)
+    Private Sub ocx_GeneralHabilitado(ByVal valor As Boolean) Handles ConceptoControl.GeneralHabilitado, ClienteControl.GeneralHabilitado, ClienteControl.GeneralHabilitado
+        GeneralHabilitado(valor)
     End Sub
 
     Private Sub Control_Modificado(ByVal sender As Object, ByVal e As Boolean) Handles PersonalControl.Modificado, ConceptoControl.Modificado, FolioControl.Modificado, ClienteControl.Modificado
@@ -640,14 +640,14 @@ Public Class frm_vnEntrega
         SeleccionarContacto(CType(sender, Button).Name)
     End Sub
 
-    Private Sub SeleccionarContacto(ByVal a As String)
+    Private Sub SeleccionarContacto(ByVal nombreBoton As String)
         ' The contact can be changed only while saving is allowed. The list holds the current
         ' customer's contacts.
         If Not GuardarVisible Then Exit Sub
 
         Dim contactos As New Collection
 
-        Select Case a
+        Select Case nombreBoton
             Case StringTable.GetString(-943508953)
                 AppGlobals.Variables.MostrarContactosCliente(AppGlobals.Connection, contactos, IndiceClienteActual, dcTipoObjeto.Cliente)
                 If contactos.Count > 0 Then
