@@ -281,10 +281,9 @@ Partial Public NotInheritable Class WorkflowControl
     End Sub
     ''Transforma el ID String en Long
     Private Function ParseKeyId(ByVal keyText As String) As Long
-        Dim Resultado As String = keyText
         ' The first character is dropped and Val reads the leading digits; for example, "|42;"
         ' gives "42;" and then 42. A one-character string gives Val("") = 0.
-        Return CLng(Val(Resultado.Substring(1)))
+        Return CLng(Val(keyText.Substring(1)))
     End Function
     ''' <summary>
     ''' Revisar los mensajes que están en el servidor y pertenecen al usuario
