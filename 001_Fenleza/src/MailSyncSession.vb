@@ -480,7 +480,7 @@ Friend NotInheritable Class MailSyncSession
                 If dtStatus.Rows.Count > 0 Then
                     Dim dr As DataRow = dtStatus.Rows(0)
                     Dim pelpc As Integer = dr("EstadoMarca").ToString.IndexOf("{")
-                    'COR-1990 fix, cuando el Correo CC o BCC contengan ":" como el encabezado, el split lo mutilaba, ahora por "?"
+                    'Cuando el Correo CC o BCC contengan ":" como el encabezado, el split lo mutilaba, ahora por "?"
                     Dim paCCBCC() As String = Split(dr("EstadoMarca"), "?") ' Los correos se dividen
                     Dim paTo() As String = New String() {} ' Por cada correo To
                     Dim paEMail() As String = New String() {}
@@ -949,7 +949,6 @@ Friend NotInheritable Class MailSyncSession
                                             pMsgID.Llave = msg.ID 'Asigna un identificador único del correo
                                             iNoDescargados = (iNoDescargados + 1) 'Cuenta los correos actualizados
 
-                                            'COR-1669
                                             If SaveMessage(pMsgID) And (_item._deleteAfterDownload = 1) Then
                                                 Try
                                                     pop3Client.Delete(msg)
@@ -1049,7 +1048,7 @@ Friend NotInheritable Class MailSyncSession
 
             Try
 
-                'COR-1828 - Pudieron haberse descargado algunos adjuntos, hay que actualizar al ultimo estado por caso BORRAR 
+                'Pudieron haberse descargado algunos adjuntos, hay que actualizar al ultimo estado por caso BORRAR 
                 ' Cuando el estado es Borrar, se elimina el correo del servidor
                 Using dtEstado As DataTable = _session._connection.Consultar("SELECT * FROM " & _session._controlTable & " WHERE ID='" & rawId & "'", True)
 
