@@ -12,8 +12,8 @@ Public NotInheritable Class GridPrinter
 	Private imptitle As String
 	Private continua_impresion As Boolean = False
 	Private visualizacion As Boolean
-	Private f9 As Font
-	Private f10 As Font
+	Private fuenteNegrita As Font
+	Private fuenteNormal As Font
 	Private grafico As Graphics
 	Private informacion As DrataLor.Estructuras.celEmpresa
 	Private columnas_no_imprimir As String()
@@ -149,8 +149,8 @@ Public NotInheritable Class GridPrinter
 		End If
 
 		'definir font
-		Me.f9 = New_Font(singleLine, True, False, False)
-		Me.f10 = New_Font(singleLine, False, False, False)
+		Me.fuenteNegrita = New_Font(singleLine, True, False, False)
+		Me.fuenteNormal = New_Font(singleLine, False, False, False)
 
 		'SECUNBDA PARTE
 		'CALCULAR EL ANCHO Y LA POSICION DE CADA COLUMNA
@@ -341,11 +341,11 @@ Public NotInheritable Class GridPrinter
 				RemoveHandler pd.BeginPrint, AddressOf EventoAlImprimir
 				pd.Dispose()
 			End If
-			If f9 IsNot Nothing Then
-				f9.Dispose()
+			If fuenteNegrita IsNot Nothing Then
+				fuenteNegrita.Dispose()
 			End If
-			If f10 IsNot Nothing Then
-				f10.Dispose()
+			If fuenteNormal IsNot Nothing Then
+				fuenteNormal.Dispose()
 			End If
 		End If
 		disposed = True
@@ -491,9 +491,9 @@ Public NotInheritable Class GridPrinter
 			End If
 			If tamanio = 8 Then
 				If negrita Then
-					fuente = f9
+					fuente = fuenteNegrita
 				Else
-					fuente = f10
+					fuente = fuenteNormal
 				End If
 			Else
 				fuente = New_Font(tamanio, negrita, False, False)
