@@ -46,7 +46,7 @@ Partial Public NotInheritable Class InvoiceRenderer
     ''' <summary>
     ''' Esta funcion recibe una plantilla para generar el colocado de informacion en los documentos
     ''' </summary>
-    Private Function DrawFolioSection(ByVal T As dcTipoFolio, ByVal e As celFormatoImpresion, ByRef Y As Integer, ByVal g As Graphics, ByVal abTitulo() As Byte, ByVal abFolioLocal() As Byte, ByVal abAutorizacion() As Byte, ByVal abSello() As Byte, ByVal PrimeraEjecucion As Boolean, ByRef AltoCalculado As Integer) As Boolean
+    Private Function DrawFolioSection(ByVal tipoFolio As dcTipoFolio, ByVal formatoCelda As celFormatoImpresion, ByRef Y As Integer, ByVal g As Graphics, ByVal abTitulo() As Byte, ByVal abFolioLocal() As Byte, ByVal abAutorizacion() As Byte, ByVal abSello() As Byte, ByVal PrimeraEjecucion As Boolean, ByRef AltoCalculado As Integer) As Boolean
         Dim SngAltoTacho As Integer
         Dim FormatoTexto As celFormatoImpresion
         Dim AnchoMax As Integer
@@ -58,13 +58,13 @@ Partial Public NotInheritable Class InvoiceRenderer
         Dim LngAnchoString, StrAnchoLetra As Integer
         Dim intCaracteres, intLineas As Integer
 
-        Select Case T
+        Select Case tipoFolio
             Case dcTipoFolio.ftfFactura
 
-                Dim SizAnchoMaximo As SizeF = New Size(e.Ancho, 1000)
+                Dim SizAnchoMaximo As SizeF = New Size(formatoCelda.Ancho, 1000)
                 AltoEncabezado = 0
 
-                Using fTitulo As Font = CreateCellFont(e, True, False, 0), fDato As Font = CreateCellFont(e, False, True, 7)
+                Using fTitulo As Font = CreateCellFont(formatoCelda, True, False, 0), fDato As Font = CreateCellFont(formatoCelda, False, True, 7)
                     AltoEncabezado = AltoEncabezado + CInt(g.MeasureString(StringDecoder.GetString(-943690459), fTitulo, SizAnchoMaximo, FormatoImpresion, intCaracteres, intLineas).Height)
                     AltoEncabezado = AltoEncabezado + CInt(g.MeasureString(System.Text.Encoding.UTF8.GetString(abTitulo), fDato, SizAnchoMaximo, FormatoImpresion, intCaracteres, intLineas).Height)
                     AltoEncabezado = AltoEncabezado + CInt(g.MeasureString(StringDecoder.GetString(-943679033), fTitulo, SizAnchoMaximo, FormatoImpresion, intCaracteres, intLineas).Height)
@@ -83,28 +83,28 @@ Partial Public NotInheritable Class InvoiceRenderer
                 ' The block starts 4 below the lowest text drawn so far in the tracked section. It
                 ' starts at the cell top when nothing has been drawn yet or that text lies above
                 ' the cell.
-                If _currentY = 0 Or _currentY < e.Y Then
-                    Y = e.Y
+                If _currentY = 0 Or _currentY < formatoCelda.Y Then
+                    Y = formatoCelda.Y
                 Else
                     Y = _currentY + 4
                 End If
 
                 ' Overflow is reported only once per page. After _pageOverflowed is set, a later
                 ' call skips this check and draws even if the block runs past the cell.
-                If (Y + AltoEncabezado > e.Y + e.Alto) And Not _pageOverflowed Then
+                If (Y + AltoEncabezado > formatoCelda.Y + formatoCelda.Alto) And Not _pageOverflowed Then
                     _pageOverflowed = True
                     Return False
                 End If
 
                 Y = Y + 2
 
-                DrawTextCell(e, StringDecoder.GetString(-943679004), 0, True, e.X, Y, e.Ancho, SngAltoTacho, g, False, False, False, 0, False)
+                DrawTextCell(formatoCelda, StringDecoder.GetString(-943679004), 0, True, formatoCelda.X, Y, formatoCelda.Ancho, SngAltoTacho, g, False, False, False, 0, False)
                 Y = Y + SngAltoTacho
 
                 ' This is the number of characters per line for the fixed-width split. With Ancho
                 ' 200 it gives Int(32.86) = 32, so a 70-character value prints as 32, 32 and 6
                 ' characters.
-                LngMaxCaracteresLinea = CInt(Int(e.Ancho / 6.086956521739131))
+                LngMaxCaracteresLinea = CInt(Int(formatoCelda.Ancho / 6.086956521739131))
 
                 StrLetra = System.Text.Encoding.UTF8.GetString(abTitulo)
                 For lngIterador As Integer = 0 To StrLetra.Length - 1 Step LngMaxCaracteresLinea
@@ -119,18 +119,18 @@ Partial Public NotInheritable Class InvoiceRenderer
                         StrAnchoLetra = StrLetra.Length - lngIterador
                     End If
 
-                    DrawTextCell(e, StrLetra.Substring(lngIterador, StrAnchoLetra), e.Justificado, e.Negrita = 1, e.X, Y, e.Ancho, AnchoActual, g, False, True, False, 7, False)
+                    DrawTextCell(formatoCelda, StrLetra.Substring(lngIterador, StrAnchoLetra), formatoCelda.Justificado, formatoCelda.Negrita = 1, formatoCelda.X, Y, formatoCelda.Ancho, AnchoActual, g, False, True, False, 7, False)
 
                     Y = Y + AnchoActual
                 Next
 
                 Y = Y + 2
 
-                DrawTextCell(e, StringDecoder.GetString(-943679033), 0, True, e.X, Y, e.Ancho, SngAltoTacho, g, False, False, False, 0, False)
+                DrawTextCell(formatoCelda, StringDecoder.GetString(-943679033), 0, True, formatoCelda.X, Y, formatoCelda.Ancho, SngAltoTacho, g, False, False, False, 0, False)
                 Y = Y + SngAltoTacho
 
                 StrLetra = System.Text.Encoding.UTF8.GetString(abFolioLocal)
-                DrawWrappedText(e, StrLetra, g, 1, True, True, Y, SngAltoTacho, True, 7)
+                DrawWrappedText(formatoCelda, StrLetra, g, 1, True, True, Y, SngAltoTacho, True, 7)
                 Y = Y + SngAltoTacho
 
                 Return True
@@ -144,22 +144,22 @@ Partial Public NotInheritable Class InvoiceRenderer
         'Datos Certificacion
         intCarDetalle = 135
 
-        FormatoTexto = e
+        FormatoTexto = formatoCelda
 
         With FormatoTexto
             .X = .X + (intCarDetalle + 10)
             .Ancho = .Ancho - (intCarDetalle + 10)
         End With
 
-        Dim SizAreaUtil As SizeF = New Size(e.Ancho, 1000)
+        Dim SizAreaUtil As SizeF = New Size(formatoCelda.Ancho, 1000)
 
         AnchoMax = 0
-        AnchoMax = AnchoMax + CInt(g.MeasureString(StringDecoder.GetString(-943679478), CreateCellFont(e, True, False, 0), SizAreaUtil, FormatoImpresion, intCaracteres, intLineas).Height)
-        AnchoMax = AnchoMax + CInt(g.MeasureString(System.Text.Encoding.UTF8.GetString(abFolioLocal), CreateCellFont(e, False, True, 7), SizAreaUtil, FormatoImpresion, intCaracteres, intLineas).Height)
-        AnchoMax = AnchoMax + CInt(g.MeasureString(StringDecoder.GetString(-943679447), CreateCellFont(e, True, False, 0), SizAreaUtil, FormatoImpresion, intCaracteres, intLineas).Height)
-        AnchoMax = AnchoMax + CInt(g.MeasureString(System.Text.Encoding.UTF8.GetString(abAutorizacion), CreateCellFont(e, False, True, 7), SizAreaUtil, FormatoImpresion, intCaracteres, intLineas).Height)
-        AnchoMax = AnchoMax + CInt(g.MeasureString(StringDecoder.GetString(-943679004), CreateCellFont(e, True, False, 0), SizAreaUtil, FormatoImpresion, intCaracteres, intLineas).Height)
-        AnchoMax = AnchoMax + CInt(g.MeasureString(System.Text.Encoding.UTF8.GetString(abSello), CreateCellFont(e, False, True, 7), SizAreaUtil, FormatoImpresion, intCaracteres, intLineas).Height)
+        AnchoMax = AnchoMax + CInt(g.MeasureString(StringDecoder.GetString(-943679478), CreateCellFont(formatoCelda, True, False, 0), SizAreaUtil, FormatoImpresion, intCaracteres, intLineas).Height)
+        AnchoMax = AnchoMax + CInt(g.MeasureString(System.Text.Encoding.UTF8.GetString(abFolioLocal), CreateCellFont(formatoCelda, False, True, 7), SizAreaUtil, FormatoImpresion, intCaracteres, intLineas).Height)
+        AnchoMax = AnchoMax + CInt(g.MeasureString(StringDecoder.GetString(-943679447), CreateCellFont(formatoCelda, True, False, 0), SizAreaUtil, FormatoImpresion, intCaracteres, intLineas).Height)
+        AnchoMax = AnchoMax + CInt(g.MeasureString(System.Text.Encoding.UTF8.GetString(abAutorizacion), CreateCellFont(formatoCelda, False, True, 7), SizAreaUtil, FormatoImpresion, intCaracteres, intLineas).Height)
+        AnchoMax = AnchoMax + CInt(g.MeasureString(StringDecoder.GetString(-943679004), CreateCellFont(formatoCelda, True, False, 0), SizAreaUtil, FormatoImpresion, intCaracteres, intLineas).Height)
+        AnchoMax = AnchoMax + CInt(g.MeasureString(System.Text.Encoding.UTF8.GetString(abSello), CreateCellFont(formatoCelda, False, True, 7), SizAreaUtil, FormatoImpresion, intCaracteres, intLineas).Height)
 
         AnchoMax = AnchoMax + 4
 
@@ -186,13 +186,13 @@ Partial Public NotInheritable Class InvoiceRenderer
             .Ancho = .Ancho - (intCarDetalle + 10)
         End With
 
-        If _currentY = 0 Or _currentY < e.Y Then
-            Y = e.Y
+        If _currentY = 0 Or _currentY < formatoCelda.Y Then
+            Y = formatoCelda.Y
         Else
             Y = _currentY + 4
         End If
 
-        If (Y + AnchoMax > e.Y + e.Alto) And Not _pageOverflowed Then
+        If (Y + AnchoMax > formatoCelda.Y + formatoCelda.Alto) And Not _pageOverflowed Then
             _pageOverflowed = True
             Return False
         End If
@@ -202,31 +202,31 @@ Partial Public NotInheritable Class InvoiceRenderer
         ' Arrays of 10 bytes or fewer are treated as no image. The image is drawn 145 left of the
         ' text column at width 135.
         If _headerImageBytes.Length > 10 Then
-            DrawScaledImage(_headerImageBytes, g, e.X - (intCarDetalle + 10), Y, intCarDetalle)
+            DrawScaledImage(_headerImageBytes, g, formatoCelda.X - (intCarDetalle + 10), Y, intCarDetalle)
         End If
 
-        DrawTextCell(e, StringDecoder.GetString(-943679478), 0, True, e.X, Y, e.Ancho, SngAltoTacho, g, False, False, False, 0, False)
+        DrawTextCell(formatoCelda, StringDecoder.GetString(-943679478), 0, True, formatoCelda.X, Y, formatoCelda.Ancho, SngAltoTacho, g, False, False, False, 0, False)
         Y = Y + SngAltoTacho
 
         StrLetra = System.Text.Encoding.UTF8.GetString(abFolioLocal)
-        DrawWrappedText(e, StrLetra, g, 1, True, True, Y, SngAltoTacho, True, 7)
+        DrawWrappedText(formatoCelda, StrLetra, g, 1, True, True, Y, SngAltoTacho, True, 7)
         Y = Y + SngAltoTacho
 
         Y = Y + 2
 
-        DrawTextCell(e, StringDecoder.GetString(-943679447), 0, True, e.X, Y, e.Ancho, SngAltoTacho, g, False, False, False, 0, False)
+        DrawTextCell(formatoCelda, StringDecoder.GetString(-943679447), 0, True, formatoCelda.X, Y, formatoCelda.Ancho, SngAltoTacho, g, False, False, False, 0, False)
         Y = Y + SngAltoTacho
 
         StrLetra = System.Text.Encoding.UTF8.GetString(abAutorizacion)
-        DrawWrappedText(e, StrLetra, g, 1, True, True, Y, SngAltoTacho, True, 7)
+        DrawWrappedText(formatoCelda, StrLetra, g, 1, True, True, Y, SngAltoTacho, True, 7)
         Y = Y + SngAltoTacho
 
         Y = Y + 2
 
-        DrawTextCell(e, StringDecoder.GetString(-943679004), 0, True, e.X, Y, e.Ancho, SngAltoTacho, g, False, False, False, 0, False)
+        DrawTextCell(formatoCelda, StringDecoder.GetString(-943679004), 0, True, formatoCelda.X, Y, formatoCelda.Ancho, SngAltoTacho, g, False, False, False, 0, False)
         Y = Y + SngAltoTacho
 
-        LngMaxCaracteresSello = CInt(Int(e.Ancho / 6.086956521739131))
+        LngMaxCaracteresSello = CInt(Int(formatoCelda.Ancho / 6.086956521739131))
 
         StrLetra = System.Text.Encoding.UTF8.GetString(abSello)
         For lngIterador As Integer = 0 To StrLetra.Length - 1 Step LngMaxCaracteresSello
@@ -237,7 +237,7 @@ Partial Public NotInheritable Class InvoiceRenderer
                 LngAnchoString = StrLetra.Length - lngIterador
             End If
 
-            DrawTextCell(e, StrLetra.Substring(lngIterador, LngAnchoString), e.Justificado, e.Negrita = 1, e.X, Y, e.Ancho, AnchoActual, g, False, True, False, 7, False)
+            DrawTextCell(formatoCelda, StrLetra.Substring(lngIterador, LngAnchoString), formatoCelda.Justificado, formatoCelda.Negrita = 1, formatoCelda.X, Y, formatoCelda.Ancho, AnchoActual, g, False, True, False, 7, False)
 
             Y = Y + AnchoActual
         Next
