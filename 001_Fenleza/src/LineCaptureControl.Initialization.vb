@@ -240,14 +240,14 @@ Partial Public NotInheritable Class LineCaptureControl
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
-    Public Sub LoadEvent(ByVal lngRegistro As Long, ByVal e As DrataLor.Estructuras.srTipoEvento, ByVal lngTipoEvento As Long)
+    Public Sub LoadEvent(ByVal lngRegistro As Long, ByVal tipoEvento As DrataLor.Estructuras.srTipoEvento, ByVal lngTipoEvento As Long)
         TotalValue = lngRegistro
         _parentId = lngTipoEvento
 
         ' A record id below 1 means a new document. Defaults come from settings keyed by event
         ' type and owner, with 0 used when no setting exists.
         If TotalValue < 1 Then
-            _eventType = e
+            _eventType = tipoEvento
             GetCheckBox01().Checked = True
             GetRadioButton01().Checked = True
 

@@ -18,8 +18,8 @@ Partial Public NotInheritable Class ObjectListControl4
     End Sub
 
     Public Sub CargarOpcionesVentana()
-        Dim bcl As clsIdiomas = AppGlobals.Languages
-        Call bcl.CargarOpcionesVentana(Me, Capas.enCapa.Presentacion, Me.Nombre, False, True, Nothing, True, Nothing)
+        Dim idiomas As clsIdiomas = AppGlobals.Languages
+        Call idiomas.CargarOpcionesVentana(Me, Capas.enCapa.Presentacion, Me.Nombre, False, True, Nothing, True, Nothing)
 
         Me.ConfigurarControles(AddressOf Boton_Click)
     End Sub

@@ -746,12 +746,12 @@ Public Class frm_vnEntrega
         If ClienteControl.IndiceCliente = 0 Then Exit Sub
 
         Using tabla As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943684303) & ClienteControl.IndiceCliente, True)
-            Dim e As DataRow
+            Dim fila As DataRow
 
-            e = tabla.Rows(0)
-            InfoLabel.Text = LicenseManager.DecodeCipherText(CStr(e(StringTable.GetString(-943717029))))
+            fila = tabla.Rows(0)
+            InfoLabel.Text = LicenseManager.DecodeCipherText(CStr(fila(StringTable.GetString(-943717029))))
             InfoLabel.Show()
-            e = Nothing
+            fila = Nothing
         End Using
     End Sub
 
