@@ -31,7 +31,7 @@ Public NotInheritable Class GridPrinter
 	Public PrintCancelled As Boolean = False
 
 	Public Sub New(ByVal dg As DataGridView, ByVal Titulo As String, ByVal idEmpresa As Long, ByVal ConVistaPrevia As Boolean, ByVal columnas_NOimpr() As String, ByVal columnas_ocult() As String, Optional ByVal forzar_apaisado As Boolean = False)
-		' The wait cursor stays until Dispose4 restores it.
+		' The wait cursor stays until ReleaseResources restores it.
 		FormActivo = AppGlobals.MainForm.VentanaActiva()
 		If FormActivo IsNot Nothing Then
 			FormActivo.Cursor = Cursors.WaitCursor
@@ -50,7 +50,7 @@ Public NotInheritable Class GridPrinter
 		pd.PrintController = New Printing.StandardPrintController
 		'configuración de impresora
 		If Not ConfigurarImpresora() Then
-			' Returns before any column settings are changed, so Dispose4 has nothing to reset on
+			' Returns before any column settings are changed, so ReleaseResources has nothing to reset on
 			' the grid. PrintOrPreview then does nothing.
 			PrintCancelled = True
 			Return
@@ -86,7 +86,7 @@ Public NotInheritable Class GridPrinter
 		'Pasar el formato standard a ajustable 
 		For Each t As DataGridViewColumn In objetivo.Columns
 			' Columns may grow to fit their contents but never shrink below their current width.
-			' Dispose4 resets both settings.
+			' ReleaseResources resets both settings.
 			t.MinimumWidth = t.Width
 			t.AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
 		Next
@@ -322,7 +322,7 @@ Public NotInheritable Class GridPrinter
 	''' Restores the cursor and the column sizing changed in the constructor, and unhooks the print
 	''' handlers. Calls after the first do nothing.
 	''' </summary>
-	Protected Sub Dispose4(ByVal disposing As Boolean)
+	Protected Sub ReleaseResources(ByVal disposing As Boolean)
 		If Not disposed Then
 			If FormActivo IsNot Nothing Then
 				FormActivo.Cursor = Cursors.Default
@@ -352,7 +352,7 @@ Public NotInheritable Class GridPrinter
 	End Sub
 
 	Public Sub Dispose() Implements IDisposable.Dispose
-		Dispose4(True)
+		ReleaseResources(True)
 		GC.SuppressFinalize(Me)
 	End Sub
 

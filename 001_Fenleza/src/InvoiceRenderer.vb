@@ -208,7 +208,7 @@ Partial Public NotInheritable Class InvoiceRenderer
     ''' <summary>
     ''' This runs its cleanup once. Handlers are removed before the document is disposed.
     ''' </summary>
-    Protected Sub Dispose7(ByVal disposing As Boolean)
+    Protected Sub ReleaseResources(ByVal disposing As Boolean)
         If Me._disposed = False Then
             If Not Me._ownerForm Is Nothing Then Me._ownerForm.Cursor = Cursors.Default
 
@@ -225,7 +225,7 @@ Partial Public NotInheritable Class InvoiceRenderer
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Me.Dispose7(True)
+        Me.ReleaseResources(True)
         GC.SuppressFinalize(Me)
 
     End Sub
