@@ -644,9 +644,9 @@ Partial Public NotInheritable Class InvoiceRenderer
     End Structure
 
     Private NotInheritable Class ObjectRange
-        Public _startOffset As Long
+        Public _objectId As Long
         Public _objectType As dcTipoObjeto
-        Public _endOffset As Long
+        Public _referenceId As Long
     End Class
 
 #End Region

@@ -25,7 +25,7 @@ Partial Public NotInheritable Class InvoiceRenderer
         Dim localTaxes As clsComplementoImpLocal = Nothing
         Using currency As New ocxMostrarMoneda
             currency.Iniciar(Me._connection, My.Application.Info, Me._contextId, 4, False, True)
-            Using document As DataTable = Me._connection.Consultar(StringDecoder.GetString(-943511139) & CStr(item._startOffset), True)
+            Using document As DataTable = Me._connection.Consultar(StringDecoder.GetString(-943511139) & CStr(item._objectId), True)
                 If document.Rows.Count > 0 Then
                     With document.Rows(0)
                         currency.IndiceMoneda(CDec(.Item(StringDecoder.GetString(-943717442)))) = CLng(.Item(StringDecoder.GetString(-943703060)))
@@ -34,7 +34,7 @@ Partial Public NotInheritable Class InvoiceRenderer
                     ReadDocumentValues(document.Rows(0), company.DecimalImportesVenta, documentDate, exchangeRate, subtotalText, discountText, totalText, fiscalComplement, retention, localTaxes)
                 End If
             End Using
-            Return DrawDocumentPage(body, canvas, 0, item._objectType, 0, item._startOffset, String.Empty, String.Empty, String.Empty, subtotalText, True, item._objectType, company, String.Empty, False, exchangeRate, discountText, totalText, item._endOffset, currency, 0, 0, Nothing, Nothing, Nothing, Nothing, String.Empty, documentDate, False, localTaxes, fiscalComplement, String.Empty, retention)
+            Return DrawDocumentPage(body, canvas, 0, item._objectType, 0, item._objectId, String.Empty, String.Empty, String.Empty, subtotalText, True, item._objectType, company, String.Empty, False, exchangeRate, discountText, totalText, item._referenceId, currency, 0, 0, Nothing, Nothing, Nothing, Nothing, String.Empty, documentDate, False, localTaxes, fiscalComplement, String.Empty, retention)
         End Using
     End Function
 

@@ -181,21 +181,21 @@ Partial Public NotInheritable Class InvoiceRenderer
     Public Sub AddItem(ByVal objectId As Int64, ByVal objectType As DrataLor.Estructuras.dcTipoObjeto, ByVal workflowLine As DrataLor.clsLineaFlujoTrabajo)
         ' Each call queues one range for the object.
         Dim objgr As New InvoiceRenderer.ObjectRange
-        objgr._startOffset = objectId
+        objgr._objectId = objectId
         objgr._objectType = objectType
         Me._printItems.Add(objgr, Nothing, Nothing, Nothing)
 
         If Not workflowLine Is Nothing Then
             ' For a delivery act in a detached or transfer workflow whose step value is above
-            ' zero, the same object is queued again with _endOffset taken from the step row.
+            ' zero, the same object is queued again with _referenceId taken from the step row.
             If (workflowLine.TipoDocumentoModelo = DrataLor.Estructuras.dcTipoObjeto.clActaEntregaRecepcion) And (workflowLine.FlujoTrabajo = DrataLor.Estructuras.flFlujoTrabajo.clDesvinculado Or workflowLine.FlujoTrabajo = DrataLor.Estructuras.flFlujoTrabajo.clTransferencia) Then
                 Using dtPaso As DataTable = AppGlobals.Connection.Consultar(My.Resources.sap3325 & workflowLine.IndicePasoFlujoTrabajo, True)
                     With dtPaso.Rows(0)
                         If CLng(.Item(My.Resources.c3137)) > 0 Then
                             objgr = New InvoiceRenderer.ObjectRange
-                            objgr._startOffset = objectId
+                            objgr._objectId = objectId
                             objgr._objectType = objectType
-                            objgr._endOffset = .Item(My.Resources.c3137)
+                            objgr._referenceId = .Item(My.Resources.c3137)
                             Me._printItems.Add(objgr, Nothing, Nothing, Nothing)
                         End If
                     End With
