@@ -229,10 +229,10 @@ Partial Public Class frm_vnPresupuesto
                                     ' allow it.
                                     AppGlobals.Functions.BotonVisible(Me.GetToolbar(), StringTable.GetString(-943684645), False, True)
                                     AppGlobals.Functions.BotonVisible(Me.GetToolbar(), StringTable.GetString(-943661133), False, True)
-                                    Me._branchId = CLng(.Item(StringTable.GetString(-943699129)))
+                                    Me._workOrderIndex = CLng(.Item(StringTable.GetString(-943699129)))
                                     Me._originWorkOrderIndex = CLng(.Item(StringTable.GetString(-943536550)))
                                     Me._relatedDocumentId = CLng(.Item(StringTable.GetString(-943636990)))
-                                    Me._costCenterId = CLng(.Item(StringTable.GetString(-943636718)))
+                                    Me._serviceRepresentativeIndex = CLng(.Item(StringTable.GetString(-943636718)))
                                     Me._subType = CType(.Item(StringTable.GetString(-943714562)), DrataLor.Estructuras.dcSubTipoObjeto)
                                     Me.GetSummaryView().Show()
                                     Me.GetSummaryView().SetValue(CDate(.Item(StringTable.GetString(-943717819))), DrataLor.Estructuras.tvTipoCampo.FechaHora, CStr(.Item(StringTable.GetString(-943686608))))

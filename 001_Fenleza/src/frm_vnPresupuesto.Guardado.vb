@@ -410,10 +410,10 @@ Partial Public Class frm_vnPresupuesto
                         wRow(StringDecoder.GetString(-943694072)) = IndiceFolio
                         wRow(StringDecoder.GetString(-943694078)) = LicenseManager.CurrentUser.ID
                         wRow(StringDecoder.GetString(-943686608)) = LicenseManager.CurrentUser.Nombre
-                        wRow(StringDecoder.GetString(-943699129)) = _branchId
+                        wRow(StringDecoder.GetString(-943699129)) = _workOrderIndex
                         wRow(StringDecoder.GetString(-943536550)) = _originWorkOrderIndex
                         wRow(StringDecoder.GetString(-943636990)) = _agencyId
-                        wRow(StringDecoder.GetString(-943636718)) = _costCenterId
+                        wRow(StringDecoder.GetString(-943636718)) = _serviceRepresentativeIndex
                         wRow(StringDecoder.GetString(-943714562)) = _documentSubType
                         ' Each tax needs a column named from the prefix plus Impuesto.Base. A
                         ' missing column throws here and in the loop below.

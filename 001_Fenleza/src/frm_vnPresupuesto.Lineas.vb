@@ -52,7 +52,7 @@ EncontroLlave:
 
         Dim flFicha As New ProductLinesControl
         With flFicha
-            .LoadWindow(Empresa, _datosEmpresa, GetCurrencyDisplayControl(), OcultarBoton, _contractConditionIndex, _fifthCount, _objectType)
+            .LoadWindow(Empresa, _datosEmpresa, GetCurrencyDisplayControl(), OcultarBoton, _contractConditionIndex, _serialServiceIndex, _objectType)
             .GetNotesBox().Text = tlNotas
             .GetDescriptionBox().Text = tlDescripcion
             .GetShowCustomerCheck().Checked = ilNuevaPadre = 1
@@ -333,13 +333,13 @@ EncontroLlave:
     End Sub
 
     Public Sub PropiedadesServicio(ByVal mIndiceCondicionContrato As Long, ByVal mIndiceOrdenTrabajo As Long, ByVal mIndiceConclusionServicio As Long, ByVal mIndiceServicioNumeroSerie As Long, ByVal mIndiceRepresentanteServicio As Long, ByVal mIndiceOrdenTrabajoOrigen As Long)
-        ' _contractConditionIndex and _fifthCount are passed to every new line's LoadWindow, so
+        ' _contractConditionIndex and _serialServiceIndex are passed to every new line's LoadWindow, so
         ' these values must be set before lines are added.
         _contractConditionIndex = mIndiceCondicionContrato
-        _branchId = mIndiceOrdenTrabajo
+        _workOrderIndex = mIndiceOrdenTrabajo
         _serviceConclusionIndex = mIndiceConclusionServicio
-        _fifthCount = mIndiceServicioNumeroSerie
-        _costCenterId = mIndiceRepresentanteServicio
+        _serialServiceIndex = mIndiceServicioNumeroSerie
+        _serviceRepresentativeIndex = mIndiceRepresentanteServicio
         _originWorkOrderIndex = mIndiceOrdenTrabajoOrigen
     End Sub
 

@@ -40,11 +40,11 @@ Partial Public Class frm_vnPresupuesto
     Private _documentStatus As dcEstadoDocumento
     Private OcultarBoton As Boolean = False
     Private _contractConditionIndex As Long
-    Private _branchId As Long
+    Private _workOrderIndex As Long
     Private _originWorkOrderIndex As Long
     Private _linkedIndex As Long
-    Private _fifthCount As Long
-    Private _costCenterId As Long
+    Private _serialServiceIndex As Long
+    Private _serviceRepresentativeIndex As Long
     Private _objectSubType As dcSubTipoObjeto = 0
     Private _creatorId As Long
 #End Region
