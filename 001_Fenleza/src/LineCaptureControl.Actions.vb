@@ -240,8 +240,8 @@ Partial Public NotInheritable Class LineCaptureControl
     End Sub
 
     Private Sub OnAutoTrigger(sender As System.Object, e As System.EventArgs) Handles RadioButton01.CheckedChanged, SecondaryRadio.CheckedChanged, TertiaryRadio.CheckedChanged, RadioButton02.CheckedChanged, RadioButton03.CheckedChanged, RadioButton04.CheckedChanged, CheckBox02.CheckedChanged
-        ' Runs only when AutoPrint is on and the control is not busy.
-        If AutoPrint = False Then Exit Sub
+        ' Runs only when IsLoaded is on and the control is not busy.
+        If IsLoaded = False Then Exit Sub
         If _isBusy Then Exit Sub
         ApplyEventLayout()
         RaiseEvent RecordChanged(Me, GetTextBox03().Text)

@@ -108,7 +108,7 @@ Partial Public NotInheritable Class LineCaptureControl
     End Property
 
     Public Sub DetachEvents()
-        _activeLayout = Nothing
+        _parentDashboard = Nothing
 
         ' This unhooks the same enter, leave and text-changed handlers from the control's fields.
         Call AppGlobals.Functions.DesenlazarEventosVentana(Me, AddressOf SelectTextOnEnter, AddressOf ValidateOnLeave, AddressOf OnFieldTextChanged, Nothing)
@@ -198,8 +198,8 @@ Partial Public NotInheritable Class LineCaptureControl
         Dim txtField As System.Windows.Forms.TextBox = DirectCast(sender, System.Windows.Forms.TextBox)
         ' _isFormatting is True while FormatoTexto runs, so any TextChanged raised during
         ' formatting returns here. Changes made while busy, on read-only boxes, on untagged boxes
-        ' or with AutoPrint off do not mark the control dirty.
-        If _isFormatting Or txtField.ReadOnly Or _isBusy Or Not AutoPrint Or txtField.Tag Is Nothing Then Exit Sub
+        ' or with IsLoaded off do not mark the control dirty.
+        If _isFormatting Or txtField.ReadOnly Or _isBusy Or Not IsLoaded Or txtField.Tag Is Nothing Then Exit Sub
 
         Dim celCampoIndividual As DrataLor.Estructuras.celCampo
         ' The handler is copied to a local first, so the value that was checked for Nothing is the

@@ -170,7 +170,7 @@ Partial Public NotInheritable Class LineCaptureControl
 
         ' The layout's edit mode is applied after all lines exist, so it reaches every loaded
         ' line.
-        SetEditMode(_activeLayout.Editable)
+        SetEditMode(_parentDashboard.Editable)
         capPartidas.Dibujar = True
     End Sub
 

@@ -64,7 +64,7 @@ Partial Public NotInheritable Class LineCaptureControl
 
             Case "Serie"
                 'SI ES UNA SERIE, MOSTRAR LAS EXISTENCIAS DE ESE PRODUCTO
-                For Each v_LineaSeleccionada In _activeLayout.capSeries.Lineas
+                For Each v_LineaSeleccionada In _parentDashboard.capSeries.Lineas
                     ' Series lines with ID 0 are left out. A negative ID is passed to the picker
                     ' as 0.
                     If Not v_LineaSeleccionada.ID = 0 Then
@@ -83,10 +83,10 @@ Partial Public NotInheritable Class LineCaptureControl
                     If Captura.Valor("Serie", Linea) Is Nothing Then Cancel = True : Exit Sub
 
                     'Mostrar las series disponibles de ese producto que coincidan con el numero seleccionado
-                    For Each v_LineaSeleccionada In _activeLayout.capSeries.Lineas
+                    For Each v_LineaSeleccionada In _parentDashboard.capSeries.Lineas
                         'SI EL NUMERO CORRESPONDE AL PRODUCTO
                         If Not v_LineaSeleccionada.Valor("Serie") Is Nothing AndAlso CStr(v_LineaSeleccionada.Valor("Serie")) = CStr(Captura.Valor("Serie", Linea)) Then
-                            For Each v_CeldaSeleccionada In _activeLayout.capSeries.Columnas
+                            For Each v_CeldaSeleccionada In _parentDashboard.capSeries.Columnas
                                 'SI HAY INFORMACION PARA CARGAR LA SERIE EN EXISTENCIAS
                                 If v_CeldaSeleccionada.ID > 0 And v_LineaSeleccionada.Adicional(v_CeldaSeleccionada.Nombre) = 1 Then
                                     v_Seleccionados.Add(New celValores(v_CeldaSeleccionada.ID, v_CeldaSeleccionada.Mensaje, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))

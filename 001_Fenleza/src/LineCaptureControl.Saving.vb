@@ -362,7 +362,7 @@ Partial Public NotInheritable Class LineCaptureControl
                 ' matching value text in the active layout. The first match wins. With no match,
                 ' the column keeps its previous value.
                 If captureLine.Adicional(StringDecoder.GetString(-943692287)) = 0 Then
-                    For Each seriesLine In _activeLayout.capSeries.Lineas
+                    For Each seriesLine In _parentDashboard.capSeries.Lineas
                         If CStr(seriesLine.Valor(StringDecoder.GetString(-943692287))) = CStr(captureLine.Valor(StringDecoder.GetString(-943692287))) Then
                             lineRow(StringDecoder.GetString(-943656604)) = seriesLine.ID
                             Exit For

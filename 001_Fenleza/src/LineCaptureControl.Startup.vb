@@ -26,18 +26,18 @@ Partial Public NotInheritable Class LineCaptureControl
     Public Event Closed As ClosedHandler
 
     ''' <summary>
-    ''' Stores the user, point of sale and parent dashboard, then builds the panel only if AutoPrint
+    ''' Stores the user, point of sale and parent dashboard, then builds the panel only if IsLoaded
     ''' is still False.
     ''' </summary>
     Public Sub LoadCompany(ByVal IdUsuario As Long, ByVal IdPuntoVenta As Long, ByVal Padre As CaptureDashboard)
         _isBusy = True
         _ownerId = IdUsuario
-        _activeLayout = Padre
+        _parentDashboard = Padre
         _branchCode = IdPuntoVenta
-        ' AutoPrint acts as a run-once guard. It is set True below, so later calls only refresh
+        ' IsLoaded acts as a run-once guard. It is set True below, so later calls only refresh
         ' the stored ids and parent. A caller that sets it True before the first call skips all of
         ' the setup.
-        If Not AutoPrint Then
+        If Not IsLoaded Then
             Me.DoubleBuffered = True
             ' Layout stays suspended while the language options load and the fields clear, so the
             ' panel lays out once at ResumeLayout.
@@ -48,7 +48,7 @@ Partial Public NotInheritable Class LineCaptureControl
             AppGlobals.Functions.LimpiarVentana(Me)
             Me.ResumeLayout()
             _isBusy = False
-            AutoPrint = True
+            IsLoaded = True
             ' The enter, leave and text-changed handlers are handed over only after LimpiarVentana
             ' has run, so clearing the fields cannot reach them.
             AppGlobals.Functions.EnlazarEventosVentana(Me, New System.EventHandler(AddressOf SelectTextOnEnter), New System.EventHandler(AddressOf ValidateOnLeave), New System.EventHandler(AddressOf OnFieldTextChanged), Nothing)

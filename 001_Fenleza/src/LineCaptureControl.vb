@@ -29,7 +29,7 @@ Partial Public NotInheritable Class LineCaptureControl
     Private _isInsertMode As Boolean = False
     Private _companyData As celEmpresa
     Private _branchCode As Long
-    Private _activeLayout As CaptureDashboard
+    Private _parentDashboard As CaptureDashboard
     Private _pendingTotal As Long = 0
 
     ''' <summary>
@@ -37,7 +37,7 @@ Partial Public NotInheritable Class LineCaptureControl
     ''' without going through this control.
     ''' </summary>
     Friend TotalValue As Long
-    Public AutoPrint As Boolean = False
+    Public IsLoaded As Boolean = False
     ''' <summary>
     ''' Starts as String.Empty rather than Nothing, so callers can use string methods on it without
     ''' a null check.
