@@ -9,7 +9,7 @@ Partial Public NotInheritable Class InvoiceRenderer
     ''' the page filled up and the caller must call again for the next page. The call resumes from
     ''' instance state, not from its arguments. _headerPending, _footerPending and _bodyPending mark
     ''' which sections are still owed. _blockOffset marks where the items or paid documents restart.
-    ''' _columnIndex and _rowIndex hold character offsets into a row's note text and lot text.
+    ''' _noteTextOffset and _lotTextOffset hold character offsets into a row's note text and lot text.
     ''' </summary>
     Private Function DrawDocumentPage(ByVal layout As celFormatoImpresion, ByVal canvas As Graphics, ByVal subType As dcSubTipoObjeto, ByVal objectType As dcTipoObjeto, ByVal typeCode As Long, ByVal documentId As Long, ByVal titleText As String, ByVal checkConcept As String, ByVal emptyDescription As String, ByVal subtotalText As String, ByVal includeAll As Boolean, ByVal sourceType As dcTipoObjeto, ByVal company As celEmpresa, ByVal defaultInfo As String, ByVal pricesIncludeTax As Boolean, ByVal exchangeRate As Decimal, ByVal discountText As String, ByVal totalText As String, ByVal referenceId As Long, ByVal currency As ocxMostrarMoneda, ByVal folioMode As Byte, ByVal folioType As dcTipoFolio, ByVal imageData1() As Byte, ByVal imageData2() As Byte, ByVal imageData3() As Byte, ByVal imageData4() As Byte, ByVal checkPrefix As String, ByVal documentDate As Date, ByVal detailByOwner As Boolean, ByVal localTaxes As clsComplementoImpLocal, ByVal fiscalComplement As clsComplementoFiscal, ByVal taxBase As String, ByVal retention As clsComplementoRetencionIVA6) As Byte
         Dim posY As Integer
@@ -387,12 +387,12 @@ Partial Public NotInheritable Class InvoiceRenderer
                                 If CByte(row(StringDecoder.GetString(-943704795))) = 1 Or CByte(row(StringDecoder.GetString(-943704769))) = 1 Or CByte(row(StringDecoder.GetString(-943715924))) = 1 Then lots = _connection.CargarSerieLotePedimento(CLng(row(StringDecoder.GetString(-943717056))))
                                 cellHeight = 100
                                 ' A row's main cells are drawn only when no continuation is
-                                ' pending (_columnIndex = 0). When _columnIndex is nonzero, the
+                                ' pending (_noteTextOffset = 0). When _noteTextOffset is nonzero, the
                                 ' cells are skipped and only the note text continues. When
-                                ' _rowIndex is nonzero while _columnIndex is 0, the whole block is
+                                ' _lotTextOffset is nonzero while _noteTextOffset is 0, the whole block is
                                 ' skipped and only the lot text continues.
-                                If _columnIndex <> 0 Or _rowIndex = 0 Then
-                                    If _columnIndex = 0 Then
+                                If _noteTextOffset <> 0 Or _lotTextOffset = 0 Then
+                                    If _noteTextOffset = 0 Then
                                         ' A description may take up to 300 units. If it does not
                                         ' fit, the page ends with result 2 and the whole row is
                                         ' drawn again on the next page.
@@ -648,9 +648,9 @@ Partial Public NotInheritable Class InvoiceRenderer
 
                                     ' If a cell overflowed while the row has note text, the note
                                     ' restarts from the start on the next page. Because
-                                    ' _columnIndex is nonzero there, the row's main cells are
+                                    ' _noteTextOffset is nonzero there, the row's main cells are
                                     ' skipped on that page.
-                                    If overflow AndAlso extraText.Length > 0 Then _columnIndex = 1
+                                    If overflow AndAlso extraText.Length > 0 Then _noteTextOffset = 1
 
                                     ' An overflow skips the note, lot and extra-column text for
                                     ' this row, but still reaches the row-end checks that return
@@ -658,20 +658,20 @@ Partial Public NotInheritable Class InvoiceRenderer
                                     If overflow Then GoTo SkipLine
 
                                     If extraText.Length > 0 Then
-                                        If _columnIndex <> 0 Then nextY = nextY + 2
+                                        If _noteTextOffset <> 0 Then nextY = nextY + 2
                                         ' Offset protocol for note text: 0 means nothing pending.
                                         ' 1 means start the note from character 0 on the next
                                         ' page; 1 is used because 0 already means nothing pending.
                                         ' Any larger value is the number of characters already
                                         ' printed. An offset of exactly 1 is therefore read as 0.
-                                        textStart = _columnIndex
+                                        textStart = _noteTextOffset
                                         If textStart = 1 Then textStart = 0
                                         ' Space left above the page bottom, keeping a 6-unit
                                         ' margin. If it is negative, the page ends before anything
                                         ' is measured.
                                         cellHeight = layout.Y + layout.Alto - nextY - 6
                                         If cellHeight < 0 Then
-                                            If textStart = 0 Then _columnIndex = 1
+                                            If textStart = 0 Then _noteTextOffset = 1
                                             result = 2
                                             GoTo Res
                                         End If
@@ -689,38 +689,38 @@ Partial Public NotInheritable Class InvoiceRenderer
                                         End Select
                                         If wideNote = 1 Then
                                             ' This MeasureString overload writes the number of
-                                            ' characters that fit into _columnIndex. The LineLimit
+                                            ' characters that fit into _noteTextOffset. The LineLimit
                                             ' flag makes it count only whole lines inside the box.
                                             ' The line count goes to a discarded temporary.
                                             Using measureFont As Font = CreateCellFont(layout, False, False, 0), measureFormat As New StringFormat(StringFormatFlags.LineLimit)
-                                                canvas.MeasureString(extraText.Substring(textStart), measureFont, New SizeF(layout.Ancho - priceWidth, cellHeight), measureFormat, _columnIndex, 0)
+                                                canvas.MeasureString(extraText.Substring(textStart), measureFont, New SizeF(layout.Ancho - priceWidth, cellHeight), measureFormat, _noteTextOffset, 0)
                                             End Using
-                                            If _columnIndex > 0 Then DrawTextCell(layout, extraText.Substring(textStart, _columnIndex), 0, False, layout.X + 100, nextY, layout.Ancho - priceWidth, cellHeight, canvas, True, False, True, 0, True)
+                                            If _noteTextOffset > 0 Then DrawTextCell(layout, extraText.Substring(textStart, _noteTextOffset), 0, False, layout.X + 100, nextY, layout.Ancho - priceWidth, cellHeight, canvas, True, False, True, 0, True)
                                         Else
                                             Using measureFont As Font = CreateCellFont(layout, False, False, 0), measureFormat As New StringFormat(StringFormatFlags.LineLimit)
-                                                canvas.MeasureString(extraText.Substring(textStart), measureFont, New SizeF(descriptionWidth - 1, cellHeight), measureFormat, _columnIndex, 0)
+                                                canvas.MeasureString(extraText.Substring(textStart), measureFont, New SizeF(descriptionWidth - 1, cellHeight), measureFormat, _noteTextOffset, 0)
                                             End Using
-                                            If _columnIndex > 0 Then DrawTextCell(layout, extraText.Substring(textStart, _columnIndex), 0, False, descriptionX + 1, nextY, descriptionWidth - 1, cellHeight, canvas, True, False, True, 0, True)
+                                            If _noteTextOffset > 0 Then DrawTextCell(layout, extraText.Substring(textStart, _noteTextOffset), 0, False, descriptionX + 1, nextY, descriptionWidth - 1, cellHeight, canvas, True, False, True, 0, True)
                                         End If
                                         ' Nothing fit in the remaining space: flag the note to
                                         ' restart from the beginning and end the page.
-                                        If _columnIndex = 0 Then
-                                            _columnIndex = 1
+                                        If _noteTextOffset = 0 Then
+                                            _noteTextOffset = 1
                                             result = 2
                                             GoTo Res
                                         End If
                                         ' Turns the count that fit into an absolute offset.
                                         ' Example: a 500-character note starting at 0 fits 320, so
-                                        ' _columnIndex becomes 320 and the page ends. On the next
+                                        ' _noteTextOffset becomes 320 and the page ends. On the next
                                         ' page 180 fit, the offset reaches 500, and the note is
                                         ' complete.
-                                        _columnIndex = _columnIndex + textStart
-                                        If _columnIndex < extraText.Length Then
+                                        _noteTextOffset = _noteTextOffset + textStart
+                                        If _noteTextOffset < extraText.Length Then
                                             result = 2
                                             GoTo Res
                                         End If
                                         nextY = nextY + (cellHeight + 2)
-                                        _columnIndex = 0
+                                        _noteTextOffset = 0
                                     End If
                                 End If
 
@@ -753,40 +753,40 @@ Partial Public NotInheritable Class InvoiceRenderer
                                     End If
                                     If extraText.Length > 0 Then
                                         ' Lot text follows the same offset protocol as the note
-                                        ' text, with _rowIndex as the offset. The margin here is 4
+                                        ' text, with _lotTextOffset as the offset. The margin here is 4
                                         ' units and the width excludes the price and amount
                                         ' columns.
-                                        lotStart = _rowIndex
+                                        lotStart = _lotTextOffset
                                         If lotStart = 1 Then lotStart = 0
                                         cellHeight = layout.Y + layout.Alto - nextY - 4
                                         If cellHeight < 0 Then
-                                            If lotStart = 0 Then _rowIndex = 1
+                                            If lotStart = 0 Then _lotTextOffset = 1
                                             result = 2
                                             GoTo Res
                                         End If
-                                        ' charactersFitted goes into _rowIndex. Only whole lines
+                                        ' charactersFitted goes into _lotTextOffset. Only whole lines
                                         ' that fit in the remaining height are counted.
                                         Using measureFont As Font = CreateCellFont(layout, False, False, 0), measureFormat As New StringFormat(StringFormatFlags.LineLimit)
-                                            canvas.MeasureString(extraText.Substring(lotStart), measureFont, New SizeF(layout.Ancho - priceWidth - amountWidth, cellHeight), measureFormat, _rowIndex, 0)
+                                            canvas.MeasureString(extraText.Substring(lotStart), measureFont, New SizeF(layout.Ancho - priceWidth - amountWidth, cellHeight), measureFormat, _lotTextOffset, 0)
                                         End Using
-                                        If _rowIndex > 0 Then DrawTextCell(layout, extraText.Substring(lotStart, _rowIndex), 0, False, layout.X + 100, nextY, layout.Ancho - priceWidth - amountWidth, cellHeight, canvas, True, False, True, 0, True)
+                                        If _lotTextOffset > 0 Then DrawTextCell(layout, extraText.Substring(lotStart, _lotTextOffset), 0, False, layout.X + 100, nextY, layout.Ancho - priceWidth - amountWidth, cellHeight, canvas, True, False, True, 0, True)
                                         ' No lot text fit at all: flag the lot text to restart
                                         ' from character 0 on the next page.
-                                        If _rowIndex = 0 Then
-                                            _rowIndex = 1
+                                        If _lotTextOffset = 0 Then
+                                            _lotTextOffset = 1
                                             result = 2
                                             GoTo Res
                                         End If
                                         ' Example: 900 characters of lot text starting at 0, with
-                                        ' 600 fitting, leaves _rowIndex at 600. The next page
+                                        ' 600 fitting, leaves _lotTextOffset at 600. The next page
                                         ' continues from character 600.
-                                        _rowIndex = _rowIndex + lotStart
-                                        If _rowIndex < extraText.Length Then
+                                        _lotTextOffset = _lotTextOffset + lotStart
+                                        If _lotTextOffset < extraText.Length Then
                                             result = 2
                                             GoTo Res
                                         End If
                                         nextY = nextY + (cellHeight + 2)
-                                        _rowIndex = 0
+                                        _lotTextOffset = 0
                                     End If
                                 End If
                                 ' The extra column shows the row's owner code and name. When those
@@ -825,7 +825,7 @@ SkipLine:
                                 ' _blockOffset only advances after a row is completely drawn. A
                                 ' row that overflowed, or whose note or lot text was cut, is
                                 ' therefore returned again by the next page's query and resumed
-                                ' through _columnIndex or _rowIndex.
+                                ' through _noteTextOffset or _lotTextOffset.
                                 _blockOffset = CLng(row(StringDecoder.GetString(-943717056)))
                             End If
                             ' Any cell that failed to fit ends the page, even after the row's

@@ -29,8 +29,8 @@ Partial Public NotInheritable Class InvoiceRenderer
     Private _footerFormat As DrataLor.Estructuras.celFormatoImpresion = Nothing
     Private _connection As DrataLor.clsConexion
     Private _pageOverflowed As Boolean = False
-    Private _columnIndex As Int32 = 0
-    Private _rowIndex As Int32 = 0
+    Private _noteTextOffset As Int32 = 0
+    Private _lotTextOffset As Int32 = 0
     Private _pendingStatus As Byte = 0
     Private _pendingFlags As Byte = 0
     Private _headerImageBytes() As Byte = New Byte() {}
@@ -148,8 +148,8 @@ Partial Public NotInheritable Class InvoiceRenderer
         Me._blockOffset = 0
         Me._blockRemainder = 0
         Me._pageNumber = 0
-        Me._columnIndex = 0
-        Me._rowIndex = 0
+        Me._noteTextOffset = 0
+        Me._lotTextOffset = 0
         Me._currentY = 0
         Me._headerPending = True
         Me._footerPending = True
@@ -306,8 +306,8 @@ Partial Public NotInheritable Class InvoiceRenderer
                     'La impresión ha terminado
 
                     'reinicio de variables
-                    Me._rowIndex = 0
-                    Me._columnIndex = 0
+                    Me._lotTextOffset = 0
+                    Me._noteTextOffset = 0
                     Me._blockOffset = 0
                     Me._pageNumber = 0
                     Me._currentY = 0
@@ -532,8 +532,8 @@ Partial Public NotInheritable Class InvoiceRenderer
             'La impresión ha terminado
 
             'reinicio de variables
-            Me._rowIndex = 0
-            Me._columnIndex = 0
+            Me._lotTextOffset = 0
+            Me._noteTextOffset = 0
             Me._blockOffset = 0
             Me._pageNumber = 0
             Me._blockRemainder = 0
