@@ -96,7 +96,7 @@ Partial Public NotInheritable Class WorkflowControl
             tempStartLogFecha As Long,
             tempEndLogFecha As Long,
             tempTiempo As Long,
-            tempTiempoAlerta As Long,
+            tempUserId As Long,
             tempClient() As String,
             tempProviders() As String,
             tempServerTime As DateTime
@@ -133,13 +133,12 @@ Partial Public NotInheritable Class WorkflowControl
                             ' the separator. Val stops at the first non-digit, so the trailing
                             ' separator does not change the ID. An entry without the separator
                             ' makes InStr return 0 and Substring throw.
-                            tempTiempoAlerta = CLng(Val(tempClient(f).Substring(1, InStr(tempClient(f), StringDecoder.GetString(-943491936), CompareMethod.Binary) - 1)))
+                            tempUserId = CLng(Val(tempClient(f).Substring(1, InStr(tempClient(f), StringDecoder.GetString(-943491936), CompareMethod.Binary) - 1)))
                             ' The part after the separator is minutes, turned into seconds here: a
                             ' value of 30 gives 1800.
                             tempTiempo = CLng(Val(tempClient(f).Substring(InStr(tempClient(f), StringDecoder.GetString(-943491936), CompareMethod.Binary)))) * 60
-                            ' tempTiempoAlerta holds the parsed user ID, not a time; only the
-                            ' current user's entry is checked.
-                            If tempTiempoAlerta = LicenseManager.CurrentUser.ID Then
+                            ' Only the current user's entry is checked.
+                            If tempUserId = LicenseManager.CurrentUser.ID Then
                                 ' The business-hours time since the row's date is compared against
                                 ' tempTiempo, so both must be in the same unit. Equal values raise
                                 ' no alert.
@@ -155,9 +154,9 @@ Partial Public NotInheritable Class WorkflowControl
                     tempProviders = Split(CStr(tempDR(StringDecoder.GetString(-943714849))), StringDecoder.GetString(-943715399), -1, CompareMethod.Binary)
                     If tempProviders.Length > 0 Then
                         For j = 0 To tempProviders.Length - 1
-                            tempTiempoAlerta = CLng(Val(tempProviders(j).Substring(1, InStr(tempProviders(j), StringDecoder.GetString(-943491936), CompareMethod.Binary) - 1)))
+                            tempUserId = CLng(Val(tempProviders(j).Substring(1, InStr(tempProviders(j), StringDecoder.GetString(-943491936), CompareMethod.Binary) - 1)))
                             tempTiempo = CLng(Val(tempProviders(j).Substring(InStr(tempProviders(j), StringDecoder.GetString(-943491936), CompareMethod.Binary)))) * 60
-                            If tempTiempoAlerta = LicenseManager.CurrentUser.ID Then
+                            If tempUserId = LicenseManager.CurrentUser.ID Then
                                 tempEndLogFecha = AppGlobals.Functions.CalcularHorarioHabil(CType(tempCalSettings(CStr(tempDR(StringDecoder.GetString(-943717296)))), Collection), CDate(tempDR(StringDecoder.GetString(-943715327))), tempServerTime)
                                 If tempEndLogFecha > tempTiempo Then NotifyProductivityAlert(conn, CLng(tempDR(StringDecoder.GetString(-943717056))), dcTipoObjeto.Usuario, CLng(tempDR(StringDecoder.GetString(-943717558))), tempEndLogFecha, tempTiempo)
                             End If
