@@ -439,16 +439,16 @@ Partial Public NotInheritable Class WorkflowControl
     Private Sub OnJobDoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles _refreshWorker.DoWork
         ' Each run creates a new BackgroundJob, and OnJobCompleted disposes it. The result is set
         ' only when the job is not already Completed.
-        _activeFilter = New BackgroundJob(Me)
-        If Not _activeFilter.Completed Then
-            e.Result = _activeFilter.ProcessRotations
+        _backgroundJob = New BackgroundJob(Me)
+        If Not _backgroundJob.Completed Then
+            e.Result = _backgroundJob.ProcessRotations
         End If
     End Sub
 
     'Termina el hilo para actualizar pendientes
     Private Sub OnJobCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles _refreshWorker.RunWorkerCompleted
-        _activeFilter.Dispose()
-        _activeFilter = Nothing
+        _backgroundJob.Dispose()
+        _backgroundJob = Nothing
     End Sub
 #End Region
 

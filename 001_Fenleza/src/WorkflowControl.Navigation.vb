@@ -287,8 +287,8 @@ Partial Public NotInheritable Class WorkflowControl
                         Application.DoEvents()
                         Thread.Sleep(AppGlobals.PollIntervalMs)
                     Loop While GetPrintWorker().IsBusy
-                    Me._layoutState = New PrintJob(olFlujo, CStr(dtImpresora.Rows(0)(StringDecoder.GetString(-943717029))), olFlujo.CopiasImpresora(LicenseManager.CurrentUser.ID))
-                    GetPrintWorker().RunWorkerAsync(_layoutState)
+                    Me._printJob = New PrintJob(olFlujo, CStr(dtImpresora.Rows(0)(StringDecoder.GetString(-943717029))), olFlujo.CopiasImpresora(LicenseManager.CurrentUser.ID))
+                    GetPrintWorker().RunWorkerAsync(_printJob)
                     _isLoaded = False
                     ' DoEvents keeps the UI and the worker's completion events running. Nothing
                     ' else leaves this loop, so _isLoaded must be set True elsewhere.
@@ -298,8 +298,8 @@ Partial Public NotInheritable Class WorkflowControl
                     Loop
                     ' The job is disposed only after the wait, so the worker never sees a disposed
                     ' job.
-                    _layoutState.Dispose()
-                    _layoutState = Nothing
+                    _printJob.Dispose()
+                    _printJob = Nothing
                 End If
             End Using
         End If

@@ -55,9 +55,9 @@ Partial Public NotInheritable Class WorkflowControl
     Dim _workerTicks As Integer = 1200
 
     Dim _alertLevel As Byte
-    Dim _layoutState As PrintJob
+    Dim _printJob As PrintJob
     Dim _isLoaded As Boolean = False
-    Dim _activeFilter As BackgroundJob
+    Dim _backgroundJob As BackgroundJob
     Dim _sweepCounter As Integer
     Dim _sweepTicks As Integer = 60
     Dim _reloadCounter As Integer
