@@ -30,7 +30,7 @@ Partial Public Class PrincipalPRIROLIX
                 AccountVerified = False
                 GuidePanel.Hide()
                 CloseMailForm()
-                CloseBackupForm()
+                CloseMailSync()
             End If
         End Using
 

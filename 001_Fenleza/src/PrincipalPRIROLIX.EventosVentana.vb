@@ -93,9 +93,9 @@ Partial Public Class PrincipalPRIROLIX
 
         ' Exit is blocked only while a mail session exists, is unfinished and has a current
         ' message id above zero; the user is told and the mail processing call runs instead.
-        If Not BackupForm Is Nothing Then
-            If Not BackupForm._finished Then
-                If BackupForm._currentMessageId > 0 Then
+        If Not MailSync Is Nothing Then
+            If Not MailSync._finished Then
+                If MailSync._currentMessageId > 0 Then
                     MsgBox(StringDecoder.GetString(-943710825), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
 
                     e.Cancel = True

@@ -286,7 +286,7 @@ Partial Public Class PrincipalPRIROLIX
                     .FocusGrid()
                 End With
                 ' The last RecordGridControl shown is kept here. BorrarTodo clears it.
-                MenuPanel2 = DirectCast(xyObjeto, RecordGridControl)
+                RecordGridPanel = DirectCast(xyObjeto, RecordGridControl)
             Else
                 With DirectCast(xyObjeto, ObjectListControl4)
                     .inicializar(False, idUsuario, bmModulo, 0, dcTipoObjeto.Ninguno)
@@ -330,7 +330,7 @@ Partial Public Class PrincipalPRIROLIX
     ''' first steps.
     ''' </summary>
     Public Sub BorrarTodo()
-        MenuPanel2 = Nothing
+        RecordGridPanel = Nothing
         AnimationTimer.Stop()
         If DeliveryTracker IsNot Nothing Then
             DeliveryTracker.Dispose()
@@ -387,7 +387,7 @@ Partial Public Class PrincipalPRIROLIX
                 ctlRegistro.RemoveItemSelectedListener(AddressOf RunObjectAction)
             Next
             AppGlobals.Functions.DescargarObjetos(PnBandeja)
-            CloseBackupForm()
+            CloseMailSync()
             BannerPanel.SuspendLayout()
             ' Removes the ShowFolderAt listener that LoadAgenda added to each report list panel.
             For Each ctlUsuario As Control In BannerPanel.Controls
@@ -412,12 +412,12 @@ Partial Public Class PrincipalPRIROLIX
     ''' Disposes the session and clears the reference only when _finished is False. A finished
     ''' session is left as it is.
     ''' </summary>
-    Private Sub CloseBackupForm()
-        If BackupForm IsNot Nothing Then
-            If BackupForm._finished = False Then
-                BackupForm.Dispose()
+    Private Sub CloseMailSync()
+        If MailSync IsNot Nothing Then
+            If MailSync._finished = False Then
+                MailSync.Dispose()
 
-                BackupForm = Nothing
+                MailSync = Nothing
 
             End If
 

@@ -410,20 +410,20 @@ Partial Public Class PrincipalPRIROLIX
 
         If Not Me.AccountVerified Then Exit Sub
 
-        If Me.BackupForm IsNot Nothing AndAlso Me.BackupForm._finished Then
-            Me.BackupForm = Nothing
+        If Me.MailSync IsNot Nothing AndAlso Me.MailSync._finished Then
+            Me.MailSync = Nothing
         End If
 
-        If Forzar AndAlso Me.BackupForm IsNot Nothing Then
-            Me.BackupForm.Dispose()
-            Me.BackupForm = Nothing
+        If Forzar AndAlso Me.MailSync IsNot Nothing Then
+            Me.MailSync.Dispose()
+            Me.MailSync = Nothing
         End If
 
 
-        If Forzar OrElse Me.BackupForm Is Nothing OrElse Me.BackupForm._finished OrElse Me.BackupForm._startDate.AddMinutes(5) < Date.Now OrElse Me.BackupForm._hasErrors Then
-            If Me.BackupForm IsNot Nothing Then Me.BackupForm.Dispose()
-            Me.BackupForm = New MailSyncSession(Date.Now)
-            Me.BackupForm.Start(Me._mailForm, Todo, Me._isFirstRun)
+        If Forzar OrElse Me.MailSync Is Nothing OrElse Me.MailSync._finished OrElse Me.MailSync._startDate.AddMinutes(5) < Date.Now OrElse Me.MailSync._hasErrors Then
+            If Me.MailSync IsNot Nothing Then Me.MailSync.Dispose()
+            Me.MailSync = New MailSyncSession(Date.Now)
+            Me.MailSync.Start(Me._mailForm, Todo, Me._isFirstRun)
             Me._isFirstRun = False
         End If
 

@@ -50,12 +50,12 @@ Partial Public Class PrincipalPRIROLIX
     ''' Instancia de la ventana de Correo a Inventarios
     ''' </summary>
     Friend _mailForm As frmCorreo
-    Friend BackupForm As MailSyncSession
+    Friend MailSync As MailSyncSession
     ''' <summary>
     ''' Instancia de la ventana de Eliminación de usuarios y tiendas
     ''' </summary>
     Friend DataDeletionWindow As frmEliminacionDatos
-    Friend MenuPanel2 As RecordGridControl
+    Friend RecordGridPanel As RecordGridControl
     Friend DeliveryTracker As MailQueueMonitor
 #End Region
 #Region "VARIABLES PRIVADAS"
