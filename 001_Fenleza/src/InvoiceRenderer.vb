@@ -29,8 +29,8 @@ Partial Public NotInheritable Class InvoiceRenderer
     Private _footerFormat As DrataLor.Estructuras.celFormatoImpresion = Nothing
     Private _connection As DrataLor.clsConexion
     Private _pageOverflowed As Boolean = False
-    Private _columnIndex As Int32 = 0
-    Private _rowIndex As Int32 = 0
+    Private _noteTextOffset As Int32 = 0
+    Private _lotTextOffset As Int32 = 0
     Private _pendingStatus As Byte = 0
     Private _pendingFlags As Byte = 0
     Private _headerImageBytes() As Byte = New Byte() {}
@@ -148,8 +148,8 @@ Partial Public NotInheritable Class InvoiceRenderer
         Me._blockOffset = 0
         Me._blockRemainder = 0
         Me._pageNumber = 0
-        Me._columnIndex = 0
-        Me._rowIndex = 0
+        Me._noteTextOffset = 0
+        Me._lotTextOffset = 0
         Me._currentY = 0
         Me._headerPending = True
         Me._footerPending = True
@@ -181,21 +181,21 @@ Partial Public NotInheritable Class InvoiceRenderer
     Public Sub AddItem(ByVal objectId As Int64, ByVal objectType As DrataLor.Estructuras.dcTipoObjeto, ByVal workflowLine As DrataLor.clsLineaFlujoTrabajo)
         ' Each call queues one range for the object.
         Dim objgr As New InvoiceRenderer.ObjectRange
-        objgr._startOffset = objectId
+        objgr._objectId = objectId
         objgr._objectType = objectType
         Me._printItems.Add(objgr, Nothing, Nothing, Nothing)
 
         If Not workflowLine Is Nothing Then
             ' For a delivery act in a detached or transfer workflow whose step value is above
-            ' zero, the same object is queued again with _endOffset taken from the step row.
+            ' zero, the same object is queued again with _referenceId taken from the step row.
             If (workflowLine.TipoDocumentoModelo = DrataLor.Estructuras.dcTipoObjeto.clActaEntregaRecepcion) And (workflowLine.FlujoTrabajo = DrataLor.Estructuras.flFlujoTrabajo.clDesvinculado Or workflowLine.FlujoTrabajo = DrataLor.Estructuras.flFlujoTrabajo.clTransferencia) Then
                 Using dtPaso As DataTable = AppGlobals.Connection.Consultar(My.Resources.sap3325 & workflowLine.IndicePasoFlujoTrabajo, True)
                     With dtPaso.Rows(0)
                         If CLng(.Item(My.Resources.c3137)) > 0 Then
                             objgr = New InvoiceRenderer.ObjectRange
-                            objgr._startOffset = objectId
+                            objgr._objectId = objectId
                             objgr._objectType = objectType
-                            objgr._endOffset = .Item(My.Resources.c3137)
+                            objgr._referenceId = .Item(My.Resources.c3137)
                             Me._printItems.Add(objgr, Nothing, Nothing, Nothing)
                         End If
                     End With
@@ -208,7 +208,7 @@ Partial Public NotInheritable Class InvoiceRenderer
     ''' <summary>
     ''' This runs its cleanup once. Handlers are removed before the document is disposed.
     ''' </summary>
-    Protected Sub Dispose7(ByVal disposing As Boolean)
+    Protected Sub ReleaseResources(ByVal disposing As Boolean)
         If Me._disposed = False Then
             If Not Me._ownerForm Is Nothing Then Me._ownerForm.Cursor = Cursors.Default
 
@@ -225,7 +225,7 @@ Partial Public NotInheritable Class InvoiceRenderer
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Me.Dispose7(True)
+        Me.ReleaseResources(True)
         GC.SuppressFinalize(Me)
 
     End Sub
@@ -295,19 +295,19 @@ Partial Public NotInheritable Class InvoiceRenderer
                 grphs.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
                 grphs.SmoothingMode = Drawing.Drawing2D.SmoothingMode.HighQuality
 
-                Dim Mtmp As Byte = Me.DrawPage(grphs, objgr)
+                Dim pageResult As Byte = Me.DrawPage(grphs, objgr)
                 grphs.Dispose()
 
                 'Si hubo inconveniente al construir el pdf, salir de la impresión
-                If Mtmp = 100 Then
+                If pageResult = 100 Then
                     Me._cancelled = True
                     Return Nothing
-                ElseIf Mtmp = 1 Then
+                ElseIf pageResult = 1 Then
                     'La impresión ha terminado
 
                     'reinicio de variables
-                    Me._rowIndex = 0
-                    Me._columnIndex = 0
+                    Me._lotTextOffset = 0
+                    Me._noteTextOffset = 0
                     Me._blockOffset = 0
                     Me._pageNumber = 0
                     Me._currentY = 0
@@ -322,7 +322,7 @@ Partial Public NotInheritable Class InvoiceRenderer
                     Me._pageOverflowed = False
 
                     Exit While
-                ElseIf Mtmp = 2 Then
+                ElseIf pageResult = 2 Then
                     'aumenta el número de página
 
 
@@ -511,7 +511,7 @@ Partial Public NotInheritable Class InvoiceRenderer
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.ClearTypeGridFit
         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
 
-        Dim Mtmp As Byte = Me.DrawPage(e.Graphics, objTmp)
+        Dim pageResult As Byte = Me.DrawPage(e.Graphics, objTmp)
 
         ' _cancelled is checked before the result code, so a cancel wins over any result.
         If Me._cancelled = True Then
@@ -521,19 +521,19 @@ Partial Public NotInheritable Class InvoiceRenderer
 
 
         ' Code 0 ends the job.
-        If Mtmp = 0 Then
+        If pageResult = 0 Then
             e.Cancel = True
             Return
-        ElseIf Mtmp = 100 Then
+        ElseIf pageResult = 100 Then
             e.Cancel = True
             Me._cancelled = True
             Return
-        ElseIf Mtmp = 1 Then
+        ElseIf pageResult = 1 Then
             'La impresión ha terminado
 
             'reinicio de variables
-            Me._rowIndex = 0
-            Me._columnIndex = 0
+            Me._lotTextOffset = 0
+            Me._noteTextOffset = 0
             Me._blockOffset = 0
             Me._pageNumber = 0
             Me._blockRemainder = 0
@@ -556,7 +556,7 @@ Partial Public NotInheritable Class InvoiceRenderer
 
         ' Code 2 means the page is full. The separator is drawn and another page is requested for
         ' the same item.
-        If Mtmp = 2 Then
+        If pageResult = 2 Then
             If Not Me._separatorFormat Is Nothing Then
                 ' The line goes 1 unit below _currentY when content ran past the separator box,
                 ' otherwise at the box bottom. With Y = 100 and Alto = 20 it is drawn at 120
