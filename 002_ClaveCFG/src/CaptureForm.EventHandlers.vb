@@ -12,7 +12,7 @@ Partial Friend NotInheritable Class CaptureForm
         Call FormManager.RegenerateSchedule(Me.ObjectType, _endTicks, Me.FindForm)
 
         'Unicamente para campos de la clasificacion 601, que son campos de objetos del Sistema
-        If Me.ObjectType = 601 Then
+        If Me.ObjectType = dcTipoObjeto.TicketAtencion Then
             Call FormManager.ScheduleWorkflowSteps(_lastTicks, Me.FindForm)
         End If
     End Sub
@@ -301,7 +301,7 @@ Partial Friend NotInheritable Class CaptureForm
         Dim Actualizar As Byte
 
         'Si es subficha
-        If Me.ObjectType = 210 Then
+        If Me.ObjectType = dcTipoObjeto.OrdenEmbarque Then
             'Se actualiza cada vez que se entra al proyecto
         Else
             Exit Sub

@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class CaptureForm
             FormManager.Connection.GuardarCamposVentana(Me, _fieldCells, Valores, StringResolver.Decode(-2072546406), False)
 
             'Actualiza la cuenta.
-            If ObjectType = 201 And (_currentFlow = flFlujoTrabajo.Compras Or _currentFlow = flFlujoTrabajo.Inventarios) Then
+            If ObjectType = dcTipoObjeto.Cotizacion And (_currentFlow = flFlujoTrabajo.Compras Or _currentFlow = flFlujoTrabajo.Inventarios) Then
                 dr(StringResolver.Decode(-2072603820)) = CLng(GetAccountBox().Tag)
             End If
 

@@ -370,9 +370,9 @@ Module FormManager
                 Dim faxText As String = String.Empty
                 Dim lineType As dcTipoObjeto = CType(CInt(line.Item(StringResolver.Decode(-2072623971))), dcTipoObjeto)
                 ' For these line types a per-line flag chooses the list: 0 picks the alternative
-                ' lists and any other value the primary ones. Line type 210 does the same with a
+                ' lists and any other value the primary ones. Line type OrdenEmbarque does the same with a
                 ' different flag column. Every other type always gets the primary lists.
-                If lineType = 601 OrElse lineType = 602 Then
+                If lineType = dcTipoObjeto.TicketAtencion OrElse lineType = dcTipoObjeto.OrdenTrabajo Then
                     If CByte(line.Item(StringResolver.Decode(-2072596624))) = 0 Then
                         phoneText = altPhones
                         faxText = altFaxes
@@ -380,7 +380,7 @@ Module FormManager
                         phoneText = phones
                         faxText = faxes
                     End If
-                ElseIf lineType = 210 Then
+                ElseIf lineType = dcTipoObjeto.OrdenEmbarque Then
                     If CByte(line.Item(StringResolver.Decode(-2072596642))) = 0 Then
                         phoneText = altPhones
                         faxText = altFaxes
@@ -402,9 +402,9 @@ Module FormManager
             Functions.TerminarProgreso()
         End Using
 
-        ' The step rescheduling is skipped when objectType is 30 or 2. Only the phone and fax
+        ' The step rescheduling is skipped when objectType is LaborVenta or Cliente. Only the phone and fax
         ' update above runs for those types.
-        If objectType <> 30 AndAlso objectType <> 2 Then
+        If objectType <> dcTipoObjeto.LaborVenta AndAlso objectType <> dcTipoObjeto.Cliente Then
             Using steps As DataTable = Connection.Consultar( _
               StringResolver.Decode(-2072596486) & CStr(CInt(objectType)) & _
               StringResolver.Decode(-2072596907) & CStr(2) & _
@@ -439,10 +439,10 @@ Module FormManager
                             Next
                         End Using
                         ' Server time is used so that every client dates steps the same way. For
-                        ' type 208 it is replaced by the date part of a queried value, and that
+                        ' DocumentoCargoCliente it is replaced by the date part of a queried value, and that
                         ' query must return at least one row.
                         Dim stepDate As DateTime = Connection.HoraServidor()
-                        If objectType = 208 Then
+                        If objectType = dcTipoObjeto.DocumentoCargoCliente Then
                             Using dateTable As DataTable = Connection.Consultar(StringResolver.Decode(-2072598026) & CStr(CLng(stepRow.Item(StringResolver.Decode(-2072598172)))), True)
                                 stepDate = CDate(dateTable.Rows(0).Item(StringResolver.Decode(-2072598065))).Date
                             End Using

@@ -62,39 +62,39 @@ Public NotInheritable Class ObjectTypeForm3
                     Case DrataLor.Estructuras.dcTipoObjeto.Agrupador
                     Case DrataLor.Estructuras.dcTipoObjeto.Tabla
                     Case DrataLor.Estructuras.dcTipoObjeto.Pagina
-                    Case 201
-                    Case 202
+                    Case DrataLor.Estructuras.dcTipoObjeto.Cotizacion
+                    Case DrataLor.Estructuras.dcTipoObjeto.Pedido
                     Case DrataLor.Estructuras.dcTipoObjeto.RegionTablero
-                    Case 205
-                    Case 206
-                    Case 208
-                    Case 209
-                    Case 210
-                    Case 211
-                    Case 212
-                    Case 214
-                    Case 217
-                    Case 218
-                    Case 219
-                    Case 220
-                    Case 301
+                    Case DrataLor.Estructuras.dcTipoObjeto.DevolucionCliente
+                    Case DrataLor.Estructuras.dcTipoObjeto.NotaCreditoCliente
+                    Case DrataLor.Estructuras.dcTipoObjeto.DocumentoCargoCliente
+                    Case DrataLor.Estructuras.dcTipoObjeto.DocumentoAbonoCliente
+                    Case DrataLor.Estructuras.dcTipoObjeto.OrdenEmbarque
+                    Case DrataLor.Estructuras.dcTipoObjeto.PresupuestoDocumento
+                    Case DrataLor.Estructuras.dcTipoObjeto.Contrato
+                    Case DrataLor.Estructuras.dcTipoObjeto.Entrega
+                    Case DrataLor.Estructuras.dcTipoObjeto.ConclusionVentas
+                    Case DrataLor.Estructuras.dcTipoObjeto.ComprobanteFiscalPago
+                    Case DrataLor.Estructuras.dcTipoObjeto.DevolucionProductoIncluido
+                    Case DrataLor.Estructuras.dcTipoObjeto.AnticipoCliente
+                    Case DrataLor.Estructuras.dcTipoObjeto.OrdenCompra
                     Case DrataLor.Estructuras.dcTipoObjeto.Archivador
-                    Case 304
-                    Case 305
-                    Case 306
-                    Case 307
-                    Case 401
-                    Case 402
-                    Case 403
-                    Case 601
-                    Case 602
-                    Case 604
-                    Case 603
+                    Case DrataLor.Estructuras.dcTipoObjeto.DevolucionProveedor
+                    Case DrataLor.Estructuras.dcTipoObjeto.NotaCreditoProveedor
+                    Case DrataLor.Estructuras.dcTipoObjeto.DocumentoCargoProveedor
+                    Case DrataLor.Estructuras.dcTipoObjeto.DocumentoAbonoProveedor
+                    Case DrataLor.Estructuras.dcTipoObjeto.Entrada
+                    Case DrataLor.Estructuras.dcTipoObjeto.Salida
+                    Case DrataLor.Estructuras.dcTipoObjeto.TraspasoAlmacen
+                    Case DrataLor.Estructuras.dcTipoObjeto.TicketAtencion
+                    Case DrataLor.Estructuras.dcTipoObjeto.OrdenTrabajo
+                    Case DrataLor.Estructuras.dcTipoObjeto.ConclusionTicketAtencion
+                    Case DrataLor.Estructuras.dcTipoObjeto.ConclusionOrdenTrabajo
                     Case DrataLor.Estructuras.dcTipoObjeto.Registro
-                    Case 216
-                    Case 310
-                    Case 215
-                    Case 309
+                    Case DrataLor.Estructuras.dcTipoObjeto.PerdidaCambiariaCliente
+                    Case DrataLor.Estructuras.dcTipoObjeto.PerdidaCambiariaProveedor
+                    Case DrataLor.Estructuras.dcTipoObjeto.UtilidadCambiariaCliente
+                    Case DrataLor.Estructuras.dcTipoObjeto.UtilidadCambiariaProveedor
                     Case Else
                         resultado = 0
                 End Select

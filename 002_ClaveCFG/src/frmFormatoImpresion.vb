@@ -76,8 +76,8 @@ Public Class frmFormatoImpresion
         Call ComboTipoObjeto.Items.Add(New Estructuras.celValores(mTipoObjeto, FormManager.Variables.MostrarTipoObjeto(mTipoObjeto), String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))
     End Sub
     Private Sub CargarListaFolios(ByVal mTipoFolio As Estructuras.dcTipoFolio)
-        If mTipoFolio = 4 Then
-            ' Folio type 4 shows its own caption followed by the caption of system entry 6.
+        If mTipoFolio = Estructuras.dcTipoFolio.DigitalCFDi32 Then
+            ' Folio type DigitalCFDi32 shows its own caption followed by the caption of system entry 6.
             Call ComboTipoFolio.Items.Add(New Estructuras.celValores(mTipoFolio, FormManager.Variables.MostrarSistema("625", mTipoFolio) & " " & FormManager.Variables.MostrarSistema("625", 6), String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))
         Else
             Call ComboTipoFolio.Items.Add(New Estructuras.celValores(mTipoFolio, FormManager.Variables.MostrarSistema("625", mTipoFolio), String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))
@@ -272,26 +272,26 @@ Public Class frmFormatoImpresion
         TipoObjeto = CType(CType(ComboTipoObjeto.SelectedItem, Estructuras.celValores).Indice, Estructuras.dcTipoObjeto)
         TipoFolio = CType(CType(ComboTipoFolio.SelectedItem, Estructuras.celValores).Indice, Estructuras.dcTipoFolio)
         Select Case TipoObjeto
-            Case 22
+            Case Estructuras.dcTipoObjeto.ModuloDocumento
                 PanelGeneral.Show()
                 PanelDetalle.Hide()
                 PanelOpciones.Show()
                 Call PanelOpciones.BringToFront()
-            Case 24
+            Case Estructuras.dcTipoObjeto.ModuloTicket
                 PanelGeneral.Hide()
                 PanelDetalle.Hide()
                 PanelOpciones.Hide()
                 ComboTipoFolio.SelectedIndex = 0
-            Case 98
+            Case Estructuras.dcTipoObjeto.ModuloEtiquetado
                 PanelDetalle.Show()
                 PanelGeneral.Hide()
                 PanelOpciones.Hide()
                 ComboTipoFolio.SelectedIndex = 0
         End Select
-        ' Option 1 is only shown for folio type 3. Any other type unchecks it, so a hidden box
+        ' Option 1 is only shown for folio type ImpresoCBB. Any other type unchecks it, so a hidden box
         ' always passes 0 to CargarFormato.
         Select Case TipoFolio
-            Case 3
+            Case Estructuras.dcTipoFolio.ImpresoCBB
                 CheckOpcion1.Visible = True
             Case Else
                 CheckOpcion1.Checked = False

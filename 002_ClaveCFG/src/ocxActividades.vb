@@ -224,22 +224,22 @@ Public Class ocxActividades
                                 Else
                                     ' A null owner becomes 0, so the row stays in the group of its
                                     ' own type.
-                                    TipoObjeto = 0
+                                    TipoObjeto = dcTipoObjeto.Ninguno
                                 End If
                                 Select Case TipoObjeto
-                                    Case 602
+                                    Case dcTipoObjeto.OrdenTrabajo
                                         mGrupo = 30
-                                    Case 601
+                                    Case dcTipoObjeto.TicketAtencion
                                         mGrupo = 31
                                 End Select
                             Case 13
                                 If Not mRow.IsNull("TipoObjetoPropietario") Then
                                     TipoObjeto = mRow("TipoObjetoPropietario")
                                 Else
-                                    TipoObjeto = 0
+                                    TipoObjeto = dcTipoObjeto.Ninguno
                                 End If
                                 Select Case TipoObjeto
-                                    Case 601
+                                    Case dcTipoObjeto.TicketAtencion
                                         mGrupo = 32
                                 End Select
                         End Select
@@ -329,8 +329,8 @@ Public Class ocxActividades
             mRow.Item("AdmMaquina") = 1
             mRow.Item("AdmTrabajo") = 1
             mRow.Item("Restriccion") = 1
-            ' Type 17 gets style sheet 2. Every other type gets style sheet 1.
-            If e = 17 Then
+            ' VentaConclusionNegativa gets style sheet 2. Every other type gets style sheet 1.
+            If e = Estructuras.acTipoActividad.VentaConclusionNegativa Then
                 mRow.Item("HojaEstilos") = 2
             Else
                 mRow.Item("HojaEstilos") = 1
