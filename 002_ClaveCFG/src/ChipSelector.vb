@@ -569,14 +569,11 @@ Public NotInheritable Class ChipSelector
         If Not Me._isReady Then Return False
 
         Dim lBoton As ChipItem
-        Dim bRetorno As Boolean
         For Each lBoton In Me.Items
 
             If lBoton.Name = sElem Then
 
-                bRetorno = lBoton.Flagged
-
-                Return bRetorno
+                Return lBoton.Flagged
 
             End If
 
@@ -605,14 +602,11 @@ Public NotInheritable Class ChipSelector
         If Not Me._isReady Then Return False
 
         Dim lBoton As ChipItem
-        Dim bRet As Boolean
         For Each lBoton In Me.Items
 
             If lBoton.Id = lLin Then
 
-                bRet = lBoton.Flagged
-
-                Return bRet
+                Return lBoton.Flagged
 
             End If
         Next
@@ -642,14 +636,11 @@ Public NotInheritable Class ChipSelector
         If Not Me._isReady Then Return False
 
         Dim lBoton As ChipItem
-        Dim bRetorno As Boolean
         For Each lBoton In Me.Items
 
             If lBoton.Name = sElem Then
 
-                bRetorno = lBoton.Locked
-
-                Return bRetorno
+                Return lBoton.Locked
 
             End If
 
@@ -678,14 +669,11 @@ Public NotInheritable Class ChipSelector
         If Not Me._isReady Then Return False
 
         Dim lBoton As ChipItem
-        Dim bRet As Boolean
         For Each lBoton In Me.Items
 
             If lBoton.Id = lLin Then
 
-                bRet = lBoton.Locked
-
-                Return bRet
+                Return lBoton.Locked
 
             End If
         Next
@@ -715,14 +703,11 @@ Public NotInheritable Class ChipSelector
         If Not Me._isReady Then Return False
 
         Dim lBoton As ChipItem
-        Dim bRetorno As Boolean
         For Each lBoton In Me.Items
 
             If lBoton.Name = sElem Then
 
-                bRetorno = lBoton.Enabled
-
-                Return bRetorno
+                Return lBoton.Enabled
 
             End If
 
@@ -751,14 +736,11 @@ Public NotInheritable Class ChipSelector
         If Not Me._isReady Then Return False
 
         Dim lBoton As ChipItem
-        Dim bRet As Boolean
         For Each lBoton In Me.Items
 
             If lBoton.Id = lLin Then
 
-                bRet = lBoton.Enabled
-
-                Return bRet
+                Return lBoton.Enabled
 
             End If
         Next
@@ -808,9 +790,7 @@ Public NotInheritable Class ChipSelector
 
         For Each lP In Me.Items
             If lP.IsSelected Then
-                GetSelectedName = lP.Name
-
-                Return GetSelectedName
+                Return lP.Name
 
             End If
 
@@ -828,9 +808,7 @@ Public NotInheritable Class ChipSelector
 
         For Each lP In Me.Items
             If lP.IsSelected Then
-                GetSelectedNumber = lP.Id
-
-                Return GetSelectedNumber
+                Return lP.Id
 
             End If
 
