@@ -304,7 +304,7 @@ Public Class frmClasificacion
                         End If
 
                         ' Tabla is always written as 1.
-                        R.Item("Tabla") = CInt(1)
+                        R.Item("Tabla") = 1
 
                         ' Empresa, TipoObjeto, Registro and Tabla are set before the window
                         ' fields are copied. CuentaContableC, Color and IndiceBase are set
@@ -313,14 +313,14 @@ Public Class frmClasificacion
 
                         If TipoObjeto = dcTipoObjeto.dTFormasPago Or TipoObjeto = dcTipoObjeto.dTClasificacionArticulos Then
                             ' Payment methods and article classifications always store 0 here.
-                            R.Item("CuentaContableC") = CInt(0)
+                            R.Item("CuentaContableC") = 0
                         ElseIf Registro = 2 And (TipoObjeto = dcTipoObjeto.dTVendedor Or TipoObjeto = dcTipoObjeto.dTMarca) Then
                             If Me.FooterPanel.Visible Then
                                 R.Item("Color") = Me.ColorButton.BackColor.ToArgb
                             Else
                                 ' When the footer is hidden the colour is written as 0,
                                 ' discarding any colour picked earlier.
-                                R.Item("Color") = CInt(0)
+                                R.Item("Color") = 0
                             End If
                         End If
 

@@ -351,7 +351,7 @@ Public Class frmFormaPago
             GetRecordList.SetLockedById(1, False)
             PrimaryListView.Items.Clear()
             SecondaryListView.Items.Clear()
-            CargarLista(CInt(1))
+            CargarLista(1)
         End If
         MostrarGuardar(False)
     End Sub
