@@ -959,12 +959,12 @@ Friend NotInheritable Class MainForm
     ''' control, so only one entry looks active.
     ''' </summary>
     Private Sub SeleccionarEventoDesdeSelector(ByVal ocxControl As Control)
-        Dim confondo As Control
-        For Each confondo In Me.ItemsPanel.Controls
-            If TypeOf (confondo) Is SectionListControl Then
-                CType(confondo, SectionListControl).DeselectAll()
+        Dim ocxSubMenu As Control
+        For Each ocxSubMenu In Me.ItemsPanel.Controls
+            If TypeOf (ocxSubMenu) Is SectionListControl Then
+                CType(ocxSubMenu, SectionListControl).DeselectAll()
             End If
-        Next confondo
+        Next ocxSubMenu
 
         SeleccionarMenuPrincipal()
 

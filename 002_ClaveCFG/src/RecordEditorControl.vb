@@ -178,11 +178,11 @@ Partial Public NotInheritable Class RecordEditorControl
     End Sub
 
     Private Sub CancelEdit()
-        Dim kcf As WindowOptionsControl
+        Dim page As WindowOptionsControl
 
-        For Each kcf In PagesPanel.Controls
+        For Each page In PagesPanel.Controls
             ' Reloads each page from its stored values by content id, discarding unsaved edits.
-            kcf.LoadValues(CLng(kcf.Tag))
+            page.LoadValues(CLng(page.Tag))
         Next
 
         'Se ajusta el estado de la Barra Superior
@@ -195,11 +195,11 @@ Partial Public NotInheritable Class RecordEditorControl
         If Not _isReady Then Return True
         FormManager.Connection.Ejecutar("DELETE FROM tbIndicadoresLogrosProgramacion WHERE IdMaster = " & _masterId, False)
 
-        Dim kcf As WindowOptionsControl
-        For Each kcf In PagesPanel.Controls
+        Dim page As WindowOptionsControl
+        For Each page In PagesPanel.Controls
             ' Stops at the first page that fails to save. Pages before it stay saved, edit mode
             ' stays on and the caller gets False.
-            If Not kcf.SaveValues(CLng(kcf.Tag)) Then
+            If Not page.SaveValues(CLng(page.Tag)) Then
                 Return False
             End If
         Next
@@ -212,10 +212,10 @@ Partial Public NotInheritable Class RecordEditorControl
     Public Sub AttachEditHandlers()
         If Not _isInitialized Then Exit Sub
 
-        Dim kcf As WindowOptionsControl
+        Dim page As WindowOptionsControl
 
-        For Each kcf In PagesPanel.Controls
-            kcf.RemoveSelectionChangedHandler(New WindowOptionsControl.SelectionChangedHandler(AddressOf MarkChanged))
+        For Each page In PagesPanel.Controls
+            page.RemoveSelectionChangedHandler(New WindowOptionsControl.SelectionChangedHandler(AddressOf MarkChanged))
         Next
     End Sub
 

@@ -373,7 +373,7 @@ Partial Public Class frmContacto
 
 
     'Marca la ficha Datos como modificada cuando cambia alguna de las listas
-    Private Sub HayCambios(ByVal o As Object, ByVal Sender As System.EventArgs) Handles PrimaryCombo.SelectedIndexChanged, DocTypeCombo.SelectedIndexChanged, StateCombo.SelectedIndexChanged, CurrencyCombo.SelectedIndexChanged, CityCombo.SelectedIndexChanged, PaymentCombo.SelectedIndexChanged
+    Private Sub HayCambios(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrimaryCombo.SelectedIndexChanged, DocTypeCombo.SelectedIndexChanged, StateCombo.SelectedIndexChanged, CurrencyCombo.SelectedIndexChanged, CityCombo.SelectedIndexChanged, PaymentCombo.SelectedIndexChanged
         ' This also fires for the programmatic SelectedIndex = 0 assignments made while loading.
         GetRecordList().SetFlaggedById(1, True)
     End Sub

@@ -20,28 +20,28 @@ Partial Public Class frmProveedorServicio
             Case 1
 
 
-                Dim asuperCurrent As ValidacionCampo = AppGlobals.Connection.ValidarCamposVentana(Me, Campos, StringDecoder.Decode(-2072589757), False)
+                Dim validacion As ValidacionCampo = AppGlobals.Connection.ValidarCamposVentana(Me, Campos, StringDecoder.Decode(-2072589757), False)
 
-                If Not asuperCurrent.Valido Then
+                If Not validacion.Valido Then
 
                     Dim mostrarMensaje As Byte = 0
 
 
                     ' A failure on this one field blocks only Proveedor records. For other types
                     ' it is ignored and the type-specific checks below still run.
-                    If Not (asuperCurrent.Objeto.Name = StringDecoder.Decode(-2072624876)) _
-                            Or ((asuperCurrent.Objeto.Name = StringDecoder.Decode(-2072624876)) And ServiceType = srTipoProveedorServicio.Proveedor) Then
+                    If Not (validacion.Objeto.Name = StringDecoder.Decode(-2072624876)) _
+                            Or ((validacion.Objeto.Name = StringDecoder.Decode(-2072624876)) And ServiceType = srTipoProveedorServicio.Proveedor) Then
                         mostrarMensaje = 1
                     End If
 
                     If mostrarMensaje = 1 Then
-                        GetRecordList().SelectByNumber(asuperCurrent.IndiceContenido)
-                        MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.Decode(-2072623998), asuperCurrent.MensajeError) _
+                        GetRecordList().SelectByNumber(validacion.IndiceContenido)
+                        MsgBox(AppGlobals.Variables.MostrarSistema(StringDecoder.Decode(-2072623998), validacion.MensajeError) _
                                 , MsgBoxStyle.Information _
                                 , StringDecoder.Decode(-2072613549))
                         ' Focus moves to the failing control, so the user lands on the field named
                         ' in the message.
-                        AppGlobals.Functions.DarFoco(asuperCurrent.Objeto, True)
+                        AppGlobals.Functions.DarFoco(validacion.Objeto, True)
                         Return False
 
                     End If
@@ -94,15 +94,15 @@ Partial Public Class frmProveedorServicio
 
                         ' Any line with ID 0 blocks the save, while an empty list passes. Both
                         ' captures use message 9.
-                        For Each aso As capLinea In GetCapture1().Lineas
-                            If aso.ID = 0 Then
+                        For Each linea As capLinea In GetCapture1().Lineas
+                            If linea.ID = 0 Then
                                 MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.Decode(-2072613175), 9, String.Empty), MsgBoxStyle.Information, StringDecoder.Decode(-2072613549))
                                 Return False
                             End If
                         Next
 
-                        For Each aso As capLinea In GetCapture2().Lineas
-                            If aso.ID = 0 Then
+                        For Each linea As capLinea In GetCapture2().Lineas
+                            If linea.ID = 0 Then
                                 MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringDecoder.Decode(-2072613175), 9, String.Empty), MsgBoxStyle.Information, StringDecoder.Decode(-2072613549))
                                 Return False
                             End If

@@ -18,7 +18,7 @@ Public Class frmUsuariosConectados
     End Property
 
 
-    Private Sub MeFormClosing(ByVal dwhSender As System.Object, ByVal dtrE As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub MeFormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         Abierto = False
 

@@ -113,8 +113,8 @@ Public Class ocxActividades
         ActivitiesListView.Groups("Act_" & CByte(e)).Tag = CLng(e)
     End Sub
 
-    Private Sub ToolStripItem_Click(ByVal e As Object, ByVal s As System.EventArgs)
-        Select Case CType(e, ToolStripItem).Name
+    Private Sub ToolStripItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Select Case CType(sender, ToolStripItem).Name
             Case clsIdiomas.Itemstrip_acCrearActividad
                 OpenActivityForm(True)
             Case clsIdiomas.Itemstrip_acEliminarActividad
@@ -265,10 +265,10 @@ Public Class ocxActividades
         Functions.LimpiarMemoria()
     End Sub
 
-    Private Sub TypeListView_ItemDrag(ByVal e As Object, ByVal s As System.Windows.Forms.ItemDragEventArgs) Handles TypeListView.ItemDrag
+    Private Sub TypeListView_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles TypeListView.ItemDrag
         ' Only left-button drags start a copy.
-        If s.Button = Windows.Forms.MouseButtons.Left Then
-            With CType(s.Item, ListViewItem)
+        If e.Button = Windows.Forms.MouseButtons.Left Then
+            With CType(e.Item, ListViewItem)
                 activityType = CByte(.Tag)
                 ' The drag payload is the text "*TipoActividad*" followed by the type number, so
                 ' dragging type 14 carries "*TipoActividad*14". The drop handlers depend on this
