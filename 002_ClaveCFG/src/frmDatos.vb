@@ -8,8 +8,8 @@ Public Class frmDatos
     Protected BarraPrincipal As ToolStrip
     Protected GuardarVisible As Boolean = False
     Protected TipoObjetoPropietario As DrataLor.Estructuras.dcTipoObjeto
-    Public Delegate Sub ListRefreshHandler(ByVal p0 As Long, ByVal p1 As String, ByVal p2 As String, ByVal p3 As String, ByVal p4 As Boolean, ByVal p5 As String, ByVal p6 As String, ByVal p7 As String)
-    Public Delegate Sub WindowSavedHandler(ByVal p0 As Long)
+    Public Delegate Sub ListRefreshHandler(ByVal ID As Long, ByVal Valor1 As String, ByVal Valor2 As String, ByVal Valor3 As String, ByVal Actualizar As Boolean, ByVal Grupo As String, ByVal Valor4 As String, ByVal Valor5 As String)
+    Public Delegate Sub WindowSavedHandler(ByVal Indice As Long)
     Public Event ActualizarLista As ListRefreshHandler
     Public Event VentanaGuardado As WindowSavedHandler
     ''' <summary>The names that the record windows give the panels of their tabs 1 to 5.</summary>

@@ -142,7 +142,7 @@ Public Class frmPregunta
         If Not ValidarDatos(1) Then Exit Function
         If Not GuardarDatos(1) Then Exit Function
         ' Raised after GuardarDatos has refreshed Indice, so listeners of a new question receive
-        ' its stored index, with p2 still True.
+        ' its stored index, with Nuevo still True.
         RaiseEvent PreguntaGuardado(Indice, QuestionBox.Text, Nuevo)
 
         If Nuevo Then
@@ -289,7 +289,7 @@ Public Class frmPregunta
     Public Event PreguntaGuardado As SavedHandler
 
     ''' <summary>
-    ''' p0 is the question index, p1 the question text, and p2 whether it was new.
+    ''' Indice is the question index, Texto the question text, and Nuevo whether it was new.
     ''' </summary>
-    Public Delegate Sub SavedHandler(ByVal p0 As Long, ByVal p1 As String, ByVal p2 As Boolean)
+    Public Delegate Sub SavedHandler(ByVal Indice As Long, ByVal Texto As String, ByVal Nuevo As Boolean)
 End Class
