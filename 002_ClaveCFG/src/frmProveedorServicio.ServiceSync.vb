@@ -145,15 +145,15 @@ Partial Public Class frmProveedorServicio
     End Sub
 
 
-    Private Sub ApplyStepTwo(sender As Object, e As EventArgs) Handles Button4.Click
+    Private Sub OpenSelectionPartTwo(sender As Object, e As EventArgs) Handles Button4.Click
         ' Selection dialogs open only while saving is available.
         If Me.GuardarVisible = False Then Exit Sub
 
         Me.ShowSelectionDialog(2, 0)
     End Sub
 
-    Private Sub ApplyStepThree(sender As Object, e As EventArgs) Handles Button5.Click
-        ' Same rule as step two: nothing opens unless saving is available.
+    Private Sub OpenSelectionPartThree(sender As Object, e As EventArgs) Handles Button5.Click
+        ' Same rule as part two: nothing opens unless saving is available.
         If Me.GuardarVisible = False Then Exit Sub
 
         Me.ShowSelectionDialog(3, 0)
