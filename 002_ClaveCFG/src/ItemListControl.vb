@@ -182,7 +182,7 @@ Partial Public NotInheritable Class ItemListControl
             End Using
         Next
 
-        FormManager.General.SeleccionGeneral(Nothing, CType(20, DrataLor.Estructuras.tsgTipoSeleccion), Me.llngCatalogoID, llngCatalogoID, 0, _
+        FormManager.General.SeleccionGeneral(Nothing, DrataLor.Estructuras.tsgTipoSeleccion.FlujosTrabajo, Me.llngCatalogoID, llngCatalogoID, 0, _
                                  AddressOf AccionarSeleccionados, False, 0, _
                                  StringResolver.Decode(-2072558521) & CByte(2) & _
                                  StringResolver.Decode(-2072597274) & CByte(8) & _
@@ -232,8 +232,8 @@ Partial Public NotInheritable Class ItemListControl
 
                         r.Item(StringResolver.Decode(-2072623281)) = llngCatalogoID
                         r.Item(StringResolver.Decode(-2072622661)) = celValor.Indice
-                        r.Item(StringResolver.Decode(-2072616119)) = CType(126, DrataLor.Estructuras.dcTipoObjeto)
-                        r.Item(StringResolver.Decode(-2072623971)) = CType(16, DrataLor.Estructuras.dcTipoObjeto)
+                        r.Item(StringResolver.Decode(-2072616119)) = DrataLor.Estructuras.dcTipoObjeto.ReglaFlujoTrabajo
+                        r.Item(StringResolver.Decode(-2072623971)) = DrataLor.Estructuras.dcTipoObjeto.FlujoTrabajo
                         r.Item(StringResolver.Decode(-2072623977)) = 1
                     Else
                         r = d.Rows(0)

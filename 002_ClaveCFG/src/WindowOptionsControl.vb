@@ -172,9 +172,9 @@ Public NotInheritable Class WindowOptionsControl
                     dtDatos.Rows.Add(drFila)
                     FormManager.Connection.ValoresPredeterminados(dtDatos, drFila)
                     drFila(StringResolver.Decode(-2072623281)) = lngCodigo
-                    drFila(StringResolver.Decode(-2072616119)) = CType(85, DrataLor.Estructuras.dcTipoObjeto)
-                    drFila(StringResolver.Decode(-2072623971)) = CType(4, DrataLor.Estructuras.dcTipoObjeto)
-                    drFila(StringResolver.Decode(-2072621564)) = CType(39, DrataLor.Estructuras.tsSeccion)
+                    drFila(StringResolver.Decode(-2072616119)) = DrataLor.Estructuras.dcTipoObjeto.AlmacenPartes
+                    drFila(StringResolver.Decode(-2072623971)) = DrataLor.Estructuras.dcTipoObjeto.Almacen
+                    drFila(StringResolver.Decode(-2072621564)) = DrataLor.Estructuras.tsSeccion.AlmacenProductoIncluido
                 Else
                     drFila = dtDatos.Rows(0)
                 End If
@@ -212,9 +212,9 @@ Public NotInheritable Class WindowOptionsControl
                     dtDatos.Rows.Add(drFila)
                     FormManager.Connection.ValoresPredeterminados(dtDatos, drFila)
                     drFila(StringResolver.Decode(-2072623281)) = lngCodigo
-                    drFila(StringResolver.Decode(-2072616119)) = CType(85, DrataLor.Estructuras.dcTipoObjeto)
-                    drFila(StringResolver.Decode(-2072623971)) = CType(4, DrataLor.Estructuras.dcTipoObjeto)
-                    drFila(StringResolver.Decode(-2072621564)) = CType(40, DrataLor.Estructuras.tsSeccion)
+                    drFila(StringResolver.Decode(-2072616119)) = DrataLor.Estructuras.dcTipoObjeto.AlmacenPartes
+                    drFila(StringResolver.Decode(-2072623971)) = DrataLor.Estructuras.dcTipoObjeto.Almacen
+                    drFila(StringResolver.Decode(-2072621564)) = DrataLor.Estructuras.tsSeccion.AlmacenPartes
                 Else
                     drFila = dtDatos.Rows(0)
                 End If
