@@ -113,8 +113,8 @@ Public Class ocxActividades
         ActivitiesListView.Groups("Act_" & CByte(e)).Tag = CLng(e)
     End Sub
 
-    Private Sub ToolStripItem_Click(ByVal e As Object, ByVal s As System.EventArgs)
-        Select Case CType(e, ToolStripItem).Name
+    Private Sub ToolStripItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Select Case CType(sender, ToolStripItem).Name
             Case clsIdiomas.Itemstrip_acCrearActividad
                 OpenActivityForm(True)
             Case clsIdiomas.Itemstrip_acEliminarActividad
@@ -224,22 +224,22 @@ Public Class ocxActividades
                                 Else
                                     ' A null owner becomes 0, so the row stays in the group of its
                                     ' own type.
-                                    TipoObjeto = 0
+                                    TipoObjeto = dcTipoObjeto.Ninguno
                                 End If
                                 Select Case TipoObjeto
-                                    Case 602
+                                    Case dcTipoObjeto.OrdenTrabajo
                                         mGrupo = 30
-                                    Case 601
+                                    Case dcTipoObjeto.TicketAtencion
                                         mGrupo = 31
                                 End Select
                             Case 13
                                 If Not mRow.IsNull("TipoObjetoPropietario") Then
                                     TipoObjeto = mRow("TipoObjetoPropietario")
                                 Else
-                                    TipoObjeto = 0
+                                    TipoObjeto = dcTipoObjeto.Ninguno
                                 End If
                                 Select Case TipoObjeto
-                                    Case 601
+                                    Case dcTipoObjeto.TicketAtencion
                                         mGrupo = 32
                                 End Select
                         End Select
@@ -265,10 +265,10 @@ Public Class ocxActividades
         Functions.LimpiarMemoria()
     End Sub
 
-    Private Sub TypeListView_ItemDrag(ByVal e As Object, ByVal s As System.Windows.Forms.ItemDragEventArgs) Handles TypeListView.ItemDrag
+    Private Sub TypeListView_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles TypeListView.ItemDrag
         ' Only left-button drags start a copy.
-        If s.Button = Windows.Forms.MouseButtons.Left Then
-            With CType(s.Item, ListViewItem)
+        If e.Button = Windows.Forms.MouseButtons.Left Then
+            With CType(e.Item, ListViewItem)
                 activityType = CByte(.Tag)
                 ' The drag payload is the text "*TipoActividad*" followed by the type number, so
                 ' dragging type 14 carries "*TipoActividad*14". The drop handlers depend on this
@@ -329,8 +329,8 @@ Public Class ocxActividades
             mRow.Item("AdmMaquina") = 1
             mRow.Item("AdmTrabajo") = 1
             mRow.Item("Restriccion") = 1
-            ' Type 17 gets style sheet 2. Every other type gets style sheet 1.
-            If e = 17 Then
+            ' VentaConclusionNegativa gets style sheet 2. Every other type gets style sheet 1.
+            If e = Estructuras.acTipoActividad.VentaConclusionNegativa Then
                 mRow.Item("HojaEstilos") = 2
             Else
                 mRow.Item("HojaEstilos") = 1
