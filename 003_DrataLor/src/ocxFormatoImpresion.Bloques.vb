@@ -40,7 +40,7 @@ Partial Public Class ocxFormatoImpresion
                     Case ResourceStringDecoder.GetString(1885015353)
                         Using pic As PictureBox = CType(ctl, PictureBox)
                             With pic
-                                RemoveHandler .MouseMove, AddressOf HandleMouseDown
+                                RemoveHandler .MouseMove, AddressOf HandleMouseMove
                                 RemoveHandler .MouseDown, AddressOf HandleControlClick
                                 RemoveHandler .MouseUp, AddressOf HandleMouseUp
                             End With
@@ -49,7 +49,7 @@ Partial Public Class ocxFormatoImpresion
                     Case ResourceStringDecoder.GetString(1885012694)
                         Using lbl As Label = CType(ctl, Label)
                             With lbl
-                                RemoveHandler .MouseMove, AddressOf HandleMouseDown
+                                RemoveHandler .MouseMove, AddressOf HandleMouseMove
                                 RemoveHandler .MouseDown, AddressOf HandleControlClick
                                 RemoveHandler .MouseUp, AddressOf HandleMouseUp
                             End With
@@ -61,7 +61,7 @@ Partial Public Class ocxFormatoImpresion
                         Case ResourceStringDecoder.GetString(1885016379), ResourceStringDecoder.GetString(1885016347), ResourceStringDecoder.GetString(1885023873), ResourceStringDecoder.GetString(1885023884), ResourceStringDecoder.GetString(1885023996), ResourceStringDecoder.GetString(1885023967)
                             Using lblBlock As Label = CType(ctl, Label)
                                 With lblBlock
-                                    RemoveHandler .MouseMove, AddressOf HandleMouseDown
+                                    RemoveHandler .MouseMove, AddressOf HandleMouseMove
                                     RemoveHandler .MouseDown, AddressOf HandleControlClick
                                     RemoveHandler .MouseUp, AddressOf HandleMouseUp
                                 End With
@@ -72,12 +72,12 @@ Partial Public Class ocxFormatoImpresion
                             ' is disposed, because disposing a panel also disposes its child
                             ' controls.
                             GetLabelFourteen().Parent = CType(GetPagePanel(), Control)
-                            RemoveHandler GetLabelFourteen().MouseMove, AddressOf HandleMouseDown
+                            RemoveHandler GetLabelFourteen().MouseMove, AddressOf HandleMouseMove
                             RemoveHandler GetLabelFourteen().MouseDown, AddressOf HandleControlClick
                             RemoveHandler GetLabelFourteen().MouseUp, AddressOf HandleMouseUp
                             Using pnlText As Panel = CType(ctl, Panel)
                                 With pnlText
-                                    RemoveHandler .MouseMove, AddressOf HandleMouseDown
+                                    RemoveHandler .MouseMove, AddressOf HandleMouseMove
                                     RemoveHandler .MouseDown, AddressOf HandleControlClick
                                     RemoveHandler .MouseUp, AddressOf HandleMouseUp
                                 End With
@@ -85,12 +85,12 @@ Partial Public Class ocxFormatoImpresion
                             removed = 1
                         Case ResourceStringDecoder.GetString(1885016750)
                             GetLabelThirteen().Parent = CType(GetPagePanel(), Control)
-                            RemoveHandler GetLabelThirteen().MouseMove, AddressOf HandleMouseDown
+                            RemoveHandler GetLabelThirteen().MouseMove, AddressOf HandleMouseMove
                             RemoveHandler GetLabelThirteen().MouseDown, AddressOf HandleControlClick
                             RemoveHandler GetLabelThirteen().MouseUp, AddressOf HandleMouseUp
                             Using pnlMulti As Panel = CType(ctl, Panel)
                                 With pnlMulti
-                                    RemoveHandler .MouseMove, AddressOf HandleMouseDown
+                                    RemoveHandler .MouseMove, AddressOf HandleMouseMove
                                     RemoveHandler .MouseDown, AddressOf HandleControlClick
                                     RemoveHandler .MouseUp, AddressOf HandleMouseUp
                                 End With

@@ -9,20 +9,20 @@ Partial Public Class ocxFormatoImpresion
     ''' Rebuilds the font from the stored format. A flag adds its style only when it equals 1. A
     ''' control keeps the first family only if it already uses it; otherwise it gets the second.
     ''' </summary>
-    Private Function CreateControlFont(ByVal e As Control) As Font
-        With e
+    Private Function CreateControlFont(ByVal ctlElemento As Control) As Font
+        With ctlElemento
             If .Font.Name = ResourceStringDecoder.GetString(1885024001) Then
-                Return New Font(ResourceStringDecoder.GetString(1885024001), GetFormat(e).TamañoLetra, CType(CInt(IIf(GetFormat(e).Negrita = 1, FontStyle.Bold, 0)) Or
-                                                                  CInt(IIf(GetFormat(e).Cursiva = 1, FontStyle.Italic, 0)) Or
-                                                                  CInt(IIf(GetFormat(e).Subrayado = 1, FontStyle.Underline, 0)), FontStyle), GraphicsUnit.Point, CType(0, Byte))
+                Return New Font(ResourceStringDecoder.GetString(1885024001), GetFormat(ctlElemento).TamañoLetra, CType(CInt(IIf(GetFormat(ctlElemento).Negrita = 1, FontStyle.Bold, 0)) Or
+                                                                  CInt(IIf(GetFormat(ctlElemento).Cursiva = 1, FontStyle.Italic, 0)) Or
+                                                                  CInt(IIf(GetFormat(ctlElemento).Subrayado = 1, FontStyle.Underline, 0)), FontStyle), GraphicsUnit.Point, CType(0, Byte))
             End If
-            Return New Font(ResourceStringDecoder.GetString(1884976266), GetFormat(e).TamañoLetra, CType(CInt(IIf(GetFormat(e).Negrita = 1, FontStyle.Bold, 0)) Or
-                                                              CInt(IIf(GetFormat(e).Cursiva = 1, FontStyle.Italic, 0)) Or
-                                                              CInt(IIf(GetFormat(e).Subrayado = 1, FontStyle.Underline, 0)), FontStyle), GraphicsUnit.Point, CType(0, Byte))
+            Return New Font(ResourceStringDecoder.GetString(1884976266), GetFormat(ctlElemento).TamañoLetra, CType(CInt(IIf(GetFormat(ctlElemento).Negrita = 1, FontStyle.Bold, 0)) Or
+                                                              CInt(IIf(GetFormat(ctlElemento).Cursiva = 1, FontStyle.Italic, 0)) Or
+                                                              CInt(IIf(GetFormat(ctlElemento).Subrayado = 1, FontStyle.Underline, 0)), FontStyle), GraphicsUnit.Point, CType(0, Byte))
         End With
     End Function
 
-    Private Sub OnBoldChecked(ByVal e As Object, ByVal x As System.EventArgs) Handles OptionFour.CheckedChanged
+    Private Sub OnBoldChecked(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionFour.CheckedChanged
         ' Changes made while locked or busy are ignored, so loading a format into the option boxes
         ' does not write back into the cells.
         If IsLocked Or IsBusy Then Exit Sub
@@ -39,7 +39,7 @@ Partial Public Class ocxFormatoImpresion
         SaveControlFormat(Cte)
     End Sub
 
-    Private Sub OnItalicChecked(ByVal e As Object, ByVal x As System.EventArgs) Handles OptionThree.CheckedChanged
+    Private Sub OnItalicChecked(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionThree.CheckedChanged
         If IsLocked Or IsBusy Then Exit Sub
 
         Dim Cte As Control = GetSelectedControl()
@@ -52,7 +52,7 @@ Partial Public Class ocxFormatoImpresion
         SaveControlFormat(Cte)
     End Sub
 
-    Private Sub OnUnderlineChecked(ByVal e As Object, ByVal x As System.EventArgs) Handles OptionTwo.CheckedChanged
+    Private Sub OnUnderlineChecked(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionTwo.CheckedChanged
         If IsLocked Or IsBusy Then Exit Sub
 
         Dim Cte As Control = GetSelectedControl()
@@ -65,7 +65,7 @@ Partial Public Class ocxFormatoImpresion
         SaveControlFormat(Cte)
     End Sub
 
-    Private Sub OnJustifyChecked(ByVal e As Object, ByVal x As System.EventArgs) Handles OptionOne.CheckedChanged
+    Private Sub OnJustifyChecked(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionOne.CheckedChanged
         If IsLocked Or IsBusy Then Exit Sub
 
         Dim Cte As Control = GetSelectedControl()
@@ -97,7 +97,7 @@ Partial Public Class ocxFormatoImpresion
     ''' <summary>
     ''' Clicking the empty page moves focus to the focus control and clears the selection.
     ''' </summary>
-    Private Sub ResetActiveControl(ByVal e As Object, ByVal x As System.EventArgs) Handles pnlPagina.Click
+    Private Sub ResetActiveControl(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnlPagina.Click
         Me.ActiveControl = GetFocusControl()
         SelectControl(Nothing)
     End Sub
@@ -179,7 +179,7 @@ Partial Public Class ocxFormatoImpresion
 
     End Sub
 
-    Private Sub ForceRedraw(ByVal e As Object, ByVal x As System.EventArgs) Handles CopiesSpinBox.ValueChanged, MarginSpinBox.ValueChanged
+    Private Sub ForceRedraw(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopiesSpinBox.ValueChanged, MarginSpinBox.ValueChanged
         If Me.FormatId = 0 Then Exit Sub
         If IsLocked Or IsBusy Then Exit Sub
         ' Switching the timer off and on restarts its interval, so a burst of changes ends in a
@@ -188,7 +188,7 @@ Partial Public Class ocxFormatoImpresion
         GetRefreshTimer().Enabled = True
     End Sub
 
-    Private Sub ApplyZoom(ByVal e As Object, ByVal x As System.EventArgs) Handles _refreshTimer.Tick
+    Private Sub ApplyZoom(ByVal sender As Object, ByVal e As System.EventArgs) Handles _refreshTimer.Tick
         If AppUtilities.Connection.GeneralAplicacionDetenida Then Exit Sub
         If Me.FormatId = 0 Then Exit Sub
         If IsLocked Or IsBusy Then Exit Sub

@@ -162,7 +162,7 @@ Partial Public Class ocxFormatoImpresion
                     End With
                     pnlPagina.Controls.Add(pnlCuadro)
 
-                    AddHandler pnlCuadro.MouseMove, AddressOf HandleMouseDown
+                    AddHandler pnlCuadro.MouseMove, AddressOf HandleMouseMove
                     AddHandler pnlCuadro.MouseDown, AddressOf HandleControlClick
                     AddHandler pnlCuadro.MouseUp, AddressOf HandleMouseUp
 
@@ -185,7 +185,7 @@ Partial Public Class ocxFormatoImpresion
                     End With
                     pnlPagina.Controls.Add(pnlLinea)
 
-                    AddHandler pnlLinea.MouseMove, AddressOf HandleMouseDown
+                    AddHandler pnlLinea.MouseMove, AddressOf HandleMouseMove
                     AddHandler pnlLinea.MouseDown, AddressOf HandleControlClick
                     AddHandler pnlLinea.MouseUp, AddressOf HandleMouseUp
 
@@ -208,7 +208,7 @@ Partial Public Class ocxFormatoImpresion
                     End With
                     pnlPagina.Controls.Add(pct)
 
-                    AddHandler pct.MouseMove, AddressOf HandleMouseDown
+                    AddHandler pct.MouseMove, AddressOf HandleMouseMove
                     AddHandler pct.MouseDown, AddressOf HandleControlClick
                     AddHandler pct.MouseUp, AddressOf HandleMouseUp
                     ' A new picture is saved with its default format at this point. That happens
@@ -249,7 +249,7 @@ Partial Public Class ocxFormatoImpresion
                         .Tag = 0
                     End With
                     pnlPagina.Controls.Add(lbl)
-                    AddHandler lbl.MouseMove, AddressOf HandleMouseDown
+                    AddHandler lbl.MouseMove, AddressOf HandleMouseMove
                     AddHandler lbl.MouseDown, AddressOf HandleControlClick
                     AddHandler lbl.MouseUp, AddressOf HandleMouseUp
                 ' This kind keeps the fixed Alto by Ancho size and does not change its cursor for
@@ -272,7 +272,7 @@ Partial Public Class ocxFormatoImpresion
                     End With
 
                     pnlPagina.Controls.Add(lbl)
-                    AddHandler lbl.MouseMove, AddressOf HandleMouseDown
+                    AddHandler lbl.MouseMove, AddressOf HandleMouseMove
                     AddHandler lbl.MouseDown, AddressOf HandleControlClick
                     AddHandler lbl.MouseUp, AddressOf HandleMouseUp
                 Case ResourceStringDecoder.GetString(1885012694)
@@ -293,7 +293,7 @@ Partial Public Class ocxFormatoImpresion
                     End With
 
                     pnlPagina.Controls.Add(lbl)
-                    AddHandler lbl.MouseMove, AddressOf HandleMouseDown
+                    AddHandler lbl.MouseMove, AddressOf HandleMouseMove
                     AddHandler lbl.MouseDown, AddressOf HandleControlClick
                     AddHandler lbl.MouseUp, AddressOf HandleMouseUp
             End Select
@@ -311,7 +311,7 @@ Partial Public Class ocxFormatoImpresion
                         .Top = 0
                         .Font = CreateControlFont(pnlCuadro)
                     End With
-                    AddHandler GetLabelFourteen().MouseMove, AddressOf HandleMouseDown
+                    AddHandler GetLabelFourteen().MouseMove, AddressOf HandleMouseMove
                     AddHandler GetLabelFourteen().MouseDown, AddressOf HandleControlClick
                     AddHandler GetLabelFourteen().MouseUp, AddressOf HandleMouseUp
                 Case ResourceStringDecoder.GetString(1885016750)
@@ -323,7 +323,7 @@ Partial Public Class ocxFormatoImpresion
                         .Top = 0
                         .Font = CreateControlFont(pnlLinea)
                     End With
-                    AddHandler GetLabelThirteen().MouseMove, AddressOf HandleMouseDown
+                    AddHandler GetLabelThirteen().MouseMove, AddressOf HandleMouseMove
                     AddHandler GetLabelThirteen().MouseDown, AddressOf HandleControlClick
                     AddHandler GetLabelThirteen().MouseUp, AddressOf HandleMouseUp
                 Case ResourceStringDecoder.GetString(1885015353)
