@@ -143,9 +143,9 @@ Partial Public Class ocxConfigFormaPago
     Private Sub OnTextBoxValidating(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim c As Control = sender
         If c.Tag Is Nothing Then Exit Sub
-        Dim x As TextBox = sender
+        Dim txtCampo As TextBox = sender
         ' Changes in these boxes can alter which fields apply, so visibility is recomputed.
-        Select Case x.Name
+        Select Case txtCampo.Name
             Case ResourceStringDecoder.GetString(1885003853), ResourceStringDecoder.GetString(1885003871), _
                 ResourceStringDecoder.GetString(1885004881), ResourceStringDecoder.GetString(1885006289), _
                 ResourceStringDecoder.GetString(1885005170)

@@ -194,24 +194,24 @@ Partial Public Class ocxConfigFormaPago
         RemoveSelectedItem(CInt(xsNombre.Substring(xsNombre.Length - 2)))
     End Sub
 
-    Private Sub ShowSelectionDialog(ByVal e As Integer, ByVal x As Boolean)
+    Private Sub ShowSelectionDialog(ByVal NumeroLista As Integer, ByVal x As Boolean)
         Dim xbCancel As Boolean
 
         Dim xcValoresSeleccionados As New Collection   'Lista de clases con los registros seleccionados
         Dim xlClavesBuscar(-1) As Long           'Array con las claves a buscar
 
-        Select Case e
+        Select Case NumeroLista
             Case 1
                 AppUtilities.GetListViewIds(xlClavesBuscar, GetFirstListView())
                 ' The ids already in the list view are passed to the picker along with the
                 ' selection type.
-                _generalService.SeleccionGeneral(AddressOf OnGeneralEnabledChanged, Estructuras.tsgTipoSeleccion.tsgListadoDrataLor, _companyId, 0, 0, AddressOf OnSelectionChanged, False, e, ResourceStringDecoder.GetString(1885011908), Nothing, 0, xbCancel, String.Empty, String.Empty, FindForm(), xlClavesBuscar, False)
+                _generalService.SeleccionGeneral(AddressOf OnGeneralEnabledChanged, Estructuras.tsgTipoSeleccion.tsgListadoDrataLor, _companyId, 0, 0, AddressOf OnSelectionChanged, False, NumeroLista, ResourceStringDecoder.GetString(1885011908), Nothing, 0, xbCancel, String.Empty, String.Empty, FindForm(), xlClavesBuscar, False)
             Case 2
                 ' GetButton03().Tag must hold a value convertible to Long, or CLng throws.
                 _generalService.SeleccionGeneral(AddressOf OnGeneralEnabledChanged, Estructuras.tsgTipoSeleccion.tsgListadoNumeroGeneral, _companyId, 0, CLng(GetButton03().Tag), AddressOf OnSelectionChanged, True, 2, String.Empty, Nothing, 0, xbCancel, String.Empty, DataQueries.FormatLongMessage(58), FindForm(), Nothing, False)
             Case 3
                 AppUtilities.GetListViewIds(xlClavesBuscar, GetThirdListView())
-                _generalService.SeleccionGeneral(AddressOf OnGeneralEnabledChanged, Estructuras.tsgTipoSeleccion.tsgListadoDrataLor, _companyId, 0, 0, AddressOf OnSelectionChanged, False, e, ResourceStringDecoder.GetString(1885011908), Nothing, 0, xbCancel, String.Empty, String.Empty, FindForm(), xlClavesBuscar, False)
+                _generalService.SeleccionGeneral(AddressOf OnGeneralEnabledChanged, Estructuras.tsgTipoSeleccion.tsgListadoDrataLor, _companyId, 0, 0, AddressOf OnSelectionChanged, False, NumeroLista, ResourceStringDecoder.GetString(1885011908), Nothing, 0, xbCancel, String.Empty, String.Empty, FindForm(), xlClavesBuscar, False)
         End Select
 
         While xcValoresSeleccionados.Count > 0
@@ -222,8 +222,8 @@ Partial Public Class ocxConfigFormaPago
 
     End Sub
 
-    Private Sub RemoveSelectedItem(ByVal e As Integer)
-        Select Case e
+    Private Sub RemoveSelectedItem(ByVal NumeroLista As Integer)
+        Select Case NumeroLista
             Case 1
                 With GetFirstListView()
                     If .FocusedItem Is Nothing Then Exit Sub
@@ -278,10 +278,10 @@ Partial Public Class ocxConfigFormaPago
     ''' This inserts rows for list items not yet stored and updates the flag on existing ones.
     ''' Stored rows whose item is no longer in the list are left untouched.
     ''' </summary>
-    Private Sub SaveListItems(ByVal e As ListView, ByVal x As Byte, ByVal y As Long)
-        Using xdtTemporal As DataTable = _connection.Consultar(ResourceStringDecoder.GetString(1885011925) & y & ResourceStringDecoder.GetString(1884952721) & x, ResourceStringDecoder.GetString(1885011857), True, True)
+    Private Sub SaveListItems(ByVal lvLista As ListView, ByVal NumeroLista As Byte, ByVal IndiceFormaPago As Long)
+        Using xdtTemporal As DataTable = _connection.Consultar(ResourceStringDecoder.GetString(1885011925) & IndiceFormaPago & ResourceStringDecoder.GetString(1884952721) & NumeroLista, ResourceStringDecoder.GetString(1885011857), True, True)
             Dim xrwTemporal As DataRow
-            For Each xltItem As ListViewItem In e.Items
+            For Each xltItem As ListViewItem In lvLista.Items
                 Dim xrwDatos() As DataRow = xdtTemporal.Select(ResourceStringDecoder.GetString(1884960065) & CLng(xltItem.Tag))
                 xrwTemporal = Nothing
                 If xrwDatos.Length = 0 Then
@@ -290,9 +290,9 @@ Partial Public Class ocxConfigFormaPago
                     ' set afterwards, so the defaults cannot overwrite them.
                     xdtTemporal.Rows.Add(xrwTemporal)
                     _connection.ValoresPredeterminados(xdtTemporal, xrwTemporal)
-                    xrwTemporal.Item(ResourceStringDecoder.GetString(1884948637)) = y
+                    xrwTemporal.Item(ResourceStringDecoder.GetString(1884948637)) = IndiceFormaPago
                     xrwTemporal.Item(ResourceStringDecoder.GetString(1884947148)) = CLng(xltItem.Tag)
-                    xrwTemporal.Item(ResourceStringDecoder.GetString(1884948583)) = x
+                    xrwTemporal.Item(ResourceStringDecoder.GetString(1884948583)) = NumeroLista
                 Else
                     xrwTemporal = xrwDatos(0)
                 End If
@@ -304,12 +304,12 @@ Partial Public Class ocxConfigFormaPago
         End Using
     End Sub
 
-    Private Sub LoadListItems(ByVal e As ListView, ByVal x As Byte, ByVal y As Long)
-        Dim xdt As DataTable = _connection.Consultar(ResourceStringDecoder.GetString(1885011818) & y & ResourceStringDecoder.GetString(1885011173) & x & ResourceStringDecoder.GetString(1885011193) & _companyId & ResourceStringDecoder.GetString(1884952355) & 19 & ResourceStringDecoder.GetString(1884952375), True)
+    Private Sub LoadListItems(ByVal lvLista As ListView, ByVal NumeroLista As Byte, ByVal IndiceFormaPago As Long)
+        Dim xdt As DataTable = _connection.Consultar(ResourceStringDecoder.GetString(1885011818) & IndiceFormaPago & ResourceStringDecoder.GetString(1885011173) & NumeroLista & ResourceStringDecoder.GetString(1885011193) & _companyId & ResourceStringDecoder.GetString(1884952355) & 19 & ResourceStringDecoder.GetString(1884952375), True)
         Using xdt
             Dim xrw As DataRow
             Dim xlvi As ListViewItem
-            With e
+            With lvLista
                 .BeginUpdate()
                 ' The list is cleared first so a reload replaces earlier items instead of
                 ' appending. BeginUpdate holds redraws until the fill ends.
