@@ -1411,7 +1411,7 @@ Friend Module AppUtilities
 
     Friend Function FormatAddress(ByVal Texto As String, ByVal BuscarNombre As Boolean, ByVal BuscarEn As Boolean, ByVal BuscarApellido As Boolean, ByVal Operador As String) As String
         Dim Cadena As String = String.Empty
-        Dim z2 As String = String.Empty
+        Dim CadenaApellido As String = String.Empty
         Dim CadenaEn As String = String.Empty
 
         Dim CadenaEnComillas As String = Texto.Replace("|", String.Empty).Replace("/"c, " "c).Replace("´", String.Empty).Trim.ToLower
@@ -1438,16 +1438,16 @@ Friend Module AppUtilities
             Dim SintagmasApes() As String = Split(Texto, " ")
             For Each Sintagmico As String In SintagmasApes
                 If Sintagmico.Trim.Length > 0 Then
-                    z2 = z2 & ResourceStringDecoder.GetString(1884983933) & Operador & ResourceStringDecoder.GetString(1884993872) & Sintagmico.Trim & Chr(34)
+                    CadenaApellido = CadenaApellido & ResourceStringDecoder.GetString(1884983933) & Operador & ResourceStringDecoder.GetString(1884993872) & Sintagmico.Trim & Chr(34)
                 End If
             Next
-            If z2.Length > 0 Then
-                z2 = "-" & z2
-                z2 = z2.Replace(Chr(34) & Chr(34), String.Empty)
-                z2 = "(" & z2 & " )"
+            If CadenaApellido.Length > 0 Then
+                CadenaApellido = "-" & CadenaApellido
+                CadenaApellido = CadenaApellido.Replace(Chr(34) & Chr(34), String.Empty)
+                CadenaApellido = "(" & CadenaApellido & " )"
             End If
             If SintagmasApes.Length = 1 And SintagmasApes(0).Trim.Length > 0 Then
-                z2 = "(" & Operador & ResourceStringDecoder.GetString(1884993872) & SintagmasApes(0).Trim & ResourceStringDecoder.GetString(1884993826) & z2
+                CadenaApellido = "(" & Operador & ResourceStringDecoder.GetString(1884993872) & SintagmasApes(0).Trim & ResourceStringDecoder.GetString(1884993826) & CadenaApellido
             End If
         End If
         If BuscarEn Then
@@ -1466,9 +1466,9 @@ Friend Module AppUtilities
         Dim CadenaTotal As String = String.Empty
 
         If Cadena.Length > 0 Then CadenaTotal = Cadena
-        If z2.Length > 0 Then
+        If CadenaApellido.Length > 0 Then
             If CadenaTotal.Length > 0 Then CadenaTotal += " OR "
-            CadenaTotal += z2
+            CadenaTotal += CadenaApellido
         End If
         If CadenaEn.Length > 0 Then
             If CadenaTotal.Length > 0 Then CadenaTotal += " OR "

@@ -44,15 +44,15 @@ Module UiHelpers
         '                           FIN-------------------------------------------
 
         If kind = 1 Then
-            Dim e2 As Form = DirectCast(target, Form)
+            Dim frm As Form = DirectCast(target, Form)
 
             ' The icon depends on the running assembly's name, so the same form shows a different
             ' icon depending on which executable loads it.
             Dim nmb As String = My.Application.Info.AssemblyName
             If nmb = "DrataLor" Then
-                e2.Icon = Resources2.GetIconSecondary()
+                frm.Icon = Resources2.GetIconSecondary()
             Else
-                e2.Icon = Resources2.GetIconPrimary()
+                frm.Icon = Resources2.GetIconPrimary()
             End If
 
             'verificar la posicion ------------------------------------------------------------------------------------INICIO
@@ -63,7 +63,7 @@ Module UiHelpers
 
             ' Each comparison evaluates as (StartPosition = X) = False, so only forms that are
             ' neither CenterParent nor CenterScreen get a restored position and size.
-            If e2.StartPosition = FormStartPosition.CenterParent = False And e2.StartPosition = FormStartPosition.CenterScreen = False Then
+            If frm.StartPosition = FormStartPosition.CenterParent = False And frm.StartPosition = FormStartPosition.CenterScreen = False Then
                 ' A Tag of "dove" keeps the designer position, but the size block below still
                 ' runs.
                 If CStr(target.Tag) <> "dove" Then
@@ -85,8 +85,8 @@ Module UiHelpers
                             If Cursor_X >= scr.WorkingArea.Left And Cursor_X <= scr.WorkingArea.Left + scr.WorkingArea.Width And Cursor_Y >= scr.WorkingArea.Top And Cursor_Y <= scr.WorkingArea.Top + scr.WorkingArea.Height Then
                                 If LeftX < scr.WorkingArea.Left Then LeftX = scr.WorkingArea.Left
                                 If TopY < scr.WorkingArea.Top Then TopY = scr.WorkingArea.Top
-                                If LeftX + e2.Width > scr.WorkingArea.Left + scr.WorkingArea.Width Then LeftX = scr.WorkingArea.Left + scr.WorkingArea.Width - e2.Width
-                                If TopY + e2.Height > scr.WorkingArea.Top + scr.WorkingArea.Height Then TopY = scr.WorkingArea.Top + scr.WorkingArea.Height - e2.Height
+                                If LeftX + frm.Width > scr.WorkingArea.Left + scr.WorkingArea.Width Then LeftX = scr.WorkingArea.Left + scr.WorkingArea.Width - frm.Width
+                                If TopY + frm.Height > scr.WorkingArea.Top + scr.WorkingArea.Height Then TopY = scr.WorkingArea.Top + scr.WorkingArea.Height - frm.Height
                             End If
                         Next
 
@@ -106,23 +106,23 @@ Module UiHelpers
                         'forzar la posicion -------------------------------FIN
 
                     End If
-                    e2.Location = New Point(LeftX, TopY)
+                    frm.Location = New Point(LeftX, TopY)
 
                 End If
 
-                If e2.FormBorderStyle = FormBorderStyle.Sizable Or e2.FormBorderStyle = FormBorderStyle.SizableToolWindow Or e2.FormBorderStyle = FormBorderStyle.None Then
+                If frm.FormBorderStyle = FormBorderStyle.Sizable Or frm.FormBorderStyle = FormBorderStyle.SizableToolWindow Or frm.FormBorderStyle = FormBorderStyle.None Then
                     Wt = CInt(AppUtilities.GetSettingValue(target.Name + ".Width", 800))
                     Ht = CInt(AppUtilities.GetSettingValue(target.Name + ".Height", 600))
                     If Wt < 800 Then Wt = 800
                     If Ht < 600 Then Ht = 600
-                    e2.Size = New Size(Wt, Ht)
+                    frm.Size = New Size(Wt, Ht)
                     ' The restored size is applied before maximizing, so it becomes the bounds the
                     ' window returns to when restored down. Saved sizes below 800 x 600 are raised
                     ' to that minimum.
-                    e2.WindowState = FormWindowState.Maximized
+                    frm.WindowState = FormWindowState.Maximized
                 End If
             End If
-            e2 = Nothing
+            frm = Nothing
         End If
         '                                                                                   ---------------------FIN
         If TypeOf target Is Form Then

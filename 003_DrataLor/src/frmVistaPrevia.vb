@@ -50,12 +50,12 @@ Partial Public Class frmVistaPrevia
     End Sub
 
     Protected Sub BarraBotonClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim QA As String
-        Dim OI As Integer
-        QA = CType(sender, ToolStripItem).Name
+        Dim NombreBoton As String
+        Dim NumeroPagina As Integer
+        NombreBoton = CType(sender, ToolStripItem).Name
         ' Clicking the base button does nothing.
-        If QA = ResourceStringDecoder.GetString(1884988151) Then
-        ElseIf QA = My.Resources.Impresion_001.ip_05 Then
+        If NombreBoton = ResourceStringDecoder.GetString(1884988151) Then
+        ElseIf NombreBoton = My.Resources.Impresion_001.ip_05 Then
             Me.Vista.Document = Nothing
             Try
                 Me._documento.Print()
@@ -64,13 +64,13 @@ Partial Public Class frmVistaPrevia
             End Try
             ' The form closes whether printing succeeded or failed.
             Close()
-        ElseIf QA = My.Resources.Impresion_001.ip_01 Then
+        ElseIf NombreBoton = My.Resources.Impresion_001.ip_01 Then
             Close()
         Else
             ' Val reads the number left after the base name. StartPage is zero-based, so the
             ' button for page 3 sets StartPage to 2.
-            OI = Val(CType(sender, ToolStripItem).Name.Replace(ResourceStringDecoder.GetString(1884988151), String.Empty))
-            Me.Vista.StartPage = OI - 1
+            NumeroPagina = Val(CType(sender, ToolStripItem).Name.Replace(ResourceStringDecoder.GetString(1884988151), String.Empty))
+            Me.Vista.StartPage = NumeroPagina - 1
         End If
     End Sub
 

@@ -140,8 +140,8 @@ Public Class ocxFormaPago
         Using cp As New frmSeleccionGeneral
             With cp
                 Dim Filtro As String = String.Empty
-                Dim Yu As dcTipoObjeto = _TipoObjeto
-                If Yu = dcTipoObjeto.Cliente Then
+                Dim mTipoObjeto As dcTipoObjeto = _TipoObjeto
+                If mTipoObjeto = dcTipoObjeto.Cliente Then
                     ' With customer or supplier type, no list opens until IndiceCliente is set. A
                     ' negative index skips the filter query and opens the list with an empty
                     ' filter.
@@ -163,7 +163,7 @@ Public Class ocxFormaPago
                             End If
                         End Using
                     End If
-                ElseIf Yu = dcTipoObjeto.Proveedor Then
+                ElseIf mTipoObjeto = dcTipoObjeto.Proveedor Then
                     If Me._IndiceCliente = 0 Then Exit Sub
                     If Me._IndiceCliente > 0 Then
                         Using Jd As DataTable = Me._Conexion.Consultar(ResourceStringDecoder.GetString(1885009377) & CStr(Me._IndiceCliente) & ResourceStringDecoder.GetString(1884952721) & CStr(21), True)
@@ -179,11 +179,11 @@ Public Class ocxFormaPago
                             End If
                         End Using
                     End If
-                ElseIf Yu = dcTipoObjeto.PresupuestoDocumento Then
+                ElseIf mTipoObjeto = dcTipoObjeto.PresupuestoDocumento Then
                     ' Budget documents use only the work-group filter. Contracts use a fixed
                     ' filter, and any other type passes an empty filter.
                     Filtro = Me.ObtenerFiltroFormasPago(ResourceStringDecoder.GetString(1885009278))
-                ElseIf Yu = dcTipoObjeto.Contrato Then
+                ElseIf mTipoObjeto = dcTipoObjeto.Contrato Then
                     Filtro = ResourceStringDecoder.GetString(1885009232)
                 End If
 
@@ -605,39 +605,39 @@ Public Class ocxFormaPago
     Public Function ValorParcialidad(ByVal Precio As Decimal, ByVal NoInteres As Decimal) As Decimal
         If Me.IndiceFormaPago = 0 Then Return Precio
         If Me._TipoFormaPago = 1 Then Return Precio
-        Dim Tw As Decimal
-        Dim Gf As Decimal
-        Dim WH As Decimal
+        Dim ParteConInteres As Decimal
+        Dim ParteSinInteres As Decimal
+        Dim SaldoFinanciar As Decimal
         Select Case Me._TipoCredito
             Case 1
                 ' Single payment plus its own rate: 1000 at a stored 5 gives 1050.
                 Return Precio * (1 + (Me._InteresUnPago / 100))
             Case 2, 3
-                WH = Me.ValorSaldoFinanciar(Precio)
-                Tw = WH - NoInteres
+                SaldoFinanciar = Me.ValorSaldoFinanciar(Precio)
+                ParteConInteres = SaldoFinanciar - NoInteres
                 ' If NoInteres exceeds the financed balance, the interest-bearing part is clamped
                 ' at zero.
-                If Tw < 0 Then Tw = 0
+                If ParteConInteres < 0 Then ParteConInteres = 0
                 ' A zero instalment count throws DivideByZeroException here.
-                Gf = NoInteres / Me._TotalParcialidades
+                ParteSinInteres = NoInteres / Me._TotalParcialidades
                 Select Case Me._TipoInteres
                     Case 1
                         ' Interest type 1 divides the balance evenly and ignores NoInteres.
-                        Return WH / Me._TotalParcialidades
+                        Return SaldoFinanciar / Me._TotalParcialidades
                     Case 2
-                        Return AppUtilities.CalculateMonthlyPayment(Tw, Me._TotalParcialidades, Me._PorcentajeInteresPeriodo / 100) + Gf
+                        Return AppUtilities.CalculateMonthlyPayment(ParteConInteres, Me._TotalParcialidades, Me._PorcentajeInteresPeriodo / 100) + ParteSinInteres
                     Case 3
                         Dim X As Decimal
                         ' Flat total interest: 800 at a stored 10 over 4 instalments gives 220,
                         ' plus the NoInteres share.
-                        X = (Tw * (1 + (Me._InteresTotal / 100))) / Me._TotalParcialidades
-                        Return X + Gf
+                        X = (ParteConInteres * (1 + (Me._InteresTotal / 100))) / Me._TotalParcialidades
+                        Return X + ParteSinInteres
                     Case 4
                         Dim X As Decimal
                         ' Factor per instalment: the interest-bearing balance times the stored
                         ' factor, plus the NoInteres share.
-                        X = Tw * Me._FactorInteres
-                        Return X + Gf
+                        X = ParteConInteres * Me._FactorInteres
+                        Return X + ParteSinInteres
                 End Select
         End Select
     End Function
