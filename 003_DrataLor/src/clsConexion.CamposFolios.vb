@@ -552,7 +552,7 @@ Partial Public Class clsConexion : Implements IDisposable
         ' The result is one below the new number: a candidate of 15 sets mCodigo to 15 and returns
         ' 14. A return of -100 means no number could be assigned, and mCodigo is then left
         ' unchanged.
-        Return (CLng(mIndicador) - 1)
+        Return (mIndicador - 1)
 
     End Function
 

@@ -201,9 +201,9 @@ Partial Public Class frmPerfilreporte
                                                                ResourceStringDecoder.GetString(1884980629), True, True)
             For Each Propiedades In ClavePerfil
                 If Valores.Length > 0 Then Valores &= ResourceStringDecoder.GetString(1884980646)
-                Valores &= CType(Propiedades, ReportParameter)._paramName & ResourceStringDecoder.GetString(1884954014) & _
-                           CType(Propiedades, ReportParameter)._valueKind & ResourceStringDecoder.GetString(1884954014) & _
-                           CType(Propiedades, ReportParameter)._valueText
+                Valores &= Propiedades._paramName & ResourceStringDecoder.GetString(1884954014) & _
+                           Propiedades._valueKind & ResourceStringDecoder.GetString(1884954014) & _
+                           Propiedades._valueText
             Next
             rst.Rows(0).Item(ResourceStringDecoder.GetString(1884949261)) = System.Text.Encoding.UTF8.GetBytes(Valores)
             AppUtilities.Connection.Guardar(ResourceStringDecoder.GetString(1884980629), True)

@@ -255,7 +255,7 @@ Public Class ocxFormaPago
             If Me._Valido = False Then Exit Property
             ' Zero clears the selection and leaves the cached payment terms as they were.
             If Value = 0 Then
-                Me.MainTextBox.Tag = CInt(0)
+                Me.MainTextBox.Tag = 0
                 Me.MainTextBox.Text = String.Empty
                 Me.Size = Me.ContainerPanel.PreferredSize
             End If

@@ -191,7 +191,7 @@ Partial Public Class ocxFormatoImpresion
         Dim iInicio As Byte = GetFormat(ctlElemento).Justificado
 
         If Not CambiarAlto And Not CambiarAncho Then
-            With CType(ctlElemento, Control)
+            With ctlElemento
                 If iInicio = 0 Then
                     ' There is no drag state here, so offsets of 2 px or less never move the
                     ' element.
@@ -233,7 +233,7 @@ Partial Public Class ocxFormatoImpresion
         Select Case ctlElemento.Name.ToString.Substring(0, 4)
             Case ResourceStringDecoder.GetString(1885023884), ResourceStringDecoder.GetString(1885017678), ResourceStringDecoder.GetString(1885016750), ResourceStringDecoder.GetString(1885012694)
                 If CambiarAncho Then
-                    With CType(ctlElemento, Control)
+                    With ctlElemento
                         If (.Left + .Width + iDifX) > Me.pnlPagina.Width Then
                             GetStatusPanel().Width = (Me.pnlPagina.Width - .Left)
                         ElseIf (.Width + iDifX) < 10 Then
@@ -245,7 +245,7 @@ Partial Public Class ocxFormatoImpresion
                 End If
 
                 If CambiarAlto Then
-                    With CType(ctlElemento, Control)
+                    With ctlElemento
                         If (.Top + .Height + iDifY) > Me.pnlPagina.Height Then
                             GetStatusPanel().Height = (Me.pnlPagina.Height - .Top)
                         ElseIf (.Height + iDifY) < 10 Then
@@ -261,7 +261,7 @@ Partial Public Class ocxFormatoImpresion
                 ' These types change width only when AnchoFijo = 1. They never change height.
                 If cfEstructura.AnchoFijo = 1 Then
                     If CambiarAncho Then
-                        With CType(ctlElemento, Control)
+                        With ctlElemento
                             If (.Left + .Width + iDifX) > Me.pnlPagina.Width Then
                                 GetStatusPanel().Width = (Me.pnlPagina.Width - .Left)
                             ElseIf (.Width + iDifX) < 10 Then
