@@ -451,8 +451,7 @@ Module DataQueries
         Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884997660) & CStr(iwIndice), True)
             If lcDocumento.Rows.Count > 0 Then
                 isCodigo = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884950365))
-                Dim lsDato As String = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884948583))
-                Return lsDato
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884948583))
             End If
             Return String.Empty
         End Using
@@ -466,8 +465,7 @@ Module DataQueries
     Friend Function GetRoundedDecimalValue(ByVal ioConexionPrincipal As clsConexion, ByVal iwIndice As Long) As Decimal
         Using lcTipoCambio As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884998088) & CStr(iwIndice), True)
             If lcTipoCambio.Rows.Count > 0 Then
-                Dim lwDato As Decimal = Decimal.Round(CDec(lcTipoCambio.Rows(0).Item(ResourceStringDecoder.GetString(1884949261))), 6)
-                Return lwDato
+                Return Decimal.Round(CDec(lcTipoCambio.Rows(0).Item(ResourceStringDecoder.GetString(1884949261))), 6)
             End If
             Return Decimal.One
         End Using
@@ -481,8 +479,7 @@ Module DataQueries
             ResourceStringDecoder.GetString(1884998039) & AppUtilities.FormatDateTime(idFecha, True) &
             ResourceStringDecoder.GetString(1884997993), True)
             If lcTipoCambio.Rows.Count > 0 Then
-                Dim lwDato As Decimal = Decimal.Round(CDec(lcTipoCambio.Rows(0).Item(ResourceStringDecoder.GetString(1884949261))), 6)
-                Return lwDato
+                Return Decimal.Round(CDec(lcTipoCambio.Rows(0).Item(ResourceStringDecoder.GetString(1884949261))), 6)
             End If
             Return GetRoundedDecimalValue(ioConexionPrincipal, iwIndice)
         End Using
@@ -493,8 +490,7 @@ Module DataQueries
 
         Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884997962) & CStr(iwIndice), True)
             If lcDocumento.Rows.Count > 0 Then
-                Dim lsDato As String = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return String.Empty
         End Using
@@ -505,8 +501,7 @@ Module DataQueries
 
         Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884997937) & CStr(iwIndice), True)
             If lcDocumento.Rows.Count > 0 Then
-                Dim lsDato As String = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949261))
-                Return lsDato
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949261))
             End If
             Return String.Empty
         End Using
@@ -517,8 +512,7 @@ Module DataQueries
 
         Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884997912) & CStr(iwIndice), True)
             If lcDocumento.Rows.Count > 0 Then
-                Dim lsDato As String = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884948583))
-                Return lsDato
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884948583))
             End If
             Return String.Empty
         End Using
@@ -590,8 +584,7 @@ Module DataQueries
 
         Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884997309) & CStr(iwIndice), True)
             If lcDocumento.Rows.Count > 0 Then
-                Dim lsDato As String = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return String.Empty
         End Using
@@ -687,8 +680,7 @@ Module DataQueries
 
         Using lcContacto As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884997582) & CStr(iwIndice), True)
             If lcContacto.Rows.Count > 0 Then
-                Dim llDato As Long = lcContacto.Rows(0).Item(ResourceStringDecoder.GetString(1884972004))
-                Return llDato
+                Return lcContacto.Rows(0).Item(ResourceStringDecoder.GetString(1884972004))
             End If
             Return 0
         End Using
@@ -699,8 +691,7 @@ Module DataQueries
 
         Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884997557) & CStr(iwIndice), True)
             If lcDocumento.Rows.Count > 0 Then
-                Dim lsDato As String = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return PadStringToLength(ResourceStringDecoder.GetString(1884964851), 16)
         End Using
@@ -711,8 +702,7 @@ Module DataQueries
 
         Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884997532) & CStr(iwIndice), True)
             If lcDocumento.Rows.Count > 0 Then
-                Dim lsDato As String = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return String.Empty
         End Using
@@ -729,8 +719,7 @@ Module DataQueries
             ResourceStringDecoder.GetString(1884974521) & CStr(1) &
             ResourceStringDecoder.GetString(1884949452), True)
             If lcFlujo.Rows.Count > 0 Then
-                Dim lsDato As String = lcFlujo.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcFlujo.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return String.Empty
         End Using
@@ -743,8 +732,7 @@ Module DataQueries
 
             If lcDocumento.Rows.Count > 0 Then
 
-                Dim lsDato As String = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
 
             End If
 
@@ -909,8 +897,7 @@ Module DataQueries
     Friend Function GetNameForIdOrBlank(ByVal ioConexionPrincipal As clsConexion, ByVal iwIndice As Long) As String
         Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884996912) & CStr(iwIndice), True)
             If lcDocumento.Rows.Count > 0 Then
-                Dim lsDato As String = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return String.Empty
         End Using
@@ -920,8 +907,7 @@ Module DataQueries
 
         Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884996887) & CStr(iwIndice), True)
             If lcDocumento.Rows.Count > 0 Then
-                Dim lsDato As String = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return String.Empty
         End Using
@@ -943,8 +929,7 @@ Module DataQueries
 
         Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884996261) & CStr(iwIndice), True)
             If lcDocumento.Rows.Count > 0 Then
-                Dim lsDato As String = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return String.Empty
         End Using
@@ -1152,8 +1137,7 @@ Module DataQueries
 
         Using lcUnidad As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884996441) & CStr(iwIndice), True)
             If lcUnidad.Rows.Count > 0 Then
-                Dim lsDato As String = lcUnidad.Rows(0).Item(ResourceStringDecoder.GetString(1884948583))
-                Return lsDato
+                Return lcUnidad.Rows(0).Item(ResourceStringDecoder.GetString(1884948583))
             End If
             Return String.Empty
         End Using
@@ -1167,8 +1151,7 @@ Module DataQueries
 
         Using lcUnidad As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884996352) & CStr(iwIndice), True)
             If lcUnidad.Rows.Count > 0 Then
-                Dim lsDato As String = lcUnidad.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcUnidad.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return String.Empty
         End Using
@@ -1183,8 +1166,7 @@ Module DataQueries
 
         Using lcTipo As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1884995815) & CStr(iwIndice), True)
             If lcTipo.Rows.Count > 0 Then
-                Dim lsDato As String = lcTipo.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcTipo.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return String.Empty
         End Using
@@ -1204,8 +1186,7 @@ Module DataQueries
             ResourceStringDecoder.GetString(1884952060), True)
 
             If lcMovimiento.Rows.Count > 0 Then
-                Dim llID As Long = lcMovimiento.Rows(0).Item(ResourceStringDecoder.GetString(1884948574))
-                Return llID
+                Return lcMovimiento.Rows(0).Item(ResourceStringDecoder.GetString(1884948574))
             End If
 
             Return 0
@@ -1223,8 +1204,7 @@ Module DataQueries
             ResourceStringDecoder.GetString(1884970471) & CStr(iwIndice) & ResourceStringDecoder.GetString(1884970049), True)
 
             If lcDocumento.Rows.Count > 0 Then
-                Dim llID As Long = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884948574))
-                Return llID
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884948574))
             End If
 
             Return 0
@@ -1238,8 +1218,7 @@ Module DataQueries
             ResourceStringDecoder.GetString(1884995590), True)
 
             If lcBitacora.Rows.Count > 0 Then
-                Dim llID As Long = lcBitacora.Rows(0).Item(ResourceStringDecoder.GetString(1884948574))
-                Return llID
+                Return lcBitacora.Rows(0).Item(ResourceStringDecoder.GetString(1884948574))
             End If
             Return 0
         End Using
@@ -1415,8 +1394,7 @@ Module DataQueries
     Friend Function GetTextByRowId(ByVal ioConexionPrincipal As clsConexion, ByVal iwIndice As Long) As String
         Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1885003686) & CStr(iwIndice), True)
             If lcDocumento.Rows.Count > 0 Then
-                Dim lsDato As String = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return String.Empty
         End Using
@@ -1535,8 +1513,7 @@ Module DataQueries
 
         Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1885002912) & CStr(iwIndice), True)
             If lcDocumento.Rows.Count > 0 Then
-                Dim lsDato As String = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return String.Empty
         End Using
@@ -1555,19 +1532,16 @@ Module DataQueries
             Case Estructuras.dcTipoObjeto.Pedido, Estructuras.dcTipoObjeto.Cotizacion, Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.Remision,
                 Estructuras.dcTipoObjeto.OrdenEmbarque, Estructuras.dcTipoObjeto.Entrega, Estructuras.dcTipoObjeto.ModuloDocumento
                 Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1885002909) & CStr(iwIndiceDocumento), True)
-                    Dim llID As Long = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884957578))
-                    Return llID
+                    Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884957578))
                 End Using
             Case Estructuras.dcTipoObjeto.ModuloTicket, Estructuras.dcTipoObjeto.TicketAtencion, Estructuras.dcTipoObjeto.OrdenTrabajo,
                  Estructuras.dcTipoObjeto.ConclusionOrdenTrabajo
                 Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1885002820) & CStr(iwIndiceDocumento), True)
-                    Dim llID As Long = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884957578))
-                    Return llID
+                    Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884957578))
                 End Using
             Case Estructuras.dcTipoObjeto.ConclusionTicketAtencion, Estructuras.dcTipoObjeto.ConclusionVentas
                 Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1885002795) & CStr(iwIndiceDocumento), True)
-                    Dim llID As Long = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884957578))
-                    Return llID
+                    Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884957578))
                 End Using
             Case Else
                 Return 0
@@ -1584,8 +1558,7 @@ Module DataQueries
 
         Using lcImpuesto As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1885002770) & CStr(iwIndice), True)
             If lcImpuesto.Rows.Count > 0 Then
-                Dim lsDato As String = lcImpuesto.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcImpuesto.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return String.Empty
         End Using
@@ -1632,8 +1605,7 @@ Module DataQueries
         End If
         Using lcOrden As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1885003081) & CStr(iwIndice), True)
             If lcOrden.Rows.Count > 0 Then
-                Dim lsDato As String = lcOrden.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
-                Return lsDato
+                Return lcOrden.Rows(0).Item(ResourceStringDecoder.GetString(1884949251))
             End If
             Return String.Empty
         End Using
@@ -1801,8 +1773,7 @@ Module DataQueries
             ResourceStringDecoder.GetString(1884952721) & CStr(ieImpuesto) &
             ResourceStringDecoder.GetString(1884948619) & CStr(iwIndiceConcepto), True)
             If lcImpuesto.Rows.Count > 0 Then
-                Dim lwDato As Decimal = lcImpuesto.Rows(0).Item(ResourceStringDecoder.GetString(1884948660))
-                Return lwDato
+                Return lcImpuesto.Rows(0).Item(ResourceStringDecoder.GetString(1884948660))
             End If
             Return Decimal.Zero
         End Using
@@ -1821,8 +1792,7 @@ Module DataQueries
 
         Using lcDocumento As DataTable = ioConexionPrincipal.Consultar(ResourceStringDecoder.GetString(1885002623) & CStr(iwIndice), True)
             If lcDocumento.Rows.Count > 0 Then
-                Dim llID As Long = lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884948574))
-                Return llID
+                Return lcDocumento.Rows(0).Item(ResourceStringDecoder.GetString(1884948574))
             End If
             Return 0
         End Using

@@ -18,8 +18,7 @@ Partial Public Class clsConexion
             Dim mDataSet As DataSet = New DataSet
             Try
                 mDataAdapter.Fill(mDataSet)
-                Dim mDataTable As DataTable = mDataSet.Tables(0)
-                Return mDataTable
+                Return mDataSet.Tables(0)
             Catch err As MySqlException
                 ' While ShowMessages is set, every MySqlException is retried after 300 ms with
                 ' no limit on attempts.

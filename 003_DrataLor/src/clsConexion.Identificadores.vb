@@ -380,8 +380,7 @@ Partial Public Class clsConexion
                 If Fila("Existencia") Is System.DBNull.Value Then
                     Return 0
                 Else
-                    Dim ValorRecuperado As Decimal = Fila("Existencia")
-                    Return ValorRecuperado
+                    Return Fila("Existencia")
                 End If
             Else
                 Return 0
@@ -404,8 +403,7 @@ Partial Public Class clsConexion
                 If Fila("CantidadApartada") Is System.DBNull.Value Then
                     Return 0
                 Else
-                    Dim ValorRecuperado As Decimal = Fila("CantidadApartada")
-                    Return ValorRecuperado
+                    Return Fila("CantidadApartada")
                 End If
             Else
                 Return 0

@@ -478,8 +478,7 @@ Partial Public Class ocxFormatoImpresion
         ' without checking, so every element needs an entry in Cells.
         If ctlElemento Is Nothing Then Return Nothing
         Try
-            Dim cfEstructura As Estructuras.celFormatoImpresion = CType(Cells(ctlElemento.Name), Estructuras.celFormatoImpresion)
-            Return cfEstructura
+            Return CType(Cells(ctlElemento.Name), Estructuras.celFormatoImpresion)
         Catch ex As Exception
             Return Nothing
         End Try
