@@ -15,7 +15,7 @@ Partial Public Class clsLineaFlujoTrabajo
         If SinProceso Then Return
         Dim mTipoDocumento As dcTipoObjeto
         Dim mLlave As Integer = 0
-        mTipoDocumento = 0
+        mTipoDocumento = dcTipoObjeto.Ninguno
         If mUsuarioFijoProgramado = 0 Then
             Select Case TipoActividad
                 Case acTipoActividad.Autorizacion : mLlave = 1
