@@ -195,7 +195,7 @@ Partial Public Class frmSeleccionGeneral
 
 #Region "Eventos"
 
-    Private Sub OnSearchKeyDown2(ByVal sender As Object, ByVal e As KeyEventArgs) Handles _searchBox.KeyDown
+    Private Sub OnSearchKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles _searchBox.KeyDown
         Select Case e.KeyData
             Case Keys.Enter
                 Call ConfirmSelection()

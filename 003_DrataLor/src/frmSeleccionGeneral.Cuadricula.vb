@@ -241,7 +241,7 @@ Partial Public Class frmSeleccionGeneral
     ''' </summary>
     ''' <param name="sender">Parámetro que regresa la referencia al control que recibe el evento.</param>
     ''' <param name="e">Parámetro que contiene los datos del evento.</param>
-    Private Sub HandleFormKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles _navigationTree.KeyDown
+    Private Sub HandleTreeKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles _navigationTree.KeyDown
         If e.Control Then Exit Sub
         Select Case e.KeyData
             Case Keys.Enter

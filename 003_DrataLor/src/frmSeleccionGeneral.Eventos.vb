@@ -17,10 +17,10 @@ Partial Public Class frmSeleccionGeneral
     End Sub
 
     ''' <summary>
-    ''' Runs every time the window is activated, not on a timer tick. It moves focus to whichever
+    ''' Runs every time the window is activated. It moves focus to whichever
     ''' view is showing and restarts the filter timer.
     ''' </summary>
-    Private Sub OnSearchTimerTick(sender As Object, e As System.EventArgs) Handles Me.Activated
+    Private Sub OnFormActivated(sender As Object, e As System.EventArgs) Handles Me.Activated
 
         ' _isLoaded is set only at the end of Cargar, so activations before loading has finished
         ' do nothing.

@@ -324,11 +324,11 @@ Partial Public Class frmSeleccionGeneral
 #End Region
 
 #Region "Eventos"
-    Private Sub OnRefreshRequested(ByVal sender As Object, ByVal e As System.EventArgs) Handles _listView.DoubleClick
-        ' A refresh request confirms the selection the same way Enter does.
+    Private Sub OnListDoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles _listView.DoubleClick
+        ' A double click confirms the selection the same way Enter does.
         ConfirmSelection()
     End Sub
-    Private Sub OnSearchKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _listView.KeyDown
+    Private Sub OnListKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _listView.KeyDown
         Dim pressedKey As Keys = e.KeyData
 
         If pressedKey = Keys.Enter Then

@@ -264,7 +264,7 @@ Partial Public Class frmSeleccionGeneral
     ''' <summary>
     ''' Once the flag is set, nothing here clears it.
     ''' </summary>
-    Private Sub MarkChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _filterTimer.Tick
+    Private Sub MarkCloseRequested(ByVal sender As Object, ByVal e As EventArgs) Handles _filterTimer.Tick
         If _closeRequested = False Then
             _closeRequested = True
         End If
