@@ -28,11 +28,11 @@ Partial Class SplashForm
         LogoPanel.Left = mPosLado
     End Sub
 
-    Private Sub Form2_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub SplashForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         AnimationTimer.Stop()
     End Sub
 
-    Private Sub Form2_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub SplashForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Read on Load, once docking has set the panel sizes.
         mPosMax = FramePanel.Width - LogoPanel.Width
     End Sub

@@ -259,15 +259,15 @@ Public Class ocxFolioDocumento
             Return Me.SerieLabel.Text & Me.FolioLabel.Text
         End Get
     End Property
-    Private Sub Menu2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SerieLabel.Click
+    Private Sub SerieLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SerieLabel.Click
         If Me.mMostrarGuardar = True Then Exit Sub
         Select Case Me.mTipoDocumento
             Case Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.NotaCreditoCliente, Estructuras.dcTipoObjeto.NotaCargoCliente, Estructuras.dcTipoObjeto.ComprobanteFiscalPago, _
             Estructuras.dcTipoObjeto.AnticipoCliente, Estructuras.dcTipoObjeto.AplicacionAnticipoCliente
                 ' Handlers are detached before Clear so that each rebuild starts with no
-                ' Menu2_Click subscriptions left from the previous list.
+                ' FolioMenuItem_Click subscriptions left from the previous list.
                 For Each Opcion As ToolStripItem In Me.FolioMenu.Items
-                    RemoveHandler Opcion.Click, AddressOf Menu2_Click
+                    RemoveHandler Opcion.Click, AddressOf FolioMenuItem_Click
                 Next
 
                 Me.FolioMenu.Items.Clear()
@@ -295,14 +295,14 @@ Public Class ocxFolioDocumento
                     For Each mFila As DataRow In RsSerie.Rows
                         If CStr(mFila.Item("SerieFolio")).Length = 0 Then
                             ' A blank series is listed as the padded "(Sin Serie)" text.
-                            ' Menu2_Click compares against the same padded text to map it back to
+                            ' FolioMenuItem_Click compares against the same padded text to map it back to
                             ' an empty series, so both PadStringToLength calls must stay
                             ' identical.
                             Me.FolioMenu.Items.Add(DataQueries.PadStringToLength("(Sin Serie)", 10))
                         Else
                             Me.FolioMenu.Items.Add(CStr(mFila.Item("SerieFolio")))
                         End If
-                        AddHandler Me.FolioMenu.Items.Item(Me.FolioMenu.Items.Count - 1).Click, AddressOf Menu2_Click
+                        AddHandler Me.FolioMenu.Items.Item(Me.FolioMenu.Items.Count - 1).Click, AddressOf FolioMenuItem_Click
                     Next
                 End Using
 
@@ -318,11 +318,11 @@ Public Class ocxFolioDocumento
             Return Me.mTipoFolio
         End Get
     End Property
-    Private Sub Menu2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FolioMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Items added from a string to a ContextMenuStrip are ToolStripMenuItem instances, so this
-        ' cast and the one below hold for every entry built in Menu2_Tick.
+        ' cast and the one below hold for every entry built in SerieLabel_Click.
         For Each Opcion As ToolStripMenuItem In Me.FolioMenu.Items
-            RemoveHandler Opcion.Click, AddressOf Menu2_Click
+            RemoveHandler Opcion.Click, AddressOf FolioMenuItem_Click
         Next
         Dim Elemento As ToolStripMenuItem
         Elemento = CType(sender, ToolStripMenuItem)
