@@ -243,7 +243,7 @@ Public Class frmHorarioHabil
     ''' <summary>
     ''' Handles both selectors, so the end minimum always tracks the current start time.
     ''' </summary>
-    Private Sub Selector_Modificado(ByVal e As Object) Handles SelectorFin.Modificado, SelectorInicio.Modificado
+    Private Sub Selector_Modificado(ByVal sender As Object) Handles SelectorFin.Modificado, SelectorInicio.Modificado
         Me.SelectorFin.HoraMinima = Me.SelectorInicio.Hora
     End Sub
 

@@ -475,31 +475,31 @@ Partial Public Class frmPerfilreporte
         RaiseEvent Modificado(Valor)
     End Sub
     Public Sub AgregarEventos(ByVal mControl As Control)
-        Dim circlecontrol As Control
+        Dim ctlHijo As Control
         For Each contenedor As Control In mControl.Controls
-            circlecontrol = contenedor
-            If TypeOf circlecontrol Is CheckBox Then
-                AddHandler CType(circlecontrol, CheckBox).CheckedChanged, AddressOf CambiaValor
+            ctlHijo = contenedor
+            If TypeOf ctlHijo Is CheckBox Then
+                AddHandler CType(ctlHijo, CheckBox).CheckedChanged, AddressOf CambiaValor
 
             End If
-            If TypeOf circlecontrol Is RadioButton Then
-                AddHandler CType(circlecontrol, RadioButton).CheckedChanged, AddressOf CambiaValor
+            If TypeOf ctlHijo Is RadioButton Then
+                AddHandler CType(ctlHijo, RadioButton).CheckedChanged, AddressOf CambiaValor
             End If
         Next
     End Sub
 
     Public Sub QuitarEventos(ByVal mControl As Control)
 
-        Dim circlecontrol As Control
+        Dim ctlHijo As Control
 
         For Each contenedor As Control In mControl.Controls
-            circlecontrol = contenedor
-            If TypeOf circlecontrol Is CheckBox Then
-                RemoveHandler CType(circlecontrol, CheckBox).CheckedChanged, AddressOf CambiaValor
+            ctlHijo = contenedor
+            If TypeOf ctlHijo Is CheckBox Then
+                RemoveHandler CType(ctlHijo, CheckBox).CheckedChanged, AddressOf CambiaValor
 
             End If
-            If TypeOf circlecontrol Is RadioButton Then
-                RemoveHandler CType(circlecontrol, RadioButton).CheckedChanged, AddressOf CambiaValor
+            If TypeOf ctlHijo Is RadioButton Then
+                RemoveHandler CType(ctlHijo, RadioButton).CheckedChanged, AddressOf CambiaValor
             End If
         Next
     End Sub
