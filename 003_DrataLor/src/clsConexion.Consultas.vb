@@ -327,9 +327,7 @@ Partial Public Class clsConexion
     End Function
 
     Public Function EjecutarSilencioso(ByVal mComando As String) As Integer
-        Dim ErrNumber As Integer
-        ErrNumber = ExecuteQuietly(mComando)
-        Return ErrNumber
+        Return ExecuteQuietly(mComando)
     End Function
     Private Function ExecuteQuietly(ByVal mComando As String) As Integer
 
@@ -410,8 +408,7 @@ Partial Public Class clsConexion
                 If TipoValor = ResourceStringDecoder.GetString(1884953772) Then
                     ' CStr in WriteRecord and CDate here both use the current culture, so a
                     ' date written under one culture may not parse under another.
-                    Dim DT As Date = CDate(Registro.Substring(50).Trim())
-                    Return DT
+                    Return CDate(Registro.Substring(50).Trim())
                 End If
                 If TipoValor = ResourceStringDecoder.GetString(1884953783) Then
                     Return CByte(Registro.Substring(50).Trim())
