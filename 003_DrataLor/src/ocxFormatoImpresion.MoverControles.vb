@@ -31,7 +31,7 @@ Partial Public Class ocxFormatoImpresion
     ''' 1 once the preview has taken an unclamped step in the current drag, so later steps skip the
     ''' 2 px dead zone. Reset to 0 on every mouse event without the left button.
     ''' </summary>
-    Private _pageStateValue As Byte
+    Private _dragStepped As Byte
 
     ''' <summary>
     ''' With the left button held, this moves or resizes the preview panel. Otherwise it picks the
@@ -57,42 +57,42 @@ Partial Public Class ocxFormatoImpresion
                     Case 0
                         ' An offset of more than 2 px either way is needed before the first step,
                         ' unless this drag has already stepped.
-                        If (ctModificar.Left + iDifX) > ctModificar.Left + 2 Or (ctModificar.Left + iDifX) < ctModificar.Left - 2 Or _pageStateValue = 1 Then
+                        If (ctModificar.Left + iDifX) > ctModificar.Left + 2 Or (ctModificar.Left + iDifX) < ctModificar.Left - 2 Or _dragStepped = 1 Then
                             If ((ctModificar.Left + iDifX) Mod 4 = 0) Then
                                 ' A step past the page edge clamps to the edge and does not set
-                                ' _pageStateValue.
+                                ' _dragStepped.
                                 If (ctModificar.Left + iDifX) < 0 Then
                                     GetStatusPanel().Left = 0
                                 ElseIf (ctModificar.Left + iDifX + ctModificar.Width) > Me.pnlPagina.Width Then
                                     GetStatusPanel().Left = Me.pnlPagina.Width - ctModificar.Width
                                 Else
                                     GetStatusPanel().Left = ctModificar.Left + iDifX
-                                    _pageStateValue = 1
+                                    _dragStepped = 1
                                 End If
                             End If
                         End If
                     Case Else
-                        If ((ctModificar.Left + iDifX) > ctModificar.Left + 2 Or (ctModificar.Left + iDifX) < ctModificar.Left - 2 Or _pageStateValue = 1) AndAlso (ctModificar.Left + ctModificar.Width + iDifX) Mod 4 = 0 Then
+                        If ((ctModificar.Left + iDifX) > ctModificar.Left + 2 Or (ctModificar.Left + iDifX) < ctModificar.Left - 2 Or _dragStepped = 1) AndAlso (ctModificar.Left + ctModificar.Width + iDifX) Mod 4 = 0 Then
                             If (ctModificar.Left + iDifX) < 0 Then
                                 GetStatusPanel().Left = 0
                             ElseIf (ctModificar.Left + iDifX + ctModificar.Width) > Me.pnlPagina.Width Then
                                 GetStatusPanel().Left = Me.pnlPagina.Width - ctModificar.Width
                             Else
                                 GetStatusPanel().Left = ctModificar.Left + iDifX
-                                _pageStateValue = 1
+                                _dragStepped = 1
                             End If
                         End If
                 End Select
 
                 ' Vertical movement always snaps the top edge, whatever the justification.
-                If ((ctModificar.Top + iDifY) > ctModificar.Top + 2 Or (ctModificar.Top + iDifY) < ctModificar.Top - 2 Or _pageStateValue = 1) AndAlso (ctModificar.Top + iDifY) Mod 4 = 0 Then
+                If ((ctModificar.Top + iDifY) > ctModificar.Top + 2 Or (ctModificar.Top + iDifY) < ctModificar.Top - 2 Or _dragStepped = 1) AndAlso (ctModificar.Top + iDifY) Mod 4 = 0 Then
                     If (ctModificar.Top + iDifY) < 0 Then
                         GetStatusPanel().Top = 0
                     ElseIf (ctModificar.Top + iDifY + ctModificar.Height) > Me.pnlPagina.Height Then
                         GetStatusPanel().Top = Me.pnlPagina.Height - ctModificar.Height
                     Else
                         GetStatusPanel().Top = ctModificar.Top + iDifY
-                        _pageStateValue = 1
+                        _dragStepped = 1
                     End If
                 End If
             End If
@@ -177,7 +177,7 @@ Partial Public Class ocxFormatoImpresion
             End If
             _lastMouseX = iPosX
             _lastMouseY = iPosY
-            _pageStateValue = 0
+            _dragStepped = 0
         End If
     End Sub
 
