@@ -13,7 +13,7 @@ Partial Public Class ocxConfigFormaPago
     Public Sub Cargar(ByVal mConexion As clsConexion, ByVal mEmpresa As Long, ByVal mAplicacion As Object, _
                       ByVal mGeneral As clsGeneral, ByVal mModulo1 As Boolean, ByVal mModulo2 As Boolean, ByVal mPAC() As Boolean)
         _connection = mConexion : _companyId = mEmpresa : _applicationContext = mAplicacion
-        _generalService = mGeneral : _isDirtyB = mModulo1 : _creditAllowed = mModulo2
+        _generalService = mGeneral : _module1Enabled = mModulo1 : _creditAllowed = mModulo2
         For i As Integer = 0 To mPAC.Length - 1
             _flags(i) = mPAC(i)
         Next
@@ -115,8 +115,8 @@ Partial Public Class ocxConfigFormaPago
             c.SelectAll()
         End If
 
-        ' _isDirtyA is set by MostrarGuardar, so the edit button only appears in edit mode.
-        If _isDirtyA Then
+        ' _editMode is set by MostrarGuardar, so the edit button only appears in edit mode.
+        If _editMode Then
             Select Case c.Name
                 Case ResourceStringDecoder.GetString(1885007841), ResourceStringDecoder.GetString(1885007425), _
                     ResourceStringDecoder.GetString(1885003875), ResourceStringDecoder.GetString(1885003896), _
@@ -130,7 +130,7 @@ Partial Public Class ocxConfigFormaPago
                         .Left = c.Left + c.Width + 3
                         .Top = c.Top
                         .Tag = c.Name
-                        .Visible = _isDirtyA
+                        .Visible = _editMode
                     End With
                 Case Else
                     GetEditButton().Hide()
@@ -169,10 +169,10 @@ Partial Public Class ocxConfigFormaPago
     Private Sub OnTextBoxChanged(ByVal sender As Object, ByVal e As System.EventArgs)
 
         With CType(sender, TextBox)
-            ' _isLoadedB is True while CargarDatos runs and _dataLoaded stays False until the
+            ' _loadingData is True while CargarDatos runs and _dataLoaded stays False until the
             ' first load ends, so filling fields from the database never raises Modificado.
-            If _isLoadedA Or .ReadOnly Then Exit Sub
-            If _isLoadedB Then Exit Sub
+            If _formattingText Or .ReadOnly Then Exit Sub
+            If _loadingData Then Exit Sub
             If Not _dataLoaded Then Exit Sub
             If .Tag Is Nothing Then Exit Sub
             ' Modificado fires for every tagged box before the marker check, so boxes that aren't
@@ -182,9 +182,9 @@ Partial Public Class ocxConfigFormaPago
             Dim mCampo As celCampo = _collectionItems.Item(.Tag)
             ' FormatTextBoxInput rewrites the text and raises TextChanged again, so this flag
             ' makes that nested call return at once instead of recursing.
-            _isLoadedA = True
+            _formattingText = True
             AppUtilities.FormatTextBoxInput(CType(sender, TextBox), mCampo.Mensaje.TipoCampo, mCampo.Mensaje.Longitud, False)
-            _isLoadedA = False
+            _formattingText = False
         End With
     End Sub
     ''' <summary>
@@ -192,7 +192,7 @@ Partial Public Class ocxConfigFormaPago
     ''' </summary>
     Public Sub MostrarGuardar(ByVal Valor As Boolean)
         AppUtilities.SetControlsReadOnly(Me, Not Valor)
-        _isDirtyA = Valor
+        _editMode = Valor
         GetDocument37().MostrarGuardar(Valor)
         GetDocument41().MostrarGuardar(Valor)
         GetDocument20().MostrarGuardar(Valor)
@@ -202,7 +202,7 @@ Partial Public Class ocxConfigFormaPago
     Public Sub CargarDatos(ByVal Nuevo As Boolean, ByVal Datos As DataTable)
         ' Blocks change notifications until loading finishes.
         _dataLoaded = False
-        _isLoadedB = True
+        _loadingData = True
         Try
         ' New records get default selections and values, and the concept and list indexes start at
         ' 0.
@@ -307,7 +307,7 @@ Partial Public Class ocxConfigFormaPago
 
         ' Both flags are reset even if a step above throws, so later edits still raise Modificado.
         Finally
-        _isLoadedB = False
+        _loadingData = False
         _dataLoaded = True
         End Try
     End Sub

@@ -191,14 +191,14 @@ Partial Public Class ocxConfigFormaPago
     End Sub
 
     Private Sub OnValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InterestOptionThree.CheckedChanged, InterestOptionTwo.CheckedChanged, InterestOptionOne.CheckedChanged, InterestOptionFour.CheckedChanged, CreditTypeRadio2.CheckedChanged, CreditTypeRadio1.CheckedChanged, CreditTypeRadio3.CheckedChanged
-        If _dataLoaded = True And _isLoadedB = False Then
+        If _dataLoaded = True And _loadingData = False Then
             MostrarOcultar()
             RaiseEvent Modificado(Me, True)
         End If
     End Sub
 
     Private Sub RunSelector(ByVal selectorName As String)
-        If _isDirtyA = False Then Exit Sub
+        If _editMode = False Then Exit Sub
 
         Select Case selectorName
             Case ResourceStringDecoder.GetString(1885003875)
@@ -262,12 +262,12 @@ Partial Public Class ocxConfigFormaPago
     End Sub
 
     Private Sub OnItemCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ListView05.ItemCheck, ListView03.ItemCheck, ListView14.ItemCheck
-        If _dataLoaded = False Or _isLoadedB = True Then Exit Sub
+        If _dataLoaded = False Or _loadingData = True Then Exit Sub
 
-        If _isDirtyA = False Then
+        If _editMode = False Then
             e.NewValue = e.CurrentValue
         Else
-            RaiseEvent Modificado(Me, _isDirtyA)
+            RaiseEvent Modificado(Me, _editMode)
         End If
     End Sub
 

@@ -245,8 +245,8 @@ Partial Public Class ocxConfigFormaPago
     End Sub
 
     Private Sub HandleSecondSelection(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button03.Click
-        ' The second picker opens only while _isDirtyA is set.
-        If Me._isDirtyA Then
+        ' The second picker opens only while _editMode is set.
+        If Me._editMode Then
             Me.ShowSelectionDialog(2, True)
         End If
     End Sub

@@ -10,17 +10,17 @@ Partial Public Class ocxConfigFormaPago
     ''' Collection here is the Visual Basic Collection, whose indexes start at 1, not 0.
     ''' </summary>
     Private _collectionItems As Collection
-    Private _isLoadedA As Boolean = False
-    Private _isLoadedB As Boolean = False
+    Private _formattingText As Boolean = False
+    Private _loadingData As Boolean = False
     Private _dataLoaded As Boolean = False
     Private _companyId As Long
     Private _applicationContext As Object
     Private _generalService As clsGeneral
-    Private _isDirtyA As Boolean = False
+    Private _editMode As Boolean = False
     ''' <summary>
-    ''' With no initializer this starts False, the same as _isDirtyA's explicit value.
+    ''' With no initializer this starts False, the same as _editMode's explicit value.
     ''' </summary>
-    Private _isDirtyB As Boolean
+    Private _module1Enabled As Boolean
     Private _creditAllowed As Boolean
     ''' <summary>
     ''' A VB array bound of 3 gives four elements, indexes 0 through 3. Loops over it must include
