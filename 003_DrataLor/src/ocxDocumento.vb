@@ -15,10 +15,10 @@ Public Class ocxDocumento
     Private mTipoObjeto As DrataLor.Estructuras.dcTipoObjeto
 
     Private mstrCodigoIntroducido As String
-    Private mlngIndiceCliente2 As Long
+    Private mlngCodigoCliente As Long
     Private mstrTextoInicial As String
     Private mlngIndiceCliente As Long
-    Private mTipoObjeto2 As DrataLor.Estructuras.dcTipoObjeto
+    Private mTipoCliente As DrataLor.Estructuras.dcTipoObjeto
 
     Private mConexion As clsConexion
 
@@ -143,7 +143,7 @@ Public Class ocxDocumento
             ' "ABC" and number 123; "A B12" gives "AB" and 12; "ABC" gives "ABC" and 0.
             If mintError = 1 Then
 
-                mlngIndiceCliente2 = CLng(Val(mstrCadena.Substring(i + 1)))
+                mlngCodigoCliente = CLng(Val(mstrCadena.Substring(i + 1)))
                 mstrTextoInicial = mstrCadena.Substring(0, i + 1).Replace(" ", String.Empty)
 
             End If
@@ -158,13 +158,13 @@ Public Class ocxDocumento
             Select Case mTipoObjeto
 
                 Case Estructuras.dcTipoObjeto.Cliente
-                    mEsclientes = mConexion.Consultar("Select Cliente.* From Cliente WHERE Cliente.nmEmpresa = " & mlngIndiceEmpresa & ResourceStringDecoder.GetString(1884948619) & 204 & " and Cliente.dsCodigo like '%" & mstrTextoConsulta & "%' and Cliente.nuCodigo = " & mlngIndiceCliente2 & " and Cliente.nmIndice = " & IndiceCliente & " and Cliente.cdTipoRelacion = " & 2, True)
+                    mEsclientes = mConexion.Consultar("Select Cliente.* From Cliente WHERE Cliente.nmEmpresa = " & mlngIndiceEmpresa & ResourceStringDecoder.GetString(1884948619) & 204 & " and Cliente.dsCodigo like '%" & mstrTextoConsulta & "%' and Cliente.nuCodigo = " & mlngCodigoCliente & " and Cliente.nmIndice = " & IndiceCliente & " and Cliente.cdTipoRelacion = " & 2, True)
 
                 Case Estructuras.dcTipoObjeto.Proveedor
-                    mEsclientes = mConexion.Consultar("Select Cliente.* From Cliente WHERE Cliente.nmEmpresa = " & mlngIndiceEmpresa & ResourceStringDecoder.GetString(1884948619) & 303 & " and Cliente.dsCodigo like '%" & mstrTextoConsulta & "%' and Cliente.nuCodigo = " & mlngIndiceCliente2 & " and Cliente.nmIndice = " & IndiceCliente & " and Cliente.cdTipoRelacion = " & 3, True)
+                    mEsclientes = mConexion.Consultar("Select Cliente.* From Cliente WHERE Cliente.nmEmpresa = " & mlngIndiceEmpresa & ResourceStringDecoder.GetString(1884948619) & 303 & " and Cliente.dsCodigo like '%" & mstrTextoConsulta & "%' and Cliente.nuCodigo = " & mlngCodigoCliente & " and Cliente.nmIndice = " & IndiceCliente & " and Cliente.cdTipoRelacion = " & 3, True)
 
                 Case Estructuras.dcTipoObjeto.Accesorio
-                    mEsclientes = mConexion.Consultar("Select Accesorio.* From Accesorio WHERE Accesorio.nmEmpresa = " & mlngIndiceEmpresa & ResourceStringDecoder.GetString(1884948619) & 204 & " and Accesorio.dsCodigo like '%" & mstrTextoConsulta & "%' and Accesorio.nuCodigo = " & mlngIndiceCliente2, True)
+                    mEsclientes = mConexion.Consultar("Select Accesorio.* From Accesorio WHERE Accesorio.nmEmpresa = " & mlngIndiceEmpresa & ResourceStringDecoder.GetString(1884948619) & 204 & " and Accesorio.dsCodigo like '%" & mstrTextoConsulta & "%' and Accesorio.nuCodigo = " & mlngCodigoCliente, True)
 
                 Case Estructuras.dcTipoObjeto.Personal
             End Select
@@ -260,14 +260,14 @@ Public Class ocxDocumento
                     With pMyTable.Rows(0)
                         mstrTextoInicial = .Item("dsCodigo")
 
-                        mlngIndiceCliente2 = .Item("nuCodigo")
+                        mlngCodigoCliente = .Item("nuCodigo")
                         mlngIndiceCliente = .Item("nmIndice")
-                        mTipoObjeto2 = CType(.Item("cdTipoCliente"), Estructuras.dcTipoObjeto)
+                        mTipoCliente = CType(.Item("cdTipoCliente"), Estructuras.dcTipoObjeto)
 
-                        lblTexto.Text = DataQueries.FormatLongMessage(mTipoObjeto2)
+                        lblTexto.Text = DataQueries.FormatLongMessage(mTipoCliente)
                         ' The shown text is code plus number, e.g. "ABC" and 123 give "ABC123",
                         ' which the parser in prInhabilitarControles splits back the same way.
-                        txtDocumento.Text = mstrTextoInicial & mlngIndiceCliente2
+                        txtDocumento.Text = mstrTextoInicial & mlngCodigoCliente
 
                         ' The control is resized to the panel each time its content changes.
                         Me.Size = pnlBase.PreferredSize
@@ -391,7 +391,7 @@ Public Class ocxDocumento
             ' Nothing for an enum yields its zero value.
             If Not IndiceAbierto Then Return Nothing
 
-            Return mTipoObjeto2
+            Return mTipoCliente
         End Get
 
     End Property
