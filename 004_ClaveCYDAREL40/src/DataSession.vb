@@ -7,7 +7,7 @@ Partial Friend NotInheritable Class DataSession
         Friend _dataSet As DataSet
         Private komando As MySqlCommandBuilder
         Friend _dataAdapter As MySqlDataAdapter
-        Private c_iv As Boolean = False
+        Private disposedValue As Boolean = False
         Private leer_abierto As Boolean = True
         Private contenedor As DataSession
         Friend Sub New(ByVal consulta As String, ByVal ObjetoMySQlConnection As MySqlConnection, ByVal referencia As DataSession)
@@ -25,12 +25,12 @@ Partial Friend NotInheritable Class DataSession
         End Sub
 #Region "IDisposable Support"
         Private Sub Dispose(ByVal disposing As Boolean)
-            If Not c_iv AndAlso disposing Then
+            If Not disposedValue AndAlso disposing Then
                 komando.Dispose()
                 _dataAdapter.Dispose()
                 If _dataSet IsNot Nothing Then _dataSet.Dispose()
             End If
-            c_iv = True
+            disposedValue = True
         End Sub
         Friend Sub Dispose() Implements IDisposable.Dispose
             Dispose(True)
@@ -40,7 +40,7 @@ Partial Friend NotInheritable Class DataSession
     End Class
 
     Private conexion As MySqlConnection
-    Private c_iv As Boolean = False
+    Private disposedValue As Boolean = False
     Private colecciones As New Collection
     Friend Sub New()
     End Sub
@@ -106,14 +106,14 @@ Partial Friend NotInheritable Class DataSession
 
 #Region "IDisposable Support"
     Private Sub Dispose(ByVal disposing As Boolean)
-        If Not c_iv AndAlso disposing Then
+        If Not disposedValue AndAlso disposing Then
             For Each adaptador As TableAdapter In colecciones
                 adaptador.Dispose()
             Next
             colecciones.Clear()
             If conexion IsNot Nothing Then conexion.Dispose()
         End If
-        c_iv = True
+        disposedValue = True
     End Sub
 
     Friend Sub Dispose() Implements IDisposable.Dispose
