@@ -158,14 +158,14 @@ Public Class Fichas
 #Region "Funciones Publicas Generales"
 
 
-    Public Sub PropiedadesColor(ByVal intColorFondo As Color, ByVal intColorTexto As Color, _
-                                ByVal intColorFondoMarco As Color, ByVal intColorTextoMarco As Color)
+    Public Sub PropiedadesColor(ByVal colorFondo As Color, ByVal colorTexto As Color, _
+                                ByVal colorFondoMarco As Color, ByVal colorTextoMarco As Color)
         ' The Ficha colours are used for unselected buttons and the Marco colours for the selected
         ' one. Existing buttons pick them up at the next selection change.
-        mFichaBackColor = intColorFondo
-        mFichaForeColor = intColorTexto
-        mDefaultBackColor = intColorFondoMarco
-        mDefaultForeColor = intColorTextoMarco
+        mFichaBackColor = colorFondo
+        mFichaForeColor = colorTexto
+        mDefaultBackColor = colorFondoMarco
+        mDefaultForeColor = colorTextoMarco
 
         BackColor = mFichaBackColor
         pnlContenido.BackColor = mFichaBackColor
