@@ -73,8 +73,8 @@ Public Class frmProgreso
     Me.Refresh()
   End Sub
 
-  Sub MostrarMensaje(ByVal Var As String)
-    Me.lblMensaje.Text = Var : Me.Refresh()
+  Sub MostrarMensaje(ByVal Mensaje As String)
+    Me.lblMensaje.Text = Mensaje : Me.Refresh()
   End Sub
 
 End Class
