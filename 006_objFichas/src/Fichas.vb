@@ -374,8 +374,7 @@ Public Class Fichas
                         ' The value returned is the name, or the IndiceContenido when PorIndice is
                         ' set. String.Empty means no button is selected or the control is not
                         ' loaded.
-                        Dim mDevolver As Object = IIf(PorIndice = False, objBFicha.Nombre, objBFicha.IndiceContenido)
-                        Return mDevolver
+                        Return IIf(PorIndice = False, objBFicha.Nombre, objBFicha.IndiceContenido)
                     End If
                 Next
             Catch
