@@ -25,7 +25,7 @@ Public Class MovementDetailControl
 
     ''' <summary>
     ''' Lists the product's purchase records, read with the query the product window takes its last
-    ''' purchase cost from (frm_alProducto.4.vb, tab 1), so the tab shows each record and its caller
+    ''' purchase cost from (frm_alProducto.Secciones.vb, tab 1), so the tab shows each record and its caller
     ''' sees from the row count whether the product has come from a supplier.
     ''' </summary>
     Public Sub LoadMovement(ByVal Empresa As Long, ByVal Indice As Long)
