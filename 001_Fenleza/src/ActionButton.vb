@@ -98,7 +98,7 @@ Public Class ActionButton
         mTabla = Tabla
     End Sub
 
-    Public Sub dki(ByVal Id As Long, ByVal Tabla As Integer)
+    Public Sub LoadRecordForTable(ByVal Id As Long, ByVal Tabla As Integer)
         LoadRecord(Id, CByte(Tabla))
     End Sub
 

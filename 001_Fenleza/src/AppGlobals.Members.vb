@@ -32,7 +32,7 @@ Partial Module AppGlobals
     End Sub
 
     ''' <summary>Sets a workflow window up for the object type it shows, as LogoTipoObjeto.</summary>
-    Friend Sub blz(ByVal ventana As System.Windows.Forms.Form, ByVal tipoObjeto As DrataLor.Estructuras.dcTipoObjeto)
+    Friend Sub SetWorkflowObjectState(ByVal ventana As System.Windows.Forms.Form, ByVal tipoObjeto As DrataLor.Estructuras.dcTipoObjeto)
         LogoTipoObjeto(ventana, tipoObjeto)
     End Sub
 

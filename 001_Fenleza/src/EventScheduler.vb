@@ -247,7 +247,7 @@ Public NotInheritable Class EventScheduler
     ''' </summary>
     Friend Sub DeselectItems(ByVal selectedValue As Long)
         For Each u As ButtonListPanel.ListButton In Me.ButtonBar._buttons
-            If CType(Me.ContentPanel.Controls.Item(u.ItemName), LineCaptureControl).TotalValue = selectedValue Then
+            If CType(Me.ContentPanel.Controls.Item(u.ItemName), LineCaptureControl).RecordId = selectedValue Then
                 'Cambiar el valor del control para que coincida
                 Me.ButtonBar.SelectByName(u.ItemName, False)
             End If

@@ -108,7 +108,7 @@ Partial Public NotInheritable Class LineCaptureControl
         End Select
 
         If Not Aplicar Then
-            dtb = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943420126) & Me.TotalValue & StringDecoder.GetString(-943419989), True)
+            dtb = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943420126) & Me.RecordId & StringDecoder.GetString(-943419989), True)
             Try
                 GetDataGridView01().RowCount = dtb.Rows.Count
                 Dim r As Integer = 0

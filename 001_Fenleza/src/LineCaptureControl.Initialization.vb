@@ -241,12 +241,12 @@ Partial Public NotInheritable Class LineCaptureControl
     End Function
 
     Public Sub LoadEvent(ByVal lngRegistro As Long, ByVal tipoEvento As DrataLor.Estructuras.srTipoEvento, ByVal lngTipoEvento As Long)
-        TotalValue = lngRegistro
+        RecordId = lngRegistro
         _parentId = lngTipoEvento
 
         ' A record id below 1 means a new document. Defaults come from settings keyed by event
         ' type and owner, with 0 used when no setting exists.
-        If TotalValue < 1 Then
+        If RecordId < 1 Then
             _eventType = tipoEvento
             GetCheckBox01().Checked = True
             GetRadioButton01().Checked = True
@@ -272,7 +272,7 @@ Partial Public NotInheritable Class LineCaptureControl
         Else
             ' A saved document loads its header from DOCUMENTO, and its lines are loaded
             ' afterwards.
-            Using dtDatosGenerales As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM DOCUMENTO WHERE DO_ID=" & TotalValue, True)
+            Using dtDatosGenerales As DataTable = AppGlobals.Connection.Consultar("SELECT * FROM DOCUMENTO WHERE DO_ID=" & RecordId, True)
                 Call AppGlobals.Connection.CargarCamposVentana(Me, _fieldValues, dtDatosGenerales, StringDecoder.GetString(-943422498), False)
 
                 With dtDatosGenerales.Rows(0)
@@ -288,7 +288,7 @@ Partial Public NotInheritable Class LineCaptureControl
                     GetSecondPersonControl().IndicePersonal = .Item("DO_RESPONSABLECOTIZA")
 
                     GetFiscalCatalogControl().CodigoFiscal = .Item("DO_USOCFDI")
-                    GetValueTextBox().Text = AppGlobals.Connection.LeerObservaciones(dcTipoObjeto.Documento, TotalValue)
+                    GetValueTextBox().Text = AppGlobals.Connection.LeerObservaciones(dcTipoObjeto.Documento, RecordId)
 
                     ' DO_TIPOMEMO values 1 to 7 match the seven day entries added at load, so the
                     ' value minus one is the combo index. For example, 3 selects index 2. Other

@@ -93,7 +93,7 @@ Partial Public NotInheritable Class LineCaptureControl
         ' Server time is read once, so every line's average uses the same date.
         Dim FechaServidor As DateTime = AppGlobals.Connection.HoraServidor()
         Using PartidasRelacion As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943421335) & 116 & _
-                                                                             StringDecoder.GetString(-943497861) & TotalValue, True)
+                                                                             StringDecoder.GetString(-943497861) & RecordId, True)
             For Each rs In PartidasRelacion.Rows
                 line = capPartidas.AgregarLinea(CLng(rs.Item(StringDecoder.GetString(-943717056))), False, Nothing, False, 0)
                 line.Objeto = New DrataLor.Estructuras.celPartida()

@@ -69,7 +69,7 @@ Partial Public NotInheritable Class LineCaptureControl
             Case Estructuras.srTipoEvento.Entrada, Estructuras.srTipoEvento.Salida
                 ' Entry and exit events with a positive total ask for confirmation first, and No
                 ' cancels the save.
-                If Me.TotalValue > 0 Then
+                If Me.RecordId > 0 Then
                     AppGlobals.LastMsgBoxResult = MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "SMS", 15, String.Empty), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, StringDecoder.GetString(-943712925))
                     If AppGlobals.LastMsgBoxResult = MsgBoxResult.No Then
                         Exit Sub
@@ -166,7 +166,7 @@ Partial Public NotInheritable Class LineCaptureControl
                         Dim codeBox As TextBox = Me.GetCodeTextBox()
                         Dim formatted As Object = AppGlobals.Functions.FormatoValor(codeBox, Estructuras.tvTipoCampo.Numero, 0)
                         Me.SetCodeTextBox(codeBox)
-                        newId = ServiceEventProcessor.InsertEventRecord(Me._ownerId, Me.TotalValue, Me._parentId, Me._eventType, CInt(formatted), AppGlobals.Connection)
+                        newId = ServiceEventProcessor.InsertEventRecord(Me._ownerId, Me.RecordId, Me._parentId, Me._eventType, CInt(formatted), AppGlobals.Connection)
                         documentId = newId
                     End If
                     ServiceEventProcessor.ProcessEventDocument(Me._ownerId, documentId, AddressOf Me.ToggleCheckboxGroup, False, Nothing, True, Nothing, 0, Nothing, AppGlobals.Connection, String.Empty, String.Empty, 0, 0, String.Empty)

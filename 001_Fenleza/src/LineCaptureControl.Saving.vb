@@ -52,7 +52,7 @@ Partial Public NotInheritable Class LineCaptureControl
         ' Val returns 0 for empty or non-numeric text, which moves no reminder earlier.
         maxDifferenceDays = Val(GetMaxDifferenceTextBox().Text)
 
-        headerTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943422533) & TotalValue, StringDecoder.GetString(-943681577), True, True)
+        headerTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943422533) & RecordId, StringDecoder.GetString(-943681577), True, True)
 
         Try
 
@@ -102,9 +102,9 @@ Partial Public NotInheritable Class LineCaptureControl
 
             ' The key is taken from the row after the save. The detail rows, item lines, notes and
             ' later queries are all keyed by it.
-            TotalValue = headerRow(StringDecoder.GetString(-943717056))
+            RecordId = headerRow(StringDecoder.GetString(-943717056))
 
-            AppGlobals.Connection.GuardarObservaciones(dcTipoObjeto.ProgramaEntregas, TotalValue, GetValueTextBox().Text)
+            AppGlobals.Connection.GuardarObservaciones(dcTipoObjeto.ProgramaEntregas, RecordId, GetValueTextBox().Text)
 
         Finally
 
@@ -120,7 +120,7 @@ Partial Public NotInheritable Class LineCaptureControl
         lineNumber = CInt(AppGlobals.Functions.FormatoValor(orderTextBox, tvTipoCampo.Numerico_Decimales, 0))
         SetCodeTextBox(orderTextBox)
 
-        detailTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943513865) & TotalValue, StringDecoder.GetString(-943681577), True, True)
+        detailTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943513865) & RecordId, StringDecoder.GetString(-943681577), True, True)
 
         Try
             For Each gridRow In GetDataGridView01().Rows
@@ -150,7 +150,7 @@ Partial Public NotInheritable Class LineCaptureControl
                     detailRow(StringDecoder.GetString(-943718184)) = cells(StringDecoder.GetString(-943596565)).Value
                     detailRow(StringDecoder.GetString(-943714849)) = CDate(detailRow(StringDecoder.GetString(-943718184))).Date
                     detailRow(StringDecoder.GetString(-943714839)) = AppGlobals.FormatDateText(CDate(detailRow(StringDecoder.GetString(-943718184))))
-                    detailRow(StringDecoder.GetString(-943513859)) = TotalValue
+                    detailRow(StringDecoder.GetString(-943513859)) = RecordId
                     detailRow(StringDecoder.GetString(-943715301)) = lineNumber
                 End If
 
@@ -324,7 +324,7 @@ Partial Public NotInheritable Class LineCaptureControl
         AppGlobals.WriteKeyValue(StringDecoder.GetString(-943422617) & _eventType & StringDecoder.GetString(-943716936) & _ownerId, CLng(GetButton03().Tag))
         AppGlobals.WriteKeyValue(StringDecoder.GetString(-943422588) & _eventType & StringDecoder.GetString(-943716936) & _ownerId, CLng(GetWarehouseButton().Tag))
 
-        lineTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943422917) & TotalValue, StringDecoder.GetString(-943681577), True, True)
+        lineTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943422917) & RecordId, StringDecoder.GetString(-943681577), True, True)
 
         Try
 
@@ -343,7 +343,7 @@ Partial Public NotInheritable Class LineCaptureControl
                     AppGlobals.Connection.ValoresPredeterminados(tempTable, lineRow)
                     ' Product and unit fields are written only on creation. Existing lines keep
                     ' them, and only the values below are refreshed.
-                    lineRow(StringDecoder.GetString(-943717296)) = TotalValue
+                    lineRow(StringDecoder.GetString(-943717296)) = RecordId
                     lineRow(StringDecoder.GetString(-943716875)) = item.IndiceProducto
                     lineRow(StringDecoder.GetString(-943700982)) = item.IndiceProducto_FactorUnidad
                     lineRow(StringDecoder.GetString(-943662848)) = item.IndiceTipoUnidad

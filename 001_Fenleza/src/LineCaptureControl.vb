@@ -36,7 +36,7 @@ Partial Public NotInheritable Class LineCaptureControl
     ''' As a Friend field, any code in the same assembly can read and write this total directly,
     ''' without going through this control.
     ''' </summary>
-    Friend TotalValue As Long
+    Friend RecordId As Long
     Public IsLoaded As Boolean = False
     ''' <summary>
     ''' Starts as String.Empty rather than Nothing, so callers can use string methods on it without

@@ -22,7 +22,7 @@ Partial Public Class frm_clCliente
             PrepararBoton(5)
             PrepararBoton(9)
 
-            GetRecordNavigator().dki(0, 1)
+            GetRecordNavigator().LoadRecordForTable(0, 1)
 
             GetOption44().Checked = True
             GetDefaultOption().Checked = True
@@ -198,10 +198,10 @@ Partial Public Class frm_clCliente
                             With tblClasificador.Rows(0)
                                 ' Positions the navigator on the first classifier row, or on 0
                                 ' when there is none.
-                                GetRecordNavigator().dki(CLng(.Item(StringTable.GetString(-943717056))), 1)
+                                GetRecordNavigator().LoadRecordForTable(CLng(.Item(StringTable.GetString(-943717056))), 1)
                             End With
                         Else
-                            GetRecordNavigator().dki(0, 1)
+                            GetRecordNavigator().LoadRecordForTable(0, 1)
                         End If
                     End Using
 

@@ -274,7 +274,7 @@ Public Class frm_clFlujoTrabajo
 
 
     Private Sub CargarPreimpresiones(ByVal mTipoObjeto As DrataLor.Estructuras.dcTipoObjeto)
-        AppGlobals.blz(Me, mTipoObjeto)
+        AppGlobals.SetWorkflowObjectState(Me, mTipoObjeto)
     End Sub
 
     Private Sub MenuOpcion_Click(ByVal sender As Object, ByVal e As System.EventArgs)

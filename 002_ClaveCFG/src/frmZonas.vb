@@ -183,7 +183,7 @@ NoGuardoTodo:
 
                 ' The same condition text is passed to Connection.Guardar below; keep the two in
                 ' step.
-                mDatos = Connection.Consultar("SELECT * FROM " + Archivo + " Where Indice = " + CStr(Indice), "On " + Archivo + ".Nombre <> " + Connection.FU(Aplicacion), True, True)
+                mDatos = Connection.Consultar("SELECT * FROM " + Archivo + " Where Indice = " + CStr(Indice), "On " + Archivo + ".Nombre <> " + Connection.CadenaSQL(Aplicacion), True, True)
                 Try
 
                     Dim mDR As DataRow
@@ -217,7 +217,7 @@ NoGuardoTodo:
 
                     Connection.GuardarCamposVentana(Me, Campos, mDatos, Archivo, False)
 
-                    Connection.Guardar("On " + Archivo + ".Nombre <> " + Connection.FU(Aplicacion), True)
+                    Connection.Guardar("On " + Archivo + ".Nombre <> " + Connection.CadenaSQL(Aplicacion), True)
 
 
                     ' DataRow lookup falls back to a case-insensitive match, so "indice" finds the

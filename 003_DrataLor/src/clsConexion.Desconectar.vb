@@ -17,7 +17,7 @@ Partial Public Class clsConexion
     End Sub
 
     ''' <summary>Valor as a quoted SQL text (002's zones name their saved query with it).</summary>
-    Public Function FU(ByVal Valor As String) As String
+    Public Function CadenaSQL(ByVal Valor As String) As String
         Return "'" & If(Valor, String.Empty).Replace("'", "''") & "'"
     End Function
 End Class
