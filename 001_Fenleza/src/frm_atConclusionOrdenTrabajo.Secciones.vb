@@ -246,14 +246,14 @@ Partial Public Class frm_atConclusionOrdenTrabajo
         Return MyBase.Guardar
     End Function
     ''' <summary>
-    ''' Checks tab a before saving. An unmodified tab always passes. The checks run in this order,
+    ''' Checks tab IndiceFicha before saving. An unmodified tab always passes. The checks run in this order,
     ''' and the first failure stops the save: the time pickers, the screen fields, the conclusion
     ''' text, the responsible, the two selectors, the capture cells, the counter readings, the
     ''' invoice folio prompt, and the special-series combos.
     ''' </summary>
-    Private Function ValidateForm(ByVal a As Long) As Boolean
-        If Not ObtenerFichas().BotonModificando(a) Then Return True
-        Select Case a
+    Private Function ValidateForm(ByVal IndiceFicha As Long) As Boolean
+        If Not ObtenerFichas().BotonModificando(IndiceFicha) Then Return True
+        Select Case IndiceFicha
             Case 1
                 GetSeleccionarHora03().ValidarHora()
                 GetSeleccionarHora02().ValidarHora()
@@ -294,7 +294,7 @@ Partial Public Class frm_atConclusionOrdenTrabajo
                 End If
                 ' When the capture cells fail, the form switches to tab 1 so the user sees the
                 ' faulty line.
-                If Not ValidarCeldasCaptura(GetCaptura(), a, True) Then ObtenerFichas().BotonSeleccionado(False, False) = 1 : Return False
+                If Not ValidarCeldasCaptura(GetCaptura(), IndiceFicha, True) Then ObtenerFichas().BotonSeleccionado(False, False) = 1 : Return False
                 ' Counter checks run only when the order has conditions.
                 If HasConditions Then
                     ' Each line whose additional value is zero is checked as a final counter
