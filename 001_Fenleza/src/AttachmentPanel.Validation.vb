@@ -199,12 +199,12 @@ Partial Friend NotInheritable Class AttachmentPanel
         Me.GetFooterPanel().Visible = Me.GetFilterAllRadio().Checked And IsLocked
         Me.DatosGestorClienteEtiqueta.Visible = ParentId > 0
     End Sub
-    Private Sub OpenSelector(nombre As String)
+    Private Sub OpenSelector(nombreControl As String)
         ' Selectors open only while IsLocked is True.
         If IsLocked = False Then Exit Sub
         Dim valores As New Collection
         Dim excluidos() As Long = New Long() {}
-        Select Case nombre
+        Select Case nombreControl
             Case "CampánaContacto"
                 ' A campaign can be picked only for a record that is not yet saved.
                 If _recordId > 0 Then Exit Sub
