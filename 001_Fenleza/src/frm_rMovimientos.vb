@@ -693,10 +693,10 @@ Public Class frm_rMovimientos
     ''' grid rows.
     ''' </summary>
     Private Sub AbrirIdentificador(ByVal obj As System.Windows.Forms.DataGridView)
-        Dim idContenido As Long = AppGlobals.Functions.ItemID(obj, "P9")
-        If idContenido = 0 Then Exit Sub
+        Dim identificador As Long = AppGlobals.Functions.ItemID(obj, "P9")
+        If identificador = 0 Then Exit Sub
 
-        Call AppGlobals.OpenFormByName(StringTable.GetString(-943669363), Me.Empresa, idContenido, 5, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
+        Call AppGlobals.OpenFormByName(StringTable.GetString(-943669363), Me.Empresa, identificador, 5, 0, 0, 0, dcTipoObjeto.Ninguno, Nothing, Nothing, Nothing, AddressOf Me.Navegar, False, 0, 0, 0)
     End Sub
 
     ''' <summary>
