@@ -1436,9 +1436,9 @@ Public NotInheritable Class ReportFilterControl
     Private Sub Report_Modificado(ByVal modified As Boolean)
         AppGlobals.Functions.BotonEnabled(Me.Toolbar, StringDecoder.GetString(-943586538), modified)
     End Sub
-    Private Sub SearchBox_Buscar(ByRef grid As DataGridView, ByRef toolbar As ToolStrip) Handles SearchBox.Buscar
+    Private Sub SearchBox_Buscar(ByRef grid As DataGridView, ByRef searchToolbar As ToolStrip) Handles SearchBox.Buscar
         grid = GetActiveGrid(False)
-        toolbar = Me.Toolbar
+        searchToolbar = Me.Toolbar
     End Sub
     Private Sub ResultTabs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ResultTabs.Click
         AppGlobals.Functions.DarFoco(Me.ResultTabs.SelectedTab.Controls.Item(0), False)
