@@ -316,15 +316,15 @@ Public NotInheritable Class ReportFilterControl
     ''' is gone. Inside frmDatos the host form does the enabling; otherwise the control enables
     ''' itself.
     ''' </summary>
-    Private Sub SetGeneralEnabled(ByVal enabled As Boolean)
+    Private Sub SetGeneralEnabled(ByVal isEnabled As Boolean)
         If IsDisposed Then
             Exit Sub
         End If
 
         If TypeOf Me.FindForm Is Fenleza.frmDatos Then
-            DirectCast(Me.FindForm, Fenleza.frmDatos).GeneralHabilitado(enabled)
+            DirectCast(Me.FindForm, Fenleza.frmDatos).GeneralHabilitado(isEnabled)
         Else
-            Me.Enabled = enabled
+            Me.Enabled = isEnabled
         End If
     End Sub
     ''' <summary>

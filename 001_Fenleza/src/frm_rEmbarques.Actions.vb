@@ -350,7 +350,7 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
         Next
     End Sub
 
-    Private Sub HandleReportResult(ByVal abrirFicha As Boolean, ByVal indice As Long)
+    Private Sub HandleReportResult(ByVal abrirFicha As Boolean, ByVal indiceReporte As Long)
         If abrirFicha = False Then
             SetPanelValue(ObtenerPanelCabecera().Controls(StringDecoder.GetString(-943674371)), StringDecoder.GetString(-943628425), _reportProfile.NombreReporte, 0)
             RefreshLists()
@@ -359,7 +359,7 @@ Partial Public Class frm_rEmbarques : Inherits frmDatos
                 RefreshShipmentGrid()
             End If
         Else
-            OpenFormByName("Ver_NotaInterna", Empresa, -indice, Me._objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
+            OpenFormByName("Ver_NotaInterna", Empresa, -indiceReporte, Me._objectType, 0, 0, 0, Nothing, Nothing, Nothing, Nothing, Nothing, False, 0, 0, 0)
         End If
     End Sub
 
