@@ -316,15 +316,15 @@ Public NotInheritable Class ReportFilterControl
     ''' is gone. Inside frmDatos the host form does the enabling; otherwise the control enables
     ''' itself.
     ''' </summary>
-    Private Sub SetGeneralEnabled(ByVal enabled As Boolean)
+    Private Sub SetGeneralEnabled(ByVal isEnabled As Boolean)
         If IsDisposed Then
             Exit Sub
         End If
 
         If TypeOf Me.FindForm Is Fenleza.frmDatos Then
-            DirectCast(Me.FindForm, Fenleza.frmDatos).GeneralHabilitado(enabled)
+            DirectCast(Me.FindForm, Fenleza.frmDatos).GeneralHabilitado(isEnabled)
         Else
-            Me.Enabled = enabled
+            Me.Enabled = isEnabled
         End If
     End Sub
     ''' <summary>
@@ -1436,9 +1436,9 @@ Public NotInheritable Class ReportFilterControl
     Private Sub Report_Modificado(ByVal modified As Boolean)
         AppGlobals.Functions.BotonEnabled(Me.Toolbar, StringDecoder.GetString(-943586538), modified)
     End Sub
-    Private Sub SearchBox_Buscar(ByRef grid As DataGridView, ByRef toolbar As ToolStrip) Handles SearchBox.Buscar
+    Private Sub SearchBox_Buscar(ByRef grid As DataGridView, ByRef searchToolbar As ToolStrip) Handles SearchBox.Buscar
         grid = GetActiveGrid(False)
-        toolbar = Me.Toolbar
+        searchToolbar = Me.Toolbar
     End Sub
     Private Sub ResultTabs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ResultTabs.Click
         AppGlobals.Functions.DarFoco(Me.ResultTabs.SelectedTab.Controls.Item(0), False)
