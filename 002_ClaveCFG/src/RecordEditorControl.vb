@@ -242,12 +242,12 @@ Partial Public NotInheritable Class RecordEditorControl
         ' Showing and hiding many pages triggers a single layout pass.
         PagesPanel.SuspendLayout()
 
-        Dim kcf As WindowOptionsControl
-        For Each kcf In PagesPanel.Controls
-            If CLng(kcf.Tag) = pLngIdMasterCFG Then
-                kcf.Show()
+        Dim page As WindowOptionsControl
+        For Each page In PagesPanel.Controls
+            If CLng(page.Tag) = pLngIdMasterCFG Then
+                page.Show()
             Else
-                kcf.Hide()
+                page.Hide()
             End If
         Next
 
