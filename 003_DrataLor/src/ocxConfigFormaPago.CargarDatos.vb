@@ -3,7 +3,7 @@ Imports DrataLor.Estructuras
 Partial Public Class ocxConfigFormaPago
     Inherits System.Windows.Forms.UserControl
 
-    ' One copy: the column is declared as headerColumn in ocxConfigFormaPago.4.Designer.vb.
+    ' One copy: the column is declared as headerColumn in ocxConfigFormaPago.Credito.Designer.vb.
     'Friend WithEvents _headerColumn As System.Windows.Forms.ColumnHeader
     ''' <summary>
     ''' Must run before PrepararDatos, which uses the connection, company and application context
