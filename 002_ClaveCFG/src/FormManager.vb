@@ -617,7 +617,7 @@ Module FormManager
         ''' <summary>
         ''' The first call disposes the held form and clears the reference. Later calls do nothing.
         ''' </summary>
-        Protected Sub Dispose2(ByVal disposing As Boolean)
+        Protected Sub Dispose(ByVal disposing As Boolean)
             If Not Me.disposedValue Then
                 Form.Dispose()
                 Form = Nothing
@@ -626,7 +626,7 @@ Module FormManager
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            Dispose2(True)
+            Dispose(True)
             GC.SuppressFinalize(Me)
         End Sub
     End Class
