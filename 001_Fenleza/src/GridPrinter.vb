@@ -12,8 +12,8 @@ Public NotInheritable Class GridPrinter
 	Private imptitle As String
 	Private continua_impresion As Boolean = False
 	Private visualizacion As Boolean
-	Private f9 As Font
-	Private f10 As Font
+	Private fuenteNegrita As Font
+	Private fuenteNormal As Font
 	Private grafico As Graphics
 	Private informacion As DrataLor.Estructuras.celEmpresa
 	Private columnas_no_imprimir As String()
@@ -31,7 +31,7 @@ Public NotInheritable Class GridPrinter
 	Public PrintCancelled As Boolean = False
 
 	Public Sub New(ByVal dg As DataGridView, ByVal Titulo As String, ByVal idEmpresa As Long, ByVal ConVistaPrevia As Boolean, ByVal columnas_NOimpr() As String, ByVal columnas_ocult() As String, Optional ByVal forzar_apaisado As Boolean = False)
-		' The wait cursor stays until Dispose4 restores it.
+		' The wait cursor stays until ReleaseResources restores it.
 		FormActivo = AppGlobals.MainForm.VentanaActiva()
 		If FormActivo IsNot Nothing Then
 			FormActivo.Cursor = Cursors.WaitCursor
@@ -50,7 +50,7 @@ Public NotInheritable Class GridPrinter
 		pd.PrintController = New Printing.StandardPrintController
 		'configuración de impresora
 		If Not ConfigurarImpresora() Then
-			' Returns before any column settings are changed, so Dispose4 has nothing to reset on
+			' Returns before any column settings are changed, so ReleaseResources has nothing to reset on
 			' the grid. PrintOrPreview then does nothing.
 			PrintCancelled = True
 			Return
@@ -66,7 +66,7 @@ Public NotInheritable Class GridPrinter
 			' The first paper named A4 or Carta is used. Otherwise the printer's default size is
 			' kept.
 			For Each paper As Printing.PaperSize In pd.PrinterSettings.PaperSizes
-				If (CType(paper, Printing.PaperSize)).PaperName = "A4" Or (CType(paper, Printing.PaperSize)).PaperName = "Carta" Then
+				If paper.PaperName = "A4" Or paper.PaperName = "Carta" Then
 					pd.DefaultPageSettings.PaperSize = paper
 					Exit For
 				End If
@@ -86,7 +86,7 @@ Public NotInheritable Class GridPrinter
 		'Pasar el formato standard a ajustable 
 		For Each t As DataGridViewColumn In objetivo.Columns
 			' Columns may grow to fit their contents but never shrink below their current width.
-			' Dispose4 resets both settings.
+			' ReleaseResources resets both settings.
 			t.MinimumWidth = t.Width
 			t.AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
 		Next
@@ -149,8 +149,8 @@ Public NotInheritable Class GridPrinter
 		End If
 
 		'definir font
-		Me.f9 = New_Font(singleLine, True, False, False)
-		Me.f10 = New_Font(singleLine, False, False, False)
+		Me.fuenteNegrita = New_Font(singleLine, True, False, False)
+		Me.fuenteNormal = New_Font(singleLine, False, False, False)
 
 		'SECUNBDA PARTE
 		'CALCULAR EL ANCHO Y LA POSICION DE CADA COLUMNA
@@ -305,7 +305,7 @@ Public NotInheritable Class GridPrinter
 
 	End Sub
 
-	Public Sub PrintOrPreview(ByVal idaCof As DrataLor.clsGeneral.GeneralHabilitadoEventHandler, ByVal frm As Form)
+	Public Sub PrintOrPreview(ByVal enabledHandler As DrataLor.clsGeneral.GeneralHabilitadoEventHandler, ByVal frm As Form)
 		'si se canceló la configuración de la impresora no se hace nada
 		If PrintCancelled Then
 			Return
@@ -314,7 +314,7 @@ Public NotInheritable Class GridPrinter
 		If Not visualizacion Then
 			pd.Print()
 		Else
-			AppGlobals.General.VistaPrevia(idaCof, pd, frm)
+			AppGlobals.General.VistaPrevia(enabledHandler, pd, frm)
 		End If
 	End Sub
 
@@ -322,7 +322,7 @@ Public NotInheritable Class GridPrinter
 	''' Restores the cursor and the column sizing changed in the constructor, and unhooks the print
 	''' handlers. Calls after the first do nothing.
 	''' </summary>
-	Protected Sub Dispose4(ByVal disposing As Boolean)
+	Protected Sub ReleaseResources(ByVal disposing As Boolean)
 		If Not disposed Then
 			If FormActivo IsNot Nothing Then
 				FormActivo.Cursor = Cursors.Default
@@ -341,18 +341,18 @@ Public NotInheritable Class GridPrinter
 				RemoveHandler pd.BeginPrint, AddressOf EventoAlImprimir
 				pd.Dispose()
 			End If
-			If f9 IsNot Nothing Then
-				f9.Dispose()
+			If fuenteNegrita IsNot Nothing Then
+				fuenteNegrita.Dispose()
 			End If
-			If f10 IsNot Nothing Then
-				f10.Dispose()
+			If fuenteNormal IsNot Nothing Then
+				fuenteNormal.Dispose()
 			End If
 		End If
 		disposed = True
 	End Sub
 
 	Public Sub Dispose() Implements IDisposable.Dispose
-		Dispose4(True)
+		ReleaseResources(True)
 		GC.SuppressFinalize(Me)
 	End Sub
 
@@ -491,9 +491,9 @@ Public NotInheritable Class GridPrinter
 			End If
 			If tamanio = 8 Then
 				If negrita Then
-					fuente = f9
+					fuente = fuenteNegrita
 				Else
-					fuente = f10
+					fuente = fuenteNormal
 				End If
 			Else
 				fuente = New_Font(tamanio, negrita, False, False)

@@ -29,15 +29,15 @@ Partial Public NotInheritable Class LineCaptureControl
     Private _isInsertMode As Boolean = False
     Private _companyData As celEmpresa
     Private _branchCode As Long
-    Private _activeLayout As CaptureDashboard
+    Private _parentDashboard As CaptureDashboard
     Private _pendingTotal As Long = 0
 
     ''' <summary>
     ''' As a Friend field, any code in the same assembly can read and write this total directly,
     ''' without going through this control.
     ''' </summary>
-    Friend TotalValue As Long
-    Public AutoPrint As Boolean = False
+    Friend RecordId As Long
+    Public IsLoaded As Boolean = False
     ''' <summary>
     ''' Starts as String.Empty rather than Nothing, so callers can use string methods on it without
     ''' a null check.

@@ -84,15 +84,15 @@ Public Class frm_flCancelarDocumento
 
         'Iniciamos el objeto con conceptos de pagos.
         Select Case _tipoDocumento
-            Case 204
+            Case Estructuras.dcTipoObjeto.Factura
                 ConceptControl.Iniciar(AppGlobals.Connection, My.Application.Info, _indiceEmpresa, 209, 0, 2, 0)
-            Case 303
+            Case Estructuras.dcTipoObjeto.Compra
                 ConceptControl.Iniciar(AppGlobals.Connection, My.Application.Info, _indiceEmpresa, 307, 0, 2, 0)
-            Case 209, 206, 205, 220
+            Case Estructuras.dcTipoObjeto.DocumentoAbonoCliente, Estructuras.dcTipoObjeto.NotaCreditoCliente, Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.AnticipoCliente
                 ConceptControl.Iniciar(AppGlobals.Connection, My.Application.Info, _indiceEmpresa, 208, 0, 2, 0)
-            Case 307, 305, 304
+            Case Estructuras.dcTipoObjeto.DocumentoAbonoProveedor, Estructuras.dcTipoObjeto.NotaCreditoProveedor, Estructuras.dcTipoObjeto.DevolucionProveedor
                 ConceptControl.Iniciar(AppGlobals.Connection, My.Application.Info, _indiceEmpresa, 306, 0, 2, 0)
-            Case 210
+            Case Estructuras.dcTipoObjeto.OrdenEmbarque
                 ConceptControl.Iniciar(AppGlobals.Connection, My.Application.Info, _indiceEmpresa, 401, 0, 1, 0)
             Case Else
                 ConceptPanel.Hide()
@@ -104,7 +104,7 @@ Public Class frm_flCancelarDocumento
     ''' </summary>
     Private Sub CargarInformacionAdicional()
         Select Case _tipoDocumento
-            Case 211, 201, 203, 204, 210, 214, 202, 303, 301
+            Case Estructuras.dcTipoObjeto.PresupuestoDocumento, Estructuras.dcTipoObjeto.Cotizacion, Estructuras.dcTipoObjeto.Remision, Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.OrdenEmbarque, Estructuras.dcTipoObjeto.Entrega, Estructuras.dcTipoObjeto.Pedido, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.OrdenCompra
                 Using oDatos As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593640) & _indiceDocumento, True)
                     With oDatos.Rows(0)
                         _tipoReferencia = CType(.Item(StringTable.GetString(-943704769)), Estructuras.dcTipoObjeto)
@@ -126,7 +126,7 @@ Public Class frm_flCancelarDocumento
     ''' Runs on every change, including text set from code as in the nested cancellation.
     ''' </summary>
     Private Sub ReasonBox_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ReasonBox.TextChanged
-        AppGlobals.Functions.FormatoTexto(ReasonBox, CType(10, Estructuras.tvTipoCampo), 1000, False)
+        AppGlobals.Functions.FormatoTexto(ReasonBox, Estructuras.tvTipoCampo.CuadroTexto, 1000, False)
     End Sub
 
     Private Sub MenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
@@ -177,14 +177,14 @@ Public Class frm_flCancelarDocumento
 
         ' The reason is required: a value rejected by FormatoValor or an empty box stops here
         ' before anything is written.
-        If AppGlobals.Functions.FormatoValor(ReasonBox, CType(2, Estructuras.tvTipoCampo), 1000) Is Nothing Then Return False
+        If AppGlobals.Functions.FormatoValor(ReasonBox, Estructuras.tvTipoCampo.Texto, 1000) Is Nothing Then Return False
         If ReasonBox.Text.Length = 0 Then Return False
 
         'Verificamos que haya seleccionado un concepto.
         Select Case _tipoDocumento
             ' Types 204 and 303 need a concept. Without one, focus goes to the concept control
             ' and nothing is saved.
-            Case 204, 303
+            Case Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.Compra
                 If ConceptControl.IndiceConceptoDocumento = 0 Then
                     ConceptControl.DarFoco(True)
                     Return False
@@ -195,7 +195,7 @@ Public Class frm_flCancelarDocumento
         Select Case _tipoDocumento
             ' Stock availability is checked only for 205, 303 and 219. The message has a
             ' placeholder that is replaced with the failing product code.
-            Case 205, 303, 219
+            Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                 Dim sCodigo As String = String.Empty
                 If Not VerificarExistencias(sCodigo) Then
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943717423), 1, String.Empty).Replace(StringTable.GetString(-943704606), sCodigo), MsgBoxStyle.Information, StringTable.GetString(-943712925))
@@ -207,12 +207,12 @@ Public Class frm_flCancelarDocumento
         ' document unchanged. Type 209 or 307 asks only with _sinCancelarDocumento, and type
         ' 204 asks only with _cancelarLocal.
         Select Case _tipoDocumento
-            Case 209, 307
+            Case Estructuras.dcTipoObjeto.DocumentoAbonoCliente, Estructuras.dcTipoObjeto.DocumentoAbonoProveedor
                 If _sinCancelarDocumento Then
                     AppGlobals.LastMsgBoxResult = MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943717423), 2, String.Empty), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, StringTable.GetString(-943712925))
                     If AppGlobals.LastMsgBoxResult = MsgBoxResult.No Then Return False
                 End If
-            Case 204
+            Case Estructuras.dcTipoObjeto.Factura
                 If _cancelarLocal Then
                     AppGlobals.LastMsgBoxResult = MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943717423), 4, String.Empty), MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, StringTable.GetString(-943712925))
                     If AppGlobals.LastMsgBoxResult = MsgBoxResult.No Then Return False
@@ -226,7 +226,7 @@ Public Class frm_flCancelarDocumento
             ' receipt is handled first, then those of its related type 218 documents, one by
             ' one. A failure on a later one returns False after the earlier ones have already
             ' been processed.
-            Case 204, 205, 206, 207, 220
+            Case Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.NotaCreditoCliente, Estructuras.dcTipoObjeto.NotaCargoCliente, Estructuras.dcTipoObjeto.AnticipoCliente
                 If CancelarComprobanteFiscal(_indiceDocumento, _cancelarLocal) = False Then Return False
 
                 Using oDatosDC As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593615) & _indiceDocumento & StringTable.GetString(-943708889) & 218, True)
@@ -235,8 +235,8 @@ Public Class frm_flCancelarDocumento
                     Next
                 End Using
 
-                If _tipoDocumento = 220 Then AppGlobals.Connection.Ejecutar(StringTable.GetString(-943593540) & _indiceDocumento, False)
-            Case 209
+                If _tipoDocumento = Estructuras.dcTipoObjeto.AnticipoCliente Then AppGlobals.Connection.Ejecutar(StringTable.GetString(-943593540) & _indiceDocumento, False)
+            Case Estructuras.dcTipoObjeto.DocumentoAbonoCliente
                 Using oDatosDC2 As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593520) & _indiceDocumento, True)
                     For Each oDataRowDC As DataRow In oDatosDC2.Rows
                         If CancelarComprobanteFiscal(CLng(oDataRowDC.Item(StringTable.GetString(-943717056))), _cancelarLocal) = False Then Return False
@@ -246,7 +246,7 @@ Public Class frm_flCancelarDocumento
 
         ' If this query, built with types 205 and 219 and the value 1, returns any row, type
         ' 210 is refused with message 3 before any change.
-        If _tipoDocumento = 210 Then
+        If _tipoDocumento = Estructuras.dcTipoObjeto.OrdenEmbarque Then
             Using oDataTableDC As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593944) & _indiceDocumento & StringTable.GetString(-943593898) & 205 & StringTable.GetString(-943717017) & 219 & StringTable.GetString(-943593862) & CByte(1) & StringTable.GetString(-943703518), True)
                 If oDataTableDC.Rows.Count > 0 Then
                     MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, StringTable.GetString(-943717423), 3, String.Empty), MsgBoxStyle.Information, StringTable.GetString(-943712925))
@@ -261,7 +261,7 @@ Public Class frm_flCancelarDocumento
         ' closing statements, so it finishes before this form opens its transaction. The first
         ' child that fails makes this Guardar return False, and children already cancelled
         ' stay cancelled.
-        If _tipoDocumento = 204 Then
+        If _tipoDocumento = Estructuras.dcTipoObjeto.Factura Then
             Using oDatosDC As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593842) & _indiceDocumento & StringTable.GetString(-943593817) & 204 & StringTable.GetString(-943708889) & 210 & StringTable.GetString(-943593783) & CByte(1), True)
                 If oDatosDC.Rows.Count > 0 Then
                     For Each oDataRowDC As DataRow In oDatosDC.Rows
@@ -314,7 +314,7 @@ Public Class frm_flCancelarDocumento
             ' Types in this list go through line-level reversal. Types 212, 601, 602 and 217
             ' have their own branches. Any other type changes nothing but still runs the
             ' closing statement and tracker refresh.
-            Case 211, 201, 203, 204, 210, 214, 202, 303, 301, 209, 307, 206, 305, 205, 220, 304, 219, 215, 309, 216, 310
+            Case Estructuras.dcTipoObjeto.PresupuestoDocumento, Estructuras.dcTipoObjeto.Cotizacion, Estructuras.dcTipoObjeto.Remision, Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.OrdenEmbarque, Estructuras.dcTipoObjeto.Entrega, Estructuras.dcTipoObjeto.Pedido, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.OrdenCompra, Estructuras.dcTipoObjeto.DocumentoAbonoCliente, Estructuras.dcTipoObjeto.DocumentoAbonoProveedor, Estructuras.dcTipoObjeto.NotaCreditoCliente, Estructuras.dcTipoObjeto.NotaCreditoProveedor, Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.AnticipoCliente, Estructuras.dcTipoObjeto.DevolucionProveedor, Estructuras.dcTipoObjeto.DevolucionProductoIncluido, Estructuras.dcTipoObjeto.UtilidadCambiariaCliente, Estructuras.dcTipoObjeto.UtilidadCambiariaProveedor, Estructuras.dcTipoObjeto.PerdidaCambiariaCliente, Estructuras.dcTipoObjeto.PerdidaCambiariaProveedor
                 ' Tables read with a table name are edited in place and written back by
                 ' Guardar with the same name. Here, one save follows the loop.
                 Using oDatosLF As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593733) & _indiceDocumento, StringTable.GetString(-943681577), True, True)
@@ -326,7 +326,7 @@ Public Class frm_flCancelarDocumento
                             ' Type 201 never adjusts source lines or stock here. The Else
                             ' clears bEjecutarFactura for it, which is why the final marking
                             ' step lets type 201 through separately.
-                            If _tipoDocumento <> 201 Then
+                            If _tipoDocumento <> Estructuras.dcTipoObjeto.Cotizacion Then
                                 ' The source line gets this line's amount added back, rounded
                                 ' to six decimals, and its flag set to 1 again. For example,
                                 ' 4.5 already recorded plus 1.25 from this line gives 5.75.
@@ -378,7 +378,7 @@ Public Class frm_flCancelarDocumento
                                 ' when the type 202 step below finds nothing left and sets
                                 ' bCancelarDocumento.
                                 If ManejoExistencia Then
-                                    If _tipoDocumento = 202 Then
+                                    If _tipoDocumento = Estructuras.dcTipoObjeto.Pedido Then
                                         Using oDatosAUX As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943595025) & CLng(Fila.Item(StringTable.GetString(-943717056))), StringTable.GetString(-943648223), True, True)
                                             If oDatosAUX.Rows.Count > 0 Then
                                                 With oDatosAUX.Rows(0)
@@ -420,7 +420,7 @@ Public Class frm_flCancelarDocumento
                                 ' − 7 gives 0. The entry movement row is read without a row
                                 ' count check, so a missing one throws. The inner Exit For
                                 ' leaves only the origin loop.
-                                If _tipoDocumento = 210 AndAlso (CByte(Fila.Item(StringTable.GetString(-943704795))) = 1 Or CByte(Fila.Item(StringTable.GetString(-943704769))) = 1 Or CByte(Fila.Item(StringTable.GetString(-943715924))) = 1) Then
+                                If _tipoDocumento = Estructuras.dcTipoObjeto.OrdenEmbarque AndAlso (CByte(Fila.Item(StringTable.GetString(-943704795))) = 1 Or CByte(Fila.Item(StringTable.GetString(-943704769))) = 1 Or CByte(Fila.Item(StringTable.GetString(-943715924))) = 1) Then
                                     Dim oColSeriesOrigen As Collection = AppGlobals.Connection.CargarSerieLotePedimento(CLng(Fila.Item(StringTable.GetString(-943656568))))
                                     Dim oColSeriesDestino As Collection = AppGlobals.Connection.CargarSerieLotePedimento(CLng(Fila.Item(StringTable.GetString(-943717056))))
                                     Dim bExisteMovimiento As Byte
@@ -451,7 +451,7 @@ Public Class frm_flCancelarDocumento
                                 ' do not. Only types 202 and 204 compute it. For every other
                                 ' type it stays False.
                                 bSurtidoParcial = False
-                                If _tipoDocumento = 202 Or _tipoDocumento = 204 Then
+                                If _tipoDocumento = Estructuras.dcTipoObjeto.Pedido Or _tipoDocumento = Estructuras.dcTipoObjeto.Factura Then
                                     Dim sCampos As String = String.Empty
                                     Select Case _tipoDocumento
                                         Case 202 : sCampos = StringTable.GetString(-943595421) & CLng(Fila.Item(StringTable.GetString(-943717056)))
@@ -494,9 +494,9 @@ Public Class frm_flCancelarDocumento
                                 ' supplied. The statement differs between 202 and 204.
                                 If bCancelarDocumento And bSurtidoParcial Then
                                     Select Case _tipoDocumento
-                                        Case 202
+                                        Case Estructuras.dcTipoObjeto.Pedido
                                             AppGlobals.Connection.Ejecutar(StringTable.GetString(-943595271) & CLng(Fila.Item(StringTable.GetString(-943717056))) & StringTable.GetString(-943703518), False)
-                                        Case 204
+                                        Case Estructuras.dcTipoObjeto.Factura
                                             AppGlobals.Connection.Ejecutar(StringTable.GetString(-943594723) & CLng(Fila.Item(StringTable.GetString(-943717056))) & StringTable.GetString(-943703518), False)
                                     End Select
                                 End If
@@ -657,7 +657,7 @@ Public Class frm_flCancelarDocumento
                                         ' points at the Salida and the Envio is looked up from
                                         ' it. Otherwise the line points at the Envio directly,
                                         ' and FolioSalida stays 0.
-                                        If _tipoReferencia = 204 Then
+                                        If _tipoReferencia = Estructuras.dcTipoObjeto.Factura Then
                                             MovimientoSalida = CLng(Fila.Item(StringTable.GetString(-943654200)))
                                             FolioSalida = CLng(Fila.Item(StringTable.GetString(-943656568)))
                                             Using oDatosRef As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943591982) & CLng(Fila.Item(StringTable.GetString(-943656568))), True)
@@ -803,7 +803,7 @@ Public Class frm_flCancelarDocumento
                 End Select
 
                 Select Case _tipoDocumento
-                    Case 204, 303
+                    Case Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.Compra
                         Dim IndiceLinea As Long = 0
                         Dim TipoCancelacion As Byte = 2
                         Using oDatosDoc As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943591891) & _indiceDocumento, True)
@@ -819,8 +819,8 @@ Public Class frm_flCancelarDocumento
                         End Using
 
                         ' The pairs are fixed: 204 uses 209 and 208, and 303 uses 307 and 306.
-                        Dim TipoPago As Estructuras.dcTipoObjeto = CType(IIf(_tipoDocumento = 204, 209, 307), Estructuras.dcTipoObjeto)
-                        Dim TipoContraPago As Estructuras.dcTipoObjeto = CType(IIf(_tipoDocumento = 204, 208, 306), Estructuras.dcTipoObjeto)
+                        Dim TipoPago As Estructuras.dcTipoObjeto = CType(IIf(_tipoDocumento = Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.DocumentoAbonoCliente, Estructuras.dcTipoObjeto.DocumentoAbonoProveedor), Estructuras.dcTipoObjeto)
+                        Dim TipoContraPago As Estructuras.dcTipoObjeto = CType(IIf(_tipoDocumento = Estructuras.dcTipoObjeto.Factura, Estructuras.dcTipoObjeto.DocumentoCargoCliente, Estructuras.dcTipoObjeto.DocumentoCargoProveedor), Estructuras.dcTipoObjeto)
 
                         ' With 1, the document's own payments are applied back, and one
                         ' cancellation document of TipoPago is generated from the document
@@ -849,7 +849,7 @@ Public Class frm_flCancelarDocumento
                                     GenerarPagoCancelacion(TipoPago, Relacionado, TipoCancelacion)
                                     Relacionado.Item(StringTable.GetString(-943591689)) = _fechaCancelacion
                                     Relacionado.Item(StringTable.GetString(-943704759)) = Estructuras.dcEstadoDocumento.Cancelada
-                                    Relacionado.Item(StringTable.GetString(-943677323)) = CType(5, Estructuras.dcEstadoSurtido)
+                                    Relacionado.Item(StringTable.GetString(-943677323)) = Estructuras.dcEstadoSurtido.Cancelado
                                     Relacionado.Item(StringTable.GetString(-943703114)) = 0D
                                     Relacionado.Item(StringTable.GetString(-943700917)) = 1
                                     Relacionado.Item(StringTable.GetString(-943676874)) = 1
@@ -867,7 +867,7 @@ Public Class frm_flCancelarDocumento
                             Next
                             AppGlobals.Connection.Guardar(StringTable.GetString(-943681577), True)
                         End Using
-                    Case 215, 309
+                    Case Estructuras.dcTipoObjeto.UtilidadCambiariaCliente, Estructuras.dcTipoObjeto.UtilidadCambiariaProveedor
                         ' Types 215 and 309 register each payment again against this document,
                         ' dated now.
                         Using oDatosPagos As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593146) & _indiceDocumento & StringTable.GetString(-943593067) & _tipoDocumento & StringTable.GetString(-943591788) & _indiceEmpresa & StringTable.GetString(-943593049), True)
@@ -875,7 +875,7 @@ Public Class frm_flCancelarDocumento
                                 AppGlobals.Connection.AgregarPago(_indiceDocumento, CLng(Pago.Item(StringTable.GetString(-943700982))), CType(Pago.Item(StringTable.GetString(-943717850)), Estructuras.dcTipoObjeto), CDec(Pago.Item(StringTable.GetString(-943715989))), _fechaCancelacion, _tipoDocumento, _fechaCancelacion, _indiceEmpresa, True)
                             Next
                         End Using
-                    Case 216, 310
+                    Case Estructuras.dcTipoObjeto.PerdidaCambiariaCliente, Estructuras.dcTipoObjeto.PerdidaCambiariaProveedor
                         ' Types 216 and 310 register each charge again against this document,
                         ' dated now.
                         Using oDatosCargos As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593146) & _indiceDocumento & StringTable.GetString(-943593067) & _tipoDocumento & StringTable.GetString(-943591788) & _indiceEmpresa & StringTable.GetString(-943591770), True)
@@ -883,7 +883,7 @@ Public Class frm_flCancelarDocumento
                                 AppGlobals.Connection.AgregarCargo(_indiceDocumento, CLng(Cargo.Item(StringTable.GetString(-943700982))), CType(Cargo.Item(StringTable.GetString(-943717850)), Estructuras.dcTipoObjeto), CDec(Cargo.Item(StringTable.GetString(-943715989))), _fechaCancelacion, _tipoDocumento, _fechaCancelacion, _indiceEmpresa, True)
                             Next
                         End Using
-                    Case 209, 307, 206, 305, 205, 304, 220 'Pagos
+                    Case Estructuras.dcTipoObjeto.DocumentoAbonoCliente, Estructuras.dcTipoObjeto.DocumentoAbonoProveedor, Estructuras.dcTipoObjeto.NotaCreditoCliente, Estructuras.dcTipoObjeto.NotaCreditoProveedor, Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.DevolucionProveedor, Estructuras.dcTipoObjeto.AnticipoCliente 'Pagos
                         Using oDatosCargos As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593016) & _indiceDocumento & StringTable.GetString(-943708889) & _tipoDocumento & StringTable.GetString(-943591788) & _indiceEmpresa & StringTable.GetString(-943593049), True)
                             For Each Cargo As DataRow In oDatosCargos.Rows
                                 ' Charges are applied back first, then one cancellation
@@ -897,10 +897,10 @@ Public Class frm_flCancelarDocumento
                         ' Every type of this branch maps to 208 or 306 here. A type added to
                         ' the branch but not here leaves TipoCargo at 0.
                         Select Case _tipoDocumento
-                            Case 209, 206, 205, 220
-                                TipoCargo = CType(208, Estructuras.dcTipoObjeto)
-                            Case 307, 305, 304
-                                TipoCargo = CType(306, Estructuras.dcTipoObjeto)
+                            Case Estructuras.dcTipoObjeto.DocumentoAbonoCliente, Estructuras.dcTipoObjeto.NotaCreditoCliente, Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.AnticipoCliente
+                                TipoCargo = Estructuras.dcTipoObjeto.DocumentoCargoCliente
+                            Case Estructuras.dcTipoObjeto.DocumentoAbonoProveedor, Estructuras.dcTipoObjeto.NotaCreditoProveedor, Estructuras.dcTipoObjeto.DevolucionProveedor
+                                TipoCargo = Estructuras.dcTipoObjeto.DocumentoCargoProveedor
                         End Select
 
                         Using oDatosDocumento As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943659660) & _indiceDocumento, True)
@@ -925,8 +925,8 @@ Public Class frm_flCancelarDocumento
                     ' 201. With _sinCancelarDocumento, another column is set to 2 instead and
                     ' the status is left as it was.
                     With oDatosDoc.Rows(0)
-                        .Item(StringTable.GetString(-943677323)) = CType(5, Estructuras.dcEstadoSurtido)
-                        If bEjecutarFactura Or _tipoDocumento = 201 Then
+                        .Item(StringTable.GetString(-943677323)) = Estructuras.dcEstadoSurtido.Cancelado
+                        If bEjecutarFactura Or _tipoDocumento = Estructuras.dcTipoObjeto.Cotizacion Then
                             If Not _sinCancelarDocumento Then
                                 .Item(StringTable.GetString(-943704759)) = Estructuras.dcEstadoDocumento.Cancelada
                             Else
@@ -959,7 +959,7 @@ Public Class frm_flCancelarDocumento
                 For Each IDMovimiento As Long In IDsImpuestosCancelar
                     AppGlobals.Connection.Ejecutar(StringTable.GetString(-943593343) & IDMovimiento, False)
                 Next
-            Case 212
+            Case Estructuras.dcTipoObjeto.Contrato
                 ' Type 212 marks its row Cancelada and dated, then deletes the agenda entries
                 ' with value 0 reached through its Salidas and their items.
                 Using oDatosRemision As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943593307) & _indiceDocumento, StringTable.GetString(-943681577), True, True)
@@ -991,7 +991,7 @@ Public Class frm_flCancelarDocumento
                 If _lineaFlujo IsNot Nothing AndAlso Not _lineaFlujo.SinProceso Then
                     _lineaFlujo.CancelarFlujoTrabajo(ReasonBox.Text)
                 End If
-            Case 601
+            Case Estructuras.dcTipoObjeto.TicketAtencion
                 Dim SubTipoDocumento As Estructuras.dcSubTipoObjeto
                 ' The document row must exist. Its subtype is kept for the provider event at
                 ' the end.
@@ -1059,11 +1059,11 @@ Public Class frm_flCancelarDocumento
                 End Using
 
                 ' Only subtype 15 creates a service provider event carrying the reason.
-                If SubTipoDocumento = 15 Then
+                If SubTipoDocumento = Estructuras.dcSubTipoObjeto.TicketClienteServicio Then
                     Dim Mensaje As String = StringTable.GetString(-943592791) & ReasonBox.Text
-                    AppGlobals.Connection.CrearEventoProveedorServicio(_indiceDocumento, 601, 0, CType(3, Estructuras.srTipoProceso), CType(3, Estructuras.acTipoActividad), Mensaje)
+                    AppGlobals.Connection.CrearEventoProveedorServicio(_indiceDocumento, 601, 0, Estructuras.srTipoProceso.EnviarACliente, Estructuras.acTipoActividad.Aviso, Mensaje)
                 End If
-            Case 602
+            Case Estructuras.dcTipoObjeto.OrdenTrabajo
                 Dim FolioMantenimiento As Long = 0
                 Dim FolioRec As Long
 
@@ -1143,12 +1143,12 @@ Public Class frm_flCancelarDocumento
                 If bFinalizarInforme Then
                     Dim ULFT As New DrataLor.clsLineaFlujoTrabajo(_lineaFlujo.IndiceLineaFlujoTrabajo, FolioRec, 601, AppGlobals.Connection)
                     If ULFT.SinProceso = False Then
-                        ULFT.GuardarPaso(0, _fechaCancelacion, 0, CType(2, Estructuras.flEstadoPaso), 1, String.Empty, True, True, 0, False, False, True)
+                        ULFT.GuardarPaso(0, _fechaCancelacion, 0, Estructuras.flEstadoPaso.Autorizado, 1, String.Empty, True, True, 0, False, False, True)
                     End If
 
                     ULFT = Nothing
                 End If
-            Case 217
+            Case Estructuras.dcTipoObjeto.ConclusionVentas
                 'Actualizamos el recibo como cancelado.
                 Using oDatosRecibo As DataTable = AppGlobals.Connection.Consultar(StringTable.GetString(-943581837) & _indiceDocumento, StringTable.GetString(-943681577), True, True)
                     With oDatosRecibo.Rows(0)
@@ -1171,9 +1171,9 @@ Public Class frm_flCancelarDocumento
         ' The tracker groups refreshed depend on the type. This runs only after the whole
         ' sequence succeeded.
         Select Case _tipoDocumento
-            Case 603, 602, 601
+            Case Estructuras.dcTipoObjeto.ConclusionOrdenTrabajo, Estructuras.dcTipoObjeto.OrdenTrabajo, Estructuras.dcTipoObjeto.TicketAtencion
                 AppGlobals.DisposeTrackersNamed(StringTable.GetString(-943639994))
-            Case 217, 604
+            Case Estructuras.dcTipoObjeto.ConclusionVentas, Estructuras.dcTipoObjeto.ConclusionTicketAtencion
                 AppGlobals.DisposeTrackersNamed(StringTable.GetString(-943620165))
             Case Else
                 AppGlobals.DisposeTrackersNamed(StringTable.GetString(-943708812))
@@ -1277,7 +1277,7 @@ Public Class frm_flCancelarDocumento
 
         ' Documento's workflow is cancelled only for TipoDocumento 209 with a TipoCancelacion
         ' other than 1. For 307 it is never cancelled here.
-        If Capturando <> 1 And TipoDocumento = 209 Then
+        If Capturando <> 1 And TipoDocumento = Estructuras.dcTipoObjeto.DocumentoAbonoCliente Then
             'Cancelamos el flujo de trabajo del documento.
             Dim lfFactura As New DrataLor.clsLineaFlujoTrabajo(CLng(Documento.Item(StringTable.GetString(-943717844))), CLng(Documento.Item(StringTable.GetString(-943717056))), CType(Documento.Item(StringTable.GetString(-943717850)), Estructuras.dcTipoObjeto), AppGlobals.Connection)
             If Not lfFactura.SinProceso Then lfFactura.CancelarFlujoTrabajo(ReasonBox.Text)
@@ -1360,7 +1360,7 @@ Public Class frm_flCancelarDocumento
         AppGlobals.Connection.AgregarPago(CLng(Documento.Item(StringTable.GetString(-943717056))), lIDNCXC, TipoDocumento, CDec(Documento.Item(StringTable.GetString(-943715327))), _fechaCancelacion, CType(Documento.Item(StringTable.GetString(-943717850)), Estructuras.dcTipoObjeto), _fechaCancelacion, _indiceEmpresa, True)
 
         ' Only TipoCargo 208 cancels Documento's workflow.
-        If TipoDocumento = 208 Then
+        If TipoDocumento = Estructuras.dcTipoObjeto.DocumentoCargoCliente Then
             Dim lfFactura As New DrataLor.clsLineaFlujoTrabajo(CLng(Documento.Item(StringTable.GetString(-943717844))), CLng(Documento.Item(StringTable.GetString(-943717056))), CType(Documento.Item(StringTable.GetString(-943717850)), Estructuras.dcTipoObjeto), AppGlobals.Connection)
             If Not lfFactura.SinProceso Then lfFactura.CancelarFlujoTrabajo(ReasonBox.Text)
             lfFactura.Dispose()
@@ -1514,7 +1514,7 @@ Public Class frm_flCancelarDocumento
                         End Using
 
                         Select Case _tipoDocumento
-                            Case 205, 303, 219
+                            Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                                 If Not bEncontrado Then
                                     sCodigo = AppGlobals.Variables.MostrarCodigoProducto(AppGlobals.Connection, IndiceProducto)
                                     Return False
@@ -1523,7 +1523,7 @@ Public Class frm_flCancelarDocumento
                     Next
 
                     Select Case _tipoDocumento
-                        Case 205, 303, 219
+                        Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                             ' The series quantities must add up exactly to the line quantity:
                             ' 2 + 3 against 5 passes, and 2 + 3 against 6 fails.
                             If TotalSeries <> dExistencia Then
@@ -1534,7 +1534,7 @@ Public Class frm_flCancelarDocumento
                 End If
 
                 Select Case _tipoDocumento
-                    Case 205, 303, 219
+                    Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                         ' Lines with the same product and index share one key, so their
                         ' quantities add up before the availability check.
                         Dim lLlave As String = StringTable.GetString(-943708533) & IndiceProducto & StringTable.GetString(-943581656) & IndiceDocumento
@@ -1562,7 +1562,7 @@ Public Class frm_flCancelarDocumento
                 ' For any type other than 205, 303 and 219, dDisponible stays 0, and any
                 ' positive quantity fails.
                 Select Case _tipoDocumento
-                    Case 205, 303, 219
+                    Case Estructuras.dcTipoObjeto.DevolucionCliente, Estructuras.dcTipoObjeto.Compra, Estructuras.dcTipoObjeto.DevolucionProductoIncluido
                         ' Available means stock minus reservations: with stock 10,
                         ' reservations 4 and lines of 3 and 4, 6 < 7 fails.
                         dDisponible = AppGlobals.Connection.VerificarExistencia(oRow.ProductIndex, oRow.DocumentIndex) - AppGlobals.Connection.VerificarApartados(oRow.ProductIndex, oRow.DocumentIndex)
