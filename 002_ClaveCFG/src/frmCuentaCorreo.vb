@@ -305,12 +305,22 @@ Public Class frmCuentaCorreo
                 Exit Sub
             End If
 
-            write = ConvertToByte("AUTH LOGIN " & PasswordTextBox.Text & "")
+            ' AUTH LOGIN: the command alone, then the user and the password in base64, each after the server's 334.
+            write = ConvertToByte("AUTH LOGIN")
 
             mStream.Write(write, 0, write.Length)
             Threading.Thread.Sleep(500)
 
             Response = LeerRespuesta(mStreamSR)
+
+            For Each mCredencial As String In {UserTextBox.Text, PasswordTextBox.Text}
+                If Response Is Nothing OrElse Not Response.StartsWith("334") Then Exit For
+
+                write = ConvertToByte(Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(mCredencial)))
+                mStream.Write(write, 0, write.Length)
+
+                Response = LeerRespuesta(mStreamSR)
+            Next
 
             If Response Is Nothing OrElse Response.StartsWith("4") OrElse Response.StartsWith("5") Then
                 mStream.Close()

@@ -214,6 +214,54 @@ Public Class ClaveCFGWindowsTests
     End Sub
 
     ''' <summary>
+    ''' The mail account's server test, run against a small SMTP peer on 127.0.0.1 that records the
+    ''' lines it receives, logs in with AUTH LOGIN as the protocol has it: the command alone, then the
+    ''' user and the password in base64, each after the server's 334.
+    ''' </summary>
+    <Fact>
+    Public Sub MailAccountTest_LogsInWithAuthLoginSteps()
+        Dim escucha As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        escucha.Start()
+        Dim recibido As New List(Of String)
+        Dim par As New Threading.Thread(
+            Sub()
+                Using cliente As Net.Sockets.TcpClient = escucha.AcceptTcpClient(), flujo As Net.Sockets.NetworkStream = cliente.GetStream()
+                    Dim lector As New IO.StreamReader(flujo), escritor As New IO.StreamWriter(flujo) With {.NewLine = vbCrLf, .AutoFlush = True}
+                    escritor.WriteLine("220 listo")
+                    Dim respuesta As String = String.Empty
+                    Dim linea As String = lector.ReadLine()
+                    Do While linea IsNot Nothing
+                        recibido.Add(linea)
+                        If linea = "quit" Then
+                            escritor.WriteLine("221 adios")
+                            Exit Do
+                        End If
+                        respuesta = If(linea = "AUTH LOGIN", "334 VXNlcm5hbWU6", If(respuesta = "334 VXNlcm5hbWU6", "334 UGFzc3dvcmQ6", If(respuesta = "334 UGFzc3dvcmQ6", "235 aceptado", "250 ok")))
+                        escritor.WriteLine(respuesta)
+                        linea = lector.ReadLine()
+                    Loop
+                End Using
+            End Sub)
+        par.IsBackground = True
+        par.Start()
+        Using cuenta As New frmCuentaCorreo
+            GetType(frmCuentaCorreo).GetField("mTipoDisponible", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(cuenta, DrataLor.Estructuras.dcTipoObjeto.objCorreoFicha)
+            cuenta.ServerTextBox.Text = "127.0.0.1"
+            cuenta.PortTextBox.Text = CStr(CType(escucha.LocalEndpoint, Net.IPEndPoint).Port)
+            cuenta.UserTextBox.Text = "ana"
+            cuenta.PasswordTextBox.Text = "secreto"
+            cuenta.EmailTextBox.Text = "ana@example.com"
+            cuenta.Show()
+            ' The test mail that follows the server test goes through the connection, which this run lacks.
+            Record.Exception(Sub() Click(cuenta.TestButton))
+            FormManager.Functions.TerminarProgreso()
+        End Using
+        Assert.True(par.Join(10000))
+        escucha.Stop()
+        Assert.Equal({"EHLO ana", "AUTH LOGIN", "YW5h", "c2VjcmV0bw=="}, recibido.Take(4))
+    End Sub
+
+    ''' <summary>
     ''' The payment plan trial with the term left empty shows the down payment row alone, with no
     ''' instalments, instead of failing on the division by the term.
     ''' </summary>
