@@ -336,7 +336,7 @@ Public Class frmCuentaCorreo
                 Exit Sub
             End If
 
-            write = ConvertToByte("MAIL FROM:")
+            write = ConvertToByte("MAIL FROM:<" & EmailTextBox.Text & ">")
 
             mStream.Write(write, 0, write.Length)
             Threading.Thread.Sleep(500)

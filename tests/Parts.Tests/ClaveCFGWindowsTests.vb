@@ -216,7 +216,8 @@ Public Class ClaveCFGWindowsTests
     ''' <summary>
     ''' The mail account's server test, run against a small SMTP peer on 127.0.0.1 that records the
     ''' lines it receives, logs in with AUTH LOGIN as the protocol has it: the command alone, then the
-    ''' user and the password in base64, each after the server's 334.
+    ''' user and the password in base64, each after the server's 334; MAIL FROM then names the account's
+    ''' address, as the command needs.
     ''' </summary>
     <Fact>
     Public Sub MailAccountTest_LogsInWithAuthLoginSteps()
@@ -258,7 +259,7 @@ Public Class ClaveCFGWindowsTests
         End Using
         Assert.True(par.Join(10000))
         escucha.Stop()
-        Assert.Equal({"EHLO ana", "AUTH LOGIN", "YW5h", "c2VjcmV0bw=="}, recibido.Take(4))
+        Assert.Equal({"EHLO ana", "AUTH LOGIN", "YW5h", "c2VjcmV0bw==", "MAIL FROM:<ana@example.com>", "quit"}, recibido)
     End Sub
 
     ''' <summary>
