@@ -274,7 +274,7 @@ Partial Public Class frm_vnPresupuesto
                     If Me._objectType = DrataLor.Estructuras.dcTipoObjeto.Pedido Then
                         showCancel = False
                         If Me._documentStatus = DrataLor.Estructuras.dcEstadoDocumento.Abierto And Me._documentStatus <> DrataLor.Estructuras.dcEstadoDocumento.Cancelado Then
-                            If LicenseManager.HasPermission(StringTable.GetString(-943512371), Me.Empresa) Or Me.GetPersonalControl().IndicePersonal = LicenseManager.CurrentUser.IndicePersonal(Me.Empresa) Or Me._creatorId <> LicenseManager.CurrentUser.ID Then
+                            If LicenseManager.HasPermission(StringTable.GetString(-943512371), Me.Empresa) Or Me.GetPersonalControl().IndicePersonal = LicenseManager.CurrentUser.IndicePersonal(Me.Empresa) Or Me._creatorId = LicenseManager.CurrentUser.ID Then
                                 
                                 AppGlobals.Functions.BotonVisible(Me.GetToolbar(), StringTable.GetString(-943684645), True, True)
                                 AppGlobals.Functions.BotonVisible(Me.GetToolbar(), StringTable.GetString(-943661133), True, True)
@@ -292,7 +292,7 @@ Partial Public Class frm_vnPresupuesto
                                 Try
                                     
                                     If CLng(relatedTable.Rows(0).Item(StringTable.GetString(-943711212))) = 0 Then
-                                        If LicenseManager.HasPermission(StringTable.GetString(-943512371), Me.Empresa) Or Me.GetPersonalControl().IndicePersonal = LicenseManager.CurrentUser.IndicePersonal(Me.Empresa) Or Me._creatorId <> LicenseManager.CurrentUser.ID Then
+                                        If LicenseManager.HasPermission(StringTable.GetString(-943512371), Me.Empresa) Or Me.GetPersonalControl().IndicePersonal = LicenseManager.CurrentUser.IndicePersonal(Me.Empresa) Or Me._creatorId = LicenseManager.CurrentUser.ID Then
                                             
                                             AppGlobals.Functions.BotonVisible(Me.GetToolbar(), StringTable.GetString(-943684645), True, True)
                                             AppGlobals.Functions.BotonVisible(Me.GetToolbar(), StringTable.GetString(-943661133), True, True)
