@@ -1015,11 +1015,10 @@ Partial Friend NotInheritable Class DocumentEntryForm
                     End If
 
                     ' This runs after every other cancel rule. When this link count is zero,
-                    ' cancel is turned back on, even if the collection checks or invoice checks
-                    ' above turned it off.
+                    ' cancel is withdrawn, as the link checks above do for the other actions.
                     Using xRsEnlaces As DataTable = AppGlobals.Connection.Consultar(StringDecoder.GetString(-943605385) & CStr(Indice), True)
                         If CLng(xRsEnlaces.Rows(0)(StringDecoder.GetString(-943711212))) = 0 Then
-                            permiteCancelar = True
+                            permiteCancelar = False
                         End If
                     End Using
 
