@@ -61,21 +61,23 @@ Public NotInheritable Class EmisorComprobante
     ''' <param name="sPAC">Clave identificador del PAC al que se envia</param>
     ''' <param name="frmPadre">Formulario de referencia</param>
     Public Function EmitirComprobante(ByVal IDDocumento As Long, ByVal blBase64 As Boolean, ByVal sPAC As String, ByVal EstadoCFD As dcEstadoDocumento, ByVal frmPadre As Form, ByVal UsarOC As Boolean, ByRef blPedirOrigen As Boolean) As Boolean
-        blBase64 = False
         ' Reset on entry and set True only after a 200 result. It stays True even when later steps
         ' return False.
         blPedirOrigen = False
 
         'Revisar si ya existe en el sistema
         Using dt As DataTable = oConexion.Consultar(StringDecoder.GetString(-943717507) & CStr(IDDocumento), True)
-            ' Any existing row ends the call with True before anything is sent, so a document with
-            ' a stored row is not stamped again by this method.
+            ' An existing row ends the call with True before anything is sent, unless blBase64 is
+            ' set and the row is marked as failed; then the document is stamped again.
             If dt.Rows.Count > 0 Then
                 Dim dr As DataRow = dt.Rows(0)
                 If CLng(dr.Item(StringDecoder.GetString(-943718184))) > 1 Then
                     Return True
                 End If
                 If dt.Rows.Count > 0 And Not blBase64 Then
+                    Return True
+                End If
+                If CByte(dr.Item(StringDecoder.GetString(-943717442))) = 1 Then
                     Return True
                 End If
             End If
