@@ -999,8 +999,8 @@ Partial Public Class frmDatos
                                         Optional mIndiceObjeto As Long = 0)
         Dim SeguimientoVisible As Boolean
 
-        If (mLineaFlujoTrabajo IsNot Nothing AndAlso mLineaFlujoTrabajo.SinProceso = False) Or
-            (mTipoObjeto <> Nothing And mIndiceObjeto <> Nothing) Then
+        If mLineaFlujoTrabajo IsNot Nothing AndAlso (mLineaFlujoTrabajo.SinProceso = False Or
+            (mTipoObjeto <> Nothing And mIndiceObjeto <> Nothing)) Then
             SeguimientoVisible = True
         Else
             SeguimientoVisible = False

@@ -332,4 +332,26 @@ Public Class FenlezaTests
         End Using
     End Sub
 
+    ' Activity follow-up asked for an object with no workflow line (frmDatos.SeguimientoActividad)
+    ' shows the notice that a process is needed instead of reading the missing line.
+    <Fact>
+    Public Sub ActivityFollowUpWithoutALineShowsTheNotice()
+        Dim avisos = 0
+        Using ventana As New Fenleza.FollowUpForm, reloj As New Timer With {.Interval = 200}
+            FormTimers.StopTimers(ventana)
+            AddHandler reloj.Tick, Sub()
+                                       For Each abierta In Application.OpenForms.Cast(Of Form)().ToList()
+                                           If abierta IsNot ventana Then
+                                               avisos += 1
+                                               abierta.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            reloj.Start()
+            GetType(Fenleza.frmDatos).GetMethod("SeguimientoActividad", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ventana, {Nothing, DrataLor.Estructuras.dcTipoObjeto.Cliente, 5L})
+            reloj.Stop()
+        End Using
+        Assert.Equal(1, avisos)
+    End Sub
+
 End Class
