@@ -142,7 +142,7 @@ Public Class frm_flFlujoTrabajo
     Using objT As System.Data.DataTable = AppGlobals.Connection.Consultar("select * from ftLineaFlujoTrabajo where IndiceLinea=" & CStr(Me.LineaFlujoTrabajo.IndiceLineaFlujoTrabajo), True)
       ' The query must return a row; an empty table makes Rows(0) throw.
       mrLineaFlujoTrabajo = objT.Rows(0)
-      Me.mIndiceCliente = CLng(mrLineaFlujoTrabajo("IndiceLinea"))
+      Me.mIndiceCliente = CLng(mrLineaFlujoTrabajo("IndiceCliente"))
       mrLineaFlujoTrabajo = Nothing
     End Using
 
