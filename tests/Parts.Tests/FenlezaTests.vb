@@ -333,24 +333,37 @@ Public Class FenlezaTests
     End Sub
 
     ' Activity follow-up asked for an object with no workflow line (frmDatos.SeguimientoActividad)
-    ' shows the notice that a process is needed instead of reading the missing line.
+    ' shows the notice that a process is needed instead of reading the missing line. It runs on a
+    ' thread of its own, so the notice's message loop fires no timer left by another test.
     <Fact>
     Public Sub ActivityFollowUpWithoutALineShowsTheNotice()
         Dim avisos = 0
-        Using ventana As New Fenleza.FollowUpForm, reloj As New Timer With {.Interval = 200}
-            FormTimers.StopTimers(ventana)
-            AddHandler reloj.Tick, Sub()
-                                       For Each abierta In Application.OpenForms.Cast(Of Form)().ToList()
-                                           If abierta IsNot ventana Then
-                                               avisos += 1
-                                               abierta.Close()
-                                           End If
-                                       Next
-                                   End Sub
-            reloj.Start()
-            GetType(Fenleza.frmDatos).GetMethod("SeguimientoActividad", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ventana, {Nothing, DrataLor.Estructuras.dcTipoObjeto.Cliente, 5L})
-            reloj.Stop()
-        End Using
+        Dim fallo As Exception = Nothing
+        Dim hilo As New Threading.Thread(
+            Sub()
+                Try
+                    Using ventana As New Fenleza.FollowUpForm, reloj As New Timer With {.Interval = 200}
+                        FormTimers.StopTimers(ventana)
+                        AddHandler reloj.Tick, Sub()
+                                                   For Each abierta In Application.OpenForms.Cast(Of Form)().ToList()
+                                                       If abierta IsNot ventana Then
+                                                           avisos += 1
+                                                           abierta.Close()
+                                                       End If
+                                                   Next
+                                               End Sub
+                        reloj.Start()
+                        GetType(Fenleza.frmDatos).GetMethod("SeguimientoActividad", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ventana, {Nothing, DrataLor.Estructuras.dcTipoObjeto.Cliente, 5L})
+                        reloj.Stop()
+                    End Using
+                Catch ex As Exception
+                    fallo = ex
+                End Try
+            End Sub)
+        hilo.SetApartmentState(Threading.ApartmentState.STA)
+        hilo.Start()
+        Assert.True(hilo.Join(60000))
+        Assert.Null(fallo)
         Assert.Equal(1, avisos)
     End Sub
 
