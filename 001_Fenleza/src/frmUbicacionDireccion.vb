@@ -146,11 +146,11 @@ Public Class frmUbicacionDireccion
         End If
     End Sub
 
-    Private Sub cmdCorreccion_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
+    Private Sub cmdCorreccion_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnObtenerdireccion.Click
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
-    Private Sub btnCancelar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnObtenerdireccion.Click
+    Private Sub btnCancelar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
 
     End Sub

@@ -96,4 +96,17 @@ Public Class FenlezaNamesTests
         End Using
     End Sub
 
+    ' The location window (frmUbicacionDireccion) closes with OK from its Aceptar button and with
+    ' Cancel from its Cerrar button.
+    <Fact>
+    Public Sub LocationWindowAcceptsWithAceptarAndCancelsWithCerrar()
+        Dim pulsar = Sub(boton As Button) GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(boton, {EventArgs.Empty})
+        Using ventana As New Fenleza.frmUbicacionDireccion
+            pulsar(ventana.btnObtenerdireccion)
+            Assert.Equal(DialogResult.OK, ventana.DialogResult)
+            pulsar(ventana.btnCancelar)
+            Assert.Equal(DialogResult.Cancel, ventana.DialogResult)
+        End Using
+    End Sub
+
 End Class
