@@ -72,7 +72,7 @@ Public Class frm_rDetalleVentasComision
                 SellerList.Items.Add( _
                     New celValores( _
                         Fila.Item("Id"), _
-                        Fila.Item("TipoImpresion"), _
+                        Fila.Item("Descripcion"), _
                         String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))
 
                 CrCaptura.Add( _
