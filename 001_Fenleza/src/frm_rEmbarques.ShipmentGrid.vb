@@ -325,6 +325,8 @@ Partial Public Class frm_rEmbarques
                     ' A null value falls back to the system text with index 28.
                     strDiasTmpD = AppGlobals.Variables.MostrarSistema(StringTable.GetString(-943710376), 28)
                 End If
+                ' Option 11 groups by this point-of-sale name.
+                strAgrupDato = strDiasTmpD
 
                 If dbRow.IsNull(StringTable.GetString(-943716088)) = False Then strCerrado = dbRow(StringTable.GetString(-943716088))
                 If dbRow.IsNull(StringTable.GetString(-943680899)) = False Then strPaqueteP = dbRow(StringTable.GetString(-943680899))
