@@ -519,9 +519,10 @@ Public Class frm_rClientes
 
                     tcNuevo = Nothing
 
-                    ' Option 1 puts every row into one group.
+                    ' Option 1 puts every row into one group. The other options have no grouping
+                    ' of their own here, so their rows go to that group as well.
                     Select Case intValor
-                        Case 1
+                        Case Else
                             tcNuevo = Me.tcColumnas(StringTable.GetString(-943586371), AppGlobals.Variables.MostrarSistema(StringTable.GetString(-943710376), 36))
                     End Select
 
