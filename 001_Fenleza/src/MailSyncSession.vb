@@ -801,7 +801,7 @@ Friend NotInheritable Class MailSyncSession
                 Try
 
                     ' A flag value of 1 selects TLS for the POP3 connection.
-                    pop3Client.Connect(_item._host, _item._password, _item._userName, _item._port, (_item._useSecureConnection = 1), 0)
+                    pop3Client.Connect(_item._host, _item._userName, _item._password, _item._port, (_item._useSecureConnection = 1), 0)
 
                     If Not pop3Client.IsConnected(False) Then
                         _item.ShowStatus(GetJobMessage(2) & vbCrLf & pop3Client.LastLineRead)
@@ -845,7 +845,7 @@ Friend NotInheritable Class MailSyncSession
                     For i = 0 To pUIDL.Count - 1
 
                         With DirectCast(pUIDL.Item(i), DrataLor.POP3Message)
-                            .ID = _item._password & "_" & .ID
+                            .ID = _item._userName & "_" & .ID
                             sNextIds &= ",'" & .ID.Replace("'", "''") & "'"
                         End With
 
