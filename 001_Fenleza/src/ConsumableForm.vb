@@ -562,7 +562,7 @@ Public Class ConsumableForm
         Using dt As Data.DataTable = AppGlobals.Connection.Consultar("SELECT IndiceFila, PromedioCambio FROM Equipot009 WHERE IndiceTabla=" & CStr(lngContrato) & " ORDER BY IndiceFila ASC", True)
             If dt.Rows.Count > 0 Then
                 For Each dr As DataRow In dt.Rows
-                    lngPromedioTransaccion(CInt(dr("IndiceFila")) - 1) = CLng(dr("IndiceEquipot121"))
+                    lngPromedioTransaccion(CInt(dr("IndiceFila")) - 1) = CLng(dr("PromedioCambio"))
                 Next dr
             Else
                 ' A contract with no Equipot009 rows cannot be averaged, so message 4 is returned.
