@@ -61,8 +61,9 @@ Public NotInheritable Class DocumentSender
 
       Me.bMostrarAvisos = nMostrarAvisos
 
-      ' Blocks the calling thread, checking once a second until the worker is idle, so each
-      ' instance runs one job at a time and objTrabajo always refers to the running job.
+      ' Waits, checking once a second until the worker is idle, so each instance runs one job at
+      ' a time and objTrabajo always refers to the running job. Messages are pumped while waiting,
+      ' so a completion posted to this thread can run and clear the busy flag.
       Do
          If Not Me.bgwEnvio.IsBusy Then
             Me.sMensajeError = String.Empty
@@ -79,6 +80,7 @@ Public NotInheritable Class DocumentSender
             Me.bgwEnvio.RunWorkerAsync(Me.objTrabajo)
             Exit Do
          Else
+            Application.DoEvents()
             Threading.Thread.Sleep(1000)
          End If
       Loop
