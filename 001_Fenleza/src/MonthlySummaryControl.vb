@@ -52,7 +52,7 @@ Public NotInheritable Class MonthlySummaryControl
         CargaDatos()
     End Sub
     Private Sub ConfigGrid()
-        AppGlobals.AddGridColumn(Me.Nombre, Me.DGR, "TipoMuestra", 0, 150, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tvtTexto, 0, String.Empty)
+        AppGlobals.AddGridColumn(Me.Nombre, Me.DGR, "Total", 0, 150, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tvtTexto, 0, String.Empty)
         AppGlobals.AddGridColumn(Me.Nombre, Me.DGR, "Operacion", 0, 200, DataGridViewContentAlignment.MiddleRight, tvTipoCampo.tvtTexto, 0, String.Empty)
         AppGlobals.AddGridColumn(Me.Nombre, Me.DGR, "Fecha", 0, 110, DataGridViewContentAlignment.MiddleCenter, tvTipoCampo.tvtBoton, 0, String.Empty)
 
