@@ -136,9 +136,6 @@ Public NotInheritable Class RecordGridControl
                 Call AbrirFicha(True)
 
             Case DrataLor.clsIdiomas.mmEliminar
-                Call AbrirFicha(False)
-
-            Case DrataLor.clsIdiomas.mmContextualInfo
                 Call EliminarRegistro()
 
         End Select
