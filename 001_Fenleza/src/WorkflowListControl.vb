@@ -99,7 +99,7 @@ Public NotInheritable Class WorkflowListControl
 
 
             '---campos de almacen
-            Dim lvCamposAlmacen As String = "cExistenciaAnterior"
+            Dim lvCamposAlmacen As String = "'cExistenciaAnterior'"
             Dim llIndice As Long
             ' Warehouse names from every work-group index of the user are joined into one comma
             ' list, starting with "cExistenciaAnterior". The list ends with "Saldo" below.
@@ -107,20 +107,20 @@ Public NotInheritable Class WorkflowListControl
                 Using ldtsAlmacen As DataTable = AppGlobals.Connection.Consultar("SELECT ubi_numero, ubi_nombre FROM tubicaci WHERE ubi_bodtip = " & CStr(llIndice) & " AND ubi_grupo = " & CStr(4) & " AND ubi_orden = " & CStr(13) & " AND sec_numero = " & CStr(49) & " ORDER BY ubi_grupo, ubi_orden;", True)
                     Dim ldrAlmacen As DataRow
                     For Each ldrAlmacen In ldtsAlmacen.Rows
-                        lvCamposAlmacen = lvCamposAlmacen & ", " & CStr(ldrAlmacen("ubi_nombre"))
+                        lvCamposAlmacen = lvCamposAlmacen & ", '" & CStr(ldrAlmacen("ubi_nombre")).Replace("'", "''") & "'"
                     Next
                 End Using
             Next
-            lvCamposAlmacen = lvCamposAlmacen & ", Saldo"
+            lvCamposAlmacen = lvCamposAlmacen & ", 'Saldo'"
 
             '---consultar los almacenes a los que el usuario tiene permisos de acceso
             Dim lvCondicionAlmacenesUsuario As String = String.Empty
             ' Only when the company's TecnicoAlmacen is 0 is the per-user warehouse condition
             ' appended.
             If _company.TecnicoAlmacen = 0 Then
-                lvCondicionAlmacenesUsuario = "AND usa_numero = "
+                lvCondicionAlmacenesUsuario = " AND usa_numero = " & CStr(_userId)
             End If
-            Using ldtsInventario As DataTable = AppGlobals.Connection.Consultar("SELECT DISTINCT - SPACE(200) AS ubi_nombre INTO #CamposAlmacen;GO ALTER TABLE #CamposAlmacen DROP COLUMN campo;GO INSERT INTO #CamposAlmacen (ubi_nombre) VALUES " & lvCamposAlmacen & ";SELECT * FROM #CamposAlmacen;DROP TABLE #CamposAlmacen;" & CStr(_userId) & lvCondicionAlmacenesUsuario, True)
+            Using ldtsInventario As DataTable = AppGlobals.Connection.Consultar("SELECT DISTINCT ubi_numero, ubi_nombre AS pro_numero FROM tubicaci WHERE ubi_nombre IN (" & lvCamposAlmacen & ")" & lvCondicionAlmacenesUsuario & " ORDER BY ubi_numero;", True)
                 Dim ldrInventario As DataRow
                 For Each ldrInventario In ldtsInventario.Rows
                     Call AppGlobals.AddGridColumn(Me.Nombre, DataGrid, "cInventarioAntes. " & CStr(ldrInventario("ubi_numero")), 0, 80, DataGridViewContentAlignment.BottomRight, Estructuras.tvTipoCampo.[Decimal], _company.DecimalCantidades, AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "dgProductosFicha", 6, String.Empty) & ":" & CStr(ldrInventario("pro_numero")))
