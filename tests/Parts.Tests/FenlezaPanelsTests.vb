@@ -337,4 +337,51 @@ Public Class FenlezaPanelsTests
         End Using
     End Sub
 
+    ' The monthly summary's first LoadData builds the grid (ConfigGrid) and then adds a group header
+    ' and data rows, both of which write the Total cell.
+    <Fact>
+    Public Sub MonthlySummaryFillsTheTotalCellOfItsRows()
+        If Fenleza.AppGlobals.Languages Is Nothing Then Fenleza.AppGlobals.Languages = New DrataLor.clsIdiomas()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim miembros = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Using resumen As New Fenleza.MonthlySummaryControl()
+            GetType(Fenleza.MonthlySummaryControl).GetMethod("ConfigGrid", miembros).Invoke(resumen, Nothing)
+            Dim filas = GetType(Fenleza.MonthlySummaryControl).GetMethods(miembros).Where(Function(m) m.Name = "AdicionaFila")
+            Dim grilla As DataGridView = resumen.DGR
+            filas.First(Function(m) m.GetParameters().Length = 2).Invoke(resumen, {grilla, 1})
+            filas.First(Function(m) m.GetParameters().Length = 8).Invoke(resumen, {grilla, 2, 5D, DrataLor.Estructuras.tvTipoCampo.tvtNumero, 2, String.Empty, False, 0})
+            Assert.Equal(2, grilla.RowCount)
+            Assert.NotNull(grilla.Rows(1).Cells("Total").Value)
+        End Using
+    End Sub
+
+    ' The record grid's contextual help button, clicked with a row selected, does not start the
+    ' delete routine: no delete question comes up. A question that does come up is answered No.
+    <Fact>
+    Public Sub RecordGridHelpButtonDoesNotAskToDelete()
+        If Fenleza.AppGlobals.Languages Is Nothing Then Fenleza.AppGlobals.Languages = New DrataLor.clsIdiomas()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim miembros = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim preguntas As Integer = 0
+        Using registros As New Fenleza.RecordGridControl(), reloj As New Timer With {.Interval = 200}
+            GetType(Fenleza.RecordGridControl).GetMethod("Inicializar", miembros).Invoke(registros, Nothing)
+            FormTimers.StopTimers(registros)
+            registros.Grilla.Rows.Add()
+            registros.Grilla.Rows(0).Tag = 5L
+            registros.Grilla.Rows(0).Selected = True
+            AddHandler reloj.Tick, Sub()
+                                       For Each ventana In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                           preguntas += 1
+                                           ventana.DialogResult = DialogResult.No
+                                       Next
+                                   End Sub
+            reloj.Start()
+            Dim ayuda = registros.FuncionesVentana.Items(DrataLor.clsIdiomas.mmContextualInfo)
+            GetType(Fenleza.RecordGridControl).GetMethod("Toolbar_FuncionesVentana_ItemClick", miembros).Invoke(registros, {ayuda, EventArgs.Empty})
+            reloj.Stop()
+            Assert.Equal(0, preguntas)
+            Assert.Equal(1, registros.Grilla.RowCount)
+        End Using
+    End Sub
+
 End Class
