@@ -85,7 +85,7 @@ Public Class frm_rDetalleVentasComision
 
         ' Customer lines are added first. The seller's own line is added last, with ItemId 0.
         For Each r As SellerGroup In CrCaptura
-            Dim CapturaConsulta As DataTable = AppGlobals.Connection.Consultar("SELECT Id, Clave, Descripcion, TipoImpresion FROM Clientes WHERE Vendedor = " & r.SellerId, True)
+            Dim CapturaConsulta As DataTable = AppGlobals.Connection.Consultar("SELECT Id, Clave, Descripcion, TipoImpresion, Comision FROM Clientes WHERE Vendedor = " & r.SellerId, True)
             Try
                 For Each Fila As DataRow In CapturaConsulta.Rows
                     ' A null value falls back to type 1 and a 0% rate.
@@ -95,7 +95,7 @@ Public Class frm_rDetalleVentasComision
                     If Not Fila.IsNull("TipoImpresion") Then xImpresion = Fila.Item("TipoImpresion")
                     If Not Fila.IsNull("Comision") Then xComision = Fila.Item("Comision")
 
-                    CType(CrCaptura.Item(CStr(r.SellerId)), SellerGroup).AddLine(Fila.Item("Comision"), Fila.Item("Id"), xComision, xImpresion)
+                    CType(CrCaptura.Item(CStr(r.SellerId)), SellerGroup).AddLine(Fila.Item("Descripcion"), Fila.Item("Id"), xComision, xImpresion)
                 Next
             Finally
                 If Not CapturaConsulta Is Nothing Then CapturaConsulta.Dispose()
