@@ -36,9 +36,9 @@ Partial Public Class clsConexion
         existenciaProducto = existenciaTotal
         existenciaDocumento = saldoDocumento
 
-        ' This filters only by warehouse, so every row of that warehouse gets this date.
+        ' Only this product's row in the warehouse gets this date.
         If Not sinExistencia Then
-            ExecuteCommand("UPDATE tlpromedioproducto SET FechaRegistro='" & AppUtilities.FormatDateTime(fecha, True) & "' WHERE Almacen=" & idAlmacen, False)
+            ExecuteCommand("UPDATE tlpromedioproducto SET FechaRegistro='" & AppUtilities.FormatDateTime(fecha, True) & "' WHERE Almacen=" & idAlmacen & " AND Producto=" & idProducto, False)
         End If
 
         ' seriesLotes must not be Nothing, because its Count picks the branch. An empty collection
