@@ -195,8 +195,8 @@ Public Class ocxDocumentacion
             Case Estructuras.dcTipoObjeto.Empresa, Estructuras.dcTipoObjeto.Personal
                 Dim Documento As celDocumento
                 Dim DParametro As String = String.Empty
-                If IndiceUsuario > 0 Then DParametro = "SELECT * FROM listaparametros WHERE id_usuario=" & CStr(IndiceUsuario)
-                Using mDocumentos As DataTable = AppUtilities.Connection.Consultar("SELECT doc_empresa.* ,listapasos.* FROM doc_empresa INNER JOIN listapasos ON doc_empresa.id_tipodocumento=listapasos.llave_paso AND doc_empresa.tipo_objeto = " & CStr(CInt(TipoObjeto)) & " AND  doc_empresa.id_empresa = " & CStr(BarraIndiceEmpresa) & " AND (externo=1 OR " & DParametro & ")", True)
+                If IndiceUsuario > 0 Then DParametro = " AND (externo=1 OR EXISTS (SELECT * FROM listaparametros WHERE id_usuario=" & CStr(IndiceUsuario) & "))"
+                Using mDocumentos As DataTable = AppUtilities.Connection.Consultar("SELECT doc_empresa.* ,listapasos.* FROM doc_empresa INNER JOIN listapasos ON doc_empresa.id_tipodocumento=listapasos.llave_paso AND doc_empresa.tipo_objeto = " & CStr(CInt(TipoObjeto)) & " AND  doc_empresa.id_empresa = " & CStr(BarraIndiceEmpresa) & DParametro, True)
                     For Each Registro As DataRow In mDocumentos.Rows
                         ' Buscar que no se haya agregado
                         Documento = New celDocumento(Me)
