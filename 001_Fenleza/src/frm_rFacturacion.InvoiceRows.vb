@@ -560,12 +560,12 @@ Partial Public Class frm_rFacturacion
                                         CBtot.Item(StringTable.GetString(-943678907)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943678907)).Value) + iDesc, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         CBtot.Item(StringTable.GetString(-943705313)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943705313)).Value) + iImpIE, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         For Each CEL1 As celImpuesto In _taxList
-                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(IIf(dFila.IsNull(StringTable.GetString(-943547168) & CStr(CEL1.Numero)), Decimal.Zero, dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero)))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         Next
                                     Case dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor, _
                                         dcTipoObjeto.CobroParcial, dcTipoObjeto.NotaCreditoEspecial, dcTipoObjeto.FacturaEspecial
                                         For Each CEL1 As celImpuesto In _taxList
-                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(IIf(dFila.IsNull(StringTable.GetString(-943577006) & CStr(CEL1.Numero)), Decimal.Zero, dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero)))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         Next
                                 End Select
                             Case dcTipoObjeto.NotaCredito, dcTipoObjeto.NotaCreditoProveedor, dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, _
@@ -577,12 +577,12 @@ Partial Public Class frm_rFacturacion
                                         CBtot.Item(StringTable.GetString(-943678907)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943678907)).Value) - iDesc, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         CBtot.Item(StringTable.GetString(-943705313)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943705313)).Value) - iImpIE, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         For Each CEL1 As celImpuesto In _taxList
-                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) - CDec(dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) - CDec(IIf(dFila.IsNull(StringTable.GetString(-943547168) & CStr(CEL1.Numero)), Decimal.Zero, dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero)))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         Next
                                     Case dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor, _
                                         dcTipoObjeto.CobroParcial, dcTipoObjeto.NotaCreditoEspecial, dcTipoObjeto.FacturaEspecial
                                         For Each CEL1 As celImpuesto In _taxList
-                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) - CDec(dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                            CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) - CDec(IIf(dFila.IsNull(StringTable.GetString(-943577006) & CStr(CEL1.Numero)), Decimal.Zero, dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero)))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                         Next
                                 End Select
                         End Select
@@ -594,12 +594,12 @@ Partial Public Class frm_rFacturacion
                                 CBtot.Item(StringTable.GetString(-943678907)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943678907)).Value) + iDesc, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 CBtot.Item(StringTable.GetString(-943705313)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943705313)).Value) + iImpIE, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 For Each CEL1 As celImpuesto In _taxList
-                                    CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                    CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(IIf(dFila.IsNull(StringTable.GetString(-943547168) & CStr(CEL1.Numero)), Decimal.Zero, dFila(StringTable.GetString(-943547168) & CStr(CEL1.Numero)))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 Next
                             Case dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor, _
                                 dcTipoObjeto.CobroParcial, dcTipoObjeto.NotaCreditoEspecial, dcTipoObjeto.FacturaEspecial
                                 For Each CEL1 As celImpuesto In _taxList
-                                    CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
+                                    CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943707745) & CStr(CEL1.Numero)).Value) + CDec(IIf(dFila.IsNull(StringTable.GetString(-943577006) & CStr(CEL1.Numero)), Decimal.Zero, dFila(StringTable.GetString(-943577006) & CStr(CEL1.Numero)))), _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 Next
                         End Select
                     End If
