@@ -552,7 +552,7 @@ Partial Public Class frm_rFacturacion
                             ' A partial payment matches neither branch, so it leaves the total
                             ' line unchanged. The types listed in the second branch are
                             ' subtracted.
-                            Case dcTipoObjeto.Factura, dcTipoObjeto.FacturaProveedor, dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor
+                            Case dcTipoObjeto.Factura, dcTipoObjeto.FacturaProveedor, dcTipoObjeto.NotaCargo, dcTipoObjeto.NotaCargoProveedor, dcTipoObjeto.FacturaEspecial
                                 CBtot.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943702912)).Value) + iImp, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 CBtot.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943711212)).Value) + iY, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 Select Case CType(CInt(dFila(StringTable.GetString(-943717850))), dcTipoObjeto)
@@ -569,7 +569,7 @@ Partial Public Class frm_rFacturacion
                                         Next
                                 End Select
                             Case dcTipoObjeto.NotaCredito, dcTipoObjeto.NotaCreditoProveedor, dcTipoObjeto.Devolucion, dcTipoObjeto.DevolucionProveedor, _
-                                dcTipoObjeto.NotaCreditoEspecial, dcTipoObjeto.FacturaEspecial
+                                dcTipoObjeto.NotaCreditoEspecial
                                 CBtot.Item(StringTable.GetString(-943702912)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943702912)).Value) - iImp, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 CBtot.Item(StringTable.GetString(-943711212)).Value = Decimal.Round(CDec(CBtot.Item(StringTable.GetString(-943711212)).Value) - iY, _datosEmpresa.DecimalImportesVenta, MidpointRounding.AwayFromZero)
                                 Select Case CType(CInt(dFila(StringTable.GetString(-943717850))), dcTipoObjeto)
