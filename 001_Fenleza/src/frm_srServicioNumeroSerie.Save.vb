@@ -234,7 +234,7 @@ Partial Public Class frm_srServicioNumeroSerie
                     If CLng(filaServicio("IndiceCliente")) <> Me.GetCustomerCodeControl().IndiceCliente And Not Me.Nuevo Then
                         filaServicio("IndiceCliente") = Me.GetCustomerCodeControl().IndiceCliente
 
-                        AppGlobals.Connection.Ejecutar("Update objEventos.SERVICIOSGRUPOS SET IndiceCliente =  Where IndiceEvento = " & Me.Indice, False)
+                        AppGlobals.Connection.Ejecutar("Update objEventos.SERVICIOSGRUPOS SET IndiceCliente = " & Me.GetCustomerCodeControl().IndiceCliente & " Where IndiceEvento = " & Me.Indice, False)
                     End If
 
                     ' This is assigned on every save, so new records also get the client.
