@@ -262,7 +262,7 @@ Public Class frm_alTipoCambio
 
                     '******** ACTUALIZACIÓN DE PRECIO GENERAL EN PRODUCTOS PORQUE CAMBIÓ EL TIPO DE CAMBIO
                     AppGlobals.Connection.Ejecutar( _
-                    "UPDATE tbProductos SET llp_elInCptoComprado = ROUND (llp_elInCptoComprado1*llp_elInCptoComprar1*llp_elInCptoComprar2/2," & CStr(Decimal.Round(CDec(TxtTipoCambio.Text), 6)) & ") WHERE llp_elInCptoComprar2 = " _
+                    "UPDATE tbProductos SET llp_elInCptoComprado = ROUND (llp_elInCptoComprado1*llp_elInCptoComprar1*llp_elInCptoComprar2/2*" & CStr(Decimal.Round(CDec(TxtTipoCambio.Text), 6)) & "," & CStr(_datosEmpresa.DecimalPreciosVenta) & ") WHERE llp_elInCptoComprar2 = " _
                     & CStr(CtlMostrarMoneda.IndiceMoneda(0)) & "", False)
                     mDatos = Nothing
                 Finally
