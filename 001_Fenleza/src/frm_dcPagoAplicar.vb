@@ -731,7 +731,7 @@ Partial Public Class frm_dcPagoAplicar
 						dcTotalRestan -= dcImporteAplicar
 						If dcTotalRestan < 0.1 Then dcTotalRestan = 0
 
-						AppGlobals.Connection.Ejecutar("UPDATE Documentos SET MontoPendiente=" & dcTotalRestan & " WHERE Indice=" & ltIndiceDocumentoAnterior & " AND Estado<>6", False)
+						AppGlobals.Connection.Ejecutar("UPDATE Documentos SET MontoPendiente=" & dcTotalRestan & " WHERE Numero=" & ltIndiceDocumentoAnterior & " AND Estado<>6", False)
 						AppGlobals.Connection.Ejecutar("DELETE FROM EstadoCreditos WHERE Objeto=" & ltIndiceDocumentoAnterior & " AND Estado<>6", False)
 						AppGlobals.Connection.Ejecutar("DELETE FROM DocumentosRel WHERE IDRelacion1=" & ltIndiceDocumentoAnterior & " AND Estado<>6", False)
 						' ImporteAbono counts down in payment currency. Once 0.1 or less is left,
