@@ -270,7 +270,7 @@ Public Class frmPAC
         GetRecordList().SetFlaggedById(1, True)
         With DirectCast(sender, RadioButton)
 
-            If .Text.Length = 0 Then
+            If .Text.Length > 0 Then
 
                 Me.txtRepositorio.Text = .Text.Replace("Prueba", String.Empty)
 
