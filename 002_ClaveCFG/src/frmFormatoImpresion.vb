@@ -88,8 +88,9 @@ Public Class frmFormatoImpresion
 
         If Nuevo Then
             Call ConfigurarVentana(1)
-            TextBoxAlto.Text = "Formato negro"
-            TextBoxAncho.Text = "Formato negro"
+            ' A new format starts on a letter page, 279 mm high and 216 mm wide.
+            TextBoxAlto.Text = "279"
+            TextBoxAncho.Text = "216"
             Call GetRecordList().SetFlaggedById(1, False)
             Call GetRecordList().SetLockedById(1, True)
             Call MostrarGuardar(True)
