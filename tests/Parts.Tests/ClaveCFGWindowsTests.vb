@@ -278,4 +278,37 @@ Public Class ClaveCFGWindowsTests
             Assert.Equal(1, prueba.ScheduleGrid.RowCount)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' A new print format starts with page measures that the designer takes (10 or more after
+    ''' scaling), so its designer section loads once the format is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub PrintFormat_NewFormatStartsWithMeasuresTheDesignerTakes()
+        Using formato As New frmFormatoImpresion
+            formato.Opciones.StartSession(0)
+            formato.Opciones.AddItem(1, "General", "General", 1)
+            GetType(frmDatos).GetField("Nuevo", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(formato, True)
+            Dim tipo As Type = GetType(frmFormatoImpresion)
+            tipo.GetMethod("SeleccionarContenido", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(formato, {1L})
+            tipo.GetMethod("InicializarValoresTxts", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(formato, Nothing)
+            Assert.True(CInt(tipo.GetField("AltoMedida", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(formato)) >= 10)
+            Assert.True(CInt(tipo.GetField("AnchoMedida", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(formato)) >= 10)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Picking the production service on the PAC window puts that service's caption in the
+    ''' repository box.
+    ''' </summary>
+    <Fact>
+    Public Sub Pac_PickedServiceSetsTheRepositoryText()
+        Using pac As New frmPAC
+            pac.Opciones.StartSession(0)
+            pac.Opciones.AddItem(1, "General", "General", 1)
+            pac.Show()
+            pac.rdbServicio_Produccion.Checked = True
+            Assert.Equal(pac.rdbServicio_Produccion.Text, pac.txtRepositorio.Text)
+        End Using
+    End Sub
 End Class
