@@ -51,7 +51,7 @@ Partial Public NotInheritable Class DataListForm
                 ' instead.
                 If nuReferencia > 0 Then
                     nuReferencia = GetSelectedItemId(False, False)
-                    FormManager.Connection.Ejecutar("SELECT GOPTCbId FROM GOPT WHERE ITEMCtID=" & CStr(nuReferencia) & " AND GOPTCtID <= 1", False)
+                    FormManager.Connection.Ejecutar("DELETE FROM ITEMCP WHERE ITEMCpItemCtID=" & CStr(nuReferencia) & " AND ITEMCpGOPtID=" & CStr(Me.RecordId), False)
                 Else
                     Dim objIdiomas As DrataLor.clsIdiomas = FormManager.Languages
                     Dim strPantalla As String = ScreenName()
