@@ -4,7 +4,7 @@ Public NotInheritable Class TypedListForm
     Dim Num_Tabla As Byte
 
     Public Overrides Sub Configure(ByVal val_Activacion As Boolean, ByVal val_Seleccionado As Long, ByVal val_Recursivo As Long, ByVal val_Contador As Long, ByVal val_Tipo_ID As DrataLor.Estructuras.dcTipoObjeto)
-        MyBase.Configure(val_Activacion, val_Seleccionado, val_Contador, val_Recursivo, val_Tipo_ID)
+        MyBase.Configure(val_Activacion, val_Seleccionado, val_Recursivo, val_Contador, val_Tipo_ID)
 
         ' Stored on every call, before the reload check, so reload and open commands use the
         ' latest search type and table even when the list is not rebuilt.
