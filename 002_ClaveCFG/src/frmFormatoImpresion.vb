@@ -367,7 +367,7 @@ Public Class frmFormatoImpresion
         ' No is the default button, so pressing Enter keeps the image.
         If MsgBox(FormManager.Languages.MensajePantallaReferencia(Nombre, "borrar_imagen", 3, String.Empty), MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, "Aviso") = MsgBoxResult.No Then Exit Sub
 
-        FormManager.Connection.Ejecutar("DELETE formato WHERE Catalogo = " & Indice & " AND TipoObjeto = " & TipoObjeto _
+        FormManager.Connection.Ejecutar("DELETE FROM formato WHERE Catalogo = " & Indice & " AND TipoObjeto = " & TipoObjeto _
                                       & " AND Tipo = " & Tipo, False)
 
         If Tipo = 0 Then
