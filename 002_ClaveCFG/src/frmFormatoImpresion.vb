@@ -88,8 +88,9 @@ Public Class frmFormatoImpresion
 
         If Nuevo Then
             Call ConfigurarVentana(1)
-            TextBoxAlto.Text = "Formato negro"
-            TextBoxAncho.Text = "Formato negro"
+            ' A new format starts on a letter page, 279 mm high and 216 mm wide.
+            TextBoxAlto.Text = "279"
+            TextBoxAncho.Text = "216"
             Call GetRecordList().SetFlaggedById(1, False)
             Call GetRecordList().SetLockedById(1, True)
             Call MostrarGuardar(True)
@@ -366,7 +367,7 @@ Public Class frmFormatoImpresion
         ' No is the default button, so pressing Enter keeps the image.
         If MsgBox(FormManager.Languages.MensajePantallaReferencia(Nombre, "borrar_imagen", 3, String.Empty), MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, "Aviso") = MsgBoxResult.No Then Exit Sub
 
-        FormManager.Connection.Ejecutar("DELETE formato WHERE Catalogo = " & Indice & " AND TipoObjeto = " & TipoObjeto _
+        FormManager.Connection.Ejecutar("DELETE FROM formato WHERE Catalogo = " & Indice & " AND TipoObjeto = " & TipoObjeto _
                                       & " AND Tipo = " & Tipo, False)
 
         If Tipo = 0 Then
