@@ -463,6 +463,7 @@ Public Class ConsumableForm
         conV.Url = My.MySettings.Default.Fenleza_monitoreo_Operaciones
 
         Dim intPrimerRegistro As Integer = 0
+        Dim blnGuardado As Boolean = False
 
         If pSeleccionar = False Then
             AppGlobals.Functions.IniciarProgreso(1, True, DataGrid.Rows.Count, Me.FindForm)
@@ -523,6 +524,7 @@ Public Class ConsumableForm
                     For Each frRow As DataGridViewRow In lstRows
                         frRow.Visible = False
                     Next frRow
+                    blnGuardado = True
                 End If
                 lstRows.Clear()
 
@@ -531,6 +533,8 @@ Public Class ConsumableForm
         Next i
 
         If pSeleccionar = False Then AppGlobals.Functions.TerminarProgreso()
+        'Consultamos los reportes, once the run no longer walks the grid's rows
+        If blnGuardado AndAlso pSeleccionar = False Then ActualizarReporte()
 
     End Sub
 
@@ -636,7 +640,8 @@ Public Class ConsumableForm
             If pMostrarPregunta Then
                 ' In the interactive path autocommit is switched off so the event insert and its
                 ' document are committed or rolled back together, depending on the web service
-                ' result. The other path hands CambioConsumible over as the save callback instead.
+                ' result, and switched on again after. The other path hands CambioConsumible over
+                ' as the save callback instead.
                 AppGlobals.Connection.Ejecutar("SET AUTOCOMMIT=0", False)
             Else
                 cpdatos = New Fenleza.frmDatos.GuardadoHandler(AddressOf CambioConsumible)
@@ -648,14 +653,15 @@ Public Class ConsumableForm
                     'Guardamos el indice del reporte
                     If pWs.ActualizarIndiceEvento(lngNuevoCuestionario, indiceEquipo) Then
                         AppGlobals.Connection.Ejecutar("COMMIT", False)
-                        'Consultamos los reportes
-                        ActualizarReporte()
+                        AppGlobals.Connection.Ejecutar("SET AUTOCOMMIT=1", False)
                     Else
                         AppGlobals.Connection.Ejecutar("ROLLBACK", False)
+                        AppGlobals.Connection.Ejecutar("SET AUTOCOMMIT=1", False)
                         Return AppGlobals.Languages.MensajePantallaReferencia(Nombre, String.Empty, 6, String.Empty)
                     End If
                 Else
                     AppGlobals.Connection.Ejecutar("ROLLBACK", False)
+                    AppGlobals.Connection.Ejecutar("SET AUTOCOMMIT=1", False)
                     Return AppGlobals.Languages.MensajePantallaReferencia(Nombre, String.Empty, 7, String.Empty)
                 End If
             Else
