@@ -102,6 +102,7 @@ Public NotInheritable Class RecordGridControl
         '------------------------------------------------------------------------------------------------------------------------------------------'
         '.-Creación de Item útil.-'
         '--------------------------------------------------------------------------------------------------------------------------------------------
+        Call Me.FuncionesVentana.Items.Clear()
         Call AppGlobals.AddToolStripSeparator(Me.FuncionesVentana, DrataLor.clsIdiomas.mmEliminar, String.Empty)
 
         '------------------------------------------------------------------------------------------------------------------------------------------'
@@ -133,7 +134,7 @@ Public NotInheritable Class RecordGridControl
     Private Sub Toolbar_FuncionesVentana_ItemClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Select Case DirectCast(sender, ToolStripItem).Name
             Case DrataLor.clsIdiomas.mmModificar
-                Call AbrirFicha(True)
+                Call AbrirFicha(False)
 
             Case DrataLor.clsIdiomas.mmEliminar
                 Call EliminarRegistro()

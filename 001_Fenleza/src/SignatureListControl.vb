@@ -42,6 +42,7 @@ Partial Public Class SignatureListControl
         ItemsGrid.ResumeLayout()
         ItemsGrid.Refresh()
 
+        ActionToolStrip.Items.Clear()
         AppGlobals.AddToolStripSeparator(ActionToolStrip, "tlbSep1", String.Empty)
         AppGlobals.AddToolStripButton(String.Empty, ActionToolStrip, "tlbCrear", 1, "tlbCrear", String.Empty, 0, AddressOf HerramientasListado, String.Empty, 1)
         AppGlobals.AddToolStripButton(String.Empty, ActionToolStrip, "tlbEditar", 2, "tlbEditar", String.Empty, 0, AddressOf HerramientasListado, String.Empty, 1)

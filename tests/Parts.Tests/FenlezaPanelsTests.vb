@@ -384,4 +384,52 @@ Public Class FenlezaPanelsTests
         End Using
     End Sub
 
+    ' The record grid's modify button opens the sheet of the selected row: the window already open
+    ' for that record (id 5 under the list's account) is the one shown.
+    <Fact>
+    Public Sub RecordGridModifyOpensTheSelectedRecord()
+        If Fenleza.AppGlobals.Languages Is Nothing Then Fenleza.AppGlobals.Languages = New DrataLor.clsIdiomas()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Dim miembros = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Using registros As New Fenleza.RecordGridControl(), ficha As New Fenleza.frmDatos
+            GetType(Fenleza.RecordGridControl).GetMethod("Inicializar", miembros).Invoke(registros, Nothing)
+            FormTimers.StopTimers(registros)
+            registros.Grilla.Rows.Add()
+            registros.Grilla.Rows(0).Tag = 5L
+            registros.Grilla.Rows(0).Selected = True
+            Dim clave = registros.Nombre & "050"
+            Fenleza.AppGlobals.OpenFormsCollection.Add(New Fenleza.AppGlobals.OpenFormEntry With {.Form = ficha, .FormName = registros.Nombre, .RecordId = 0, .ParentId = 5}, clave)
+            Try
+                Dim modificar = registros.FuncionesVentana.Items(DrataLor.clsIdiomas.mmModificar)
+                GetType(Fenleza.RecordGridControl).GetMethod("Toolbar_FuncionesVentana_ItemClick", miembros).Invoke(registros, {modificar, EventArgs.Empty})
+                Assert.True(ficha.Visible)
+            Finally
+                Fenleza.AppGlobals.OpenFormsCollection.Remove(clave)
+            End Try
+        End Using
+    End Sub
+
+    ' Clearing a signature list or resetting a record grid, then loading it again, builds its
+    ' toolbar once more in place of the old one, not beside it. The load stops at the list query,
+    ' past the toolbar.
+    <Fact>
+    Public Sub ListsLoadedAgainAfterClearingKeepOneToolbar()
+        If Fenleza.AppGlobals.Languages Is Nothing Then Fenleza.AppGlobals.Languages = New DrataLor.clsIdiomas()
+        If Fenleza.AppGlobals.Functions Is Nothing Then Fenleza.AppGlobals.Functions = New DrataLor.clsFunciones()
+        Using firmas As New Fenleza.SignatureListControl(), registros As New Fenleza.RecordGridControl()
+            Assert.ThrowsAny(Of Exception)(Sub() firmas.LoadFor(1, DrataLor.Estructuras.crTipoFirma.c40Firm_Fichero))
+            Dim botones = firmas.ActionToolStrip.Items.Count
+            firmas.Clear()
+            Assert.ThrowsAny(Of Exception)(Sub() firmas.LoadFor(1, DrataLor.Estructuras.crTipoFirma.c40Firm_Fichero))
+            Assert.Equal(botones, firmas.ActionToolStrip.Items.Count)
+            Assert.ThrowsAny(Of Exception)(Sub() registros.LoadForParent(1))
+            botones = registros.FuncionesVentana.Items.Count
+            registros.ResetGrid()
+            Assert.ThrowsAny(Of Exception)(Sub() registros.LoadForParent(1))
+            Assert.Equal(botones, registros.FuncionesVentana.Items.Count)
+            FormTimers.StopTimers(firmas)
+            FormTimers.StopTimers(registros)
+        End Using
+    End Sub
+
 End Class
