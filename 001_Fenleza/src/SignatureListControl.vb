@@ -237,16 +237,16 @@ Partial Public Class SignatureListControl
                              "Fenleza")
         If AppGlobals.LastMsgBoxResult = MsgBoxResult.No Then Exit Sub
 
-        ' The entry and its XRELDWD and XRELDWF detail rows are deleted between BEGIN and COMMIT
-        ' so they apply together. The grid row is removed only after the commit.
-        AppGlobals.Connection.Ejecutar("BEGIN TRANSACTION", False)
-        AppGlobals.Connection.Ejecutar("DELETE * FROM XRELDWC" & _
+        ' The entry and its XRELDWD and XRELDWF detail rows are deleted between START TRANSACTION
+        ' and COMMIT so they apply together. The grid row is removed only after the commit.
+        AppGlobals.Connection.Ejecutar("START TRANSACTION", False)
+        AppGlobals.Connection.Ejecutar("DELETE FROM XRELDWC" & _
                                 " WHERE ID =" & CStr(lngElem) & " ", False)
 
-        AppGlobals.Connection.Ejecutar("DELETE * FROM XRELDWD WHERE ID_RELDWC=" & CStr(lngElem), False)
+        AppGlobals.Connection.Ejecutar("DELETE FROM XRELDWD WHERE ID_RELDWC=" & CStr(lngElem), False)
 
-        AppGlobals.Connection.Ejecutar("DELETE * FROM XRELDWF WHERE ID_RELDWC=" & CStr(lngElem), False)
-        AppGlobals.Connection.Ejecutar("COMMIT TRANSACTION", False)
+        AppGlobals.Connection.Ejecutar("DELETE FROM XRELDWF WHERE ID_RELDWC=" & CStr(lngElem), False)
+        AppGlobals.Connection.Ejecutar("COMMIT", False)
         ' Quita la línea del datagrid:
         ItemsGrid.Rows.Remove(ItemsGrid.SelectedRows(0))
     End Sub
