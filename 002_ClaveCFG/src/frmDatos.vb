@@ -314,7 +314,7 @@ Public Class frmDatos
                         If Me.Opciones.GetFlaggedNumber() = 0 Then Modificar(Me.Opciones.GetSelectedNumber()) Else Guardar()
                         Return True
                     Case Keys.Enter
-                        If Not Me.ActiveControl Is Nothing AndAlso Not Me.ActiveControl.Name.Contains("txtDescripcion") And Not Me.ActiveControl.Name.ToLower.Contains("comentario") Then
+                        If Not Me.ActiveControl Is Nothing AndAlso Not Me.ActiveControl.Name.Contains("txtDescripcion") AndAlso Not Me.ActiveControl.Name.ToLower.Contains("comentario") Then
                             Dim Ctrl As Control = Me.ActiveControl
                             If Ctrl.Name.Length > 3 Then
                                 Dim tipo As String = Ctrl.Name.Substring(0, 3)

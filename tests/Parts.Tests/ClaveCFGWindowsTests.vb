@@ -311,4 +311,14 @@ Public Class ClaveCFGWindowsTests
             Assert.Equal(pac.rdbServicio_Produccion.Text, pac.txtRepositorio.Text)
         End Using
     End Sub
+
+    ''' <summary>Enter on a record window with no active control goes on to the base handler.</summary>
+    <Fact>
+    Public Sub RecordWindow_EnterWithNoActiveControl()
+        Using ventana As New frmDatos
+            Assert.Null(ventana.ActiveControl)
+            Dim tecla As Object() = {Message.Create(IntPtr.Zero, &H100, New IntPtr(CInt(Keys.Enter)), IntPtr.Zero), Keys.Enter}
+            Assert.False(CBool(GetType(frmDatos).GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ventana, tecla)))
+        End Using
+    End Sub
 End Class
