@@ -150,13 +150,16 @@ Public Class HostPanelControl
         Return True
     End Function
     ''' <summary>
-    ''' The list is rebuilt on every call, but cards already present are kept and not reloaded.
+    ''' The list and its cards are rebuilt on every call: the cards of an earlier load are disposed.
     ''' </summary>
     Private Sub CargarContenidoTarjetas()
         Dim drwDocumento As DataRow
         Dim strInstruccion(4) As String
         Dim tbl_Datos As DataTable
 
+        For Each ctlTarjeta As Control In pnlContenedorTarjetas.Controls.Cast(Of Control).ToArray()
+            ctlTarjeta.Dispose()
+        Next
 
         cmbCategorias.Items.Clear()
         cmbCategorias.Items.Add(New celValores(0, "Seleccione una categoría", String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))

@@ -321,4 +321,18 @@ Public Class ClaveCFGWindowsTests
             Assert.False(CBool(GetType(frmDatos).GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ventana, tecla)))
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Loading the card panel again (here for another case file) drops the cards of the earlier load
+    ''' before it reads the new case file's categories, which stops at the connection here.
+    ''' </summary>
+    <Fact>
+    Public Sub CardPanel_LoadAgainDropsTheEarlierCards()
+        Using panel As New HostPanelControl, tarjeta As New CaptureEditor
+            panel.pnlContenedorTarjetas.Controls.Add(tarjeta)
+            Assert.IsType(Of NullReferenceException)(Record.Exception(Sub() panel.LoadWindow(False, 2)))
+            Assert.Null(FormManager.Connection)
+            Assert.Empty(panel.pnlContenedorTarjetas.Controls)
+        End Using
+    End Sub
 End Class
