@@ -168,4 +168,20 @@ Public Class DrataLorTests
         Dim separador As String = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
         Assert.Equal("$12" & separador & "50", AppUtilities.FormatFieldValue(12.5D, tvTipoCampo.Moneda, 2, True, False))
     End Sub
+
+    ''' <summary>
+    ''' A document's tax lines are kept as ratios of its total, so splitting off an amount of 500
+    ''' gives a tax line of 0.1 a value of 50.
+    ''' </summary>
+    <Fact>
+    Public Sub CalcularImpuestosSubDocumento_ScalesRatiosByTheAmount()
+        Using documento As New clsImpuestosDocumento(Nothing, 0), parte As New clsImpuestosDocumento(Nothing, 0)
+            documento.AgregarImpuesto(1, 16D, 0.1D)
+            Dim subTotal As Decimal
+
+            documento.CalcularImpuestosSubDocumento(parte, 500D, subTotal, False)
+
+            Assert.Equal(50D, parte.TotalImpuesto(1))
+        End Using
+    End Sub
 End Class

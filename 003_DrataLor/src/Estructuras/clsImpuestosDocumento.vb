@@ -85,19 +85,10 @@ Namespace Estructuras
             ' The direct VAT path is used only when it is requested, there is exactly one tax line
             ' and there are no withholdings. Every other case scales proportionally.
             If DirectoIVA = False Or Me.Impuestos.Count <> 1 Or Me.Retenciones.Count > 0 Then
-                ' An exact match gives a factor of 1, which avoids a division. A stored VAT of 0
-                ' gives a factor of 0, so every copied line becomes 0 instead of dividing by zero.
-                If Me.mvarTotalIVA = intTotal Then
-                    intFactorProporcional = 1
-                Else
-                    If Me.mvarTotalIVA > 0 Then
-                        intFactorProporcional = intTotal / Me.mvarTotalIVA
-                    Else
-                        intFactorProporcional = 0
-                    End If
-                End If
-                ' Example: a stored VAT ratio of 0.2 and an intTotal of 50 give a factor of 250. A
-                ' tax line of 0.1 then becomes 25.
+                ' The stored amounts are ratios of the document total, so intTotal itself is the
+                ' factor.
+                intFactorProporcional = intTotal
+                ' Example: an intTotal of 50 gives a factor of 50. A tax line of 0.1 then becomes 5.
                 intSubTotal = Me.mvarPorcentajeIVA * intFactorProporcional
                 intImpuestosDocumento.GeneralTaxRate1 = Me.GeneralTaxRate1
                 intImpuestosDocumento.GeneralTaxRate2 = Me.GeneralTaxRate2
