@@ -112,11 +112,14 @@ Public Class ocxSeleccionFecha
   End Sub
 
   ''' <summary>
-  ''' Reads come only from the report profile. Without a profile, the default is always returned.
+  ''' Reads come from the report profile, or without one from the owner's settings that
+  ''' GuardarValor writes. With neither, the default is returned.
   ''' </summary>
   Private Function LeerValor(ByVal Clave As String, ByVal valDefault As Object) As Object
       If gPerfilReporte IsNot Nothing Then
           Return gPerfilReporte.LeerValor(Clave, valDefault)
+      ElseIf gPropietario.Length > 0 Then
+          Return AppUtilities.GetSettingValue("ConfiguracionEmpleado." & CStr(gEmpresa) & "." & gPropietario & "." & CStr(SecurityProbe.CurrentUser.ID) & "." & Clave, valDefault)
       End If
       Return valDefault
   End Function
