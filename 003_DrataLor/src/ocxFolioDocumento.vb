@@ -94,7 +94,8 @@ Public Class ocxFolioDocumento
 
     ''' <summary>
     ''' Picks the active folio series for a new document of the configured type. mUtilizarSerie
-    ''' overrides the default series from cfgSeries when it is not empty.
+    ''' overrides the default series from cfgSeries when it is not empty; the menu's blank-series
+    ''' text picks the folio that has no series.
     ''' </summary>
     Public Function CargarNuevo(ByVal MostrarMensaje As Boolean, ByRef Mensaje As String, ByVal mUtilizarSerie As String) As Boolean
         Dim NoError As Boolean = True
@@ -155,8 +156,8 @@ Public Class ocxFolioDocumento
                     For Each mFilaFolio As DataRow In RsFolio.Rows
                         ' Rows come newest first by FechaAlta, so the newest active folio with a
                         ' matching series wins. An empty mSerieDefault takes the newest folio of
-                        ' any series.
-                        If mSerieDefault = CStr(mFilaFolio.Item("SerieFolio")) Or mSerieDefault = String.Empty Then
+                        ' any series; the blank-series menu text takes the folio with no series.
+                        If mSerieDefault = CStr(mFilaFolio.Item("SerieFolio")) Or mSerieDefault = String.Empty Or (CStr(mFilaFolio.Item("SerieFolio")).Length = 0 AndAlso mSerieDefault = DataQueries.PadStringToLength("(Sin Serie)", 10)) Then
                             Me.mIndiceFolio = mFilaFolio.Item("IndiceFolio")
                             Me.SerieLabel.Text = CStr(mFilaFolio.Item("SerieFolio"))
                             Me.FolioLabel.Text = String.Empty
@@ -295,9 +296,9 @@ Public Class ocxFolioDocumento
                     For Each mFila As DataRow In RsSerie.Rows
                         If CStr(mFila.Item("SerieFolio")).Length = 0 Then
                             ' A blank series is listed as the padded "(Sin Serie)" text.
-                            ' FolioMenuItem_Click compares against the same padded text to map it back to
-                            ' an empty series, so both PadStringToLength calls must stay
-                            ' identical.
+                            ' FolioMenuItem_Click and CargarNuevo compare against the same padded text to
+                            ' map it back to an empty series, so the PadStringToLength calls must
+                            ' stay identical.
                             Me.FolioMenu.Items.Add(DataQueries.PadStringToLength("(Sin Serie)", 10))
                         Else
                             Me.FolioMenu.Items.Add(CStr(mFila.Item("SerieFolio")))
@@ -332,8 +333,9 @@ Public Class ocxFolioDocumento
             Me.SerieLabel.Text = String.Empty
         End If
         ' Reloads the folio for the chosen series and shows a message if none is active. The
+        ' blank-series text is passed as it is, since an empty series would take the default. The
         ' string literal passed ByRef means the returned message is discarded.
-        Me.CargarNuevo(True, String.Empty, Me.SerieLabel.Text)
+        Me.CargarNuevo(True, String.Empty, Elemento.Text)
         ' Raised with False because the change comes from a mouse choice in the menu.
         RaiseEvent Modificado(Me, False)
         Elemento = Nothing
