@@ -71,10 +71,10 @@ Partial Public Class frm_srServicioNumeroSerie
             Me.ObtenerFichas().Dibujar = True
 
             ' 60 is the same entity number passed to CodigoEntidad when a serial is generated.
-            AppGlobals.Connection.GuardarBitacora(60, Me.Indice, Me.GetCustomerCodeControl().IndiceCliente, String.Empty, Me.Empresa, DrataLor.Estructuras.grTipoBitacora.wbtGuardadoModificado)
+            AppGlobals.Connection.GuardarBitacora(60, Me.Indice, Me.GetCustomerCodeControl().IndiceCliente, String.Empty, Me.Empresa, DrataLor.Estructuras.grTipoBitacora.wbtGuardadoAdicion)
         Else
 
-            AppGlobals.Connection.GuardarBitacora(60, Me.Indice, Me.GetCustomerCodeControl().IndiceCliente, String.Empty, Me.Empresa, DrataLor.Estructuras.grTipoBitacora.wbtGuardadoAdicion)
+            AppGlobals.Connection.GuardarBitacora(60, Me.Indice, Me.GetCustomerCodeControl().IndiceCliente, String.Empty, Me.Empresa, DrataLor.Estructuras.grTipoBitacora.wbtGuardadoModificado)
         End If
 
         AppGlobals.DisposeTrackersNamed("LimiteDiasTolerancia")
