@@ -267,12 +267,12 @@ Partial Public Class frm_srServicioNumeroSerie
                     ' Each capture line updates its matching equipment row or adds a new one.
                     ' After each per-line save, linea.ID takes the row's Indice.
                     For Each linea In Me.GetCaptureControl().Lineas
-                        equiposEncontrados = tablaEquipos.Select("IndiceEquipo = " & linea.ID)
+                        equiposEncontrados = tablaEquipos.Select("Indice = " & linea.ID)
                         If equiposEncontrados.Length = 0 Then
                             filaEquipo = tablaEquipos.NewRow
                             tablaEquipos.Rows.Add(filaEquipo)
                             AppGlobals.Connection.ValoresPredeterminados(tablaEquipos, filaEquipo)
-                            filaEquipo("IndiceEmpresa") = Me.Indice
+                            filaEquipo("IndiceEvento") = Me.Indice
                         Else
                             filaEquipo = equiposEncontrados(0)
                         End If
