@@ -359,6 +359,8 @@ Public Class frm_vnPaqueteria
                                 Else
                                     record = chunks.NewRow
                                     chunks.Rows.Add(record)
+                                    AppGlobals.Connection.ValoresPredeterminados(chunks, record)
+                                    record("loteguiaPedido") = _batchId
                                 End If
 
                                 record("pqgulotecodigo") = batchCode
@@ -460,7 +462,9 @@ Public Class frm_vnPaqueteria
               "[trackingid]	[bigint]	NULL,	" &
               "[asignado]	[bit]	NOT NULL,	" &
               "[ordenTrabajo]	[bigint]	NOT NULL,	" &
-              "[fecha]	[smalldatetime]	NOT NULL " &
+              "[fecha]	[smalldatetime]	NOT NULL,	" &
+              "[pqgubytes]	[varbinary](max)	NULL,	" &
+              "[pqgutamano]	[int]	NULL " &
               "); "
 
         connection.Ejecutar(sql, False)
