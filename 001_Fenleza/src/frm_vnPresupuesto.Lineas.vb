@@ -85,9 +85,9 @@ EncontroLlave:
             GetCaptureRecord().Dibujar = False
             .Valor(StringDecoder.GetString(-943706398)) = tlDescripcion
             ' The stored amount is grossed up by the percentage, e.g. 90 with 10 gives 90 / (1 -
-            ' 0.10) = 100. A percentage of 100 makes the divisor zero and the Decimal division
-            ' throws.
-            .Valor(StringDecoder.GetString(-943605289)) = hdcPrecioDolares / (1 - (hdcPrecio / 100))
+            ' 0.10) = 100. From 100 up the amount stays as stored, as the line's own total does,
+            ' since the divisor would be zero or negative.
+            .Valor(StringDecoder.GetString(-943605289)) = If(hdcPrecio >= 100, hdcPrecioDolares, hdcPrecioDolares / (1 - (hdcPrecio / 100)))
             GetCaptureRecord().Dibujar = True
         End With
 
