@@ -195,11 +195,17 @@ Partial Public Class frm_alProducto
 
             Espera_Guardar(True)
             ' This statement and the one after the loop wrap all five SaveSection calls. If
-            ' SaveSection throws, neither the closing statement nor Espera_Guardar(False) runs.
+            ' SaveSection throws, the sections are rolled back and the wait state cleared.
             AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943703920), False)
-            For Linea As Long = 1 To 5
-                SaveSection(Linea)
-            Next
+            Try
+                For Linea As Long = 1 To 5
+                    SaveSection(Linea)
+                Next
+            Catch
+                AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943712770), False)
+                Espera_Guardar(False)
+                Throw
+            End Try
             AppGlobals.Connection.Ejecutar(StringDecoder.GetString(-943708796), False)
             ' If the field is still empty after the save, it is given the same system text as in a
             ' new record.
