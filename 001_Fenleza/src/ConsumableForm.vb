@@ -647,28 +647,35 @@ Public Class ConsumableForm
                 cpdatos = New Fenleza.frmDatos.GuardadoHandler(AddressOf CambioConsumible)
             End If
 
-            Dim lngNuevoCuestionario As Long = ServiceEventProcessor.InsertEventRecord(lngContrato, e._serviceIndex, e._contractCondition, e._eventType, e._subType, AppGlobals.Connection)
-            If pMostrarPregunta Then
-                If ServiceEventProcessor.ProcessEventDocument(lngContrato, lngNuevoCuestionario, cpdatos, pMostrarPregunta, Nothing, True, e, 0, Nothing, AppGlobals.Connection, strUsoCambio, strDescripcion, lngContadorUltimoCambio, lngNuevoContador, strComentario) Then
-                    'Guardamos el indice del reporte
-                    If pWs.ActualizarIndiceEvento(lngNuevoCuestionario, indiceEquipo) Then
-                        AppGlobals.Connection.Ejecutar("COMMIT", False)
-                        AppGlobals.Connection.Ejecutar("SET AUTOCOMMIT=1", False)
+            Try
+                Dim lngNuevoCuestionario As Long = ServiceEventProcessor.InsertEventRecord(lngContrato, e._serviceIndex, e._contractCondition, e._eventType, e._subType, AppGlobals.Connection)
+                If pMostrarPregunta Then
+                    If ServiceEventProcessor.ProcessEventDocument(lngContrato, lngNuevoCuestionario, cpdatos, pMostrarPregunta, Nothing, True, e, 0, Nothing, AppGlobals.Connection, strUsoCambio, strDescripcion, lngContadorUltimoCambio, lngNuevoContador, strComentario) Then
+                        'Guardamos el indice del reporte
+                        If pWs.ActualizarIndiceEvento(lngNuevoCuestionario, indiceEquipo) Then
+                            AppGlobals.Connection.Ejecutar("COMMIT", False)
+                            AppGlobals.Connection.Ejecutar("SET AUTOCOMMIT=1", False)
+                        Else
+                            AppGlobals.Connection.Ejecutar("ROLLBACK", False)
+                            AppGlobals.Connection.Ejecutar("SET AUTOCOMMIT=1", False)
+                            Return AppGlobals.Languages.MensajePantallaReferencia(Nombre, String.Empty, 6, String.Empty)
+                        End If
                     Else
                         AppGlobals.Connection.Ejecutar("ROLLBACK", False)
                         AppGlobals.Connection.Ejecutar("SET AUTOCOMMIT=1", False)
-                        Return AppGlobals.Languages.MensajePantallaReferencia(Nombre, String.Empty, 6, String.Empty)
+                        Return AppGlobals.Languages.MensajePantallaReferencia(Nombre, String.Empty, 7, String.Empty)
                     End If
                 Else
-                    AppGlobals.Connection.Ejecutar("ROLLBACK", False)
-                    AppGlobals.Connection.Ejecutar("SET AUTOCOMMIT=1", False)
-                    Return AppGlobals.Languages.MensajePantallaReferencia(Nombre, String.Empty, 7, String.Empty)
+                    ' The result is not checked here. Rows are dealt with in CambioConsumible once the
+                    ' save callback runs.
+                    ServiceEventProcessor.ProcessEventDocument(lngContrato, lngNuevoCuestionario, cpdatos, pMostrarPregunta, Nothing, True, e, 0, Nothing, AppGlobals.Connection, strUsoCambio, strDescripcion, lngContadorUltimoCambio, lngNuevoContador, strComentario)
                 End If
-            Else
-                ' The result is not checked here. Rows are dealt with in CambioConsumible once the
-                ' save callback runs.
-                ServiceEventProcessor.ProcessEventDocument(lngContrato, lngNuevoCuestionario, cpdatos, pMostrarPregunta, Nothing, True, e, 0, Nothing, AppGlobals.Connection, strUsoCambio, strDescripcion, lngContadorUltimoCambio, lngNuevoContador, strComentario)
-            End If
+            Catch When pMostrarPregunta
+                ' An error in the interactive path rolls back and switches autocommit on again too.
+                AppGlobals.Connection.Ejecutar("ROLLBACK", False)
+                AppGlobals.Connection.Ejecutar("SET AUTOCOMMIT=1", False)
+                Throw
+            End Try
         Next e
 
         Return String.Empty
