@@ -471,12 +471,13 @@ Public Class ConsumableForm
             'Seleccionamos todos los anteriores hasta el limite inferior
             intPrimerRegistro = DataGrid.SelectedRows(0).Index
             ' Walks upward from the selected row and sets the start to the row after the first one
-            ' whose serial Tag differs.
+            ' whose serial Tag differs, or to row 0 when the group starts there.
             For intI As Integer = intPrimerRegistro To 0 Step -1
                 If CLng(DataGrid.SelectedRows(0).Cells(ColumnaNumeroSerie).Tag) <> CLng(DataGrid.Rows(intI).Cells(ColumnaNumeroSerie).Tag) Then
                     intPrimerRegistro = intI + 1
                     Exit For
                 End If
+                intPrimerRegistro = intI
             Next intI
         End If
 
