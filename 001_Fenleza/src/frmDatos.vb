@@ -558,17 +558,22 @@ Partial Public Class frmDatos
         ' "frmSimple" field.
         Me.Fichas.BotonModificando(1) = True
         If CStr(TextBox.Tag).Contains("frmSimple") = False Then Exit Sub
+        ' A tag with no entry in Campos is no field of this window, as in Texto_LostFocus.
+        If Me.Campos.Contains(TextBox.Tag) = False Then Exit Sub
         Dim Campos As celCampo = Me.Campos(TextBox.Tag)
         'txtidentificador
         ModificandoCampo = True
         ' Identifier boxes are always formatted with the last argument False, whatever
         ' ActivarManejoTexto holds.
-        If TextBox.Name.Contains("txtIdentificador") = True Then
-            AppGlobals.Functions.FormatoTexto(TextBox, Campos.Mensaje.TipoCampo, Campos.Mensaje.Longitud, False)
-        Else
-            AppGlobals.Functions.FormatoTexto(TextBox, Campos.Mensaje.TipoCampo, Campos.Mensaje.Longitud, ActivarManejoTexto)
-        End If
-        ModificandoCampo = False
+        Try
+            If TextBox.Name.Contains("txtIdentificador") = True Then
+                AppGlobals.Functions.FormatoTexto(TextBox, Campos.Mensaje.TipoCampo, Campos.Mensaje.Longitud, False)
+            Else
+                AppGlobals.Functions.FormatoTexto(TextBox, Campos.Mensaje.TipoCampo, Campos.Mensaje.Longitud, ActivarManejoTexto)
+            End If
+        Finally
+            ModificandoCampo = False
+        End Try
 
     End Sub
     Protected Overridable Sub TituloVentana(mTexto As TextBox)

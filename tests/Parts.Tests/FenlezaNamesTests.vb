@@ -109,4 +109,18 @@ Public Class FenlezaNamesTests
         End Using
     End Sub
 
+    ' Typing in a box tagged as a frmSimple field whose tag has no entry in the window's fields
+    ' (the lost-focus handler already allows for it) leaves the text as typed and throws nothing.
+    <Fact>
+    Public Sub TextChangeInTaggedBoxWithoutFieldIsIgnored()
+        Dim campo = Function(nombre As String) GetType(Fenleza.frmDatos).GetField(nombre, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Using ventana As New Fenleza.frmDatos, caja As New TextBox With {.Name = "txtCampo", .Tag = "frmSimple1", .Text = "abc"}
+            campo("Cargado").SetValue(ventana, True)
+            campo("Campos").SetValue(ventana, New Collection)
+            GetType(Fenleza.frmDatos).GetMethod("Texto_TextChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ventana, {caja, EventArgs.Empty})
+            Assert.Equal("abc", caja.Text)
+            Assert.False(CBool(campo("ModificandoCampo").GetValue(ventana)))
+        End Using
+    End Sub
+
 End Class
