@@ -514,7 +514,7 @@ Partial Public Class frm_dcPagoAplicar
 						' of 18 this is 1800. It is capped to the balance converted at the payment
 						' rate.
 						Dim dcImporteAplicar As Decimal = miImportePago * cimporteAPAGRM1
-						If dcImporteAplicar > miImporteComplemento * cimporteAPAGRM1 Then dcImporteAplicar = miImporteComplemento * cimporteAPAGRM1
+						If dcImporteAplicar > miImporteComplemento Then dcImporteAplicar = miImporteComplemento
 
 						AppGlobals.Connection.AgregarCargo(CLng(dgvRow.Tag), ltIndiceDocumentoAnterior, tpTipoObjetoDocumento, dcImporteAplicar, dfAplicar, CType(dgvRow.Cells("colTipo").Tag, dcTipoObjeto), dfAplicar, Empresa, False)
 						AppGlobals.Connection.AgregarPago(ltIndiceDocumentoAnterior, CLng(dgvRow.Tag), CType(dgvRow.Cells("colTipo").Tag, dcTipoObjeto), dcImporteAplicar, dfAplicar, tpTipoObjetoDocumento, dfAplicar, Empresa, False)
