@@ -177,7 +177,7 @@ Partial Public NotInheritable Class LineCaptureControl
     ''' <summary>
     ''' With SeleccionDialog a new line is appended and the passed LineaPedido is replaced.
     ''' Otherwise the caller's line is filled. Returns Nothing when ExisteSerieProducto reports 1 or
-    ''' 2.
+    ''' 2; a line appended here is then removed again.
     ''' </summary>
     Public Function CreateLineFromRecord(ByVal IndiceProducto As Long, ByVal IndiceAlmacen As Long, ByVal Cantidad As Decimal, ByVal LineaPedido As objCaptura.Captura.capLinea, ByVal SeleccionDialog As Boolean) As objCaptura.Captura.capLinea
         Dim v_GrupoID As Long
@@ -209,9 +209,11 @@ Partial Public NotInheritable Class LineCaptureControl
                     Select Case v_Forma.ExisteSerieProducto(CStr(LineaPedido.Valor("Serie")), LineaPedido.Adicional("Numero"), CLng(.Item("icProducto_Input")), v_GrupoID)
                         Case 1
                             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 16, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
+                            If SeleccionDialog Then capPartidas.EliminarLinea(LineaPedido, False)
                             Return Nothing
                         Case 2
                             MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Nombre, StringDecoder.GetString(-943717423), 30, String.Empty), MsgBoxStyle.Information, StringDecoder.GetString(-943712925))
+                            If SeleccionDialog Then capPartidas.EliminarLinea(LineaPedido, False)
                             Return Nothing
                     End Select
                 Catch
