@@ -514,14 +514,13 @@ Partial Public Class frm_rOrdenesTrabajo
                             lcelTotalFiltro = GetOrCreateFilter(lstrEstadoSurtido, lstrEstadoSurtido, lintPresentacion, False)
                         Case 10
                             lcelTotalFiltro = GetOrCreateFilter(lstrArea, lstrArea, lintPresentacion, False)
-                        Case 11
+                        Case 11, 15
                             ' Groupings 11 and 15 sort by the dates that date types 4 and 5
                             ' filter on (those types leave their own sort fragment out for
                             ' them), so they group by that date's day, keyed as in grouping 4.
                             ' An order without the date goes to the unnamed group.
-                            lcelTotalFiltro = GetOrCreateFilter(If(idrServicio.IsNull(StringDecoder.GetString(-943704795)), String.Empty, AppGlobals.Functions.Formato(CDate(idrServicio(StringDecoder.GetString(-943704795))), tvTipoCampo.tvFechaClave, 0, True, False)), If(idrServicio.IsNull(StringDecoder.GetString(-943704795)), String.Empty, AppGlobals.Functions.Formato(CDate(idrServicio(StringDecoder.GetString(-943704795))), tvTipoCampo.tvFechaLarga, 0, True, False)), lintPresentacion, False)
-                        Case 15
-                            lcelTotalFiltro = GetOrCreateFilter(If(idrServicio.IsNull(StringDecoder.GetString(-943706937)), String.Empty, AppGlobals.Functions.Formato(CDate(idrServicio(StringDecoder.GetString(-943706937))), tvTipoCampo.tvFechaClave, 0, True, False)), If(idrServicio.IsNull(StringDecoder.GetString(-943706937)), String.Empty, AppGlobals.Functions.Formato(CDate(idrServicio(StringDecoder.GetString(-943706937))), tvTipoCampo.tvFechaLarga, 0, True, False)), lintPresentacion, False)
+                            Dim lstrFecha As String = StringDecoder.GetString(If(lintComparar = 11, -943704795, -943706937))
+                            lcelTotalFiltro = GetOrCreateFilter(If(idrServicio.IsNull(lstrFecha), String.Empty, AppGlobals.Functions.Formato(CDate(idrServicio(lstrFecha)), tvTipoCampo.tvFechaClave, 0, True, False)), If(idrServicio.IsNull(lstrFecha), String.Empty, AppGlobals.Functions.Formato(CDate(idrServicio(lstrFecha)), tvTipoCampo.tvFechaLarga, 0, True, False)), lintPresentacion, False)
                         Case 12
                             ' The key puts another column before the client name, so clients
                             ' with equal names but different values in that column stay in
