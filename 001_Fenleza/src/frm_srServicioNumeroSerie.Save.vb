@@ -71,10 +71,10 @@ Partial Public Class frm_srServicioNumeroSerie
             Me.ObtenerFichas().Dibujar = True
 
             ' 60 is the same entity number passed to CodigoEntidad when a serial is generated.
-            AppGlobals.Connection.GuardarBitacora(60, Me.Indice, Me.GetCustomerCodeControl().IndiceCliente, String.Empty, Me.Empresa, DrataLor.Estructuras.grTipoBitacora.wbtGuardadoModificado)
+            AppGlobals.Connection.GuardarBitacora(60, Me.Indice, Me.GetCustomerCodeControl().IndiceCliente, String.Empty, Me.Empresa, DrataLor.Estructuras.grTipoBitacora.wbtGuardadoAdicion)
         Else
 
-            AppGlobals.Connection.GuardarBitacora(60, Me.Indice, Me.GetCustomerCodeControl().IndiceCliente, String.Empty, Me.Empresa, DrataLor.Estructuras.grTipoBitacora.wbtGuardadoAdicion)
+            AppGlobals.Connection.GuardarBitacora(60, Me.Indice, Me.GetCustomerCodeControl().IndiceCliente, String.Empty, Me.Empresa, DrataLor.Estructuras.grTipoBitacora.wbtGuardadoModificado)
         End If
 
         AppGlobals.DisposeTrackersNamed("LimiteDiasTolerancia")
@@ -267,12 +267,12 @@ Partial Public Class frm_srServicioNumeroSerie
                     ' Each capture line updates its matching equipment row or adds a new one.
                     ' After each per-line save, linea.ID takes the row's Indice.
                     For Each linea In Me.GetCaptureControl().Lineas
-                        equiposEncontrados = tablaEquipos.Select("IndiceEquipo = " & linea.ID)
+                        equiposEncontrados = tablaEquipos.Select("Indice = " & linea.ID)
                         If equiposEncontrados.Length = 0 Then
                             filaEquipo = tablaEquipos.NewRow
                             tablaEquipos.Rows.Add(filaEquipo)
                             AppGlobals.Connection.ValoresPredeterminados(tablaEquipos, filaEquipo)
-                            filaEquipo("IndiceEmpresa") = Me.Indice
+                            filaEquipo("IndiceEvento") = Me.Indice
                         Else
                             filaEquipo = equiposEncontrados(0)
                         End If
