@@ -16,12 +16,20 @@ Partial Public Class frm_srServicioNumeroSerie
 
         Me.Espera_Guardar(True)
 
-        ' A single transaction wraps everything SaveDetails writes. Any False return from it rolls
-        ' all of that back, and the wait indicator is switched off on both the commit path and the
-        ' rollback path.
+        ' A single transaction wraps everything SaveDetails writes. A False return or an exception
+        ' from it rolls all of that back, and the wait indicator is switched off on both the commit
+        ' path and the rollback path.
         AppGlobals.Connection.Ejecutar("Begin Transaction", False)
 
-        If Not SaveDetails(1) Then
+        Dim guardadoDetalles As Boolean
+        Try
+            guardadoDetalles = SaveDetails(1)
+        Catch
+            AppGlobals.Connection.Ejecutar("Rollback Transaction", False)
+            Me.Espera_Guardar(False)
+            Throw
+        End Try
+        If Not guardadoDetalles Then
             AppGlobals.Connection.Ejecutar("Rollback Transaction", False)
             Me.Espera_Guardar(False)
             Return False
@@ -120,18 +128,18 @@ Partial Public Class frm_srServicioNumeroSerie
                 End If
                 Me.GetNotesTextBox().Text = CStr(valorCampo)
 
-                ' The same text must match both NumeroSerieCaptura and NumeroSerieMaquina, and
-                ' rows with Estatus 6 are ignored. Quotes are doubled, so O'Neil is sent as
-                ' O''Neil.
+                ' The text must match NumeroSerieCaptura and its number, as SaveDetails stores it,
+                ' must match NumeroSerieMaquina; rows with Estatus 6 are ignored. Quotes are
+                ' doubled, so O'Neil is sent as O''Neil.
                 Using tablaDuplicados As DataTable = AppGlobals.Connection.Consultar("Select * From objEventos.Servicios Where IndiceEmpresa = " & Me.Empresa &
                                        " AND NumeroSerieCaptura = '" & Me.GetInputBox().Text.Replace("'", "''") &
-                                       "' AND NumeroSerieMaquina = '" & Me.GetInputBox().Text.Replace("'", "''") & "' AND ESTATUS<>6", True)
+                                       "' AND NumeroSerieMaquina = " & CLng(Val(Me.GetInputBox().Text)) & " AND ESTATUS<>6", True)
                     If tablaDuplicados.Rows.Count > 0 Then
                         filaDuplicada = tablaDuplicados.Rows(0)
                         ' A match on this record's own Indice is not a duplicate, so an existing
                         ' service can be saved again with its own serial.
                         If CLng(filaDuplicada("Indice")) <> Me.Indice Then
-                            Using tablaNumero As DataTable = AppGlobals.Connection.Consultar("SELECT Numero FROM objEventos.Servicios WHERE Indice = " & CLng(filaDuplicada("IndiceCliente")), True)
+                            Using tablaNumero As DataTable = AppGlobals.Connection.Consultar("SELECT Numero FROM objEventos.Servicios WHERE Indice = " & CLng(filaDuplicada("Indice")), True)
                                 MsgBox(AppGlobals.Languages.MensajePantallaReferencia(Me.Nombre, "objEventos.Servicios", 2, String.Empty).Replace("[EVENTO]", LicenseManager.DecodeCipherText(CStr(tablaNumero.Rows(0)("Numero")))), MsgBoxStyle.Information, Me.Name)
                             End Using
                             Return False
@@ -191,7 +199,7 @@ Partial Public Class frm_srServicioNumeroSerie
                     ' The duplicate check is run again here inside the transaction, using the
                     ' upper-cased text.
                     duplicado = AppGlobals.Connection.Duplicado("Select Indice From objEventos.Servicios Where IndiceEmpresa = " & Me.Empresa &
-                                           " AND NumeroSerieCaptura = '" & numeroSerie.Replace("'", "''") & "' AND NumeroSerieMaquina = '" & numeroSerie.Replace("'", "''") & "' AND Estatus<>6",
+                                           " AND NumeroSerieCaptura = '" & numeroSerie.Replace("'", "''") & "' AND NumeroSerieMaquina = " & CLng(Val(numeroSerie)) & " AND Estatus<>6",
                                            Me.Indice)
 
                     If duplicado Then
