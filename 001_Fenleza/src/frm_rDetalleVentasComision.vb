@@ -256,7 +256,7 @@ Public Class frm_rDetalleVentasComision
 
         AppGlobals.Functions.TerminarProgreso()
 
-        AppGlobals.Connection.Ejecutar("BEGIN TRANSACTION", False)
+        AppGlobals.Connection.Ejecutar("COMMIT", False)
 
         Me.Close()
     End Sub
