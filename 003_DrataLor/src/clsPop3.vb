@@ -32,6 +32,8 @@ Public Class clsPop3
     Public Sub Connect(Server As String, Username As String, Password As String, Optional InPort As Integer = 110, Optional UseSSL As Boolean = False, Optional MinutosEspera As Integer = 0)
 
         If Connected Then Disconnect() 'Disconnect before reconnecting
+        ' A socket that has been connected once cannot connect again, so a new one takes its place.
+        If Active Then Client = New Net.Sockets.Socket(Net.Sockets.AddressFamily.InterNetwork, Net.Sockets.SocketType.Stream, Net.Sockets.ProtocolType.Tcp) : Active = False
 
         UsingSSL = UseSSL  'Check if we will use SSL
 
@@ -59,7 +61,7 @@ Public Class clsPop3
             Exit Sub
         End Try
 
-        NetStream = GetStream()   'Get stream
+        NetStream = New Net.Sockets.NetworkStream(Client, True)   'Get stream of this connection's socket
 
         If UsingSSL Then
             ' The SSL stream wraps the network stream, so the handshake must finish before the
@@ -199,7 +201,7 @@ Public Class clsPop3
     Public Sub Disconnect()
         Conectado = False
         ' QUIT is sent before the streams are disposed; the SSL stream is disposed before the
-        ' network stream under it.
+        ' network stream under it. Only the socket is closed, so Connect can use this object again.
         Submit("QUIT" & vbCrLf)
         CheckResponse(False)
         If UsingSSL Then
@@ -207,7 +209,7 @@ Public Class clsPop3
             IsDisposed = True
         End If
         NetStream.Dispose()     'Dispose streams
-        Close()
+        Client.Close()
     End Sub
 
 
@@ -411,7 +413,8 @@ Public Class clsPop3
                     End If
                 End Try
             Loop
-            msg.Message = oEncoder.GetString(MS.ToArray)
+            ' Read with the system code page, as the message parser turns its text back into bytes.
+            msg.Message = System.Text.Encoding.Default.GetString(MS.ToArray)
         End Using
         ' Brings the progress count up to the announced size; ByteCount is then replaced by the
         ' length of the decoded text.
@@ -443,8 +446,9 @@ Public Class clsPop3
         With Me
 
             If Not IsConnected(True) Then Exit Sub
-            ' The reply to RSET is not read here, so it stays in the stream for the next read.
+            ' The reply to RSET is read here, so the next command reads its own reply.
             Submit("RSET" & vbCrLf)
+            CheckResponse(False)
 
         End With
     End Sub

@@ -184,4 +184,57 @@ Public Class DrataLorTests
             Assert.Equal(50D, parte.TotalImpuesto(1))
         End Using
     End Sub
+
+    ''' <summary>
+    ''' clsPop3 reads the reply to RSET before the next command, keeps a message's accented text, and
+    ''' a second Connect on the same object says QUIT and logs in again on a new connection.
+    ''' </summary>
+    <Fact>
+    Public Sub Pop3_ResetRetrieveAndReconnect()
+        Dim servidor As New TcpListener(IPAddress.Loopback, 0)
+        servidor.Start()
+        Dim puerto As Integer = CType(servidor.LocalEndpoint, IPEndPoint).Port
+        Dim ordenes As New List(Of String)
+        Dim dialogo As New Thread(
+            Sub()
+                For sesion As Integer = 1 To 2
+                    Using cliente As TcpClient = servidor.AcceptTcpClient(), flujo As NetworkStream = cliente.GetStream()
+                        Dim lector As New IO.StreamReader(flujo, Text.Encoding.ASCII)
+                        Dim escribir = Sub(texto As String)
+                                           Dim datos As Byte() = Text.Encoding.Default.GetBytes(texto)
+                                           flujo.Write(datos, 0, datos.Length)
+                                       End Sub
+                        escribir("+OK POP3 listo" & vbCrLf)
+                        Do
+                            Dim orden As String = lector.ReadLine()
+                            If orden Is Nothing Then Exit Do
+                            ordenes.Add(orden)
+                            Select Case orden
+                                Case "RSET" : escribir("+OK reiniciado" & vbCrLf)
+                                Case "STAT" : escribir("+OK " & sesion & " 320" & vbCrLf)
+                                Case "RETR 1" : escribir("+OK" & vbCrLf & "Subject: acción" & vbCrLf & vbCrLf & "." & vbCrLf)
+                                Case "QUIT" : escribir("+OK adios" & vbCrLf) : Exit Do
+                                Case Else : escribir("+OK" & vbCrLf)
+                            End Select
+                        Loop
+                    End Using
+                Next
+            End Sub) With {.IsBackground = True}
+        dialogo.Start()
+
+        Using pop As New clsPop3
+            pop.Connect("localhost", "usuario", "clave", puerto)
+            pop.Reset()
+            Assert.Equal(New Integer() {1, 320}, pop.Statistics())
+            Assert.Contains("Subject: acción", pop.Retrieve(New POP3Message With {.MailID = 1}).Message)
+            pop.Connect("localhost", "usuario", "clave", puerto)
+            Assert.True(pop.Conectado)
+            Assert.Equal(New Integer() {2, 320}, pop.Statistics())
+            pop.Disconnect()
+        End Using
+        dialogo.Join(10000)
+        servidor.Stop()
+
+        Assert.Equal(New String() {"USER usuario", "PASS clave", "RSET", "STAT", "RETR 1", "QUIT", "USER usuario", "PASS clave", "STAT", "QUIT"}, ordenes.ToArray())
+    End Sub
 End Class
