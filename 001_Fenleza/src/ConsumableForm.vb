@@ -597,8 +597,8 @@ Public Class ConsumableForm
                                 Dim lngIndicePromedioRef As Long = 0
 
                                 ' IFNULL in the query turns a missing EventoRelacion2 into 0, so
-                                ' this test sees 0 rather than DBNull.
-                                If Not cl.IsNull("EventoRelacion2") Then
+                                ' 0 falls back to the event index.
+                                If CLng(cl("EventoRelacion2")) <> 0 Then
                                     lngIndicePromedioRef = CLng(cl("EventoRelacion2"))
                                 Else
                                     lngIndicePromedioRef = CLng(cl("IndiceEvento"))

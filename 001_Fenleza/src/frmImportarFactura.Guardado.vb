@@ -490,8 +490,8 @@ Partial Public Class frmImportarFactura
                 _Fila("FechaCertificacionSAT") = _FechaCertificacion
                 _Fila("FolioFiscalOriginal") = _Sello
                 _Fila("Total") = _FormaPago
-                ' The QR receives _TipoCambio as its total and the seal as its id.
-                _Fila("CadenaOriginal") = LicenseManager.XorWithSeededStream(GenerateQrCode(GetTaxLabel().Text, GetCertificateSerialTextBox().Text, CStr(_TipoCambio), _Sello), _IndiceXML)
+                ' The QR receives _TipoCambio as its total and the stamp's UUID as its id.
+                _Fila("CadenaOriginal") = LicenseManager.XorWithSeededStream(GenerateQrCode(GetTaxLabel().Text, GetCertificateSerialTextBox().Text, CStr(_TipoCambio), _Timbre.GetAttribute("UUID")), _IndiceXML)
             End If
             AppGlobals.Connection.Guardar(cnTablaCFD, True)
         End Using

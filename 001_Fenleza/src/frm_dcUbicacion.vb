@@ -430,13 +430,19 @@ Public Class frm_dcUbicacion
         AppGlobals.SetFormBusy(Me, True, String.Empty, String.Empty)
 
         'Inicio Transaccion
-        AppGlobals.Connection.Ejecutar("Iniciar Transaccion", False)
+        AppGlobals.Connection.Ejecutar(StringTable.GetString(-943703920), False)
 
         'Grabar
-        Me.Grabar()
+        Try
+            Me.Grabar()
+        Catch
+            AppGlobals.Connection.Ejecutar(StringTable.GetString(-943712770), False)
+            AppGlobals.SetFormBusy(Me, False, String.Empty, String.Empty)
+            Throw
+        End Try
 
         'Fin Transaccion
-        AppGlobals.Connection.Ejecutar("Terminar Transaccion", False)
+        AppGlobals.Connection.Ejecutar(StringTable.GetString(-943708796), False)
 
         AppGlobals.SetFormBusy(Me, False, String.Empty, String.Empty)
 
