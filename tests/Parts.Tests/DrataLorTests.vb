@@ -63,34 +63,19 @@ Public Class DrataLorTests
     ''' </summary>
     <Fact>
     Public Sub Pop3_LogsInListsAndRetrieves()
-        Dim servidor As New TcpListener(IPAddress.Loopback, 0)
-        servidor.Start()
-        Dim puerto As Integer = CType(servidor.LocalEndpoint, IPEndPoint).Port
         Dim ordenes As New List(Of String)
-        Dim dialogo As New Thread(
-            Sub()
-                Using cliente As TcpClient = servidor.AcceptTcpClient(), flujo As NetworkStream = cliente.GetStream()
-                    Dim lector As New IO.StreamReader(flujo, Text.Encoding.ASCII)
-                    Dim escribir = Sub(texto As String)
-                                       Dim datos As Byte() = Text.Encoding.ASCII.GetBytes(texto)
-                                       flujo.Write(datos, 0, datos.Length)
-                                   End Sub
-                    escribir("+OK POP3 listo" & vbCrLf)
-                    Do
-                        Dim orden As String = lector.ReadLine()
-                        If orden Is Nothing Then Exit Do
-                        ordenes.Add(orden)
-                        Select Case orden.Split(" "c)(0)
-                            Case "STAT" : escribir("+OK 2 320" & vbCrLf)
-                            Case "LIST" : escribir("+OK 2 mensajes" & vbCrLf & "1 120" & vbCrLf & "2 200" & vbCrLf & "." & vbCrLf)
-                            Case "RETR" : escribir("+OK 41 octets" & vbCrLf & "Subject: prueba" & vbCrLf & vbCrLf & "hola" & vbCrLf & "." & vbCrLf)
-                            Case "QUIT" : escribir("+OK adios" & vbCrLf) : Exit Do
-                            Case Else : escribir("+OK" & vbCrLf)
-                        End Select
-                    Loop
-                End Using
-            End Sub)
-        dialogo.Start()
+        Dim dialogo As Thread = Nothing
+        Dim servidor As TcpListener = ServidorPop3(1, ordenes,
+            Function(orden, sesion)
+                Select Case orden.Split(" "c)(0)
+                    Case "STAT" : Return "+OK 2 320" & vbCrLf
+                    Case "LIST" : Return "+OK 2 mensajes" & vbCrLf & "1 120" & vbCrLf & "2 200" & vbCrLf & "." & vbCrLf
+                    Case "RETR" : Return "+OK 41 octets" & vbCrLf & "Subject: prueba" & vbCrLf & vbCrLf & "hola" & vbCrLf & "." & vbCrLf
+                    Case "QUIT" : Return "+OK adios" & vbCrLf
+                    Case Else : Return "+OK" & vbCrLf
+                End Select
+            End Function, dialogo)
+        Dim puerto As Integer = CType(servidor.LocalEndpoint, IPEndPoint).Port
 
         Using pop As New clsPop3
             pop.Connect("localhost", "usuario", "clave", puerto)
@@ -191,36 +176,19 @@ Public Class DrataLorTests
     ''' </summary>
     <Fact>
     Public Sub Pop3_ResetRetrieveAndReconnect()
-        Dim servidor As New TcpListener(IPAddress.Loopback, 0)
-        servidor.Start()
-        Dim puerto As Integer = CType(servidor.LocalEndpoint, IPEndPoint).Port
         Dim ordenes As New List(Of String)
-        Dim dialogo As New Thread(
-            Sub()
-                For sesion As Integer = 1 To 2
-                    Using cliente As TcpClient = servidor.AcceptTcpClient(), flujo As NetworkStream = cliente.GetStream()
-                        Dim lector As New IO.StreamReader(flujo, Text.Encoding.ASCII)
-                        Dim escribir = Sub(texto As String)
-                                           Dim datos As Byte() = Text.Encoding.Default.GetBytes(texto)
-                                           flujo.Write(datos, 0, datos.Length)
-                                       End Sub
-                        escribir("+OK POP3 listo" & vbCrLf)
-                        Do
-                            Dim orden As String = lector.ReadLine()
-                            If orden Is Nothing Then Exit Do
-                            ordenes.Add(orden)
-                            Select Case orden
-                                Case "RSET" : escribir("+OK reiniciado" & vbCrLf)
-                                Case "STAT" : escribir("+OK " & sesion & " 320" & vbCrLf)
-                                Case "RETR 1" : escribir("+OK" & vbCrLf & "Subject: acción" & vbCrLf & vbCrLf & "." & vbCrLf)
-                                Case "QUIT" : escribir("+OK adios" & vbCrLf) : Exit Do
-                                Case Else : escribir("+OK" & vbCrLf)
-                            End Select
-                        Loop
-                    End Using
-                Next
-            End Sub) With {.IsBackground = True}
-        dialogo.Start()
+        Dim dialogo As Thread = Nothing
+        Dim servidor As TcpListener = ServidorPop3(2, ordenes,
+            Function(orden, sesion)
+                Select Case orden
+                    Case "RSET" : Return "+OK reiniciado" & vbCrLf
+                    Case "STAT" : Return "+OK " & sesion & " 320" & vbCrLf
+                    Case "RETR 1" : Return "+OK" & vbCrLf & "Subject: acción" & vbCrLf & vbCrLf & "." & vbCrLf
+                    Case "QUIT" : Return "+OK adios" & vbCrLf
+                    Case Else : Return "+OK" & vbCrLf
+                End Select
+            End Function, dialogo)
+        Dim puerto As Integer = CType(servidor.LocalEndpoint, IPEndPoint).Port
 
         Using pop As New clsPop3
             pop.Connect("localhost", "usuario", "clave", puerto)
@@ -237,4 +205,35 @@ Public Class DrataLorTests
 
         Assert.Equal(New String() {"USER usuario", "PASS clave", "RSET", "STAT", "RETR 1", "QUIT", "USER usuario", "PASS clave", "STAT", "QUIT"}, ordenes.ToArray())
     End Sub
+
+    ''' <summary>
+    ''' Starts a POP3 server on the loopback interface for the given number of sessions. Each command is
+    ''' added to ordenes and answered with responder(command, session); QUIT ends a session.
+    ''' </summary>
+    Private Shared Function ServidorPop3(sesiones As Integer, ordenes As List(Of String), responder As Func(Of String, Integer, String), ByRef dialogo As Thread) As TcpListener
+        Dim servidor As New TcpListener(IPAddress.Loopback, 0)
+        servidor.Start()
+        dialogo = New Thread(
+            Sub()
+                For sesion As Integer = 1 To sesiones
+                    Using cliente As TcpClient = servidor.AcceptTcpClient(), flujo As NetworkStream = cliente.GetStream()
+                        Dim lector As New IO.StreamReader(flujo, Text.Encoding.ASCII)
+                        Dim escribir = Sub(texto As String)
+                                           Dim datos As Byte() = Text.Encoding.Default.GetBytes(texto)
+                                           flujo.Write(datos, 0, datos.Length)
+                                       End Sub
+                        escribir("+OK POP3 listo" & vbCrLf)
+                        Do
+                            Dim orden As String = lector.ReadLine()
+                            If orden Is Nothing Then Exit Do
+                            ordenes.Add(orden)
+                            escribir(responder(orden, sesion))
+                            If orden = "QUIT" Then Exit Do
+                        Loop
+                    End Using
+                Next
+            End Sub) With {.IsBackground = True}
+        dialogo.Start()
+        Return servidor
+    End Function
 End Class
